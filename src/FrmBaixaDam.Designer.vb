@@ -1,0 +1,346 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmBaixaDam
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.CmbBanco = New System.Windows.Forms.ComboBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.TxtDataCredito = New System.Windows.Forms.DateTimePicker()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.TxtPagamento = New System.Windows.Forms.DateTimePicker()
+        Me.TxtDam = New System.Windows.Forms.TextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.GroupBox3 = New System.Windows.Forms.GroupBox()
+        Me.TxtVencimento = New System.Windows.Forms.TextBox()
+        Me.TxtValorPago = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.TxtContribuinte = New System.Windows.Forms.TextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Button3 = New System.Windows.Forms.Button()
+        Me.Button2 = New System.Windows.Forms.Button()
+        Me.PainelConfirma = New System.Windows.Forms.Panel()
+        Me.Button6 = New System.Windows.Forms.Button()
+        Me.Button5 = New System.Windows.Forms.Button()
+        Me.BtConfirma = New System.Windows.Forms.Button()
+        Me.GroupBox1.SuspendLayout()
+        Me.GroupBox2.SuspendLayout()
+        Me.GroupBox3.SuspendLayout()
+        Me.PainelConfirma.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.CmbBanco)
+        Me.GroupBox1.Controls.Add(Me.Label2)
+        Me.GroupBox1.Location = New System.Drawing.Point(4, 5)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(628, 46)
+        Me.GroupBox1.TabIndex = 0
+        Me.GroupBox1.TabStop = False
+        '
+        'CmbBanco
+        '
+        Me.CmbBanco.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CmbBanco.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmbBanco.FormattingEnabled = True
+        Me.CmbBanco.Location = New System.Drawing.Point(143, 13)
+        Me.CmbBanco.Name = "CmbBanco"
+        Me.CmbBanco.Size = New System.Drawing.Size(475, 24)
+        Me.CmbBanco.TabIndex = 1
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.Location = New System.Drawing.Point(6, 16)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(122, 16)
+        Me.Label2.TabIndex = 3
+        Me.Label2.Text = "DAM Recebida no:"
+        '
+        'GroupBox2
+        '
+        Me.GroupBox2.Controls.Add(Me.Label6)
+        Me.GroupBox2.Controls.Add(Me.TxtDataCredito)
+        Me.GroupBox2.Controls.Add(Me.Label12)
+        Me.GroupBox2.Controls.Add(Me.TxtPagamento)
+        Me.GroupBox2.Controls.Add(Me.TxtDam)
+        Me.GroupBox2.Controls.Add(Me.Label1)
+        Me.GroupBox2.Location = New System.Drawing.Point(4, 52)
+        Me.GroupBox2.Name = "GroupBox2"
+        Me.GroupBox2.Size = New System.Drawing.Size(628, 43)
+        Me.GroupBox2.TabIndex = 2
+        Me.GroupBox2.TabStop = False
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.Location = New System.Drawing.Point(435, 16)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(86, 16)
+        Me.Label6.TabIndex = 64
+        Me.Label6.Text = "Data Crédito:"
+        '
+        'TxtDataCredito
+        '
+        Me.TxtDataCredito.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtDataCredito.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.TxtDataCredito.Location = New System.Drawing.Point(523, 11)
+        Me.TxtDataCredito.Name = "TxtDataCredito"
+        Me.TxtDataCredito.Size = New System.Drawing.Size(95, 24)
+        Me.TxtDataCredito.TabIndex = 5
+        '
+        'Label12
+        '
+        Me.Label12.AutoSize = True
+        Me.Label12.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label12.Location = New System.Drawing.Point(214, 16)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(81, 16)
+        Me.Label12.TabIndex = 62
+        Me.Label12.Text = "Pagamento:"
+        '
+        'TxtPagamento
+        '
+        Me.TxtPagamento.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtPagamento.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.TxtPagamento.Location = New System.Drawing.Point(298, 11)
+        Me.TxtPagamento.Name = "TxtPagamento"
+        Me.TxtPagamento.Size = New System.Drawing.Size(95, 24)
+        Me.TxtPagamento.TabIndex = 4
+        '
+        'TxtDam
+        '
+        Me.TxtDam.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtDam.Location = New System.Drawing.Point(104, 11)
+        Me.TxtDam.MaxLength = 10
+        Me.TxtDam.Name = "TxtDam"
+        Me.TxtDam.Size = New System.Drawing.Size(92, 24)
+        Me.TxtDam.TabIndex = 3
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.Location = New System.Drawing.Point(6, 16)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(92, 16)
+        Me.Label1.TabIndex = 3
+        Me.Label1.Text = "Número DAM:"
+        '
+        'GroupBox3
+        '
+        Me.GroupBox3.Controls.Add(Me.TxtVencimento)
+        Me.GroupBox3.Controls.Add(Me.TxtValorPago)
+        Me.GroupBox3.Controls.Add(Me.Label5)
+        Me.GroupBox3.Controls.Add(Me.Label3)
+        Me.GroupBox3.Controls.Add(Me.TxtContribuinte)
+        Me.GroupBox3.Controls.Add(Me.Label4)
+        Me.GroupBox3.Enabled = False
+        Me.GroupBox3.Location = New System.Drawing.Point(3, 98)
+        Me.GroupBox3.Name = "GroupBox3"
+        Me.GroupBox3.Size = New System.Drawing.Size(628, 74)
+        Me.GroupBox3.TabIndex = 4
+        Me.GroupBox3.TabStop = False
+        '
+        'TxtVencimento
+        '
+        Me.TxtVencimento.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtVencimento.Location = New System.Drawing.Point(104, 43)
+        Me.TxtVencimento.MaxLength = 10
+        Me.TxtVencimento.Name = "TxtVencimento"
+        Me.TxtVencimento.Size = New System.Drawing.Size(92, 24)
+        Me.TxtVencimento.TabIndex = 67
+        '
+        'TxtValorPago
+        '
+        Me.TxtValorPago.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TxtValorPago.Enabled = False
+        Me.TxtValorPago.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtValorPago.Location = New System.Drawing.Point(524, 43)
+        Me.TxtValorPago.MaxLength = 15
+        Me.TxtValorPago.Name = "TxtValorPago"
+        Me.TxtValorPago.Size = New System.Drawing.Size(95, 24)
+        Me.TxtValorPago.TabIndex = 65
+        Me.TxtValorPago.Text = "0,00"
+        Me.TxtValorPago.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.Location = New System.Drawing.Point(442, 48)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(79, 16)
+        Me.Label5.TabIndex = 66
+        Me.Label5.Text = "Valor Pago:"
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.Location = New System.Drawing.Point(8, 48)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(79, 16)
+        Me.Label3.TabIndex = 64
+        Me.Label3.Text = "Vencimento"
+        '
+        'TxtContribuinte
+        '
+        Me.TxtContribuinte.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtContribuinte.Location = New System.Drawing.Point(104, 11)
+        Me.TxtContribuinte.MaxLength = 150
+        Me.TxtContribuinte.Name = "TxtContribuinte"
+        Me.TxtContribuinte.Size = New System.Drawing.Size(515, 24)
+        Me.TxtContribuinte.TabIndex = 5
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label4.Location = New System.Drawing.Point(6, 16)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(81, 16)
+        Me.Label4.TabIndex = 3
+        Me.Label4.Text = "Contribuinte:"
+        '
+        'Button3
+        '
+        Me.Button3.Image = My.Resources.Resources.incluir_off2
+        Me.Button3.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.Button3.Location = New System.Drawing.Point(489, 189)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(133, 30)
+        Me.Button3.TabIndex = 6
+        Me.Button3.Text = "Confirma"
+        Me.Button3.UseVisualStyleBackColor = True
+        '
+        'Button2
+        '
+        Me.Button2.Image = My.Resources.Resources.limpar
+        Me.Button2.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.Button2.Location = New System.Drawing.Point(336, 189)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(133, 30)
+        Me.Button2.TabIndex = 18
+        Me.Button2.Text = "Limpar"
+        Me.Button2.UseVisualStyleBackColor = True
+        '
+        'PainelConfirma
+        '
+        Me.PainelConfirma.Controls.Add(Me.Button6)
+        Me.PainelConfirma.Controls.Add(Me.Button5)
+        Me.PainelConfirma.Controls.Add(Me.BtConfirma)
+        Me.PainelConfirma.Location = New System.Drawing.Point(14, 184)
+        Me.PainelConfirma.Name = "PainelConfirma"
+        Me.PainelConfirma.Size = New System.Drawing.Size(428, 37)
+        Me.PainelConfirma.TabIndex = 62
+        Me.PainelConfirma.Visible = False
+        '
+        'Button6
+        '
+        Me.Button6.Enabled = False
+        Me.Button6.Image = My.Resources.Resources.autenticadora1
+        Me.Button6.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.Button6.Location = New System.Drawing.Point(148, 4)
+        Me.Button6.Name = "Button6"
+        Me.Button6.Size = New System.Drawing.Size(133, 30)
+        Me.Button6.TabIndex = 18
+        Me.Button6.Text = "Autenticar"
+        Me.Button6.UseVisualStyleBackColor = True
+        '
+        'Button5
+        '
+        Me.Button5.Image = My.Resources.Resources.cancelar1
+        Me.Button5.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.Button5.Location = New System.Drawing.Point(6, 4)
+        Me.Button5.Name = "Button5"
+        Me.Button5.Size = New System.Drawing.Size(133, 30)
+        Me.Button5.TabIndex = 19
+        Me.Button5.Text = "Cancela/OK"
+        Me.Button5.UseVisualStyleBackColor = True
+        '
+        'BtConfirma
+        '
+        Me.BtConfirma.Image = My.Resources.Resources.incluir_off2
+        Me.BtConfirma.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.BtConfirma.Location = New System.Drawing.Point(289, 5)
+        Me.BtConfirma.Name = "BtConfirma"
+        Me.BtConfirma.Size = New System.Drawing.Size(133, 30)
+        Me.BtConfirma.TabIndex = 17
+        Me.BtConfirma.Text = "Confirma Baixa"
+        Me.BtConfirma.UseVisualStyleBackColor = True
+        '
+        'FrmBaixaDam
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(634, 228)
+        Me.Controls.Add(Me.PainelConfirma)
+        Me.Controls.Add(Me.Button3)
+        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.GroupBox3)
+        Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.MaximizeBox = False
+        Me.Name = "FrmBaixaDam"
+        Me.Text = "BAIXA - Módulo Baixa DAM"
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        Me.GroupBox2.ResumeLayout(False)
+        Me.GroupBox2.PerformLayout()
+        Me.GroupBox3.ResumeLayout(False)
+        Me.GroupBox3.PerformLayout()
+        Me.PainelConfirma.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents CmbBanco As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxtDam As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtContribuinte As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents TxtPagamento As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents PainelConfirma As System.Windows.Forms.Panel
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents BtConfirma As System.Windows.Forms.Button
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents TxtDataCredito As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtValorPago As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents TxtVencimento As System.Windows.Forms.TextBox
+End Class

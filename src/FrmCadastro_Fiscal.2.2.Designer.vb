@@ -1,0 +1,4 @@
+Partial Class FrmCadastro_Fiscal
+    Inherits System.Windows.Forms.Form
+
+End Class

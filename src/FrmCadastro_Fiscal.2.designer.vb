@@ -1,0 +1,65 @@
+Partial Class FrmCadastro_Fiscal
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolBotoes As System.Windows.Forms.ToolStrip
+    Friend WithEvents BtNovo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtAlterar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtSalvar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtExcluir As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtCancela As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtUltimo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtProximo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtAnterior As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtPrimeiro As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtPesquisar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PainelConsulta As System.Windows.Forms.Panel
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents Frame As System.Windows.Forms.Panel
+    Friend WithEvents CmbNotaEletronica As System.Windows.Forms.ComboBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents CmbRegime As System.Windows.Forms.ComboBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents CmbCodigo_Isencao As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtData_Cancelamento As System.Windows.Forms.TextBox
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents TxtArea_Predio As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TxtQtd_Funcionario As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents TxtCelular As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TxtTel_Comercial As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents TxtTel_Residencial As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents TxtInscr_Municipal As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TxtInscr_Estadual As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents TxtRg As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TxtNomeFantasia As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents TxtLogradouro As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCep As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents CmbUf As System.Windows.Forms.ComboBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents CmbCidade As System.Windows.Forms.ComboBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents TxtBairro As System.Windows.Forms.TextBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents TxtComplemento As System.Windows.Forms.TextBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents TxtNumero As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents CmbLogradouro As System.Windows.Forms.ComboBox
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents TxtCpfCnpj As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+
+End Class

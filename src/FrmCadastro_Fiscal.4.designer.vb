@@ -1,0 +1,65 @@
+Partial Class FrmCadastro_Fiscal
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents CmbSistema As System.Windows.Forms.ComboBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents TxtValorBase As System.Windows.Forms.TextBox
+    Friend WithEvents BtExcluirRec As System.Windows.Forms.Button
+    Friend WithEvents BtIncluirRec As System.Windows.Forms.Button
+    Friend WithEvents TxtConsulta As System.Windows.Forms.TextBox
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btAlvara As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents CmbItem As System.Windows.Forms.ComboBox
+    Friend WithEvents GridItensCalc As System.Windows.Forms.DataGridView
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents CmbTipoCadastro As System.Windows.Forms.ComboBox
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents BtObservacoes As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ChAtivas As System.Windows.Forms.CheckBox
+    Friend WithEvents BtAdcContribuinte As System.Windows.Forms.Button
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents importaPDF As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Label60 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents TxtHoraFerFin As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHoraFerIni As System.Windows.Forms.TextBox
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents TxtHoraDomFin As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHoraDomIni As System.Windows.Forms.TextBox
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents TxtHoraSabFin As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHoraSabIni As System.Windows.Forms.TextBox
+    Friend WithEvents contribuinte As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents nome As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents CmbAtividades As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtAtividades As System.Windows.Forms.TextBox
+    Friend WithEvents ChSimples As System.Windows.Forms.CheckBox
+    Friend WithEvents ChFora_Municipio As System.Windows.Forms.CheckBox
+    Friend WithEvents btnCNAEAdd As System.Windows.Forms.Button
+    Friend WithEvents GridCNAE As System.Windows.Forms.DataGridView
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents cmbCNAE As System.Windows.Forms.ComboBox
+    Friend WithEvents txtCNAE As System.Windows.Forms.TextBox
+    Friend WithEvents excluir As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents cnae As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CNAE_desc As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents GridConsulta As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GridView1 As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents ChSociedadeSimples As System.Windows.Forms.CheckBox
+    Friend WithEvents ChViaRapida As System.Windows.Forms.CheckBox
+    Friend WithEvents BtAcessoInternet As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sistema As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents tributo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents item As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents descricao As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents valor As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents piso As System.Windows.Forms.DataGridViewCheckBoxColumn
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FrmCadastro_Iptu
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FrmCadlig_Agua
+    Inherits System.Windows.Forms.Form
+
+End Class

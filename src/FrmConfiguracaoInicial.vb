@@ -1,0 +1,115 @@
+Public Class FrmConfiguracaoInicial
+
+    Private Sub FrmConfiguracaoInicial_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If MsgBox("Deseja Reiniciar o Sistema?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            End
+        End If
+
+
+    End Sub
+
+    Private Sub FrmConfiguracaoInicial_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.cmbtipo.SelectedIndex = 0
+
+        ler()
+
+    End Sub
+    Sub ler()
+        Dim STip As String = ""
+        Dim SIp As String = ""
+        Dim SBas As String = ""
+        Dim SUsu As String = ""
+        Dim SSen As String = ""
+        Dim sApp As String = Application.ExecutablePath
+        Dim pp As Integer = InStr(sApp, ".EXE")
+        If pp > 0 Then
+            ' Takes the four characters before ".EXE" (e.g. "C:\Sis\arrecadacaoagua.EXE" gives
+            ' "agua"); any other name selects the main "BeldaTia" key.
+            sApp = Mid(sApp, pp - 4, 4)
+        End If
+        If sApp <> "agua" Then
+            ' A default of 99 marks a missing value; the fields below are filled only when "tipo"
+            ' exists.
+            STip = GetSetting("BeldaTia", "Padrao", "tipo", 99)
+
+            SIp = GetSetting("BeldaTia", "Padrao", "ip", 99)
+            SBas = GetSetting("BeldaTia", "Padrao", "base", 99)
+            SUsu = GetSetting("BeldaTia", "Padrao", "usuario", 99)
+            SSen = GetSetting("BeldaTia", "Padrao", "senha", 99)
+            TxtCaminhoRel.Text = GetSetting("BeldaTia", "Padrao", "caminhorel", "")
+        Else
+            STip = GetSetting("BeldaTiaagua", "Padrao", "tipo", 99)
+
+            SIp = GetSetting("BeldaTiaagua", "Padrao", "ip", 99)
+            SBas = GetSetting("BeldaTiaagua", "Padrao", "base", 99)
+            SUsu = GetSetting("BeldaTiaagua", "Padrao", "usuario", 99)
+            SSen = GetSetting("BeldaTiaagua", "Padrao", "senha", 99)
+            TxtCaminhoRel.Text = GetSetting("BeldaTiaagua", "Padrao", "caminhorel", "")
+        End If
+
+        If STip <> 99 Then
+            ' A stored "tipo" outside 0–1 throws here.
+            Me.cmbtipo.SelectedIndex = STip
+            TxtIp.Text = SIp
+            TxtBase.Text = SBas
+            ' Crypt is applied both when saving and when loading, so values read back correctly
+            ' only if Crypt undoes itself.
+            TxtUsuario.Text = CadSis.Crypt(SUsu)
+            TxtSenha.Text = CadSis.Crypt(SSen)
+        End If
+
+    End Sub
+
+    Private Sub cmbtipo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbtipo.SelectedIndexChanged
+
+
+    End Sub
+    Sub Limpar()
+        TxtBase.Text = ""
+        TxtIp.Text = ""
+        TxtSenha.Text = ""
+        TxtUsuario.Text = ""
+
+    End Sub
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+
+
+        Dim sApp As String = Application.ExecutablePath
+        Dim pp As Integer = InStr(sApp, ".EXE")
+        If pp > 0 Then
+            sApp = Mid(sApp, pp - 4, 4)
+        End If
+        ' Key and value names must match those in ler(), or saved settings will not be read back.
+        If sApp <> "agua" Then
+            SaveSetting("BeldaTia", "Padrao", "tipo", cmbtipo.SelectedIndex)
+            SaveSetting("BeldaTia", "Padrao", "ip", TxtIp.Text)
+            SaveSetting("BeldaTia", "Padrao", "base", TxtBase.Text)
+            SaveSetting("BeldaTia", "Padrao", "usuario", CadSis.Crypt(TxtUsuario.Text))
+            SaveSetting("BeldaTia", "Padrao", "senha", CadSis.Crypt(TxtSenha.Text))
+            SaveSetting("BeldaTia", "Padrao", "caminhorel", TxtCaminhoRel.Text)
+        Else
+            SaveSetting("BeldaTiaagua", "Padrao", "tipo", cmbtipo.SelectedIndex)
+            SaveSetting("BeldaTiaagua", "Padrao", "ip", TxtIp.Text)
+            SaveSetting("BeldaTiaagua", "Padrao", "base", TxtBase.Text)
+            SaveSetting("BeldaTiaagua", "Padrao", "usuario", CadSis.Crypt(TxtUsuario.Text))
+            SaveSetting("BeldaTiaagua", "Padrao", "senha", CadSis.Crypt(TxtSenha.Text))
+            SaveSetting("BeldaTiaagua", "Padrao", "caminhorel", TxtCaminhoRel.Text)
+        End If
+
+
+        End
+
+    End Sub
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        ' The unlock code is the day of the month times 9512, e.g. day 7 gives 66584.
+        Dim ss As Integer = Now.Day * 9512
+        Dim resposta As String = InputBox("Digite a senha de liberação: ")
+        ' IsNumeric keeps CDbl from throwing when the box is cancelled or left empty.
+        If IsNumeric(resposta) AndAlso CDbl(resposta) = ss Then
+            PainelSimulacao.Enabled = True
+        End If
+
+
+    End Sub
+End Class

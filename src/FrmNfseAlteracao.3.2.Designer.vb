@@ -1,0 +1,4 @@
+Partial Class FrmNfseAlteracao
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FrmParcelamento
+    Inherits System.Windows.Forms.Form
+
+End Class

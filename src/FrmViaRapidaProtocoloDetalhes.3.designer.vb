@@ -1,0 +1,4 @@
+Partial Class FrmViaRapidaProtocoloDetalhes
+    Inherits System.Windows.Forms.Form
+
+End Class

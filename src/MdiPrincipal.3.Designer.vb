@@ -1,0 +1,50 @@
+Partial Class MdiPrincipal
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PlanoLocalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TributosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RelatóriosToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CadastrosToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RelatóriosToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FinanceiroToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RelaçãoDeBaixasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CertidõesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CertidãoNegativaDeDébitoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IndiceMunicípioUFMToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ParâmetrosDeAberturaExercícioToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResumoContábilSetorContabilidadeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RelatóriosToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CadastrosToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RelatóriosToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CadastrosToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents barraendereco As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents LiberarChaveDeAcessoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EmissãoDeGuiasParaPagamentoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EmissãoDeAlvaráToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExclusãoDeBaixaDAMToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem19 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RelatóriosToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RelatorioLeituraConsumoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem20 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem21 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ImportaçãoDeBaixasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportaçãoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImpressãoDeContasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CálculoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CálculosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem22 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ConsultasToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem23 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RelatóriosToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NotificaçãoDeCadastramentoToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CálculosToolStripMenuItem1 As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CálculoToolStripMenuItem1 As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem24 As Windows.Forms.ToolStripSeparator
+    Friend WithEvents LigaçõesToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConferênciaDeCálculoToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImpressãoDeCarnêToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BoletimDeLeituraToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GeraçãoBoletimLeituraToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class MdiPrincipal
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,4 @@
+Partial Class MdiPrincipal
+    Inherits System.Windows.Forms.Form
+
+End Class

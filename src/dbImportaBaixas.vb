@@ -1,0 +1,91 @@
+Partial Public Class dbImportaBaixas
+
+    Protected objBaixa As New dbBaixa
+    Protected objBaixaDam As New dbBaixaDam
+    Protected objBaixaNotificacao As New dbBaixaNotificacao
+    Protected objGeral As New dbGeral
+
+    Protected wdebito As String = ""
+
+    Public Function BuscaIdBanco(ByVal id As Integer)
+
+        Dim cmd As New SqlClient.SqlCommand("", conn)
+        cmd.CommandText = "Select banco from tb_tipo_arrecadacao where id = " & id
+
+        cmd.Connection = conn
+
+        ' Opens only if closed, but the Close below runs either way, so a connection the caller
+        ' had open is closed on return.
+        If conn.State = ConnectionState.Closed Then conn.Open()
+        ' When no row matches the id, ExecuteScalar returns Nothing, which becomes 0 here.
+        Dim resultado As Integer = cmd.ExecuteScalar
+        conn.Close()
+
+        Return resultado
+
+    End Function
+
+    Public Function BuscaConvenio(ByVal id As Integer)
+
+        Dim cmd As New SqlClient.SqlCommand("", conn)
+        Dim resultado As String = ""
+        cmd.CommandText = "Select convenio_cedente from tb_tipo_arrecadacao where id = " & id
+
+        cmd.Connection = conn
+
+        If conn.State = ConnectionState.Closed Then conn.Open()
+        ' When no row matches the id, the result is Nothing rather than an empty string.
+        resultado = cmd.ExecuteScalar
+        conn.Close()
+
+        Return resultado
+
+    End Function
+
+    Public Function BuscaTipoBaixa(ByVal id As Integer)
+
+        Dim cmd As New SqlClient.SqlCommand("", conn)
+        Dim resultado As String = ""
+        cmd.CommandText = "Select tipo from tb_tipo_arrecadacao where id = " & id
+
+        cmd.Connection = conn
+
+        If conn.State = ConnectionState.Closed Then conn.Open()
+        resultado = cmd.ExecuteScalar
+        conn.Close()
+
+        Return resultado
+
+    End Function
+
+
+    Public Sub AlimentaTipoArrecadacao()
+
+        Try
+
+            ' The IS NULL test keeps agreements whose inativo was never set. A NULL in any joined
+            ' part leaves that row's label blank.
+            Dim vsql As String = "select tb_tipo_arrecadacao.id,tb_cadbanc.banco + ' - ' + tb_cadbanc.descricao + ' - ' + tb_tipo_arrecadacao.tipo + ' - ' + tb_tipo_arrecadacao.convenio_cedente as nomeadd from tb_tipo_arrecadacao inner join tb_cadbanc on tb_tipo_arrecadacao.banco = tb_cadbanc.id where (tb_tipo_arrecadacao.inativo <> 'S' or tb_tipo_arrecadacao.inativo is null) order by tb_cadbanc.descricao"
+            Dim da As New SqlClient.SqlDataAdapter(vsql, conn)
+            Dim dt As New DataSet
+
+            da.Fill(dt)
+
+            FrmImportaBaixas.CmbArrecadacao.DataSource = dt.Tables(0).DefaultView
+            FrmImportaBaixas.CmbArrecadacao.DisplayMember = "nomeadd"
+            FrmImportaBaixas.CmbArrecadacao.ValueMember = "id"
+
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+    Public Sub Limpar()
+
+        FrmImportaBaixas.CmbArrecadacao.SelectedValue = -1
+        FrmImportaBaixas.TxtArquivo.Text = ""
+
+    End Sub
+
+End Class
