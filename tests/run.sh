@@ -1,0 +1,8 @@
+#!/bin/bash
+# The README's test command: builds the program and its tests, brings up the databases, runs the tests under Mono and Xvfb.
+set -e
+cd "$(dirname "$0")/.."
+dotnet build tests/Arrecadacao.Tests.vbproj -nologo -v q
+if [ -x stubs/start-databases.sh ]; then stubs/start-databases.sh; fi
+export MONO_IOMAP=all
+xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe tests/bin/Debug/net48/Arrecadacao.Tests.dll "$@"
