@@ -6,8 +6,8 @@
 -- SQL Server database, so both sides keep the same column order.
 
 CREATE TABLE atividades (
-    codigo varchar(6) NULL,
-    descricao varchar(255) NULL,
+    CODIGO varchar(6) NULL,
+    DESCRICAO varchar(255) NULL,
     aliquota decimal(18,6) NULL,
     regime varchar(50) NULL
 );
@@ -37,13 +37,13 @@ CREATE TABLE boletos (
     verific3 varchar(1) NULL,
     codigob4 varchar(11) NULL,
     verific4 varchar(1) NULL,
-    dtpagamento datetime NULL
+    dtpagamento date NULL
 );
 
 CREATE TABLE cadfiscal (
     codigo int NULL,
     cpfcnpj varchar(14) NULL,
-    razaosocial varchar(255) NULL,
+    RAZAOSOCIAL varchar(255) NULL,
     endereco varchar(255) NULL,
     numero varchar(10) NULL,
     bairro varchar(100) NULL,
@@ -60,101 +60,103 @@ CREATE TABLE cadfiscal (
 );
 
 CREATE TABLE cliente (
-    bairro varchar(255) NULL,
-    cep varchar(10) NULL,
-    cidade varchar(255) NULL,
-    complemento varchar(255) NULL,
-    cpfcnpj varchar(20) NULL,
-    email varchar(255) NULL,
-    endereco varchar(255) NULL,
-    inscrestadual varchar(255) NULL,
-    inscrmunicipal varchar(255) NULL,
-    numero int NULL,
-    razaosocial varchar(255) NULL,
-    telefone varchar(255) NULL,
-    uf varchar(255) NULL
+    BAIRRO varchar(255) NULL,
+    CEP varchar(10) NULL,
+    CIDADE varchar(255) NULL,
+    COMPLEMENTO varchar(255) NULL,
+    CPFCNPJ varchar(20) NULL,
+    EMAIL varchar(255) NULL,
+    ENDERECO varchar(255) NULL,
+    INSCRESTADUAL varchar(255) NULL,
+    INSCRMUNICIPAL varchar(255) NULL,
+    NUMERO int NULL,
+    RAZAOSOCIAL varchar(255) NULL,
+    TELEFONE varchar(255) NULL,
+    UF varchar(255) NULL
 );
 
 CREATE TABLE declaracao_servicos (
     ano_competencia int NULL,
+    codigo int NULL,
     cpfcnpj varchar(14) NULL,
-    datacancelamento datetime NULL,
+    data_geracao datetime NULL,
+    DATACANCELAMENTO datetime NULL,
     mes_competencia int NULL,
-    numerocontrole int NULL,
-    statusnf int NULL,
-    valorrecolher decimal(15,2) NULL,
-    valortotalbase decimal(15,2) NULL
+    NUMEROCONTROLE int NULL,
+    StatusNF int NULL,
+    VALORRECOLHER decimal(15,2) NULL,
+    VALORTOTALBASE decimal(15,2) NULL
 );
 
 CREATE TABLE escrituracao (
-    bairroprest varchar(255) NULL,
-    cepprest varchar(10) NULL,
-    cidadeprest varchar(255) NULL,
+    BAIRROPREST varchar(255) NULL,
+    CEPPREST varchar(10) NULL,
+    CIDADEPREST varchar(255) NULL,
     codigonf varchar(255) NULL,
-    cpfcnpjprest varchar(20) NULL,
+    CPFCNPJPREST varchar(20) NULL,
     cpfcnpjtomador varchar(14) NULL,
-    datacancelamento datetime NULL,
+    DATACANCELAMENTO datetime NULL,
     dataemissao datetime NULL,
-    dataescrituracao datetime NULL,
-    endprest varchar(255) NULL,
-    estadoprest varchar(255) NULL,
-    nomeprest varchar(255) NULL,
+    DATAESCRITURACAO datetime NULL,
+    ENDPREST varchar(255) NULL,
+    ESTADOPREST varchar(255) NULL,
+    NOMEPREST varchar(255) NULL,
     numerocontrole int NULL,
-    numeroprest int NULL,
-    serienf varchar(255) NULL,
-    statusnf int NULL,
-    telefoneprest varchar(255) NULL,
+    NUMEROPREST int NULL,
+    SERIENF varchar(255) NULL,
+    StatusNF int NULL,
+    TELEFONEPREST varchar(255) NULL,
     tipoescrituracao varchar(255) NULL
 );
 
 CREATE TABLE escrituracao_itens (
-    aliquota decimal(18,6) NULL,
-    descricaoservico varchar(255) NULL,
-    numerocontrole int NULL,
+    ALIQUOTA decimal(18,6) NULL,
+    DESCRICAOSERVICO varchar(255) NULL,
+    NUMEROCONTROLE int NULL,
     retido varchar(255) NULL,
-    valor decimal(15,2) NULL,
+    VALOR decimal(15,2) NULL,
     valoriss decimal(15,2) NULL
 );
 
 CREATE TABLE fr_usuario (
-    usr_codigo int NULL,
+    USR_CODIGO int NULL,
     usr_login varchar(255) NULL,
-    usr_senha varchar(255) NULL,
-    usr_administrador varchar(255) NULL,
+    USR_SENHA varchar(255) NULL,
+    USR_ADMINISTRADOR varchar(255) NULL,
     usr_tipo_expiracao varchar(255) NULL,
-    usr_nome varchar(255) NULL,
-    usr_inicio_expiracao varchar(255) NULL,
+    USR_NOME varchar(255) NULL,
+    USR_INICIO_EXPIRACAO varchar(255) NULL,
     usr_dias_expiracao int NULL
 );
 
 CREATE TABLE fr_usuario_grupo (
-    grp_codigo int NULL,
-    sis_codigo varchar(255) NULL,
-    usr_codigo int NULL
+    GRP_CODIGO int NULL,
+    SIS_CODIGO varchar(255) NULL,
+    USR_codigo int NULL
 );
 
 CREATE TABLE fr_usuario_sistema (
-    usr_codigo int NULL,
-    sis_codigo varchar(255) NULL,
-    uss_acesso_externo varchar(255) NULL,
-    uss_administrador varchar(255) NULL,
-    uss_acesso_maker varchar(255) NULL,
-    uss_criar_formulario varchar(255) NULL,
-    uss_criar_relatorio varchar(255) NULL,
-    uss_acessar varchar(255) NULL,
-    uss_criar_regra varchar(255) NULL
+    USR_codigo int NULL,
+    SIS_CODIGO varchar(255) NULL,
+    USS_ACESSO_EXTERNO varchar(255) NULL,
+    USS_ADMINISTRADOR varchar(255) NULL,
+    USS_ACESSO_MAKER varchar(255) NULL,
+    USS_CRIAR_FORMULARIO varchar(255) NULL,
+    USS_CRIAR_RELATORIO varchar(255) NULL,
+    USS_ACESSAR varchar(255) NULL,
+    USS_CRIAR_REGRA varchar(255) NULL
 );
 
 CREATE TABLE itens_declaracao (
-    aliquota decimal(18,6) NULL,
-    atividade varchar(255) NULL,
+    ALIQUOTA decimal(18,6) NULL,
+    ATIVIDADE varchar(255) NULL,
     cidadeservico varchar(255) NULL,
-    descricaoservico varchar(255) NULL,
+    DESCRICAOSERVICO varchar(255) NULL,
     identrada varchar(255) NULL,
     iss_tomador decimal(15,2) NULL,
     issservico decimal(15,2) NULL,
-    numerocontrole int NULL,
-    valorservico decimal(15,2) NULL
+    NUMEROCONTROLE int NULL,
+    VALORSERVICO decimal(15,2) NULL
 );
 
 CREATE TABLE itens_nota (
@@ -166,11 +168,11 @@ CREATE TABLE itens_nota (
     issservico decimal(15,2) NULL,
     cidadeservico varchar(255) NULL,
     iss_tomador int NULL,
-    identrada varchar(255) NULL
+    IDENTRADA varchar(255) NULL
 );
 
 CREATE TABLE notas_emitidas (
-    codigonf double NULL,
+    codigonf int NULL,
     cpfcnpj varchar(14) NULL,
     statusnf int NULL,
     razaosocial varchar(255) NULL,
@@ -179,7 +181,7 @@ CREATE TABLE notas_emitidas (
     cidade varchar(255) NULL,
     cofinsaliquota decimal(18,6) NULL,
     cofinsbase decimal(15,2) NULL,
-    complemento varchar(255) NULL,
+    COMPLEMENTO varchar(255) NULL,
     cpfcnpjdest varchar(20) NULL,
     csllaliquota decimal(18,6) NULL,
     csllbase decimal(15,2) NULL,
@@ -190,23 +192,23 @@ CREATE TABLE notas_emitidas (
     endereco varchar(255) NULL,
     estado varchar(255) NULL,
     informacoesadicionais varchar(255) NULL,
-    inscrest varchar(255) NULL,
-    inscrmunicipal varchar(255) NULL,
+    INSCREST varchar(255) NULL,
+    INSCRMUNICIPAL varchar(255) NULL,
     inssaliquota decimal(18,6) NULL,
     inssbase decimal(15,2) NULL,
     irrfaliquota decimal(18,6) NULL,
     irrfbase decimal(15,2) NULL,
-    numero varchar(255) NULL,
-    numerocontrole decimal(15,2) NULL,
+    NUMERO varchar(255) NULL,
+    numerocontrole int NULL,
     observacaoadicional longtext NULL,
     outrosdescontos decimal(15,2) NULL,
     pisaliquota decimal(18,6) NULL,
     pisbase decimal(15,2) NULL,
-    rps varchar(255) NULL,
+    RPS varchar(255) NULL,
     telefone varchar(255) NULL,
     valordocumento decimal(15,2) NULL,
     valorissqn decimal(15,2) NULL,
-    valorliquidoapagar decimal(15,2) NULL,
+    VALORLIQUIDOAPAGAR decimal(15,2) NULL,
     valorrecolher decimal(15,2) NULL,
     valorretido decimal(15,2) NULL,
     vlrcofins decimal(15,2) NULL,
@@ -248,7 +250,7 @@ CREATE TABLE tb_encerramento (
 );
 
 CREATE TABLE tb_encerramento_det (
-    id_encerramento double NULL,
+    id_encerramento int NULL,
     numero_controle int NULL
 );
 
@@ -261,8 +263,8 @@ CREATE TABLE tb_encerramento_replicas (
 );
 
 CREATE TABLE tb_estados (
-    estadoid int NULL,
-    estadosigla varchar(255) NULL
+    EstadoID int NULL,
+    EstadoSigla varchar(2) NULL
 );
 
 CREATE TABLE tb_ibge (
@@ -292,5 +294,5 @@ CREATE TABLE vencto_nota (
     numeroparcela int NULL,
     datavencto varchar(255) NULL,
     valorfatura decimal(15,2) NULL,
-    identrada varchar(255) NULL
+    IDENTRADA varchar(255) NULL
 );
