@@ -1604,7 +1604,7 @@ CREATE TABLE dbo.tb_codigo_de_barras (
     id_usuario int NULL,
     descricao_debito varchar(255) NULL,
     debito_anterior varchar(100) NULL,
-    codepix varchar(255) NULL,
+    codepix varchar(max) NULL,
     valor_original numeric(15,2) NULL,
     ordem_impressao int NULL
 )
@@ -1829,7 +1829,7 @@ CREATE TABLE dbo.tb_dam (
     valor_honorarios numeric(15,2) NULL,
     banco varchar(3) NULL,
     cidade_uf_cep_sacado varchar(200) NULL,
-    codepix varchar(255) NULL,
+    codepix varchar(max) NULL,
     codigo_cedente varchar(30) NULL,
     codigo_de_barras varchar(100) NULL,
     descricao_debito varchar(255) NULL,
@@ -2603,11 +2603,36 @@ CREATE TABLE dbo.tb_impressao_agua (
     parcelamento_descr varchar(155) NULL,
     parcelamento_valor numeric(15,2) NULL,
     descricao varchar(255) NULL,
-    valor numeric(15,2) NULL
+    descricao1 varchar(50) NULL,
+    descricao10 varchar(50) NULL,
+    descricao11 varchar(50) NULL,
+    descricao12 varchar(50) NULL,
+    descricao2 varchar(50) NULL,
+    descricao3 varchar(50) NULL,
+    descricao4 varchar(50) NULL,
+    descricao5 varchar(50) NULL,
+    descricao6 varchar(50) NULL,
+    descricao7 varchar(50) NULL,
+    descricao8 varchar(50) NULL,
+    descricao9 varchar(50) NULL,
+    valor numeric(15,2) NULL,
+    valor1 int NULL,
+    valor10 int NULL,
+    valor11 int NULL,
+    valor12 int NULL,
+    valor2 int NULL,
+    valor3 int NULL,
+    valor4 int NULL,
+    valor5 int NULL,
+    valor6 int NULL,
+    valor7 int NULL,
+    valor8 int NULL,
+    valor9 int NULL
 )
 GO
 
 CREATE TABLE dbo.tb_inclusao_divida (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     data date NULL,
     hora varchar(10) NULL,
     usuario varchar(25) NULL,
@@ -2983,7 +3008,7 @@ CREATE TABLE dbo.tb_notaeletronica_boletos (
     periodo_fim date NULL,
     nossonumero bigint NULL,
     parcela int NULL,
-    tipo varchar(30) NULL,
+    tipo int NULL,
     nrnota varchar(11) NULL,
     data_extorno date NULL,
     id_usuario_extorno int NULL,
@@ -3340,7 +3365,7 @@ CREATE TABLE dbo.tb_pix_controle (
     banco varchar(3) NULL,
     data_geracao datetime NULL,
     usuario int NULL,
-    codepix varchar(255) NULL,
+    codepix varchar(max) NULL,
     codigodebarras varchar(255) NULL
 )
 GO
@@ -4266,6 +4291,7 @@ GO
 
 CREATE TABLE dbo.web_tb_banco (
     ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    agua bit NULL,
     descricao_complementar varchar(255) NULL,
     Mensagem varchar(max) NULL
 )
@@ -4387,7 +4413,7 @@ CREATE TABLE dbo.web_tb_escrituracao (
     NFDataEmissao datetime NULL,
     NFNumero varchar(255) NULL,
     NFSerie varchar(255) NULL,
-    NFStatus varchar(255) NULL,
+    NFStatus int NULL,
     Nome varchar(255) NULL,
     Observacao varchar(max) NULL,
     Telefone varchar(255) NULL,
@@ -4407,7 +4433,7 @@ CREATE TABLE dbo.web_tb_escrituracaofinanceira (
     EnderecoCep varchar(255) NULL,
     EnderecoComplemento varchar(255) NULL,
     EnderecoNumero varchar(255) NULL,
-    MesCompetencia varchar(255) NULL,
+    MesCompetencia int NULL,
     Nome varchar(255) NULL,
     Observacao varchar(max) NULL,
     Status int NULL,
