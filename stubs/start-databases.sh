@@ -1,0 +1,57 @@
+#!/bin/bash
+# Brings up the program's databases on this machine; safe to run again.
+#  - PostgreSQL (Debian's cluster) behind the SQL Server stand-in (stubs/SqlServer), with a role for it;
+#  - the SQL Server catalogs as PostgreSQL databases: arrecadacao (the program's; created once) and
+#    BWarrecadacao_pdf (the PDF store) with the schema src/Database/Arrecadacao*.sql, and
+#    arrecadacao_testes (the tests'; created anew on every run);
+#  - MariaDB with the web portal's database arrecadacao_web (src/Database/ArrecadacaoWeb.sql);
+#  - the stand-in itself on 127.0.0.1:1433, in the background (log: stubs/SqlServer/bin/stand-in.log).
+set -e
+cd "$(dirname "$0")/.."
+root=$(pwd)
+port=${SQLSERVER_PORT:-1433}
+standin=stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll
+as_pg() { if [ "$(id -un)" = postgres ]; then "$@"; else su postgres -c "$(printf '%q ' "$@")"; fi; }
+psql_q() { as_pg psql -v ON_ERROR_STOP=1 -qtAc "$1"; }
+
+# PostgreSQL
+cluster=$(pg_lsclusters -h | head -1)
+[ -n "$cluster" ] || { echo "no PostgreSQL cluster (apt-get install postgresql postgresql-contrib)"; exit 1; }
+set -- $cluster
+[ "$4" = online ] || pg_ctlcluster "$1" "$2" start
+for i in $(seq 30); do as_pg pg_isready -q && break; sleep 1; done
+[ "$(psql_q "SELECT 1 FROM pg_roles WHERE rolname = 'arrecadacao'")" = 1 ] ||
+  psql_q "CREATE ROLE arrecadacao LOGIN SUPERUSER PASSWORD 'arrecadacao'"
+
+# MariaDB
+if ! mysqladmin ping --silent >/dev/null 2>&1; then
+  install -d -o mysql /run/mysqld
+  (setsid mysqld_safe --user=mysql --pid-file=/run/mysqld/arrecadacao.pid >/dev/null 2>&1 &)
+  for i in $(seq 30); do mysqladmin ping --silent >/dev/null 2>&1 && break; sleep 1; done
+fi
+if ! mysql -e "USE arrecadacao_web" 2>/dev/null; then
+  mysql -e "CREATE DATABASE arrecadacao_web; CREATE USER IF NOT EXISTS 'arrecadacao'@'localhost' IDENTIFIED BY 'arrecadacao'; GRANT ALL ON arrecadacao_web.* TO 'arrecadacao'@'localhost'"
+  [ -f src/Database/ArrecadacaoWeb.sql ] && mysql arrecadacao_web < src/Database/ArrecadacaoWeb.sql
+fi
+
+# The stand-in: built, and the catalogs given the compat script and their schema through it.
+dotnet build stubs/SqlServer/SqlServer.vbproj -nologo -v q >/dev/null
+script() { # catalog, schema file
+  local f=$2; [ -f "$f" ] || f=/dev/null
+  dotnet "$standin" --script "$1" "$f"
+}
+newdb() { as_pg dropdb --if-exists --force "$1"; as_pg createdb -O arrecadacao "$1"; }
+if [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = 'arrecadacao'")" != 1 ]; then
+  newdb arrecadacao && script arrecadacao src/Database/Arrecadacao.sql
+fi
+if [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = 'bwarrecadacao_pdf'")" != 1 ]; then
+  newdb bwarrecadacao_pdf && script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql
+fi
+newdb arrecadacao_testes && script arrecadacao_testes src/Database/Arrecadacao.sql
+
+pidfile=stubs/SqlServer/bin/stand-in.pid
+if [ -f $pidfile ] && kill -0 "$(cat $pidfile)" 2>/dev/null; then kill "$(cat $pidfile)"; sleep 1; fi
+nohup dotnet "$standin" "$port" > stubs/SqlServer/bin/stand-in.log 2>&1 &
+echo $! > $pidfile
+for i in $(seq 60); do (echo > /dev/tcp/127.0.0.1/$port) 2>/dev/null && exit 0; sleep 0.5; done
+echo "the SQL Server stand-in did not start: see stubs/SqlServer/bin/stand-in.log"; exit 1
