@@ -6,9 +6,10 @@
 -- Some tables take INSERT ... VALUES without a column list (or SqlBulkCopy without mappings):
 -- their columns stand in the order those statements use, and an identity key stands last.
 -- The tables whose names start with "_" (and boletos, notas_faturadas, recadastramento,
--- ip_his_vvenal, cadastrofiscalunico, fi_itens) hold the data that the conversion screens
+-- ip_his_vvenal, fi_itens) hold the data that the conversion screens
 -- (FrmConversao, FrmConversaoNota, dbImportaBaixas) read from a former system's export.
--- The temporary #tables are created by the program itself. The PDF store is a separate catalog:
+-- The temporary #tables, and tb_nossonumero_controle (dbAtualizacao, with the first number as the
+-- IDENTITY seed), are created by the program itself. The PDF store is a separate catalog:
 -- ArrecadacaoPdf.sql. The taxpayers' web portal is MySQL: ArrecadacaoWeb.sql.
 
 CREATE TABLE dbo._contribuinte (
@@ -153,16 +154,6 @@ CREATE TABLE dbo.boletos (
     codigob4 varchar(11) NULL,
     verific4 varchar(1) NULL,
     dtpagamento date NULL
-)
-GO
-
-CREATE TABLE dbo.cadastrofiscalunico (
-    cidade int NULL,
-    contribuinte int NULL,
-    cpfcnpj varchar(20) NULL,
-    logradouro int NULL,
-    rn int NULL,
-    uf int NULL
 )
 GO
 
@@ -2973,11 +2964,6 @@ CREATE TABLE dbo.tb_nossonumero (
 )
 GO
 
-CREATE TABLE dbo.tb_nossonumero_controle (
-    data datetime NULL
-)
-GO
-
 CREATE TABLE dbo.tb_nossonumero_depara (
     banco int NULL,
     exercicio int NULL,
@@ -4232,7 +4218,7 @@ CREATE TABLE dbo.tb_vinculo_cadastros (
 GO
 
 CREATE TABLE dbo.tb_web_abertura (
-    id bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    id int NULL,
     cod_empresa int NULL,
     data_geracao datetime NULL,
     tipo_abertura int NULL,
@@ -4264,14 +4250,6 @@ CREATE TABLE dbo.tmp_conferencia_rubricas (
     codigo_rubrica varchar(255) NULL,
     descricao varchar(255) NULL,
     exercicio int NULL
-)
-GO
-
-CREATE TABLE dbo.ultimoslogs (
-    cadastro int NULL,
-    exercicio int NULL,
-    id_log_envio int NULL,
-    id_log_validacao int NULL
 )
 GO
 
