@@ -4,7 +4,7 @@
 Namespace Stimulsoft.Report.Components
 
     Public Class StiComponent
-        Public Property Name As String = ""
+        Friend Name As String = ""
         Public Property Enabled As Boolean = True
         Public Property Top As Double
         Public Property Height As Double
@@ -43,11 +43,11 @@ Namespace Stimulsoft.Report.Components
         Friend ReadOnly Components As New List(Of StiComponent)
     End Class
 
-    Public Class StiReportTitleBand
+    Friend Class StiReportTitleBand
         Inherits StiBand
     End Class
 
-    Public Class StiReportSummaryBand
+    Friend Class StiReportSummaryBand
         Inherits StiBand
     End Class
 
@@ -55,15 +55,15 @@ Namespace Stimulsoft.Report.Components
         Inherits StiBand
     End Class
 
-    Public Class StiPageFooterBand
+    Friend Class StiPageFooterBand
         Inherits StiBand
     End Class
 
-    Public Class StiHeaderBand
+    Friend Class StiHeaderBand
         Inherits StiBand
     End Class
 
-    Public Class StiFooterBand
+    Friend Class StiFooterBand
         Inherits StiBand
     End Class
 

@@ -7,9 +7,7 @@ Imports MySql.Data.MySqlClient
 Namespace Stimulsoft.Report.Dictionary
 
     Public MustInherit Class StiDatabase
-        Public Property Name As String
-        Public Property [Alias] As String
-        Public Property ConnectionString As String
+        Friend Name, [Alias], ConnectionString As String
 
         Protected Sub New(name As String, [alias] As String, connectionString As String)
             Me.Name = name : Me.Alias = [alias] : Me.ConnectionString = connectionString
@@ -63,7 +61,7 @@ Namespace Stimulsoft.Report.Dictionary
 
     ' Rows handed by RegData/RegBusinessObject, or read by a StiSqlSource.
     Public Class StiDataSource
-        Public Property Name As String = ""
+        Friend Name As String = ""
         Friend Table As DataTable
     End Class
 
@@ -76,7 +74,7 @@ Namespace Stimulsoft.Report.Dictionary
     End Class
 
     Public Class StiVariable
-        Public Property Name As String = ""
+        Friend Name As String = ""
         Public Property ValueObject As Object
 
         Public Property Value As String
@@ -109,10 +107,10 @@ Namespace Stimulsoft.Report.Dictionary
         End Function
     End Class
 
-    Public Class StiDataSourcesCollection
+    Friend Class StiDataSourcesCollection
         Inherits List(Of StiDataSource)
 
-        Default Public Overloads ReadOnly Property Item(name As String) As StiDataSource
+        Default Friend Overloads ReadOnly Property Item(name As String) As StiDataSource
             Get
                 Return Find(Function(x) String.Equals(x.Name, name, StringComparison.OrdinalIgnoreCase))
             End Get
@@ -121,7 +119,7 @@ Namespace Stimulsoft.Report.Dictionary
 
     Public Class StiDictionary
         Public ReadOnly Property Databases As New List(Of StiDatabase)
-        Public ReadOnly Property DataSources As New StiDataSourcesCollection
+        Friend ReadOnly Property DataSources As New StiDataSourcesCollection
         Public ReadOnly Property Variables As New StiVariablesCollection
 
         ' Registered data is found by name when the report renders.

@@ -11,7 +11,6 @@ Namespace Stimulsoft.Report
     Public Enum StiReportCacheMode
         Off
         [On]
-        Auto
     End Enum
 
     ' Engine settings; the text renderer keeps no page cache, so they are only held.
@@ -139,7 +138,7 @@ Namespace Stimulsoft.Report
             viewer.Show()
         End Sub
 
-        Public Sub Print()
+        Friend Sub Print()
             If RenderedPages Is Nothing Then Render()
             StiViewerForm.Print(Me)
         End Sub

@@ -14,10 +14,17 @@ Namespace Stimulsoft.Report
             Text = "Visualizar relatório"
             Size = New Size(900, 700)
             Dim bar As New ToolStrip
-            bar.Items.Add("Imprimir", Nothing, Sub() report.Print())
+            bar.Items.Add("Imprimir", Nothing, Sub()
+                                                   Try
+                                                       report.Print()
+                                                   Catch ex As Exception
+                                                       MessageBox.Show(ex.Message, Text)
+                                                   End Try
+                                               End Sub)
             Box.Text = report.RenderedText()
             Controls.Add(Box)
             Controls.Add(bar)
+            AddHandler Shown, Sub() Box.Select(0, 0)
         End Sub
 
         Friend Shared Sub Print(report As StiReport)
