@@ -2028,7 +2028,9 @@ CREATE TABLE dbo.tb_empresa (
     ibge_comarca varchar(7) NULL,
     url_protesto varchar(250) NULL,
     usuario_protesto varchar(50) NULL,
-    senha_protesto varchar(50) NULL
+    senha_protesto varchar(50) NULL,
+    chave varchar(8) NULL,
+    liberado_ate datetime NULL
 )
 GO
 
