@@ -1,6 +1,5 @@
 Imports System.Net
 
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class MdiPrincipal
     Inherits System.Windows.Forms.Form
 
