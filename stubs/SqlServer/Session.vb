@@ -434,6 +434,8 @@ Public Class Session
             For i = 0 To n - 1
                 Try
                     vals(i) = rd.GetValue(i)
+                    If TypeOf vals(i) Is DateOnly Then vals(i) = CType(vals(i), DateOnly).ToDateTime(TimeOnly.MinValue)
+                    If TypeOf vals(i) Is TimeOnly Then vals(i) = CType(vals(i), TimeOnly).ToTimeSpan
                 Catch ex As InvalidCastException
                     vals(i) = rd.GetFieldValue(Of String)(i)
                 Catch ex As OverflowException
@@ -456,6 +458,8 @@ Public Class Session
             End If
             c.Name = name
             Dim ft = rd.GetFieldType(i)
+            If ft Is GetType(DateOnly) Then ft = GetType(DateTime)
+            If ft Is GetType(TimeOnly) Then ft = GetType(TimeSpan)
             Dim tn = rd.GetDataTypeName(i)
             Dim col = i
             Dim vals = rows.Select(Function(r) r(col)).Where(Function(v) v IsNot Nothing AndAlso Not TypeOf v Is DBNull).ToList

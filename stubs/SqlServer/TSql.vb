@@ -365,6 +365,7 @@ Public Module TSql
         TableHints(t)
         Top(t)
         If r.Kind = "UPDATE" OrElse r.Kind = "DELETE" Then UpdateDelete(t, r.Kind)
+        If r.Kind = "INSERT" Then InsertColumns(t)
         If r.Kind = "INSERT" OrElse r.Kind = "UPDATE" OrElse r.Kind = "DELETE" Then Output(t)
         If r.Kind = "SELECT" Then SelectList(t, r)
         If r.Kind = "SELECT" Then
@@ -492,13 +493,13 @@ Public Module TSql
             Dim j = i - 1
             If j >= 0 AndAlso t(j).IsWord("DISTINCT", "ALL") Then j -= 1
             If j < 0 OrElse Not t(j).IsWord("SELECT") Then Continue For
-            Dim count As String, last As Integer
+            Dim count As List(Of Tok), last As Integer
             If t(i + 1).IsOp("(") Then
                 last = CloseOf(t, i + 1)
-                count = Render(t.GetRange(i + 2, last - i - 2))
+                count = t.GetRange(i + 2, last - i - 2)
             Else
                 last = i + 1
-                count = t(i + 1).Text
+                count = t.GetRange(i + 1, 1)
             End If
             Dim percent = last + 1 < t.Count AndAlso t(last + 1).IsWord("PERCENT")
             If percent Then last += 1
@@ -508,15 +509,17 @@ Public Module TSql
             Dim u = FindWord(t, i, "UNION", "EXCEPT", "INTERSECT")
             If u >= 0 AndAlso u < e Then e = u
             ' TOP n PERCENT is not used by the program and reads as a plain count.
-            t.Insert(e, Raw(count))
+            count(0).Space = True
+            t.InsertRange(e, count)
             t.Insert(e, New Tok(TK.Word, "LIMIT"))
         Next
     End Sub
 
-    ''' <summary>One table in a FROM list: its name tokens and alias.</summary>
-    Private Class TableRef
-        Public Name As String
-        Public [Alias] As String
+    ''' <summary>One item of a FROM list: its tokens, how it is joined and its ON condition.</summary>
+    Private Class FromItem
+        Public Start, [End], OnStart, OnEnd As Integer
+        Public Join As String = ""
+        Public Name, [Alias] As String
     End Class
 
     Private Function LastName(s As String) As String
@@ -524,120 +527,171 @@ Public Module TSql
         Return If(k >= 0, s.Substring(k + 1), s).Trim(""""c).ToLowerInvariant
     End Function
 
-    Private Function FromTables(t As List(Of Tok), from As Integer, stopAt As Integer) As List(Of TableRef)
-        Dim r As New List(Of TableRef)
-        Dim i = from + 1, expect = True
-        While i < stopAt
+    Private Function IsJoinWord(x As Tok) As Boolean
+        Return x.IsWord("INNER", "LEFT", "RIGHT", "FULL", "CROSS", "OUTER", "JOIN")
+    End Function
+
+    ''' <summary>The items of the FROM list between s and e.</summary>
+    Private Function FromItems(t As List(Of Tok), s As Integer, e As Integer) As List(Of FromItem)
+        Dim r As New List(Of FromItem)
+        Dim i = s, join = ""
+        While i < e
+            Dim it As New FromItem With {.Start = i, .Join = join, .OnStart = -1, .OnEnd = -1}
             If t(i).IsOp("(") Then
                 i = CloseOf(t, i) + 1
-                expect = False
-                Continue While
-            End If
-            If expect AndAlso (t(i).Kind = TK.Word OrElse t(i).Kind = TK.Temp) Then
-                Dim s = i
-                While i + 2 < stopAt AndAlso t(i + 1).IsOp(".") : i += 2 : End While
-                Dim ref As New TableRef With {.Name = Render(t.GetRange(s, i - s + 1))}
+            Else
+                While i + 2 < e AndAlso t(i + 1).IsOp(".") : i += 2 : End While
+                it.Name = Render(t.GetRange(it.Start, i - it.Start + 1))
                 i += 1
-                If i < stopAt AndAlso t(i).IsWord("AS") Then i += 1
-                If i < stopAt AndAlso t(i).Kind = TK.Word AndAlso (t(i).Quoted OrElse Not Keywords.Contains(t(i).Text)) Then
-                    ref.Alias = Render({t(i)}) : i += 1
-                End If
-                r.Add(ref)
-                expect = False
-                Continue While
             End If
-            If t(i).IsWord("JOIN", "FROM", "APPLY") OrElse t(i).IsOp(",") Then expect = True
-            i += 1
+            If i < e AndAlso t(i).IsWord("AS") Then i += 1
+            If i < e AndAlso t(i).Kind = TK.Word AndAlso (t(i).Quoted OrElse Not (Keywords.Contains(t(i).Text) OrElse IsJoinWord(t(i)))) Then
+                it.Alias = Render({t(i)}) : i += 1
+            End If
+            it.End = i
+            If i < e AndAlso t(i).IsWord("ON") Then
+                it.OnStart = i + 1
+                i += 1
+                Dim d = 0
+                While i < e
+                    If t(i).IsOp("(") Then d += 1
+                    If t(i).IsOp(")") Then d -= 1
+                    If d = 0 AndAlso (IsJoinWord(t(i)) OrElse t(i).IsOp(",")) Then Exit While
+                    i += 1
+                End While
+                it.OnEnd = i
+            End If
+            r.Add(it)
+            If i >= e Then Exit While
+            If t(i).IsOp(",") Then
+                join = "," : i += 1
+            Else
+                join = If(t(i).IsWord("JOIN"), "INNER", t(i).Text.ToUpperInvariant)
+                While i < e AndAlso Not t(i).IsWord("JOIN") : i += 1 : End While
+                i += 1
+            End If
         End While
         Return r
     End Function
 
-    ''' <summary>UPDATE/DELETE with TOP or with a FROM that joins the target table, and qualified SET columns.</summary>
+    ''' <summary>
+    ''' UPDATE/DELETE with TOP, or with a FROM list that names the target again (T-SQL's join form),
+    ''' and SET t.col = ... with a qualified column.
+    ''' </summary>
     Private Sub UpdateDelete(t As List(Of Tok), kind As String)
         Dim p = 1
-        Dim topN As String = Nothing
+        Dim topN As List(Of Tok) = Nothing
         If p < t.Count AndAlso t(p).IsWord("TOP") Then
             Dim c = CloseOf(t, p + 1)
-            topN = Render(t.GetRange(p + 2, c - p - 2))
+            topN = t.GetRange(p + 2, c - p - 2)
+            topN(0).Space = True
             t.RemoveRange(p, c - p + 1)
         End If
         If kind = "DELETE" AndAlso p < t.Count AndAlso t(p).IsWord("FROM") Then p += 1
         Dim ts = p
         While p + 2 < t.Count AndAlso t(p + 1).IsOp(".") : p += 2 : End While
         Dim target = Render(t.GetRange(ts, p - ts + 1))
-        Dim afterTarget = p + 1
-        Dim setAt = If(kind = "UPDATE", FindWord(t, afterTarget, "SET"), -1)
-        Dim fromAt = FindWord(t, If(setAt > 0, setAt, afterTarget), "FROM")
-        Dim whereAt = FindWord(t, If(fromAt > 0, fromAt, afterTarget), "WHERE")
+        Dim te = p + 1
+        Dim setAt = If(kind = "UPDATE", FindWord(t, te, "SET"), -1)
         If setAt > 0 Then
             ' SET t.col = ... : PostgreSQL takes the bare column.
-            Dim e = If(fromAt > 0, fromAt, If(whereAt > 0, whereAt, t.Count))
-            Dim o = FindWord(t, setAt, "OUTPUT")
-            If o > 0 AndAlso o < e Then e = o
-            Dim s = setAt + 1, d = 0
-            For k = setAt + 1 To e
-                If k < e AndAlso t(k).IsOp("(") Then d += 1
-                If k < e AndAlso t(k).IsOp(")") Then d -= 1
-                If k = e OrElse (d = 0 AndAlso t(k).IsOp(",")) Then
+            Dim s = setAt + 1, d = 0, k = setAt + 1
+            While k <= t.Count
+                Dim atEnd = k = t.Count OrElse (d = 0 AndAlso t(k).IsWord("FROM", "WHERE", "OUTPUT"))
+                If Not atEnd Then
+                    If t(k).IsOp("(") Then d += 1
+                    If t(k).IsOp(")") Then d -= 1
+                End If
+                If atEnd OrElse (d = 0 AndAlso t(k).IsOp(",")) Then
                     Dim eq = s
                     While eq < k AndAlso Not t(eq).IsOp("=") : eq += 1 : End While
-                    If eq - s > 1 Then
-                        Dim col = t(eq - 1)
-                        col.Space = True
+                    If eq - s > 1 AndAlso eq < k Then
+                        t(eq - 1).Space = True
                         t.RemoveRange(s, eq - 1 - s)
-                        Dim removed = eq - 1 - s
-                        e -= removed : k -= removed
-                        If fromAt > 0 Then fromAt -= removed
-                        If whereAt > 0 Then whereAt -= removed
+                        k -= eq - 1 - s
                     End If
                     s = k + 1
+                    If atEnd Then Exit While
                 End If
-            Next
+                k += 1
+            End While
         End If
-        If kind = "DELETE" AndAlso fromAt < 0 AndAlso t(1).IsWord("FROM") = False Then
-            t.Insert(1, Raw("FROM")) : afterTarget += 1
+        Dim fromAt = FindWord(t, If(setAt > 0, setAt, te), "FROM")
+        Dim whereAt = FindWord(t, If(fromAt > 0, fromAt, te), "WHERE")
+        If kind = "DELETE" AndAlso fromAt < 0 AndAlso Not t(1).IsWord("FROM") Then
+            t.Insert(1, Raw("FROM")) : ts += 1 : te += 1
             If whereAt > 0 Then whereAt += 1
         End If
-        Dim realTable As String = Nothing, refName As String = Nothing
+        Dim items As List(Of FromItem) = Nothing, tgt As FromItem = Nothing
         If fromAt > 0 Then
-            Dim stopAt = If(whereAt > 0, whereAt, ScopeEnd(t, fromAt))
-            For Each ref In FromTables(t, fromAt, stopAt)
-                If ref.Alias IsNot Nothing AndAlso LastName(ref.Alias) = LastName(target) Then
-                    realTable = ref.Name : refName = ref.Alias : Exit For
-                ElseIf LastName(ref.Name) = LastName(target) Then
-                    realTable = ref.Name : refName = If(ref.Alias, ref.Name) : Exit For
-                End If
-            Next
+            items = FromItems(t, fromAt + 1, If(whereAt > 0, whereAt, ScopeEnd(t, fromAt)))
+            tgt = items.FirstOrDefault(Function(x) x.Alias IsNot Nothing AndAlso LastName(x.Alias) = LastName(target))
+            If tgt Is Nothing Then tgt = items.FirstOrDefault(Function(x) x.Name IsNot Nothing AndAlso LastName(x.Name) = LastName(target))
         End If
-        If realTable IsNot Nothing Then
-            ' The target stands again in the FROM list: join it to itself by row.
-            Dim cond As New List(Of Tok) From {Raw("WHERE __t.ctid = " & refName & ".ctid")}
+        Dim whereEnd = If(whereAt > 0, ScopeEnd(t, whereAt), -1)
+        Dim cond As New List(Of Tok)
+        If tgt IsNot Nothing AndAlso items.All(Function(x) x.Join = "" OrElse x.Join = "," OrElse x.Join = "INNER") Then
+            ' The target stands in the FROM list with inner joins: it leaves the list, the ON
+            ' conditions join the WHERE.
+            For Each x In items.Where(Function(y) y.OnStart >= 0)
+                If cond.Count > 0 Then cond.Add(Raw("AND"))
+                cond.Add(Raw("(")) : cond.AddRange(t.GetRange(x.OnStart, x.OnEnd - x.OnStart)) : cond.Add(Raw(")", False))
+            Next
             If whereAt > 0 Then
-                cond.Add(Raw("AND ("))
-                Dim e = ScopeEnd(t, whereAt)
-                cond.AddRange(t.GetRange(whereAt + 1, e - whereAt - 1))
-                cond.Add(Raw(")", False))
-                t.RemoveRange(whereAt, e - whereAt)
+                If cond.Count > 0 Then cond.Add(Raw("AND"))
+                cond.Add(Raw("(")) : cond.AddRange(t.GetRange(whereAt + 1, whereEnd - whereAt - 1)) : cond.Add(Raw(")", False))
+            End If
+            Dim others As New List(Of Tok)
+            For Each x In items.Where(Function(y) y IsNot tgt)
+                If others.Count > 0 Then others.Add(Raw(",", False))
+                others.AddRange(t.GetRange(x.Start, x.End - x.Start))
+            Next
+            Dim tail = If(whereAt > 0, whereEnd, ScopeEnd(t, fromAt))
+            Dim repl As New List(Of Tok)
+            If others.Count > 0 Then repl.Add(Raw(If(kind = "DELETE", "USING", "FROM"))) : repl.AddRange(others)
+            If cond.Count > 0 Then repl.Add(Raw("WHERE")) : repl.AddRange(cond)
+            t.RemoveRange(fromAt, tail - fromAt)
+            t.InsertRange(fromAt, repl)
+            t.RemoveRange(ts, te - ts)
+            t.Insert(ts, Raw(tgt.Name & If(tgt.Alias IsNot Nothing, " AS " & tgt.Alias, "")))
+            If kind = "DELETE" AndAlso Not t(1).IsWord("FROM") Then t.Insert(1, Raw("FROM"))
+        ElseIf tgt IsNot Nothing Then
+            ' With outer joins the target is joined to its own row in the FROM list.
+            cond.Add(Raw("WHERE __t.ctid = " & If(tgt.Alias, tgt.Name) & ".ctid"))
+            If whereAt > 0 Then
+                cond.Add(Raw("AND (")) : cond.AddRange(t.GetRange(whereAt + 1, whereEnd - whereAt - 1)) : cond.Add(Raw(")", False))
+                t.RemoveRange(whereAt, whereEnd - whereAt)
                 t.InsertRange(whereAt, cond)
             Else
                 t.InsertRange(ScopeEnd(t, fromAt), cond)
             End If
             If kind = "DELETE" Then t(fromAt) = Raw("USING", t(fromAt).Space)
-            t.RemoveRange(ts, afterTarget - ts)
-            t.Insert(ts, Raw(realTable & " AS __t"))
-            If kind = "DELETE" AndAlso Not t(1).IsWord("FROM") Then t.Insert(1, Raw("FROM"))
+            t.RemoveRange(ts, te - ts)
+            t.Insert(ts, Raw(tgt.Name & " AS __t"))
         ElseIf topN IsNot Nothing Then
-            Dim cond As New List(Of Tok) From {Raw("WHERE ctid = ANY(ARRAY(SELECT ctid FROM " & target)}
+            cond.Add(Raw("WHERE ctid = ANY(ARRAY(SELECT ctid FROM " & target))
             If whereAt > 0 Then
-                Dim e = ScopeEnd(t, whereAt)
-                cond.AddRange(t.GetRange(whereAt, e - whereAt))
-                t.RemoveRange(whereAt, e - whereAt)
+                cond.AddRange(t.GetRange(whereAt, whereEnd - whereAt))
+                t.RemoveRange(whereAt, whereEnd - whereAt)
             Else
                 whereAt = t.Count
             End If
-            cond.Add(Raw("LIMIT " & topN & "))"))
+            cond.Add(New Tok(TK.Word, "LIMIT")) : cond.AddRange(topN) : cond.Add(Raw("))", False))
             t.InsertRange(whereAt, cond)
         End If
+    End Sub
+
+    ''' <summary>INSERT INTO t (t.col, ...): PostgreSQL takes the bare columns.</summary>
+    Private Sub InsertColumns(t As List(Of Tok))
+        Dim open = t.FindIndex(Function(x) x.IsOp("("))
+        If open < 0 OrElse (open > 0 AndAlso t(open - 1).IsWord("VALUES", "SELECT")) Then Return
+        Dim close = CloseOf(t, open)
+        For k = close - 1 To open + 1 Step -1
+            If t(k).IsOp(".") AndAlso k + 1 < close AndAlso t(k - 1).Kind = TK.Word Then
+                t(k + 1).Space = t(k - 1).Space
+                t.RemoveRange(k - 1, 2)
+            End If
+        Next
     End Sub
 
     ''' <summary>OUTPUT INSERTED.x becomes RETURNING x.</summary>
@@ -703,8 +757,8 @@ Public Module TSql
                 r.Names(lastTok.Text.ToLowerInvariant) = lastTok.Text
                 Continue For
             End If
-            If lastTok.Kind = TK.Str AndAlso b - a >= 2 AndAlso t(b - 2).IsWord("AS") Then
-                ' AS 'alias'
+            If lastTok.Kind = TK.Str AndAlso b - a >= 2 AndAlso (t(b - 2).IsWord("AS") OrElse Not (t(b - 2).Kind = TK.Op OrElse t(b - 2).Kind = TK.Raw) OrElse t(b - 2).IsOp(")")) Then
+                ' [AS] 'alias'
                 Dim nm = lastTok.Text.Substring(1, lastTok.Text.Length - 2).Replace("''", "'")
                 t(b - 1) = New Tok(TK.Word, nm, lastTok.Space) With {.Quoted = True}
                 r.Names(nm.ToLowerInvariant) = nm

@@ -349,10 +349,9 @@ Public Class TdsIn
                 End If
                 Return Chars(c, data)
             Case &H22, &H23, &H63
-                len = B()
-                If len = 0 Then Return Chars(c, Nothing)
-                P += len + 8
-                Return Chars(c, Take(I32()))
+                ' text, ntext, image parameters: a four-byte length, -1 for NULL.
+                len = I32()
+                Return Chars(c, If(len = -1, Nothing, Take(len)))
         End Select
         v.Kind = KindOf(c, len)
         Dim st = P

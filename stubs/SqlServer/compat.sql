@@ -149,3 +149,12 @@ CREATE OR REPLACE FUNCTION newid() RETURNS uuid LANGUAGE sql VOLATILE AS 'SELECT
 -- Numbers.
 CREATE OR REPLACE FUNCTION round(float8, integer) RETURNS float8 LANGUAGE sql IMMUTABLE AS 'SELECT round($1::numeric, $2)::float8';
 CREATE OR REPLACE FUNCTION round(numeric, integer, integer) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN $3 = 0 THEN round($1, $2) ELSE trunc($1, $2) END';
+CREATE OR REPLACE FUNCTION num_like(numeric, text) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT $1::text OPERATOR(pg_catalog.~~) $2';
+CREATE OR REPLACE FUNCTION num_notlike(numeric, text) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT $1::text OPERATOR(pg_catalog.!~~) $2';
+DO $$
+BEGIN
+  IF NOT EXISTS (SELECT 1 FROM pg_operator WHERE oprname = '~~' AND oprleft = 'numeric'::regtype AND oprnamespace = 'compat'::regnamespace) THEN
+    CREATE OPERATOR compat.~~ (LEFTARG = numeric, RIGHTARG = text, FUNCTION = compat.num_like, NEGATOR = !~~);
+    CREATE OPERATOR compat.!~~ (LEFTARG = numeric, RIGHTARG = text, FUNCTION = compat.num_notlike, NEGATOR = ~~);
+  END IF;
+END $$;
