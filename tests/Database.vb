@@ -1,0 +1,51 @@
+Imports System.Data.SqlClient
+Imports Arrecadacao
+
+''' <summary>
+''' Shared fixture of the tests that use the database (collection "Database"): the program's own
+''' settings point at the SQL Server stand-in's test catalog, stored as FrmConfiguracaoInicial stores
+''' them (user and password through CadSis.Crypt), and busca_parametros_inicial builds CadSis.conn
+''' from them. The settings the machine had are put back afterwards.
+''' </summary>
+Public Class DatabaseFixture
+    Implements IDisposable
+
+    Private ReadOnly saved As New Dictionary(Of String, String)
+
+    Public Sub New()
+        Dim values As New Dictionary(Of String, String) From {
+            {"tipo", "1"}, {"ip", "127.0.0.1"}, {"base", "arrecadacao_testes"},
+            {"usuario", CadSis.Crypt("sa")}, {"senha", CadSis.Crypt("testes")}}
+        For Each kv In values
+            saved(kv.Key) = GetSetting("BWarrecadacao", "Padrao", kv.Key, Nothing)
+            SaveSetting("BWarrecadacao", "Padrao", kv.Key, kv.Value)
+        Next
+        Assert.Equal("", CadSis.busca_parametros_inicial())
+    End Sub
+
+    ''' <summary>Runs SQL on the program's connection and returns the first value.</summary>
+    Public Shared Function Scalar(sql As String) As Object
+        Dim wasOpen = CadSis.conn.State = ConnectionState.Open
+        If Not wasOpen Then CadSis.conn.Open()
+        Try
+            Return New SqlCommand(sql, CadSis.conn).ExecuteScalar()
+        Finally
+            If Not wasOpen Then CadSis.conn.Close()
+        End Try
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each kv In saved
+            If kv.Value Is Nothing Then
+                DeleteSetting("BWarrecadacao", "Padrao", kv.Key)
+            Else
+                SaveSetting("BWarrecadacao", "Padrao", kv.Key, kv.Value)
+            End If
+        Next
+    End Sub
+End Class
+
+<CollectionDefinition("Database")>
+Public Class DatabaseCollection
+    Implements ICollectionFixture(Of DatabaseFixture)
+End Class
