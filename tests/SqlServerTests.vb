@@ -149,6 +149,9 @@ Public Class SqlServerDialectTests
         Assert.Equal(8, Value("select len('São José  ') + charindex('jo', 'SÃO JOSÉ') - 5"))
         Assert.Equal("05", Value("select RIGHT(REPLICATE('0', 2) + '5', 2)"))
         Assert.Equal(DBNull.Value, Value("select 'a' + null"))
+        ' Untyped text parameters: an empty string read as a number, a NULL test.
+        Assert.Equal(0, Value("select @c + 0", New SqlParameter("@c", "")))
+        Assert.Equal(1, Value("select case when @p is null then 1 else 0 end", New SqlParameter("@p", DBNull.Value)))
     End Sub
 
     <Fact>

@@ -362,7 +362,8 @@ Public Class Session
     ''' <summary>Runs one rewritten statement and sends its result set or row count.</summary>
     Private Function RunPg(st As PgStatement, params As List(Of TdsValue), tok As Byte, doneFlag As Integer) As Boolean
         If Trace Then Console.WriteLine("[" & db & "] " & st.Sql)
-        For attempt = 0 To 1
+        Dim textTyped = False, blanksDone = False
+        For attempt = 0 To 2
             Using cmd As New NpgsqlCommand(st.Sql, pg)
                 For Each name In st.Params
                     Dim v = If(params, New List(Of TdsValue)).FirstOrDefault(Function(p) String.Equals(p.Name, name, StringComparison.OrdinalIgnoreCase))
@@ -370,7 +371,7 @@ Public Class Session
                         Fail(137, "Must declare the scalar variable """ & name & """.", st.Sql)
                         Return False
                     End If
-                    cmd.Parameters.Add(ToPg(v, attempt > 0))
+                    cmd.Parameters.Add(ToPg(v, textTyped))
                 Next
                 If inTran Then Exec("SAVEPOINT stand_in")
                 Try
@@ -394,13 +395,54 @@ Public Class Session
                 Catch ex As PostgresException
                     If inTran Then Exec("ROLLBACK TO SAVEPOINT stand_in") : Exec("RELEASE SAVEPOINT stand_in")
                     ' A text parameter whose type PostgreSQL cannot infer from where it stands goes again as text.
-                    If ex.SqlState = "42P18" AndAlso attempt = 0 Then Continue For
+                    If ex.SqlState = "42P18" AndAlso Not textTyped Then textTyped = True : Continue For
+                    ' SQL Server reads an empty string as 0 for a number and 1900-01-01 for a date.
+                    If (ex.SqlState = "22P02" OrElse ex.SqlState = "22007") AndAlso Not blanksDone AndAlso Not textTyped Then
+                        blanksDone = True
+                        Dim fixedParams = BlankParams(st, params)
+                        If fixedParams IsNot Nothing Then params = fixedParams : Continue For
+                    End If
                     Fail(ex, st.Sql)
                     Return False
                 End Try
             End Using
         Next
         Return False
+    End Function
+
+    ''' <summary>The parameters again with each empty string that goes into a number or a date as SQL Server converts it; Nothing if none.</summary>
+    Private Function BlankParams(st As PgStatement, params As List(Of TdsValue)) As List(Of TdsValue)
+        If Not params.Any(Function(p) p.Kind = "string" AndAlso TypeOf p.Value Is String AndAlso CStr(p.Value).Trim = "") Then Return Nothing
+        Dim types As String()
+        If inTran Then Exec("SAVEPOINT stand_in")
+        Try
+            Exec("PREPARE stand_in_probe AS " & st.Sql)
+            Using cmd As New NpgsqlCommand("SELECT parameter_types::text[] FROM pg_prepared_statements WHERE name = 'stand_in_probe'", pg)
+                types = CType(cmd.ExecuteScalar(), String())
+            End Using
+            Exec("DEALLOCATE stand_in_probe")
+        Catch ex As PostgresException
+            If inTran Then Exec("ROLLBACK TO SAVEPOINT stand_in")
+            Return Nothing
+        Finally
+            If inTran Then Exec("RELEASE SAVEPOINT stand_in")
+        End Try
+        Dim result As New List(Of TdsValue)(params)
+        Dim changed = False
+        For i = 0 To st.Params.Count - 1
+            Dim k = result.FindIndex(Function(p) String.Equals(p.Name, st.Params(i), StringComparison.OrdinalIgnoreCase))
+            Dim v = result(k)
+            If v.Kind <> "string" OrElse Not TypeOf v.Value Is String OrElse CStr(v.Value).Trim <> "" Then Continue For
+            Dim given As String
+            Select Case types(i)
+                Case "integer", "bigint", "smallint", "real", "double precision", "boolean" : given = "0"
+                Case "timestamp without time zone", "date" : given = "1900-01-01"
+                Case Else : Continue For
+            End Select
+            result(k) = New TdsValue With {.Name = v.Name, .Kind = v.Kind, .Value = given}
+            changed = True
+        Next
+        Return If(changed, result, Nothing)
     End Function
 
     ''' <summary>A client value as a PostgreSQL parameter. Strings go untyped, as SQL Server literals do.</summary>
