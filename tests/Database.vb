@@ -17,7 +17,7 @@ Public Class DatabaseFixture
             {"tipo", "1"}, {"ip", "127.0.0.1"}, {"base", "arrecadacao_testes"},
             {"usuario", CadSis.Crypt("sa")}, {"senha", CadSis.Crypt("testes")}}
         For Each kv In values
-            saved(kv.Key) = GetSetting("BWarrecadacao", "Padrao", kv.Key, Nothing)
+            saved(kv.Key) = GetSetting("BWarrecadacao", "Padrao", kv.Key, vbNullChar)
             SaveSetting("BWarrecadacao", "Padrao", kv.Key, kv.Value)
         Next
         Assert.Equal("", CadSis.busca_parametros_inicial())
@@ -36,7 +36,7 @@ Public Class DatabaseFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each kv In saved
-            If kv.Value Is Nothing Then
+            If kv.Value = vbNullChar Then
                 DeleteSetting("BWarrecadacao", "Padrao", kv.Key)
             Else
                 SaveSetting("BWarrecadacao", "Padrao", kv.Key, kv.Value)
