@@ -35,23 +35,23 @@ Public Class FrmConfAutenticadora
         End If
 
         If callSubApp <> "agua" Then
-            SaveSetting("BeldaTia", "Padrao", "autenticadora", TxtNome.Text)
-            SaveSetting("BeldaTia", "Padrao", "tipoautenticacao", CStr(cmbtipo.SelectedIndex))
-            SaveSetting("BeldaTia", "Padrao", "modelo", CStr(CmbModelo.SelectedIndex))
-            SaveSetting("BeldaTia", "Padrao", "porta", TxtPorta.Text)
-            SaveSetting("BeldaTia", "Padrao", "autentic", CStr(CmbAutenticadora.SelectedIndex))
-            SaveSetting("BeldaTia", "Padrao", "salto", TxtSalto.Text)
-            SaveSetting("BeldaTia", "Padrao", "idcaixa", TxtIdCaixa.Text)
-            SaveSetting("BeldaTia", "Padrao", "extorno", CStr(CmbExtorno.SelectedIndex))
+            SaveSetting("BWarrecadacao", "Padrao", "autenticadora", TxtNome.Text)
+            SaveSetting("BWarrecadacao", "Padrao", "tipoautenticacao", CStr(cmbtipo.SelectedIndex))
+            SaveSetting("BWarrecadacao", "Padrao", "modelo", CStr(CmbModelo.SelectedIndex))
+            SaveSetting("BWarrecadacao", "Padrao", "porta", TxtPorta.Text)
+            SaveSetting("BWarrecadacao", "Padrao", "autentic", CStr(CmbAutenticadora.SelectedIndex))
+            SaveSetting("BWarrecadacao", "Padrao", "salto", TxtSalto.Text)
+            SaveSetting("BWarrecadacao", "Padrao", "idcaixa", TxtIdCaixa.Text)
+            SaveSetting("BWarrecadacao", "Padrao", "extorno", CStr(CmbExtorno.SelectedIndex))
         Else
-            SaveSetting("BeldaTiaagua", "Padrao", "autenticadora", TxtNome.Text)
-            SaveSetting("BeldaTiaagua", "Padrao", "tipoautenticacao", CStr(cmbtipo.SelectedIndex))
-            SaveSetting("BeldaTiaagua", "Padrao", "modelo", CStr(CmbModelo.SelectedIndex))
-            SaveSetting("BeldaTiaagua", "Padrao", "porta", TxtPorta.Text)
-            SaveSetting("BeldaTiaagua", "Padrao", "autentic", CStr(CmbAutenticadora.SelectedIndex))
-            SaveSetting("BeldaTiaagua", "Padrao", "salto", TxtSalto.Text)
-            SaveSetting("BeldaTiaagua", "Padrao", "idcaixa", TxtIdCaixa.Text)
-            SaveSetting("BeldaTiaagua", "Padrao", "extorno", CStr(CmbExtorno.SelectedIndex))
+            SaveSetting("BWarrecadacaoagua", "Padrao", "autenticadora", TxtNome.Text)
+            SaveSetting("BWarrecadacaoagua", "Padrao", "tipoautenticacao", CStr(cmbtipo.SelectedIndex))
+            SaveSetting("BWarrecadacaoagua", "Padrao", "modelo", CStr(CmbModelo.SelectedIndex))
+            SaveSetting("BWarrecadacaoagua", "Padrao", "porta", TxtPorta.Text)
+            SaveSetting("BWarrecadacaoagua", "Padrao", "autentic", CStr(CmbAutenticadora.SelectedIndex))
+            SaveSetting("BWarrecadacaoagua", "Padrao", "salto", TxtSalto.Text)
+            SaveSetting("BWarrecadacaoagua", "Padrao", "idcaixa", TxtIdCaixa.Text)
+            SaveSetting("BWarrecadacaoagua", "Padrao", "extorno", CStr(CmbExtorno.SelectedIndex))
         End If
         End
     End Sub
@@ -69,23 +69,23 @@ Public Class FrmConfAutenticadora
         End If
 
         If callSubApp <> "agua" Then
-            TxtNome.Text = GetSetting("BeldaTia", "Padrao", "autenticadora", CStr(99))
-            cmbtipo.SelectedIndex = GetSetting("BeldaTia", "Padrao", "tipoautenticacao", CStr(0))
-            CmbAutenticadora.SelectedIndex = GetSetting("BeldaTia", "Padrao", "autentic", CStr(0))
-            TxtSalto.Text = GetSetting("BeldaTia", "Padrao", "salto", CStr(0))
-            TxtIdCaixa.Text = GetSetting("BeldaTia", "Padrao", "idcaixa", CStr(""))
-            CmbExtorno.SelectedIndex = GetSetting("BeldaTia", "Padrao", "extorno", CStr(0))
-            CmbModelo.SelectedIndex = GetSetting("BeldaTia", "Padrao", "modelo", CStr(0))
-            TxtPorta.Text = GetSetting("BeldaTia", "Padrao", "porta", CStr(""))
+            TxtNome.Text = GetSetting("BWarrecadacao", "Padrao", "autenticadora", CStr(99))
+            cmbtipo.SelectedIndex = GetSetting("BWarrecadacao", "Padrao", "tipoautenticacao", CStr(0))
+            CmbAutenticadora.SelectedIndex = GetSetting("BWarrecadacao", "Padrao", "autentic", CStr(0))
+            TxtSalto.Text = GetSetting("BWarrecadacao", "Padrao", "salto", CStr(0))
+            TxtIdCaixa.Text = GetSetting("BWarrecadacao", "Padrao", "idcaixa", CStr(""))
+            CmbExtorno.SelectedIndex = GetSetting("BWarrecadacao", "Padrao", "extorno", CStr(0))
+            CmbModelo.SelectedIndex = GetSetting("BWarrecadacao", "Padrao", "modelo", CStr(0))
+            TxtPorta.Text = GetSetting("BWarrecadacao", "Padrao", "porta", CStr(""))
         Else
-            TxtNome.Text = GetSetting("BeldaTiaagua", "Padrao", "autenticadora", CStr(99))
-            cmbtipo.SelectedIndex = GetSetting("BeldaTiaagua", "Padrao", "tipoautenticacao", CStr(0))
-            CmbAutenticadora.SelectedIndex = GetSetting("BeldaTiaagua", "Padrao", "autentic", CStr(0))
-            TxtSalto.Text = GetSetting("BeldaTiaagua", "Padrao", "salto", CStr(0))
-            TxtIdCaixa.Text = GetSetting("BeldaTiaagua", "Padrao", "idcaixa", CStr(""))
-            CmbExtorno.SelectedIndex = GetSetting("BeldaTiaagua", "Padrao", "extorno", CStr(0))
-            CmbModelo.SelectedIndex = GetSetting("BeldaTiaagua", "Padrao", "modelo", CStr(0))
-            TxtPorta.Text = GetSetting("BeldaTiaagua", "Padrao", "porta", CStr(""))
+            TxtNome.Text = GetSetting("BWarrecadacaoagua", "Padrao", "autenticadora", CStr(99))
+            cmbtipo.SelectedIndex = GetSetting("BWarrecadacaoagua", "Padrao", "tipoautenticacao", CStr(0))
+            CmbAutenticadora.SelectedIndex = GetSetting("BWarrecadacaoagua", "Padrao", "autentic", CStr(0))
+            TxtSalto.Text = GetSetting("BWarrecadacaoagua", "Padrao", "salto", CStr(0))
+            TxtIdCaixa.Text = GetSetting("BWarrecadacaoagua", "Padrao", "idcaixa", CStr(""))
+            CmbExtorno.SelectedIndex = GetSetting("BWarrecadacaoagua", "Padrao", "extorno", CStr(0))
+            CmbModelo.SelectedIndex = GetSetting("BWarrecadacaoagua", "Padrao", "modelo", CStr(0))
+            TxtPorta.Text = GetSetting("BWarrecadacaoagua", "Padrao", "porta", CStr(""))
         End If
     End Sub
     Private Sub TxtSalto_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtSalto.KeyPress

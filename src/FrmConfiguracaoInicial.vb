@@ -24,27 +24,27 @@ Public Class FrmConfiguracaoInicial
         Dim pp As Integer = InStr(sApp, ".EXE")
         If pp > 0 Then
             ' Takes the four characters before ".EXE" (e.g. "C:\Sis\arrecadacaoagua.EXE" gives
-            ' "agua"); any other name selects the main "BeldaTia" key.
+            ' "agua"); any other name selects the main "BWarrecadacao" key.
             sApp = Mid(sApp, pp - 4, 4)
         End If
         If sApp <> "agua" Then
             ' A default of 99 marks a missing value; the fields below are filled only when "tipo"
             ' exists.
-            STip = GetSetting("BeldaTia", "Padrao", "tipo", 99)
+            STip = GetSetting("BWarrecadacao", "Padrao", "tipo", 99)
 
-            SIp = GetSetting("BeldaTia", "Padrao", "ip", 99)
-            SBas = GetSetting("BeldaTia", "Padrao", "base", 99)
-            SUsu = GetSetting("BeldaTia", "Padrao", "usuario", 99)
-            SSen = GetSetting("BeldaTia", "Padrao", "senha", 99)
-            TxtCaminhoRel.Text = GetSetting("BeldaTia", "Padrao", "caminhorel", "")
+            SIp = GetSetting("BWarrecadacao", "Padrao", "ip", 99)
+            SBas = GetSetting("BWarrecadacao", "Padrao", "base", 99)
+            SUsu = GetSetting("BWarrecadacao", "Padrao", "usuario", 99)
+            SSen = GetSetting("BWarrecadacao", "Padrao", "senha", 99)
+            TxtCaminhoRel.Text = GetSetting("BWarrecadacao", "Padrao", "caminhorel", "")
         Else
-            STip = GetSetting("BeldaTiaagua", "Padrao", "tipo", 99)
+            STip = GetSetting("BWarrecadacaoagua", "Padrao", "tipo", 99)
 
-            SIp = GetSetting("BeldaTiaagua", "Padrao", "ip", 99)
-            SBas = GetSetting("BeldaTiaagua", "Padrao", "base", 99)
-            SUsu = GetSetting("BeldaTiaagua", "Padrao", "usuario", 99)
-            SSen = GetSetting("BeldaTiaagua", "Padrao", "senha", 99)
-            TxtCaminhoRel.Text = GetSetting("BeldaTiaagua", "Padrao", "caminhorel", "")
+            SIp = GetSetting("BWarrecadacaoagua", "Padrao", "ip", 99)
+            SBas = GetSetting("BWarrecadacaoagua", "Padrao", "base", 99)
+            SUsu = GetSetting("BWarrecadacaoagua", "Padrao", "usuario", 99)
+            SSen = GetSetting("BWarrecadacaoagua", "Padrao", "senha", 99)
+            TxtCaminhoRel.Text = GetSetting("BWarrecadacaoagua", "Padrao", "caminhorel", "")
         End If
 
         If STip <> 99 Then
@@ -81,19 +81,19 @@ Public Class FrmConfiguracaoInicial
         End If
         ' Key and value names must match those in ler(), or saved settings will not be read back.
         If sApp <> "agua" Then
-            SaveSetting("BeldaTia", "Padrao", "tipo", cmbtipo.SelectedIndex)
-            SaveSetting("BeldaTia", "Padrao", "ip", TxtIp.Text)
-            SaveSetting("BeldaTia", "Padrao", "base", TxtBase.Text)
-            SaveSetting("BeldaTia", "Padrao", "usuario", CadSis.Crypt(TxtUsuario.Text))
-            SaveSetting("BeldaTia", "Padrao", "senha", CadSis.Crypt(TxtSenha.Text))
-            SaveSetting("BeldaTia", "Padrao", "caminhorel", TxtCaminhoRel.Text)
+            SaveSetting("BWarrecadacao", "Padrao", "tipo", cmbtipo.SelectedIndex)
+            SaveSetting("BWarrecadacao", "Padrao", "ip", TxtIp.Text)
+            SaveSetting("BWarrecadacao", "Padrao", "base", TxtBase.Text)
+            SaveSetting("BWarrecadacao", "Padrao", "usuario", CadSis.Crypt(TxtUsuario.Text))
+            SaveSetting("BWarrecadacao", "Padrao", "senha", CadSis.Crypt(TxtSenha.Text))
+            SaveSetting("BWarrecadacao", "Padrao", "caminhorel", TxtCaminhoRel.Text)
         Else
-            SaveSetting("BeldaTiaagua", "Padrao", "tipo", cmbtipo.SelectedIndex)
-            SaveSetting("BeldaTiaagua", "Padrao", "ip", TxtIp.Text)
-            SaveSetting("BeldaTiaagua", "Padrao", "base", TxtBase.Text)
-            SaveSetting("BeldaTiaagua", "Padrao", "usuario", CadSis.Crypt(TxtUsuario.Text))
-            SaveSetting("BeldaTiaagua", "Padrao", "senha", CadSis.Crypt(TxtSenha.Text))
-            SaveSetting("BeldaTiaagua", "Padrao", "caminhorel", TxtCaminhoRel.Text)
+            SaveSetting("BWarrecadacaoagua", "Padrao", "tipo", cmbtipo.SelectedIndex)
+            SaveSetting("BWarrecadacaoagua", "Padrao", "ip", TxtIp.Text)
+            SaveSetting("BWarrecadacaoagua", "Padrao", "base", TxtBase.Text)
+            SaveSetting("BWarrecadacaoagua", "Padrao", "usuario", CadSis.Crypt(TxtUsuario.Text))
+            SaveSetting("BWarrecadacaoagua", "Padrao", "senha", CadSis.Crypt(TxtSenha.Text))
+            SaveSetting("BWarrecadacaoagua", "Padrao", "caminhorel", TxtCaminhoRel.Text)
         End If
 
 

@@ -70,7 +70,7 @@ Partial Class FrmUsuario
         Me.ToolBotoes.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BtNovo, Me.BtAlterar, Me.BtSalvar, Me.BtExcluir, Me.BtCancela, Me.ToolStripSeparator1, Me.BtUltimo, Me.BtProximo, Me.BtAnterior, Me.BtPrimeiro, Me.BtPesquisar})
         Me.ToolBotoes.Location = New System.Drawing.Point(0, 0)
         Me.ToolBotoes.Name = "ToolBotoes"
-        Me.ToolBotoes.Size = New System.Drawing.Size(560, 25)
+        Me.ToolBotoes.Size = New System.Drawing.Size(660, 25)
         Me.ToolBotoes.TabIndex = 14
         Me.ToolBotoes.Text = "ToolStrip1"
         '
@@ -177,7 +177,7 @@ Partial Class FrmUsuario
         Me.Frame.Controls.Add(Me.BtLocalizar)
         Me.Frame.Location = New System.Drawing.Point(3, 28)
         Me.Frame.Name = "Frame"
-        Me.Frame.Size = New System.Drawing.Size(553, 325)
+        Me.Frame.Size = New System.Drawing.Size(653, 325)
         Me.Frame.TabIndex = 0
         '
         'Label1
@@ -355,9 +355,9 @@ Partial Class FrmUsuario
         Me.PainelConsulta.Controls.Add(Me.OptDescricao)
         Me.PainelConsulta.Controls.Add(Me.Button1)
         Me.PainelConsulta.Controls.Add(Me.DtGrid)
-        Me.PainelConsulta.Location = New System.Drawing.Point(570, 28)
+        Me.PainelConsulta.Location = New System.Drawing.Point(670, 28)
         Me.PainelConsulta.Name = "PainelConsulta"
-        Me.PainelConsulta.Size = New System.Drawing.Size(553, 325)
+        Me.PainelConsulta.Size = New System.Drawing.Size(653, 325)
         Me.PainelConsulta.TabIndex = 15
         Me.PainelConsulta.Visible = False
         '
@@ -414,7 +414,7 @@ Partial Class FrmUsuario
         Me.DtGrid.Location = New System.Drawing.Point(10, 58)
         Me.DtGrid.ReadOnly = True
         Me.DtGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.DtGrid.Size = New System.Drawing.Size(530, 260)
+        Me.DtGrid.Size = New System.Drawing.Size(630, 260)
         Me.DtGrid.TabIndex = 4
         Me.DtGrid.Name = "DtGrid"
         '
@@ -422,7 +422,7 @@ Partial Class FrmUsuario
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(560, 358)
+        Me.ClientSize = New System.Drawing.Size(660, 358)
         Me.Controls.Add(Me.PainelConsulta)
         Me.Controls.Add(Me.Frame)
         Me.Controls.Add(Me.ToolBotoes)

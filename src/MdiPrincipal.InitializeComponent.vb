@@ -550,8 +550,7 @@ Partial Public Class MdiPrincipal
             Me.ManutençãoFinanceiraToolStripMenuItem, Me.DívidasToolStripMenuItem, _
             Me.ParcelamentoToolStripMenuItem, Me.MovimentoCaixaToolStripMenuItem, _
             Me.CertidõesToolStripMenuItem, Me.NotaEletrônicaDeServiçosToolStripMenuItem, _
-            Me.ServiçosWEBToolStripMenuItem, Me.RelatóriosToolStripMenuItem, _
-            Me.UtilitáriosToolStripMenuItem})
+            Me.RelatóriosToolStripMenuItem, Me.UtilitáriosToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.TabIndex = 0
@@ -619,8 +618,8 @@ Partial Public Class MdiPrincipal
         Me.EmpresaToolStripMenuItem.Text = "Empresa"
         Me.MódulosToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ÁguaToolStripMenuItem, Me.FiscalToolStripMenuItem, Me.IptuToolStripMenuItem, _
             Me.ITBIToolStripMenuItem, Me.TcemToolStripMenuItem, Me.ReceitasDiversasToolStripMenuItem, _
-            Me.ToolStripMenuItem34, Me.ViaRapidaEmpresaToolStripMenuItem, _
-            Me.ViaRapidaAPIImportaçõesToolStripMenuItem})
+            Me.ServiçosWEBToolStripMenuItem, Me.ToolStripMenuItem34, _
+            Me.ViaRapidaEmpresaToolStripMenuItem, Me.ViaRapidaAPIImportaçõesToolStripMenuItem})
         Me.MódulosToolStripMenuItem.Name = "MódulosToolStripMenuItem"
         Me.MódulosToolStripMenuItem.Text = "Módulos"
         Me.ÁguaToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CadastroDeLigaçãoToolStripMenuItem, Me.ToolStripMenuItem69, Me.SetorToolStripMenuItem, _
@@ -1057,6 +1056,30 @@ Partial Public Class MdiPrincipal
         Me.RelatóriosToolStripMenuItem7.Text = "Relatórios"
         Me.RelaçãoDeGuiasEmitidasToolStripMenuItem.Name = "RelaçãoDeGuiasEmitidasToolStripMenuItem"
         Me.RelaçãoDeGuiasEmitidasToolStripMenuItem.Text = "Relação de Guias Emitidas"
+        Me.ServiçosWEBToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConfiguraçõesDosServidoresToolStripMenuItem, Me.PainelAdministradorToolStripMenuItem, _
+            Me.ToolStripMenuItem66, Me.AprovaçãoDeCadadastroContribuinteToolStripMenuItem, _
+            Me.ConsultarAlteraçãoDeCadastroToolStripMenuItem, _
+            Me.PermissãoAcessoAoContribuinteToolStripMenuItem, Me.ToolStripMenuItem77, _
+            Me.RelatóriosToolStripMenuItem13})
+        Me.ServiçosWEBToolStripMenuItem.Name = "ServiçosWEBToolStripMenuItem"
+        Me.ServiçosWEBToolStripMenuItem.Text = "Serviços WEB"
+        Me.ConfiguraçõesDosServidoresToolStripMenuItem.Name = "ConfiguraçõesDosServidoresToolStripMenuItem"
+        Me.ConfiguraçõesDosServidoresToolStripMenuItem.Text = "Configurações dos Servidores"
+        Me.PainelAdministradorToolStripMenuItem.Name = "PainelAdministradorToolStripMenuItem"
+        Me.PainelAdministradorToolStripMenuItem.Text = "Painel Administrador"
+        Me.ToolStripMenuItem66.Name = "ToolStripMenuItem66"
+        Me.AprovaçãoDeCadadastroContribuinteToolStripMenuItem.Name = "AprovaçãoDeCadadastroContribuinteToolStripMenuItem"
+        Me.AprovaçãoDeCadadastroContribuinteToolStripMenuItem.Text = "Aprovação de Cadadastro Contribuinte"
+        Me.ConsultarAlteraçãoDeCadastroToolStripMenuItem.Name = "ConsultarAlteraçãoDeCadastroToolStripMenuItem"
+        Me.ConsultarAlteraçãoDeCadastroToolStripMenuItem.Text = "Consultar Alteração de Cadastro"
+        Me.PermissãoAcessoAoContribuinteToolStripMenuItem.Name = "PermissãoAcessoAoContribuinteToolStripMenuItem"
+        Me.PermissãoAcessoAoContribuinteToolStripMenuItem.Text = "Permissão Acesso ao Contribuinte"
+        Me.ToolStripMenuItem77.Name = "ToolStripMenuItem77"
+        Me.RelatóriosToolStripMenuItem13.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AprovaçãoDeCadastrosToolStripMenuItem})
+        Me.RelatóriosToolStripMenuItem13.Name = "RelatóriosToolStripMenuItem13"
+        Me.RelatóriosToolStripMenuItem13.Text = "Relatórios"
+        Me.AprovaçãoDeCadastrosToolStripMenuItem.Name = "AprovaçãoDeCadastrosToolStripMenuItem"
+        Me.AprovaçãoDeCadastrosToolStripMenuItem.Text = "Aprovação de Cadastros"
         Me.ToolStripMenuItem34.Name = "ToolStripMenuItem34"
         Me.ViaRapidaEmpresaToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ImportaçãoDeCadastrosToolStripMenuItem, Me.ImportaçãoDeCadastrosRedeSimToolStripMenuItem, _
             Me.ToolStripMenuItem60, Me.RelatórioDeImportaçãoToolStripMenuItem, _
@@ -1565,30 +1588,6 @@ Partial Public Class MdiPrincipal
         Me.ExportaçãoPrestadorCNCToolStripMenuItem.Text = "Exportação Prestador CNC"
         Me.ToolStripMenuItem96.Name = "ToolStripMenuItem96"
         Me.ToolStripMenuItem96.Text = "Configuração Nota Nacional"
-        Me.ServiçosWEBToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConfiguraçõesDosServidoresToolStripMenuItem, Me.PainelAdministradorToolStripMenuItem, _
-            Me.ToolStripMenuItem66, Me.AprovaçãoDeCadadastroContribuinteToolStripMenuItem, _
-            Me.ConsultarAlteraçãoDeCadastroToolStripMenuItem, _
-            Me.PermissãoAcessoAoContribuinteToolStripMenuItem, Me.ToolStripMenuItem77, _
-            Me.RelatóriosToolStripMenuItem13})
-        Me.ServiçosWEBToolStripMenuItem.Name = "ServiçosWEBToolStripMenuItem"
-        Me.ServiçosWEBToolStripMenuItem.Text = "Serviços WEB"
-        Me.ConfiguraçõesDosServidoresToolStripMenuItem.Name = "ConfiguraçõesDosServidoresToolStripMenuItem"
-        Me.ConfiguraçõesDosServidoresToolStripMenuItem.Text = "Configurações dos Servidores"
-        Me.PainelAdministradorToolStripMenuItem.Name = "PainelAdministradorToolStripMenuItem"
-        Me.PainelAdministradorToolStripMenuItem.Text = "Painel Administrador"
-        Me.ToolStripMenuItem66.Name = "ToolStripMenuItem66"
-        Me.AprovaçãoDeCadadastroContribuinteToolStripMenuItem.Name = "AprovaçãoDeCadadastroContribuinteToolStripMenuItem"
-        Me.AprovaçãoDeCadadastroContribuinteToolStripMenuItem.Text = "Aprovação de Cadadastro Contribuinte"
-        Me.ConsultarAlteraçãoDeCadastroToolStripMenuItem.Name = "ConsultarAlteraçãoDeCadastroToolStripMenuItem"
-        Me.ConsultarAlteraçãoDeCadastroToolStripMenuItem.Text = "Consultar Alteração de Cadastro"
-        Me.PermissãoAcessoAoContribuinteToolStripMenuItem.Name = "PermissãoAcessoAoContribuinteToolStripMenuItem"
-        Me.PermissãoAcessoAoContribuinteToolStripMenuItem.Text = "Permissão Acesso ao Contribuinte"
-        Me.ToolStripMenuItem77.Name = "ToolStripMenuItem77"
-        Me.RelatóriosToolStripMenuItem13.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AprovaçãoDeCadastrosToolStripMenuItem})
-        Me.RelatóriosToolStripMenuItem13.Name = "RelatóriosToolStripMenuItem13"
-        Me.RelatóriosToolStripMenuItem13.Text = "Relatórios"
-        Me.AprovaçãoDeCadastrosToolStripMenuItem.Name = "AprovaçãoDeCadastrosToolStripMenuItem"
-        Me.AprovaçãoDeCadastrosToolStripMenuItem.Text = "Aprovação de Cadastros"
         Me.RelatóriosToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RelaçãoDeContribuintesToolStripMenuItem1, Me.RelaçãoDeLogradourosToolStripMenuItem, _
             Me.RelaçãoDeBancosAgênciasToolStripMenuItem, Me.ToolStripMenuItem83, Me.ToolStripMenuItem16, _
             Me.TipoDeIsençõesToolStripMenuItem1, Me.CadastroDeMensagensToolStripMenuItem, _
@@ -1719,6 +1718,7 @@ Partial Public Class MdiPrincipal
             Me.ToolStripStatusLabel2, Me.BarraAdm, Me.ToolStripStatusLabel3, Me.BarraMovimento, _
             Me.ToolStripStatusLabel5, Me.BarraEncerrado, Me.ToolStripStatusLabel1, Me.BarraDataHora, _
             Me.barraendereco, Me.ToolStripStatusLabel4, Me.BarraVersao})
+        Me.StatusStrip.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
         Me.StatusStrip.Name = "StatusStrip"
         Me.StatusStrip.TabIndex = 1
         Me.ToolStripStatusLabel.Name = "ToolStripStatusLabel"
@@ -1748,11 +1748,9 @@ Partial Public Class MdiPrincipal
         Me.barraendereco.Name = "barraendereco"
         Me.barraendereco.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
         Me.ToolStripStatusLabel4.Name = "ToolStripStatusLabel4"
-        Me.ToolStripStatusLabel4.Text = "Versão / Liberado até:"
+        Me.ToolStripStatusLabel4.Text = "Versão/Liberado:"
         Me.BarraVersao.Name = "BarraVersao"
         Me.BarraVersao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
-        Me.BarraDataHora.Spring = True
-        Me.BarraDataHora.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'Timer1
         '
