@@ -1,7 +1,7 @@
 #!/bin/bash
 # Brings up the program's databases on this machine; safe to run again.
 #  - PostgreSQL (Debian's cluster) behind the SQL Server stand-in (stubs/SqlServer), with a role for it;
-#  - the SQL Server catalogs as PostgreSQL databases: arrecadacao (the program's; created once) and
+#  - the SQL Server catalogs as PostgreSQL databases: arrecadacao (the program's, its data kept) and
 #    BWarrecadacao_pdf (the PDF store) with the schema src/Database/Arrecadacao*.sql, and
 #    arrecadacao_testes (the tests'; created anew on every run);
 #  - MariaDB with the web portal's database arrecadacao_web (src/Database/ArrecadacaoWeb.sql);
@@ -40,13 +40,12 @@ script() { # catalog, schema file
   local f=$2; [ -f "$f" ] || f=/dev/null
   dotnet "$standin" --script "$1" "$f"
 }
-newdb() { as_pg dropdb --if-exists --force "$1"; as_pg createdb -O arrecadacao "$1"; }
-if [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = 'arrecadacao'")" != 1 ]; then
-  newdb arrecadacao && script arrecadacao src/Database/Arrecadacao.sql
-fi
-if [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = 'bwarrecadacao_pdf'")" != 1 ]; then
-  newdb bwarrecadacao_pdf && script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql
-fi
+newdb() { as_pg dropdb --if-exists --force "$1" 2>/dev/null; as_pg createdb -O arrecadacao "$1"; }
+for db in arrecadacao bwarrecadacao_pdf; do
+  [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = '$db'")" = 1 ] || as_pg createdb -O arrecadacao $db
+done
+script arrecadacao src/Database/Arrecadacao.sql    # adds the tables the catalog lacks, keeps its data
+script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql
 newdb arrecadacao_testes && script arrecadacao_testes src/Database/Arrecadacao.sql
 
 pidfile=stubs/SqlServer/bin/stand-in.pid

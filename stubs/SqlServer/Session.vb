@@ -250,7 +250,7 @@ Public Class Session
     ' Batches and statements
     '-------------------------------------------------------------------------------------------------
     ''' <summary>Runs the statements of a batch; False after the first error (which it has sent).</summary>
-    Public Function RunBatch(sql As String, params As List(Of TdsValue), inProc As Boolean) As Boolean
+    Public Function RunBatch(sql As String, params As List(Of TdsValue), inProc As Boolean, Optional skip As Func(Of List(Of Tok), Boolean) = Nothing) As Boolean
         Dim stmts As List(Of List(Of Tok))
         Try
             stmts = SplitStatements(Tokenize(sql))
@@ -262,6 +262,7 @@ Public Class Session
         Dim tok = If(inProc, TOK_DONEINPROC, TOK_DONE)
         For i = 0 To stmts.Count - 1
             Dim more = inProc OrElse i < stmts.Count - 1
+            If skip IsNot Nothing AndAlso skip(stmts(i)) Then Continue For
             Dim ok As Boolean
             Try
                 ok = RunStatement(stmts(i), params, tok, more)
@@ -653,24 +654,33 @@ Public Class Session
     End Sub
 
     '-------------------------------------------------------------------------------------------------
-    ' Script mode: runs a T-SQL file (GO between batches) on a catalog, as sqlcmd would.
+    ' Script mode: runs a T-SQL file (GO between batches) on a catalog, as sqlcmd would. It can run
+    ' again on a catalog that has data: the tables already there, and the rows the script puts into
+    ' them, are left as they are.
     '-------------------------------------------------------------------------------------------------
     Public Shared Function RunScript(catalog As String, path As String) As Integer
         Dim s As New Session(Nothing)
         s.Open(catalog)
+        Dim existing As New HashSet(Of String)
+        Using cmd As New NpgsqlCommand("SELECT tablename::text FROM pg_tables WHERE schemaname = 'dbo'", s.pg), rd = cmd.ExecuteReader
+            While rd.Read : existing.Add(rd.GetString(0)) : End While
+        End Using
+        Dim kept = Function(stmt As List(Of Tok)) As Boolean
+                       Dim at = -1
+                       If stmt.Count > 2 AndAlso stmt(0).IsWord("CREATE") AndAlso stmt(1).IsWord("TABLE") Then at = 2
+                       If stmt.Count > 2 AndAlso stmt(0).IsWord("INSERT") AndAlso stmt(1).IsWord("INTO") Then at = 2
+                       If at < 0 Then Return False
+                       While at + 2 < stmt.Count AndAlso stmt(at + 1).IsOp(".") : at += 2 : End While
+                       Return existing.Contains(stmt(at).Text.ToLowerInvariant)
+                   End Function
         Dim batch As New StringBuilder
         Dim failed = 0
         Dim lines = File.ReadAllLines(path).ToList
         lines.Add("GO")
         For Each line In lines
             If line.Trim.Equals("GO", StringComparison.OrdinalIgnoreCase) Then
-                If batch.ToString.Trim <> "" Then
-                    s.Errors.Clear()
-                    ' A table that is already there is kept, so the script can run again.
-                    If Not s.RunBatch(batch.ToString, Nothing, False) AndAlso
-                       Not s.Errors.All(Function(e) e.StartsWith("There is already an object")) Then failed += 1
-                    s.out = New TdsOut
-                End If
+                If batch.ToString.Trim <> "" AndAlso Not s.RunBatch(batch.ToString, Nothing, False, kept) Then failed += 1
+                s.out = New TdsOut
                 batch.Clear()
             Else
                 batch.AppendLine(line)
