@@ -40,9 +40,11 @@ script() { # catalog, schema file
   local f=$2; [ -f "$f" ] || f=/dev/null
   dotnet "$standin" --script "$1" "$f"
 }
-newdb() { as_pg dropdb --if-exists --force "$1" 2>/dev/null; as_pg createdb -O arrecadacao "$1"; }
+# UTF-8, ordered as Portuguese text is (accents beside their letters), as SQL Server's Latin1 collation does.
+createdb_() { as_pg createdb -O arrecadacao -E UTF8 -T template0 --locale=C.UTF-8 --locale-provider=icu --icu-locale=pt-BR "$1"; }
+newdb() { as_pg dropdb --if-exists --force "$1" 2>/dev/null; createdb_ "$1"; }
 for db in arrecadacao bwarrecadacao_pdf; do
-  [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = '$db'")" = 1 ] || as_pg createdb -O arrecadacao $db
+  [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = '$db'")" = 1 ] || createdb_ $db
 done
 script arrecadacao src/Database/Arrecadacao.sql    # adds the tables the catalog lacks, keeps its data
 script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql

@@ -42,17 +42,19 @@ Public Class SqlServerTests
         Assert.Equal(1, DatabaseFixture.Scalar("select count(*) from tb_observacoes where sistema = 3 and cadastro = 4711"))
     End Sub
 
-    ' dbLogradouroBairro.Listar: a parameterized query filled into a DataTable, ordered by bairro.
+    ' dbLogradouroBairro.Listar: a parameterized query filled into a DataTable, ordered by bairro
+    ' with accented letters beside their plain ones.
     <Fact>
     Public Sub NeighbourhoodsOfAStreetComeBackTypedAndOrdered()
         DatabaseFixture.Scalar("insert into tb_logradouro_bairro (codigo_logradouro, bairro, cep, codigo) values (71, 'Vila Nova', '13000-000', 2); " &
                                "insert into tb_logradouro_bairro (codigo_logradouro, bairro, cep, codigo) values (71, 'Centro', NULL, 1); " &
+                               "insert into tb_logradouro_bairro (codigo_logradouro, bairro, cep, codigo) values (71, 'Água Branca', NULL, 4); " &
                                "insert into tb_logradouro_bairro (codigo_logradouro, bairro, cep, codigo) values (72, 'Outro', NULL, 3)")
         Dim dt = New dbLogradouroBairro().Listar(71)
-        Assert.Equal({"Centro", "Vila Nova"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("bairro"))).ToArray)
+        Assert.Equal({"Água Branca", "Centro", "Vila Nova"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("bairro"))).ToArray)
         Assert.Equal(GetType(Integer), dt.Columns("codigo").DataType)
         Assert.Equal(GetType(String), dt.Columns("cep").DataType)
-        Assert.True(IsDBNull(dt.Rows(0)("cep")))
+        Assert.True(IsDBNull(dt.Rows(1)("cep")))
     End Sub
 
     <Fact>

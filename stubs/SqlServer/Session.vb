@@ -377,10 +377,10 @@ Public Class Session
                 If inTran Then Exec("SAVEPOINT stand_in")
                 Try
                     Dim count As Long = -1, rows = False
-                    Dim behavior = If(fmtOnly AndAlso st.Kind = "SELECT", CommandBehavior.SchemaOnly, CommandBehavior.Default)
+                    Dim behavior = If(fmtOnly AndAlso st.Kind = "SELECT", CommandBehavior.SchemaOnly Or CommandBehavior.KeyInfo, CommandBehavior.Default)
                     Using rd = cmd.ExecuteReader(behavior)
                         Do
-                            If rd.FieldCount > 0 Then count = SendRows(rd, st, behavior = CommandBehavior.SchemaOnly) : rows = True
+                            If rd.FieldCount > 0 Then count = SendRows(rd, st, fmtOnly AndAlso st.Kind = "SELECT") : rows = True
                         Loop While rd.NextResult()
                         If Not rows Then count = rd.RecordsAffected
                     End Using
