@@ -181,6 +181,8 @@ Public Class SqlServerDialectTests
         Assert.Equal("Texto", ds.Tables(0).Columns(1).ColumnName)
         Assert.Equal({"Column1", "Column2"}, ds.Tables(1).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray)
         Assert.IsType(Of Integer)(ds.Tables(1).Rows(0)(0))
+        Assert.Equal(6, Value("select sum(valor) from (select 1 as valor union all select 5) v"))
+        Assert.IsType(Of Integer)(Value("select sum(valor) from (select 1 as valor union all select 5) v"))
         Assert.Equal({"EstadoID", "EstadoSigla"}, Table("select top 1 * from tb_estados").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray)
         Assert.Equal("c", DatabaseFixture.Scalar("select top 1 observacoes from tb_observacoes where sistema = 81 order by cadastro desc"))
         ' Row counts of a batch add up for ExecuteNonQuery.

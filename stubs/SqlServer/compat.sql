@@ -21,28 +21,29 @@ CREATE OR REPLACE FUNCTION text_eq(text, text) RETURNS boolean LANGUAGE sql IMMU
 CREATE OR REPLACE FUNCTION text_ne(text, text) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT lower(rtrim($1)) OPERATOR(pg_catalog.<>) lower(rtrim($2))';
 CREATE OR REPLACE FUNCTION text_like(text, text) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT $1 OPERATOR(pg_catalog.~~*) $2';
 CREATE OR REPLACE FUNCTION text_notlike(text, text) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT $1 OPERATOR(pg_catalog.!~~*) $2';
+-- Runs one CREATE OPERATOR unless that operator is there already.
+CREATE OR REPLACE FUNCTION create_once(ddl text) RETURNS void LANGUAGE plpgsql AS $$
+BEGIN EXECUTE ddl; EXCEPTION WHEN duplicate_function OR duplicate_object THEN NULL; END $$;
+SELECT create_once('CREATE OPERATOR compat.+ (LEFTARG = text, RIGHTARG = text, FUNCTION = pg_catalog.textcat)');
+SELECT create_once('CREATE OPERATOR compat.= (LEFTARG = citext, RIGHTARG = citext, FUNCTION = compat.str_eq, COMMUTATOR = =, NEGATOR = <>)');
+SELECT create_once('CREATE OPERATOR compat.<> (LEFTARG = citext, RIGHTARG = citext, FUNCTION = compat.str_ne, COMMUTATOR = <>, NEGATOR = =)');
+SELECT create_once('CREATE OPERATOR compat.= (LEFTARG = text, RIGHTARG = text, FUNCTION = compat.text_eq, COMMUTATOR = =, NEGATOR = <>)');
+SELECT create_once('CREATE OPERATOR compat.<> (LEFTARG = text, RIGHTARG = text, FUNCTION = compat.text_ne, COMMUTATOR = <>, NEGATOR = =)');
+SELECT create_once('CREATE OPERATOR compat.~~ (LEFTARG = text, RIGHTARG = text, FUNCTION = compat.text_like, NEGATOR = !~~)');
+SELECT create_once('CREATE OPERATOR compat.!~~ (LEFTARG = text, RIGHTARG = text, FUNCTION = compat.text_notlike, NEGATOR = ~~)');
+SELECT create_once(format('CREATE OPERATOR compat.%s (LEFTARG = %s, RIGHTARG = %s, FUNCTION = compat.%s)', o, l, r, CASE o WHEN '=' THEN 'bit_eq' ELSE 'bit_ne' END))
+  FROM unnest(ARRAY['=', '<>']) o, (VALUES ('boolean', 'integer'), ('integer', 'boolean')) v(l, r);
 DO $$
-DECLARE o text;
+DECLARE o text; t text;
 BEGIN
-  IF NOT EXISTS (SELECT 1 FROM pg_operator WHERE oprname = '+' AND oprnamespace = 'compat'::regnamespace) THEN
-    CREATE OPERATOR compat.+ (LEFTARG = text, RIGHTARG = text, FUNCTION = pg_catalog.textcat);
-    CREATE OPERATOR compat.= (LEFTARG = citext, RIGHTARG = citext, FUNCTION = compat.str_eq, COMMUTATOR = =, NEGATOR = <>);
-    CREATE OPERATOR compat.<> (LEFTARG = citext, RIGHTARG = citext, FUNCTION = compat.str_ne, COMMUTATOR = <>, NEGATOR = =);
-    CREATE OPERATOR compat.= (LEFTARG = text, RIGHTARG = text, FUNCTION = compat.text_eq, COMMUTATOR = =, NEGATOR = <>);
-    CREATE OPERATOR compat.<> (LEFTARG = text, RIGHTARG = text, FUNCTION = compat.text_ne, COMMUTATOR = <>, NEGATOR = =);
-    CREATE OPERATOR compat.~~ (LEFTARG = text, RIGHTARG = text, FUNCTION = compat.text_like, NEGATOR = !~~);
-    CREATE OPERATOR compat.!~~ (LEFTARG = text, RIGHTARG = text, FUNCTION = compat.text_notlike, NEGATOR = ~~);
-    FOREACH o IN ARRAY ARRAY['=', '<>'] LOOP
-      EXECUTE format('CREATE OPERATOR compat.%s (LEFTARG = boolean, RIGHTARG = integer, FUNCTION = compat.%s)', o, CASE o WHEN '=' THEN 'bit_eq' ELSE 'bit_ne' END);
-      EXECUTE format('CREATE OPERATOR compat.%s (LEFTARG = integer, RIGHTARG = boolean, FUNCTION = compat.%s)', o, CASE o WHEN '=' THEN 'bit_eq' ELSE 'bit_ne' END);
+  FOREACH o IN ARRAY ARRAY['=', '<>', '<', '>', '<=', '>='] LOOP
+    FOREACH t IN ARRAY ARRAY['numeric', 'timestamp'] LOOP
+      EXECUTE format('CREATE OR REPLACE FUNCTION compat.%I(text, %s) RETURNS boolean LANGUAGE sql IMMUTABLE AS %L', 's' || t || md5(o), t, 'SELECT $1::' || t || ' ' || o || ' $2');
+      EXECUTE format('CREATE OR REPLACE FUNCTION compat.%I(%s, text) RETURNS boolean LANGUAGE sql IMMUTABLE AS %L', t || 's' || md5(o), t, 'SELECT $1 ' || o || ' $2::' || t);
+      PERFORM compat.create_once(format('CREATE OPERATOR compat.%s (LEFTARG = text, RIGHTARG = %s, FUNCTION = compat.%I)', o, t, 's' || t || md5(o)));
+      PERFORM compat.create_once(format('CREATE OPERATOR compat.%s (LEFTARG = %s, RIGHTARG = text, FUNCTION = compat.%I)', o, t, t || 's' || md5(o)));
     END LOOP;
-    FOREACH o IN ARRAY ARRAY['=', '<>', '<', '>', '<=', '>='] LOOP
-      EXECUTE format('CREATE FUNCTION compat.%I(text, numeric) RETURNS boolean LANGUAGE sql IMMUTABLE AS %L', 'sn' || md5(o), 'SELECT $1::numeric ' || o || ' $2');
-      EXECUTE format('CREATE FUNCTION compat.%I(numeric, text) RETURNS boolean LANGUAGE sql IMMUTABLE AS %L', 'ns' || md5(o), 'SELECT $1 ' || o || ' $2::numeric');
-      EXECUTE format('CREATE OPERATOR compat.%s (LEFTARG = text, RIGHTARG = numeric, FUNCTION = compat.%I)', o, 'sn' || md5(o));
-      EXECUTE format('CREATE OPERATOR compat.%s (LEFTARG = numeric, RIGHTARG = text, FUNCTION = compat.%I)', o, 'ns' || md5(o));
-    END LOOP;
-  END IF;
+  END LOOP;
 END $$;
 
 -- Result column names as CREATE TABLE wrote them (the stand-in reads and fills it).
@@ -147,15 +148,15 @@ CREATE OR REPLACE FUNCTION isnumeric(text) RETURNS integer LANGUAGE sql IMMUTABL
 CREATE OR REPLACE FUNCTION db_name() RETURNS text LANGUAGE sql STABLE AS 'SELECT current_database()::text';
 CREATE OR REPLACE FUNCTION newid() RETURNS uuid LANGUAGE sql VOLATILE AS 'SELECT gen_random_uuid()';
 
--- Numbers.
+-- Numbers. SUM and AVG of int give int, as in SQL Server (compat comes before pg_catalog).
+CREATE OR REPLACE FUNCTION avg_int(bigint[]) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN $1[1] = 0 THEN NULL ELSE ($1[2] / $1[1])::integer END';
+CREATE OR REPLACE FUNCTION avg_bigint(bigint[]) RETURNS bigint LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN $1[1] = 0 THEN NULL ELSE $1[2] / $1[1] END';
+CREATE OR REPLACE AGGREGATE sum(integer) (SFUNC = int4pl, STYPE = integer);
+CREATE OR REPLACE AGGREGATE sum(bigint) (SFUNC = int8pl, STYPE = bigint);
+CREATE OR REPLACE AGGREGATE avg(integer) (SFUNC = int4_avg_accum, STYPE = bigint[], FINALFUNC = avg_int, INITCOND = '{0,0}');
 CREATE OR REPLACE FUNCTION round(float8, integer) RETURNS float8 LANGUAGE sql IMMUTABLE AS 'SELECT round($1::numeric, $2)::float8';
 CREATE OR REPLACE FUNCTION round(numeric, integer, integer) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN $3 = 0 THEN round($1, $2) ELSE trunc($1, $2) END';
 CREATE OR REPLACE FUNCTION num_like(numeric, text) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT $1::text OPERATOR(pg_catalog.~~) $2';
 CREATE OR REPLACE FUNCTION num_notlike(numeric, text) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT $1::text OPERATOR(pg_catalog.!~~) $2';
-DO $$
-BEGIN
-  IF NOT EXISTS (SELECT 1 FROM pg_operator WHERE oprname = '~~' AND oprleft = 'numeric'::regtype AND oprnamespace = 'compat'::regnamespace) THEN
-    CREATE OPERATOR compat.~~ (LEFTARG = numeric, RIGHTARG = text, FUNCTION = compat.num_like, NEGATOR = !~~);
-    CREATE OPERATOR compat.!~~ (LEFTARG = numeric, RIGHTARG = text, FUNCTION = compat.num_notlike, NEGATOR = ~~);
-  END IF;
-END $$;
+SELECT create_once('CREATE OPERATOR compat.~~ (LEFTARG = numeric, RIGHTARG = text, FUNCTION = compat.num_like, NEGATOR = !~~)');
+SELECT create_once('CREATE OPERATOR compat.!~~ (LEFTARG = numeric, RIGHTARG = text, FUNCTION = compat.num_notlike, NEGATOR = ~~)');
