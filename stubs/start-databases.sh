@@ -10,6 +10,7 @@ set -e
 cd "$(dirname "$0")/.."
 root=$(pwd)
 port=${SQLSERVER_PORT:-1433}
+testdb=${ARRECADACAO_TEST_DB:-arrecadacao_testes}   # another name keeps side-by-side checkouts apart
 standin=stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll
 as_pg() { if [ "$(id -un)" = postgres ]; then "$@"; else su postgres -c "$(printf '%q ' "$@")"; fi; }
 psql_q() { as_pg psql -v ON_ERROR_STOP=1 -qtAc "$1"; }
@@ -48,10 +49,13 @@ for db in arrecadacao bwarrecadacao_pdf; do
 done
 script arrecadacao src/Database/Arrecadacao.sql    # adds the tables the catalog lacks, keeps its data
 script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql
-newdb arrecadacao_testes && script arrecadacao_testes src/Database/Arrecadacao.sql
+newdb "$testdb" && script "$testdb" src/Database/Arrecadacao.sql
 
 pidfile=stubs/SqlServer/bin/stand-in.pid
-if [ -f $pidfile ] && kill -0 "$(cat $pidfile)" 2>/dev/null; then kill "$(cat $pidfile)"; sleep 1; fi
+if [ -f $pidfile ] && kill -0 "$(cat $pidfile)" 2>/dev/null; then
+  kill "$(cat $pidfile)"
+  for i in $(seq 50); do kill -0 "$(cat $pidfile)" 2>/dev/null || break; sleep 0.1; done
+fi
 nohup dotnet "$standin" "$port" > stubs/SqlServer/bin/stand-in.log 2>&1 &
 echo $! > $pidfile
 for i in $(seq 60); do (echo > /dev/tcp/127.0.0.1/$port) 2>/dev/null && exit 0; sleep 0.5; done

@@ -3,7 +3,8 @@ Imports Arrecadacao
 
 ''' <summary>
 ''' Shared fixture of the tests that use the database (collection "Database"): the program's own
-''' settings point at the SQL Server stand-in's test catalog, stored as FrmConfiguracaoInicial stores
+''' settings point at the SQL Server stand-in's test catalog (arrecadacao_testes on port 1433 unless
+''' ARRECADACAO_TEST_DB and SQLSERVER_PORT say otherwise), stored as FrmConfiguracaoInicial stores
 ''' them (user and password through CadSis.Crypt), and busca_parametros_inicial builds CadSis.conn
 ''' from them. The settings the machine had are put back afterwards.
 ''' </summary>
@@ -13,8 +14,11 @@ Public Class DatabaseFixture
     Private ReadOnly saved As New Dictionary(Of String, String)
 
     Public Sub New()
+        ' stubs/start-databases.sh reads the same two variables.
+        Dim port = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
         Dim values As New Dictionary(Of String, String) From {
-            {"tipo", "1"}, {"ip", "127.0.0.1"}, {"base", "arrecadacao_testes"},
+            {"tipo", "1"}, {"ip", "127.0.0.1" & If(String.IsNullOrEmpty(port), "", "," & port)},
+            {"base", If(Environment.GetEnvironmentVariable("ARRECADACAO_TEST_DB"), "arrecadacao_testes")},
             {"usuario", CadSis.Crypt("sa")}, {"senha", CadSis.Crypt("testes")}}
         For Each kv In values
             saved(kv.Key) = GetSetting("BWarrecadacao", "Padrao", kv.Key, vbNullChar)
