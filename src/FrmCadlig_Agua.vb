@@ -55,6 +55,7 @@ Partial Public Class FrmCadlig_Agua
     ''' the next code in BtNovo_Click, so it must be assigned before either runs.
     ''' </summary>
     Protected objCadLig_Agua As dbCadlig_Agua
+    Protected objGeral As New dbGeral
 
     ''' <summary>
     ''' Set to "N" when a new record is started; that is the only value the code here gives it.

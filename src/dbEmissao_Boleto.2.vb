@@ -8,6 +8,11 @@ Imports System.Text
 Partial Public Class dbEmissao_Boleto
 
     Protected objUtils As Utils
+    Protected objGeral As New dbGeral
+    Protected objPixBB As New dbPixBB
+    Protected objImpressaoArq As New dbImpressaoArq
+    Protected objPixControle As New dbPixControle
+    Protected objConsultaParcelamento As New dbConsultaParcelamento
 
     ''' <summary>
     ''' Stores a remittance sequence number against a slip (tipo "nossonumero") or a DAM record
@@ -224,7 +229,7 @@ Partial Public Class dbEmissao_Boleto
             End If
 
 
-            Dim cnpjPortador As String = BuscaCnpjEmpresa()
+            Dim cnpjPortador As String = objPixControle.BuscaCnpjEmpresa()
 
             ' Hash input is convenio, nossonumero, vencimento as ddMMyyyy, then valor with commas
             ' removed and left-padded to 15, then the company CNPJ. Decimal-to-string uses the
@@ -234,8 +239,8 @@ Partial Public Class dbEmissao_Boleto
             Dim hash As String = convenio & nossonumero & vencimento.ToString("ddMMyyyy") & Replace(valor, ",", "").PadLeft(15, "0") & cnpjPortador
 
 
-            hash = GetSHA256Hash(hash)
-            hash = ConvertToBase64(hash)
+            hash = objPixControle.GetSHA256Hash(hash)
+            hash = objPixControle.ConvertToBase64(hash)
 
 
             Dim usuario_servico As String = "SGCBS02P"
@@ -483,15 +488,15 @@ Partial Public Class dbEmissao_Boleto
             End If
 
 
-            Dim cnpjPortador As String = BuscaCnpjEmpresa()
+            Dim cnpjPortador As String = objPixControle.BuscaCnpjEmpresa()
 
             ' The hash uses the new vencimento and valor passed in, and they are the same values
             ' sent in the body.
             Dim hash As String = convenio & nossonumero & vencimento.ToString("ddMMyyyy") & Replace(valor, ",", "").PadLeft(15, "0") & cnpjPortador
 
 
-            hash = GetSHA256Hash(hash)
-            hash = ConvertToBase64(hash)
+            hash = objPixControle.GetSHA256Hash(hash)
+            hash = objPixControle.ConvertToBase64(hash)
 
 
             Dim usuario_servico As String = "SGCBS02P"

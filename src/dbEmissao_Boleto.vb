@@ -319,7 +319,7 @@ Partial Public Class dbEmissao_Boleto
 
                             ' Only the message text depends on this count; the value of the slip
                             ' is not affected.
-                            If CInt(BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
+                            If CInt(objImpressaoArq.BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
                                 wkDebitoAnterior = "Cadastro Consta Débito(s) Anteriore(s)"
                             Else
                                 wkDebitoAnterior = ""
@@ -356,7 +356,7 @@ Partial Public Class dbEmissao_Boleto
                             ' The stored URL is tried first, then the one in tb_retorno_remessa.
                             ' If either is found, the bank call below is skipped, so reprinting a
                             ' slip reuses the charge already created.
-                            wkUrlPix = BuscaUrlPix(boleto_banco, NumerodocTmp, Row1("vencimento"), wkValorDoc, Row1("sistema"), Row1("seqsistema"), Row1("ano"), Row1("mes"), Row1("parcela"))
+                            wkUrlPix = objImpressaoArq.BuscaUrlPix(boleto_banco, NumerodocTmp, Row1("vencimento"), wkValorDoc, Row1("sistema"), Row1("seqsistema"), Row1("ano"), Row1("mes"), Row1("parcela"))
                             If wkUrlPix = "" Then
                                 If wkUrlPix = "" Then
                                     Dim DtUrl As New DataSet
@@ -398,7 +398,7 @@ Partial Public Class dbEmissao_Boleto
                             If contribuinte = "" Then
                                 contribuinte = CStr(Row1("contribuinte"))
                             End If
-                            Dim wkCpfCnpj = BuscaCPFCNPJContribuinte(contribuinte)
+                            Dim wkCpfCnpj = objConsultaParcelamento.BuscaCPFCNPJContribuinte(contribuinte)
                             If wkCpfCnpj <> "" Then
                                 ' A 14-character document is sent as type 2 and any other
                                 ' non-empty one as type 1. No document is sent as 0.
@@ -412,7 +412,7 @@ Partial Public Class dbEmissao_Boleto
                             End If
                             ' Accents and non-ASCII characters are removed and the name is
                             ' uppercased before it goes to the bank.
-                            Dim NomePagador = objUtils.RemoveUnicode(objUtils.RemoveAcentos(BuscaNomeContribuinte(contribuinte))).ToUpper.ToString
+                            Dim NomePagador = objUtils.RemoveUnicode(objUtils.RemoveAcentos(objConsultaParcelamento.BuscaNomeContribuinte(contribuinte))).ToUpper.ToString
                             objCobrancaBB.pagador = New dbPagador
                             objCobrancaBB.pagador.tipoInscricao = indicadorTipoPessoa
                             objCobrancaBB.pagador.numeroInscricao = wkCpfCnpj
@@ -444,7 +444,7 @@ Partial Public Class dbEmissao_Boleto
                                     AtualizarSeqRemessa("nossonumero", False, NumerodocTmp)
                                     ' Failing to store the Pix only warns; the slip is still
                                     ' recorded.
-                                    Dim errPix = GravarPixControle(Row1("contribuinte"), Row1("sistema"), Row1("seqsistema"), Row1("ano"), Row1("mes"), Row1("parcela"), Row1("cddivida"), Row1("cdsubdivida"), Row1("vencimento"), wkValorDoc, Row1("nossonumero"), boleto_banco, wkUrlPix, codigobarra)
+                                    Dim errPix = objPixControle.GravarPixControle(Row1("contribuinte"), Row1("sistema"), Row1("seqsistema"), Row1("ano"), Row1("mes"), Row1("parcela"), Row1("cddivida"), Row1("cdsubdivida"), Row1("vencimento"), wkValorDoc, Row1("nossonumero"), boleto_banco, wkUrlPix, codigobarra)
                                     If errPix <> "" Then
                                         MsgBox("Erro ao gravar na tabela Pix Controle" & " Cadastro: " & Row1("seqsistema"))
                                     End If
@@ -721,7 +721,7 @@ Partial Public Class dbEmissao_Boleto
                         Else
                             ' The earlier-debt message is looked up only for ordinary debts, right
                             ' before recording.
-                            If CInt(BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
+                            If CInt(objImpressaoArq.BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
                                 wkDebitoAnterior = "Cadastro Consta Débito(s) Anteriore(s)"
                             Else
                                 wkDebitoAnterior = ""
@@ -796,7 +796,7 @@ Partial Public Class dbEmissao_Boleto
                         If tipo_cobranca = "NOTIFICACAO" Then
                             GravarCodigo(Row1("contribuinte").ToString(), 0, Row1("notificacao_numero").ToString(), Row1("notificacao_exercicio").ToString(), 0, 1, 0, 0, Row1("total").ToString(), Row1("vencimento").ToString(), boleto_banco, nossonumero, Str_nossonumero_fatura, "", str_agencia, linhadigitavel, codigobarra, "", "", "", instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, wkDebitoAnterior, wkUrlPix, wkValorDelRegistro)
                         Else
-                            If CInt(BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
+                            If CInt(objImpressaoArq.BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
                                 wkDebitoAnterior = "Cadastro Consta Débito(s) Anteriore(s)"
                             Else
                                 wkDebitoAnterior = ""
@@ -854,7 +854,7 @@ Partial Public Class dbEmissao_Boleto
                     If tipo_cobranca = "DAM" Then
                         GravarCodigoDam(seqsistema, boleto_banco, nossonumero, Str_nossonumero_fatura, "", str_agencia, linhadigitavel, codigobarra, "", "", "", instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, wkUrlPix)
                     Else
-                        If CInt(BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
+                        If CInt(objImpressaoArq.BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
                             wkDebitoAnterior = "Cadastro Consta Débito(s) Anteriore(s)"
                         Else
                             wkDebitoAnterior = ""
@@ -939,7 +939,7 @@ Partial Public Class dbEmissao_Boleto
                             If tipo_cobranca = "NOTIFICACAO" Then
                                 GravarCodigo(Row1("contribuinte").ToString(), 0, Row1("notificacao_numero").ToString(), Row1("notificacao_exercicio").ToString(), 0, 1, 0, 0, Row1("total").ToString(), Row1("vencimento").ToString(), boleto_banco, nossonumero, Str_nossonumero_fatura, "", str_agencia, linhadigitavel, codigobarra, "", "", "", instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, wkDebitoAnterior, wkUrlPix, wkValorDelRegistro)
                             Else
-                                If CInt(BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
+                                If CInt(objImpressaoArq.BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
                                     wkDebitoAnterior = "Cadastro Consta Débito(s) Anteriore(s)"
                                 Else
                                     wkDebitoAnterior = ""
@@ -949,7 +949,7 @@ Partial Public Class dbEmissao_Boleto
                         Else 'opção imprimir isenção
                             ' Exemption rows have no sistema column, so the caller's sistema is
                             ' used with the row's cadastro.
-                            If CInt(BuscaDebitoAnterior(WkExercicio, sistema, Row1("cadastro").ToString())) > 0 Then
+                            If CInt(objImpressaoArq.BuscaDebitoAnterior(WkExercicio, sistema, Row1("cadastro").ToString())) > 0 Then
                                 wkDebitoAnterior = "Cadastro Consta Débito(s) Anteriore(s)"
                             Else
                                 wkDebitoAnterior = ""
@@ -965,7 +965,7 @@ Partial Public Class dbEmissao_Boleto
 
                         Dim comandoRemessa As String = ""
                         If tipo_cobranca <> "DAM" Then
-                            wkUrlPix = BuscaUrlPix(boleto_banco, Row1("nossonumero"), Row1("vencimento"), wkValorDoc, Row1("sistema"), Row1("seqsistema"), Row1("ano"), Row1("mes"), Row1("parcela"))
+                            wkUrlPix = objImpressaoArq.BuscaUrlPix(boleto_banco, Row1("nossonumero"), Row1("vencimento"), wkValorDoc, Row1("sistema"), Row1("seqsistema"), Row1("ano"), Row1("mes"), Row1("parcela"))
                         End If
                         ' Online registration runs only when no Pix URL exists yet and the stored
                         ' record has an empty seq_remessa_registro. If tb_dam or tb_nossonumero
@@ -1177,7 +1177,7 @@ Partial Public Class dbEmissao_Boleto
                         If tipo_cobranca = "NOTIFICACAO" Then
                             GravarCodigo(Row1("contribuinte").ToString(), 0, Row1("notificacao_numero").ToString(), Row1("notificacao_exercicio").ToString(), 0, 1, 0, 0, Row1("total").ToString(), Row1("vencimento").ToString(), boleto_banco, nossonumero, Str_nossonumero_fatura, "", str_agencia, linhadigitavel, codigobarra, "", "", "", instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, wkDebitoAnterior, wkUrlPix, wkValorDelRegistro)
                         Else
-                            If CInt(BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
+                            If CInt(objImpressaoArq.BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
                                 wkDebitoAnterior = "Cadastro Consta Débito(s) Anteriore(s)"
                             Else
                                 wkDebitoAnterior = ""
@@ -1352,7 +1352,7 @@ Partial Public Class dbEmissao_Boleto
                                         wkUrlApi <> "" And
                                         wkAppKey <> "" And
                                         boleto_banco = "001" Then
-                                        wkUrlPix = BuscaUrlPix(boleto_banco, Row1("nossonumero"), Row1("vencimento"), wkValorDoc, Row1("sistema"), Row1("seqsistema"), Row1("ano"), Row1("mes"), Row1("parcela"))
+                                        wkUrlPix = objImpressaoArq.BuscaUrlPix(boleto_banco, Row1("nossonumero"), Row1("vencimento"), wkValorDoc, Row1("sistema"), Row1("seqsistema"), Row1("ano"), Row1("mes"), Row1("parcela"))
                                         If wkUrlPix = "" Then
                                             objPix.numeroConvenio = CInt(wkConvenioPix)
                                             objPix.indicadorCodigoBarras = "S"
@@ -1413,7 +1413,7 @@ Partial Public Class dbEmissao_Boleto
                             If FrmEmissaoBoleto.TxtIsento.Text = "" Then 'iptu, issqn, taxas
                                 ' Only the collection-agreement layout records wkObservacao.
                                 wkObservacao = BuscaDados(WkExercicio, Row1("sistema"), Row1("seqsistema"))
-                                If CInt(BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
+                                If CInt(objImpressaoArq.BuscaDebitoAnterior(WkExercicio, Row1("sistema"), Row1("seqsistema"))) > 0 Then
                                     wkDebitoAnterior = "Cadastro Consta Débito(s) Anteriore(s)"
                                 Else
                                     wkDebitoAnterior = ""

@@ -96,7 +96,7 @@ Partial Public Class dbSimulacaoAtu
 
                 ' A new number is drawn for each installment row, so each written record gets its
                 ' own code.
-                cod = Me.BuscaNossoNumero
+                cod = objGeral.BuscaNossoNumero
 
                 objGeral.GravarFinanceiroParc(contribuinte, sistema, seqsistema, dr("ano").ToString, dr("mes").ToString, dr("parcela").ToString, cddivida, cdsubdivida, dr("valor").ToString, dr("vencimento").ToString, cod, Data_Inscricao_Divida, dr("correcao").ToString(), dr("multa").ToString(), dr("juros").ToString(), dr("honorario").ToString(), arnumcertidao(1), arnumcertidao(0), dr("desconto").ToString())
 
