@@ -63,7 +63,6 @@ Public Class dbGeral
             If limite > 0 And multa > Math.Round(valor_original * limite / 100, 2) Then multa = Math.Round(valor_original * limite / 100, 2)
             Return multa - Math.Round(multa * desconto / 100, 2)
         Catch ex As Exception
-            MsgBox("Erro no cálculo da multa: " & ex.Message)
             Return 0
         End Try
     End Function
@@ -85,7 +84,6 @@ Public Class dbGeral
             Dim juros As Decimal = Math.Round(valor * ParaValor(indice("juros")) * meses / 100, 2)
             Return juros - Math.Round(juros * desconto / 100, 2)
         Catch ex As Exception
-            MsgBox("Erro no cálculo dos juros: " & ex.Message)
             Return 0
         End Try
     End Function
@@ -121,7 +119,6 @@ Public Class dbGeral
             End If
             Return Math.Round(valor * fator - valor, 2)
         Catch ex As Exception
-            MsgBox("Erro no cálculo da correção: " & ex.Message)
             Return 0
         End Try
     End Function

@@ -643,17 +643,20 @@ CREATE TABLE dbo.tb_autenticacao (
     ano int NULL,
     cddivida int NULL,
     cdsubdivida int NULL,
-    data_hora varchar(255) NULL,
+    data_hora datetime NULL,
     mes int NULL,
     pagamento datetime NULL,
     parcela int NULL,
-    seqsistema int NULL,
+    seqsistema bigint NULL,
     sistema int NULL,
     tipo varchar(255) NULL,
     usuario int NULL,
     valor numeric(15,2) NULL,
     valor_pago numeric(15,2) NULL,
-    vencimento datetime NULL
+    vencimento datetime NULL,
+    nossonumero varchar(20) NULL,
+    contribuinte int NULL,
+    terminal varchar(20) NULL
 )
 GO
 
@@ -1610,6 +1613,12 @@ CREATE TABLE dbo.tb_codigo_de_barras (
 )
 GO
 
+CREATE TABLE dbo.tb_config_cores (
+    chave varchar(30) NOT NULL PRIMARY KEY,
+    valor varchar(50) NULL
+)
+GO
+
 CREATE TABLE dbo.tb_configuracao_web (
     nome varchar(100) NULL,
     host_name varchar(200) NULL,
@@ -2007,6 +2016,27 @@ CREATE TABLE dbo.tb_desmembramento_tributo (
     valor_selecao numeric(15,2) NULL,
     valor_final numeric(15,2) NULL,
     data_geracao datetime NULL,
+    usuario int NULL
+)
+GO
+
+CREATE TABLE dbo.tb_emissao_titulo (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    tipo varchar(30) NULL,
+    data_emissao date NULL,
+    nossonumero varchar(20) NULL,
+    vencimento date NULL,
+    valor numeric(15,2) NULL,
+    contribuinte bigint NULL,
+    sistema int NULL,
+    seqsistema bigint NULL,
+    ano int NULL,
+    mes int NULL,
+    parcela int NULL,
+    cddivida int NULL,
+    cdsubdivida int NULL,
+    id_tipo_arrecadacao int NULL,
+    financeiro varchar(1) NULL,
     usuario int NULL
 )
 GO
@@ -2625,6 +2655,17 @@ CREATE TABLE dbo.tb_inclusao_divida (
 )
 GO
 
+CREATE TABLE dbo.tb_inconsistencia (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    tipo int NULL,
+    exercicio int NULL,
+    cadastro bigint NULL,
+    descricao varchar(250) NULL,
+    usuario int NULL,
+    data datetime NULL
+)
+GO
+
 CREATE TABLE dbo.tb_indice (
     exercicio bigint NULL,
     divida varchar(3) NULL,
@@ -2949,6 +2990,7 @@ CREATE TABLE dbo.tb_nossonumero (
 GO
 
 CREATE TABLE dbo.tb_nossonumero_controle (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     data datetime NULL
 )
 GO
@@ -3661,7 +3703,7 @@ GO
 CREATE TABLE dbo.tb_referencia (
     exercicio int NULL,
     mes int NULL,
-    referencia numeric(15,2) NULL,
+    referencia numeric(15,4) NULL,
     observacao varchar(max) NULL,
     inclusao datetime NULL,
     usuario int NULL
