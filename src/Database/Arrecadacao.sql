@@ -12,7 +12,6 @@
 -- IDENTITY seed), are created by the program itself. The PDF store is a separate catalog:
 -- ArrecadacaoPdf.sql. The taxpayers' web portal is MySQL: ArrecadacaoWeb.sql.
 
-
 CREATE TABLE dbo._contribuinte (
     AdesaoSimples varchar(255) NULL,
     Aprovado varchar(255) NULL,
@@ -53,12 +52,12 @@ CREATE TABLE dbo._contribuinte (
     TributacaoAlvara varchar(255) NULL,
     ValorAlvara numeric(15,2) NULL
 )
-)
 GO
 
 CREATE TABLE dbo.[_contribuinte-atividadeeconomica] (
     ativo int NULL,
     CodigoContribuinte int NULL,
+    cpfcnpj varchar(20) NULL,
     item varchar(255) NULL,
     nome varchar(255) NULL
 )
@@ -70,9 +69,9 @@ CREATE TABLE dbo.[_contribuinte-cnae] (
     contribuinte int NULL,
     CpfCnpj varchar(20) NULL,
     DtaCad datetime NULL,
+    nome varchar(255) NULL,
     Obs varchar(max) NULL,
     principal int NULL
-)
 )
 GO
 
@@ -80,6 +79,7 @@ CREATE TABLE dbo.[_contribuinte-endereco] (
     ativo int NULL,
     Bairro varchar(255) NULL,
     Cep varchar(10) NULL,
+    cidade varchar(255) NULL,
     CodigoContribuinte int NULL,
     Complemento varchar(255) NULL,
     DtaCad datetime NULL,
@@ -87,6 +87,7 @@ CREATE TABLE dbo.[_contribuinte-endereco] (
     Numero int NULL,
     Obs varchar(max) NULL,
     Tipo int NULL,
+    uf varchar(255) NULL
 )
 GO
 
@@ -94,11 +95,14 @@ CREATE TABLE dbo.[_contribuintes-telefones] (
     ativo int NULL,
     CodigoContribuinte int NULL,
     ddd varchar(255) NULL,
+    numero int NULL,
     tipo varchar(255) NULL
 )
 GO
 
 CREATE TABLE dbo._itens (
+    cpfcnpj varchar(20) NULL,
+    descricao varchar(255) NULL,
     numero int NULL,
     quantidade int NULL,
     valor numeric(15,2) NULL
@@ -109,7 +113,7 @@ CREATE TABLE dbo._notas (
     ativo int NULL,
     cidadeTomador varchar(255) NULL,
     CodigoContribuinte int NULL,
-    contribuinte int NULL,
+    cpfcnpj varchar(20) NULL,
     dtaServico datetime NULL,
     estadotomador varchar(255) NULL,
     numero int NULL,
@@ -139,7 +143,6 @@ CREATE TABLE dbo.boletos (
     linhadigitavel varchar(255) NULL,
     barracompensacao varchar(255) NULL,
     nossonumero1 varchar(255) NULL,
-    parcela int NULL,
     parcela int NULL,
     codigobarra varchar(255) NULL,
     codigob1 varchar(11) NULL,
@@ -176,9 +179,9 @@ GO
 
 CREATE TABLE dbo.nfs_boleto (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     data_geracao date NULL,
     id_usuario int NULL,
+    cpfcnpj varchar(20) NULL,
     id_tipo_arrecadacao int NULL,
     vencimento_guia date NULL,
     valor numeric(15,2) NULL,
@@ -198,7 +201,7 @@ GO
 
 CREATE TABLE dbo.nfs_encerramento_movimento (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    data_geracao datetime NULL,
     id_usuario int NULL,
     cpfcnpj varchar(20) NULL,
     vencimento date NULL,
@@ -323,7 +326,6 @@ GO
 
 CREATE TABLE dbo.recadastramento (
     cadastro int NULL,
-    cadastro int NULL,
     edificacao numeric(15,2) NULL,
     terreno numeric(15,2) NULL
 )
@@ -331,11 +333,12 @@ GO
 
 CREATE TABLE dbo.tb_agua_altconsumo (
     ano int NULL,
-    ano int NULL,
     mes int NULL,
     cadastro int NULL,
     consumo_ant int NULL,
     consumo int NULL,
+    observacao varchar(max) NULL,
+    data datetime NULL,
     usuario int NULL
 )
 GO
@@ -349,6 +352,7 @@ CREATE TABLE dbo.tb_agua_arquivo_exportacao (
     rota int NULL,
     leiturista int NULL,
     mensagem varchar(max) NULL,
+    data_geracao datetime NULL,
     usuario_geracao int NULL,
     nome_arquivo varchar(255) NULL
 )
@@ -357,6 +361,7 @@ GO
 CREATE TABLE dbo.tb_agua_arquivo_leitura (
     nome_arquivo varchar(255) NULL,
     tipo_arquivo varchar(255) NULL,
+    data datetime NULL,
     usuario int NULL,
     exercicio int NULL,
     mes int NULL,
@@ -371,6 +376,7 @@ CREATE TABLE dbo.tb_agua_arquivo_log_erros (
     mes int NULL,
     ano int NULL,
     vencimento date NULL,
+    seqsistema int NULL,
     mensagem_erro varchar(max) NULL,
     data_erro datetime NULL,
     usuario int NULL,
@@ -387,6 +393,7 @@ CREATE TABLE dbo.tb_agua_arquivo_rota_log (
     arquivo varchar(255) NULL,
     leiturista int NULL,
     logradouro int NULL,
+    data datetime NULL,
     usuario int NULL
 )
 GO
@@ -422,6 +429,8 @@ CREATE TABLE dbo.tb_agua_faixa_valores (
 GO
 
 CREATE TABLE dbo.tb_agua_impressao_arq (
+    lote int NULL,
+    data_geracao datetime NULL,
     id_usuario int NULL,
     ano_referente int NULL,
     mes_referente int NULL,
@@ -459,15 +468,19 @@ CREATE TABLE dbo.tb_agua_isencao (
     consumo_fin int NULL,
     lei_decreto varchar(255) NULL,
     usuario int NULL,
+    data_cadastro datetime NULL,
+    data_exclusao datetime NULL,
     usuario_exclusao int NULL
 )
 GO
 
 CREATE TABLE dbo.tb_agua_notificacao_corte (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    data_geracao datetime NULL,
     usuario int NULL,
     codigo_texto int NULL,
     seqsistema bigint NULL,
+    data_exclusao datetime NULL,
     motivo_exclusao varchar(255) NULL,
     usuario_exclusao int NULL
 )
@@ -521,6 +534,7 @@ CREATE TABLE dbo.tb_agua_os_parcelas (
     mes_vencimento int NULL,
     parcela int NULL,
     valor numeric(15,2) NULL,
+    cadastro_ligacao bigint NULL,
     dtexclusao datetime NULL
 )
 GO
@@ -578,6 +592,7 @@ CREATE TABLE dbo.tb_alteracoes_vencimento (
     cdsubdivida int NULL,
     vencimento date NULL,
     novo_vencimento date NULL,
+    data_alteracao datetime NULL,
     usuario int NULL
 )
 GO
@@ -585,6 +600,7 @@ GO
 CREATE TABLE dbo.tb_analise_agua (
     exercicio int NULL,
     mes int NULL,
+    setor int NULL,
     valor1 varchar(30) NULL,
     valor2 varchar(30) NULL,
     valor3 varchar(30) NULL,
@@ -614,17 +630,24 @@ CREATE TABLE dbo.tb_anormalidade_iptu (
 GO
 
 CREATE TABLE dbo.tb_autenticacao (
+    id bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     ano int NULL,
     cddivida int NULL,
     cdsubdivida int NULL,
+    data_hora datetime NULL,
     mes int NULL,
+    pagamento datetime NULL,
     parcela int NULL,
-    seqsistema int NULL,
+    seqsistema bigint NULL,
     sistema int NULL,
     tipo varchar(255) NULL,
     usuario int NULL,
     valor numeric(15,2) NULL,
     valor_pago numeric(15,2) NULL,
+    vencimento datetime NULL,
+    nossonumero varchar(20) NULL,
+    contribuinte int NULL,
+    terminal varchar(20) NULL
 )
 GO
 
@@ -679,6 +702,7 @@ GO
 CREATE TABLE dbo.tb_cadastro_estrada (
     alqueires numeric(15,2) NULL,
     cadastro bigint NULL,
+    cep varchar(10) NULL,
     cidade varchar(255) NULL,
     contribuinte int NULL,
     hectares numeric(15,2) NULL,
@@ -686,7 +710,6 @@ CREATE TABLE dbo.tb_cadastro_estrada (
     localizacao varchar(255) NULL,
     nome_propriedade varchar(255) NULL,
     uf varchar(255) NULL
-)
 )
 GO
 
@@ -700,6 +723,7 @@ CREATE TABLE dbo.tb_cadastro_financeiro (
     cddivida int NULL,
     cdsubdivida int NULL,
     valor numeric(15,2) NULL,
+    vencimento datetime NULL,
     valor_pago numeric(15,2) NULL,
     valor_desconto numeric(15,2) NULL,
     valor_juros numeric(15,2) NULL,
@@ -738,6 +762,7 @@ CREATE TABLE dbo.tb_cadastro_financeiro (
     nrparcelamento bigint NULL,
     pagto_duplicado varchar(255) NULL,
     sistema_div int NULL,
+    status varchar(255) NULL,
     tipo_baixa varchar(255) NULL,
     tp_par int NULL,
     valor_sugerido numeric(15,2) NULL,
@@ -920,6 +945,7 @@ CREATE TABLE dbo.tb_cadastro_fiscal_receitas (
 GO
 
 CREATE TABLE dbo.tb_cadastro_iptu (
+    bairro varchar(255) NULL,
     bairro_entrega varchar(255) NULL,
     bice int NULL,
     cadastro bigint NULL,
@@ -937,6 +963,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     codigo_tipodeconstrucao int NULL,
     codigo_tipoimovel int NULL,
     codigocompromissario varchar(255) NULL,
+    complemento varchar(255) NULL,
     complemento_entrega varchar(255) NULL,
     compromissario varchar(255) NULL,
     contribuinte int NULL,
@@ -1099,6 +1126,7 @@ CREATE TABLE dbo.tb_cadleitura_agua (
     codigo_leiturista int NULL,
     leitura_anterior int NULL,
     total_dias int NULL,
+    data_inclusao datetime NULL,
     usuario int NULL,
     data_leitura_anterior date NULL,
     media_consumo int NULL,
@@ -1117,6 +1145,7 @@ CREATE TABLE dbo.tb_cadleitura_agua_alter (
     codigo_leiturista int NULL,
     leitura_anterior int NULL,
     total_dias int NULL,
+    data_inclusao datetime NULL,
     usuario int NULL,
     data_leitura_anterior date NULL,
     media_consumo int NULL,
@@ -1238,8 +1267,10 @@ CREATE TABLE dbo.tb_calculo_agua (
     cadastro bigint NULL,
     valor_agua numeric(15,2) NULL,
     valor_esgoto numeric(15,2) NULL,
+    valor_expediente numeric(15,2) NULL,
     valor_servicos numeric(15,2) NULL,
     vencimento date NULL,
+    data datetime NULL,
     usuario int NULL,
     consumo int NULL,
     codigo_cobranca int NULL,
@@ -1299,6 +1330,7 @@ CREATE TABLE dbo.tb_calculo_iptu (
     valor numeric(15,2) NULL,
     valor_venal numeric(15,2) NULL,
     usuario int NULL,
+    data datetime NULL,
     valor_referencia numeric(15,2) NULL,
     valor_calculado numeric(15,2) NULL,
     cod_isencao int NULL,
@@ -1572,6 +1604,12 @@ CREATE TABLE dbo.tb_codigo_de_barras (
 )
 GO
 
+CREATE TABLE dbo.tb_config_cores (
+    chave varchar(30) NOT NULL PRIMARY KEY,
+    valor varchar(50) NULL
+)
+GO
+
 CREATE TABLE dbo.tb_configuracao_web (
     nome varchar(100) NULL,
     host_name varchar(200) NULL,
@@ -1677,6 +1715,7 @@ CREATE TABLE dbo.tb_contribuinte (
     cpfcnpj_invalido varchar(20) NULL,
     criado_em datetime NULL,
     datanascimento varchar(10) NULL,
+    dt_exclusao datetime NULL,
     usuario int NULL,
     usuario_exclusao int NULL,
     viarapida_dataimportacao datetime NULL,
@@ -1737,6 +1776,7 @@ CREATE TABLE dbo.tb_controle_formulario (
     id_usuario int NULL,
     data_inclusao date NULL,
     id_usuario_liberacao int NULL,
+    nameform varchar(255) NULL,
     incluir int NULL,
     alterar int NULL,
     excluir int NULL,
@@ -1808,7 +1848,9 @@ GO
 
 CREATE TABLE dbo.tb_dam_baixa (
     id bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    data_credito datetime NULL,
     data_exclusao date NULL,
+    data_pagamento datetime NULL,
     id_dam int NULL,
     log_data_exclusao datetime NULL,
     usuario_exclusao int NULL,
@@ -1941,6 +1983,7 @@ CREATE TABLE dbo.tb_debitoautomatico_retorno (
     valor varchar(15) NULL,
     retorno varchar(max) NULL,
     uso_empresa varchar(60) NULL,
+    movimento int NULL,
     valor_pago numeric(15,2) NULL,
     observacao varchar(max) NULL
 )
@@ -1964,6 +2007,27 @@ CREATE TABLE dbo.tb_desmembramento_tributo (
     valor_selecao numeric(15,2) NULL,
     valor_final numeric(15,2) NULL,
     data_geracao datetime NULL,
+    usuario int NULL
+)
+GO
+
+CREATE TABLE dbo.tb_emissao_titulo (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    tipo varchar(30) NULL,
+    data_emissao date NULL,
+    nossonumero varchar(20) NULL,
+    vencimento date NULL,
+    valor numeric(15,2) NULL,
+    contribuinte bigint NULL,
+    sistema int NULL,
+    seqsistema bigint NULL,
+    ano int NULL,
+    mes int NULL,
+    parcela int NULL,
+    cddivida int NULL,
+    cdsubdivida int NULL,
+    id_tipo_arrecadacao int NULL,
+    financeiro varchar(1) NULL,
     usuario int NULL
 )
 GO
@@ -2235,6 +2299,7 @@ CREATE TABLE dbo.tb_execucao_debitos_det (
     folha int NULL,
     ano_certidao int NULL,
     numero_certidao bigint NULL,
+    endereco varchar(255) NULL,
     bairro varchar(255) NULL,
     complemento varchar(255) NULL,
     cidade int NULL,
@@ -2371,6 +2436,7 @@ CREATE TABLE dbo.tb_fiscal_alvara (
     observacoes varchar(max) NULL,
     datageracao datetime NULL,
     usuario int NULL,
+    tipo int NULL,
     horario_func_ini varchar(50) NULL,
     horario_func_fin varchar(50) NULL,
     HoraSabIni varchar(10) NULL,
@@ -2413,6 +2479,7 @@ CREATE TABLE dbo.tb_fiscal_documentos_alvara (
     validade date NULL,
     observacao varchar(max) NULL,
     usuario int NULL,
+    data_inclusao datetime NULL,
     pdf varchar(1) NULL,
     data_exclusao datetime NULL,
     usuario_exclusao int NULL
@@ -2521,7 +2588,6 @@ CREATE TABLE dbo.tb_importa_naoimportado (
     cdsubdivida int NULL,
     valor numeric(15,2) NULL,
     valor_pago numeric(15,2) NULL,
-    nossonumero varchar(20) NULL,
     pagamento date NULL,
     valor_naoimportado numeric(15,2) NULL,
     observacao varchar(max) NULL
@@ -2605,6 +2671,17 @@ CREATE TABLE dbo.tb_inclusao_divida (
 )
 GO
 
+CREATE TABLE dbo.tb_inconsistencia (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    tipo int NULL,
+    exercicio int NULL,
+    cadastro bigint NULL,
+    descricao varchar(250) NULL,
+    usuario int NULL,
+    data datetime NULL
+)
+GO
+
 CREATE TABLE dbo.tb_indice (
     exercicio bigint NULL,
     divida varchar(3) NULL,
@@ -2616,6 +2693,7 @@ CREATE TABLE dbo.tb_indice (
     usuario int NULL,
     limite_multa numeric(15,2) NULL,
     leicobranca_juros varchar(250) NULL,
+    dt_exclusao datetime NULL,
     usuario_exclusao int NULL
 )
 GO
@@ -2721,6 +2799,7 @@ CREATE TABLE dbo.tb_itbi (
 GO
 
 CREATE TABLE dbo.tb_itbi_alteracoes (
+    numero_guia bigint NULL,
     matricula varchar(255) NULL,
     dados_imovel varchar(255) NULL,
     usuario int NULL,
@@ -2891,6 +2970,8 @@ GO
 
 CREATE TABLE dbo.tb_movimento (
     movimento int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    data_abertura datetime NULL,
+    data_extorno datetime NULL,
     data_fechamento datetime NULL,
     motivo varchar(255) NULL,
     usuario_extorno int NULL,
@@ -2936,6 +3017,7 @@ GO
 
 CREATE TABLE dbo.tb_notaeletronica_bloqueados (
     cpfcnpj varchar(20) NULL,
+    data_inclusao datetime NULL,
     usuario int NULL,
     motivo varchar(255) NULL
 )
@@ -2980,6 +3062,7 @@ CREATE TABLE dbo.tb_notaeletronica_escrituracao (
     usuario int NULL,
     data_geracao datetime NULL,
     cpfcnpj1 varchar(14) NULL,
+    nome varchar(255) NULL,
     vencimento date NULL,
     cpfcnpj varchar(14) NULL,
     data_exclusao datetime NULL,
@@ -3005,6 +3088,7 @@ CREATE TABLE dbo.tb_notaeletronica_escrituracao_trib (
     id_escrituracao int NULL,
     tributo int NULL,
     valor_base numeric(15,2) NULL,
+    aliquota numeric(18,6) NULL,
     valor numeric(15,2) NULL,
     correcao numeric(15,2) NULL,
     multa numeric(15,2) NULL,
@@ -3054,6 +3138,7 @@ CREATE TABLE dbo.tb_notificacao (
     valor_acima numeric(15,2) NULL,
     tipo_notificacao varchar(20) NULL,
     vencimento date NULL,
+    data_estorno datetime NULL,
     geracao_guia varchar(255) NULL,
     tipo_arrecadacao int NULL
 )
@@ -3067,7 +3152,6 @@ CREATE TABLE dbo.tb_notificacao_aviso (
     cadastroini varchar(50) NULL,
     cadastrofin varchar(50) NULL,
     codigo_texto int NULL,
-    seqsistema bigint NULL,
     data_exclusao datetime NULL,
     usuario_exclusao int NULL
 )
@@ -3126,6 +3210,7 @@ CREATE TABLE dbo.tb_notificacao_debitos_det (
     parcela int NULL,
     cddivida int NULL,
     cdsubdivida int NULL,
+    vencimento datetime NULL,
     data_inscricao datetime NULL,
     valor numeric(15,2) NULL,
     correcao numeric(15,2) NULL,
@@ -3176,6 +3261,7 @@ CREATE TABLE dbo.tb_param_debitocredito (
     credito varchar(255) NULL,
     observacoes varchar(max) NULL,
     usuario_cadastro int NULL,
+    data_cadastro datetime NULL,
     data_exclusao datetime NULL,
     usuario_exclusao int NULL
 )
@@ -3351,12 +3437,14 @@ CREATE TABLE dbo.tb_processo (
     data_geracao datetime NULL,
     usuario int NULL,
     processo_adm varchar(30) NULL,
+    data_extorno datetime NULL,
     usuario_extorno int NULL
 )
 GO
 
 CREATE TABLE dbo.tb_processo_custas (
     id bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    najuizamento bigint NULL,
     data_custas date NULL,
     percentual_cobranca numeric(18,6) NULL,
     valor_fixo numeric(15,2) NULL,
@@ -3381,6 +3469,7 @@ CREATE TABLE dbo.tb_processo_parcelas (
     correcao numeric(15,2) NULL,
     multa numeric(15,2) NULL,
     juros numeric(15,2) NULL,
+    situacao int NULL,
     data_situacao date NULL
 )
 GO
@@ -3421,6 +3510,7 @@ CREATE TABLE dbo.tb_protesto_cancelamento_hdc (
     H05 varchar(255) NULL,
     H06 varchar(255) NULL,
     id_cancelamento int NULL,
+    tipo int NULL
 )
 GO
 
@@ -3512,6 +3602,7 @@ CREATE TABLE dbo.tb_protesto_detalhe (
     id int NULL,
     id_protesto int NULL,
     sistema int NULL,
+    status int NULL,
     valor numeric(15,2) NULL
 )
 GO
@@ -3523,7 +3614,6 @@ GO
 
 CREATE TABLE dbo.tb_protesto_log (
     id bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    data_emissao date NULL,
     data datetime NULL,
     id_protesto_controle int NULL,
     nome_arquivo varchar(255) NULL,
@@ -3566,6 +3656,7 @@ GO
 CREATE TABLE dbo.tb_quadra_iptu (
     codigo_logradouro int NULL,
     exercicio int NULL,
+    logradouro varchar(255) NULL,
     quadra varchar(255) NULL,
     valor numeric(15,2) NULL
 )
@@ -3586,6 +3677,7 @@ CREATE TABLE dbo.tb_receitas_diretas (
 GO
 
 CREATE TABLE dbo.tb_receitas_diretas_tributos (
+    numero_guia bigint NULL,
     tributo int NULL,
     quantidade int NULL,
     valor numeric(15,2) NULL
@@ -3595,7 +3687,6 @@ GO
 CREATE TABLE dbo.tb_receitas_diversas (
     numero_guia bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     data_emissao date NULL,
-    nossonumero varchar(20) NULL,
     contribuinte int NULL,
     valor_total numeric(15,2) NULL,
     descricao varchar(255) NULL,
@@ -3622,6 +3713,7 @@ GO
 CREATE TABLE dbo.tb_referencia (
     exercicio int NULL,
     mes int NULL,
+    referencia numeric(15,4) NULL,
     observacao varchar(max) NULL,
     inclusao datetime NULL,
     usuario int NULL
@@ -3659,6 +3751,7 @@ CREATE TABLE dbo.tb_resumo_exportacao (
     data_credito date NULL,
     usuario int NULL,
     data_geracao datetime NULL,
+    data_estorno datetime NULL,
     data_import_contabil datetime NULL,
     usuario_estorno int NULL
 )
@@ -3714,6 +3807,7 @@ CREATE TABLE dbo.tb_simplesnacional_daf (
     arquivo varchar(255) NULL,
     data_geracao_arquivo date NULL,
     data_credito date NULL,
+    validado varchar(255) NULL,
     valor_total_recebido numeric(15,2) NULL
 )
 GO
@@ -3722,6 +3816,7 @@ CREATE TABLE dbo.tb_simplesnacional_daf_det (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     id_daf bigint NULL,
     data_arrecadacao datetime NULL,
+    vencimento datetime NULL,
     cnpj_contribuinte varchar(20) NULL,
     ano_competencia int NULL,
     mes_competencia int NULL,
@@ -3792,7 +3887,6 @@ CREATE TABLE dbo.tb_tipo_arrecadacao (
     registrowebservice varchar(1) NULL,
     codbar_inativo varchar(3) NULL,
     nome varchar(255) NULL
-)
 )
 GO
 
@@ -3955,13 +4049,9 @@ CREATE TABLE dbo.tb_tmp_simulacao_parc (
     seqsistema bigint NULL,
     ano int NULL,
     mes int NULL,
-    mes int NULL,
     parcela int NULL,
     cddivida int NULL,
-    cddivida int NULL,
     cdsubdivida int NULL,
-    cdsubdivida int NULL,
-    data_hora datetime NULL,
     valor numeric(15,2) NULL,
     correcao numeric(15,2) NULL,
     multa numeric(15,2) NULL,
@@ -4089,7 +4179,6 @@ GO
 CREATE TABLE dbo.tb_ufm (
     exercicio int NULL,
     mes int NULL,
-    referencia numeric(15,4) NULL,
     referencia numeric(15,2) NULL
 )
 GO
@@ -4141,6 +4230,8 @@ GO
 
 CREATE TABLE dbo.tb_viarapida_configs (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    chave varchar(255) NULL,
+    valor varchar(255) NULL
 )
 GO
 
@@ -4174,6 +4265,7 @@ CREATE TABLE dbo.tb_web_abertura (
     tipo_abertura int NULL,
     cpf_cnpj varchar(20) NULL,
     nome_raz varchar(255) NULL,
+    email varchar(255) NULL,
     status varchar(30) NULL
 )
 GO
@@ -4181,7 +4273,6 @@ GO
 CREATE TABLE dbo.tb_web_anexos (
     cpfcnpj varchar(14) NULL,
     nome varchar(100) NULL,
-    descricao varchar(250) NULL,
     arquivo varbinary(max) NULL
 )
 GO
@@ -4203,11 +4294,16 @@ CREATE TABLE dbo.tmp_conferencia_rubricas (
 )
 GO
 
+CREATE TABLE dbo.ultimoslogs (
+    cadastro int NULL,
+    exercicio int NULL,
+    id_log_envio int NULL,
+    id_log_validacao int NULL
+)
+GO
+
 CREATE TABLE dbo.viarapida_config (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    tipo varchar(30) NULL,
-    cadastro bigint NULL,
-    contribuinte bigint NULL,
     usuario varchar(255) NULL,
     senha varchar(255) NULL,
     url_token varchar(max) NULL,
@@ -4216,10 +4312,6 @@ CREATE TABLE dbo.viarapida_config (
     url_analise varchar(255) NULL,
     user_criacao int NULL,
     data datetime NULL,
-    usuario int NULL,
-    data datetime NULL
-    exercicio int NULL,
-    usuario int NULL
     data_exclusao datetime NULL
 )
 GO
@@ -4250,7 +4342,6 @@ CREATE TABLE dbo.web_tb_contribuinte (
     celular varchar(255) NULL,
     cep varchar(10) NULL,
     cidade int NULL,
-    contribuinte int NULL,
     cnpj varchar(20) NULL,
     codigo int NULL,
     complemento varchar(255) NULL,
@@ -4261,11 +4352,13 @@ CREATE TABLE dbo.web_tb_contribuinte (
     inscrEstadual varchar(255) NULL,
     logradouro varchar(255) NULL,
     nacionalidade varchar(255) NULL,
+    nome varchar(255) NULL,
     nomeFantasia varchar(255) NULL,
     numero int NULL,
     observacao varchar(max) NULL,
     optante_simples varchar(255) NULL,
     pessoa varchar(255) NULL,
+    regime varchar(255) NULL,
     rg varchar(255) NULL,
     senha varchar(255) NULL,
     sexo varchar(255) NULL,
@@ -4286,9 +4379,6 @@ GO
 
 CREATE TABLE dbo.web_tb_contribuinte_log (
     contribuinte int NULL,
-    terminal varchar(20) NULL
-    sistema int NULL,
-    seqsistema bigint NULL,
     senha varchar(20) NULL,
     ip varchar(50) NULL,
     data datetime NULL
@@ -4309,9 +4399,6 @@ CREATE TABLE dbo.web_tb_contribuinte_socio (
     complemento varchar(255) NULL,
     contribuinte_web int NULL,
     cpfcnpj varchar(20) NULL,
-    vencimento date NULL,
-    id_tipo_arrecadacao int NULL,
-    financeiro varchar(1) NULL,
     email varchar(255) NULL,
     logradouro varchar(255) NULL,
     nome varchar(255) NULL,
@@ -4353,7 +4440,6 @@ CREATE TABLE dbo.web_tb_escrituracao (
     NFDataEmissao datetime NULL,
     NFNumero varchar(255) NULL,
     NFSerie varchar(255) NULL,
-    NFStatus varchar(255) NULL,
     NFStatus int NULL,
     Nome varchar(255) NULL,
     Observacao varchar(max) NULL,
@@ -4374,7 +4460,6 @@ CREATE TABLE dbo.web_tb_escrituracaofinanceira (
     EnderecoCep varchar(255) NULL,
     EnderecoComplemento varchar(255) NULL,
     EnderecoNumero varchar(255) NULL,
-    MesCompetencia varchar(255) NULL,
     MesCompetencia int NULL,
     Nome varchar(255) NULL,
     Observacao varchar(max) NULL,
@@ -4428,17 +4513,9 @@ CREATE TABLE dbo.web_tb_servico (
     DescItemLista varchar(1024) NULL,
     Aliquota numeric(18,6) NULL,
     exercicio int NULL,
-    id_log_envio int NULL,
-    id_log_validacao int NULL
     ISSRetido bit NULL,
     lei_municipal varchar(30) NULL
 )
-GO
-GO
-GO
-GO
-GO
-GO
 GO
 
 -- Reference data that a first start needs and no screen of the program creates: the states
@@ -10056,13 +10133,3 @@ INSERT INTO dbo.tb_cidades (CidadeID, CidNome, EstadoID) VALUES
     (5222302, 'Vila Propício', 52),
     (5300108, 'Brasília', 53)
 GO
-CREATE TABLE dbo.ultimoslogs (
-CREATE TABLE dbo.tb_inconsistencia (
-CREATE TABLE dbo.tb_emissao_titulo (
-CREATE TABLE dbo.tb_config_cores (
-    chave varchar(30) NOT NULL PRIMARY KEY,
-    valor varchar(50) NULL
-
-
-
-
