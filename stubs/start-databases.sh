@@ -3,7 +3,7 @@
 #  - PostgreSQL (Debian's cluster) behind the SQL Server stand-in (stubs/SqlServer), with a role for it;
 #  - the SQL Server catalogs as PostgreSQL databases: arrecadacao (the program's; created once) and
 #    BWarrecadacao_pdf (the PDF store) with the schema src/Database/Arrecadacao*.sql, and
-#    arrecadacao_testes (the tests'; created anew on every run);
+#    arrecadacao_testes (the tests'; created anew on every run; $ARRECADACAO_TESTES names another);
 #  - MariaDB with the web portal's database arrecadacao_web (src/Database/ArrecadacaoWeb.sql);
 #  - the stand-in itself on 127.0.0.1:1433, in the background (log: stubs/SqlServer/bin/stand-in.log).
 set -e
@@ -47,7 +47,8 @@ fi
 if [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = 'bwarrecadacao_pdf'")" != 1 ]; then
   newdb bwarrecadacao_pdf && script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql
 fi
-newdb arrecadacao_testes && script arrecadacao_testes src/Database/Arrecadacao.sql
+testes=${ARRECADACAO_TESTES:-arrecadacao_testes}
+newdb "$testes" && script "$testes" src/Database/Arrecadacao.sql
 
 pidfile=stubs/SqlServer/bin/stand-in.pid
 if [ -f $pidfile ] && kill -0 "$(cat $pidfile)" 2>/dev/null; then kill "$(cat $pidfile)"; sleep 1; fi

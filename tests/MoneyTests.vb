@@ -59,7 +59,7 @@ Public Class MoneyDataTests
     Private Shared Sub Conectar()
         If CadSis.conn.State = ConnectionState.Open Then CadSis.conn.Close()
         Dim porta As String = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
-        CadSis.conn.ConnectionString = "Data Source=127.0.0.1" & If(String.IsNullOrEmpty(porta), "", "," & porta) & ";Initial Catalog=arrecadacao_testes;User ID=sa;Password=sa"
+        CadSis.conn.ConnectionString = "Data Source=127.0.0.1" & If(String.IsNullOrEmpty(porta), "", "," & porta) & ";Initial Catalog=" & If(Environment.GetEnvironmentVariable("ARRECADACAO_TESTES"), "arrecadacao_testes") & ";User ID=sa;Password=sa"
         CadSis.WkCodUsuario = 1
     End Sub
 
@@ -149,6 +149,8 @@ Public Class MoneyDataTests
     Public Sub FinancialRecordIsWrittenReadBackAndSettledByTax()
         Conectar()
         Dim geral As New dbGeral
+        ' The control table comes from the update job (FrmAtualizacao), as in the program.
+        Call New dbAtualizacao().CriarControleNossoNumero()
         Dim nosso As Integer = geral.BuscaNossoNumero()
         Assert.True(nosso > 0)
         Assert.Equal(nosso + 1, geral.BuscaNossoNumero())

@@ -10,7 +10,7 @@ Public Class ReportTests
 
     ' The tests' catalog on the SQL Server stand-in that stubs/start-databases.sh starts.
     Private Shared ReadOnly Conexao As String = "Data Source=127.0.0.1," & If(Environment.GetEnvironmentVariable("SQLSERVER_PORT"), "1433") &
-        ";Initial Catalog=arrecadacao_testes;User ID=sa;Password=sa"
+        ";Initial Catalog=" & If(Environment.GetEnvironmentVariable("ARRECADACAO_TESTES"), "arrecadacao_testes") & ";User ID=sa;Password=sa"
     Private ReadOnly cn As New SqlConnection(Conexao)
 
     Public Sub New()
