@@ -3,14 +3,13 @@
 #  - PostgreSQL (Debian's cluster) behind the SQL Server stand-in (stubs/SqlServer), with a role for it;
 #  - the SQL Server catalogs as PostgreSQL databases: arrecadacao (the program's, its data kept) and
 #    BWarrecadacao_pdf (the PDF store) with the schema src/Database/Arrecadacao*.sql, and
-#    arrecadacao_testes (the tests'; created anew on every run);
+#    arrecadacao_testes (the tests'; created anew on every run; $ARRECADACAO_TESTES names another);
 #  - MariaDB with the web portal's database arrecadacao_web (src/Database/ArrecadacaoWeb.sql);
 #  - the stand-in itself on 127.0.0.1:1433, in the background (log: stubs/SqlServer/bin/stand-in.log).
 set -e
 cd "$(dirname "$0")/.."
 root=$(pwd)
 port=${SQLSERVER_PORT:-1433}
-testdb=${ARRECADACAO_TEST_DB:-arrecadacao_testes}   # another name keeps side-by-side checkouts apart
 standin=stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll
 as_pg() { if [ "$(id -un)" = postgres ]; then "$@"; else su postgres -c "$(printf '%q ' "$@")"; fi; }
 psql_q() { as_pg psql -v ON_ERROR_STOP=1 -qtAc "$1"; }
@@ -49,7 +48,8 @@ for db in arrecadacao bwarrecadacao_pdf; do
 done
 script arrecadacao src/Database/Arrecadacao.sql    # adds the tables the catalog lacks, keeps its data
 script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql
-newdb "$testdb" && script "$testdb" src/Database/Arrecadacao.sql
+testes=${ARRECADACAO_TESTES:-arrecadacao_testes}
+newdb "$testes" && script "$testes" src/Database/Arrecadacao.sql
 
 pidfile=stubs/SqlServer/bin/stand-in.pid
 if [ -f $pidfile ] && kill -0 "$(cat $pidfile)" 2>/dev/null; then

@@ -6,9 +6,10 @@
 -- Some tables take INSERT ... VALUES without a column list (or SqlBulkCopy without mappings):
 -- their columns stand in the order those statements use, and an identity key stands last.
 -- The tables whose names start with "_" (and boletos, notas_faturadas, recadastramento,
--- ip_his_vvenal, cadastrofiscalunico, fi_itens) hold the data that the conversion screens
+-- ip_his_vvenal, fi_itens) hold the data that the conversion screens
 -- (FrmConversao, FrmConversaoNota, dbImportaBaixas) read from a former system's export.
--- The temporary #tables are created by the program itself. The PDF store is a separate catalog:
+-- The temporary #tables, and tb_nossonumero_controle (dbAtualizacao, with the first number as the
+-- IDENTITY seed), are created by the program itself. The PDF store is a separate catalog:
 -- ArrecadacaoPdf.sql. The taxpayers' web portal is MySQL: ArrecadacaoWeb.sql.
 
 CREATE TABLE dbo._contribuinte (
@@ -153,16 +154,6 @@ CREATE TABLE dbo.boletos (
     codigob4 varchar(11) NULL,
     verific4 varchar(1) NULL,
     dtpagamento date NULL
-)
-GO
-
-CREATE TABLE dbo.cadastrofiscalunico (
-    cidade int NULL,
-    contribuinte int NULL,
-    cpfcnpj varchar(20) NULL,
-    logradouro int NULL,
-    rn int NULL,
-    uf int NULL
 )
 GO
 
@@ -643,17 +634,20 @@ CREATE TABLE dbo.tb_autenticacao (
     ano int NULL,
     cddivida int NULL,
     cdsubdivida int NULL,
-    data_hora varchar(255) NULL,
+    data_hora datetime NULL,
     mes int NULL,
     pagamento datetime NULL,
     parcela int NULL,
-    seqsistema int NULL,
+    seqsistema bigint NULL,
     sistema int NULL,
     tipo varchar(255) NULL,
     usuario int NULL,
     valor numeric(15,2) NULL,
     valor_pago numeric(15,2) NULL,
-    vencimento datetime NULL
+    vencimento datetime NULL,
+    nossonumero varchar(20) NULL,
+    contribuinte int NULL,
+    terminal varchar(20) NULL
 )
 GO
 
@@ -1604,9 +1598,15 @@ CREATE TABLE dbo.tb_codigo_de_barras (
     id_usuario int NULL,
     descricao_debito varchar(255) NULL,
     debito_anterior varchar(100) NULL,
-    codepix varchar(255) NULL,
+    codepix varchar(max) NULL,
     valor_original numeric(15,2) NULL,
     ordem_impressao int NULL
+)
+GO
+
+CREATE TABLE dbo.tb_config_cores (
+    chave varchar(30) NOT NULL PRIMARY KEY,
+    valor varchar(50) NULL
 )
 GO
 
@@ -1829,7 +1829,7 @@ CREATE TABLE dbo.tb_dam (
     valor_honorarios numeric(15,2) NULL,
     banco varchar(3) NULL,
     cidade_uf_cep_sacado varchar(200) NULL,
-    codepix varchar(255) NULL,
+    codepix varchar(max) NULL,
     codigo_cedente varchar(30) NULL,
     codigo_de_barras varchar(100) NULL,
     descricao_debito varchar(255) NULL,
@@ -2007,6 +2007,27 @@ CREATE TABLE dbo.tb_desmembramento_tributo (
     valor_selecao numeric(15,2) NULL,
     valor_final numeric(15,2) NULL,
     data_geracao datetime NULL,
+    usuario int NULL
+)
+GO
+
+CREATE TABLE dbo.tb_emissao_titulo (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    tipo varchar(30) NULL,
+    data_emissao date NULL,
+    nossonumero varchar(20) NULL,
+    vencimento date NULL,
+    valor numeric(15,2) NULL,
+    contribuinte bigint NULL,
+    sistema int NULL,
+    seqsistema bigint NULL,
+    ano int NULL,
+    mes int NULL,
+    parcela int NULL,
+    cddivida int NULL,
+    cdsubdivida int NULL,
+    id_tipo_arrecadacao int NULL,
+    financeiro varchar(1) NULL,
     usuario int NULL
 )
 GO
@@ -2603,11 +2624,36 @@ CREATE TABLE dbo.tb_impressao_agua (
     parcelamento_descr varchar(155) NULL,
     parcelamento_valor numeric(15,2) NULL,
     descricao varchar(255) NULL,
-    valor numeric(15,2) NULL
+    descricao1 varchar(50) NULL,
+    descricao10 varchar(50) NULL,
+    descricao11 varchar(50) NULL,
+    descricao12 varchar(50) NULL,
+    descricao2 varchar(50) NULL,
+    descricao3 varchar(50) NULL,
+    descricao4 varchar(50) NULL,
+    descricao5 varchar(50) NULL,
+    descricao6 varchar(50) NULL,
+    descricao7 varchar(50) NULL,
+    descricao8 varchar(50) NULL,
+    descricao9 varchar(50) NULL,
+    valor numeric(15,2) NULL,
+    valor1 int NULL,
+    valor10 int NULL,
+    valor11 int NULL,
+    valor12 int NULL,
+    valor2 int NULL,
+    valor3 int NULL,
+    valor4 int NULL,
+    valor5 int NULL,
+    valor6 int NULL,
+    valor7 int NULL,
+    valor8 int NULL,
+    valor9 int NULL
 )
 GO
 
 CREATE TABLE dbo.tb_inclusao_divida (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     data date NULL,
     hora varchar(10) NULL,
     usuario varchar(25) NULL,
@@ -2622,6 +2668,17 @@ CREATE TABLE dbo.tb_inclusao_divida (
     cdsubdivida int NULL,
     valor numeric(15,2) NULL,
     observacao varchar(max) NULL
+)
+GO
+
+CREATE TABLE dbo.tb_inconsistencia (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    tipo int NULL,
+    exercicio int NULL,
+    cadastro bigint NULL,
+    descricao varchar(250) NULL,
+    usuario int NULL,
+    data datetime NULL
 )
 GO
 
@@ -2948,11 +3005,6 @@ CREATE TABLE dbo.tb_nossonumero (
 )
 GO
 
-CREATE TABLE dbo.tb_nossonumero_controle (
-    data datetime NULL
-)
-GO
-
 CREATE TABLE dbo.tb_nossonumero_depara (
     banco int NULL,
     exercicio int NULL,
@@ -2983,7 +3035,7 @@ CREATE TABLE dbo.tb_notaeletronica_boletos (
     periodo_fim date NULL,
     nossonumero bigint NULL,
     parcela int NULL,
-    tipo varchar(30) NULL,
+    tipo int NULL,
     nrnota varchar(11) NULL,
     data_extorno date NULL,
     id_usuario_extorno int NULL,
@@ -3340,7 +3392,7 @@ CREATE TABLE dbo.tb_pix_controle (
     banco varchar(3) NULL,
     data_geracao datetime NULL,
     usuario int NULL,
-    codepix varchar(255) NULL,
+    codepix varchar(max) NULL,
     codigodebarras varchar(255) NULL
 )
 GO
@@ -3661,7 +3713,7 @@ GO
 CREATE TABLE dbo.tb_referencia (
     exercicio int NULL,
     mes int NULL,
-    referencia numeric(15,2) NULL,
+    referencia numeric(15,4) NULL,
     observacao varchar(max) NULL,
     inclusao datetime NULL,
     usuario int NULL
@@ -4207,7 +4259,7 @@ CREATE TABLE dbo.tb_vinculo_cadastros (
 GO
 
 CREATE TABLE dbo.tb_web_abertura (
-    id bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    id int NULL,
     cod_empresa int NULL,
     data_geracao datetime NULL,
     tipo_abertura int NULL,
@@ -4266,6 +4318,7 @@ GO
 
 CREATE TABLE dbo.web_tb_banco (
     ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    agua bit NULL,
     descricao_complementar varchar(255) NULL,
     Mensagem varchar(max) NULL
 )
@@ -4387,7 +4440,7 @@ CREATE TABLE dbo.web_tb_escrituracao (
     NFDataEmissao datetime NULL,
     NFNumero varchar(255) NULL,
     NFSerie varchar(255) NULL,
-    NFStatus varchar(255) NULL,
+    NFStatus int NULL,
     Nome varchar(255) NULL,
     Observacao varchar(max) NULL,
     Telefone varchar(255) NULL,
@@ -4407,7 +4460,7 @@ CREATE TABLE dbo.web_tb_escrituracaofinanceira (
     EnderecoCep varchar(255) NULL,
     EnderecoComplemento varchar(255) NULL,
     EnderecoNumero varchar(255) NULL,
-    MesCompetencia varchar(255) NULL,
+    MesCompetencia int NULL,
     Nome varchar(255) NULL,
     Observacao varchar(max) NULL,
     Status int NULL,
