@@ -42,17 +42,19 @@ Public Class SqlServerTests
         Assert.Equal(1, DatabaseFixture.Scalar("select count(*) from tb_observacoes where sistema = 3 and cadastro = 4711"))
     End Sub
 
-    ' dbLogradouroBairro.Listar: a parameterized query filled into a DataTable, ordered by bairro.
+    ' dbLogradouroBairro.Listar: a parameterized query filled into a DataTable, ordered by bairro
+    ' with accented letters beside their plain ones.
     <Fact>
     Public Sub NeighbourhoodsOfAStreetComeBackTypedAndOrdered()
         DatabaseFixture.Scalar("insert into tb_logradouro_bairro (codigo_logradouro, bairro, cep, codigo) values (71, 'Vila Nova', '13000-000', 2); " &
                                "insert into tb_logradouro_bairro (codigo_logradouro, bairro, cep, codigo) values (71, 'Centro', NULL, 1); " &
+                               "insert into tb_logradouro_bairro (codigo_logradouro, bairro, cep, codigo) values (71, 'Água Branca', NULL, 4); " &
                                "insert into tb_logradouro_bairro (codigo_logradouro, bairro, cep, codigo) values (72, 'Outro', NULL, 3)")
         Dim dt = New dbLogradouroBairro().Listar(71)
-        Assert.Equal({"Centro", "Vila Nova"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("bairro"))).ToArray)
+        Assert.Equal({"Água Branca", "Centro", "Vila Nova"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("bairro"))).ToArray)
         Assert.Equal(GetType(Integer), dt.Columns("codigo").DataType)
         Assert.Equal(GetType(String), dt.Columns("cep").DataType)
-        Assert.True(IsDBNull(dt.Rows(0)("cep")))
+        Assert.True(IsDBNull(dt.Rows(1)("cep")))
     End Sub
 
     <Fact>
@@ -179,6 +181,9 @@ Public Class SqlServerDialectTests
         Assert.Equal("Texto", ds.Tables(0).Columns(1).ColumnName)
         Assert.Equal({"Column1", "Column2"}, ds.Tables(1).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray)
         Assert.IsType(Of Integer)(ds.Tables(1).Rows(0)(0))
+        Assert.Equal(6, Value("select sum(valor) from (select 1 as valor union all select 5) v"))
+        Assert.IsType(Of Integer)(Value("select sum(valor) from (select 1 as valor union all select 5) v"))
+        Assert.Equal({"EstadoID", "EstadoSigla"}, Table("select top 1 * from tb_estados").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray)
         Assert.Equal("c", DatabaseFixture.Scalar("select top 1 observacoes from tb_observacoes where sistema = 81 order by cadastro desc"))
         ' Row counts of a batch add up for ExecuteNonQuery.
         CadSis.conn.Open()
