@@ -4181,7 +4181,8 @@ GO
 CREATE TABLE dbo.tb_ufm (
     exercicio int NULL,
     mes int NULL,
-    referencia numeric(15,2) NULL
+    referencia numeric(15,4) NULL,
+    observacao varchar(250) NULL
 )
 GO
 
