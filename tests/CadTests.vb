@@ -97,7 +97,7 @@ Public Class CadTests
         CadSis.WKUfm = 0
         Caixas(Sub() f.BtIncluir.PerformClick(), DialogResult.No)
         Assert.Equal(0D, CadSis.WKUfm)
-        Assert.Equal(3.8456D, DatabaseFixture.Scalar("select referencia from tb_ufm where exercicio = 2026 and mes = 1"))
+        Assert.Equal(3.8456D, CDec(DatabaseFixture.Scalar("select referencia from tb_ufm where exercicio = 2026 and mes = 1")))
         f.TxtMes.Text = "1"
         f.TxtReferencia.Text = "3,9000"
         Dim textos = Caixas(Sub() f.BtIncluir.PerformClick(), DialogResult.Yes, DialogResult.Yes)
@@ -157,6 +157,108 @@ Public Class CadTests
                 Assert.Equal(caso.Item2, f.TxtResultado.Text)
             End Using
         Next
+    End Sub
+
+    ' Banks: a bank code must have three digits, and the same bank, branch and account is not
+    ' stored twice.
+    <Fact>
+    Public Sub CadastroBancario()
+        DatabaseFixture.Scalar("delete from tb_cadbanc where banco in ('001', '104')")
+        Dim f = Forms.FrmCadBanc
+        f.Show()
+        For Each caso In {("1", "Código do Banco Inválido, consultar febraban!"), ("001", "Cadastro Bancário salvo com sucesso!"), ("001", "Código do Banco ja Cadastrado!")}
+            f.BtNovo.PerformClick()
+            f.TxtBanco.Text = caso.Item1
+            f.TxtAgencia.Text = "1234"
+            f.TxtConta.Text = "5678-9"
+            f.TxtDescricao.Text = "BANCO DO BRASIL"
+            Assert.Equal({caso.Item2}, Caixas(Sub() f.BtSalvar.PerformClick()))
+            f.BtCancela.PerformClick()
+        Next
+        f.BtNovo.PerformClick()
+        f.TxtBanco.Text = "104"
+        f.TxtAgencia.Text = "0001"
+        f.TxtDescricao.Text = "CAIXA"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        Assert.Equal(2, N("select count(*) from tb_cadbanc where banco in ('001', '104')"))
+        f.Close()
+    End Sub
+
+    ' Collection types: a bank must be chosen; saved with the proposed code.
+    <Fact>
+    Public Sub TipoDeArrecadacao()
+        DatabaseFixture.Scalar("delete from tb_tipo_arrecadacao; delete from tb_cadbanc where banco = '237'; insert into tb_cadbanc (banco, agencia, conta, descricao) values ('237', '0101', '22', 'BRADESCO')")
+        Dim f = Forms.FrmTipoArrecadacao
+        f.Show()
+        f.BtNovo.PerformClick()
+        Assert.Equal("1", f.TxtCodigo.Text)
+        f.CmbBanco.SelectedIndex = -1
+        Assert.Equal({"Selecione o Banco!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.CmbBanco.SelectedValue = N("select id from tb_cadbanc where banco = '237'")
+        f.TxtConvenio_Cedente.Text = "123456"
+        f.TxtCarteira.Text = "09"
+        Assert.Equal({"Tipo de arrecadação salvo com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal("123456", DatabaseFixture.Scalar("select convenio_cedente from tb_tipo_arrecadacao where codigo = 1"))
+        f.Close()
+    End Sub
+
+    ' Systems: code and description are required; a repeated code is refused.
+    <Fact>
+    Public Sub Sistemas()
+        DatabaseFixture.Scalar("delete from tb_sistemas where codigo in (61, 62)")
+        Dim f = Forms.FrmSistema
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtCodigo.Text = "61"
+        Assert.Equal({"Informe a Descrição!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TxtDescricao.Text = "TAXA DE LIXO"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        f.BtNovo.PerformClick()
+        f.TxtCodigo.Text = "61"
+        f.TxtDescricao.Text = "OUTRO"
+        Assert.Equal({"Registro Duplicado!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TxtCodigo.Text = "62"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        Assert.Equal("TAXA DE LIXO", DatabaseFixture.Scalar("select descricao from tb_sistemas where codigo = 61"))
+        Assert.Equal(2, N("select count(*) from tb_sistemas where codigo in (61, 62)"))
+        f.Close()
+    End Sub
+
+    ' Exemption types: every starred field is required, the coverage among them.
+    <Fact>
+    Public Sub TipoDeIsencao()
+        DatabaseFixture.Scalar("delete from tb_tipoisencao; delete from tb_sistemas where codigo = 2; insert into tb_sistemas (codigo, descricao) values (2, 'IPTU')")
+        Dim f = Forms.FrmTipoIsencao
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtDescricao.Text = "APOSENTADO"
+        Assert.Equal({"Preencha todos os campos obrigatórios! *"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TxtObservacao.SelectedIndex = 1
+        Assert.Equal({"Tipo de Isenção salvo com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal("1 - Impostos", DatabaseFixture.Scalar("select observacao from tb_tipoisencao where codigo_sistema = 2 and descricao = 'APOSENTADO'"))
+        f.Close()
+    End Sub
+
+    ' Due dates: as many dates as instalments are required; one row a year and system.
+    <Fact>
+    Public Sub Vencimentos()
+        DatabaseFixture.Scalar("delete from tb_vencimento; delete from tb_sistemas where codigo = 2; insert into tb_sistemas (codigo, descricao) values (2, 'IPTU')")
+        Dim f = Forms.FrmVencimento
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtExercicio.Text = "2026"
+        f.CmbSistema.SelectedValue = 2
+        f.CmbQtd_Parcela.Text = "2"
+        f.TxtVencto1.Text = "10/03/2026"
+        Assert.Equal({"Informe até o 2º vencimento!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TxtVencto2.Text = "10/04/2026"
+        f.TxtVencto_Unica.Text = "10/03/2026"
+        f.TxtDesconto_Unica.Text = "10,00"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        Assert.Equal(New Date(2026, 4, 10), DatabaseFixture.Scalar("select vencto2 from tb_vencimento where exercicio = 2026 and cod_sistema = 2"))
+        Assert.Equal(10D, CDec(DatabaseFixture.Scalar("select desconto_unica from tb_vencimento where exercicio = 2026 and cod_sistema = 2")))
+        f.Close()
     End Sub
 
 End Class
