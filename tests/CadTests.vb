@@ -261,4 +261,72 @@ Public Class CadTests
         f.Close()
     End Sub
 
+    ' Fine and interest indices: a rate is kept by year, debt kind and days; replacing it keeps
+    ' the old one as history.
+    <Fact>
+    Public Sub CadastroDeIndice()
+        DatabaseFixture.Scalar("delete from tb_indice where exercicio = 2026")
+        Dim f = Forms.FrmIndice
+        f.Show()
+        f.TxtQtd_Dias.Text = ""
+        Assert.Equal({"Favor preencher todos os campos para inclusão!"}, Caixas(Sub() f.BtIncluir.PerformClick()))
+        For Each juros In {"1,00", "1,50"}
+            f.CmbDivida.Text = "Sim"
+            f.TxtQtd_Dias.Text = "30"
+            f.TxtMulta.Text = "2,00"
+            f.TxtJuros.Text = juros
+            Caixas(Sub() f.BtIncluir.PerformClick(), DialogResult.Yes)
+        Next
+        Assert.Equal(1.5D, CDec(DatabaseFixture.Scalar("select juros from tb_indice where exercicio = 2026 and divida = 'Sim' and qtd_dias = 30 and dt_exclusao is null")))
+        Assert.Equal(2, N("select count(*) from tb_indice where exercicio = 2026"))
+        Assert.Equal(1, f.DtGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        f.Close()
+    End Sub
+
+    ' Correction references: one value a month, asked before it is rewritten.
+    <Fact>
+    Public Sub ReferenciaCorrecao()
+        DatabaseFixture.Scalar("delete from tb_referencia where exercicio = 2026")
+        Dim f = Forms.FrmReferencia
+        f.Show()
+        Assert.Equal({"Favor preencher todos os campos para inclusão!"}, Caixas(Sub() f.BtIncluir.PerformClick()))
+        For Each caso In {("3", "1,0250"), ("4", "1,0300"), ("3", "1,0275")}
+            f.TxtMes.Text = caso.Item1
+            f.TxtReferencia.Text = caso.Item2
+            Caixas(Sub() f.BtIncluir.PerformClick(), DialogResult.Yes)
+        Next
+        Assert.Equal(1.0275D, CDec(DatabaseFixture.Scalar("select referencia from tb_referencia where exercicio = 2026 and mes = 3")))
+        Assert.Equal(2, N("select count(*) from tb_referencia where exercicio = 2026"))
+        f.Close()
+    End Sub
+
+    ' Chart of accounts and the local plan under it: codes are required, a repeated account code
+    ' of the year is refused, and the local plan needs an account and a form number.
+    <Fact>
+    Public Sub PlanoDeContasEPlanoLocal()
+        DatabaseFixture.Scalar("delete from tb_planolocal; delete from tb_planodecontas")
+        Dim f = Forms.FrmPlanodeContas
+        f.Show()
+        f.BtNovo.PerformClick()
+        Assert.Equal({"Informe o código!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TxtCodigo.Text = "1.1.1.2.01"
+        f.TxtDescricao.Text = "IPTU"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        f.BtNovo.PerformClick()
+        f.TxtCodigo.Text = "1.1.1.2.01"
+        f.TxtDescricao.Text = "Outro"
+        Assert.Equal({"Código do Plano de Contas ja Cadastrado!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.Close()
+        Dim l = Forms.FrmPlanoLocal
+        l.Show()
+        l.BtNovo.PerformClick()
+        Assert.Equal({"Selecione o Plano de Contas!"}, Caixas(Sub() l.BtSalvar.PerformClick()))
+        l.CmbPlanodeContas.SelectedIndex = 0
+        l.TxtFicha.Text = "12"
+        l.TxtDescricao.Text = "IPTU do exercício"
+        Caixas(Sub() l.BtSalvar.PerformClick())
+        Assert.Equal("12", DatabaseFixture.Scalar("select p.ficha from tb_planolocal p inner join tb_planodecontas c on c.id = p.id_planodecontas where c.codigo = '1.1.1.2.01'").ToString)
+        l.Close()
+    End Sub
+
 End Class
