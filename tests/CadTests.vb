@@ -329,4 +329,155 @@ Public Class CadTests
         l.Close()
     End Sub
 
+    ' Taxes: system and tax code are required; one tax code a year and system.
+    <Fact>
+    Public Sub Tributos()
+        DatabaseFixture.Scalar("delete from tb_tributos where exercicio = 2026; delete from tb_sistemas where codigo = 2; insert into tb_sistemas (codigo, descricao) values (2, 'IPTU')")
+        Dim f = Forms.FrmTributos
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtTributo.Text = "1"
+        Assert.Equal({"Sistema Obrigatório!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.CmbSistema.SelectedValue = 2
+        f.TxtDescricao.Text = "IMPOSTO PREDIAL"
+        f.TxtValor.Text = "12,50"
+        Assert.Equal({"Tributos salvo com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.BtNovo.PerformClick()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtTributo.Text = "1"
+        Assert.Equal({"Registro Duplicado!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal(12.5D, CDec(DatabaseFixture.Scalar("select valor from tb_tributos where exercicio = 2026 and sistema = 2 and tributo = 1")))
+        f.Close()
+    End Sub
+
+    ' Text bodies: a type and a text are required; the text is kept as marked-up HTML, one body
+    ' a type, so saving a type again rewrites its body.
+    <Fact>
+    Public Sub CorpoDoTexto()
+        DatabaseFixture.Scalar("delete from tb_corpotexto")
+        Dim f = Forms.FrmEditorCorpoTexto
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.CmbTipo.SelectedItem = "NOTIFICACAO_DIVERSA"
+        Assert.Equal({"Informe o corpo do texto!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        For Each texto In {"Fica o contribuinte notificado.", "Fica o contribuinte NOTIFICADO."}
+            f.BtNovo.PerformClick()
+            f.CmbTipo.SelectedItem = "NOTIFICACAO_DIVERSA"
+            f.textoRTxt.Text = texto
+            f.textoRTxt.Select(texto.Length - 11, 10)
+            f.textoRTxt.SelectionFont = New Drawing.Font(f.textoRTxt.Font, Drawing.FontStyle.Bold)
+            Assert.Equal({"Gravado com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        Next
+        Assert.Equal(1, N("select count(*) from tb_corpotexto"))
+        Dim html = CStr(DatabaseFixture.Scalar("select texto from tb_corpotexto where tipo = 'NOTIFICACAO_DIVERSA'"))
+        Assert.StartsWith("Fica o contribuinte <b>NOTIFICADO", html)
+        f.Close()
+    End Sub
+
+    ' Address matching: a water connection and a property of the year at the same street and
+    ' number are paired in the grid and in the printed list.
+    <Fact>
+    Public Sub EquiparacaoDeCadastros()
+        CadSis.rel_caminho = CadSis.conn.ConnectionString
+        CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
+        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro in (7101, 7102); delete from tb_cadastro_iptu where cadastro = 7201; " &
+                               "delete from tb_logradouro where codigo = 7001; delete from tb_contribuinte where codigo = 7301; delete from tb_sistemas where codigo in (1, 2)")
+        DatabaseFixture.Scalar("insert into tb_sistemas (codigo, descricao) values (1, 'AGUA'), (2, 'IPTU'); insert into tb_logradouro (codigo, tipo, nome) values (7001, 'RUA', 'RUA DAS PALMEIRAS'); " &
+                               "insert into tb_contribuinte (codigo, nome) values (7301, 'JOSE DA SILVA'); " &
+                               "insert into tb_cadlig_agua (cadastro, contribuinte, cod_logradouro, numero) values (7101, 7301, 7001, '45'), (7102, 7301, 7001, '47'); " &
+                               "insert into tb_cadastro_iptu (exercicio, cadastro, contribuinte, codigo_logradouro, numero) values (2026, 7201, 7301, 7001, '45')")
+        Dim f = Forms.FrmEquiparacaoEndereco
+        f.Show()
+        f.RaAguaBase.Checked = True
+        f.RaCompAgua.Checked = True
+        Assert.Equal({"Não é possivel comparar as mesmas opções selecionadas!"}, Caixas(Sub() f.Button1.PerformClick()))
+        f.RaCompIptu.Checked = True
+        f.TxtCod_Logradouro.Text = "7001"
+        Assert.Equal({"Geração concluida com sucesso, Deseja Alimentar GRID?"}, Caixas(Sub() f.Button1.PerformClick(), DialogResult.Yes))
+        Assert.Equal(1, f.GridItens.Rows.Count)
+        Assert.Equal("7101", f.GridItens.Rows(0).Cells(4).Value.ToString)
+        Assert.Equal("7201", f.GridItens.Rows(0).Cells(7).Value.ToString)
+        Stimulsoft.Report.StiReport.LastRenderedText = ""
+        f.Button2.PerformClick()
+        For Each janela In Application.OpenForms.Cast(Of Form).Where(Function(j) j IsNot f).ToList()
+            janela.Close()
+        Next
+        Dim texto = Stimulsoft.Report.StiReport.LastRenderedText
+        Assert.Contains("RUA DAS PALMEIRAS", texto)
+        Assert.Contains("7201", texto)
+        f.Close()
+    End Sub
+
+    ' Notes of a register: the note is loaded on opening and saved on demand.
+    <Fact>
+    Public Sub Observacoes()
+        DatabaseFixture.Scalar("delete from tb_observacoes where sistema = 2 and cadastro = 7201")
+        For Each nota In {"Imóvel de esquina", "Imóvel de esquina, muro caído"}
+            Dim f = Forms.FrmObservacoes
+            f.TxtSistema.Text = "2"
+            f.TxtCadastro.Text = "7201"
+            f.Show()
+            f.TxtObservacoes.Text = nota
+            Assert.Equal({"Alterações Salva com Sucesso!"}, Caixas(Sub() f.BtIncluir.PerformClick()))
+            f.Close()
+        Next
+        Dim g = Forms.FrmObservacoes
+        g.TxtSistema.Text = "2"
+        g.TxtCadastro.Text = "7201"
+        g.Show()
+        Assert.Equal("Imóvel de esquina, muro caído", g.TxtObservacoes.Text)
+        g.Close()
+        Assert.Equal(1, N("select count(*) from tb_observacoes where sistema = 2 and cadastro = 7201"))
+    End Sub
+
+    ' PDF documents of a register go to the PDF store; a name is used once a register.
+    <Fact>
+    Public Sub ImportaPdf()
+        Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "cad-escritura.pdf")
+        IO.File.WriteAllBytes(arquivo, Text.Encoding.ASCII.GetBytes("%PDF-1.4 escritura"))
+        Dim f = Forms.FrmImporta_PDF
+        f.txtSistema.Text = "2"
+        f.txtCadastro.Text = "7201"
+        f.Show()
+        Caixas(Sub() CadSis.connPDF.Open())
+        Using cmd As New SqlClient.SqlCommand("delete from pdf where sistema = 2 and cadastro = 7201", CadSis.connPDF)
+            cmd.ExecuteNonQuery()
+        End Using
+        CadSis.connPDF.Close()
+        f.txtNome.Text = "escritura"
+        Assert.Equal({"Informe o caminho do PDF!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.txtCaminho.Text = arquivo
+        Assert.Equal({"Importado com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.txtNome.Text = "escritura"
+        f.txtCaminho.Text = arquivo
+        Assert.Equal({"Já existe um arquivo salvo com esse nome!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.BtPesquisarPDF.PerformClick()
+        Assert.Equal(1, f.DtGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        f.Close()
+    End Sub
+
+    ' The water connection search hands back the connection the user double-clicks.
+    <Fact>
+    Public Sub PesquisaAgua()
+        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro in (7101, 7102); delete from tb_contribuinte where codigo = 7302; delete from tb_logradouro where codigo = 7001; " &
+                               "insert into tb_logradouro (codigo, tipo, nome) values (7001, 'RUA', 'RUA DAS PALMEIRAS'); insert into tb_contribuinte (codigo, nome, cpf) values (7302, 'MARIA SOUZA', '52998224725'); " &
+                               "insert into tb_cadlig_agua (cadastro, contribuinte, cod_logradouro, numero, cidade, uf) select 7102, 7302, 7001, '47', CidadeID, EstadoID from tb_cidades where CidadeID = (select min(CidadeID) from tb_cidades)")
+        Dim f As New FrmPesquisaAgua
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler relogio.Tick,
+            Sub()
+                If Not f.Visible Then Return
+                relogio.Stop()
+                Dim dgv = f.GridContribuinte.Controls.Cast(Of Control)().SelectMany(Function(h) h.Controls.OfType(Of DataGridView)()).First()
+                Dim linha = Enumerable.Range(0, f.GridView1.RowCount).First(Function(i) CStr(f.GridView1.GetRowCellValue(i, "nome")) = "MARIA SOUZA")
+                dgv.CurrentCell = dgv(1, linha)
+                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, {EventArgs.Empty})
+            End Sub
+        relogio.Start()
+        f.ShowDialog()
+        relogio.Dispose()
+        Assert.Equal("7102", f.codContribA)
+        Assert.Equal("MARIA SOUZA", f.nomeContribA)
+    End Sub
+
 End Class
