@@ -138,41 +138,78 @@ Namespace XtraEditors.Controls
         Inherits List(Of LookUpColumnInfo)
     End Class
 
-    ''' <summary>A MonthCalendar picking one date: a date that DisableCalendarDate disables is not
-    ''' taken; any other raises DateTimeChanged.</summary>
+    ''' <summary>A month of days to pick one date from (drawn here: Mono's MonthCalendar shows no
+    ''' days). Dates that DisableCalendarDate disables are greyed and cannot be picked; picking any
+    ''' other raises DateTimeChanged.</summary>
     Public Class CalendarControl
-        Inherits MonthCalendar
+        Inherits Control
         Public Event DateTimeChanged As EventHandler
         Public Event DisableCalendarDate As EventHandler(Of Calendar.DisableCalendarDateEventArgs)
         Public ReadOnly Property CalendarTimeProperties As New RepositoryItemTimeEdit
-        Private m_date As Date = Date.Today
+        Private m_date As Date = Date.Today, m_month As Date = New Date(Date.Today.Year, Date.Today.Month, 1)
+        Private Const Head As Integer = 24
         Public Sub New()
-            MaxSelectionCount = 1
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
+            BackColor = Color.White
+            Size = New Size(230, 190)
         End Sub
         Public Property DateTime As Date
             Get
                 Return m_date
             End Get
             Set(value As Date)
-                SetDate(value)
+                m_month = New Date(value.Year, value.Month, 1)
+                If value.Date <> m_date.Date Then m_date = value.Date : RaiseEvent DateTimeChanged(Me, EventArgs.Empty)
+                Invalidate()
             End Set
         End Property
-        Protected Overrides Sub OnDateChanged(e As DateRangeEventArgs)
-            MyBase.OnDateChanged(e)
-            Dim d = e.Start.Date
-            If d = m_date.Date Then Return
+        Private Function Disabled(d As Date) As Boolean
             Dim a As New Calendar.DisableCalendarDateEventArgs(d, DateEditCalendarViewType.MonthInfo)
             RaiseEvent DisableCalendarDate(Me, a)
-            If a.IsDisabled Then
-                SetDate(m_date)
-            Else
-                m_date = d
-                RaiseEvent DateTimeChanged(Me, EventArgs.Empty)
-            End If
+            Return a.IsDisabled
+        End Function
+        Private ReadOnly Property FirstShown As Date
+            Get
+                Return m_month.AddDays(-CInt(m_month.DayOfWeek))
+            End Get
+        End Property
+        ''' <summary>Row 0 holds the day names, rows 1 to 6 the days.</summary>
+        Private Function CellRect(row As Integer, col As Integer) As Rectangle
+            Dim w = Width \ 7, h = (Height - Head) \ 7
+            Return New Rectangle(col * w, Head + row * h, w, h)
+        End Function
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Dim g = e.Graphics
+            g.Clear(BackColor)
+            Dim flags = TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter
+            g.FillRectangle(SystemBrushes.Highlight, 0, 0, Width, Head)
+            TextRenderer.DrawText(g, "<", Font, New Rectangle(0, 0, Head, Head), SystemColors.HighlightText, flags)
+            TextRenderer.DrawText(g, ">", Font, New Rectangle(Width - Head, 0, Head, Head), SystemColors.HighlightText, flags)
+            TextRenderer.DrawText(g, m_month.ToString("MMMM yyyy"), Font, New Rectangle(Head, 0, Width - 2 * Head, Head), SystemColors.HighlightText, flags)
+            Dim names = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.AbbreviatedDayNames
+            For i = 0 To 6
+                TextRenderer.DrawText(g, names(i), Font, CellRect(0, i), Color.DimGray, flags)
+            Next
+            For i = 0 To 41
+                Dim d = FirstShown.AddDays(i), r = CellRect(i \ 7 + 1, i Mod 7)
+                Dim fore = If(Disabled(d), Color.Silver, If(d.Month = m_month.Month, ForeColor, Color.Gray))
+                If d = m_date.Date Then g.FillRectangle(SystemBrushes.Highlight, r) : fore = SystemColors.HighlightText
+                If d = Date.Today Then g.DrawRectangle(Pens.IndianRed, r.X, r.Y, r.Width - 1, r.Height - 1)
+                TextRenderer.DrawText(g, d.Day.ToString(), Font, r, fore, flags)
+            Next
         End Sub
-        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
-            MyBase.OnMouseUp(e)
-            OnClick(EventArgs.Empty)
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            If e.Y < Head Then
+                If e.X < Head Then m_month = m_month.AddMonths(-1) Else If e.X > Width - Head Then m_month = m_month.AddMonths(1)
+                Invalidate()
+                Return
+            End If
+            For i = 0 To 41
+                If Not CellRect(i \ 7 + 1, i Mod 7).Contains(e.Location) Then Continue For
+                Dim d = FirstShown.AddDays(i)
+                If Not Disabled(d) Then DateTime = d
+            Next
         End Sub
     End Class
 End Namespace

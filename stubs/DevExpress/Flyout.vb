@@ -32,8 +32,9 @@ Namespace XtraBars.Docking2010.Customization
                 Dim caption As New Label With {.Text = action.Caption, .Font = New Font(f.Font.FontFamily, 14, FontStyle.Bold), .Location = New Point(20, 12), .AutoSize = True}
                 Dim text As New Label With {.Text = action.Description, .Location = New Point(20, 48), .Size = New Size(f.ClientSize.Width - 40, 60)}
                 Dim bar As New FlowLayoutPanel With {.FlowDirection = FlowDirection.RightToLeft, .Dock = DockStyle.Bottom, .Height = props.ButtonSize.Height + 16, .Padding = New Padding(8)}
-                For Each c In Enumerable.Reverse(action.Commands)
-                    bar.Controls.Add(New Button With {.Text = c.Text, .DialogResult = c.Result, .Size = props.ButtonSize})
+                For i = action.Commands.Count - 1 To 0 Step -1
+                    Dim c = action.Commands(i)
+                    bar.Controls.Add(New Button With {.Text = c.Text, .DialogResult = c.Result, .Size = props.ButtonSize, .TabIndex = i})
                 Next
                 f.Controls.AddRange({caption, text, bar})
                 AddHandler f.FormClosing, Sub(s, e) e.Cancel = canClose IsNot Nothing AndAlso Not canClose(f.DialogResult)

@@ -167,6 +167,7 @@ Namespace XtraGrid.Columns
         End Property
         Public Property AllowMove As Boolean = True
         Public Property AllowSize As Boolean = True
+        Public Property FixedWidth As Boolean
     End Class
     Public Class OptionsColumnFilter
         Public Property AllowAutoFilter As Boolean = True

@@ -81,7 +81,7 @@ Namespace XtraGrid.Views.Base
         Private Const Invalid As Integer = Integer.MinValue
         Friend ReadOnly Host As New Panel
         Friend ReadOnly Grid As New ViewGrid
-        Private ReadOnly m_findPanel As New Panel, m_find As New TextBox, m_findLabel As New Label, m_footer As New Label
+        Private ReadOnly m_findPanel As New Panel, m_find As New TextBox, m_findLabel As New Label, m_footer As New Panel
         Friend ReadOnly VisibleOrder As New List(Of GridColumn)
         Private ReadOnly m_checked As New HashSet(Of Object)
         Private m_selector As DataGridViewCheckBoxColumn
@@ -138,7 +138,8 @@ Namespace XtraGrid.Views.Base
             m_find.Dock = DockStyle.Fill
             m_findPanel.Controls.AddRange({m_find, m_findLabel})
             m_findPanel.Dock = DockStyle.Top : m_findPanel.Height = m_find.Height + 2 : m_findPanel.Visible = False
-            m_footer.Dock = DockStyle.Bottom : m_footer.Height = 20 : m_footer.TextAlign = ContentAlignment.MiddleRight : m_footer.Visible = False
+            m_footer.Dock = DockStyle.Bottom : m_footer.Height = 20 : m_footer.Visible = False
+            AddHandler m_footer.Paint, Sub(s, e) TextRenderer.DrawText(e.Graphics, FooterText(), Grid.Font, m_footer.ClientRectangle, SystemColors.ControlText, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
             Host.Controls.AddRange({Grid, m_footer, m_findPanel})
             AddHandler m_find.TextChanged, Sub() ApplyFind()
             AddHandler Grid.CellFormatting, AddressOf OnCellFormatting
@@ -422,18 +423,26 @@ Namespace XtraGrid.Views.Base
         End Sub
 
         Private Sub ApplyVisibility()
-            Dim d = 0
-            If m_selector IsNot Nothing Then m_selector.DisplayIndex = 0 : d = 1
-            For Each c In VisibleOrder
-                If c.Col Is Nothing Then Continue For
-                c.Col.Visible = True
-                c.Col.DisplayIndex = d
-                d += 1
+            Dim order As New List(Of DataGridViewColumn)
+            If m_selector IsNot Nothing Then order.Add(m_selector)
+            order.AddRange(VisibleOrder.Where(Function(c) c.Col IsNot Nothing).Select(Function(c) c.Col))
+            Dim shown = order.Count
+            order.AddRange(Columns.Where(Function(c) c.Col IsNot Nothing AndAlso Not order.Contains(c.Col)).Select(Function(c) c.Col))
+            For i = 0 To order.Count - 1
+                order(i).Visible = i < shown
             Next
-            For Each c In Columns
-                If c.Col IsNot Nothing AndAlso Not VisibleOrder.Contains(c) Then c.Col.Visible = False
+            ' Each column in turn goes last. Mono takes a place past the end and renumbers the
+            ' columns; .NET refuses it and shifts the others when given the last place.
+            If Enumerable.Range(0, order.Count).All(Function(i) order(i).DisplayIndex = i) Then Return
+            For Each c In order
+                Try
+                    c.DisplayIndex = order.Count + 1000
+                Catch ex As ArgumentOutOfRangeException
+                    c.DisplayIndex = order.Count - 1
+                End Try
             Next
         End Sub
+
 
         ''' <summary>Makes the grid column of c match it: a combo for combo and look-up editors, a
         ''' button for button editors, a check box for Boolean fields, else text.</summary>
@@ -512,8 +521,8 @@ Namespace XtraGrid.Views.Base
             ApplyVisibility()
         End Sub
 
-        Private Sub UpdateFooter()
-            If Not OptionsView.ShowFooter Then Return
+        ''' <summary>The footer: each summed column's caption and summary.</summary>
+        Private Function FooterText() As String
             Dim parts As New List(Of String)
             For Each c In VisibleOrder.Where(Function(x) x.SummaryItem.SummaryType <> Data.SummaryItemType.None)
                 Dim vals As New List(Of Double)
@@ -531,7 +540,11 @@ Namespace XtraGrid.Views.Base
                 End Select
                 parts.Add(c.HeaderText & ": " & If(c.SummaryItem.DisplayFormat <> "", String.Format(c.SummaryItem.DisplayFormat, r), r.ToString("N2")))
             Next
-            m_footer.Text = String.Join("     ", parts)
+            Return String.Join("     ", parts)
+        End Function
+
+        Private Sub UpdateFooter()
+            m_footer.Invalidate()
         End Sub
 
         ' ---- master-detail ----
@@ -574,7 +587,8 @@ Namespace XtraGrid.Views.Base
                 If dc.DataPropertyName = "" AndAlso Not TypeOf dc Is DataGridViewButtonColumn Then e.Value = FieldValue(m_list(e.RowIndex), c.FieldName)
                 Dim cb = TryCast(Grid(e.ColumnIndex, e.RowIndex), DataGridViewComboBoxCell)
                 If cb IsNot Nothing AndAlso cb.DataSource Is Nothing AndAlso e.Value IsNot Nothing AndAlso Not IsDBNull(e.Value) AndAlso Not cb.Items.Contains(e.Value) Then cb.Items.Add(e.Value)
-                If TypeOf dc Is DataGridViewTextBoxColumn AndAlso c.DisplayFormat.FormatString <> "" Then
+                Dim editing = Grid.IsCurrentCellInEditMode AndAlso Grid.CurrentCell.RowIndex = e.RowIndex AndAlso Grid.CurrentCell.ColumnIndex = e.ColumnIndex
+                If TypeOf dc Is DataGridViewTextBoxColumn AndAlso c.DisplayFormat.FormatString <> "" AndAlso Not editing Then
                     Dim f = c.DisplayFormat.Format(e.Value)
                     If TypeOf f Is String Then e.Value = f : e.FormattingApplied = True
                 End If

@@ -34,7 +34,7 @@ Namespace XtraWaitForm
                 Return m_caption
             End Get
             Set(value As String)
-                m_caption = value : Invalidate()
+                m_caption = value : Refresh()
             End Set
         End Property
         Public Property Description As String
@@ -42,7 +42,7 @@ Namespace XtraWaitForm
                 Return m_description
             End Get
             Set(value As String)
-                m_description = value : Invalidate()
+                m_description = value : Refresh()
             End Set
         End Property
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -88,6 +88,7 @@ Namespace XtraSplashScreen
             f.Location = New Point(area.X + (area.Width - f.Width) \ 2, area.Y + (area.Height - f.Height) \ 2)
             f.TopMost = True
             f.Show()
+            Application.DoEvents()
             f.Refresh()
             s_default = New SplashScreenManager With {.m_form = f}
         End Sub
