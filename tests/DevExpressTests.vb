@@ -1,0 +1,67 @@
+''' <summary>
+''' The property search (FrmPesquisaIptu, a DevExpress grid screen) as frmRelReceitasDiversas opens
+''' it: Button5 shows it modally, the grid lists the properties of the current exercise from the
+''' database, and the user's gesture on the grid decides what comes back into TxtImovel.
+''' </summary>
+<Collection("Database")>
+Public Class DevExpressTests
+
+    Private Shared ReadOnly Protegido As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    Private Shared semeado As Boolean
+
+    Public Sub New()
+        If semeado Then Return
+        semeado = True
+        DatabaseFixture.Scalar("insert into tb_contribuinte (codigo, nome) values (9101, 'Ana Souza'), (9102, 'Bruno Lima'); " &
+                               "insert into tb_logradouro (codigo, nome) values (9201, 'Rua das Flores'); " &
+                               "insert into tb_cadastro_iptu (exercicio, cadastro, contribuinte, codigo_logradouro, numero) values " &
+                               "(2031, 77001, 9101, 9201, '10'), (2031, 77002, 9102, 9201, '20'), (2030, 77003, 9101, 9201, '30')")
+    End Sub
+
+    ''' <summary>Presses Button5 of a new frmRelReceitasDiversas for exercise 2031; while the search
+    ''' is open, focuses the grid row of the given owner and hands the grid to the gesture.</summary>
+    Private Shared Function Pesquisar(nome As String, gesto As Action(Of DataGridView), ByRef linhas As Integer) As frmRelReceitasDiversas
+        CadSis.WkExercicio = 2031
+        Dim frm As New frmRelReceitasDiversas
+        frm.Show()
+        Dim vistas = 0
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim p = Application.OpenForms.OfType(Of FrmPesquisaIptu)().FirstOrDefault()
+                               If p Is Nothing Then Return
+                               t.Stop()
+                               vistas = p.GridView1.RowCount
+                               Dim dgv = p.GridContribuinte.Controls.Cast(Of Control)().SelectMany(Function(h) h.Controls.OfType(Of DataGridView)()).First()
+                               Dim linha = Enumerable.Range(0, vistas).First(Function(i) CStr(p.GridView1.GetRowCellValue(i, "nome")) = nome)
+                               dgv.CurrentCell = dgv(1, linha)
+                               gesto(dgv)
+                           End Sub
+        t.Start()
+        frm.Button5.PerformClick()
+        t.Dispose()
+        linhas = vistas
+        Return frm
+    End Function
+
+    ' A double-click hands back the cadastro of the focused row; the other exercise's property is
+    ' not listed.
+    <Fact>
+    Public Sub DoubleClickedPropertyIsHandedBack()
+        Dim linhas As Integer
+        Dim frm = Pesquisar("Bruno Lima", Sub(dgv) GetType(Control).GetMethod("OnDoubleClick", Protegido).Invoke(dgv, {EventArgs.Empty}), linhas)
+        Assert.Equal(2, linhas)
+        Assert.Equal("77002", frm.TxtImovel.Text)
+        frm.Close()
+    End Sub
+
+    ' Enter closes the search without picking the focused row, so the field keeps its value.
+    <Fact>
+    Public Sub EnterClosesTheSearchWithoutPicking()
+        Dim linhas As Integer
+        Dim frm = Pesquisar("Ana Souza", Sub(dgv) GetType(Control).GetMethod("ProcessCmdKey", Protegido).Invoke(dgv, {New Message(), Keys.Enter}), linhas)
+        Assert.False(Application.OpenForms.OfType(Of FrmPesquisaIptu)().Any())
+        Assert.Equal("", frm.TxtImovel.Text)
+        frm.Close()
+    End Sub
+End Class
