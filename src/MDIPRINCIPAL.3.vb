@@ -24,7 +24,7 @@ Partial Public Class MdiPrincipal
     ''' <summary>
     ''' Client used by BackgroundWorker1_DoWork to fetch the published version string.
     ''' </summary>
-    Private WithEvents webclient1 As System.Net.WebClient
+    Private WithEvents webclient1 As New System.Net.WebClient
 
     ''' <summary>
     ''' MODULO CAIXA
