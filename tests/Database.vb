@@ -1,6 +1,9 @@
 Imports System.Data.SqlClient
 Imports Arrecadacao
 
+' The program keeps its connection and session in module globals (CadSis), so tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Shared fixture of the tests that use the database (collection "Database"): the program's own
 ''' settings point at the SQL Server stand-in's test catalog, stored as FrmConfiguracaoInicial stores
@@ -14,7 +17,8 @@ Public Class DatabaseFixture
 
     Public Sub New()
         Dim values As New Dictionary(Of String, String) From {
-            {"tipo", "1"}, {"ip", "127.0.0.1"}, {"base", "arrecadacao_testes"},
+            {"tipo", "1"}, {"ip", "127.0.0.1" & If(Environment.GetEnvironmentVariable("SQLSERVER_PORT") Is Nothing, "", "," & Environment.GetEnvironmentVariable("SQLSERVER_PORT"))},
+            {"base", If(Environment.GetEnvironmentVariable("ARRECADACAO_TESTES"), "arrecadacao_testes")},
             {"usuario", CadSis.Crypt("sa")}, {"senha", CadSis.Crypt("testes")}}
         For Each kv In values
             saved(kv.Key) = GetSetting("BWarrecadacao", "Padrao", kv.Key, vbNullChar)

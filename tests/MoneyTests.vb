@@ -84,6 +84,7 @@ Public Class MoneyDataTests
     <Fact>
     Public Sub LateDebtIsCorrectedFinedAndChargedInterestFromTheStoredParameters()
         Conectar()
+        Executar("DELETE FROM tb_indice WHERE exercicio = 2031")
         Executar("INSERT INTO tb_indice(exercicio,divida,qtd_dias,multa,juros,multa_diaria,limite_multa) VALUES (2031,'Não',1,2,1,'Não',0),(2031,'Não',30,10,1,'Não',0)")
         Executar("INSERT INTO tb_referencia(exercicio,mes,referencia) VALUES (2031,1,100),(2031,2,101),(2031,3,102.5)")
         CadSis.WkTipoCorrecao = 0

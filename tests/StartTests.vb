@@ -20,8 +20,8 @@ Public Class StartTests
         Dim frm = Forms.FrmConfiguracaoInicial
         frm.ler()
         Assert.Equal(1, frm.cmbtipo.SelectedIndex)
-        Assert.Equal("127.0.0.1", frm.TxtIp.Text)
-        Assert.Equal("arrecadacao_testes", frm.TxtBase.Text)
+        Assert.Equal(GetSetting("BWarrecadacao", "Padrao", "ip"), frm.TxtIp.Text)
+        Assert.Equal(GetSetting("BWarrecadacao", "Padrao", "base"), frm.TxtBase.Text)
         Assert.Equal("sa", frm.TxtUsuario.Text)
     End Sub
 
