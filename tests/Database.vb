@@ -1,6 +1,9 @@
 Imports System.Data.SqlClient
 Imports Arrecadacao
 
+' Module CadSis holds one connection for the whole program, so the test classes run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Shared fixture of the tests that use the database (collection "Database"): the program's own
 ''' settings point at the SQL Server stand-in's test catalog (arrecadacao_testes on port 1433 unless
