@@ -3,7 +3,7 @@
 #  - PostgreSQL (Debian's cluster) behind the SQL Server stand-in (stubs/SqlServer), with a role for it;
 #  - the SQL Server catalogs as PostgreSQL databases: arrecadacao (the program's, its data kept) and
 #    BWarrecadacao_pdf (the PDF store) with the schema src/Database/Arrecadacao*.sql, and
-#    arrecadacao_testes (the tests'; created anew on every run);
+#    arrecadacao_testes (the tests'; created anew on every run; $ARRECADACAO_TESTES names another);
 #  - MariaDB with the web portal's database arrecadacao_web (src/Database/ArrecadacaoWeb.sql);
 #  - the stand-in itself on 127.0.0.1:1433, in the background (log: stubs/SqlServer/bin/stand-in.log).
 set -e
@@ -48,10 +48,14 @@ for db in arrecadacao bwarrecadacao_pdf; do
 done
 script arrecadacao src/Database/Arrecadacao.sql    # adds the tables the catalog lacks, keeps its data
 script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql
-newdb arrecadacao_testes && script arrecadacao_testes src/Database/Arrecadacao.sql
+testes=${ARRECADACAO_TESTES:-arrecadacao_testes}
+newdb "$testes" && script "$testes" src/Database/Arrecadacao.sql
 
 pidfile=stubs/SqlServer/bin/stand-in.pid
-if [ -f $pidfile ] && kill -0 "$(cat $pidfile)" 2>/dev/null; then kill "$(cat $pidfile)"; sleep 1; fi
+if [ -f $pidfile ] && kill -0 "$(cat $pidfile)" 2>/dev/null; then
+  kill "$(cat $pidfile)"
+  for i in $(seq 50); do kill -0 "$(cat $pidfile)" 2>/dev/null || break; sleep 0.1; done
+fi
 nohup dotnet "$standin" "$port" > stubs/SqlServer/bin/stand-in.log 2>&1 &
 echo $! > $pidfile
 for i in $(seq 60); do (echo > /dev/tcp/127.0.0.1/$port) 2>/dev/null && exit 0; sleep 0.5; done
