@@ -103,10 +103,10 @@ Partial Public Class FrmCadastro_Iptu
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objCadastro_Iptu.MovePrimeiro(TxtExercicio.Text)
     End Sub
-    Private Sub FrmCadastro_Iptu_FormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub FrmCadastro_Iptu_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         CadSis.conn_temp.Close()
     End Sub
-    Private Sub FrmCadastro_Iptu_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FrmCadastro_Iptu_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.F1 Then
             ' F1 opens FrmCadastros as a modal dialog only when New is enabled and a taxpayer code
             ' is present. TxtSistema gets "2", the same system code given to the financial check
@@ -122,7 +122,7 @@ Partial Public Class FrmCadastro_Iptu
             End If
         End If
     End Sub
-    Private Sub FrmCadastro_Iptu_Load(sender As Object, e As EventArgs)
+    Private Sub FrmCadastro_Iptu_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' All lookup lists are filled before limpar or Carregar run. The sector, construction-type
         ' and conservation-state lists take the fiscal year, so TxtExercicio must already hold it
         ' when the form loads.

@@ -1,4 +1,3 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmCadastro_Iptu
     Inherits System.Windows.Forms.Form
 

@@ -193,8 +193,8 @@ Partial Public Class FrmCadastro_Iptu
     Friend WithEvents Label64 As System.Windows.Forms.Label
     Friend WithEvents CmbDestinacaoImovel As System.Windows.Forms.ComboBox
 
-    Protected objCadastro_Iptu As dbCadastro_Iptu
-    Protected objGeral As dbGeral
+    Protected objCadastro_Iptu As New dbCadastro_Iptu
+    Protected objGeral As New dbGeral
     Dim Wstatus As String
     Dim Wvinculo As String
 End Class
