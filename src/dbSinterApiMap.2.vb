@@ -47,6 +47,16 @@ Public Class dbSinterApiMap
         Public Property tokenEndpoint() As String
         Public Property urlApi() As String
         Public Property appKey() As String
+        Public Property data() As DateTime
+#If DEBUG Then
+        ''' <summary>
+        ''' These exist only in DEBUG builds. In release builds the loader finds no matching
+        ''' property, so these columns are skipped.
+        ''' </summary>
+        Public Property data_exclusao() As DateTime
+        Public Property DataEnvio() As DateTime
+        Public Property DataAlteracao() As DateTime
+#End If
 
     End Class
 

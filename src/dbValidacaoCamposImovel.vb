@@ -324,7 +324,7 @@ Public Class dbValidacaoCamposImovel
                         Dim dn = Convert.ToInt32(codigoNovo)
 
                         ' Verifica se já existe DE/PARA para o codigoAntigo
-                        Dim existeDePara As Boolean = ExisteDePara(conn, tr, tipoValidacao, dep)
+                        Dim existeDePara As Boolean = Me.ExisteDePara(conn, tr, tipoValidacao, dep)
 
                         ' Caso já exista um DE→PARA, atualiza codigoNovo
                         If existeDePara Then
