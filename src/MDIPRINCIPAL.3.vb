@@ -934,15 +934,15 @@ Partial Public Class MdiPrincipal
         ProtestoConsulta()
     End Sub
 
-    Private Sub ConfiguraçãoAPIToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ConfiguraçãoAPIToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConfiguraçãoAPIToolStripMenuItem.Click
         SinterConfiguracao()
     End Sub
 
-    Private Sub ValidaçãoDeLogradouroToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ValidaçãoDeLogradouroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ValidaçãoDeLogradouroToolStripMenuItem.Click
         SinterValidaLogradouro()
     End Sub
 
-    Private Sub ValidaçãoDeImoveisToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ValidaçãoDeImoveisToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ValidaçãoDeImoveisToolStripMenuItem.Click
         SinterValidaImoveis()
     End Sub
 End Class
