@@ -939,7 +939,7 @@ GO
 CREATE TABLE dbo.tb_cadastro_iptu (
     bairro varchar(255) NULL,
     bairro_entrega varchar(255) NULL,
-    bice varchar(255) NULL,
+    bice int NULL,
     cadastro bigint NULL,
     cep varchar(10) NULL,
     cep_entrega varchar(10) NULL,
@@ -959,7 +959,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     complemento_entrega varchar(255) NULL,
     compromissario varchar(255) NULL,
     contribuinte int NULL,
-    data_construcao varchar(255) NULL,
+    data_construcao datetime NULL,
     desconto_iptu numeric(15,2) NULL,
     desconto_tsu numeric(15,2) NULL,
     desconto_valorvenal numeric(15,2) NULL,
@@ -978,7 +978,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     lote_inscricao varchar(255) NULL,
     loteamento varchar(255) NULL,
     numero varchar(255) NULL,
-    numero_entrega int NULL,
+    numero_entrega varchar(255) NULL,
     pedologia numeric(15,2) NULL,
     qtd_casas int NULL,
     qtd_terrenos int NULL,
@@ -1006,7 +1006,7 @@ CREATE TABLE dbo.tb_cadastro_iptu_alteracoes (
     unidade varchar(255) NULL,
     codigo_tipoimovel int NULL,
     registro_cartorio varchar(255) NULL,
-    data_construcao varchar(255) NULL,
+    data_construcao datetime NULL,
     contribuinte int NULL,
     compromissario varchar(255) NULL,
     codigo_logradouro int NULL,
@@ -1022,7 +1022,7 @@ CREATE TABLE dbo.tb_cadastro_iptu_alteracoes (
     cidade int NULL,
     cep varchar(10) NULL,
     endereco_entrega varchar(255) NULL,
-    numero_entrega int NULL,
+    numero_entrega varchar(255) NULL,
     bairro_entrega varchar(255) NULL,
     complemento_entrega varchar(255) NULL,
     uf_entrega int NULL,
@@ -2042,7 +2042,7 @@ CREATE TABLE dbo.tb_estadoconservacao_iptu (
     codigo int NULL,
     descricao varchar(255) NULL,
     exercicio int NULL,
-    valor numeric(15,2) NULL
+    valor numeric(15,4) NULL
 )
 GO
 
@@ -2756,9 +2756,29 @@ CREATE TABLE dbo.tb_itens_iptu (
     tabela_calculo varchar(255) NULL,
     tipo int NULL,
     tributo int NULL,
-    ufm numeric(15,2) NULL,
-    valor numeric(15,2) NULL,
-    valor_predial numeric(15,2) NULL
+    ufm varchar(1) NULL,
+    valor numeric(15,4) NULL,
+    valor_predial numeric(15,4) NULL,
+    operador_calculo varchar(1) NULL
+)
+GO
+
+CREATE TABLE dbo.tb_itens_iptu_alteracoes (
+    exercicio int NULL,
+    tributo int NULL,
+    tipo int NULL,
+    item varchar(255) NULL,
+    valor numeric(15,4) NULL,
+    operador_calculo varchar(1) NULL,
+    tabela_calculo varchar(255) NULL,
+    valor_predial numeric(15,4) NULL,
+    ponto_iptu varchar(255) NULL,
+    ufm varchar(1) NULL,
+    calculo_valor_referencia varchar(255) NULL,
+    quant_ufm numeric(15,2) NULL,
+    percent_ufm numeric(18,6) NULL,
+    usuario int NULL,
+    data_alteracao datetime NULL
 )
 GO
 
@@ -2838,17 +2858,17 @@ CREATE TABLE dbo.tb_log_sinter_imovel (
     exercicio int NULL,
     inscricaoimobiliaria varchar(255) NULL,
     dataenvio datetime NULL,
-    sucesso int NULL,
+    sucesso bit NULL,
     cib varchar(255) NULL,
     situacaocib varchar(255) NULL,
     idsinter varchar(255) NULL,
     mensagem varchar(max) NULL,
-    camposinvalidos varchar(255) NULL,
+    camposinvalidos varchar(max) NULL,
     payloadjson varchar(max) NULL,
     retornojson varchar(max) NULL,
     tipolog varchar(255) NULL,
-    validado varchar(255) NULL,
-    id_log int NULL
+    validado bit NULL,
+    id_log int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -3223,10 +3243,10 @@ GO
 
 CREATE TABLE dbo.tb_parametros_sinter (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    urlapi varchar(255) NULL,
-    tokenendpoint varchar(max) NULL,
-    clientid varchar(255) NULL,
-    clientsecret varchar(255) NULL,
+    urlApi varchar(255) NULL,
+    tokenEndpoint varchar(max) NULL,
+    clientId varchar(255) NULL,
+    clientSecret varchar(255) NULL,
     data datetime NULL,
     data_exclusao datetime NULL
 )
@@ -3588,7 +3608,8 @@ CREATE TABLE dbo.tb_quadra_iptu (
     exercicio int NULL,
     logradouro varchar(255) NULL,
     quadra varchar(255) NULL,
-    valor numeric(15,2) NULL
+    valor numeric(15,2) NULL,
+    descricao varchar(255) NULL
 )
 GO
 
@@ -3723,8 +3744,8 @@ CREATE TABLE dbo.tb_setor_iptu (
     codigo int NULL,
     descricao varchar(255) NULL,
     exercicio int NULL,
-    valor_predial numeric(15,2) NULL,
-    valor_territorial numeric(15,2) NULL
+    valor_predial numeric(15,4) NULL,
+    valor_territorial numeric(15,4) NULL
 )
 GO
 
@@ -3823,13 +3844,15 @@ CREATE TABLE dbo.tb_tipoconstrucao_iptu (
     descricao varchar(255) NULL,
     exercicio int NULL,
     ponto int NULL,
-    valor_predial numeric(15,2) NULL
+    valor_predial numeric(15,4) NULL,
+    descricao_ponto varchar(255) NULL
 )
 GO
 
 CREATE TABLE dbo.tb_tipoimovel_iptu (
     codigo int NULL,
-    descricao varchar(255) NULL
+    descricao varchar(255) NULL,
+    observacao varchar(255) NULL
 )
 GO
 
