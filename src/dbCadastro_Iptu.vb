@@ -293,7 +293,7 @@ Public Class dbCadastro_Iptu
         Return n
     End Function
 
-    Private Function Numero(ByVal texto As String) As Object
+    Private Function NumeroOuNulo(ByVal texto As String) As Object
         If texto Is Nothing OrElse texto.Trim = "" Then Return DBNull.Value
         Return CDec(texto)
     End Function
@@ -318,16 +318,16 @@ Public Class dbCadastro_Iptu
                       ByVal inativo As String, ByVal classiImovel As String, ByVal bice As String, ByVal dest_imovel As String)
         Dim valores As New List(Of Object) From {
             "inscricao", inscricao, "unidade", unidade, "codigo_tipoimovel", codigo_tipoimovel, "registro_cartorio", registro_cartorio,
-            "data_construcao", If(IsDate(data_construcao), CObj(CDate(data_construcao)), DBNull.Value), "contribuinte", contribuinte,
+            "data_construcao", data_construcao, "contribuinte", contribuinte,
             "compromissario", compromissario, "codigo_logradouro", codigo_logradouro, "numero", numero, "codigo_setor", codigo_setor,
             "complemento", complemento, "bairro", bairro, "loteamento", loteamento, "quadra", quadra, "lote_inscricao", lote_inscricao,
             "lote_escritura", lote_escritura, "uf", uf, "cidade", cidade, "cep", cep, "endereco_entrega", endereco_entrega,
             "numero_entrega", numero_entrega, "bairro_entrega", bairro_entrega, "complemento_entrega", complemento_entrega,
             "uf_entrega", uf_entrega, "cidade_entrega", cidade_entrega, "cep_entrega", cep_entrega, "telefone_contato", telefone_contato,
-            "desconto_valorvenal", Numero(desconto_valorvenal), "desconto_iptu", Numero(desconto_iptu), "desconto_tsu", Numero(desconto_tsu),
-            "codigo_isencao", codigo_isencao, "terreno", Numero(terreno), "fracao_terreno", Numero(fracao_terreno), "edificacao", Numero(edificacao),
-            "edificacao_unidade", Numero(edificacao_unidade), "testada_imovel", Numero(testada_imovel), "testada_taxa", Numero(testada_taxa),
-            "topografia", Numero(topografia), "pedologia", Numero(pedologia), "frente", Numero(frente),
+            "desconto_valorvenal", NumeroOuNulo(desconto_valorvenal), "desconto_iptu", NumeroOuNulo(desconto_iptu), "desconto_tsu", NumeroOuNulo(desconto_tsu),
+            "codigo_isencao", codigo_isencao, "terreno", NumeroOuNulo(terreno), "fracao_terreno", NumeroOuNulo(fracao_terreno), "edificacao", NumeroOuNulo(edificacao),
+            "edificacao_unidade", NumeroOuNulo(edificacao_unidade), "testada_imovel", NumeroOuNulo(testada_imovel), "testada_taxa", NumeroOuNulo(testada_taxa),
+            "topografia", NumeroOuNulo(topografia), "pedologia", NumeroOuNulo(pedologia), "frente", NumeroOuNulo(frente),
             "codigo_tipodeconstrucao", codigo_tipodeconstrucao, "codigo_estadoconservacao", codigo_estadoconservacao, "secao", secao, "face", face,
             "codigocompromissario", codigocompromissario, "lado", lado, "inativo", inativo, "classiImovel", classiImovel, "bice", Val(bice),
             "dest_imovel", dest_imovel}
@@ -341,17 +341,16 @@ Public Class dbCadastro_Iptu
             parametros.Add("@" & CStr(valores(i)))
             parametros.Add(valores(i + 1))
         Next
-        parametros.AddRange(New Object() {"@exercicio", exercicio, "@cadastro", cadastro, "@usuario", WkCodUsuario})
+        parametros.AddRange(New Object() {"@exercicio", exercicio, "@cadastro", cadastro})
 
         If VerificaChave(exercicio, cadastro) = 0 Then
-            Executar("INSERT INTO tb_cadastro_iptu (exercicio,cadastro," & String.Join(",", campos) & ",data_cadastramento,usuario) VALUES (@exercicio,@cadastro,@" &
-                     String.Join(",@", campos) & ",GETDATE(),@usuario)", parametros.ToArray)
+            Executar("INSERT INTO tb_cadastro_iptu (exercicio,cadastro," & String.Join(",", campos) & ") VALUES (@exercicio,@cadastro,@" & String.Join(",@", campos) & ")", parametros.ToArray)
         Else
-            Executar("UPDATE tb_cadastro_iptu SET " & sets & ",usuario = @usuario WHERE exercicio = @exercicio and cadastro = @cadastro", parametros.ToArray)
+            Executar("UPDATE tb_cadastro_iptu SET " & sets & " WHERE exercicio = @exercicio and cadastro = @cadastro", parametros.ToArray)
         End If
         If atualiza_seguinte = "S" Then
-            parametros(parametros.Count - 5) = exercicio + 1
-            Executar("UPDATE tb_cadastro_iptu SET " & sets & ",usuario = @usuario WHERE exercicio = @exercicio and cadastro = @cadastro", parametros.ToArray)
+            parametros(parametros.Count - 3) = exercicio + 1
+            Executar("UPDATE tb_cadastro_iptu SET " & sets & " WHERE exercicio = @exercicio and cadastro = @cadastro", parametros.ToArray)
         End If
 
         GravarPontos(exercicio, cadastro)
@@ -437,8 +436,8 @@ Public Class dbCadastro_Iptu
             Dim novo As Double = 0
             For i As Integer = 0 To qtd - 1
                 novo = primeiro + i * passo
-                Executar("INSERT INTO tb_cadastro_iptu (exercicio,cadastro," & colunas & ",data_cadastramento,usuario) SELECT @destino,@novo," & colunas & ",GETDATE(),@usuario FROM tb_cadastro_iptu where exercicio = @origem and cadastro = @cadastro",
-                         "@destino", exercicio_destino, "@novo", novo, "@usuario", WkCodUsuario, "@origem", exercicio_origem, "@cadastro", cadastro)
+                Executar("INSERT INTO tb_cadastro_iptu (exercicio,cadastro," & colunas & ") SELECT @destino,@novo," & colunas & " FROM tb_cadastro_iptu where exercicio = @origem and cadastro = @cadastro",
+                         "@destino", exercicio_destino, "@novo", novo, "@origem", exercicio_origem, "@cadastro", cadastro)
                 Executar("INSERT INTO tb_cadastro_iptu_pontos (exercicio,cadastro,ponto,subponto) SELECT @destino,@novo,ponto,subponto FROM tb_cadastro_iptu_pontos where exercicio = @origem and cadastro = @cadastro",
                          "@destino", exercicio_destino, "@novo", novo, "@origem", exercicio_origem, "@cadastro", cadastro)
             Next
@@ -478,7 +477,7 @@ Public Class dbCadastro_Iptu
             .TxtUnidade.Text = r("unidade").ToString
             .CmbCodigo_TipoImovel.SelectedValue = r("codigo_tipoimovel")
             .TxtRegistro_Cartorio.Text = r("registro_cartorio").ToString
-            .TxtData_Construcao.Text = If(IsDBNull(r("data_construcao")), "", Format(r("data_construcao"), "dd/MM/yyyy"))
+            .TxtData_Construcao.Text = r("data_construcao").ToString
             .TxtContribuinte.Text = r("contribuinte").ToString
             .CmbContribuinte.SelectedValue = r("contribuinte")
             .TxtCompromissario.Text = r("compromissario").ToString
@@ -737,7 +736,7 @@ Public Class dbCadastro_Iptu
         For Each r As DataRow In dt.Rows
             InserirPontos(CInt(r("ponto")), CInt(r("subponto")))
         Next
-        Dim cmd As New SqlCommand("select isnull(sum(s.peso),0) from tb_cadastro_iptu_pontos p inner join tb_subpontos_iptu s on s.codigo_ponto = p.ponto and s.codigo_subponto = p.subponto and (s.tipo_construcao = 0 or s.tipo_construcao = i.codigo_tipodeconstrucao) inner join tb_cadastro_iptu i on i.exercicio = p.exercicio and i.cadastro = p.cadastro where p.exercicio = @exercicio and p.cadastro = @cadastro", conn)
+        Dim cmd As New SqlCommand("select isnull(sum(s.peso),0) from tb_cadastro_iptu_pontos p inner join tb_cadastro_iptu i on i.exercicio = p.exercicio and i.cadastro = p.cadastro inner join tb_subpontos_iptu s on s.codigo_ponto = p.ponto and s.codigo_subponto = p.subponto and (s.tipo_construcao = 0 or s.tipo_construcao = i.codigo_tipodeconstrucao) where p.exercicio = @exercicio and p.cadastro = @cadastro", conn)
         cmd.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         cmd.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
         If conn.State = ConnectionState.Closed Then conn.Open()
