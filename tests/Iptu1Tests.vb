@@ -1,11 +1,13 @@
 Imports System.Data.SqlClient
 Imports Arrecadacao
 
+' Every data test goes through the one CadSis.conn the program shares, so test classes run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Part IPTU-1: the property register and its tables through their data classes, as the screens
 ''' call them, against the SQL Server stand-in; SINTER through its stand-in.
 ''' </summary>
-<Collection("Database")>
 Public Class Iptu1Tests
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
@@ -14,56 +16,76 @@ Public Class Iptu1Tests
         End Get
     End Property
 
+    ' The tests' catalog on the SQL Server stand-in; these tests keep to years 2091-2092 and keys
+    ' from 9100 (cadastros from 910000).
+    Public Sub New()
+        Dim porta As String = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
+        Dim conexao = "Data Source=127.0.0.1" & If(String.IsNullOrEmpty(porta), "", "," & porta) & ";Initial Catalog=" &
+                      If(Environment.GetEnvironmentVariable("ARRECADACAO_TESTES"), "arrecadacao_testes") & ";User ID=sa;Password=sa"
+        If CadSis.conn.ConnectionString <> conexao Then
+            CadSis.conn.Close() : CadSis.conn_temp.Close()
+            CadSis.conn.ConnectionString = conexao
+            CadSis.conn_temp.ConnectionString = conexao
+        End If
+        CadSis.WkCodUsuario = 7
+    End Sub
+
+    Private Shared Function Scalar(sql As String) As Object
+        Using cn As New SqlConnection(CadSis.conn.ConnectionString)
+            cn.Open()
+            Return New SqlCommand(sql, cn).ExecuteScalar()
+        End Using
+    End Function
+
     Private Shared Function N(sql As String) As Integer
-        Return CInt(DatabaseFixture.Scalar(sql))
+        Return CInt(Scalar(sql))
     End Function
 
     ' Tipo do imóvel: a new code is the highest plus one; saving an existing code rewrites it; the
     ' next/previous buttons stop at the ends.
     <Fact>
     Public Sub PropertyTypesAreSavedRewrittenAndBrowsed()
-        DatabaseFixture.Scalar("delete from tb_tipoimovel_iptu")
+        Scalar("delete from tb_tipoimovel_iptu where codigo between 9100 and 9199")
         Dim db As New dbTipoImovel_Iptu
-        Assert.Equal("1", CStr(db.codigoautomatico))
-        db.Gravar(1, "Casa", "")
-        db.Gravar(2, "Terreno", "esquina")
-        db.Gravar(1, "Casa térrea", "x")
-        Assert.Equal("3", CStr(db.codigoautomatico))
-        Assert.Equal(1, N("select count(*) from tb_tipoimovel_iptu where codigo = 1"))
-        db.MovePrimeiro()
+        db.Gravar(9101, "Casa", "")
+        db.Gravar(9102, "Terreno", "esquina")
+        db.Gravar(9101, "Casa térrea", "x")
+        Assert.True(CInt(db.codigoautomatico) >= 9103)
+        Assert.Equal(1, N("select count(*) from tb_tipoimovel_iptu where codigo = 9101"))
+        db.Carregar(9101)
         Assert.Equal("Casa térrea", Forms.FrmTipoImovel_Iptu.TxtDescricao.Text)
-        db.MoveProximo(1)
-        Assert.Equal("2", Forms.FrmTipoImovel_Iptu.TxtCodigo.Text)
-        db.MoveProximo(2)
-        Assert.Equal("esquina", Forms.FrmTipoImovel_Iptu.TxtObservacao.Text)
-        db.AlimentaGrid(Forms.FrmTipoImovel_Iptu.DtGrid, "terr", False)
-        Assert.Equal(1, Forms.FrmTipoImovel_Iptu.DtGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        db.MoveProximo(9101)
+        Assert.Equal("9102", Forms.FrmTipoImovel_Iptu.TxtCodigo.Text)
+        db.MoveAnterior(9102)
+        Assert.Equal("9101", Forms.FrmTipoImovel_Iptu.TxtCodigo.Text)
+        db.AlimentaGrid(Forms.FrmTipoImovel_Iptu.DtGrid, "9102", True)
+        Assert.Equal("esquina", Forms.FrmTipoImovel_Iptu.DtGrid.Rows(0).Cells(2).Value)
     End Sub
 
     ' Setor and tipo de construção are kept per year: moving on from the last key of a year goes
     ' to the first of the next; a duplicate key is seen only for the same year.
     <Fact>
     Public Sub YearTablesBrowseAcrossYears()
-        DatabaseFixture.Scalar("delete from tb_setor_iptu")
+        Scalar("delete from tb_setor_iptu where exercicio in (2091, 2092)")
         Dim db As New dbSetor_Iptu
-        db.Gravar(2024, 1, "Centro", 10.5D, 20.25D)
-        db.Gravar(2024, 2, "Vila", 5D, 6D)
-        db.Gravar(2025, 1, "Centro", 11D, 21D)
-        Assert.Equal(1, db.VerificaChave(2024, 2))
-        Assert.Equal(0, db.VerificaChave(2025, 2))
-        db.moveproximo(2024, 2)
-        Assert.Equal("2025", Forms.FrmSetor_Iptu.TxtExercicio.Text)
-        db.moveanterior(2025, 1)
+        db.Gravar(2091, 1, "Centro", 10.5D, 20.25D)
+        db.Gravar(2091, 2, "Vila", 5D, 6D)
+        db.Gravar(2092, 1, "Centro", 11D, 21D)
+        Assert.Equal(1, db.VerificaChave(2091, 2))
+        Assert.Equal(0, db.VerificaChave(2092, 2))
+        db.moveproximo(2091, 2)
+        Assert.Equal("2092", Forms.FrmSetor_Iptu.TxtExercicio.Text)
+        db.moveanterior(2092, 1)
         Assert.Equal("Vila", Forms.FrmSetor_Iptu.TxtDescricao.Text)
-        db.Carregar(2024, 1)
+        db.Carregar(2091, 1)
         Assert.Equal(20.25D, CDec(Forms.FrmSetor_Iptu.TxtValor_Predial.Text))
 
-        DatabaseFixture.Scalar("delete from tb_tipoconstrucao_iptu")
+        Scalar("delete from tb_tipoconstrucao_iptu where exercicio = 2091")
         Dim tc As New dbTipoConstrucao_Iptu
-        tc.Gravar(2025, 3, "Alvenaria", 1, "Estrutura", 150.1234D)
-        tc.Gravar(2025, 3, "Alvenaria", 2, "Cobertura", 10D)
-        tc.DeletaRegistro(2025, 3, 1)
-        tc.MovePrimeiro()
+        tc.Gravar(2091, 3, "Alvenaria", 1, "Estrutura", 150.1234D)
+        tc.Gravar(2091, 3, "Alvenaria", 2, "Cobertura", 10D)
+        tc.DeletaRegistro(2091, 3, 1)
+        tc.moveproximo(2091, 2, 9)
         Assert.Equal("Cobertura", Forms.FrmTipoConstrucao_Iptu.TxtDescricao_Ponto.Text)
         Assert.Equal(10D, CDec(Forms.FrmTipoConstrucao_Iptu.TxtValor_Predial.Text))
     End Sub
@@ -71,13 +93,13 @@ Public Class Iptu1Tests
     ' The calculation reads a block's value by year, block and street (codigo_logradouro).
     <Fact>
     Public Sub BlockValueIsKeptPerStreet()
-        DatabaseFixture.Scalar("delete from tb_quadra_iptu")
+        Scalar("delete from tb_quadra_iptu where exercicio = 2091")
         Dim db As New dbQuadra_Iptu
-        db.Gravar(2025, "A", 7, "Quadra A", FormatNumber(1250.5, 2))
-        db.Gravar(2025, "A", 8, "Quadra A", "")
-        Assert.Equal(1250.5D, CDec(DatabaseFixture.Scalar("select valor from tb_quadra_iptu where exercicio = 2025 and quadra = 'A' and codigo_logradouro = 7")))
-        Assert.Equal(0D, CDec(DatabaseFixture.Scalar("select valor from tb_quadra_iptu where codigo_logradouro = 8")))
-        db.moveproximo(2025, "A", 7)
+        db.Gravar(2091, "A", 7, "Quadra A", FormatNumber(1250.5, 2))
+        db.Gravar(2091, "A", 8, "Quadra A", "")
+        Assert.Equal(1250.5D, CDec(Scalar("select valor from tb_quadra_iptu where exercicio = 2091 and quadra = 'A' and codigo_logradouro = 7")))
+        Assert.Equal(0D, CDec(Scalar("select valor from tb_quadra_iptu where exercicio = 2091 and codigo_logradouro = 8")))
+        db.moveproximo(2091, "A", 7)
         Assert.Equal("8", Forms.FrmQuadra_Iptu.TxtLogradouro.Text)
     End Sub
 
@@ -85,35 +107,34 @@ Public Class Iptu1Tests
     ' deleting a sub-point removes it for every construction type.
     <Fact>
     Public Sub PointsAndSubPoints()
-        DatabaseFixture.Scalar("delete from tb_pontos_iptu; delete from tb_subpontos_iptu")
+        Scalar("delete from tb_pontos_iptu where codigo between 9100 and 9199; delete from tb_subpontos_iptu where codigo_ponto between 9100 and 9199")
         Dim p As New dbPontos_Iptu
-        p.Gravar(1, "Estrutura", "P", "P - Pontos Correcao")
-        p.Gravar(2, "Muro", "T", "")
-        Assert.Equal(1, N("select count(*) from tb_pontos_iptu where calculo is null"))
-        p.Carregar(1)
+        p.Gravar(9101, "Estrutura", "P", "P - Pontos Correcao")
+        p.Gravar(9102, "Muro", "T", "")
+        Assert.Equal(1, N("select count(*) from tb_pontos_iptu where codigo between 9100 and 9199 and calculo is null"))
+        p.Carregar(9101)
         Assert.Equal("P - Predial", Forms.FrmPontos_Iptu.CmbTipo.Text)
         Dim s As New dbSubPontos_Iptu
-        s.Gravar(1, 1, "Alvenaria", 10D, 0)
-        s.Gravar(1, 1, "Alvenaria", 12D, 3)
-        s.Gravar(1, 2, "Madeira", 5D, 0)
-        Assert.Equal(1, s.VerificaChave(1, 1, 3))
-        s.DeletaRegistro(1, 1)
-        Assert.Equal(1, N("select count(*) from tb_subpontos_iptu where codigo_ponto = 1"))
+        s.Gravar(9101, 1, "Alvenaria", 10D, 0)
+        s.Gravar(9101, 1, "Alvenaria", 12D, 3)
+        s.Gravar(9101, 2, "Madeira", 5D, 0)
+        Assert.Equal(1, s.VerificaChave(9101, 1, 3))
+        s.DeletaRegistro(9101, 1)
+        Assert.Equal(1, N("select count(*) from tb_subpontos_iptu where codigo_ponto = 9101"))
     End Sub
 
     ' Itens de cobrança: the history keeps the item as it stood before a delete.
     <Fact>
     Public Sub ChargeItemHistorySurvivesDelete()
-        DatabaseFixture.Scalar("delete from tb_itens_iptu; delete from tb_itens_iptu_alteracoes")
-        CadSis.WkCodUsuario = 7
+        Scalar("delete from tb_itens_iptu where exercicio = 2091; delete from tb_itens_iptu_alteracoes where exercicio = 2091")
         Dim db As New dbItens_Iptu
-        db.Gravar(2025, 1, 1, "terreno", FormatNumber(1.5, 4), "*", "1 - tb_setor_iptu", "", "", "S", "N", "", "")
-        Assert.Equal(1, db.VerificaChave(2025, 1))
-        db.GravarTabelaAlteracao(2025, 1)
-        db.DeletaRegistro(2025, 1)
-        Assert.Equal(0, db.VerificaChave(2025, 1))
-        Assert.Equal("terreno", DatabaseFixture.Scalar("select item from tb_itens_iptu_alteracoes where exercicio = 2025 and tributo = 1 and usuario = 7"))
-        Assert.Equal("S", DatabaseFixture.Scalar("select ufm from tb_itens_iptu_alteracoes where tributo = 1"))
+        db.Gravar(2091, 1, 1, "terreno", FormatNumber(1.5, 4), "*", "1 - tb_setor_iptu", "", "", "S", "N", "", "")
+        Assert.Equal(1, db.VerificaChave(2091, 1))
+        db.GravarTabelaAlteracao(2091, 1)
+        db.DeletaRegistro(2091, 1)
+        Assert.Equal(0, db.VerificaChave(2091, 1))
+        Assert.Equal("terreno", Scalar("select item from tb_itens_iptu_alteracoes where exercicio = 2091 and tributo = 1 and usuario = 7"))
+        Assert.Equal("S", Scalar("select ufm from tb_itens_iptu_alteracoes where exercicio = 2091 and tributo = 1"))
     End Sub
 
     Private Shared Sub GravarImovel(db As dbCadastro_Iptu, exercicio As Integer, cadastro As Double, contribuinte As Integer, Optional seguinte As String = "")
@@ -122,100 +143,111 @@ Public Class Iptu1Tests
                   "", "", seguinte, "1", "A", "", "", "N", "predial", "0", "01 - Residencial")
     End Sub
 
-    ' The register job: a property with its points saved, loaded back and its points totalled.
+    Private Shared Sub ApagarImoveis()
+        Scalar("delete from tb_cadastro_iptu where exercicio in (2091, 2092); delete from tb_cadastro_iptu_pontos where exercicio in (2091, 2092); " &
+               "delete from tb_cadastro_iptu_alteracoes where exercicio in (2091, 2092); delete from tb_socios where sistema = 2 and exercicio in (2091, 2092)")
+    End Sub
+
+    ' The register job: a property with its points and co-owner saved, loaded back and its points
+    ' totalled.
     <Fact>
     Public Sub PropertyIsSavedWithItsPointsAndLoadedBack()
-        DatabaseFixture.Scalar("delete from tb_cadastro_iptu; delete from tb_cadastro_iptu_pontos; delete from tb_subpontos_iptu; delete from tb_socios")
-        DatabaseFixture.Scalar("insert into tb_subpontos_iptu (codigo_ponto,codigo_subponto,descricao,peso,tipo_construcao) values (1,1,'Alvenaria',10,0)")
-        DatabaseFixture.Scalar("insert into tb_subpontos_iptu (codigo_ponto,codigo_subponto,descricao,peso,tipo_construcao) values (2,3,'Laje',4,0)")
+        ApagarImoveis()
+        Scalar("delete from tb_subpontos_iptu where codigo_ponto in (9111, 9112)")
+        Scalar("insert into tb_subpontos_iptu (codigo_ponto,codigo_subponto,descricao,peso,tipo_construcao) values (9111,1,'Alvenaria',10,0)")
+        Scalar("insert into tb_subpontos_iptu (codigo_ponto,codigo_subponto,descricao,peso,tipo_construcao) values (9112,3,'Laje',4,0)")
         Dim db As New dbCadastro_Iptu
         db.CriarTempPontos()
         db.limpar("")
-        db.InserirPontos(1, 1)
-        db.InserirPontos(2, 3)
-        db.InserirPontos(2, 3)
+        db.InserirPontos(9111, 1)
+        db.InserirPontos(9112, 3)
+        db.InserirPontos(9112, 3)
         Forms.FrmCadastro_Iptu.GridItens.Rows.Add(44, "Sócio")
-        GravarImovel(db, 2025, 100, 12)
-        Assert.Equal(2, N("select count(*) from tb_cadastro_iptu_pontos where exercicio = 2025 and cadastro = 100"))
-        Assert.Equal(1, N("select count(*) from tb_socios where sistema = 2 and cadastro = 100 and contribuinte = 44"))
+        GravarImovel(db, 2091, 910100, 12)
+        Assert.Equal(2, N("select count(*) from tb_cadastro_iptu_pontos where exercicio = 2091 and cadastro = 910100"))
+        Assert.Equal(1, N("select count(*) from tb_socios where sistema = 2 and exercicio = 2091 and cadastro = 910100 and contribuinte = 44"))
         db.limpar("")
-        db.Carregar(2025, 100)
+        db.Carregar(2091, 910100)
         With Forms.FrmCadastro_Iptu
-            Assert.Equal("100", .TxtCadastro.Text)
+            Assert.Equal("910100", .TxtCadastro.Text)
             Assert.Equal("12", .TxtContribuinte.Text)
             Assert.Equal("10/03/1990", .TxtData_Construcao.Text)
             Assert.Equal(300D, CDec(.TxtTerreno.Text))
             Assert.Equal("14", .TxtPontos.Text)
             Assert.Equal(1, .GridItens.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         End With
-        Assert.Equal("101", db.codigoautomatico(2025))
+        Assert.True(CDbl(db.codigoautomatico(2091)) > 910100)
     End Sub
 
     ' Saving with "update the following year" rewrites the same property there; the history
     ' keeps the version before the change.
     <Fact>
     Public Sub FollowingYearAndHistory()
-        DatabaseFixture.Scalar("delete from tb_cadastro_iptu; delete from tb_cadastro_iptu_alteracoes")
+        ApagarImoveis()
         Dim db As New dbCadastro_Iptu
         db.CriarTempPontos()
         db.limpar("")
-        GravarImovel(db, 2025, 200, 12)
-        GravarImovel(db, 2026, 200, 12)
-        Assert.Equal(1, db.VerificaExercicioSeguinte(2025))
-        db.GravarTabelaAlteracao(2025, 200)
-        GravarImovel(db, 2025, 200, 99, "S")
-        Assert.Equal(99, N("select contribuinte from tb_cadastro_iptu where exercicio = 2026 and cadastro = 200"))
-        Assert.Equal(12, N("select contribuinte from tb_cadastro_iptu_alteracoes where exercicio = 2025 and cadastro = 200"))
+        GravarImovel(db, 2091, 910200, 12)
+        Assert.Equal(0, db.VerificaExercicioSeguinte(2091))
+        GravarImovel(db, 2092, 910200, 12)
+        Assert.Equal(1, db.VerificaExercicioSeguinte(2091))
+        db.GravarTabelaAlteracao(2091, 910200)
+        GravarImovel(db, 2091, 910200, 99, "S")
+        Assert.Equal(99, N("select contribuinte from tb_cadastro_iptu where exercicio = 2092 and cadastro = 910200"))
+        Assert.Equal(12, N("select contribuinte from tb_cadastro_iptu_alteracoes where exercicio = 2091 and cadastro = 910200"))
     End Sub
 
-    ' Duplicating: copies with their points from the next free number, stepping by the increment;
+    ' Duplicating: copies with their points stepping by the increment, or the next free number;
     ' "Erro" when a target number is taken, and then nothing is written.
     <Fact>
     Public Sub DuplicatingProperties()
-        DatabaseFixture.Scalar("delete from tb_cadastro_iptu; delete from tb_cadastro_iptu_pontos")
+        ApagarImoveis()
         Dim db As New dbCadastro_Iptu
         db.CriarTempPontos()
         db.limpar("")
-        db.InserirPontos(1, 1)
-        GravarImovel(db, 2025, 300, 12)
-        Assert.Equal("305", db.DuplicarImovel(2025, 2025, 300, "0", "3", "2"))
-        Assert.Equal(3, N("select count(*) from tb_cadastro_iptu_pontos where cadastro in (301,303,305)"))
-        Assert.Equal("Erro", db.DuplicarImovel(2025, 2025, 300, "303", "1", ""))
-        Assert.Equal("300", db.DuplicarImovel(2025, 2026, 300, "300", "", ""))
-        Assert.Equal(5, N("select count(*) from tb_cadastro_iptu"))
+        db.InserirPontos(9111, 1)
+        GravarImovel(db, 2091, 910300, 12)
+        Assert.Equal("910305", db.DuplicarImovel(2091, 2091, 910300, "910301", "3", "2"))
+        Assert.Equal(3, N("select count(*) from tb_cadastro_iptu_pontos where exercicio = 2091 and cadastro in (910301,910303,910305)"))
+        Assert.Equal("Erro", db.DuplicarImovel(2091, 2091, 910300, "910303", "1", ""))
+        Assert.Equal("910300", db.DuplicarImovel(2091, 2092, 910300, "910300", "", ""))
+        Assert.Equal(5, N("select count(*) from tb_cadastro_iptu where exercicio in (2091, 2092) and cadastro between 910300 and 910399"))
+        Dim proximo = CDbl(Scalar("select max(cadastro) from tb_cadastro_iptu")) + 1
+        Assert.Equal(CStr(proximo), db.DuplicarImovel(2091, 2092, 910300, "0", "", ""))
+        Scalar("delete from tb_cadastro_iptu where cadastro = " & proximo)
     End Sub
 
-    ' Links to water connections are saved from the grid and read back from either side.
+    ' Links to water connections are saved from the grid and ended from either side.
     <Fact>
     Public Sub WaterLinksAreSavedAndEnded()
-        DatabaseFixture.Scalar("delete from tb_vinculo_cadastros; delete from tb_cadlig_agua")
-        DatabaseFixture.Scalar("insert into tb_cadlig_agua (cadastro, contribuinte, cod_logradouro, numero) values (55, 12, 5, '120')")
+        Scalar("delete from tb_vinculo_cadastros where cadastro_origem = 910400 or cadastro_vinculado = 910400")
         Dim db As New dbCadastro_Iptu
         db.limpar("")
-        db.AdicionaItem(55, "")
-        db.GravarVinculos(400)
-        Assert.Equal(1, N("select count(*) from tb_vinculo_cadastros where sistema_origem = 2 and cadastro_origem = 400 and cadastro_vinculado = 55 and data_exclusao is null"))
-        db.DeletaRegistroVinculos(400)
-        Assert.Equal(0, N("select count(*) from tb_vinculo_cadastros where data_exclusao is null"))
+        db.AdicionaItem(910055, "")
+        db.GravarVinculos(910400)
+        Assert.Equal(1, N("select count(*) from tb_vinculo_cadastros where sistema_origem = 2 and cadastro_origem = 910400 and cadastro_vinculado = 910055 and data_exclusao is null"))
+        db.DeletaRegistroVinculos(910400)
+        Assert.Equal(0, N("select count(*) from tb_vinculo_cadastros where cadastro_origem = 910400 and data_exclusao is null"))
     End Sub
 
     ' Owner transfers of a register, as dbGeral records them, listed with both names.
     <Fact>
     Public Sub OwnerTransfersAreListed()
-        DatabaseFixture.Scalar("delete from tb_transferencias_contribuinte; delete from tb_contribuinte where codigo in (12, 99)")
-        DatabaseFixture.Scalar("insert into tb_contribuinte (codigo, nome) values (12, 'Ana'); insert into tb_contribuinte (codigo, nome) values (99, 'Bruno')")
-        DatabaseFixture.Scalar("insert into tb_transferencias_contribuinte (sistema,cadastro,exercicio,contribuinte,novo_contribuinte,data_transferencia,wkusuario) values (2,100,2025,12,99,GETDATE(),1)")
+        Scalar("delete from tb_transferencias_contribuinte where cadastro = 910100; delete from tb_contribuinte where codigo in (910012, 910099)")
+        Scalar("insert into tb_contribuinte (codigo, nome) values (910012, 'Ana'); insert into tb_contribuinte (codigo, nome) values (910099, 'Bruno')")
+        Scalar("insert into tb_transferencias_contribuinte (sistema,cadastro,exercicio,contribuinte,novo_contribuinte,data_transferencia,wkusuario) values (2,910100,2091,910012,910099,GETDATE(),1)")
         Dim db As New dbTransferencias_Contrib
-        db.Consulta(Forms.FrmTransferencias_Contrib.DtGrid, 2, 100)
+        db.Consulta(Forms.FrmTransferencias_Contrib.DtGrid, 2, 910100)
         Dim linha = Forms.FrmTransferencias_Contrib.DtGrid.Rows(0)
         Assert.Equal("Ana", linha.Cells("nome_anterior").Value)
         Assert.Equal("Bruno", linha.Cells("nome_novo").Value)
     End Sub
 
-    ' The SINTER settings load back into the properties by their written names.
+    ' The SINTER settings load back into the properties by their written names; a new client
+    ' retires the old row.
     <Fact>
     Public Sub SinterSettingsRoundTrip()
-        DatabaseFixture.Scalar("delete from tb_parametros_sinter")
+        Scalar("delete from tb_parametros_sinter")
         Dim api As New dbSinterApi
         Dim config As New dbSinterApiMap.SinterApiConfig With {.urlApi = "http://127.0.0.1:18089", .tokenEndpoint = "http://127.0.0.1:18089/token", .clientId = "arrecadacao", .clientSecret = "s"}
         Assert.Equal(1, api.SalvarConfiguracao(config))
@@ -226,6 +258,7 @@ Public Class Iptu1Tests
         Assert.Equal(1, api.SalvarConfiguracao(config))
         Assert.Equal(1, N("select count(*) from tb_parametros_sinter where data_exclusao is null"))
         Assert.Equal("outro", api.CarregarConfiguracao().clientId)
+        Scalar("delete from tb_parametros_sinter")
     End Sub
 
     ''' <summary>
@@ -280,26 +313,25 @@ Public Class Iptu1Tests
         Const porta As Integer = 18089
         Dim servidor = SinterNoAr(porta)
         Try
-            DatabaseFixture.Scalar("delete from tb_parametros_sinter; delete from tb_log_sinter_imovel; delete from tb_cadastro_iptu; delete from tb_estados; delete from tb_cidades; delete from nfs_municipio_ibge; delete from tb_logradouro")
-            DatabaseFixture.Scalar("insert into tb_estados (EstadoID, EstadoSigla) values (35, 'SP'); insert into tb_cidades (CidadeID, CidNome, EstadoID) values (3550308, 'São Paulo', 35); " &
-                                   "insert into nfs_municipio_ibge (Cidade, Estado, IBGE) values ('SAO PAULO', 'SP', '3550308'); insert into tb_logradouro (codigo, tipo, nome) values (5, 'Rua', 'Rua A')")
-            DatabaseFixture.Scalar("insert into tb_cadastro_iptu (exercicio, cadastro, classiImovel, terreno, codigo_logradouro, numero, bairro, cep, cidade, uf, lote_inscricao) values (2025, 500, 'territorial', 300, 5, '10', 'Centro', '13000-000', 3550308, 35, 'L1')")
+            Scalar("delete from tb_parametros_sinter; delete from tb_log_sinter_imovel where exercicio = 2091; delete from tb_cadastro_iptu where exercicio = 2091; " &
+                   "delete from nfs_municipio_ibge where IBGE = '3550308'; delete from tb_logradouro where codigo = 910005")
+            Scalar("insert into nfs_municipio_ibge (Cidade, Estado, IBGE) values ('SAO PAULO', 'SP', '3550308'); insert into tb_logradouro (codigo, tipo, nome) values (910005, 'Rua', 'Rua A')")
+            Scalar("insert into tb_cadastro_iptu (exercicio, cadastro, classiImovel, terreno, codigo_logradouro, numero, bairro, cep, cidade, uf, lote_inscricao) values (2091, 910500, 'territorial', 300, 910005, '10', 'Centro', '13000-000', 3550308, 35, 'L1')")
             Dim api As New dbSinterApi
             api.SalvarConfiguracao(New dbSinterApiMap.SinterApiConfig With {.urlApi = "http://127.0.0.1:" & porta, .tokenEndpoint = "http://127.0.0.1:" & porta & "/token", .clientId = "arrecadacao", .clientSecret = "s"})
-            CadSis.WkExercicio = 2025
+            CadSis.WkExercicio = 2091
             CadSis.WkCidade_Empresa = "3550308"
             Dim db As New dbValidacaoImovel
             Dim grade = Forms.FrmValidacaoImovel.imovelGridControl, vista = Forms.FrmValidacaoImovel.imovelGridView
             Assert.Empty(Mensagens(Sub() db.ALIMENTA_GRID(grade, vista, FiltroStatusSinter.Todos)))
-            Dim resumo = Mensagens(Sub() db.SALVAR_SELECIONADOS(vista, {0}))
-            Assert.Contains("Enviados: 1", String.Join(" ", resumo))
-            Dim cib = CStr(DatabaseFixture.Scalar("select cib from tb_cadastro_iptu where cadastro = 500"))
+            Assert.Contains("Enviados: 1", String.Join(" ", Mensagens(Sub() db.SALVAR_SELECIONADOS(vista, {0}))))
+            Dim cib = CStr(Scalar("select cib from tb_cadastro_iptu where exercicio = 2091 and cadastro = 910500"))
             Assert.Equal(8, cib.Length)
-            resumo = Mensagens(Sub() db.SALVAR_SELECIONADOS(vista, {0}))
-            Assert.Contains("Erros: 1", String.Join(" ", resumo))
-            Assert.Equal(cib, CStr(DatabaseFixture.Scalar("select cib from tb_cadastro_iptu where cadastro = 500")))
+            Assert.Contains("Erros: 1", String.Join(" ", Mensagens(Sub() db.SALVAR_SELECIONADOS(vista, {0}))))
+            Assert.Equal(cib, CStr(Scalar("select cib from tb_cadastro_iptu where exercicio = 2091 and cadastro = 910500")))
         Finally
             servidor.Kill()
+            Scalar("delete from tb_parametros_sinter")
         End Try
     End Sub
 
