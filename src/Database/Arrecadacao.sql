@@ -967,7 +967,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     complemento_entrega varchar(255) NULL,
     compromissario varchar(255) NULL,
     contribuinte int NULL,
-    data_construcao datetime NULL,
+    data_construcao varchar(255) NULL,
     desconto_iptu numeric(15,2) NULL,
     desconto_tsu numeric(15,2) NULL,
     desconto_valorvenal numeric(15,2) NULL,
@@ -986,7 +986,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     lote_inscricao varchar(255) NULL,
     loteamento varchar(255) NULL,
     numero varchar(255) NULL,
-    numero_entrega int NULL,
+    numero_entrega varchar(255) NULL,
     pedologia numeric(15,2) NULL,
     QTD_CASAS int NULL,
     QTD_TERRENOS int NULL,
@@ -1014,7 +1014,7 @@ CREATE TABLE dbo.tb_cadastro_iptu_alteracoes (
     unidade varchar(255) NULL,
     codigo_tipoimovel int NULL,
     registro_cartorio varchar(255) NULL,
-    data_construcao datetime NULL,
+    data_construcao varchar(255) NULL,
     contribuinte int NULL,
     compromissario varchar(255) NULL,
     codigo_logradouro int NULL,
@@ -1030,7 +1030,7 @@ CREATE TABLE dbo.tb_cadastro_iptu_alteracoes (
     cidade int NULL,
     cep varchar(10) NULL,
     endereco_entrega varchar(255) NULL,
-    numero_entrega int NULL,
+    numero_entrega varchar(255) NULL,
     bairro_entrega varchar(255) NULL,
     complemento_entrega varchar(255) NULL,
     uf_entrega int NULL,
@@ -2079,7 +2079,7 @@ CREATE TABLE dbo.tb_estadoconservacao_iptu (
     codigo int NULL,
     descricao varchar(255) NULL,
     exercicio int NULL,
-    valor numeric(15,2) NULL
+    valor numeric(15,4) NULL
 )
 GO
 
@@ -2832,9 +2832,29 @@ CREATE TABLE dbo.tb_itens_iptu (
     tabela_calculo varchar(255) NULL,
     tipo int NULL,
     tributo int NULL,
-    ufm numeric(15,2) NULL,
-    valor numeric(15,2) NULL,
-    valor_predial numeric(15,2) NULL
+    ufm varchar(1) NULL,
+    valor numeric(15,4) NULL,
+    valor_predial numeric(15,4) NULL,
+    operador_calculo varchar(1) NULL
+)
+GO
+
+CREATE TABLE dbo.tb_itens_iptu_alteracoes (
+    exercicio int NULL,
+    tributo int NULL,
+    tipo int NULL,
+    item varchar(255) NULL,
+    valor numeric(15,4) NULL,
+    operador_calculo varchar(1) NULL,
+    tabela_calculo varchar(255) NULL,
+    valor_predial numeric(15,4) NULL,
+    ponto_iptu varchar(255) NULL,
+    ufm varchar(1) NULL,
+    calculo_valor_referencia varchar(255) NULL,
+    quant_ufm numeric(15,2) NULL,
+    percent_ufm numeric(18,6) NULL,
+    usuario int NULL,
+    data_alteracao datetime NULL
 )
 GO
 
@@ -2914,17 +2934,17 @@ CREATE TABLE dbo.tb_log_sinter_imovel (
     exercicio int NULL,
     inscricaoImobiliaria varchar(255) NULL,
     dataEnvio datetime NULL,
-    sucesso int NULL,
+    sucesso bit NULL,
     cib varchar(255) NULL,
     situacaoCib varchar(255) NULL,
     idSinter varchar(255) NULL,
     mensagem varchar(max) NULL,
-    camposInvalidos varchar(255) NULL,
+    camposInvalidos varchar(max) NULL,
     payloadJson varchar(max) NULL,
     retornoJson varchar(max) NULL,
     tipoLog varchar(255) NULL,
-    validado int NULL,
-    id_log int NULL
+    validado bit NULL,
+    id_log int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -3660,7 +3680,8 @@ CREATE TABLE dbo.tb_quadra_iptu (
     exercicio int NULL,
     logradouro varchar(255) NULL,
     quadra varchar(255) NULL,
-    valor numeric(15,2) NULL
+    valor numeric(15,2) NULL,
+    descricao varchar(255) NULL
 )
 GO
 
@@ -3797,8 +3818,8 @@ CREATE TABLE dbo.tb_setor_iptu (
     codigo int NULL,
     descricao varchar(255) NULL,
     exercicio int NULL,
-    valor_predial numeric(15,2) NULL,
-    valor_territorial numeric(15,2) NULL
+    valor_predial numeric(15,4) NULL,
+    valor_territorial numeric(15,4) NULL
 )
 GO
 
@@ -3897,13 +3918,15 @@ CREATE TABLE dbo.tb_tipoconstrucao_iptu (
     descricao varchar(255) NULL,
     exercicio int NULL,
     ponto int NULL,
-    valor_predial numeric(15,2) NULL
+    valor_predial numeric(15,4) NULL,
+    descricao_ponto varchar(255) NULL
 )
 GO
 
 CREATE TABLE dbo.tb_tipoimovel_iptu (
     codigo int NULL,
-    descricao varchar(255) NULL
+    descricao varchar(255) NULL,
+    observacao varchar(255) NULL
 )
 GO
 
