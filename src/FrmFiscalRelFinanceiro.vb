@@ -365,10 +365,10 @@ Public Class FrmFiscalRelFinanceiro
             Me.GridView1.Columns(3).Width = 55
             Me.GridView1.Columns(4).Width = 300
 
-            FrmExecucao_AlteracaoDivida.GridView1.Columns(1).OptionsColumn.AllowEdit = False
-            FrmExecucao_AlteracaoDivida.GridView1.Columns(2).OptionsColumn.AllowEdit = False
-            FrmExecucao_AlteracaoDivida.GridView1.Columns(3).OptionsColumn.AllowEdit = False
-            FrmExecucao_AlteracaoDivida.GridView1.Columns(4).OptionsColumn.AllowEdit = False
+            Me.GridView1.Columns(1).OptionsColumn.AllowEdit = False
+            Me.GridView1.Columns(2).OptionsColumn.AllowEdit = False
+            Me.GridView1.Columns(3).OptionsColumn.AllowEdit = False
+            Me.GridView1.Columns(4).OptionsColumn.AllowEdit = False
 
             Return ""
         Catch ex As Exception

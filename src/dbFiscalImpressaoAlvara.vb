@@ -62,7 +62,7 @@ Public Class dbFiscalImpressaoAlvara
             dr.Fill(da)
 
 
-            con.Close()
+            conn.Close()
             consultaGridControl.DataSource = da
             ConsultaGridControl.DataMember = da.Tables(0).ToString
             consultaGridView.OptionsFind.ClearFindOnClose = True
