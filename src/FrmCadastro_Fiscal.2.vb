@@ -122,7 +122,7 @@ Partial Public Class FrmCadastro_Fiscal
     ''' locked or unlocked to match TxtCadastro.ReadOnly so the edit state agrees with the loaded
     ''' record. Finally the search panel is hidden.
     ''' </summary>
-    Private Sub DtGrid_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DtGrid_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GridConsulta.DoubleClick
 
 
         Carregar()
@@ -834,6 +834,99 @@ Partial Public Class FrmCadastro_Fiscal
     Private Sub TxtAtividades_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtAtividades.TextChanged
         If TxtAtividades.Text = "" Then
             CmbAtividades.SelectedValue = -1
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds the chosen CNAE code to the record's list, once; the list is saved with the record.
+    ''' </summary>
+    Private Sub btnCNAEAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCNAEAdd.Click
+        If txtCNAE.Text = "" Or cmbCNAE.Text = "" Then
+            MsgBox("Favor Selecionar um CNAE para inclusão!")
+            Exit Sub
+        End If
+        If objCadastro_Fiscal.ContarItemGrid(GridCNAE, txtCNAE.Text) > 0 Then
+            MsgBox("CNAE já incluído!")
+            Exit Sub
+        End If
+        objCadastro_Fiscal.AdicionaCNAE(txtCNAE.Text, cmbCNAE.Text)
+        txtCNAE.Text = ""
+    End Sub
+
+    ''' <summary>
+    ''' The first column's image removes the CNAE from the list.
+    ''' </summary>
+    Private Sub GridCNAE_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GridCNAE.CellClick
+        If e.ColumnIndex = 0 And e.RowIndex >= 0 Then
+            GridCNAE.Rows.RemoveAt(e.RowIndex)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Searches the taxpayer; a taxpayer added in the search is put in the list before it is chosen.
+    ''' </summary>
+    Private Sub btnImprimir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
+        Dim f As New FrmPesquisaContribuinte
+        f.ShowDialog()
+        If f.codContrib = Nothing Or f.codContrib = "" Then
+            TxtContribuinte.Focus()
+        Else
+            If f.WNOVO = "S" Then objCadastro_Fiscal.AlimentaContribuinte()
+            TxtContribuinte.Text = f.codContrib
+            CmbContribuinte.SelectedValue = f.codContrib
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Searches the street; a street added in the search is put in the list before it is chosen.
+    ''' </summary>
+    Private Sub btConsLogr_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btConsLogr.Click
+        Dim f As New FrmPesquisaLogradouro
+        f.ShowDialog()
+        If f.codContrib = Nothing Or f.codContrib = "" Then
+            CmbLogradouro.Focus()
+        Else
+            If f.WNOVO = "S" Then objCadastro_Fiscal.AlimentaLogradouro()
+            TxtLogradouro.Text = f.codContrib
+            CmbLogradouro.SelectedValue = f.codContrib
+            TxtNumero.Focus()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The activity (or, in local mode, the service group) chosen lists its items for the ISS tab.
+    ''' </summary>
+    Private Sub CmbAtividades_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbAtividades.SelectedIndexChanged
+        Try
+            TxtAtividades.Text = CmbAtividades.SelectedValue
+            If TxtAtividades.Text = "" Then Exit Sub
+            If GlVersaoNotaEletronica = "local" Then
+                objCadastro_Fiscal.AlimentaItensGrupo(TxtAtividades.Text)
+            Else
+                objCadastro_Fiscal.AlimentaDetalhes(TxtAtividades.Text)
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The search's two filters redo an open search at once.
+    ''' </summary>
+    Private Sub ChAtivas_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChAtivas.CheckedChanged, ChViaRapida.CheckedChanged
+        If PainelConsulta.Visible Then
+            objCadastro_Fiscal.AlimentaGrid(GridConsulta, GridView1, ChAtivas.Checked, ChViaRapida.Checked)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens the web password of the business's CPF/CNPJ (Geração de Senha para Internet) for a
+    ''' saved record.
+    ''' </summary>
+    Private Sub BtAcessoInternet_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAcessoInternet.Click
+        If TxtCadastro.Text <> "" And TxtCpfCnpj.Text <> "" And BtNovo.Enabled = True Then
+            FrmNotaEletronica_Senha_Prestador.Show()
+            FrmNotaEletronica_Senha_Prestador.TxtCpfCnpj.Text = TxtCpfCnpj.Text
+            FrmNotaEletronica_Senha_Prestador.TxtSenha.Focus()
         End If
     End Sub
 

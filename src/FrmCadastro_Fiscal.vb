@@ -64,7 +64,7 @@ Partial Public Class FrmCadastro_Fiscal
     ''' and system value "3". For taxpayer 15 named LOJA, the name box gets "15-LOJA". This only
     ''' happens while BtNovo is enabled and a taxpayer code has been entered.
     ''' </summary>
-    Private Sub FrmCadastro_Fiscal_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub FrmCadastro_Fiscal_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
 
         If e.KeyCode = Keys.F1 Then
             If BtNovo.Enabled = True And TxtContribuinte.Text <> "" Then
@@ -78,14 +78,14 @@ Partial Public Class FrmCadastro_Fiscal
 
     End Sub
 
-    Private Sub FrmCadastro_Fiscal_Layout(sender As Object, e As LayoutEventArgs)
+    Private Sub FrmCadastro_Fiscal_Layout(sender As Object, e As LayoutEventArgs) Handles Me.Layout
     End Sub
 
     ''' <summary>
     ''' The lookup lists are filled first so that the later limpar or Carregar calls have data to
     ''' select against.
     ''' </summary>
-    Private Sub FrmCadastro_Fiscal_Load(sender As Object, e As EventArgs)
+    Private Sub FrmCadastro_Fiscal_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         objCadastro_Fiscal.AtualizaCNAE()
 
