@@ -666,11 +666,14 @@ CREATE TABLE dbo.tb_backup_caminho (
 GO
 
 CREATE TABLE dbo.tb_basetab_fiscal (
-    baseiss numeric(15,2) NULL,
-    BaseTll numeric(15,2) NULL,
-    cod_tributo_iss numeric(15,2) NULL,
+    baseiss numeric(15,4) NULL,
+    basepublicidade numeric(15,4) NULL,
+    BaseTll numeric(15,4) NULL,
+    cod_tributo_iss int NULL,
+    cod_tributo_tll int NULL,
     exercicio int NULL,
-    valor_fixo_tributo_iss numeric(15,2) NULL
+    valor_fixo_tributo_iss numeric(15,4) NULL,
+    valor_fixo_tributo_tll numeric(15,4) NULL
 )
 GO
 
@@ -2039,7 +2042,23 @@ GO
 
 CREATE TABLE dbo.tb_escritorio_fiscal (
     codigo int NULL,
-    nome varchar(255) NULL
+    nome varchar(255) NULL,
+    cpf varchar(14) NULL,
+    rg varchar(14) NULL,
+    cnpj varchar(14) NULL,
+    logradouro varchar(200) NULL,
+    numero varchar(10) NULL,
+    bairro varchar(200) NULL,
+    complemento varchar(200) NULL,
+    cidade int NULL,
+    uf int NULL,
+    cep varchar(9) NULL,
+    tel_residencial varchar(14) NULL,
+    tel_comercial varchar(14) NULL,
+    celular varchar(14) NULL,
+    nacionalidade varchar(50) NULL,
+    email varchar(200) NULL,
+    senha varchar(100) NULL
 )
 GO
 
