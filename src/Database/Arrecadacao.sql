@@ -3747,6 +3747,7 @@ CREATE TABLE dbo.tb_requerimento (
 GO
 
 CREATE TABLE dbo.tb_resumo_exportacao (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     id_movimento int NULL,
     data_credito date NULL,
     usuario int NULL,
