@@ -6,21 +6,16 @@ Imports System.Threading
 Imports Arrecadacao
 Imports Stimulsoft.Report
 
-' The screens share the program's globals (CadSis.conn, the user, the exercise) and Windows Forms
-' runs them on one thread, so the test classes run one after another.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' The general and accounting reports (part REL): each screen's own print or generate button, the
 ''' report templates in src/Relatorios and the database, as the program joins them, with the
 ''' globals a login sets: the user, the exercise, and no access key (WkLiberado the earliest date).
+''' The program's connection comes from its settings (DatabaseFixture).
 ''' </summary>
+<Collection("Database")>
 Public Class RelTests
     Implements IDisposable
 
-    Private Shared ReadOnly Conexao As String = "Data Source=127.0.0.1" &
-        If(String.IsNullOrEmpty(Environment.GetEnvironmentVariable("SQLSERVER_PORT")), "", "," & Environment.GetEnvironmentVariable("SQLSERVER_PORT")) &
-        ";Initial Catalog=" & If(Environment.GetEnvironmentVariable("ARRECADACAO_TESTES"), "arrecadacao_testes") & ";User ID=sa;Password=sa"
     Private ReadOnly culturaAnterior As CultureInfo = Thread.CurrentThread.CurrentCulture
 
     ' Two systems, three taxpayers, three banks and the exercise 2041 with its accounts and taxes.
@@ -68,9 +63,6 @@ Public Class RelTests
 
     Public Sub New()
         Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
-        If CadSis.conn.State = ConnectionState.Open Then CadSis.conn.Close()
-        CadSis.conn.ConnectionString = Conexao
-        CadSis.rel_caminho = Conexao
         CadSis.wk_caminho_rel = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
         CadSis.WkCodUsuario = 7
         CadSis.WkUsuario = "ANA"
@@ -90,7 +82,7 @@ Public Class RelTests
     End Sub
 
     Private Shared Sub Exec(ParamArray sql As String())
-        Using cn As New SqlConnection(Conexao)
+        Using cn As New SqlConnection(CadSis.rel_caminho)
             cn.Open()
             For Each s In sql
                 Using cmd As New SqlCommand(s, cn)
@@ -102,7 +94,7 @@ Public Class RelTests
 
     Private Shared Function Tabela(sql As String) As DataTable
         Dim t As New DataTable
-        Using da As New SqlDataAdapter(sql, Conexao)
+        Using da As New SqlDataAdapter(sql, CadSis.rel_caminho)
             da.Fill(t)
         End Using
         Return t
@@ -429,7 +421,7 @@ Public Class RelTests
         Dim report As New StiReport
         report.Load(Path.Combine(CadSis.wk_caminho_rel, arquivo))
         report.Dictionary.Databases.Clear()
-        report.Dictionary.Databases.Add(New Stimulsoft.Report.Dictionary.StiSqlDatabase("fonte_dados", "fonte_dados", Conexao, False))
+        report.Dictionary.Databases.Add(New Stimulsoft.Report.Dictionary.StiSqlDatabase("fonte_dados", "fonte_dados", CadSis.rel_caminho, False))
         For Each nome In componentes.Split({","c}, StringSplitOptions.RemoveEmptyEntries)
             Assert.NotNull(report.GetComponentByName(nome))
         Next
