@@ -44,6 +44,12 @@ Public Class RelTests
             "(91, 7002, 2041, 0, 1, 0, 0, 2, '2041-03-10', '2041-03-09', 40.00, 40.00, 0, 0, 0, 0, 0, 0)"}
 
     Private Shared ReadOnly Limpeza As String() = {
+        "DELETE FROM tmp_conferencia_rubricas WHERE exercicio = 2041",
+        "DELETE FROM tb_tse_prestador WHERE exercicio = 2041",
+        "DELETE FROM tb_tse_permissionarios WHERE id_header IN (SELECT id FROM tb_tse_header WHERE cnpj = '12345678000190')",
+        "DELETE FROM tb_tse_header WHERE cnpj = '12345678000190'",
+        "DELETE FROM tb_cadastro_fiscal WHERE cadastro = 990001",
+        "DELETE FROM tb_empresa WHERE exercicio_corrente = 2041",
         "DELETE FROM tb_resumo_exportacao_det WHERE id_resumo_exportacao IN (SELECT id FROM tb_resumo_exportacao WHERE data_credito BETWEEN '2041-01-01' AND '2041-12-31')",
         "DELETE FROM tb_resumo_exportacao WHERE data_credito BETWEEN '2041-01-01' AND '2041-12-31'",
         "DELETE FROM tb_movimento WHERE data_abertura BETWEEN '2041-01-01' AND '2041-12-31'",
@@ -102,7 +108,8 @@ Public Class RelTests
 
     ''' <summary>
     ''' Runs a job of a screen as a user would: every message box is read and closed (a question is
-    ''' answered Yes) and an InputBox gets the given answer. Returns the messages shown.
+    ''' answered Yes), an InputBox gets the given answer and a file dialog the given file. Returns
+    ''' the messages shown.
     ''' </summary>
     Private Shared Function Executar(job As Action, Optional resposta As String = "") As List(Of String)
         Dim mensagens As New List(Of String)
@@ -117,6 +124,10 @@ Public Class RelTests
                     ElseIf f.GetType Is GetType(Form) AndAlso f.AcceptButton IsNot Nothing Then
                         f.Controls.OfType(Of TextBox).First().Text = resposta
                         f.AcceptButton.PerformClick()
+                    ElseIf f.GetType.Name = "DialogForm" AndAlso f.Visible Then
+                        Dim nome = Todos(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                        nome.Text = resposta
+                        CType(f.AcceptButton, Button).PerformClick()
                     End If
                 Next
             End Sub
@@ -128,6 +139,10 @@ Public Class RelTests
             relogio.Stop()
         End Try
         Return mensagens
+    End Function
+
+    Private Shared Function Todos(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Todos(x)))
     End Function
 
     ' The control of a screen by its name, for the checks that several screens share.
@@ -379,6 +394,78 @@ Public Class RelTests
         Assert.Equal({"Operação Cancelada, movimento já exportado!"}, Executar(Sub() f.Button1.PerformClick()))
         Assert.Equal({"Operação Concluída com Sucesso!"}, Executar(Sub() f.Button2.PerformClick()))
         Assert.False(IsDBNull(Tabela("SELECT data_estorno FROM tb_resumo_exportacao WHERE data_credito = '2041-03-11'").Rows(0)(0)))
+    End Sub
+
+    ' --- revenue headings of the exercise's taxes ---
+
+    ' Each local account a tax books to appears once, with its heading; a tax whose account is
+    ' missing from the local plan is named in a message.
+    <Fact>
+    Public Sub RevenueHeadingCheckListsEachAccountOfTheTaxesOnce()
+        Exec("INSERT INTO tb_tributos (exercicio, sistema, tributo, descricao, plano) VALUES (2041, 93, 3, 'SEM FICHA', 999999)")
+        Dim f As New FrmConferencia_Rubrica_da_Receita
+        f.Show()
+        Assert.Equal({"Exercício obrigatório!"}, Executar(Sub() f.btnPesquisar.PerformClick()))
+        f.TxtExercicio.Text = "2041"
+        Assert.Equal({"Erro de classificação de receita no Sistema: 93 Tributo: 3"}, Executar(Sub() f.btnPesquisar.PerformClick()))
+
+        Dim linhas = f.dtGrid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).
+            Select(Function(r) r.Cells(1).Value.ToString() & " " & r.Cells(3).Value.ToString() & " " & r.Cells(4).Value.ToString()).ToList()
+        Assert.Equal({"501 1.1.1.2.01 FICHA 1.1.1.2.01", "502 1.1.1.2.02 FICHA 1.1.1.2.02"}, linhas.OrderBy(Function(l) l))
+    End Sub
+
+    ' --- electoral court (TSE) ---
+
+    ' The candidates' file goes into the exercise's list; importing again replaces the list when the
+    ' user says so.
+    <Fact>
+    Public Sub CandidatesFileImportsIntoTheExerciseAndReplacesIt()
+        Dim arquivo = Path.GetTempFileName()
+        Dim linha = Function(cnpj As String, nome As String) "2" & "01" & cnpj & nome.PadRight(150) & "2011" & "9492800" & Space(10) & "010820261030"
+        File.WriteAllLines(arquivo, {"1HEADER", linha("11222333000181", "PARTIDO TESTE"), linha("52998224725000", "CANDIDATO TESTE")})
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmExportaTSE
+        f.Show()
+        f.TxtArquivo.Text = ""
+        Assert.Equal({"Favor Selecionar um Arquivo para Importação!"}, Executar(Sub() f.BtDeletar.PerformClick()))
+        f.TxtArquivo.Text = arquivo
+        Assert.Equal({"Arquivo importado com sucesso!"}, Executar(Sub() f.BtDeletar.PerformClick()))
+        Assert.Equal({"Consta registros incluidos no exercício de 2041, deseja substituir?", "Arquivo importado com sucesso!"}, Executar(Sub() f.BtDeletar.PerformClick()))
+
+        Dim prestadores = Tabela("SELECT cnpj, nome, natureza, cnae, data_insercao FROM tb_tse_prestador WHERE exercicio = 2041 ORDER BY cnpj")
+        Assert.Equal(2, prestadores.Rows.Count)
+        Assert.Equal("11222333000181", prestadores.Rows(0)("cnpj"))
+        Assert.Equal("PARTIDO TESTE", prestadores.Rows(0)("nome").ToString().Trim())
+        Assert.Equal(New Date(2026, 8, 1, 10, 30, 0), CDate(prestadores.Rows(0)("data_insercao")))
+        File.Delete(arquivo)
+    End Sub
+
+    ' Permit holders opened in the batch's period go to a fixed-width file: header (entity, batch),
+    ' one 232-character line each, and a trailer with the count and the details' CRC-32. The details
+    ' are first written to C:\checksumm.txt, which Mono opens as C:/checksumm.txt under the current
+    ' directory: a folder C: stands in for the drive.
+    <Fact>
+    Public Sub PermitHoldersOfTheBatchPeriodExportToTheCourtFile()
+        Dim unidade = Not Directory.Exists("C:")
+        If unidade Then Directory.CreateDirectory("C:")
+        Exec("INSERT INTO tb_empresa (codigo, nome, cnpj, uf, exercicio_corrente) VALUES (1, 'PREFEITURA TESTE', '12345678000190', 35, 2041)",
+             "INSERT INTO tb_cadastro_fiscal (cadastro, razaosocial, pessoa, data_abertura, cpfcnpj, permissionario, atividade_principal) VALUES (990001, 'JOAO PERMISSIONARIO', 'F - Física', '2026-08-01', '52998224725', 'S', 'AMBULANTE')")
+        Dim arquivo = Path.Combine(Path.GetTempPath(), "ArquivoTSE_teste.txt")
+        File.Delete(arquivo)
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmExportaTSE
+        f.Show()
+        f.RaPermissionarios.Checked = True
+        Assert.Equal({"Arquivo Gerado com sucesso!"}, Executar(Sub() f.BtConsulta.PerformClick(), arquivo))
+
+        Dim linhas = File.ReadAllLines(arquivo)
+        Assert.Equal(3, linhas.Length)
+        Assert.All(linhas, Sub(l) Assert.Equal(232, l.Length))
+        Assert.StartsWith("1SP12345678000190" & Date.Today.ToString("ddMMyyyy") & "0000000000" & Date.Today.ToString("yyyyMM"), linhas(0))
+        Assert.Equal("ATSEPER", linhas(0).Substring(58, 7))
+        Assert.StartsWith("2F00052998224725JOAO PERMISSIONARIO", linhas(1))
+        Assert.Equal("0108202631122041AMBULANTE", linhas(1).Substring(116, 25))
+        Assert.Matches("^9000000001[0-9A-F]{1,8} +$", linhas(2))
+        File.Delete(arquivo)
+        If unidade Then Directory.Delete("C:", True)
     End Sub
 
     ' --- reports behind the access key ---
