@@ -20,15 +20,10 @@ Partial Public Class FrmEmissaoBoleto
     Friend WithEvents TxtTipoArrecadacao As System.Windows.Forms.TextBox
 
     ''' <summary>
-    ''' Load calls this first, so it must hold an object before the form loads.
-    ''' </summary>
-    Protected objEmissao_Boleto As dbEmissao_Boleto
-
-    ''' <summary>
     ''' Only the listed fields are cleared; TxtOrdem, TxtPDF, the logradouro range,
     ''' TxtDataDocumento, TxtCodIsento, TxtModoAlteracao and TxtParcelaUnica keep their text.
     ''' </summary>
-    Private Sub FrmEmissaoBoleto_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub FrmEmissaoBoleto_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         TxtAno.Text = ""
         TxtCdDivida.Text = ""
         TxtCdSubDivida.Text = ""
@@ -49,7 +44,7 @@ Partial Public Class FrmEmissaoBoleto
         TxtTipoArrecadacao.Text = ""
     End Sub
 
-    Private Sub FrmEmissaoBoleto_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmEmissaoBoleto_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The combo must be filled before SelectedValue is set below, because a value can only be
         ' selected if it matches an item that is already loaded.

@@ -241,7 +241,7 @@ Public Class dbBarra033_Santander
     Private Function calcula_DV_CodBarras(ByVal SEQUENCIA As String) As Integer
         '*****  Definição das variáveis auxiliares *********************************
 
-        Dim i, PESO, RESULTADO_P, RESUTADO_N, SOMA As Integer
+        Dim i, PESO, RESULTADO_P, RESULTADO_N, SOMA As Integer
         Dim n As String
         Dim atu_peso As Integer
         Dim Resto10 As Integer

@@ -12,7 +12,7 @@ Partial Public Class dbEmissao_Boleto
     Protected objPixBB As New dbPixBB
     Protected objImpressaoArq As New dbImpressaoArq
     Protected objPixControle As New dbPixControle
-    Protected objConsultaParcelamento As New dbConsultaParcelamento
+    Protected objGerarExecucaoDivida As New dbGerarExecucaoDivida
 
     ''' <summary>
     ''' Stores a remittance sequence number against a slip (tipo "nossonumero") or a DAM record

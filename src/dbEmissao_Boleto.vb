@@ -398,7 +398,7 @@ Partial Public Class dbEmissao_Boleto
                             If contribuinte = "" Then
                                 contribuinte = CStr(Row1("contribuinte"))
                             End If
-                            Dim wkCpfCnpj = objConsultaParcelamento.BuscaCPFCNPJContribuinte(contribuinte)
+                            Dim wkCpfCnpj = objGerarExecucaoDivida.BuscaCPFCNPJContribuinte(contribuinte)
                             If wkCpfCnpj <> "" Then
                                 ' A 14-character document is sent as type 2 and any other
                                 ' non-empty one as type 1. No document is sent as 0.
@@ -412,7 +412,7 @@ Partial Public Class dbEmissao_Boleto
                             End If
                             ' Accents and non-ASCII characters are removed and the name is
                             ' uppercased before it goes to the bank.
-                            Dim NomePagador = objUtils.RemoveUnicode(objUtils.RemoveAcentos(objConsultaParcelamento.BuscaNomeContribuinte(contribuinte))).ToUpper.ToString
+                            Dim NomePagador = objUtils.RemoveUnicode(objUtils.RemoveAcentos(objGerarExecucaoDivida.BuscaNomeContribuinte(contribuinte))).ToUpper.ToString
                             objCobrancaBB.pagador = New dbPagador
                             objCobrancaBB.pagador.tipoInscricao = indicadorTipoPessoa
                             objCobrancaBB.pagador.numeroInscricao = wkCpfCnpj

@@ -438,7 +438,7 @@ Partial Public Class dbSimulacaoAtu
             ' @hora.
             Insert.Parameters.Add("@data", SqlDbType.Date).Value = Now
             ' The time is stored as long-time text, limited to 10 characters.
-            Insert.Parameters.Add("@hora", SqlDbType.VarChar, 10).Value = FormatDateTime(Now, DateFormat.LongTime)
+            Insert.Parameters.Add("@hora", SqlDbType.VarChar, 10).Value = FormatDateTime(Now, Microsoft.VisualBasic.DateFormat.LongTime)
             Insert.Parameters.Add("@data_parcelamento", SqlDbType.Date).Value = data_parcelamento
             Insert.Parameters.Add("@vencimento", SqlDbType.Date).Value = vencimento
             Insert.Parameters.Add("@qtd_parcela", SqlDbType.Int).Value = qtd_parcela
