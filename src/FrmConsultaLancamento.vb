@@ -112,9 +112,9 @@ Public Class FrmConsultaLancamento
 
         tabela.Columns.Add("Tributo")
         tabela.Columns.Add("Valor_lançado")
-        tabela.Columns.Add("valor_pago_original")
-        tabela.Columns.Add("valor_pago")
         tabela.Columns.Add("valor_receber")
+        tabela.Columns.Add("valor_pago")
+        tabela.Columns.Add("valor_pago_original")
 
         tabela.Rows.Clear()
 
