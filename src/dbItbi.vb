@@ -33,7 +33,7 @@ Public Class dbItbi
             ' Only contributors without dt_exclusao are listed, ordered by name. Errors are
             ' swallowed and leave the combo unbound.
             SQL = "select codigo,nome from tb_contribuinte where dt_exclusao is null order by nome"
-            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, RenvaTec.conn)
+            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, CadSis.conn)
 
             DS = New Data.DataSet
             comando.Fill(DS)
@@ -117,7 +117,7 @@ Public Class dbItbi
             Dim SQL As String
             ' Same list as AlimentaContribuinte, bound to the search combo.
             SQL = "select codigo,nome from tb_contribuinte where dt_exclusao is null order by nome"
-            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, RenvaTec.conn)
+            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, CadSis.conn)
 
             DS = New Data.DataSet
             comando.Fill(DS)
@@ -140,7 +140,7 @@ Public Class dbItbi
         Try
             LimparCadastro()
             Dim dt As New DataSet
-            Dim da As New SqlDataAdapter("Select * from tb_cadastro_iptu where exercicio = " & RenvaTec.WkExercicio & " and cadastro = " & cadastro & "", conn)
+            Dim da As New SqlDataAdapter("Select * from tb_cadastro_iptu where exercicio = " & CadSis.WkExercicio & " and cadastro = " & cadastro & "", conn)
             da.Fill(dt)
             ' Rows(0) throws when the cadastro has no row for the current WkExercicio. The catch
             ' then clears the property fields, so a missed lookup shows an empty form.
@@ -284,7 +284,7 @@ Public Class dbItbi
             ' CAST to varchar with no length keeps at most 30 characters in SQL Server, so longer
             ' descriptions appear cut in the combo text "codigo - descricao".
             SQL = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12 FROM tb_natureza_itbi order by codigo"
-            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, RenvaTec.conn)
+            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, CadSis.conn)
             DS = New Data.DataSet
             comando.Fill(DS)
             Dim Tabela As DataTable
@@ -393,7 +393,7 @@ Public Class dbItbi
             Dim SQL As String
             ' Same list as AlimentaContribuinte, bound to the buyer combo.
             SQL = "select codigo,nome from tb_contribuinte where dt_exclusao is null order by nome"
-            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, RenvaTec.conn)
+            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, CadSis.conn)
 
             DS = New Data.DataSet
             comando.Fill(DS)
@@ -419,7 +419,7 @@ Public Class dbItbi
             Dim SQL As String
             ' Same list as AlimentaContribuinte, bound to the broker combo.
             SQL = "select codigo,nome from tb_contribuinte where dt_exclusao is null order by nome"
-            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, RenvaTec.conn)
+            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, CadSis.conn)
 
             DS = New Data.DataSet
             comando.Fill(DS)
@@ -444,7 +444,7 @@ Public Class dbItbi
             Dim DS As System.Data.DataSet
             Dim SQL As String
             SQL = "select codigo,descricao from tb_cartorio order by descricao"
-            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, RenvaTec.conn)
+            Dim comando = New Data.SqlClient.SqlDataAdapter(SQL, CadSis.conn)
 
             DS = New Data.DataSet
             comando.Fill(DS)

@@ -4206,6 +4206,12 @@ CREATE TABLE dbo.tb_usuario_grupo (
 )
 GO
 
+CREATE TABLE dbo.tb_valorbase_estrada (
+    exercicio int NOT NULL PRIMARY KEY,
+    valor_base numeric(15,4) NULL
+)
+GO
+
 CREATE TABLE dbo.tb_vencimento (
     exercicio int NULL,
     cod_sistema int NULL,
