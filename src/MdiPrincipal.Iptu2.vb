@@ -11,6 +11,11 @@ Partial Class MdiPrincipal
         f.BringToFront()
     End Sub
 
+    ''' <summary>The rural property register (FrmMenu's road picture and TCEM > Cadastro Propriedade).</summary>
+    Public Sub Cadastro_Estrada()
+        AbrirIptu2(FrmCadastro_Estrada)
+    End Sub
+
     Public Sub EstatisticaIptu()
         AbrirIptu2(FrmEstatistica)
     End Sub
@@ -101,6 +106,10 @@ Partial Class MdiPrincipal
 
     Private Sub CadastroDeCartórioDeRegistroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroDeCartórioDeRegistroToolStripMenuItem.Click
         AbrirIptu2(FrmCartorio)
+    End Sub
+
+    Private Sub CadastroPropriedadeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroPropriedadeToolStripMenuItem.Click
+        Cadastro_Estrada()
     End Sub
 
     Private Sub BaseDeCobrançaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles BaseDeCobrançaToolStripMenuItem1.Click
