@@ -1,13 +1,9 @@
 ''' <summary>
-''' Menu routines of the taxpayer and street registers (part CAD), apart from MdiPrincipal.Cad.vb
-''' because their screens wait on other parts' forms (FrmCertidaoNegativa, the register screens
-''' FrmCadastros opens) and on the grid stand-in's OptionsBehavior.Editable/ReadOnly.
+''' Menu routines of the street register and its address maintenance (part CAD), apart from
+''' MdiPrincipal.Cad.vb until the grid stand-in has OptionsBehavior.Editable/ReadOnly, which the
+''' street screen sets.
 ''' </summary>
 Partial Class MdiPrincipal
-
-    Public Sub contribuinte()
-        AbrirCad(FrmContribuinte)
-    End Sub
 
     Public Sub AtualizacaoEnderecos()
         AbrirCad(FrmAtualizaEnderecos)
@@ -15,10 +11,6 @@ Partial Class MdiPrincipal
 
     Public Sub ManutencaoLogradouro()
         AbrirCad(FrmAlteracaoRuas)
-    End Sub
-
-    Private Sub ContribuintesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ContribuintesToolStripMenuItem.Click
-        contribuinte()
     End Sub
 
     Private Sub LogradourosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LogradourosToolStripMenuItem.Click

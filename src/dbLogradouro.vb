@@ -288,6 +288,18 @@ Public Class dbLogradouro
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The older callers (web registration approval, ViaRápida) save a street with one
+    ''' neighbourhood and its CEP given as text; a blank neighbourhood leaves the street with none.
+    ''' </summary>
+    Public Sub Gravar(codigo As Integer, tipo As String, nome As String, bairro As String, cep As String)
+        Dim dtBairros As New DataTable
+        dtBairros.Columns.Add("bairro")
+        dtBairros.Columns.Add("cep")
+        dtBairros.Rows.Add(bairro, cep)
+        Gravar(codigo, tipo, nome, dtBairros)
+    End Sub
+
     ' -------------------------------------------------------------------------
     ' EXCLUIR
     ' -------------------------------------------------------------------------
