@@ -43,6 +43,10 @@ Partial Class MdiPrincipal
         AbrirIptu(FrmIptuOSConsulta)
     End Sub
 
+    Public Sub EncerramentoIptuOS()
+        AbrirIptu(FrmIptuOSEncerramento)
+    End Sub
+
     Public Sub SinterConfiguracao()
         AbrirIptu(FrmSinterApiConfig)
     End Sub
