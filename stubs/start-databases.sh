@@ -1,7 +1,7 @@
 #!/bin/bash
 # Brings up the program's databases on this machine; safe to run again.
 #  - PostgreSQL (Debian's cluster) behind the SQL Server stand-in (stubs/SqlServer), with a role for it;
-#  - the SQL Server catalogs as PostgreSQL databases: arrecadacao (the program's; created once) and
+#  - the SQL Server catalogs as PostgreSQL databases: arrecadacao (the program's, its data kept) and
 #    BWarrecadacao_pdf (the PDF store) with the schema src/Database/Arrecadacao*.sql, and
 #    arrecadacao_testes (the tests'; created anew on every run; $ARRECADACAO_TESTES names another);
 #  - MariaDB with the web portal's database arrecadacao_web (src/Database/ArrecadacaoWeb.sql);
@@ -40,18 +40,22 @@ script() { # catalog, schema file
   local f=$2; [ -f "$f" ] || f=/dev/null
   dotnet "$standin" --script "$1" "$f"
 }
-newdb() { as_pg dropdb --if-exists --force "$1"; as_pg createdb -O arrecadacao "$1"; }
-if [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = 'arrecadacao'")" != 1 ]; then
-  newdb arrecadacao && script arrecadacao src/Database/Arrecadacao.sql
-fi
-if [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = 'bwarrecadacao_pdf'")" != 1 ]; then
-  newdb bwarrecadacao_pdf && script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql
-fi
+# UTF-8, ordered as Portuguese text is (accents beside their letters), as SQL Server's Latin1 collation does.
+createdb_() { as_pg createdb -O arrecadacao -E UTF8 -T template0 --locale=C.UTF-8 --locale-provider=icu --icu-locale=pt-BR "$1"; }
+newdb() { as_pg dropdb --if-exists --force "$1" 2>/dev/null; createdb_ "$1"; }
+for db in arrecadacao bwarrecadacao_pdf; do
+  [ "$(psql_q "SELECT 1 FROM pg_database WHERE datname = '$db'")" = 1 ] || createdb_ $db
+done
+script arrecadacao src/Database/Arrecadacao.sql    # adds the tables the catalog lacks, keeps its data
+script bwarrecadacao_pdf src/Database/ArrecadacaoPdf.sql
 testes=${ARRECADACAO_TESTES:-arrecadacao_testes}
 newdb "$testes" && script "$testes" src/Database/Arrecadacao.sql
 
 pidfile=stubs/SqlServer/bin/stand-in.pid
-if [ -f $pidfile ] && kill -0 "$(cat $pidfile)" 2>/dev/null; then kill "$(cat $pidfile)"; sleep 1; fi
+if [ -f $pidfile ] && kill -0 "$(cat $pidfile)" 2>/dev/null; then
+  kill "$(cat $pidfile)"
+  for i in $(seq 50); do kill -0 "$(cat $pidfile)" 2>/dev/null || break; sleep 0.1; done
+fi
 nohup dotnet "$standin" "$port" > stubs/SqlServer/bin/stand-in.log 2>&1 &
 echo $! > $pidfile
 for i in $(seq 60); do (echo > /dev/tcp/127.0.0.1/$port) 2>/dev/null && exit 0; sleep 0.5; done

@@ -112,7 +112,7 @@ Public Class Session
     ''' <summary>Opens the PostgreSQL database of a catalog and, once per run, gives it the compat script.</summary>
     Public Sub Open(catalog As String)
         db = catalog.ToLowerInvariant
-        pg = New NpgsqlConnection(PgServer & ";Database=" & db & ";Pooling=false;Command Timeout=0;Options=-c search_path=dbo,compat,pg_catalog,public -c DateStyle=ISO,DMY")
+        pg = New NpgsqlConnection(PgServer & ";Database=" & db & ";Pooling=false;Command Timeout=0;Include Error Detail=true;Options=-c search_path=dbo,compat,pg_catalog,public -c DateStyle=ISO,DMY")
         pg.Open()
         If Not Written.ContainsKey(db) Then
             SyncLock Written
@@ -250,7 +250,7 @@ Public Class Session
     ' Batches and statements
     '-------------------------------------------------------------------------------------------------
     ''' <summary>Runs the statements of a batch; False after the first error (which it has sent).</summary>
-    Public Function RunBatch(sql As String, params As List(Of TdsValue), inProc As Boolean) As Boolean
+    Public Function RunBatch(sql As String, params As List(Of TdsValue), inProc As Boolean, Optional skip As Func(Of List(Of Tok), Boolean) = Nothing) As Boolean
         Dim stmts As List(Of List(Of Tok))
         Try
             stmts = SplitStatements(Tokenize(sql))
@@ -262,6 +262,7 @@ Public Class Session
         Dim tok = If(inProc, TOK_DONEINPROC, TOK_DONE)
         For i = 0 To stmts.Count - 1
             Dim more = inProc OrElse i < stmts.Count - 1
+            If skip IsNot Nothing AndAlso skip(stmts(i)) Then Continue For
             Dim ok As Boolean
             Try
                 ok = RunStatement(stmts(i), params, tok, more)
@@ -362,7 +363,8 @@ Public Class Session
     ''' <summary>Runs one rewritten statement and sends its result set or row count.</summary>
     Private Function RunPg(st As PgStatement, params As List(Of TdsValue), tok As Byte, doneFlag As Integer) As Boolean
         If Trace Then Console.WriteLine("[" & db & "] " & st.Sql)
-        For attempt = 0 To 1
+        Dim textTyped = False, blanksDone = False
+        For attempt = 0 To 2
             Using cmd As New NpgsqlCommand(st.Sql, pg)
                 For Each name In st.Params
                     Dim v = If(params, New List(Of TdsValue)).FirstOrDefault(Function(p) String.Equals(p.Name, name, StringComparison.OrdinalIgnoreCase))
@@ -370,15 +372,15 @@ Public Class Session
                         Fail(137, "Must declare the scalar variable """ & name & """.", st.Sql)
                         Return False
                     End If
-                    cmd.Parameters.Add(ToPg(v, attempt > 0))
+                    cmd.Parameters.Add(ToPg(v, textTyped))
                 Next
                 If inTran Then Exec("SAVEPOINT stand_in")
                 Try
                     Dim count As Long = -1, rows = False
-                    Dim behavior = If(fmtOnly AndAlso st.Kind = "SELECT", CommandBehavior.SchemaOnly, CommandBehavior.Default)
+                    Dim behavior = If(fmtOnly AndAlso st.Kind = "SELECT", CommandBehavior.SchemaOnly Or CommandBehavior.KeyInfo, CommandBehavior.Default)
                     Using rd = cmd.ExecuteReader(behavior)
                         Do
-                            If rd.FieldCount > 0 Then count = SendRows(rd, st, behavior = CommandBehavior.SchemaOnly) : rows = True
+                            If rd.FieldCount > 0 Then count = SendRows(rd, st, fmtOnly AndAlso st.Kind = "SELECT") : rows = True
                         Loop While rd.NextResult()
                         If Not rows Then count = rd.RecordsAffected
                     End Using
@@ -394,13 +396,54 @@ Public Class Session
                 Catch ex As PostgresException
                     If inTran Then Exec("ROLLBACK TO SAVEPOINT stand_in") : Exec("RELEASE SAVEPOINT stand_in")
                     ' A text parameter whose type PostgreSQL cannot infer from where it stands goes again as text.
-                    If ex.SqlState = "42P18" AndAlso attempt = 0 Then Continue For
+                    If ex.SqlState = "42P18" AndAlso Not textTyped Then textTyped = True : Continue For
+                    ' SQL Server reads an empty string as 0 for a number and 1900-01-01 for a date.
+                    If (ex.SqlState = "22P02" OrElse ex.SqlState = "22007") AndAlso Not blanksDone AndAlso Not textTyped Then
+                        blanksDone = True
+                        Dim fixedParams = BlankParams(st, params)
+                        If fixedParams IsNot Nothing Then params = fixedParams : Continue For
+                    End If
                     Fail(ex, st.Sql)
                     Return False
                 End Try
             End Using
         Next
         Return False
+    End Function
+
+    ''' <summary>The parameters again with each empty string that goes into a number or a date as SQL Server converts it; Nothing if none.</summary>
+    Private Function BlankParams(st As PgStatement, params As List(Of TdsValue)) As List(Of TdsValue)
+        If Not params.Any(Function(p) p.Kind = "string" AndAlso TypeOf p.Value Is String AndAlso CStr(p.Value).Trim = "") Then Return Nothing
+        Dim types As String()
+        If inTran Then Exec("SAVEPOINT stand_in")
+        Try
+            Exec("PREPARE stand_in_probe AS " & st.Sql)
+            Using cmd As New NpgsqlCommand("SELECT parameter_types::text[] FROM pg_prepared_statements WHERE name = 'stand_in_probe'", pg)
+                types = CType(cmd.ExecuteScalar(), String())
+            End Using
+            Exec("DEALLOCATE stand_in_probe")
+        Catch ex As PostgresException
+            If inTran Then Exec("ROLLBACK TO SAVEPOINT stand_in")
+            Return Nothing
+        Finally
+            If inTran Then Exec("RELEASE SAVEPOINT stand_in")
+        End Try
+        Dim result As New List(Of TdsValue)(params)
+        Dim changed = False
+        For i = 0 To st.Params.Count - 1
+            Dim k = result.FindIndex(Function(p) String.Equals(p.Name, st.Params(i), StringComparison.OrdinalIgnoreCase))
+            Dim v = result(k)
+            If v.Kind <> "string" OrElse Not TypeOf v.Value Is String OrElse CStr(v.Value).Trim <> "" Then Continue For
+            Dim given As String
+            Select Case types(i)
+                Case "integer", "bigint", "smallint", "real", "double precision", "boolean" : given = "0"
+                Case "timestamp without time zone", "date" : given = "1900-01-01"
+                Case Else : Continue For
+            End Select
+            result(k) = New TdsValue With {.Name = v.Name, .Kind = v.Kind, .Value = given}
+            changed = True
+        Next
+        Return If(changed, result, Nothing)
     End Function
 
     ''' <summary>A client value as a PostgreSQL parameter. Strings go untyped, as SQL Server literals do.</summary>
@@ -611,24 +654,33 @@ Public Class Session
     End Sub
 
     '-------------------------------------------------------------------------------------------------
-    ' Script mode: runs a T-SQL file (GO between batches) on a catalog, as sqlcmd would.
+    ' Script mode: runs a T-SQL file (GO between batches) on a catalog, as sqlcmd would. It can run
+    ' again on a catalog that has data: the tables already there, and the rows the script puts into
+    ' them, are left as they are.
     '-------------------------------------------------------------------------------------------------
     Public Shared Function RunScript(catalog As String, path As String) As Integer
         Dim s As New Session(Nothing)
         s.Open(catalog)
+        Dim existing As New HashSet(Of String)
+        Using cmd As New NpgsqlCommand("SELECT tablename::text FROM pg_tables WHERE schemaname = 'dbo'", s.pg), rd = cmd.ExecuteReader
+            While rd.Read : existing.Add(rd.GetString(0)) : End While
+        End Using
+        Dim kept = Function(stmt As List(Of Tok)) As Boolean
+                       Dim at = -1
+                       If stmt.Count > 2 AndAlso stmt(0).IsWord("CREATE") AndAlso stmt(1).IsWord("TABLE") Then at = 2
+                       If stmt.Count > 2 AndAlso stmt(0).IsWord("INSERT") AndAlso stmt(1).IsWord("INTO") Then at = 2
+                       If at < 0 Then Return False
+                       While at + 2 < stmt.Count AndAlso stmt(at + 1).IsOp(".") : at += 2 : End While
+                       Return existing.Contains(stmt(at).Text.ToLowerInvariant)
+                   End Function
         Dim batch As New StringBuilder
         Dim failed = 0
         Dim lines = File.ReadAllLines(path).ToList
         lines.Add("GO")
         For Each line In lines
             If line.Trim.Equals("GO", StringComparison.OrdinalIgnoreCase) Then
-                If batch.ToString.Trim <> "" Then
-                    s.Errors.Clear()
-                    ' A table that is already there is kept, so the script can run again.
-                    If Not s.RunBatch(batch.ToString, Nothing, False) AndAlso
-                       Not s.Errors.All(Function(e) e.StartsWith("There is already an object")) Then failed += 1
-                    s.out = New TdsOut
-                End If
+                If batch.ToString.Trim <> "" AndAlso Not s.RunBatch(batch.ToString, Nothing, False, kept) Then failed += 1
+                s.out = New TdsOut
                 batch.Clear()
             Else
                 batch.AppendLine(line)
