@@ -11,14 +11,6 @@ Partial Class MdiPrincipal
         f.BringToFront()
     End Sub
 
-    ''' <summary>
-    ''' The property register of one fiscal year (FrmMenu asks the year before calling).
-    ''' </summary>
-    Public Sub Cadastro_Iptu(ByVal exercicio As String)
-        FrmCadastro_Iptu.TxtExercicio.Text = exercicio
-        AbrirIptu(FrmCadastro_Iptu)
-    End Sub
-
     Public Sub RequerimentoIPTU()
         AbrirIptu(FrmRequerimento)
     End Sub
@@ -27,24 +19,8 @@ Partial Class MdiPrincipal
         AbrirIptu(Frmiptu_secao)
     End Sub
 
-    Public Sub IptuDuplicarCadastro()
-        AbrirIptu(FrmIptuDuplicarCadastro)
-    End Sub
-
     Public Sub TransFerenciaContrib()
         AbrirIptu(FrmTransferencias_Contrib)
-    End Sub
-
-    Public Sub IptuOS()
-        AbrirIptu(FrmIptuOS)
-    End Sub
-
-    Public Sub ConsultaIptuOS()
-        AbrirIptu(FrmIptuOSConsulta)
-    End Sub
-
-    Public Sub EncerramentoIptuOS()
-        AbrirIptu(FrmIptuOSEncerramento)
     End Sub
 
     Public Sub SinterConfiguracao()
@@ -57,11 +33,6 @@ Partial Class MdiPrincipal
 
     Public Sub SinterValidaImoveis()
         AbrirIptu(FrmValidacaoImovel)
-    End Sub
-
-    Private Sub CadastroImobiliárioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroImobiliárioToolStripMenuItem.Click
-        Dim exercicio As String = InputBox("Digite o Exercício", "Cadastro Imobiliário", CadSis.WkExercicio)
-        If Len(exercicio) = 4 And IsNumeric(exercicio) Then Cadastro_Iptu(exercicio)
     End Sub
 
     Private Sub TipoDoImóvelToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TipoDoImóvelToolStripMenuItem.Click

@@ -1,0 +1,36 @@
+''' <summary>
+''' Menu routines of part IPTU-1 whose screens wait on forms of other parts (the property register
+''' and the service orders); MdiPrincipal.Iptu1.vb holds the rest and the shared AbrirIptu.
+''' </summary>
+Partial Class MdiPrincipal
+
+    ''' <summary>
+    ''' The property register of one fiscal year (FrmMenu asks the year before calling).
+    ''' </summary>
+    Public Sub Cadastro_Iptu(ByVal exercicio As String)
+        FrmCadastro_Iptu.TxtExercicio.Text = exercicio
+        AbrirIptu(FrmCadastro_Iptu)
+    End Sub
+
+    Public Sub IptuDuplicarCadastro()
+        AbrirIptu(FrmIptuDuplicarCadastro)
+    End Sub
+
+    Public Sub IptuOS()
+        AbrirIptu(FrmIptuOS)
+    End Sub
+
+    Public Sub ConsultaIptuOS()
+        AbrirIptu(FrmIptuOSConsulta)
+    End Sub
+
+    Public Sub EncerramentoIptuOS()
+        AbrirIptu(FrmIptuOSEncerramento)
+    End Sub
+
+    Private Sub CadastroImobiliárioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroImobiliárioToolStripMenuItem.Click
+        Dim exercicio As String = InputBox("Digite o Exercício", "Cadastro Imobiliário", CadSis.WkExercicio)
+        If Len(exercicio) = 4 And IsNumeric(exercicio) Then Cadastro_Iptu(exercicio)
+    End Sub
+
+End Class
