@@ -1,9 +1,6 @@
 Imports System.Data.SqlClient
 Imports Arrecadacao
 
-' Every data test goes through the one CadSis.conn the program shares, so test classes run one at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' Part IPTU-1: the property register and its tables through their data classes, as the screens
 ''' call them, against the SQL Server stand-in; SINTER through its stand-in.
