@@ -4,5 +4,5 @@ set -e
 cd "$(dirname "$0")/.."
 dotnet build tests/Arrecadacao.Tests.vbproj -nologo -v q
 if [ -x stubs/start-databases.sh ]; then stubs/start-databases.sh; fi
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=pt_BR.UTF-8
 xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe tests/bin/Debug/net48/Arrecadacao.Tests.dll "$@"
