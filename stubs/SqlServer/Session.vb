@@ -259,6 +259,23 @@ Public Class Session
             If Not inProc Then out.Done(TOK_DONE, DONE_ERROR, 0, 0)
             Return False
         End Try
+        ' DECLARE @v type [= value]: the batch's later statements read the value in the variable's place.
+        Dim vars As New Dictionary(Of String, List(Of Tok))(StringComparer.OrdinalIgnoreCase)
+        For Each s In stmts.ToList()
+            If s.Count > 1 AndAlso s(0).IsWord("DECLARE") AndAlso s(1).Kind = TK.Param Then
+                Dim eq = s.FindIndex(Function(x) x.IsOp("="))
+                vars(s(1).Text) = If(eq > 0, s.GetRange(eq + 1, s.Count - eq - 1), New List(Of Tok) From {New Tok(TK.Word, "NULL")})
+                stmts.Remove(s)
+            Else
+                For k = s.Count - 1 To 0 Step -1
+                    If s(k).Kind = TK.Param AndAlso vars.ContainsKey(s(k).Text) Then
+                        Dim value = vars(s(k).Text)
+                        s.RemoveAt(k)
+                        s.InsertRange(k, {New Tok(TK.Op, "(")}.Concat(value).Concat({New Tok(TK.Op, ")")}))
+                    End If
+                Next
+            End If
+        Next
         Dim tok = If(inProc, TOK_DONEINPROC, TOK_DONE)
         For i = 0 To stmts.Count - 1
             Dim more = inProc OrElse i < stmts.Count - 1
