@@ -1,0 +1,96 @@
+''' <summary>
+''' Part CAD, the street register and its address maintenance (see CadTests.vb for the helpers).
+''' </summary>
+Partial Public Class CadTests
+
+    Private Shared Sub Ruas()
+        DatabaseFixture.Scalar("delete from tb_logradouro_bairro where codigo_logradouro between 7001 and 7003; delete from tb_logradouro where codigo between 7001 and 7003; " &
+                               "delete from tb_logradouro_manutencao; delete from tb_cadlig_agua where cadastro in (7101, 7102); delete from tb_contribuinte where codigo = 7301")
+        DatabaseFixture.Scalar("insert into tb_logradouro (codigo, tipo, nome) values (7001, 'RUA', 'RUA DAS PALMEIRAS'), (7002, 'AVENIDA', 'AVENIDA BRASIL'); " &
+                               "insert into tb_contribuinte (codigo, nome) values (7301, 'JOSE DA SILVA'); " &
+                               "insert into tb_cadlig_agua (cadastro, contribuinte, cod_logradouro, numero, bairro) values (7101, 7301, 7001, '45', 'VELHO'), (7102, 7301, 7001, '47', 'VELHO')")
+    End Sub
+
+    ' Streets: a name is required, a repeated name is asked about, the neighbourhoods typed in the
+    ' grid are saved with the street, and a street in use by a register is not deleted.
+    <Fact>
+    Public Sub Logradouros()
+        Ruas()
+        Dim f = Forms.FrmLogradouro
+        f.Show()
+        f.BtNovo.PerformClick()
+        Dim codigo = CInt(f.TxtCodigo.Text)
+        Assert.Equal({"Informe o nome!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TxtNome.Text = "AVENIDA BRASIL"
+        f.TxtBairro.Text = "CENTRO"
+        f.btnAdicionarBairro.PerformClick()
+        f.TxtBairro.Text = "centro"
+        Assert.Equal({"Este bairro já foi informado para o logradouro!"}, Caixas(Sub() f.btnAdicionarBairro.PerformClick()))
+        f.TxtBairro.Text = "VILA NOVA"
+        f.btnAdicionarBairro.PerformClick()
+        Dim textos = Caixas(Sub() f.BtSalvar.PerformClick(), DialogResult.Yes)
+        Assert.Equal({"Existe um Logradouro Cadastrado com essa Descrição, deseja continuar?", "Logradouro salvo com sucesso!"}, textos)
+        Assert.Equal(2, N("select count(*) from tb_logradouro_bairro where codigo_logradouro = " & codigo))
+        f.BtPesquisar.PerformClick()
+        f.TxtParam.Text = "7001"
+        f.Button1.PerformClick()
+        f.DtGrid.Rows(0).Selected = True
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.DtGrid, {EventArgs.Empty})
+        Assert.Equal("RUA DAS PALMEIRAS", f.TxtNome.Text)
+        Assert.Equal({"Confirma Exclusão do Registro Atual?", "Consta cadastro de Ligação vinculado nesse código de logradouro!"},
+                     Caixas(Sub() f.BtExcluir.PerformClick(), DialogResult.Yes))
+        Assert.Equal(1, N("select count(*) from tb_logradouro where codigo = 7001 and dt_exclusao is null"))
+        f.Close()
+    End Sub
+
+    ' The web approval and ViaRápida save a street with one neighbourhood given as text.
+    <Fact>
+    Public Sub LogradouroComUmBairro()
+        Ruas()
+        Dim db As New dbLogradouro
+        db.Gravar(7003, "RUA", "RUA NOVA", "JARDIM", "13000-100")
+        Assert.Equal("13000-100", DatabaseFixture.Scalar("select cep from tb_logradouro_bairro where codigo_logradouro = 7003 and bairro = 'JARDIM'"))
+        db.Gravar(7003, "RUA", "RUA NOVA", "", "")
+        Assert.Equal(0, N("select count(*) from tb_logradouro_bairro where codigo_logradouro = 7003"))
+        Assert.Equal("RUA NOVA", DatabaseFixture.Scalar("select nome from tb_logradouro where codigo = 7003"))
+    End Sub
+
+    ' Street maintenance: the registers of one street move to another, and the old street is
+    ' retired when asked.
+    <Fact>
+    Public Sub ManutencaoDeLogradouro()
+        Ruas()
+        Dim f = Forms.FrmAlteracaoRuas
+        f.Show()
+        Assert.Equal({"Favor todos os campos obrigatório!"}, Caixas(Sub() f.Button2.PerformClick()))
+        f.CmbLogradouro.SelectedValue = 7001
+        f.CmbLogradouro1.SelectedValue = 7002
+        f.CmbExcluir.Text = "1 - Sim"
+        Assert.Equal({"Operação Concluída!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Assert.Equal(2, N("select count(*) from tb_cadlig_agua where cadastro in (7101, 7102) and cod_logradouro = 7002"))
+        Assert.Equal(0, N("select count(*) from tb_logradouro where codigo = 7001 and dt_exclusao is null"))
+        f.Close()
+    End Sub
+
+    ' Address update: the chosen water connections of a street get the new neighbourhood.
+    <Fact>
+    Public Sub AtualizacaoDeEnderecos()
+        Ruas()
+        Dim f = Forms.FrmAtualizaEnderecos
+        f.Show()
+        f.RaAgua.Checked = True
+        f.TxtCod_Logradouro.Text = "7001"
+        f.Button1.PerformClick()
+        Assert.Equal(2, f.GridView1.RowCount)
+        Assert.Equal({"Favor selecionar algum item para atualização!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Dim dados = CType(f.GridContribuinte.DataSource, DataSet).Tables(0)
+        dados.Rows.Cast(Of DataRow).First(Function(r) r("cadastro").ToString = "7102")("selecao") = False
+        f.ChBairro.Checked = True
+        f.TxtBairro.Text = "JARDIM DAS FLORES"
+        Assert.Equal({"Operação Concluída!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Assert.Equal("JARDIM DAS FLORES", DatabaseFixture.Scalar("select bairro from tb_cadlig_agua where cadastro = 7101"))
+        Assert.Equal("VELHO", DatabaseFixture.Scalar("select bairro from tb_cadlig_agua where cadastro = 7102"))
+        f.Close()
+    End Sub
+
+End Class
