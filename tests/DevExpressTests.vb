@@ -20,25 +20,31 @@ Public Class DevExpressTests
     End Sub
 
     ''' <summary>Presses Button5 of a new frmRelReceitasDiversas for exercise 2031; while the search
-    ''' is open, focuses the grid row of the given owner and hands the grid to the gesture.</summary>
-    Private Shared Function Pesquisar(nome As String, gesto As Action(Of DataGridView), ByRef linhas As Integer) As frmRelReceitasDiversas
+    ''' is open, focuses the grid row of the given owner and hands the grid to the gesture. A search
+    ''' still open a second later is closed; fechou tells whether the gesture closed it.</summary>
+    Private Shared Function Pesquisar(nome As String, gesto As Action(Of DataGridView), ByRef linhas As Integer, ByRef fechou As Boolean) As frmRelReceitasDiversas
         CadSis.WkExercicio = 2031
         Dim frm As New frmRelReceitasDiversas
         frm.Show()
-        Dim vistas = 0
+        Dim vistas = 0, espera = 0, aberta As FrmPesquisaIptu = Nothing
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
-                               Dim p = Application.OpenForms.OfType(Of FrmPesquisaIptu)().FirstOrDefault()
-                               If p Is Nothing Then Return
-                               t.Stop()
-                               vistas = p.GridView1.RowCount
-                               Dim dgv = p.GridContribuinte.Controls.Cast(Of Control)().SelectMany(Function(h) h.Controls.OfType(Of DataGridView)()).First()
-                               Dim linha = Enumerable.Range(0, vistas).First(Function(i) CStr(p.GridView1.GetRowCellValue(i, "nome")) = nome)
+                               If aberta IsNot Nothing Then
+                                   espera += 1
+                                   If espera = 10 Then t.Stop() : aberta.Close()
+                                   Return
+                               End If
+                               aberta = Application.OpenForms.OfType(Of FrmPesquisaIptu)().FirstOrDefault()
+                               If aberta Is Nothing Then Return
+                               vistas = aberta.GridView1.RowCount
+                               Dim dgv = aberta.GridContribuinte.Controls.Cast(Of Control)().SelectMany(Function(h) h.Controls.OfType(Of DataGridView)()).First()
+                               Dim linha = Enumerable.Range(0, vistas).First(Function(i) CStr(aberta.GridView1.GetRowCellValue(i, "nome")) = nome)
                                dgv.CurrentCell = dgv(1, linha)
                                gesto(dgv)
                            End Sub
         t.Start()
         frm.Button5.PerformClick()
+        fechou = espera < 10
         t.Dispose()
         linhas = vistas
         Return frm
@@ -48,8 +54,9 @@ Public Class DevExpressTests
     ' not listed.
     <Fact>
     Public Sub DoubleClickedPropertyIsHandedBack()
-        Dim linhas As Integer
-        Dim frm = Pesquisar("Bruno Lima", Sub(dgv) GetType(Control).GetMethod("OnDoubleClick", Protegido).Invoke(dgv, {EventArgs.Empty}), linhas)
+        Dim linhas As Integer, fechou As Boolean
+        Dim frm = Pesquisar("Bruno Lima", Sub(dgv) GetType(Control).GetMethod("OnDoubleClick", Protegido).Invoke(dgv, {EventArgs.Empty}), linhas, fechou)
+        Assert.True(fechou)
         Assert.Equal(2, linhas)
         Assert.Equal("77002", frm.TxtImovel.Text)
         frm.Close()
@@ -58,9 +65,9 @@ Public Class DevExpressTests
     ' Enter closes the search without picking the focused row, so the field keeps its value.
     <Fact>
     Public Sub EnterClosesTheSearchWithoutPicking()
-        Dim linhas As Integer
-        Dim frm = Pesquisar("Ana Souza", Sub(dgv) GetType(Control).GetMethod("ProcessCmdKey", Protegido).Invoke(dgv, {New Message(), Keys.Enter}), linhas)
-        Assert.False(Application.OpenForms.OfType(Of FrmPesquisaIptu)().Any())
+        Dim linhas As Integer, fechou As Boolean
+        Dim frm = Pesquisar("Ana Souza", Sub(dgv) GetType(Control).GetMethod("ProcessCmdKey", Protegido).Invoke(dgv, {New Message(), Keys.Enter}), linhas, fechou)
+        Assert.True(fechou)
         Assert.Equal("", frm.TxtImovel.Text)
         frm.Close()
     End Sub
