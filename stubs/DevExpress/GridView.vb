@@ -79,6 +79,7 @@ Namespace XtraGrid.Views.Base
     Public Class ColumnView
         Inherits BaseView
         Private Const Invalid As Integer = Integer.MinValue
+        Private Shared ReadOnly NoToggle As New Object
         Friend ReadOnly Host As New Panel
         Friend ReadOnly Grid As New ViewGrid
         Private ReadOnly m_findPanel As New Panel, m_find As New TextBox, m_findLabel As New Label, m_footer As New Panel
@@ -89,6 +90,7 @@ Namespace XtraGrid.Views.Base
         Private m_focused As Integer = Invalid
         Private m_curCol As GridColumn
         Private m_binding As Boolean
+        Private m_editOld As Object, m_editCell As New Point(-1, -1), m_downValue As Object, m_changing As Boolean
 
         Public ReadOnly Property Columns As GridColumnCollection
         Public ReadOnly Property OptionsView As New GridOptionsView
@@ -144,6 +146,11 @@ Namespace XtraGrid.Views.Base
             AddHandler m_find.TextChanged, Sub() ApplyFind()
             AddHandler Grid.CellFormatting, AddressOf OnCellFormatting
             AddHandler Grid.CellMouseClick, AddressOf OnCellMouseClick
+            AddHandler Grid.MouseDown, Sub(s, e)
+                                           Dim hit = Grid.HitTest(e.X, e.Y)
+                                           Dim cell = If(hit.RowIndex >= 0 AndAlso hit.ColumnIndex >= 0, Grid(hit.ColumnIndex, hit.RowIndex), Nothing)
+                                           m_downValue = If(cell Is Nothing OrElse hit.RowIndex = If(Grid.CurrentCell?.RowIndex, -1), NoToggle, cell.Value)
+                                       End Sub
             AddHandler Grid.CellValueChanged, AddressOf OnCellValueChanged
             AddHandler Grid.CurrentCellDirtyStateChanged, AddressOf OnDirty
             AddHandler Grid.CurrentCellChanged, AddressOf OnCurrentCellChanged
@@ -622,6 +629,9 @@ Namespace XtraGrid.Views.Base
                 RaiseEvent RowCellClick(Me, New RowCellClickEventArgs(New MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), e.RowIndex, c))
             ElseIf Not TypeOf dc Is DataGridViewCheckBoxColumn Then
                 Grid.BeginEdit(True)
+            ElseIf Object.Equals(Grid(e.ColumnIndex, e.RowIndex).Value, m_downValue) Then
+                ' A check box toggles on its first click, also in a row that was not focused.
+                Grid(e.ColumnIndex, e.RowIndex).Value = Not Object.Equals(m_downValue, True)
             End If
         End Sub
 
@@ -636,8 +646,12 @@ Namespace XtraGrid.Views.Base
         Private Sub OnCellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
             If m_binding OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
             Dim c = TryCast(Grid.Columns(e.ColumnIndex).Tag, GridColumn)
-            If c Is Nothing Then Return
-            RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs(e.RowIndex, c, Grid(e.ColumnIndex, e.RowIndex).Value))
+            Dim v = Grid(e.ColumnIndex, e.RowIndex).Value
+            If c Is Nothing OrElse (m_editCell = New Point(e.ColumnIndex, e.RowIndex) AndAlso Object.Equals(v, m_editOld)) Then Return
+            m_editCell = New Point(-1, -1)
+            If TypeOf c.Col Is DataGridViewCheckBoxColumn AndAlso Not m_changing Then RaiseEvent CellValueChanging(Me, New CellValueChangedEventArgs(e.RowIndex, c, v))
+            m_changing = False
+            RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs(e.RowIndex, c, v))
             UpdateFooter()
         End Sub
 
@@ -646,6 +660,7 @@ Namespace XtraGrid.Views.Base
             If Not Grid.IsCurrentCellDirty OrElse cell Is Nothing Then Return
             Dim c = TryCast(cell.OwningColumn.Tag, GridColumn)
             If c Is Nothing Then Return
+            m_changing = True
             RaiseEvent CellValueChanging(Me, New CellValueChangedEventArgs(cell.RowIndex, c, cell.EditedFormattedValue))
             If TypeOf cell Is DataGridViewCheckBoxCell AndAlso Not Grid.IsDisposed Then Grid.CommitEdit(DataGridViewDataErrorContexts.Commit)
         End Sub
@@ -671,6 +686,7 @@ Namespace XtraGrid.Views.Base
             Dim a As New CancelEventArgs
             RaiseEvent ShowingEditor(Me, a)
             If a.Cancel Then e.Cancel = True : Return
+            m_editCell = New Point(e.ColumnIndex, e.RowIndex) : m_editOld = Grid(e.ColumnIndex, e.RowIndex).Value
             Dim combo = TryCast(TryCast(Grid.Columns(e.ColumnIndex).Tag, GridColumn)?.ColumnEdit, RepositoryItemComboBox)
             Dim cell = TryCast(Grid(e.ColumnIndex, e.RowIndex), DataGridViewComboBoxCell)
             If combo Is Nothing OrElse cell Is Nothing Then Return
