@@ -136,6 +136,12 @@ Namespace XtraEditors.Controls
     End Class
     Public Class LookUpColumnInfoCollection
         Inherits List(Of LookUpColumnInfo)
+        ''' <summary>The column of that field name.</summary>
+        Default Public Overloads ReadOnly Property Item(fieldName As String) As LookUpColumnInfo
+            Get
+                Return Find(Function(c) String.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase))
+            End Get
+        End Property
     End Class
 
     ''' <summary>A month of days to pick one date from (drawn here: Mono's MonthCalendar shows no
