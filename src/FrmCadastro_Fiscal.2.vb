@@ -850,7 +850,6 @@ Partial Public Class FrmCadastro_Fiscal
             Exit Sub
         End If
         objCadastro_Fiscal.AdicionaCNAE(txtCNAE.Text, cmbCNAE.Text)
-        txtCNAE.Text = ""
     End Sub
 
     ''' <summary>

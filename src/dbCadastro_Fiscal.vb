@@ -492,21 +492,21 @@ Public Class dbCadastro_Fiscal
             objdata = ds.Tables(0).Rows(0)
             FrmCadastro_Fiscal.TxtCadastro.Text = objdata("cadastro").ToString
             FrmCadastro_Fiscal.TxtContribuinte.Text = objdata("contribuinte").ToString
-            FrmCadastro_Fiscal.CmbContribuinte.SelectedValue = CStr(objdata("contribuinte").ToString)
+            FrmCadastro_Fiscal.CmbContribuinte.SelectedValue = objdata("contribuinte")
             FrmCadastro_Fiscal.TxtRazaoSocial.Text = objdata("razaosocial").ToString
             FrmCadastro_Fiscal.TxtNomeFantasia.Text = objdata("nomefantasia").ToString
             FrmCadastro_Fiscal.CmbPessoa.Text = objdata("pessoa").ToString
-            FrmCadastro_Fiscal.TxtData_Abertura.Text = CStr(objdata("data_abertura").ToString)
+            FrmCadastro_Fiscal.TxtData_Abertura.Text = Mid(objdata("data_abertura").ToString, 1, 10)
             FrmCadastro_Fiscal.TxtCpfCnpj.Text = objdata("cpfcnpj").ToString
             FrmCadastro_Fiscal.TxtRg.Text = objdata("rg").ToString
             FrmCadastro_Fiscal.TxtInscr_Estadual.Text = objdata("inscr_estadual").ToString
             FrmCadastro_Fiscal.TxtLogradouro.Text = objdata("logradouro").ToString
-            FrmCadastro_Fiscal.CmbLogradouro.SelectedValue = CStr(objdata("logradouro").ToString)
+            FrmCadastro_Fiscal.CmbLogradouro.SelectedValue = objdata("logradouro")
             FrmCadastro_Fiscal.TxtNumero.Text = objdata("numero").ToString
             FrmCadastro_Fiscal.TxtBairro.Text = objdata("bairro").ToString
             FrmCadastro_Fiscal.TxtComplemento.Text = objdata("complemento").ToString
-            FrmCadastro_Fiscal.CmbUf.SelectedValue = CStr(objdata("uf").ToString)
-            FrmCadastro_Fiscal.CmbCidade.SelectedValue = CStr(objdata("cidade").ToString)
+            FrmCadastro_Fiscal.CmbUf.SelectedValue = objdata("uf")
+            FrmCadastro_Fiscal.CmbCidade.SelectedValue = objdata("cidade")
             FrmCadastro_Fiscal.TxtCep.Text = objdata("cep").ToString
             FrmCadastro_Fiscal.TxtTel_Residencial.Text = objdata("tel_residencial").ToString
             FrmCadastro_Fiscal.TxtTel_Comercial.Text = objdata("tel_comercial").ToString
@@ -524,10 +524,10 @@ Public Class dbCadastro_Fiscal
             FrmCadastro_Fiscal.TxtQtd_Funcionario.Text = objdata("qtd_funcionario").ToString
             FrmCadastro_Fiscal.TxtArea_Predio.Text = objdata("area_predio").ToString
             If Not IsDBNull(objdata("codigo_isencao")) Then
-                FrmCadastro_Fiscal.CmbCodigo_Isencao.SelectedValue = CStr(objdata("codigo_isencao").ToString)
+                FrmCadastro_Fiscal.CmbCodigo_Isencao.SelectedValue = objdata("codigo_isencao")
             End If
             If Not IsDBNull(objdata("codigo_mensagem")) Then
-                FrmCadastro_Fiscal.CmbCodigo_Mensagem.SelectedValue = CStr(objdata("codigo_mensagem").ToString)
+                FrmCadastro_Fiscal.CmbCodigo_Mensagem.SelectedValue = objdata("codigo_mensagem")
             End If
             ' Filled even when codigo_mensagem is NULL, in which case the box becomes empty.
             FrmCadastro_Fiscal.TxtCodigo_Mensagem.Text = objdata("codigo_mensagem").ToString
@@ -536,14 +536,14 @@ Public Class dbCadastro_Fiscal
             FrmCadastro_Fiscal.TxtBairroEntrega.Text = objdata("bairro_entrega").ToString
             FrmCadastro_Fiscal.TxtComplementoEntrega.Text = objdata("complemento_entrega").ToString
             If Not IsDBNull(objdata("uf_entrega")) Then
-                FrmCadastro_Fiscal.CmbUfEntrega.SelectedValue = objdata("uf_entrega").ToString
+                FrmCadastro_Fiscal.CmbUfEntrega.SelectedValue = objdata("uf_entrega")
             End If
             If Not IsDBNull(objdata("cidade_entrega")) Then
-                FrmCadastro_Fiscal.CmbCidadeEntrega.SelectedValue = objdata("cidade_entrega").ToString
+                FrmCadastro_Fiscal.CmbCidadeEntrega.SelectedValue = objdata("cidade_entrega")
             End If
             FrmCadastro_Fiscal.TxtCepEntrega.Text = objdata("cep_entrega").ToString
             If Not IsDBNull(objdata("codigo_escritorio")) Then
-                FrmCadastro_Fiscal.CmbCodigo_Escritorio.SelectedValue = objdata("codigo_escritorio").ToString
+                FrmCadastro_Fiscal.CmbCodigo_Escritorio.SelectedValue = objdata("codigo_escritorio")
             End If
             FrmCadastro_Fiscal.CmbRegime.Text = objdata("regime").ToString
             FrmCadastro_Fiscal.CmbNotaEletronica.Text = objdata("notaeletronica").ToString
@@ -594,7 +594,7 @@ Public Class dbCadastro_Fiscal
                 FrmCadastro_Fiscal.CmbAnexoSimples.SelectedIndex = 0
             End If
             If Not IsDBNull(objdata("cod_tipocadastro")) Then
-                FrmCadastro_Fiscal.CmbTipoCadastro.SelectedValue = objdata("cod_tipocadastro").ToString
+                FrmCadastro_Fiscal.CmbTipoCadastro.SelectedValue = objdata("cod_tipocadastro")
             End If
 
             CarregaItens(3, objdata("cadastro").ToString)
