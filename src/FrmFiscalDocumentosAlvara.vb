@@ -8,8 +8,17 @@ Public Class FrmFiscalDocumentosAlvara
 
     Protected objFiscalDocumentosAlvara As New dbFiscalDocumentosAlvara
 
+    ''' <summary>
+    ''' The documents' PDFs go to the PDF store, whose connection is set up here as the PDF import
+    ''' screen does.
+    ''' </summary>
     Private Sub FrmFiscalDocumentosAlvara_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         objFiscalDocumentosAlvara.limpar()
+        If CadSis.parametros_inicial_PDF() = "Erro" Then
+            MsgBox("Erro nos parâmetros de configuração!", MsgBoxStyle.Critical)
+        ElseIf objFiscalDocumentosAlvara.Conexao() = "Erro" Then
+            MsgBox("Erro na conexão!", MsgBoxStyle.Critical)
+        End If
     End Sub
 
     Private Sub TxtCadastro_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtCadastro.KeyPress

@@ -2,8 +2,9 @@ Imports Stimulsoft.Report
 Imports System.Data.SqlClient
 Imports MySql.Data.MySqlClient
 ''' <summary>
-''' Prints the licence chosen on FrmFiscalAlvara, or the one whose id is typed here, with the
-''' responsible signer picked on this form.
+''' Prints the licence chosen on FrmFiscalAlvara, or those whose ids are in TxtId (one typed here,
+''' or the ticked ones FrmFiscalImpressaoAlvara hands on), with the responsible signer picked on this
+''' form.
 ''' </summary>
 Public Class FrmRelRespEmissaoAlvara
 
@@ -132,7 +133,7 @@ Public Class FrmRelRespEmissaoAlvara
                     "INNER JOIN tb_estados ON tb_cadastro_fiscal.uf = tb_estados.EstadoID " & _
                     "LEFT JOIN tb_cnae_fiscal principal ON tb_cadastro_fiscal.codigo_cnae_principal = principal.codigo " & _
                     "LEFT JOIN tb_cnae_fiscal secundario ON tb_cadastro_fiscal.codigo_cnae_secundario = secundario.codigo " & _
-                    "WHERE tb_fiscal_alvara.id = " & CDbl(TxtId.Text)
+                    "WHERE tb_fiscal_alvara.id IN (" & String.Join(",", System.Text.RegularExpressions.Regex.Matches(TxtId.Text, "\d+").Cast(Of System.Text.RegularExpressions.Match).Select(Function(m) m.Value)) & ")"
                     End If
                 Else
                     ' Eventual licences take their holder from tb_contribuinte, matched on
@@ -196,7 +197,7 @@ Public Class FrmRelRespEmissaoAlvara
                        "INNER JOIN tb_contribuinte ON tb_fiscal_alvara.cadastro = tb_contribuinte.codigo " & _
                        "INNER JOIN tb_cidades ON tb_contribuinte.cidade = tb_cidades.CidadeID " & _
                        "INNER JOIN tb_estados ON tb_contribuinte.uf = tb_estados.EstadoID " & _
-                       "WHERE tb_fiscal_alvara.id = " & CDbl(TxtId.Text)
+                       "WHERE tb_fiscal_alvara.id IN (" & String.Join(",", System.Text.RegularExpressions.Regex.Matches(TxtId.Text, "\d+").Cast(Of System.Text.RegularExpressions.Match).Select(Function(m) m.Value)) & ")"
 
                     End If
                 End If

@@ -17,6 +17,9 @@ Public Class dbFiscalAlvara
         Return valor
     End Function
 
+    ''' <summary>
+    ''' The holders' codes come as text, the type of the code box the screen matches them with.
+    ''' </summary>
     Private Sub Lista(ByVal sql As String, ByVal valor As String)
         Dim da As New SqlDataAdapter(sql, conn)
         Dim ds As New DataSet
@@ -31,14 +34,14 @@ Public Class dbFiscalAlvara
     ''' The businesses not cancelled, by name, for "definitivo" licences.
     ''' </summary>
     Public Sub AlimentaCadFiscal()
-        Lista("select cadastro, razaosocial as nome from tb_cadastro_fiscal where data_cancelamento is null order by razaosocial", "cadastro")
+        Lista("select cast(cadastro as varchar(20)) as cadastro, razaosocial as nome from tb_cadastro_fiscal where data_cancelamento is null order by razaosocial", "cadastro")
     End Sub
 
     ''' <summary>
     ''' The taxpayers, by name, for "eventual" licences.
     ''' </summary>
     Public Sub AlimentaContribuinte()
-        Lista("select codigo, nome from tb_contribuinte where dt_exclusao is null order by nome", "codigo")
+        Lista("select cast(codigo as varchar(20)) as codigo, nome from tb_contribuinte where dt_exclusao is null order by nome", "codigo")
     End Sub
 
     Public Sub limpar()
@@ -79,7 +82,7 @@ Public Class dbFiscalAlvara
             .TxtExercicio.Text = row("exercicio").ToString
             .TxtNumero_Alvara.Text = row("numero_alvara").ToString
             .TxtCadastro.Text = row("cadastro").ToString
-            .CmbFiscal.SelectedValue = row("cadastro")
+            .CmbFiscal.SelectedValue = row("cadastro").ToString
             If Not IsDBNull(row("validade")) Then .TxtValidade.Value = row("validade")
             .TxtHorario_Func_Ini.Text = row("horario_func_ini").ToString
             .TxtHorario_Func_Fin.Text = row("horario_func_fin").ToString
@@ -160,12 +163,14 @@ Public Class dbFiscalAlvara
     End Sub
 
     ''' <summary>
-    ''' The licences in force of the business in the year.
+    ''' The licences in force of the holder in the year, of the type on screen: a register and a
+    ''' taxpayer may share a code.
     ''' </summary>
     Public Function VerificaChave(ByVal exercicio As Integer, ByVal cadastro As Double)
-        Dim cmd As New SqlCommand("Select count(*) from tb_fiscal_alvara where exercicio = @exercicio and cadastro = @cadastro and data_exclusao is null")
+        Dim cmd As New SqlCommand("Select count(*) from tb_fiscal_alvara where exercicio = @exercicio and cadastro = @cadastro and tipo = @tipo and data_exclusao is null")
         cmd.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         cmd.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
+        cmd.Parameters.Add("@tipo", SqlDbType.Int).Value = FrmFiscalAlvara.CmbTipo.SelectedIndex
         Return CInt(Escalar(cmd))
     End Function
 

@@ -48,12 +48,12 @@ Public Class dbFiscalImpressaoAlvara
             consultaGridView.Columns.Clear()
             Dim SQL As String
             ' CONVERT(BIT,'0') gives every row a false flag, which the grid shows as a checkbox.
-            ' Only licences of the given year with no data_exclusao are listed, ordered by licence
-            ' number.
+            ' Only the business ("definitivo") licences of the given year with no data_exclusao are listed,
+            ' ordered by licence number: the register join would give an eventual one a wrong holder.
             SQL = "SELECT CONVERT (BIT,'0') AS selecao, dbo.tb_fiscal_alvara.id, dbo.tb_fiscal_alvara.exercicio, dbo.tb_fiscal_alvara.numero_alvara, dbo.tb_fiscal_alvara.cadastro, dbo.tb_cadastro_fiscal.razaosocial, dbo.tb_fiscal_alvara.validade" & _
                   " FROM dbo.tb_fiscal_alvara INNER JOIN" & _
                   " dbo.tb_cadastro_fiscal ON dbo.tb_fiscal_alvara.cadastro = dbo.tb_cadastro_fiscal.cadastro " & _
-                  "where tb_fiscal_alvara.data_exclusao is null and exercicio=@exercicio" & _
+                  "where tb_fiscal_alvara.data_exclusao is null and isnull(tb_fiscal_alvara.tipo, 0) = 0 and exercicio=@exercicio" & _
                   " order by numero_alvara"
             Dim dr As New SqlDataAdapter(SQL, conn)
             dr.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio

@@ -7,14 +7,15 @@ Imports System.Data.SqlClient
 Public Class dbImpressaoIssTx
 
     Private Function Cadastros() As DataView
-        Dim da As New SqlDataAdapter("select tb_cadastro_fiscal.cadastro as cad,contri.nome as nom from tb_cadastro_fiscal inner join tb_contribuinte as contri on tb_cadastro_fiscal.contribuinte = contri.codigo order by contri.nome", conn)
+        Dim da As New SqlDataAdapter("select cast(tb_cadastro_fiscal.cadastro as varchar(20)) as cad,contri.nome as nom from tb_cadastro_fiscal inner join tb_contribuinte as contri on tb_cadastro_fiscal.contribuinte = contri.codigo order by contri.nome", conn)
         Dim ds As New DataSet
         da.Fill(ds)
         Return ds.Tables(0).DefaultView
     End Function
 
     ''' <summary>
-    ''' Every business with its taxpayer's name, by name; the value is the business number.
+    ''' Every business with its taxpayer's name, by name; the value is the business number, as text
+    ''' like the number box the screen matches it with.
     ''' </summary>
     Public Sub AlimentaCadastroIss()
         Try
