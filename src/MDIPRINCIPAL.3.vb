@@ -24,7 +24,7 @@ Partial Public Class MdiPrincipal
     ''' <summary>
     ''' Client used by BackgroundWorker1_DoWork to fetch the published version string.
     ''' </summary>
-    Private WithEvents webclient1 As System.Net.WebClient
+    Private WithEvents webclient1 As New System.Net.WebClient
 
     ''' <summary>
     ''' MODULO CAIXA
@@ -934,15 +934,15 @@ Partial Public Class MdiPrincipal
         ProtestoConsulta()
     End Sub
 
-    Private Sub ConfiguraçãoAPIToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ConfiguraçãoAPIToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConfiguraçãoAPIToolStripMenuItem.Click
         SinterConfiguracao()
     End Sub
 
-    Private Sub ValidaçãoDeLogradouroToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ValidaçãoDeLogradouroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ValidaçãoDeLogradouroToolStripMenuItem.Click
         SinterValidaLogradouro()
     End Sub
 
-    Private Sub ValidaçãoDeImoveisToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ValidaçãoDeImoveisToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ValidaçãoDeImoveisToolStripMenuItem.Click
         SinterValidaImoveis()
     End Sub
 End Class

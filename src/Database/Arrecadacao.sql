@@ -634,17 +634,20 @@ CREATE TABLE dbo.tb_autenticacao (
     ano int NULL,
     cddivida int NULL,
     cdsubdivida int NULL,
-    data_hora varchar(255) NULL,
+    data_hora datetime NULL,
     mes int NULL,
     pagamento datetime NULL,
     parcela int NULL,
-    seqsistema int NULL,
+    seqsistema bigint NULL,
     sistema int NULL,
     tipo varchar(255) NULL,
     usuario int NULL,
     valor numeric(15,2) NULL,
     valor_pago numeric(15,2) NULL,
-    vencimento datetime NULL
+    vencimento datetime NULL,
+    nossonumero varchar(20) NULL,
+    contribuinte int NULL,
+    terminal varchar(20) NULL
 )
 GO
 
@@ -967,7 +970,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     complemento_entrega varchar(255) NULL,
     compromissario varchar(255) NULL,
     contribuinte int NULL,
-    data_construcao datetime NULL,
+    data_construcao varchar(255) NULL,
     desconto_iptu numeric(15,2) NULL,
     desconto_tsu numeric(15,2) NULL,
     desconto_valorvenal numeric(15,2) NULL,
@@ -986,7 +989,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     lote_inscricao varchar(255) NULL,
     loteamento varchar(255) NULL,
     numero varchar(255) NULL,
-    numero_entrega int NULL,
+    numero_entrega varchar(255) NULL,
     pedologia numeric(15,2) NULL,
     QTD_CASAS int NULL,
     QTD_TERRENOS int NULL,
@@ -1014,7 +1017,7 @@ CREATE TABLE dbo.tb_cadastro_iptu_alteracoes (
     unidade varchar(255) NULL,
     codigo_tipoimovel int NULL,
     registro_cartorio varchar(255) NULL,
-    data_construcao datetime NULL,
+    data_construcao varchar(255) NULL,
     contribuinte int NULL,
     compromissario varchar(255) NULL,
     codigo_logradouro int NULL,
@@ -1030,7 +1033,7 @@ CREATE TABLE dbo.tb_cadastro_iptu_alteracoes (
     cidade int NULL,
     cep varchar(10) NULL,
     endereco_entrega varchar(255) NULL,
-    numero_entrega int NULL,
+    numero_entrega varchar(255) NULL,
     bairro_entrega varchar(255) NULL,
     complemento_entrega varchar(255) NULL,
     uf_entrega int NULL,
@@ -1604,6 +1607,12 @@ CREATE TABLE dbo.tb_codigo_de_barras (
 )
 GO
 
+CREATE TABLE dbo.tb_config_cores (
+    chave varchar(30) NOT NULL PRIMARY KEY,
+    valor varchar(50) NULL
+)
+GO
+
 CREATE TABLE dbo.tb_configuracao_web (
     nome varchar(100) NULL,
     host_name varchar(200) NULL,
@@ -2005,6 +2014,27 @@ CREATE TABLE dbo.tb_desmembramento_tributo (
 )
 GO
 
+CREATE TABLE dbo.tb_emissao_titulo (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    tipo varchar(30) NULL,
+    data_emissao date NULL,
+    nossonumero varchar(20) NULL,
+    vencimento date NULL,
+    valor numeric(15,2) NULL,
+    contribuinte bigint NULL,
+    sistema int NULL,
+    seqsistema bigint NULL,
+    ano int NULL,
+    mes int NULL,
+    parcela int NULL,
+    cddivida int NULL,
+    cdsubdivida int NULL,
+    id_tipo_arrecadacao int NULL,
+    financeiro varchar(1) NULL,
+    usuario int NULL
+)
+GO
+
 CREATE TABLE dbo.tb_empresa (
     codigo int NULL,
     nome varchar(150) NULL,
@@ -2036,7 +2066,9 @@ CREATE TABLE dbo.tb_empresa (
     ibge_comarca varchar(7) NULL,
     url_protesto varchar(250) NULL,
     usuario_protesto varchar(50) NULL,
-    senha_protesto varchar(50) NULL
+    senha_protesto varchar(50) NULL,
+    chave varchar(8) NULL,
+    liberado_ate datetime NULL
 )
 GO
 
@@ -2066,7 +2098,7 @@ CREATE TABLE dbo.tb_estadoconservacao_iptu (
     codigo int NULL,
     descricao varchar(255) NULL,
     exercicio int NULL,
-    valor numeric(15,2) NULL
+    valor numeric(15,4) NULL
 )
 GO
 
@@ -2660,6 +2692,17 @@ CREATE TABLE dbo.tb_inclusao_divida (
 )
 GO
 
+CREATE TABLE dbo.tb_inconsistencia (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    tipo int NULL,
+    exercicio int NULL,
+    cadastro bigint NULL,
+    descricao varchar(250) NULL,
+    usuario int NULL,
+    data datetime NULL
+)
+GO
+
 CREATE TABLE dbo.tb_indice (
     exercicio bigint NULL,
     divida varchar(3) NULL,
@@ -2808,9 +2851,29 @@ CREATE TABLE dbo.tb_itens_iptu (
     tabela_calculo varchar(255) NULL,
     tipo int NULL,
     tributo int NULL,
-    ufm numeric(15,2) NULL,
-    valor numeric(15,2) NULL,
-    valor_predial numeric(15,2) NULL
+    ufm varchar(1) NULL,
+    valor numeric(15,4) NULL,
+    valor_predial numeric(15,4) NULL,
+    operador_calculo varchar(1) NULL
+)
+GO
+
+CREATE TABLE dbo.tb_itens_iptu_alteracoes (
+    exercicio int NULL,
+    tributo int NULL,
+    tipo int NULL,
+    item varchar(255) NULL,
+    valor numeric(15,4) NULL,
+    operador_calculo varchar(1) NULL,
+    tabela_calculo varchar(255) NULL,
+    valor_predial numeric(15,4) NULL,
+    ponto_iptu varchar(255) NULL,
+    ufm varchar(1) NULL,
+    calculo_valor_referencia varchar(255) NULL,
+    quant_ufm numeric(15,2) NULL,
+    percent_ufm numeric(18,6) NULL,
+    usuario int NULL,
+    data_alteracao datetime NULL
 )
 GO
 
@@ -2890,17 +2953,17 @@ CREATE TABLE dbo.tb_log_sinter_imovel (
     exercicio int NULL,
     inscricaoImobiliaria varchar(255) NULL,
     dataEnvio datetime NULL,
-    sucesso int NULL,
+    sucesso bit NULL,
     cib varchar(255) NULL,
     situacaoCib varchar(255) NULL,
     idSinter varchar(255) NULL,
     mensagem varchar(max) NULL,
-    camposInvalidos varchar(255) NULL,
+    camposInvalidos varchar(max) NULL,
     payloadJson varchar(max) NULL,
     retornoJson varchar(max) NULL,
     tipoLog varchar(255) NULL,
-    validado int NULL,
-    id_log int NULL
+    validado bit NULL,
+    id_log int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -3636,7 +3699,8 @@ CREATE TABLE dbo.tb_quadra_iptu (
     exercicio int NULL,
     logradouro varchar(255) NULL,
     quadra varchar(255) NULL,
-    valor numeric(15,2) NULL
+    valor numeric(15,2) NULL,
+    descricao varchar(255) NULL
 )
 GO
 
@@ -3691,7 +3755,7 @@ GO
 CREATE TABLE dbo.tb_referencia (
     exercicio int NULL,
     mes int NULL,
-    referencia numeric(15,2) NULL,
+    referencia numeric(15,4) NULL,
     observacao varchar(max) NULL,
     inclusao datetime NULL,
     usuario int NULL
@@ -3725,6 +3789,7 @@ CREATE TABLE dbo.tb_requerimento (
 GO
 
 CREATE TABLE dbo.tb_resumo_exportacao (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     id_movimento int NULL,
     data_credito date NULL,
     usuario int NULL,
@@ -3773,8 +3838,8 @@ CREATE TABLE dbo.tb_setor_iptu (
     codigo int NULL,
     descricao varchar(255) NULL,
     exercicio int NULL,
-    valor_predial numeric(15,2) NULL,
-    valor_territorial numeric(15,2) NULL
+    valor_predial numeric(15,4) NULL,
+    valor_territorial numeric(15,4) NULL
 )
 GO
 
@@ -3873,13 +3938,15 @@ CREATE TABLE dbo.tb_tipoconstrucao_iptu (
     descricao varchar(255) NULL,
     exercicio int NULL,
     ponto int NULL,
-    valor_predial numeric(15,2) NULL
+    valor_predial numeric(15,4) NULL,
+    descricao_ponto varchar(255) NULL
 )
 GO
 
 CREATE TABLE dbo.tb_tipoimovel_iptu (
     codigo int NULL,
-    descricao varchar(255) NULL
+    descricao varchar(255) NULL,
+    observacao varchar(255) NULL
 )
 GO
 
@@ -4157,7 +4224,8 @@ GO
 CREATE TABLE dbo.tb_ufm (
     exercicio int NULL,
     mes int NULL,
-    referencia numeric(15,2) NULL
+    referencia numeric(15,4) NULL,
+    observacao varchar(250) NULL
 )
 GO
 
@@ -4179,6 +4247,12 @@ GO
 CREATE TABLE dbo.tb_usuario_grupo (
     id_usuario int NULL,
     id_grupo int NULL
+)
+GO
+
+CREATE TABLE dbo.tb_valorbase_estrada (
+    exercicio int NOT NULL PRIMARY KEY,
+    valor_base numeric(15,4) NULL
 )
 GO
 
@@ -4269,6 +4343,14 @@ CREATE TABLE dbo.tmp_conferencia_rubricas (
     codigo_rubrica varchar(255) NULL,
     descricao varchar(255) NULL,
     exercicio int NULL
+)
+GO
+
+CREATE TABLE dbo.ultimoslogs (
+    cadastro int NULL,
+    exercicio int NULL,
+    id_log_envio int NULL,
+    id_log_validacao int NULL
 )
 GO
 

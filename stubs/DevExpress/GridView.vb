@@ -79,9 +79,10 @@ Namespace XtraGrid.Views.Base
     Public Class ColumnView
         Inherits BaseView
         Private Const Invalid As Integer = Integer.MinValue
+        Private Shared ReadOnly NoToggle As New Object
         Friend ReadOnly Host As New Panel
         Friend ReadOnly Grid As New ViewGrid
-        Private ReadOnly m_findPanel As New Panel, m_find As New TextBox, m_findLabel As New Label, m_footer As New Label
+        Private ReadOnly m_findPanel As New Panel, m_find As New TextBox, m_findLabel As New Label, m_footer As New Panel
         Friend ReadOnly VisibleOrder As New List(Of GridColumn)
         Private ReadOnly m_checked As New HashSet(Of Object)
         Private m_selector As DataGridViewCheckBoxColumn
@@ -89,6 +90,7 @@ Namespace XtraGrid.Views.Base
         Private m_focused As Integer = Invalid
         Private m_curCol As GridColumn
         Private m_binding As Boolean
+        Private m_editOld As Object, m_editCell As New Point(-1, -1), m_downValue As Object, m_changing As Boolean
 
         Public ReadOnly Property Columns As GridColumnCollection
         Public ReadOnly Property OptionsView As New GridOptionsView
@@ -138,11 +140,17 @@ Namespace XtraGrid.Views.Base
             m_find.Dock = DockStyle.Fill
             m_findPanel.Controls.AddRange({m_find, m_findLabel})
             m_findPanel.Dock = DockStyle.Top : m_findPanel.Height = m_find.Height + 2 : m_findPanel.Visible = False
-            m_footer.Dock = DockStyle.Bottom : m_footer.Height = 20 : m_footer.TextAlign = ContentAlignment.MiddleRight : m_footer.Visible = False
+            m_footer.Dock = DockStyle.Bottom : m_footer.Height = 20 : m_footer.Visible = False
+            AddHandler m_footer.Paint, Sub(s, e) TextRenderer.DrawText(e.Graphics, FooterText(), Grid.Font, m_footer.ClientRectangle, SystemColors.ControlText, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
             Host.Controls.AddRange({Grid, m_footer, m_findPanel})
             AddHandler m_find.TextChanged, Sub() ApplyFind()
             AddHandler Grid.CellFormatting, AddressOf OnCellFormatting
             AddHandler Grid.CellMouseClick, AddressOf OnCellMouseClick
+            AddHandler Grid.MouseDown, Sub(s, e)
+                                           Dim hit = Grid.HitTest(e.X, e.Y)
+                                           Dim cell = If(hit.RowIndex >= 0 AndAlso hit.ColumnIndex >= 0, Grid(hit.ColumnIndex, hit.RowIndex), Nothing)
+                                           m_downValue = If(cell Is Nothing OrElse hit.RowIndex = If(Grid.CurrentCell?.RowIndex, -1), NoToggle, cell.Value)
+                                       End Sub
             AddHandler Grid.CellValueChanged, AddressOf OnCellValueChanged
             AddHandler Grid.CurrentCellDirtyStateChanged, AddressOf OnDirty
             AddHandler Grid.CurrentCellChanged, AddressOf OnCurrentCellChanged
@@ -422,18 +430,26 @@ Namespace XtraGrid.Views.Base
         End Sub
 
         Private Sub ApplyVisibility()
-            Dim d = 0
-            If m_selector IsNot Nothing Then m_selector.DisplayIndex = 0 : d = 1
-            For Each c In VisibleOrder
-                If c.Col Is Nothing Then Continue For
-                c.Col.Visible = True
-                c.Col.DisplayIndex = d
-                d += 1
+            Dim order As New List(Of DataGridViewColumn)
+            If m_selector IsNot Nothing Then order.Add(m_selector)
+            order.AddRange(VisibleOrder.Where(Function(c) c.Col IsNot Nothing).Select(Function(c) c.Col))
+            Dim shown = order.Count
+            order.AddRange(Columns.Where(Function(c) c.Col IsNot Nothing AndAlso Not order.Contains(c.Col)).Select(Function(c) c.Col))
+            For i = 0 To order.Count - 1
+                order(i).Visible = i < shown
             Next
-            For Each c In Columns
-                If c.Col IsNot Nothing AndAlso Not VisibleOrder.Contains(c) Then c.Col.Visible = False
+            ' Each column in turn goes last. Mono takes a place past the end and renumbers the
+            ' columns; .NET refuses it and shifts the others when given the last place.
+            If Enumerable.Range(0, order.Count).All(Function(i) order(i).DisplayIndex = i) Then Return
+            For Each c In order
+                Try
+                    c.DisplayIndex = order.Count + 1000
+                Catch ex As ArgumentOutOfRangeException
+                    c.DisplayIndex = order.Count - 1
+                End Try
             Next
         End Sub
+
 
         ''' <summary>Makes the grid column of c match it: a combo for combo and look-up editors, a
         ''' button for button editors, a check box for Boolean fields, else text.</summary>
@@ -512,8 +528,8 @@ Namespace XtraGrid.Views.Base
             ApplyVisibility()
         End Sub
 
-        Private Sub UpdateFooter()
-            If Not OptionsView.ShowFooter Then Return
+        ''' <summary>The footer: each summed column's caption and summary.</summary>
+        Private Function FooterText() As String
             Dim parts As New List(Of String)
             For Each c In VisibleOrder.Where(Function(x) x.SummaryItem.SummaryType <> Data.SummaryItemType.None)
                 Dim vals As New List(Of Double)
@@ -531,7 +547,11 @@ Namespace XtraGrid.Views.Base
                 End Select
                 parts.Add(c.HeaderText & ": " & If(c.SummaryItem.DisplayFormat <> "", String.Format(c.SummaryItem.DisplayFormat, r), r.ToString("N2")))
             Next
-            m_footer.Text = String.Join("     ", parts)
+            Return String.Join("     ", parts)
+        End Function
+
+        Private Sub UpdateFooter()
+            m_footer.Invalidate()
         End Sub
 
         ' ---- master-detail ----
@@ -574,7 +594,8 @@ Namespace XtraGrid.Views.Base
                 If dc.DataPropertyName = "" AndAlso Not TypeOf dc Is DataGridViewButtonColumn Then e.Value = FieldValue(m_list(e.RowIndex), c.FieldName)
                 Dim cb = TryCast(Grid(e.ColumnIndex, e.RowIndex), DataGridViewComboBoxCell)
                 If cb IsNot Nothing AndAlso cb.DataSource Is Nothing AndAlso e.Value IsNot Nothing AndAlso Not IsDBNull(e.Value) AndAlso Not cb.Items.Contains(e.Value) Then cb.Items.Add(e.Value)
-                If TypeOf dc Is DataGridViewTextBoxColumn AndAlso c.DisplayFormat.FormatString <> "" Then
+                Dim editing = Grid.IsCurrentCellInEditMode AndAlso Grid.CurrentCell.RowIndex = e.RowIndex AndAlso Grid.CurrentCell.ColumnIndex = e.ColumnIndex
+                If TypeOf dc Is DataGridViewTextBoxColumn AndAlso c.DisplayFormat.FormatString <> "" AndAlso Not editing Then
                     Dim f = c.DisplayFormat.Format(e.Value)
                     If TypeOf f Is String Then e.Value = f : e.FormattingApplied = True
                 End If
@@ -608,6 +629,9 @@ Namespace XtraGrid.Views.Base
                 RaiseEvent RowCellClick(Me, New RowCellClickEventArgs(New MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), e.RowIndex, c))
             ElseIf Not TypeOf dc Is DataGridViewCheckBoxColumn Then
                 Grid.BeginEdit(True)
+            ElseIf Object.Equals(Grid(e.ColumnIndex, e.RowIndex).Value, m_downValue) Then
+                ' A check box toggles on its first click, also in a row that was not focused.
+                Grid(e.ColumnIndex, e.RowIndex).Value = Not Object.Equals(m_downValue, True)
             End If
         End Sub
 
@@ -622,8 +646,12 @@ Namespace XtraGrid.Views.Base
         Private Sub OnCellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
             If m_binding OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
             Dim c = TryCast(Grid.Columns(e.ColumnIndex).Tag, GridColumn)
-            If c Is Nothing Then Return
-            RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs(e.RowIndex, c, Grid(e.ColumnIndex, e.RowIndex).Value))
+            Dim v = Grid(e.ColumnIndex, e.RowIndex).Value
+            If c Is Nothing OrElse (m_editCell = New Point(e.ColumnIndex, e.RowIndex) AndAlso Object.Equals(v, m_editOld)) Then Return
+            m_editCell = New Point(-1, -1)
+            If TypeOf c.Col Is DataGridViewCheckBoxColumn AndAlso Not m_changing Then RaiseEvent CellValueChanging(Me, New CellValueChangedEventArgs(e.RowIndex, c, v))
+            m_changing = False
+            RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs(e.RowIndex, c, v))
             UpdateFooter()
         End Sub
 
@@ -632,6 +660,7 @@ Namespace XtraGrid.Views.Base
             If Not Grid.IsCurrentCellDirty OrElse cell Is Nothing Then Return
             Dim c = TryCast(cell.OwningColumn.Tag, GridColumn)
             If c Is Nothing Then Return
+            m_changing = True
             RaiseEvent CellValueChanging(Me, New CellValueChangedEventArgs(cell.RowIndex, c, cell.EditedFormattedValue))
             If TypeOf cell Is DataGridViewCheckBoxCell AndAlso Not Grid.IsDisposed Then Grid.CommitEdit(DataGridViewDataErrorContexts.Commit)
         End Sub
@@ -657,6 +686,7 @@ Namespace XtraGrid.Views.Base
             Dim a As New CancelEventArgs
             RaiseEvent ShowingEditor(Me, a)
             If a.Cancel Then e.Cancel = True : Return
+            m_editCell = New Point(e.ColumnIndex, e.RowIndex) : m_editOld = Grid(e.ColumnIndex, e.RowIndex).Value
             Dim combo = TryCast(TryCast(Grid.Columns(e.ColumnIndex).Tag, GridColumn)?.ColumnEdit, RepositoryItemComboBox)
             Dim cell = TryCast(Grid(e.ColumnIndex, e.RowIndex), DataGridViewComboBoxCell)
             If combo Is Nothing OrElse cell Is Nothing Then Return
