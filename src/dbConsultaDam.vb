@@ -104,8 +104,8 @@ Public Class dbConsultaDam
         da.SelectCommand.CommandText = sql & " order by tb_dam.id"
         Dim ds As New DataSet
         da.Fill(ds)
+        Cabecalho(ds.Tables(0), "N.º DAM", "Emissão", "Contrib.", "Nome", "Vencimento", "Original", "Correção", "Multa", "Juros", "Desconto", "Total", "Pagamento")
         grid.DataSource = ds.Tables(0)
-        Cabecalho(grid, "N.º DAM", "Emissão", "Contrib.", "Nome", "Vencimento", "Original", "Correção", "Multa", "Juros", "Desconto", "Total", "Pagamento")
     End Sub
 
     ''' <summary>
@@ -117,14 +117,17 @@ Public Class dbConsultaDam
         da.SelectCommand.Parameters.Add("@id", SqlDbType.BigInt).Value = id
         Dim ds As New DataSet
         da.Fill(ds)
+        Cabecalho(ds.Tables(0), "Sistema", "Cadastro", "Ano", "Mês", "Parcela", "Dívida", "Sub", "Vencimento", "Valor", "Correção", "Multa", "Juros", "Desconto", "Total")
         grid.DataSource = ds.Tables(0)
-        Cabecalho(grid, "Sistema", "Cadastro", "Ano", "Mês", "Parcela", "Dívida", "Sub", "Vencimento", "Valor", "Correção", "Multa", "Juros", "Desconto", "Total")
     End Sub
 
-    Private Sub Cabecalho(ByVal grid As DataGridView, ByVal ParamArray titulos() As String)
-        For i As Integer = 0 To Math.Min(titulos.Length, grid.Columns.Count) - 1
-            grid.Columns(i).HeaderText = titulos(i)
-            If grid.Columns(i).ValueType Is GetType(Decimal) Then grid.Columns(i).DefaultCellStyle.Format = "N2"
+    ''' <summary>
+    ''' The grid's headers are the table's column names, given before it is bound: the detail grid
+    ''' is bound while hidden, before it has columns.
+    ''' </summary>
+    Private Sub Cabecalho(ByVal tabela As DataTable, ByVal ParamArray titulos() As String)
+        For i As Integer = 0 To Math.Min(titulos.Length, tabela.Columns.Count) - 1
+            tabela.Columns(i).ColumnName = titulos(i)
         Next
     End Sub
 
