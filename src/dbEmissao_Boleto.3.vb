@@ -299,7 +299,7 @@ Partial Public Class dbEmissao_Boleto
     ''' Overwrites the slip fields of the tb_dam row with this id. An id with no row changes nothing
     ''' and raises no error.
     ''' </summary>
-    Public Sub GravarCodigoDam(id As Integer, banco As String, nossonumero As Double, nossonumero_boleto As String, dvnossonumero_boleto As String, codigo_cedente As String, linha_digitavel As String, codigo_de_barras As String, endereco_sacado As String, cidade_uf_cep_sacado As String, especie_docto As String, instrucoes As String, id_tipo_arrecadacao As Integer, id_usuario As Integer, descricao_debito As String, code_pix As String)
+    Public Sub GravarCodigoDam(id As Integer, banco As String, nossonumero As Decimal, nossonumero_boleto As String, dvnossonumero_boleto As String, codigo_cedente As String, linha_digitavel As String, codigo_de_barras As String, endereco_sacado As String, cidade_uf_cep_sacado As String, especie_docto As String, instrucoes As String, id_tipo_arrecadacao As Integer, id_usuario As Integer, descricao_debito As String, code_pix As String)
 
         Dim cmd As New SqlClient.SqlCommand("", conn)
         cmd.CommandText =
