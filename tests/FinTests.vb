@@ -1,0 +1,185 @@
+Imports System.Globalization
+Imports System.Threading
+Imports Arrecadacao
+Imports Stimulsoft.Report
+
+''' <summary>
+''' Part FIN: financial queries and maintenance, DAM and slips, each job through its screen's
+''' default instance (as MdiPrincipal opens it) and its data class, against the SQL Server
+''' stand-in's test catalog. Each test keeps to the year 2041 and taxpayers 8101 and 8102.
+''' </summary>
+<Collection("Database")>
+Public Class FinTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
+        Get
+            Return Global.Arrecadacao.My.MyProject.Forms
+        End Get
+    End Property
+
+    Public Sub New()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
+        CadSis.WkExercicio = 2041
+        CadSis.WkCodUsuario = 41
+        CadSis.WkUsuario = "FIN"
+        CadSis.WkCodFirma = 1
+        CadSis.WkTipoCorrecao = 0
+        CadSis.rel_caminho = CadSis.conn.ConnectionString
+        CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
+        Sql("delete from tb_cadastro_financeiro where contribuinte in (8101, 8102); delete from tb_cadastro_financeiro_seq where seqsistema in (4101, 4102);" &
+            "delete from tb_contribuinte where codigo in (8101, 8102); delete from tb_tributos where exercicio = 2041; delete from tb_sistemas where codigo in (2, 6);" &
+            "delete from tb_indice where exercicio = 2041; delete from tb_referencia where exercicio = 2041;" &
+            "insert into tb_sistemas (codigo, descricao) values (2, 'IPTU'), (6, 'RECEITAS DIVERSAS');" &
+            "insert into tb_contribuinte (codigo, nome, cpf, cnpj) values (8101, 'ANA DEVEDORA', '11122233344', ''), (8102, 'BRUNO PAGADOR', '55566677788', '');" &
+            "insert into tb_tributos (exercicio, sistema, tributo, descricao) values (2041, 2, 1, 'IPTU PREDIAL'), (2041, 2, 2, 'TAXA DE LIXO');" &
+            "insert into tb_indice (exercicio, divida, qtd_dias, multa, juros, multa_diaria, limite_multa) values (2041, 'Não', 1, 2, 1, 'Não', 0), (2041, 'Não', 30, 10, 1, 'Não', 0);" &
+            "insert into tb_referencia (exercicio, mes, referencia) values (2041, 1, 100), (2041, 2, 101), (2041, 3, 102), (2041, 4, 104)")
+        ' Two debts of each taxpayer in 2041 (80 + 20 of IPTU and waste fee each); Bruno paid his first.
+        For Each d In {New With {.c = 8101, .s = 4101, .v = 500D}, New With {.c = 8102, .s = 4102, .v = 100D}}
+            For parcela = 1 To 2
+                Sql(String.Format(CultureInfo.InvariantCulture, "insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento) values ({0}, 2, {1}, 2041, {2}, {2}, 0, 0, {3}, '2041-0{2}-10')", d.c, d.s, parcela, d.v))
+                Sql(String.Format(CultureInfo.InvariantCulture, "insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, vencimento, valor) values (2, {0}, 2041, {1}, {1}, 0, 0, 1, '2041-0{1}-10', {2}), (2, {0}, 2041, {1}, {1}, 0, 0, 2, '2041-0{1}-10', {3})", d.s, parcela, d.v * 0.8D, d.v * 0.2D))
+            Next
+        Next
+        Sql("update tb_cadastro_financeiro set pagamento = '2041-01-09', valor_pago = 100 where seqsistema = 4102 and parcela = 1;" &
+            "update tb_cadastro_financeiro_seq set pagamento = '2041-01-09', valor_pago = valor where seqsistema = 4102 and parcela = 1")
+    End Sub
+
+    Private Shared Sub Sql(comando As String)
+        DatabaseFixture.Scalar(comando)
+    End Sub
+
+    Private Shared Function Valor(comando As String) As Object
+        Return DatabaseFixture.Scalar(comando)
+    End Function
+
+    ''' <summary>
+    ''' Runs a job as a user would: each message box is read and closed with the next answer (No
+    ''' when they run out). Returns the messages; the report it shows is in StiReport.LastRenderedText.
+    ''' </summary>
+    Private Shared Function Caixas(job As Action, ParamArray respostas() As DialogResult) As List(Of String)
+        Dim textos As New List(Of String)
+        Dim fila As New Queue(Of DialogResult)(respostas)
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler relogio.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                    If f.GetType.Name.Contains("MessageBox") Then
+                        Dim campo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                        textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
+                        f.DialogResult = If(fila.Count > 0, fila.Dequeue(), DialogResult.No)
+                        f.Close()
+                    End If
+                Next
+            End Sub
+        relogio.Start()
+        Try
+            StiReport.LastRenderedText = ""
+            job()
+        Finally
+            relogio.Stop()
+        End Try
+        Return textos
+    End Function
+
+    Private Shared Function Linha(texto As String, contendo As String) As String
+        Return texto.Split({vbCrLf}, StringSplitOptions.None).First(Function(l) l.Contains(contendo))
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            f.Close()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A DAM of Ana for two debts (100 + 150, charges 12,34), due 15/03/2041, and its id.
+    ''' </summary>
+    Private Shared Function NovoDam() As Long
+        Sql("insert into tb_dam (contribuinte, vencimento_dam, valor_original, valor_correcao, valor_multa, valor_juros, valor_sugerido, data_geracao, usuario, valor_desconto) " &
+            "values (8101, '2041-03-15', 250, 2.34, 5, 5, 262.34, '2041-03-01', 41, 0)")
+        Dim id = CLng(Valor("select max(id) from tb_dam where contribuinte = 8101"))
+        Sql("insert into tb_dam_detalhes (id, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, valor_sugerido) values " &
+            "(" & id & ", 8101, 2, 4101, 2041, 1, 1, 0, 0, 100, '2041-01-10', 105), (" & id & ", 8101, 2, 4101, 2040, 2, 2, 3, 1, 150, '2040-02-10', 157.34)")
+        Return id
+    End Function
+
+    ' Emissão DAM: the slip of a DAM on the collection agreement carries the agreement, value, due
+    ' date and the DAM's number (9 and 16 digits) in its bar code, stored with the DAM.
+    <Fact>
+    Public Sub DamImpressoComCodigoDeBarras()
+        Sql("insert into tb_cadbanc (banco, descricao) values ('001', 'BANCO DO BRASIL')")
+        Sql("insert into tb_tipo_arrecadacao (banco, tipo, convenio_cedente, carteira, agencia, recebe_aposvencto, segmento, inativo) " &
+            "select max(id), 'Arrecadação', '0123', '', '1234', 'S', '1', 'N' from tb_cadbanc")
+        Dim tipo = CInt(Valor("select max(id) from tb_tipo_arrecadacao"))
+        Dim id = NovoDam()
+        Dim instrucoes = GetSetting("BWarrecadacao", "Padrao", "instrucoes", vbNullChar)
+        Dim f = Forms.FrmEmissaoBoleto
+        Try
+            f.TxtTipo.Text = "DAM"
+            f.TxtSeqSistema.Text = CStr(id)
+            f.TxtTipoArrecadacao.Text = CStr(tipo)
+            f.Show()
+            f.CmbArrecadacao.SelectedValue = tipo
+            Caixas(Sub() f.BtCarne.PerformClick())
+        Finally
+            If instrucoes = vbNullChar Then DeleteSetting("BWarrecadacao", "Padrao", "instrucoes") Else SaveSetting("BWarrecadacao", "Padrao", "instrucoes", instrucoes)
+        End Try
+        Dim nosso = "9" & CStr(id).PadLeft(16, "0"c)
+        Dim barras = CStr(Valor("select codigo_de_barras from tb_dam where id = " & id))
+        Assert.Matches("^816\d00000026234" & "0123" & "20410315" & nosso & "$", barras)
+        Assert.Equal(CDec(nosso), CDec(Valor("select nossonumero from tb_dam where id = " & id)))
+        Dim linhaDigitavel = CStr(Valor("select linha_digitavel from tb_dam where id = " & id))
+        Assert.Contains(linhaDigitavel, StiReport.LastRenderedText)
+        Assert.Contains("2/4101 2040/2/2 3/1", StiReport.LastRenderedText)
+        Assert.Contains("TOTAL A PAGAR: 262,34", StiReport.LastRenderedText)
+    End Sub
+
+    ' Consulta DAM emitidas: all, the paid ones, those holding active debt due up to a date, one
+    ' DAM's debts; a date that is not one stops the query.
+    <Fact>
+    Public Sub ConsultaDeDam()
+        Sql("delete from tb_dam_detalhes where contribuinte in (8101, 8102); delete from tb_dam where contribuinte in (8101, 8102)")
+        Dim aberto = NovoDam()
+        Dim pago = NovoDam()
+        Sql("update tb_dam_detalhes set cddivida = 0 where id = " & pago)
+        Sql("insert into tb_dam_baixa (id_dam, data_pagamento, valor_pago) values (" & pago & ", '2041-03-10', 262.34)")
+        Dim f = Forms.FrmConsultaDAM
+        f.Show()
+        f.TxtContribuinte.Text = "8101"
+        f.Button1.PerformClick()
+        Assert.Equal(2, f.DtGrid.Rows.Count)
+        f.rapagas.Checked = True
+        f.Button1.PerformClick()
+        Assert.Equal({pago}, f.DtGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CLng(r.Cells(0).Value)))
+        f.ratodas.Checked = True
+        f.TxtDivida.Text = "31/12/2040"
+        f.Button1.PerformClick()
+        Assert.Equal({aberto}, f.DtGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CLng(r.Cells(0).Value)))
+        f.Button4.PerformClick()
+        Assert.Equal(2, f.DtGrid1.Rows.Count)
+        Assert.Equal("DAM N.º " & aberto & "    Contribuinte: ANA DEVEDORA", f.lbldescricao.Text)
+        f.Button4.PerformClick()
+        f.TxtDivida.Text = "2040-12-31"
+        Assert.Equal({"Data Inválida!"}, Caixas(Sub() f.Button1.PerformClick()))
+    End Sub
+
+    ' Consulta lançamentos tributos: what each tax of the year levied, has to receive and received;
+    ' the printed columns keep the screen's order.
+    <Fact>
+    Public Sub LancamentosPorTributo()
+        Dim f = Forms.FrmConsultaLancamento
+        f.Show()
+        f.TxtExercicio.Text = "2041"
+        f.cmbSistema.SelectedValue = 2
+        f.btnConsultar.PerformClick()
+        Dim iptu = f.dtGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Tributo").Value).Contains("IPTU PREDIAL"))
+        Assert.Equal(960D, CDec(iptu.Cells("Valor_Lancado").Value))
+        Assert.Equal(880D, CDec(iptu.Cells("ValorReceber").Value))
+        Assert.Equal(80D, CDec(iptu.Cells("Valor_Pago").Value))
+        Caixas(Sub() f.Button1.PerformClick())
+        Assert.Matches("IPTU PREDIAL\s+960,00\s+880,00\s+80,00\s+80,00", Linha(StiReport.LastRenderedText, "IPTU PREDIAL"))
+    End Sub
+
+End Class
