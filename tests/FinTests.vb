@@ -182,4 +182,75 @@ Public Class FinTests
         Assert.Matches("IPTU PREDIAL\s+960,00\s+880,00\s+80,00\s+80,00", Linha(StiReport.LastRenderedText, "IPTU PREDIAL"))
     End Sub
 
+    ' Relação de devedores, worked by hand from 2041's parameters: Bruno's 100,00 due 10/02/2041,
+    ' updated to 20/04/2041. Correction 100 x (104 / 101 - 1) = 2,97; 69 days late take the 30-day
+    ' fine of 10% on 102,97 = 10,30; interest 1% for 3 months (February to April, the 20th past the
+    ' 10th): on 102,97 + 10,30 = 113,27 it is 3,40, or on 102,97 alone 3,09 where the fine does not
+    ' accumulate (WkAcumulaMulta "1").
+    <Fact>
+    Public Sub RelacaoDeDevedoresAtualizada()
+        Dim f = Forms.FrmRelDevedores
+        f.Show()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtVencimento.Value = #4/20/2041#
+        f.TxtCadIni.Text = "4102"
+        f.TxtCadFin.Text = "4102"
+        f.TxtExercicioIni.Text = "2041"
+        f.TxtExercicioFin.Text = "2041"
+        f.RaAgrupado.Checked = True
+        Try
+            CadSis.WkAcumulaMulta = ""
+            Caixas(Sub() f.Button1.PerformClick())
+            Assert.Matches("Total do contribuinte\s+100,00\s+2,97\s+10,30\s+3,40\s+116,67", Linha(StiReport.LastRenderedText, "Total do contribuinte"))
+            f.Button2.PerformClick()
+            CadSis.WkAcumulaMulta = "1"
+            Caixas(Sub() f.Button1.PerformClick())
+            Assert.Matches("Total do contribuinte\s+100,00\s+2,97\s+10,30\s+3,09\s+116,36", Linha(StiReport.LastRenderedText, "Total do contribuinte"))
+        Finally
+            CadSis.WkAcumulaMulta = ""
+        End Try
+    End Sub
+
+    ' Maiores devedores: the open debts of 2041 ranked by updated value, the first N kept; the
+    ' summary report lists them in that rank.
+    <Fact>
+    Public Sub MaioresDevedores()
+        Dim f = Forms.FrmMaioresDevedores
+        f.Show()
+        f.Button2.PerformClick()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtAno.Text = "2041"
+        f.TxtAnoFin.Text = "2041"
+        f.TxtVencimento.Value = #4/20/2041#
+        f.Button1.PerformClick()
+        Assert.Equal({8101, 8102}, f.GridItens.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("contribuinte").Value)))
+        f.Button2.PerformClick()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtAno.Text = "2041"
+        f.TxtVencimento.Value = #4/20/2041#
+        f.TxtMaioresDevedores.Text = "1"
+        f.Button1.PerformClick()
+        Assert.Equal({8101}, f.GridItens.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("contribuinte").Value)))
+        f.ChResumido.Checked = True
+        Caixas(Sub() f.Button3.PerformClick())
+        Assert.Matches("^\s+0\s+8101 ANA DEVEDORA\s+1\.000,00", Linha(StiReport.LastRenderedText, "ANA DEVEDORA"))
+        Assert.DoesNotContain("BRUNO", StiReport.LastRenderedText)
+    End Sub
+
+    ' Maiores pagadores: what each taxpayer paid in a period.
+    <Fact>
+    Public Sub MaioresPagadores()
+        Dim f = Forms.FrmMaioresPagadores
+        f.Show()
+        f.Button2.PerformClick()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtAno.Text = "2041"
+        f.TxtPagamentoIni.Value = #1/1/2041#
+        f.TxtPagamentoFin.Value = #1/31/2041#
+        f.Button1.PerformClick()
+        Dim linhas = f.GridItens.Rows.Cast(Of DataGridViewRow).ToList
+        Assert.Equal({8102}, linhas.Select(Function(r) CInt(r.Cells("contribuinte").Value)))
+        Assert.Equal(100D, CDec(linhas(0).Cells("valor").Value))
+    End Sub
+
 End Class
