@@ -253,4 +253,75 @@ Public Class FinTests
         Assert.Equal(100D, CDec(linhas(0).Cells("valor").Value))
     End Sub
 
+    ' Alteração de vencimento: a new due date typed on the grid moves the debt and its taxes and is
+    ' kept in the change log; answering No changes nothing.
+    <Fact>
+    Public Sub AlteracaoDeVencimento()
+        Sql("delete from tb_alteracoes_vencimento where seqsistema = 4101")
+        Dim f = Forms.FrmAlteracaoVencimento
+        f.Show()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtSeqSistema.Text = "4101"
+        f.TxtAno.Text = "2041"
+        f.TxtParcela.Text = "2"
+        f.btConsultar.PerformClick()
+        Assert.Equal(1, f.DataGridDetalhes.Rows.Count)
+        f.DataGridDetalhes.Rows(0).Cells("novo_vencimento").Value = "25/02/2041"
+        Assert.Equal({"Confirma Alteração de Vencimento do(s) Registro(s) Acima?", "Operação Cancelada!"}, Caixas(Sub() f.Button1.PerformClick(), DialogResult.No))
+        Assert.Equal(#2/10/2041#, CDate(Valor("select vencimento from tb_cadastro_financeiro where seqsistema = 4101 and parcela = 2")))
+        Caixas(Sub() f.Button1.PerformClick(), DialogResult.Yes)
+        Assert.Equal(#2/25/2041#, CDate(Valor("select vencimento from tb_cadastro_financeiro where seqsistema = 4101 and parcela = 2")))
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_cadastro_financeiro_seq where seqsistema = 4101 and parcela = 2 and vencimento = '2041-02-25'")))
+        Assert.Equal(#2/10/2041#, CDate(Valor("select vencimento from tb_alteracoes_vencimento where seqsistema = 4101")))
+    End Sub
+
+    ' Configuração débito e crédito: a period of a system is saved and listed; without a system
+    ' nothing is saved.
+    <Fact>
+    Public Sub ParametrosDeDebitoECredito()
+        Sql("delete from tb_param_debitocredito; delete from tb_usuario where usuario = 'fin'; insert into tb_usuario (usuario, senha, nome) values ('fin', 'x', 'FIN')")
+        CadSis.WkCodUsuario = CInt(Valor("select id from tb_usuario where usuario = 'fin'"))
+        Dim f = Forms.FrmDebitoCredito_Parametros
+        f.Show()
+        f.btnLimpar.PerformClick()
+        Assert.Equal({"Selecione o sistema"}, Caixas(Sub() f.btnSalvar.PerformClick()))
+        f.pnSistema.SelectedValue = 2
+        f.txtVencimentoInicial.Value = #1/1/2041#
+        f.txtVencimentoFinal.Value = #6/30/2041#
+        f.pnDebito.SelectedItem = "SIM"
+        f.pnCredito.SelectedItem = "NÃO"
+        f.txtObservacoes.Text = "LEI 41/2041"
+        Caixas(Sub() f.btnSalvar.PerformClick())
+        Assert.Equal("S N LEI 41/2041", CStr(Valor("select debito + ' ' + credito + ' ' + observacoes from tb_param_debitocredito where sistema = 2 and vencimento_final = '2041-06-30'")))
+        Assert.Equal(1, f.DtGrid.Rows.Count)
+    End Sub
+
+    ' Alteração de valores: the new value of a tax cancels the debt and reissues it under the next
+    ' sub-debt with the new total; the change prints on its report.
+    <Fact>
+    Public Sub AlteracaoDeValores()
+        Sql("delete from tb_alteracoes_valores where seqsistema = 4102")
+        Dim f = Forms.FrmAlteracaoValores
+        f.Show()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtCadastro.Text = "4102"
+        f.TxtAno.Text = "2041"
+        f.TxtMes.Text = "2"
+        f.TxtParcela.Text = "2"
+        f.TxtCodDivida.Text = "0"
+        Assert.Equal({"Código da Sub Dívida obrigatório para consulta!"}, Caixas(Sub() f.btConsultar.PerformClick()))
+        f.TxtCodSubDivida.Text = "0"
+        f.btConsultar.PerformClick()
+        Assert.Equal(2, f.DataGridDetalhes.Rows.Count)
+        f.DataGridDetalhes.Rows(1).Cells(3).Value = "35,00"
+        Caixas(Sub() f.btConfirmar.PerformClick())
+        Assert.Equal(115D, CDec(Valor("select valor from tb_cadastro_financeiro where seqsistema = 4102 and parcela = 2 and cdsubdivida = 1 and data_cancelamento is null")))
+        Assert.False(IsDBNull(Valor("select data_cancelamento from tb_cadastro_financeiro where seqsistema = 4102 and parcela = 2 and cdsubdivida = 0")))
+        Dim r = Forms.FrmRelAlteracaoValores
+        r.Show()
+        r.CmbContribuinte.SelectedValue = 8102
+        Caixas(Sub() r.btnImpirmir.PerformClick())
+        Assert.Matches("BRUNO PAGADOR.*4102/2041/2/2/0/0\s+2 TAXA DE LIXO\s+20,00\s+35,00", StiReport.LastRenderedText)
+    End Sub
+
 End Class
