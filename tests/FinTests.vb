@@ -324,4 +324,61 @@ Public Class FinTests
         Assert.Matches("BRUNO PAGADOR.*4102/2041/2/2/0/0\s+2 TAXA DE LIXO\s+20,00\s+35,00", StiReport.LastRenderedText)
     End Sub
 
+    ' The slip printer's work rows belong to their user: a new print empties only the user's rows,
+    ' an inactive bar code blanks only the user's codes, and IPTU booklets are numbered in the
+    ' delivery order asked for (by block, or by taxpayer name).
+    <Fact>
+    Public Sub LinhasDeImpressaoDoUsuario()
+        Sql("delete from tb_codigo_de_barras where id_usuario in (41, 42); delete from tb_cadastro_iptu where exercicio = 2041;" &
+            "insert into tb_cadastro_iptu (exercicio, cadastro, contribuinte, quadra, lote_escritura) values (2041, 4101, 8101, 'B', '1'), (2041, 4102, 8102, 'A', '9');" &
+            "insert into tb_codigo_de_barras (id_usuario, sistema, seqsistema, parcela, codigo_de_barras, linha_digitavel) values " &
+            "(41, 2, 4101, 1, '816', '816-1'), (41, 2, 4102, 1, '817', '817-1'), (41, 2, 4102, 2, '818', '818-1'), (42, 2, 4101, 1, '819', '819-1')")
+        Dim boleto As New dbEmissao_Boleto
+        Dim ordem = Function() String.Join(",", Enumerable.Range(0, 3).Select(Function(i) CStr(Valor("select seqsistema from tb_codigo_de_barras where id_usuario = 41 and parcela = 1 and ordem_impressao = " & i))))
+        boleto.GerarOrdemIptu("2041", "QUADRA", "", "", "", "")
+        Assert.Equal("4102,4101,", ordem())
+        Assert.Equal(0, CInt(Valor("select ordem_impressao from tb_codigo_de_barras where id_usuario = 41 and parcela = 2")))
+        boleto.GerarOrdemIptu("2041", "NOME", "", "", "", "")
+        Assert.Equal("4101,4102,", ordem())
+        CadSis.WkCodUsuario = 42
+        boleto.InativarCodBar()
+        Assert.Equal("", CStr(Valor("select codigo_de_barras + linha_digitavel from tb_codigo_de_barras where id_usuario = 42")))
+        Assert.Equal("816816-1", CStr(Valor("select codigo_de_barras + linha_digitavel from tb_codigo_de_barras where id_usuario = 41 and seqsistema = 4101")))
+        boleto.DeletaDados(41)
+        Assert.Equal(0, CInt(Valor("select count(*) from tb_codigo_de_barras where id_usuario = 41")))
+        Assert.Equal(1, CInt(Valor("select count(*) from tb_codigo_de_barras where id_usuario = 42")))
+    End Sub
+
+    ' Sicredi numbers: a slip printed again (same number, due date and value) keeps its sequence,
+    ' another takes the next one of the bank and year.
+    <Fact>
+    Public Sub SequenciaSicrediDoNossoNumero()
+        Sql("delete from tb_nossonumero_depara where banco = 748 and exercicio = 2041")
+        Dim boleto As New dbEmissao_Boleto
+        Assert.Equal("1", boleto.BuscaSequenciaNossoDepara("748", 2041, #3/15/2041#, 262.34D, 9000001, "DAM"))
+        boleto.AtualizaNossoNumeroDepara(748, 2041, 1, 9000001, #3/15/2041#, 262.34D, "410000015")
+        Assert.Equal("1", boleto.BuscaSequenciaNossoDepara("748", 2041, #3/15/2041#, 262.34D, 9000001, "DAM"))
+        Assert.Equal("2", boleto.BuscaSequenciaNossoDepara("748", 2041, #3/15/2041#, 100D, 9000002, "DAM"))
+        boleto.AtualizaNossoNumeroDepara(748, 2041, 1, 9000001, #3/15/2041#, 262.34D, "410000015")
+        Assert.Equal(1, CInt(Valor("select count(*) from tb_nossonumero_depara where banco = 748 and exercicio = 2041")))
+    End Sub
+
+    ' A debt notice printed with a slip is marked for the day's CNAB remittance under its
+    ' collection type; a reversed batch leaves the notice query.
+    <Fact>
+    Public Sub NotificacaoComBoletoEEstorno()
+        Sql("delete from tb_notificacao where exercicio_inicial = '2041'; insert into tb_notificacao (data_geracao, usuario, sistema, exercicio_inicial, exercicio_final, tipo_notificacao, vencimento) values ('2041-05-02', 41, 2, '2041', '2041', 'IPTU', '2041-05-30')")
+        Dim id = CInt(Valor("select max(id) from tb_notificacao where exercicio_inicial = '2041'"))
+        Call New dbEmissao_Boleto().AtualizaNotificacaoBoleto(id, 7)
+        Assert.Equal("S7", CStr(Valor("select geracao_guia + cast(tipo_arrecadacao as varchar) from tb_notificacao where id = " & id)))
+        Dim f = Forms.FrmConsultaNotificacao
+        f.Show()
+        Dim consulta As New dbConsultaNotificacao
+        consulta.Consulta(f.DtGrid, "02/05/2041", "02/05/2041")
+        Assert.Equal(id, CInt(f.DtGrid.Rows(0).Cells("ID").Value))
+        consulta.estorno(id)
+        consulta.Consulta(f.DtGrid, "02/05/2041", "02/05/2041")
+        Assert.Equal(0, f.DtGrid.Rows.Count)
+    End Sub
+
 End Class
