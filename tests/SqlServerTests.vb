@@ -258,4 +258,21 @@ Public Class SqlServerDialectTests
         Assert.Equal(2, Value("select count(*) from tb_observacoes where sistema = 83"))
         Assert.Equal("um", Value("select observacoes from tb_observacoes where sistema = 83 and cadastro = 1"))
     End Sub
+
+    ' BACKUP DATABASE (BackupAutomatico) writes a dump of the catalog to the file named, whose folder
+    ' must exist, as SQL Server's must.
+    <Fact>
+    Public Sub BackupDatabaseWritesADumpAndRefusesAMissingFolder()
+        Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "sys_bak_" & Guid.NewGuid.ToString("N"))
+        Dim banco = Value("select db_name()")
+        Dim ex = Assert.Throws(Of SqlException)(Sub() DatabaseFixture.Scalar("BACKUP DATABASE [" & banco.ToString & "] TO DISK = N'" & pasta & "\x.bak'"))
+        Assert.Equal(3201, ex.Number)
+        IO.Directory.CreateDirectory(pasta)
+        Try
+            DatabaseFixture.Scalar("BACKUP DATABASE [" & banco.ToString & "] TO DISK = N'" & pasta & "\x.bak'")
+            Assert.Contains("CREATE TABLE dbo.tb_cadbanc", IO.File.ReadAllText(IO.Path.Combine(pasta, "x.bak")))
+        Finally
+            IO.Directory.Delete(pasta, True)
+        End Try
+    End Sub
 End Class

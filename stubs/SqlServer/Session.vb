@@ -337,8 +337,54 @@ Public Class Session
             Case "USE", "PRINT"
                 out.Done(tok, doneFlag, 0, 0)
                 Return True
+            Case "BACKUP"
+                If w(1) = "DATABASE" Then Return BackupDatabase(stmt, params, tok, doneFlag)
         End Select
         Return RunPg(Rewrite(stmt), params, tok, doneFlag)
+    End Function
+
+    ''' <summary>
+    ''' BACKUP DATABASE name TO DISK = 'file' (name and file may be parameters): a real dump of the
+    ''' catalog (pg_dump, plain SQL) written to the file, which must be in a folder that exists, as
+    ''' SQL Server's must.
+    ''' </summary>
+    Private Function BackupDatabase(stmt As List(Of Tok), params As List(Of TdsValue), tok As Byte, doneFlag As Integer) As Boolean
+        Dim valor = Function(t As Tok) As String
+                        If t.Kind = TK.Param Then
+                            Dim p = If(params, New List(Of TdsValue)).FirstOrDefault(Function(x) String.Equals(x.Name, t.Text, StringComparison.OrdinalIgnoreCase))
+                            Return If(p Is Nothing, "", CStr(p.Value))
+                        End If
+                        If t.Kind = TK.Str Then Return t.Text.Substring(t.Text.IndexOf("'"c) + 1).TrimEnd("'"c).Replace("''", "'")
+                        Return t.Text
+                    End Function
+        Dim igual = stmt.FindIndex(Function(x) x.IsOp("="))
+        If stmt.Count < 3 OrElse igual < 0 OrElse igual = stmt.Count - 1 Then
+            Fail(102, "Incorrect syntax near 'BACKUP'.", Render(stmt)) : Return False
+        End If
+        Dim catalog = valor(stmt(2)).ToLowerInvariant
+        Dim arquivo = valor(stmt(igual + 1))
+        If Path.DirectorySeparatorChar = "/"c Then arquivo = arquivo.Replace("\"c, "/"c)
+        Dim pasta = Path.GetDirectoryName(Path.GetFullPath(arquivo))
+        If Not Directory.Exists(pasta) Then
+            Fail(3201, "Cannot open backup device '" & arquivo & "'. Operating system error 3(The system cannot find the path specified.).", Render(stmt))
+            Return False
+        End If
+        Dim cs As New NpgsqlConnectionStringBuilder(PgServer)
+        Dim psi As New Diagnostics.ProcessStartInfo("pg_dump") With {.RedirectStandardError = True, .UseShellExecute = False}
+        For Each a In {"-h", cs.Host, "-p", cs.Port.ToString, "-U", cs.Username, "-f", arquivo, "-d", catalog}
+            psi.ArgumentList.Add(a)
+        Next
+        psi.Environment("PGPASSWORD") = cs.Password
+        Using pr = Diagnostics.Process.Start(psi)
+            Dim erro = pr.StandardError.ReadToEnd()
+            pr.WaitForExit()
+            If pr.ExitCode <> 0 Then
+                Fail(3013, "BACKUP DATABASE is terminating abnormally. " & erro.Trim, Render(stmt))
+                Return False
+            End If
+        End Using
+        out.Done(tok, doneFlag, 0, 0)
+        Return True
     End Function
 
     ''' <summary>The system procedures that the client library itself calls.</summary>
