@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The main window's start, opened by FrmLogin once the user, year and entity are known: the year's
-''' parameters, the status bar, the clock, the menu permissions of the user's groups and the
-''' version check; and the Encerrar item, which ends the program.
+''' parameters, the status bar, the clock, the menu permissions of the user's groups, the
+''' version check and the reminders; and the Encerrar item, which ends the program.
 ''' </summary>
 Partial Public Class MdiPrincipal
 
@@ -11,6 +11,9 @@ Partial Public Class MdiPrincipal
         CadSis.GlVersaoNotaEletronica = CadSis.Verifica_NotaEletronica()
         CadSis.Verifica_AlvaraGuia()
         CadSis.WkCadligHerdarDebito = CadSis.Verifica_CadligHerdarDebito()
+        dbParametros.BuscaParametrosSistema(WkExercicio)
+        ' The menu items the user's access groups release (none hidden for an administrator).
+        dbControleAcessoMenu.AplicarPermissaoMenu(MenuStrip1, WkCodUsuario, WkAdm = "Sim")
 
         BarraUsuario.Text = WkUsuario
         BarraExercicio.Text = CStr(WkExercicio)
@@ -22,6 +25,7 @@ Partial Public Class MdiPrincipal
         BarraDataHora.Text = CStr(Now)
 
         If Not BackgroundWorker1.IsBusy Then BackgroundWorker1.RunWorkerAsync()
+        If Not BackgroundWorker2.IsBusy Then BackgroundWorker2.RunWorkerAsync()
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick

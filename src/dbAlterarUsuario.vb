@@ -42,8 +42,9 @@ Public Class dbAlterarUsuario
 
         'SE O USUÁRIO FOR DIFERENTE DO USUÁRIO ANTIGO
         'VERIFICA SE EXISTE ALGUNS USUÁRIO IGUAL
-        cmd.CommandText = "Select count(*) from tb_usuario WHERE usuario = @id"
-        cmd.Parameters.AddWithValue("@id", CStr(id))
+        cmd.CommandText = "Select count(*) from tb_usuario WHERE usuario = @usuario_novo and id <> @id"
+        cmd.Parameters.AddWithValue("@id", id)
+        cmd.Parameters.AddWithValue("@usuario_novo", usuario)
         cmd.Connection = conn
         If conn.State = ConnectionState.Closed Then
             conn.Open()

@@ -281,7 +281,8 @@ Public Class dbControleAcessoMenu
         Next
 
         ' This must run after every non-separator at this level has its final Visible value,
-        ' because separator visibility is computed from those values.
+        ' because separator visibility is computed from those values. They are read as Available:
+        ' Visible reads False for every item of a menu that is not open, or not yet shown.
         AjustarSeparadores(itens)
         Return algumFilho
     End Function
@@ -299,18 +300,18 @@ Public Class dbControleAcessoMenu
         For Each item As ToolStripItem In itens
             If TypeOf item Is ToolStripSeparator Then
                 item.Visible = Not ultimoIsSep
-                If item.Visible Then ultimoIsSep = True
-            ElseIf item.Visible Then
+                If item.Available Then ultimoIsSep = True
+            ElseIf item.Available Then
                 ultimoIsSep = False
             End If
         Next
         ' The first pass leaves no two visible separators next to each other, so hiding the last
         ' visible item when it is a separator is enough to clear the end.
         For i As Integer = itens.Count - 1 To 0 Step -1
-            If TypeOf itens(i) Is ToolStripSeparator AndAlso itens(i).Visible Then
+            If TypeOf itens(i) Is ToolStripSeparator AndAlso itens(i).Available Then
                 itens(i).Visible = False
                 Exit For
-            ElseIf itens(i).Visible Then
+            ElseIf itens(i).Available Then
                 Exit For
             End If
         Next

@@ -1,0 +1,268 @@
+Imports System.IO
+Imports Arrecadacao
+Imports Stimulsoft.Report
+
+''' <summary>
+''' Part SYS (system, users, utilities): the screens opened from Utilitários through MdiPrincipal's
+''' routines, and the data classes behind them, against the SQL Server stand-in's test catalog.
+''' Screens that end in a message box are driven through their data classes, as their handlers do.
+''' </summary>
+<Collection("Database")>
+Public Class SysTests
+
+    Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
+        Get
+            Return Global.Arrecadacao.My.MyProject.Forms
+        End Get
+    End Property
+
+    Private Shared Function NovoUsuario(usuario As String, Optional adm As String = "Não") As Integer
+        DatabaseFixture.Scalar("delete from tb_usuario where usuario = '" & usuario & "'")
+        Call New dbUsuario().Gravar(usuario, "1", "Nome " & usuario, "", "", adm, "Não", "N", "0")
+        Return CInt(DatabaseFixture.Scalar("select id from tb_usuario where usuario = '" & usuario & "'"))
+    End Function
+
+    ' Utilitários: each routine and menu item opens its screen, loaded, as a child of the main window.
+    <Fact>
+    Public Sub UtilitiesScreensOpenAsChildrenOfTheMainWindow()
+        CadSis.WkCodUsuario = NovoUsuario("joana")
+        CadSis.WkUsuario = "joana"
+        ' Yesterday's backup is logged, so the main window opens without offering one.
+        DatabaseFixture.Scalar("delete from tb_backup_automatico; insert into tb_backup_automatico (data, ip, hostname) values ('" &
+                               Today.AddDays(-1).ToString("yyyy-MM-dd") & "', '" & CadSis.ObtemEnderecoIP() & "', '" & Environment.MachineName & "')")
+        Dim m = Forms.MdiPrincipal
+        m.Show()
+        Dim abertos As New List(Of Form)
+        Dim abre = Sub(acao As Action, f As Func(Of Form))
+                       acao()
+                       Assert.Same(m, f().MdiParent)
+                       Assert.True(f().Visible)
+                       abertos.Add(f())
+                   End Sub
+        abre(AddressOf m.AlteraUsuario, Function() Forms.FrmAlterarUsuario)
+        Assert.Equal("Nome joana", Forms.FrmAlterarUsuario.txt_Nome.Text)
+        abre(AddressOf m.ControleUsuario, Function() Forms.FrmControleUsuario)
+        abre(AddressOf m.ControleAcessoMenu, Function() Forms.FrmControleAcessoMenu)
+        Assert.True(Forms.FrmControleAcessoMenu.treeMenus.Nodes.Count = m.MenuStrip1.Items.Count)
+        abre(AddressOf m.AbrirBackup, Function() Forms.FrmBackup)
+        abre(AddressOf m.LogOperacoes, Function() Forms.FrmRelLogOperacoes)
+        abre(AddressOf m.ConfigCoresConsulta, Function() Forms.FrmConfigCoresConsultaValores)
+        abre(Sub() m.ParâmetrosDoSistemaToolStripMenuItem.PerformClick(), Function() Forms.FrmParametros)
+        abre(Sub() m.ParâmetrosDeAberturaExercícioToolStripMenuItem.PerformClick(), Function() Forms.FrmAberturaExercicio)
+        abre(Sub() m.UsuáriosToolStripMenuItem.PerformClick(), Function() Forms.FrmUsuario)
+        abre(Sub() m.EmpresaToolStripMenuItem.PerformClick(), Function() Forms.FrmEmpresa)
+        abre(Sub() m.LiberarChaveDeAcessoToolStripMenuItem.PerformClick(), Function() Forms.FrmLiberacaoChave)
+        For Each f In abertos
+            f.Close()
+        Next
+        m.Hide()
+    End Sub
+
+    ' Alterar Usuário: the user changes his own record; a name another user has is refused.
+    <Fact>
+    Public Sub UserChangesHisOwnRecordButNotToAnotherUsersName()
+        Dim id = NovoUsuario("carlos")
+        NovoUsuario("marta")
+        DatabaseFixture.Scalar("delete from tb_usuario where usuario = 'carlos2'")
+        Dim db As New dbAlterarUsuario
+        db.Carregar("carlos")
+        Assert.Equal("Nome carlos", Forms.FrmAlterarUsuario.txt_Nome.Text)
+        db.Gravar(id, "carlos2", "nova", "Carlos Lima", "Fiscal", "99")
+        Assert.True(New dbLogin().VerificaLogin("carlos2", "nova"))
+        db.Gravar(id, "marta", "x", "Carlos Lima", "Fiscal", "99")
+        Assert.Equal(1, DatabaseFixture.Scalar("select count(*) from tb_usuario where usuario = 'marta'"))
+        Assert.Equal("carlos2", DatabaseFixture.Scalar("select usuario from tb_usuario where id = " & id))
+    End Sub
+
+    ' Controle de Usuário: the screens ticked for a user are what the login and the screens' checks read.
+    <Fact>
+    Public Sub PermissionsPerScreenAreSavedAndReadBack()
+        Dim id = NovoUsuario("pedro")
+        Dim db As New dbControleUsuario
+        db.deletaFormularios()
+        db.gravaFormularios("FrmCadastro_Iptu", "Cadastro Imobiliário")
+        db.gravaFormularios("FrmContribuinte", "Contribuintes")
+        db.alimentaGrid()
+        Dim grid = Forms.FrmControleUsuario.GridItens
+        Assert.Equal(2, grid.Rows.Count)
+        grid.Rows(0).Cells("seleciona").Value = True
+        grid.Rows(0).Cells("incluir").Value = True
+        db.deletaDadosUsuario(id)
+        Assert.Equal("Gravado com sucesso!", db.gravar(id))
+        Assert.Equal("S", New dbLogin().VerificaControleFormulario(id))
+        Assert.Equal(1, CadSis.VerificaFormularioAcao(id, "FrmCadastro_Iptu", "incluir"))
+        Assert.Equal(0, CadSis.VerificaFormularioAcao(id, "FrmCadastro_Iptu", "excluir"))
+        Assert.Equal("", CadSis.VerificaFormulario(id, "FrmContribuinte"))
+        db.alimentaGrid()
+        db.carregaPermissoes(id)
+        db.contaSelecionado()
+        Assert.Equal(True, grid.Rows(0).Cells("incluir").Value)
+        Assert.Equal("1", Forms.FrmControleUsuario.txtQtdeSelecionada.Text)
+    End Sub
+
+    ' Controle Acesso Grupo Menu: a group's user sees only the released items and their parents;
+    ' an administrator and a user in no group see the whole menu.
+    <Fact>
+    Public Sub GroupMenusHideTheRestOfTheMenuForItsUsers()
+        DatabaseFixture.Scalar("delete from tb_grupo_menu; delete from tb_usuario_grupo; delete from tb_grupo_usuario")
+        Dim id = NovoUsuario("lia"), livre = NovoUsuario("rui")
+        Dim db As New dbControleAcessoMenu
+        Dim grupo = db.GravarGrupo(0, "Caixa", "", "S")
+        db.GravarUsuariosDoGrupo(grupo, New List(Of Integer) From {id})
+        Using m As New MdiPrincipal
+            Dim itens = {m.UsuáriosToolStripMenuItem, m.ParâmetrosDoSistemaToolStripMenuItem, m.BackupCópiaDeSegurançaToolStripMenuItem}
+            db.GravarMenusDoGrupo(grupo, itens.Select(Function(i) New MenuPermissaoItem With {.MenuName = i.Name, .Liberado = True}).ToList)
+            dbControleAcessoMenu.AplicarPermissaoMenu(m.MenuStrip1, livre, False)
+            Assert.True(m.ContribuintesToolStripMenuItem.Available)
+            dbControleAcessoMenu.AplicarPermissaoMenu(m.MenuStrip1, id, False)
+            Assert.True(itens.All(Function(i) i.Available))
+            Assert.True(m.CadastrosToolStripMenuItem.Available And m.UtilitáriosToolStripMenuItem.Available)
+            Assert.False(m.ContribuintesToolStripMenuItem.Available Or m.MódulosToolStripMenuItem.Available)
+            ' One separator between the two released groups of Utilitários, none at either end.
+            Dim vistos = m.UtilitáriosToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem).Where(Function(i) i.Available).Select(Function(i) i.Name).ToList
+            Assert.Equal({"ParâmetrosDoSistemaToolStripMenuItem", "ToolStripMenuItem28", "BackupCópiaDeSegurançaToolStripMenuItem"}, vistos)
+        End Using
+        Using m As New MdiPrincipal
+            dbControleAcessoMenu.AplicarPermissaoMenu(m.MenuStrip1, id, True)
+            Assert.True(m.ContribuintesToolStripMenuItem.Available)
+        End Using
+    End Sub
+
+    ' Parâmetros do Sistema: a year's parameters are saved once, loaded into the screen and put in
+    ' force for the screens that read them.
+    <Fact>
+    Public Sub SystemParametersAreSavedShownAndPutInForce()
+        DatabaseFixture.Scalar("delete from tb_parametros where exercicio = 2031")
+        Dim db As New dbParametros
+        For Each texto In {"primeira", "segunda"}
+            db.Gravar(2031, 1, 2.5D, 1, "Lei 1", "", texto, "", "", "", "", "", "", "", "", "1 - Não", "", "Sim", "", 4, 12.5D, Nothing, 0D, "",
+                      "Contribuinte", "S", "Pague em dia", "N", "Tabela Cobrança", "10", "Sim", "Sim", "Não", "Sim", "Sim", "6", "", "Não", "Não",
+                      "Sim", "N", "Sim", "Não", 10D, "Não", "")
+        Next
+        Assert.Equal(1, db.VerificaChave("2031"))
+        db.Carregar(2031)
+        Dim f = Forms.FrmParametros
+        Assert.Equal("segunda", f.TxtTexto_Certidao_Negativa.Text)
+        Assert.Equal("1 - Não", f.CmbAcumulaMulta.Text)
+        Assert.True(f.RaDAFContrib.Checked And f.RaSimDAM.Checked And f.RaClassItemFiscalN.Checked And f.rbSim.Checked)
+        Assert.Equal("6", f.TxtAlvaraSistema.Text)
+        dbParametros.BuscaParametrosSistema(2031)
+        Assert.Equal(1, CadSis.WkTipoCorrecao)
+        Assert.Equal("1 - Não", CadSis.WkAcumulaMulta)
+        Assert.Equal("Sim", CadSis.WkCep_Unico)
+        Assert.Equal(4, CadSis.WkGeralTribCertidao)
+        Assert.Equal(12.5D, CadSis.WkGeralValorCertidao)
+        Assert.Equal(0, CadSis.WkGeralTribAlvara)
+    End Sub
+
+    ' Abertura de Exercício: a table of the base year is copied into the new one raised by the index,
+    ' to 2 places or to whole numbers; a year that has rows is reported ("10") and can be cleared.
+    <Fact>
+    Public Sub OpeningAYearCopiesATableRaisedByTheIndex()
+        DatabaseFixture.Scalar("delete from tb_setor_iptu where exercicio in (2040, 2041); " &
+                               "insert into tb_setor_iptu (codigo, descricao, exercicio, valor_predial, valor_territorial) values (1, 'Centro', 2040, 100, 33.33)")
+        Dim db As New dbAberturaExercicio
+        Assert.Equal("", db.GerarSetorIptu(2041, 10D, True, 2040))
+        Assert.Equal(36.66D, CDec(DatabaseFixture.Scalar("select valor_territorial from tb_setor_iptu where exercicio = 2041")))
+        Assert.Equal(110D, CDec(DatabaseFixture.Scalar("select valor_predial from tb_setor_iptu where exercicio = 2041")))
+        Assert.StartsWith("10", db.GerarSetorIptu(2041, 10D, True, 2040))
+        db.ExcluirSetorIptu(2041)
+        Assert.Equal("", db.GerarSetorIptu(2041, 10D, False, 2040))
+        Assert.Equal(37D, CDec(DatabaseFixture.Scalar("select valor_territorial from tb_setor_iptu where exercicio = 2041")))
+        Assert.StartsWith("Não há registros", db.GerarSetorIptu(2043, 10D, True, 2042))
+    End Sub
+
+    ' The new year's local plan and tributes point at the new year's accounts, not the old ones.
+    <Fact>
+    Public Sub OpeningAYearRelinksLocalPlanAndTributesToTheNewAccounts()
+        DatabaseFixture.Scalar("delete from tb_planodecontas where exercicio in (2050, 2051); delete from tb_planolocal where exercicio in (2050, 2051); " &
+                               "delete from tb_tributos where exercicio in (2050, 2051); insert into tb_planodecontas (exercicio, codigo, descricao) values (2050, '1.1', 'IPTU')")
+        DatabaseFixture.Scalar("insert into tb_planolocal (exercicio, id_planodecontas, ficha, descricao) select 2050, id, 15, 'IPTU local' from tb_planodecontas where exercicio = 2050")
+        DatabaseFixture.Scalar("insert into tb_tributos (exercicio, sistema, tributo, descricao, plano) select 2050, 1, 1, 'IPTU', id from tb_planolocal where exercicio = 2050")
+        Dim db As New dbAberturaExercicio
+        Assert.Equal("", db.GerarPlanodeContas(2051))
+        Assert.Equal("", db.GerarPlanoLocal(2051))
+        Assert.Equal("", db.GerarTributos(2051, 2050))
+        Assert.Equal(DatabaseFixture.Scalar("select id from tb_planodecontas where exercicio = 2051"),
+                     DatabaseFixture.Scalar("select id_planodecontas from tb_planolocal where exercicio = 2051"))
+        Assert.Equal(DatabaseFixture.Scalar("select id from tb_planolocal where exercicio = 2051"),
+                     DatabaseFixture.Scalar("select plano from tb_tributos where exercicio = 2051"))
+    End Sub
+
+    ' Backup: the folders are kept, and the daily backup writes a dump of the catalog into the
+    ' weekday's folder of the server, compressed, and copies it to the shared folder.
+    <Fact>
+    Public Sub BackupWritesTheCompressedDumpInBothWeekdayFolders()
+        Dim raiz = Path.Combine(Path.GetTempPath(), "sys_backup_" & Guid.NewGuid.ToString("N"))
+        Dim servidor = Path.Combine(raiz, "servidor"), local = Path.Combine(raiz, "local")
+        Directory.CreateDirectory(servidor)
+        Try
+            Dim db As New dbBackup
+            db.Gravar(servidor & "\", local)
+            db.Carregar()
+            Assert.Equal(local, Forms.FrmBackup.txtCaminhoLocal.Text)
+            Assert.Equal(servidor, BackupAutomatico.CAMINHO_SERVIDOR())
+            Dim banco As String = BackupAutomatico.WkNameDataBase()
+            Dim backup = GetType(FrmBackup).Assembly.GetType("Arrecadacao.BackupAutomatico").GetMethod("Backup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+            DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(GetType(BackupWaitForm), True, True)
+            backup.Invoke(Nothing, {banco})
+            DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm(False)
+            For Each pasta In {servidor, local}
+                Dim arquivos = Directory.GetFiles(pasta, banco & "_*.gz", SearchOption.AllDirectories)
+                Assert.Single(arquivos)
+                Using gz As New Compression.GZipStream(File.OpenRead(arquivos(0)), Compression.CompressionMode.Decompress), rd As New StreamReader(gz)
+                    Assert.Contains("CREATE TABLE dbo.tb_usuario", rd.ReadToEnd())
+                End Using
+            Next
+            Assert.Empty(Directory.GetFiles(servidor, "*.bak", SearchOption.AllDirectories))
+        Finally
+            Directory.Delete(raiz, True)
+        End Try
+    End Sub
+
+    ' Logs Operações: the cancellations of the period are gathered and printed with who made them.
+    <Fact>
+    Public Sub OperationsLogPrintsTheCancellationsOfThePeriod()
+        Dim id = NovoUsuario("operador")
+        CadSis.WkCodUsuario = id
+        CadSis.WkUsuario = "operador"
+        CadSis.rel_caminho = CadSis.StringConexao
+        CadSis.wk_caminho_rel = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
+        DatabaseFixture.Scalar("delete from tb_cancelamento_divida where cadastro = 777; " &
+                               "insert into tb_cancelamento_divida (data, hora, usuario, data_cancelamento, sistema, cadastro, ano, mes, parcela, coddivida, codsubdivida) " &
+                               "values ('2024-03-05', '10:15', 'operador', '2024-03-05', 1, 777, 2024, 1, 1, 0, 0), ('2024-05-05', '10:15', 'operador', '2024-05-05', 1, 777, 2024, 2, 1, 0, 0)")
+        StiReport.LastRenderedText = ""
+        Dim f = Forms.FrmRelLogOperacoes
+        f.Show()
+        f.TxtDataInicial.Value = #3/1/2024#
+        f.TxtDataFinal.Value = #3/31/2024#
+        f.Button1.PerformClick()
+        f.Close()
+        For Each viewer In Application.OpenForms.Cast(Of Form).Where(Function(v) v.GetType.Namespace.StartsWith("Stimulsoft")).ToList()
+            viewer.Close()
+        Next
+        Dim texto = StiReport.LastRenderedText
+        Assert.Contains("1-777-2024-1-1-0-0", texto)
+        Assert.DoesNotContain("1-777-2024-2-1-0-0", texto)
+        Assert.Contains(id & " - operador", texto)
+    End Sub
+
+    ' Lembretes: the notices of tb_lembrete, those with a link in bold.
+    <Fact>
+    Public Sub RemindersAreListedWithTheLinkedOnesInBold()
+        DatabaseFixture.Scalar("delete from tb_lembrete; insert into tb_lembrete (lembrete, prioridade, link) values ('Cadastrar UFM', 'Alta', NULL), ('Nova lei', 'Média', 'www.exemplo.gov.br')")
+        Dim f = Forms.FrmAvisos
+        f.carregadados()
+        Assert.Equal(2, f.GridItens.Rows.Count)
+        Assert.False(f.GridItens.Rows(0).Cells(0).Style.Font.Bold)
+        Assert.True(f.GridItens.Rows(1).Cells(0).Style.Font.Bold)
+    End Sub
+
+    ' Liberar Chave de Acesso: a key the entity's code does not yield is refused.
+    <Fact>
+    Public Sub AWrongAccessKeyReleasesNothing()
+        Assert.Equal("", CadSis.GeradorSenha("7", "ZZZZZZZZ"))
+        Assert.Equal("", CadSis.GeradorSenha("7", "12345678"))
+    End Sub
+
+End Class
