@@ -183,6 +183,8 @@ Public Class SqlServerDialectTests
         Assert.IsType(Of Integer)(ds.Tables(1).Rows(0)(0))
         Assert.Equal(6, Value("select sum(valor) from (select 1 as valor union all select 5) v"))
         Assert.IsType(Of Integer)(Value("select sum(valor) from (select 1 as valor union all select 5) v"))
+        ' A batch may open with ";WITH" common table expressions that the next SELECT uses (dbEstatistica).
+        Assert.Equal(6, Value(";WITH a AS (select 1 as v), b AS (select 5 as v) SELECT a.v + b.v FROM a, b"))
         Assert.Equal({"EstadoID", "EstadoSigla"}, Table("select top 1 * from tb_estados").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray)
         Assert.Equal("c", DatabaseFixture.Scalar("select top 1 observacoes from tb_observacoes where sistema = 81 order by cadastro desc"))
         ' Row counts of a batch add up for ExecuteNonQuery.

@@ -212,9 +212,10 @@ Public Module TSql
                             Not (t.IsWord("IF") AndAlso prev.IsWord("DROP", "TABLE")) AndAlso
                             Not (first = "IF" OrElse (first = "CREATE" AndAlso cur.Any(Function(x) x.IsWord("PROCEDURE", "PROC", "FUNCTION", "TRIGGER"))))
                     ElseIf t.IsWord("SELECT") Then
+                        ' A common table expression (WITH x AS (...)) goes on into the one query that uses it.
                         split = Not prev.IsWord("UNION", "ALL", "EXCEPT", "INTERSECT", "AS", "FOR", "DISTINCT") AndAlso
-                            Not (first = "INSERT" AndAlso Not sawValues AndAlso Not sawSelect) AndAlso first <> "IF"
-                        If first = "INSERT" Then sawSelect = True
+                            Not ((first = "INSERT" OrElse first = "WITH") AndAlso Not sawValues AndAlso Not sawSelect) AndAlso first <> "IF"
+                        If first = "INSERT" OrElse first = "WITH" Then sawSelect = True
                     ElseIf t.IsWord("SET") Then
                         split = Not (first = "UPDATE" AndAlso Not sawSet) AndAlso Not prev.IsWord("ON", "DELETE", "UPDATE") AndAlso first <> "IF"
                         If first = "UPDATE" Then sawSet = True
