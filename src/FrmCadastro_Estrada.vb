@@ -123,15 +123,15 @@ Public Class FrmCadastro_Estrada
     End Sub
 
     Private Sub TxtContribuinte_LostFocus(sender As Object, e As EventArgs) Handles TxtContribuinte.LostFocus
-        If TxtContribuinte.Text <> "" Then CmbContribuinte.SelectedValue = Val(TxtContribuinte.Text) Else CmbContribuinte.SelectedIndex = -1
+        If TxtContribuinte.Text <> "" Then CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text)) Else CmbContribuinte.SelectedIndex = -1
     End Sub
 
     Private Sub CmbContribuinte_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbContribuinte.SelectedIndexChanged
         If CmbContribuinte.SelectedIndex >= 0 Then TxtContribuinte.Text = CmbContribuinte.SelectedValue.ToString
     End Sub
 
-    Private Sub CmbUF_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CmbUF.SelectionChangeCommitted
-        If CmbUF.SelectedIndex >= 0 Then objCadastro_Estrada.AlimentaCidade(CInt(CmbUF.SelectedValue))
+    Private Sub CmbUF_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbUF.SelectedIndexChanged
+        If CmbUF.SelectedIndex >= 0 AndAlso IsNumeric(CmbUF.SelectedValue) Then objCadastro_Estrada.AlimentaCidade(CInt(CmbUF.SelectedValue))
     End Sub
 
     Private Sub SoNumeros_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtCadastro.KeyPress, TxtContribuinte.KeyPress, TxtHectares.KeyPress, TxtAlqueires.KeyPress

@@ -27,6 +27,7 @@ Public Class dbCadastro_Estrada
         cmb.DisplayMember = dt.Columns(1).ColumnName
         cmb.ValueMember = dt.Columns(0).ColumnName
         cmb.SelectedIndex = -1
+        cmb.SelectedIndex = -1
     End Sub
 
     Public Sub AlimentaContribuinte()
@@ -48,8 +49,10 @@ Public Class dbCadastro_Estrada
             Next
             .TxtHectares.Text = "0,00"
             .TxtAlqueires.Text = "0,00"
-            .CmbContribuinte.SelectedIndex = -1
-            .CmbUF.SelectedIndex = -1
+            ' A bound list may fall back on its first row the first time it is cleared, so twice.
+            For Each cmb In { .CmbContribuinte, .CmbUF, .CmbContribuinte, .CmbUF}
+                cmb.SelectedIndex = -1
+            Next
             .CmbCidade.DataSource = Nothing
         End With
     End Sub
