@@ -3,17 +3,6 @@ Partial Public Class FrmCadlig_Agua
 
     'Required by the Windows Form Designer
 
-#Region "Variveis de Instancia"
-    Protected objCadLig_Agua As dbCadlig_Agua = New dbCadlig_Agua()
-    Protected objGeral As dbGeral = New dbGeral()
-
-#Region "Variaveis de Controle"
-    Private Status As String = ""
-    Private Wvinculo As String = ""
-    Private Wbeneficio As String = ""
-    Private Tbeneficios As ArrayList = New ArrayList()
-#End Region
-#End Region
 
     Public Sub New()
         InitializeComponent()

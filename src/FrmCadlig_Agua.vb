@@ -54,7 +54,7 @@ Partial Public Class FrmCadlig_Agua
     ''' Shared by both methods below: it loads a record in Carregar and clears the form and proposes
     ''' the next code in BtNovo_Click, so it must be assigned before either runs.
     ''' </summary>
-    Protected objCadLig_Agua As dbCadlig_Agua
+    Protected objCadLig_Agua As New dbCadlig_Agua
     Protected objGeral As New dbGeral
 
     ''' <summary>
@@ -66,7 +66,7 @@ Partial Public Class FrmCadlig_Agua
     ''' Must already be a list before BtNovo_Click runs, since Clear is called on it without a
     ''' check.
     ''' </summary>
-    Private Tbeneficios As ArrayList
+    Private Tbeneficios As New ArrayList
 
 
     Public Sub Carregar()

@@ -332,6 +332,7 @@ CREATE TABLE dbo.recadastramento (
 GO
 
 CREATE TABLE dbo.tb_agua_altconsumo (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     ano int NULL,
     mes int NULL,
     cadastro int NULL,
