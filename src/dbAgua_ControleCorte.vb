@@ -555,8 +555,11 @@ Public Class dbAgua_ControleCorte
         objReport.Show()
     End Sub
 
+    ''' <summary>
+    ''' Prints the notices of the id range again, in the full layout.
+    ''' </summary>
     Public Sub ReimprimirNotificacao(ByVal id_inicial As Integer, ByVal id_final As Integer)
-
+        ImprimirNotificacao(id_inicial, id_final, False)
     End Sub
 
     ''' <summary>

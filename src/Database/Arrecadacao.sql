@@ -687,7 +687,7 @@ CREATE TABLE dbo.tb_boletim_leitura (
     data_geracao datetime NULL,
     exercicio int NULL,
     mes int NULL,
-    ordem int NULL,
+    ordem varchar(50) NULL,
     usuario int NULL
 )
 GO
