@@ -22,7 +22,7 @@ Public Class FrmAguaConsConsumo
             ' An empty result selects the taxpayer in the combo. Any other result is treated as
             ' not registered, and the field is cleared.
             If wcontribuinte = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
 
                 MsgBox("Contribuinte não Cadastrado!")
@@ -105,7 +105,7 @@ Public Class FrmAguaConsConsumo
             ' "Erro" marks a missing registration. Any other result is the taxpayer code, used as
             ' the combo's value.
             If wcadastro <> "Erro" Then
-                CmbContribuinte.SelectedValue = wcadastro
+                CmbContribuinte.SelectedValue = CInt(wcadastro)
             Else
 
                 MsgBox("Cadastro Não Encontrado!")

@@ -227,7 +227,7 @@ Public Class FrmAguaOS
             ' An empty result from BuscaContribuinte is taken to mean the taxpayer exists. Any
             ' other text is treated as not registered.
             If wkContribuinte = "" Then
-                cmbContribuinteReq.SelectedValue = txtContribuinteReq.Text
+                cmbContribuinteReq.SelectedValue = CInt(txtContribuinteReq.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 txtContribuinteReq.Text = ""
@@ -278,7 +278,7 @@ Public Class FrmAguaOS
             ' The same rule as the requerente lookup: an empty result means found. The combo is
             ' then synced and the connection's address fields are loaded.
             If wkContribuinte = "" Then
-                cmbContribuinteLig.SelectedValue = txtCadastroLigacao.Text
+                cmbContribuinteLig.SelectedValue = CLng(txtCadastroLigacao.Text)
                 objAguaOS.CarregaCadLigacao(CInt(txtCadastroLigacao.Text))
             Else
                 MsgBox("Contribuinte não Cadastrado para a ligação selecionada!")

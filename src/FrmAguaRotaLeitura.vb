@@ -16,7 +16,7 @@ Public Class FrmAguaRotaLeitura
     Private Sub TxtCod_Logradouro_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCod_Logradouro.LostFocus
 
         If TxtCod_Logradouro.Text <> "" Then
-            CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+            CmbLogradouro.SelectedValue = CInt(TxtCod_Logradouro.Text)
         End If
 
     End Sub

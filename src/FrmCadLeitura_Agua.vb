@@ -116,7 +116,7 @@ Public Class FrmCadLeitura_Agua
             TxtNome.Text = objCadLeitura_Agua.BuscaNomeCadastro(CStr(TxtCadastro.Text))
             cWk = objCadLeitura_Agua.BuscaLogradouro(TxtCadastro.Text)
             If cWk <> "" Then
-                CmbLogradouro.SelectedValue = (cWk)
+                CmbLogradouro.SelectedValue = CInt(cWk)
             End If
             cWk = objCadLeitura_Agua.BuscaNumero(TxtCadastro.Text)
             If cWk <> "" Then

@@ -205,7 +205,7 @@ Public Class Frm_Agua_AltConsumo
         If Not txtCadastroLigacao.Text = "" Then
             Dim obv_Ligacao As String = obj_Agua_AltConsumo.BuscaContribuinteLig(CInt(txtCadastroLigacao.Text))
             If obv_Ligacao = "" Then
-                cmbContribuinteLig.SelectedValue = txtCadastroLigacao.Text
+                cmbContribuinteLig.SelectedValue = CLng(txtCadastroLigacao.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado para a ligação selecionada!")
                 txtCadastroLigacao.Text = ""

@@ -66,17 +66,17 @@ Public Class dbAguaOS
                 ' CDate parses the text form of the value, so it depends on the current culture's
                 ' date format.
                 .dtDataAbertura.Value = CDate(row("data_hora_abertura").ToString())
-                .cmbOcorrencia.SelectedValue = row("codigo_ocorrencia").ToString()
-                .cmbServico.SelectedValue = row("codigo_servico").ToString()
+                .cmbOcorrencia.SelectedValue = row("codigo_ocorrencia")
+                .cmbServico.SelectedValue = row("codigo_servico")
 
                 .txtContribuinteReq.Text = row("contribuinte_requerente").ToString()
                 If .txtContribuinteReq.Text <> "" Then
-                    .cmbContribuinteReq.SelectedValue = .txtContribuinteReq.Text
+                    .cmbContribuinteReq.SelectedValue = CInt(.txtContribuinteReq.Text)
                 End If
 
                 .txtCadastroLigacao.Text = row("cadastro_ligacao").ToString()
                 If .txtCadastroLigacao.Text <> "" Then
-                    .cmbContribuinteLig.SelectedValue = .txtCadastroLigacao.Text
+                    .cmbContribuinteLig.SelectedValue = CLng(.txtCadastroLigacao.Text)
                     CarregaCadLigacao(.txtCadastroLigacao.Text)
                 End If
                 .txtValorServico.Text = row("valor_servico").ToString()
@@ -115,7 +115,7 @@ Public Class dbAguaOS
                 ' replaced.
                 If .txtContribuinteReq.Text = "" Then
                     .txtContribuinteReq.Text = rowCadLig("contribuinte")
-                    .cmbContribuinteReq.SelectedValue = rowCadLig("contribuinte")
+                    .cmbContribuinteReq.SelectedValue = CInt(rowCadLig("contribuinte"))
                 End If
                 If Not IsDBNull(rowCadLig("logradouro")) Then
                     .txtLogradouro.Text = rowCadLig("logradouro").ToString()

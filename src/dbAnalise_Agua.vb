@@ -267,7 +267,7 @@ Public Class dbAnalise_Agua
         FrmAnalise_Agua.TxtMes.Text = row.Item("mes").ToString
         ' The sector is chosen by value, matched against the codigo column that AlimentaSetor
         ' binds. Without that binding no item can be selected.
-        FrmAnalise_Agua.CmbSetor.SelectedValue = row.Item("setor").ToString
+        FrmAnalise_Agua.CmbSetor.SelectedValue = row.Item("setor")
         FrmAnalise_Agua.TxtValor1.Text = row.Item("valor1").ToString
         FrmAnalise_Agua.TxtValor2.Text = row.Item("valor2").ToString
         FrmAnalise_Agua.TxtValor3.Text = row.Item("valor3").ToString

@@ -383,8 +383,8 @@ Public Class dbLeiturista_Agua
         FrmLeiturista_Agua.TxtComplemento.Text = dr("complemento").ToString
         ' Both combos select by their ValueMember. A city can only be selected if it is in the
         ' list AlimentaCidade loaded last.
-        FrmLeiturista_Agua.CmbUf.SelectedValue = dr("uf").ToString
-        FrmLeiturista_Agua.CmbCidade.SelectedValue = dr("cidade").ToString
+        FrmLeiturista_Agua.CmbUf.SelectedValue = dr("uf")
+        FrmLeiturista_Agua.CmbCidade.SelectedValue = dr("cidade")
         FrmLeiturista_Agua.TxtCep.Text = dr("cep").ToString
         FrmLeiturista_Agua.TxtTel_Residencial.Text = dr("tel_residencial").ToString
         FrmLeiturista_Agua.TxtTel_Comercial.Text = dr("tel_comercial").ToString
