@@ -1369,6 +1369,7 @@ CREATE TABLE dbo.tb_cancelamento_divida (
     sistema int NULL,
     cadastro bigint NULL,
     ano int NULL,
+    ano_final int NULL,
     mes int NULL,
     parcela int NULL,
     coddivida int NULL,
@@ -2408,6 +2409,24 @@ CREATE TABLE dbo.tb_exportacao_arquivos (
     opcao varchar(30) NULL,
     dtmovimento date NULL,
     data_estorno datetime NULL
+)
+GO
+
+CREATE TABLE dbo.tb_extorno_cancelamento (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    data date NULL,
+    hora varchar(10) NULL,
+    usuario varchar(25) NULL,
+    data_extorno date NULL,
+    motivo varchar(max) NULL,
+    sistema int NULL,
+    cadastro bigint NULL,
+    ano int NULL,
+    mes int NULL,
+    parcela int NULL,
+    coddivida int NULL,
+    codsubdivida int NULL,
+    valor_extornado numeric(15,2) NULL
 )
 GO
 

@@ -1,0 +1,14 @@
+''' <summary>
+''' The routine of Movimentação CDA (part DA-1): the certificate movement screen, captioned
+''' "Execução - Pagamento" and headed "MOVIMENTAÇÃO DE CDA". It waits out of the build until
+''' FrmExecucaoBaixaParcial compiles (its dbExecucaoBaixaParcial needs dbBaixa, which needs frmBaixa).
+''' </summary>
+Partial Class MdiPrincipal
+
+    Public Sub MovimentacaoCDA()
+        FrmExecucaoBaixaParcial.MdiParent = Me
+        FrmExecucaoBaixaParcial.Show()
+        FrmExecucaoBaixaParcial.BringToFront()
+    End Sub
+
+End Class
