@@ -105,24 +105,22 @@ Public Class dbCancelamento_Divida
         End Try
     End Function
 
-    ''' <summary>Records the cancellation in tb_cancelamento_divida (empty filters as NULL).</summary>
-    Public Function Gravar(data As Date, hora As String, usuario As String, data_cancelamento As Date, codigo_motivo As Integer, sistema As Integer, cadastro As String, ano As String, ano1 As String, mes As String, parcela As String, coddivida As String, codsubdivida As String, valor_cancelado As Decimal, observacao As String) As String
+    ''' <summary>
+    ''' Records the cancellation in tb_cancelamento_divida, one row an installment that matches,
+    ''' with the sum of its open ticked taxes (valor_total is the sum over all of them).
+    ''' </summary>
+    Public Function Gravar(data As Date, hora As String, usuario As String, data_cancelamento As Date, codigo_motivo As Integer, sistema As Integer, cadastro As String, ano As String, ano1 As String, mes As String, parcela As String, coddivida As String, codsubdivida As String, valor_total As Decimal, observacao As String) As String
         Try
-            Dim cmd As New SqlClient.SqlCommand("INSERT INTO tb_cancelamento_divida(data,hora,usuario,data_cancelamento,codigo_motivo,sistema,cadastro,ano,ano_final,mes,parcela,coddivida,codsubdivida,valor_cancelado,observacao) VALUES (@data,@hora,@usuario,@data_cancelamento,@codigo_motivo,@sistema,@cadastro,@ano,@ano_final,@mes,@parcela,@coddivida,@codsubdivida,@valor_cancelado,@observacao)", conn)
+            Dim cmd As New SqlClient.SqlCommand("", conn)
+            Dim seq As String = "FROM tb_cadastro_financeiro_seq s WHERE " & ChaveSeq() & " and s.pagamento is null and " & TributoIn(cmd, FrmCancelamento_Divida.GridItens)
+            cmd.CommandText = "INSERT INTO tb_cancelamento_divida(data,hora,usuario,data_cancelamento,codigo_motivo,sistema,cadastro,ano,mes,parcela,coddivida,codsubdivida,valor_cancelado,observacao) " &
+                "SELECT @data,@hora,@usuario,@data_cancelamento,@codigo_motivo,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,(select sum(s.valor) " & seq & "),@observacao FROM tb_cadastro_financeiro WHERE pagamento is null and " &
+                Filtro(cmd, "", sistema, cadastro, ano, ano1, mes, parcela, coddivida, codsubdivida) & " and exists (select 1 " & seq & ")"
             cmd.Parameters.Add("@data", SqlDbType.Date).Value = data
             cmd.Parameters.Add("@hora", SqlDbType.VarChar, 10).Value = hora
             cmd.Parameters.Add("@usuario", SqlDbType.VarChar, 25).Value = usuario
             cmd.Parameters.Add("@data_cancelamento", SqlDbType.Date).Value = data_cancelamento
             cmd.Parameters.Add("@codigo_motivo", SqlDbType.Int).Value = codigo_motivo
-            cmd.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
-            cmd.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = OuNulo(cadastro)
-            cmd.Parameters.Add("@ano", SqlDbType.Int).Value = OuNulo(ano)
-            cmd.Parameters.Add("@ano_final", SqlDbType.Int).Value = OuNulo(ano1)
-            cmd.Parameters.Add("@mes", SqlDbType.Int).Value = OuNulo(mes)
-            cmd.Parameters.Add("@parcela", SqlDbType.Int).Value = OuNulo(parcela)
-            cmd.Parameters.Add("@coddivida", SqlDbType.Int).Value = OuNulo(coddivida)
-            cmd.Parameters.Add("@codsubdivida", SqlDbType.Int).Value = OuNulo(codsubdivida)
-            cmd.Parameters.Add("@valor_cancelado", SqlDbType.Decimal).Value = valor_cancelado
             cmd.Parameters.Add("@observacao", SqlDbType.VarChar).Value = observacao
             Return Executar(cmd)
         Catch ex As Exception

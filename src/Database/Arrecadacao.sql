@@ -1369,7 +1369,6 @@ CREATE TABLE dbo.tb_cancelamento_divida (
     sistema int NULL,
     cadastro bigint NULL,
     ano int NULL,
-    ano_final int NULL,
     mes int NULL,
     parcela int NULL,
     coddivida int NULL,
