@@ -2412,6 +2412,24 @@ CREATE TABLE dbo.tb_exportacao_arquivos (
 )
 GO
 
+CREATE TABLE dbo.tb_extorno_cancelamento (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    data date NULL,
+    hora varchar(10) NULL,
+    usuario varchar(25) NULL,
+    data_extorno date NULL,
+    motivo varchar(max) NULL,
+    sistema int NULL,
+    cadastro bigint NULL,
+    ano int NULL,
+    mes int NULL,
+    parcela int NULL,
+    coddivida int NULL,
+    codsubdivida int NULL,
+    valor_extornado numeric(15,2) NULL
+)
+GO
+
 CREATE TABLE dbo.tb_extorno_baixa (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     contribuinte int NULL,
