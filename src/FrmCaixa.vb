@@ -216,7 +216,7 @@ Public Class FrmCaixa
 
         If TxtTipo.Text = "GUIA" Then
             ' The payment date is passed both as payment and as credit date.
-            wMsgErro = objBaixa.Importar(TxtNossoNumero.Text, TxtPagamento.Text, TxtPagamento.Text, TxtValorCorrigido.Text, CadSis.wIni_IdCaixa, TxtValor.Text, , , 3)
+            wMsgErro = objBaixa.Importar(TxtNossoNumero.Text, TxtPagamento.Text, TxtPagamento.Text, TxtValorCorrigido.Text, CadSis.wIni_IdCaixa, TxtValor.Text, "", "", 3, "")
         Else
             If TxtTipo.Text = "DAM" Then
                 ' A DAM is refused if any of its records already shows a payment. CInt throws on a
