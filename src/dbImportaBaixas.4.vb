@@ -117,7 +117,7 @@ Partial Public Class dbImportaBaixas
                         ' Client 16 uses its own routine only for 12-character barcodes starting
                         ' with 1 or 2; other client-16 barcodes fall through to the general rules.
                         If WkCodFirma = 16 And Len(barra) = 12 And (Mid(barra, 1, 1) = "1" Or Mid(barra, 1, 1) = "2") Then
-                            resultado = BaixarSydaviaSyvolin(barra, wdata_pagto, wdata_credito, id_detalhe, CInt(agencia), valor1, 0)
+                            resultado = BaixarFiorilliSyvolin(barra, wdata_pagto, wdata_credito, id_detalhe, CInt(agencia), valor1, 0)
                         Else
 
                             ' Client 145 keeps the reference month at characters 36–37 and the
@@ -136,7 +136,7 @@ Partial Public Class dbImportaBaixas
                                     ' References from 2023 are settled by the water routine and
                                     ' then the line is done. Its result is not written by this
                                     ' method.
-                                    resultado = BaixarAguaLorritec(barra, wdata_pagto, wdata_credito, id_detalhe, CInt(agencia), valor1, 0, wref_ano, wref_mes)
+                                    resultado = BaixarAguaRincao(barra, wdata_pagto, wdata_credito, id_detalhe, CInt(agencia), valor1, 0, wref_ano, wref_mes)
                                     GoTo proximo
                                 Else
                                     ' Earlier four-digit years are only logged as not found,
@@ -146,7 +146,7 @@ Partial Public Class dbImportaBaixas
                                         Dim wmatricula1 As Double = 0
                                         Dim wmatricula2 As Double = 0
                                         wmatricula1 = Mid(barra, 28, 8)
-                                        wmatricula2 = BuscaCadastroAguaLorritec(CInt(wmatricula1))
+                                        wmatricula2 = BuscaCadastroAguaRincao(CInt(wmatricula1))
 
                                         GravarDetalhes(id_detalhe, "Não", "débito nao encontrado, cadastro: " & wmatricula2 & " ref: " & wref_ano & "\" & wref_mes)
                                         GoTo proximo

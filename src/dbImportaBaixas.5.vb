@@ -122,7 +122,7 @@ Partial Public Class dbImportaBaixas
             ' Characters 28 to 35 hold the 8-digit code, which fits in an Integer.
             codigo = Mid(retorno, 28, 8)
             cadastro = BuscaCadastroAguaRincao(codigo)
-            nossonumero = BuscaNossoNumeroAguaRincao(cadastro, ano, mes)
+            nossonumero = BuscaNossoNumeroAguaLorritec(cadastro, ano, mes)
 
             ' Zero or less means no bill was found. The line then gets no detail note and the
             ' caller gets "Erro".

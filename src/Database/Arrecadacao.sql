@@ -3015,6 +3015,7 @@ CREATE TABLE dbo.tb_movimento (
     data_extorno datetime NULL,
     data_fechamento datetime NULL,
     motivo varchar(255) NULL,
+    usuario_abertura int NULL,
     usuario_extorno int NULL,
     usuario_fechamento int NULL
 )
