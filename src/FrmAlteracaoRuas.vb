@@ -13,7 +13,7 @@ Public Class FrmAlteracaoRuas
 
     Private Sub TxtCod_Logradouro_LostFocus(sender As Object, e As EventArgs) Handles TxtCod_Logradouro.LostFocus
         ' The typed code selects the street only when the box loses focus, not on each keystroke.
-        If TxtCod_Logradouro.Text <> "" Then CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+        If TxtCod_Logradouro.Text <> "" Then CmbLogradouro.SelectedValue = CInt(Val(TxtCod_Logradouro.Text))
     End Sub
 
     Private Sub CmbLogradouro_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbLogradouro.SelectedIndexChanged
@@ -59,7 +59,7 @@ Public Class FrmAlteracaoRuas
     End Sub
 
     Private Sub TxtCod_Logradouro1_LostFocus(sender As Object, e As EventArgs) Handles TxtCod_Logradouro1.LostFocus
-        If TxtCod_Logradouro1.Text <> "" Then CmbLogradouro1.SelectedValue = TxtCod_Logradouro1.Text
+        If TxtCod_Logradouro1.Text <> "" Then CmbLogradouro1.SelectedValue = CInt(Val(TxtCod_Logradouro1.Text))
     End Sub
 
     Private Sub TxtCod_Logradouro1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtCod_Logradouro1.KeyPress

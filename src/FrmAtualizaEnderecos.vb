@@ -55,7 +55,7 @@ Public Class FrmAtualizaEnderecos
 
     Private Sub TxtCod_Logradouro_LostFocus(sender As Object, e As EventArgs) Handles TxtCod_Logradouro.LostFocus
         If TxtCod_Logradouro.Text <> "" Then
-            CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+            CmbLogradouro.SelectedValue = CInt(Val(TxtCod_Logradouro.Text))
             'VERIFICA SE EXISTE UM BAIRRO CADASTRADO PARA O LOGRADOURO SELECIONADO
             objAtualizaEnderecos.BuscaLogradouroBairro(TxtCod_Logradouro.Text)
         End If

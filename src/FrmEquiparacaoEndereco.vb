@@ -128,7 +128,7 @@ Public Class FrmEquiparacaoEndereco
         If TxtCod_Logradouro.Text <> "" Then
             ' Setting SelectedValue raises SelectedIndexChanged, which writes the value back into
             ' the text box. This keeps the code and the combo in step both ways.
-            Me.CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+            Me.CmbLogradouro.SelectedValue = CInt(Val(TxtCod_Logradouro.Text))
         End If
     End Sub
 

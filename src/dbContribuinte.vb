@@ -363,8 +363,8 @@ Public Class dbContribuinte
         FrmContribuinte.TxtNumero.Text = dRow("numero").ToString
         FrmContribuinte.TxtBairro.Text = dRow("bairro").ToString
         FrmContribuinte.TxtComplemento.Text = dRow("complemento").ToString
-        If Not IsDBNull(dRow("uf")) Then FrmContribuinte.CmbUf.SelectedValue = dRow("uf").ToString
-        If Not IsDBNull(dRow("cidade")) Then FrmContribuinte.CmbCidade.SelectedValue = dRow("cidade").ToString
+        If Not IsDBNull(dRow("uf")) Then FrmContribuinte.CmbUf.SelectedValue = CInt(dRow("uf"))
+        If Not IsDBNull(dRow("cidade")) Then FrmContribuinte.CmbCidade.SelectedValue = CInt(dRow("cidade"))
         FrmContribuinte.TxtCep.Text = dRow("cep").ToString
         FrmContribuinte.TxtTel_Residencial.Text = dRow("tel_residencial").ToString
         FrmContribuinte.TxtTel_Comercial.Text = dRow("tel_comercial").ToString

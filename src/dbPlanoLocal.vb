@@ -190,7 +190,7 @@ Public Class dbPlanoLocal
         FrmPlanoLocal.TxtExercicio.Text = dr.Item("exercicio").ToString
         ' The combo is matched by its ValueMember id, so the entry's account is selected only if
         ' AlimentaPlanodeContas already loaded that year's accounts.
-        FrmPlanoLocal.CmbPlanodeContas.SelectedValue = dr.Item("id_planodecontas").ToString
+        FrmPlanoLocal.CmbPlanodeContas.SelectedValue = CInt(Val(dr.Item("id_planodecontas").ToString))
         FrmPlanoLocal.TxtFicha.Text = dr.Item("ficha").ToString
         FrmPlanoLocal.TxtDescricao.Text = dr.Item("descricao").ToString
     End Sub

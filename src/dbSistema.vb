@@ -279,9 +279,9 @@ Public Class dbSistema
             ''Carregando os objetos com os dados do banco
             FrmSistema.TxtCodigo.Text = dr.Item("codigo").ToString
             FrmSistema.TxtDescricao.Text = dr.Item("descricao").ToString
-            ' A NULL collection type becomes an empty string through ToString. The match is made
+            ' A NULL collection type becomes 0, which matches no entry. The match is made
             ' against the combo's "id" value member, so AlimentaTipoArrecadacao must have run.
-            FrmSistema.CmbTipo_Arrecadacao.SelectedValue = dr.Item("tipo_arrecadacao").ToString
+            FrmSistema.CmbTipo_Arrecadacao.SelectedValue = CInt(Val(dr.Item("tipo_arrecadacao").ToString))
         End Sub
         Public Sub limpar()
             FrmSistema.TxtCodigo.Text = ""

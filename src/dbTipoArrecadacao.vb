@@ -356,7 +356,7 @@ Public Class dbTipoArrecadacao
 
             ' The stored banco value is matched against CmbBanco's ValueMember. AlimentaBanco must
             ' have bound the combo to tb_cadbanc ids beforehand for the bank to appear selected.
-            .CmbBanco.SelectedValue = rRecebido.Item("banco").ToString()
+            .CmbBanco.SelectedValue = CInt(Val(rRecebido.Item("banco").ToString()))
             .CmbTipo.Text = rRecebido.Item("tipo").ToString()
 
             .TxtConvenio_Cedente.Text = rRecebido.Item("convenio_cedente").ToString()

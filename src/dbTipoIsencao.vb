@@ -214,7 +214,7 @@ Public Class dbTipoIsencao
         ' The value is matched against the combo's ValueMember "codigo", which is bound in
         ' AlimentaSistema. AlimentaSistema therefore has to run before this line for a subsystem
         ' to be selected.
-        FrmTipoIsencao.CmbSistema.SelectedValue = SQLDR.Item("codigo_sistema").ToString
+        FrmTipoIsencao.CmbSistema.SelectedValue = CInt(Val(SQLDR.Item("codigo_sistema").ToString))
     End Sub
 
     ''' <summary>

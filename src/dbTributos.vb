@@ -194,7 +194,7 @@ Public Class dbTributos
         FrmTributos.TxtExercicio.Text = row.Item("exercicio").ToString
         ' SelectedValue can select an item only after AlimentaSistema has bound the list. The
         ' other combos below likewise depend on their Alimenta call running earlier.
-        FrmTributos.CmbSistema.SelectedValue = row.Item("sistema").ToString
+        FrmTributos.CmbSistema.SelectedValue = CInt(Val(row.Item("sistema").ToString))
         FrmTributos.TxtTributo.Text = row.Item("tributo").ToString
         If Not IsDBNull(row.Item("descricao").ToString) Then
             FrmTributos.TxtDescricao.Text = row.Item("descricao").ToString
@@ -202,7 +202,7 @@ Public Class dbTributos
             FrmTributos.TxtDescricao.Text = ""
         End If
         If Not IsDBNull(row.Item("plano")) Then
-            FrmTributos.CmbPlano.SelectedValue = row.Item("plano").ToString
+            FrmTributos.CmbPlano.SelectedValue = CInt(row.Item("plano"))
         End If
         FrmTributos.TxtValor.Text = row.Item("valor").ToString
         If Not IsDBNull(row.Item("lei").ToString) Then
@@ -211,39 +211,39 @@ Public Class dbTributos
             FrmTributos.TxtLei.Text = ""
         End If
         If Not IsDBNull(row.Item("correcao")) Then
-            FrmTributos.CmbCorrecao.SelectedValue = row.Item("correcao").ToString
+            FrmTributos.CmbCorrecao.SelectedValue = CInt(row.Item("correcao"))
         End If
         If Not IsDBNull(row.Item("multa")) Then
-            FrmTributos.CmbMulta.SelectedValue = row.Item("multa").ToString
+            FrmTributos.CmbMulta.SelectedValue = CInt(row.Item("multa"))
         End If
         If Not IsDBNull(row.Item("juros")) Then
-            FrmTributos.CmbJuros.SelectedValue = row.Item("juros").ToString
+            FrmTributos.CmbJuros.SelectedValue = CInt(row.Item("juros"))
         End If
         If Not IsDBNull(row.Item("correcao_Div")) Then
-            FrmTributos.CmbCorrecao_Div.SelectedValue = row.Item("correcao_Div").ToString
+            FrmTributos.CmbCorrecao_Div.SelectedValue = CInt(row.Item("correcao_Div"))
         End If
         If Not IsDBNull(row.Item("multa_Div")) Then
-            FrmTributos.CmbMulta_Div.SelectedValue = row.Item("multa_Div").ToString
+            FrmTributos.CmbMulta_Div.SelectedValue = CInt(row.Item("multa_Div"))
         End If
         If Not IsDBNull(row.Item("juros_Div")) Then
-            FrmTributos.CmbJuros_Div.SelectedValue = row.Item("juros_Div").ToString
+            FrmTributos.CmbJuros_Div.SelectedValue = CInt(row.Item("juros_Div"))
         End If
 
         If Not IsDBNull(row.Item("dividaativa")) Then
-            FrmTributos.CmbDividaAtiva.SelectedValue = row.Item("dividaativa").ToString
+            FrmTributos.CmbDividaAtiva.SelectedValue = CInt(row.Item("dividaativa"))
         End If
 
         ' Honorario and the collection type are set to -1 explicitly on NULL, on top of the reset
         ' already done by limpar.
         If Not IsDBNull(row.Item("honorario")) Then
-            FrmTributos.CmbHonorario.SelectedValue = row.Item("honorario").ToString
+            FrmTributos.CmbHonorario.SelectedValue = CInt(row.Item("honorario"))
         Else
             FrmTributos.CmbHonorario.SelectedValue = -1
         End If
         ' CmbArrecadacao lists only active types, so an id saved while its type was active may
         ' find no matching item here.
         If Not IsDBNull(row.Item("id_tipo_arrecadacao")) Then
-            FrmTributos.CmbArrecadacao.SelectedValue = row.Item("id_tipo_arrecadacao").ToString
+            FrmTributos.CmbArrecadacao.SelectedValue = CInt(row.Item("id_tipo_arrecadacao"))
         Else
             FrmTributos.CmbArrecadacao.SelectedValue = -1
         End If

@@ -270,7 +270,7 @@ Public Class dbVencimento
 
         Dim row As DataRow = ds.Tables(0).Rows(0)
         FrmVencimento.TxtExercicio.Text = row.Item("exercicio").ToString
-        FrmVencimento.CmbSistema.SelectedValue = row.Item("cod_sistema").ToString
+        FrmVencimento.CmbSistema.SelectedValue = CInt(Val(row.Item("cod_sistema").ToString))
         FrmVencimento.CmbQtd_Parcela.Text = row.Item("qtd_parcela").ToString
         ' Keeps the first ten characters of DateTime.ToString, which is the date part when the
         ' short date is ten characters long. A NULL column gives "", so the box stays empty.

@@ -329,7 +329,8 @@ Public Class CadTests
         l.Close()
     End Sub
 
-    ' Taxes: system and tax code are required; one tax code a year and system.
+    ' Taxes: system and tax code are required; one tax code a year and system; a stored tax is
+    ' changed in place.
     <Fact>
     Public Sub Tributos()
         DatabaseFixture.Scalar("delete from tb_tributos where exercicio = 2026; delete from tb_sistemas where codigo = 2; insert into tb_sistemas (codigo, descricao) values (2, 'IPTU')")
@@ -347,6 +348,14 @@ Public Class CadTests
         f.TxtTributo.Text = "1"
         Assert.Equal({"Registro Duplicado!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
         Assert.Equal(12.5D, CDec(DatabaseFixture.Scalar("select valor from tb_tributos where exercicio = 2026 and sistema = 2 and tributo = 1")))
+        ' A stored tax loads with its system chosen, so it can be changed and saved again.
+        f.BtCancela.PerformClick()
+        Call (New dbTributos).Carregar(2026, 2, 1)
+        Assert.Equal(2, f.CmbSistema.SelectedValue)
+        f.BtAlterar.PerformClick()
+        f.TxtValor.Text = "15,00"
+        Assert.Equal({"Tributos salvo com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal(15D, CDec(DatabaseFixture.Scalar("select valor from tb_tributos where exercicio = 2026 and sistema = 2 and tributo = 1")))
         f.Close()
     End Sub
 
