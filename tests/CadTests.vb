@@ -407,8 +407,9 @@ Public Class CadTests
         Assert.Equal("7101", f.GridItens.Rows(0).Cells(4).Value.ToString)
         Assert.Equal("7201", f.GridItens.Rows(0).Cells(7).Value.ToString)
         Stimulsoft.Report.StiReport.LastRenderedText = ""
+        Dim abertas = Application.OpenForms.Cast(Of Form).ToList()
         f.Button2.PerformClick()
-        For Each janela In Application.OpenForms.Cast(Of Form).Where(Function(j) j IsNot f).ToList()
+        For Each janela In Application.OpenForms.Cast(Of Form).Except(abertas).ToList()
             janela.Close()
         Next
         Dim texto = Stimulsoft.Report.StiReport.LastRenderedText
