@@ -31,13 +31,12 @@ Public Class FrmControleUsuario
         If Not carregando Then CarregarUsuario()
     End Sub
 
-    Private Sub GridItens_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles GridItens.CurrentCellDirtyStateChanged
+    Private Sub GridItens_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles GridItens.CellContentClick
         ' A ticked box counts at once, not only when the cell is left.
-        If GridItens.IsCurrentCellDirty Then GridItens.CommitEdit(DataGridViewDataErrorContexts.Commit)
-    End Sub
-
-    Private Sub GridItens_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles GridItens.CellValueChanged
-        If e.RowIndex >= 0 AndAlso e.ColumnIndex = seleciona.Index Then objControleUsuario.contaSelecionado()
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex = seleciona.Index Then
+            GridItens.EndEdit()
+            objControleUsuario.contaSelecionado()
+        End If
     End Sub
 
     Private Sub BtMarcar_Click(sender As Object, e As EventArgs) Handles BtMarcar.Click

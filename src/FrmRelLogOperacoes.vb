@@ -8,8 +8,9 @@ Public Class FrmRelLogOperacoes
     Protected objRelLogOperacoes As New dbRelLogOperacoes
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        ' Compares full date-and-time values, so the time of day counts too; equal values pass.
-        If TxtDataFinal.Value < TxtDataInicial.Value Then
+        ' Compares the days only: both pickers start at the time they were created, the final
+        ' one a moment before the initial one. Equal days pass.
+        If TxtDataFinal.Value.Date < TxtDataInicial.Value.Date Then
             MsgBox("Data Final Menor que Data Inicial")
             Exit Sub
         End If

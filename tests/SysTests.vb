@@ -220,7 +220,7 @@ Public Class SysTests
         End Try
     End Sub
 
-    ' Logs Operações: the cancellations of the period are gathered and printed with who made them.
+    ' Logs Operações: the cancellations of the period (a day) are gathered and printed with who made them.
     <Fact>
     Public Sub OperationsLogPrintsTheCancellationsOfThePeriod()
         Dim id = NovoUsuario("operador")
@@ -234,8 +234,9 @@ Public Class SysTests
         StiReport.LastRenderedText = ""
         Dim f = Forms.FrmRelLogOperacoes
         f.Show()
-        f.TxtDataInicial.Value = #3/1/2024#
-        f.TxtDataFinal.Value = #3/31/2024#
+        ' A one-day period, its end picked at an earlier hour than its start.
+        f.TxtDataInicial.Value = #3/5/2024 9:00:00 AM#
+        f.TxtDataFinal.Value = #3/5/2024 8:00:00 AM#
         f.Button1.PerformClick()
         f.Close()
         For Each viewer In Application.OpenForms.Cast(Of Form).Where(Function(v) v.GetType.Namespace.StartsWith("Stimulsoft")).ToList()

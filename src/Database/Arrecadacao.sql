@@ -2526,7 +2526,7 @@ CREATE TABLE dbo.tb_fiscal_valor_area (
 GO
 
 CREATE TABLE dbo.tb_formularios (
-    id varchar(255) NULL,
+    id int NULL,
     nameForm varchar(255) NULL,
     textForm varchar(255) NULL
 )
