@@ -146,6 +146,7 @@ Public Class SqlServerDialectTests
         Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where bairro = @b", New SqlParameter("@b", "SÃO JOSÉ")))
         Assert.Equal(800, Value("SELECT [dbo].[tb_logradouro_bairro].[codigo] FROM [dbo].[tb_logradouro_bairro] WHERE [dbo].[tb_logradouro_bairro].[bairro] LIKE '%' + @b + '%'", New SqlParameter("@b", "josé")))
         Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where cep = 5 and codigo = '800'"))
+        Assert.Equal(800, Value("DECLARE @c INT = 800;" & vbCrLf & "select codigo from tb_logradouro_bairro where codigo = @c"))
         Assert.Equal("800 - São José - x", Value("SELECT (cast(codigo as varchar) + ' - ' + rtrim(bairro) + ' - ' + isnull(null, N'x')) as coluna12 FROM tb_logradouro_bairro where codigo = 800"))
         Assert.Equal("00000000000123", Value("select replicate('0', 14 - len(convert(char, @cpf))) + convert(char, @cpf)", New SqlParameter("@cpf", 123L)).ToString.TrimEnd)
         Assert.Equal(8, Value("select len('São José  ') + charindex('jo', 'SÃO JOSÉ') - 5"))
@@ -183,6 +184,8 @@ Public Class SqlServerDialectTests
         Assert.IsType(Of Integer)(ds.Tables(1).Rows(0)(0))
         Assert.Equal(6, Value("select sum(valor) from (select 1 as valor union all select 5) v"))
         Assert.IsType(Of Integer)(Value("select sum(valor) from (select 1 as valor union all select 5) v"))
+        ' A batch may open with ";WITH" common table expressions that the next SELECT uses (dbEstatistica).
+        Assert.Equal(6, Value(";WITH a AS (select 1 as v), b AS (select 5 as v) SELECT a.v + b.v FROM a, b"))
         Assert.Equal({"EstadoID", "EstadoSigla"}, Table("select top 1 * from tb_estados").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray)
         Assert.Equal("c", DatabaseFixture.Scalar("select top 1 observacoes from tb_observacoes where sistema = 81 order by cadastro desc"))
         ' Row counts of a batch add up for ExecuteNonQuery.

@@ -332,6 +332,7 @@ CREATE TABLE dbo.recadastramento (
 GO
 
 CREATE TABLE dbo.tb_agua_altconsumo (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     ano int NULL,
     mes int NULL,
     cadastro int NULL,
@@ -669,11 +670,14 @@ CREATE TABLE dbo.tb_backup_caminho (
 GO
 
 CREATE TABLE dbo.tb_basetab_fiscal (
-    baseiss numeric(15,2) NULL,
-    BaseTll numeric(15,2) NULL,
-    cod_tributo_iss numeric(15,2) NULL,
+    baseiss numeric(15,4) NULL,
+    basepublicidade numeric(15,4) NULL,
+    BaseTll numeric(15,4) NULL,
+    cod_tributo_iss int NULL,
+    cod_tributo_tll int NULL,
     exercicio int NULL,
-    valor_fixo_tributo_iss numeric(15,2) NULL
+    valor_fixo_tributo_iss numeric(15,4) NULL,
+    valor_fixo_tributo_tll numeric(15,4) NULL
 )
 GO
 
@@ -683,7 +687,7 @@ CREATE TABLE dbo.tb_boletim_leitura (
     data_geracao datetime NULL,
     exercicio int NULL,
     mes int NULL,
-    ordem int NULL,
+    ordem varchar(50) NULL,
     usuario int NULL
 )
 GO
@@ -967,7 +971,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     complemento_entrega varchar(255) NULL,
     compromissario varchar(255) NULL,
     contribuinte int NULL,
-    data_construcao datetime NULL,
+    data_construcao varchar(255) NULL,
     desconto_iptu numeric(15,2) NULL,
     desconto_tsu numeric(15,2) NULL,
     desconto_valorvenal numeric(15,2) NULL,
@@ -986,7 +990,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     lote_inscricao varchar(255) NULL,
     loteamento varchar(255) NULL,
     numero varchar(255) NULL,
-    numero_entrega int NULL,
+    numero_entrega varchar(255) NULL,
     pedologia numeric(15,2) NULL,
     QTD_CASAS int NULL,
     QTD_TERRENOS int NULL,
@@ -1014,7 +1018,7 @@ CREATE TABLE dbo.tb_cadastro_iptu_alteracoes (
     unidade varchar(255) NULL,
     codigo_tipoimovel int NULL,
     registro_cartorio varchar(255) NULL,
-    data_construcao datetime NULL,
+    data_construcao varchar(255) NULL,
     contribuinte int NULL,
     compromissario varchar(255) NULL,
     codigo_logradouro int NULL,
@@ -1030,7 +1034,7 @@ CREATE TABLE dbo.tb_cadastro_iptu_alteracoes (
     cidade int NULL,
     cep varchar(10) NULL,
     endereco_entrega varchar(255) NULL,
-    numero_entrega int NULL,
+    numero_entrega varchar(255) NULL,
     bairro_entrega varchar(255) NULL,
     complemento_entrega varchar(255) NULL,
     uf_entrega int NULL,
@@ -2071,7 +2075,23 @@ GO
 
 CREATE TABLE dbo.tb_escritorio_fiscal (
     codigo int NULL,
-    nome varchar(255) NULL
+    nome varchar(255) NULL,
+    cpf varchar(14) NULL,
+    rg varchar(14) NULL,
+    cnpj varchar(14) NULL,
+    logradouro varchar(200) NULL,
+    numero varchar(10) NULL,
+    bairro varchar(200) NULL,
+    complemento varchar(200) NULL,
+    cidade int NULL,
+    uf int NULL,
+    cep varchar(9) NULL,
+    tel_residencial varchar(14) NULL,
+    tel_comercial varchar(14) NULL,
+    celular varchar(14) NULL,
+    nacionalidade varchar(50) NULL,
+    email varchar(200) NULL,
+    senha varchar(100) NULL
 )
 GO
 
@@ -2079,7 +2099,7 @@ CREATE TABLE dbo.tb_estadoconservacao_iptu (
     codigo int NULL,
     descricao varchar(255) NULL,
     exercicio int NULL,
-    valor numeric(15,2) NULL
+    valor numeric(15,4) NULL
 )
 GO
 
@@ -2389,6 +2409,24 @@ CREATE TABLE dbo.tb_exportacao_arquivos (
     opcao varchar(30) NULL,
     dtmovimento date NULL,
     data_estorno datetime NULL
+)
+GO
+
+CREATE TABLE dbo.tb_extorno_cancelamento (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    data date NULL,
+    hora varchar(10) NULL,
+    usuario varchar(25) NULL,
+    data_extorno date NULL,
+    motivo varchar(max) NULL,
+    sistema int NULL,
+    cadastro bigint NULL,
+    ano int NULL,
+    mes int NULL,
+    parcela int NULL,
+    coddivida int NULL,
+    codsubdivida int NULL,
+    valor_extornado numeric(15,2) NULL
 )
 GO
 
@@ -2832,9 +2870,29 @@ CREATE TABLE dbo.tb_itens_iptu (
     tabela_calculo varchar(255) NULL,
     tipo int NULL,
     tributo int NULL,
-    ufm numeric(15,2) NULL,
-    valor numeric(15,2) NULL,
-    valor_predial numeric(15,2) NULL
+    ufm varchar(1) NULL,
+    valor numeric(15,4) NULL,
+    valor_predial numeric(15,4) NULL,
+    operador_calculo varchar(1) NULL
+)
+GO
+
+CREATE TABLE dbo.tb_itens_iptu_alteracoes (
+    exercicio int NULL,
+    tributo int NULL,
+    tipo int NULL,
+    item varchar(255) NULL,
+    valor numeric(15,4) NULL,
+    operador_calculo varchar(1) NULL,
+    tabela_calculo varchar(255) NULL,
+    valor_predial numeric(15,4) NULL,
+    ponto_iptu varchar(255) NULL,
+    ufm varchar(1) NULL,
+    calculo_valor_referencia varchar(255) NULL,
+    quant_ufm numeric(15,2) NULL,
+    percent_ufm numeric(18,6) NULL,
+    usuario int NULL,
+    data_alteracao datetime NULL
 )
 GO
 
@@ -2914,17 +2972,17 @@ CREATE TABLE dbo.tb_log_sinter_imovel (
     exercicio int NULL,
     inscricaoImobiliaria varchar(255) NULL,
     dataEnvio datetime NULL,
-    sucesso int NULL,
+    sucesso bit NULL,
     cib varchar(255) NULL,
     situacaoCib varchar(255) NULL,
     idSinter varchar(255) NULL,
     mensagem varchar(max) NULL,
-    camposInvalidos varchar(255) NULL,
+    camposInvalidos varchar(max) NULL,
     payloadJson varchar(max) NULL,
     retornoJson varchar(max) NULL,
     tipoLog varchar(255) NULL,
-    validado int NULL,
-    id_log int NULL
+    validado bit NULL,
+    id_log int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -2976,6 +3034,7 @@ CREATE TABLE dbo.tb_movimento (
     data_extorno datetime NULL,
     data_fechamento datetime NULL,
     motivo varchar(255) NULL,
+    usuario_abertura int NULL,
     usuario_extorno int NULL,
     usuario_fechamento int NULL
 )
@@ -3688,7 +3747,8 @@ CREATE TABLE dbo.tb_quadra_iptu (
     exercicio int NULL,
     logradouro varchar(255) NULL,
     quadra varchar(255) NULL,
-    valor numeric(15,2) NULL
+    valor numeric(15,2) NULL,
+    descricao varchar(255) NULL
 )
 GO
 
@@ -3777,6 +3837,7 @@ CREATE TABLE dbo.tb_requerimento (
 GO
 
 CREATE TABLE dbo.tb_resumo_exportacao (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     id_movimento int NULL,
     data_credito date NULL,
     usuario int NULL,
@@ -3825,8 +3886,8 @@ CREATE TABLE dbo.tb_setor_iptu (
     codigo int NULL,
     descricao varchar(255) NULL,
     exercicio int NULL,
-    valor_predial numeric(15,2) NULL,
-    valor_territorial numeric(15,2) NULL
+    valor_predial numeric(15,4) NULL,
+    valor_territorial numeric(15,4) NULL
 )
 GO
 
@@ -3925,13 +3986,15 @@ CREATE TABLE dbo.tb_tipoconstrucao_iptu (
     descricao varchar(255) NULL,
     exercicio int NULL,
     ponto int NULL,
-    valor_predial numeric(15,2) NULL
+    valor_predial numeric(15,4) NULL,
+    descricao_ponto varchar(255) NULL
 )
 GO
 
 CREATE TABLE dbo.tb_tipoimovel_iptu (
     codigo int NULL,
-    descricao varchar(255) NULL
+    descricao varchar(255) NULL,
+    observacao varchar(255) NULL
 )
 GO
 
@@ -4209,7 +4272,8 @@ GO
 CREATE TABLE dbo.tb_ufm (
     exercicio int NULL,
     mes int NULL,
-    referencia numeric(15,2) NULL
+    referencia numeric(15,4) NULL,
+    observacao varchar(250) NULL
 )
 GO
 
@@ -4231,6 +4295,12 @@ GO
 CREATE TABLE dbo.tb_usuario_grupo (
     id_usuario int NULL,
     id_grupo int NULL
+)
+GO
+
+CREATE TABLE dbo.tb_valorbase_estrada (
+    exercicio int NOT NULL PRIMARY KEY,
+    valor_base numeric(15,4) NULL
 )
 GO
 
