@@ -55,7 +55,8 @@ Public Class SysTests
         For Each f In abertos
             f.Close()
         Next
-        m.Hide()
+        ' Closing the main window would offer the backup on leaving; the test only lets it go.
+        m.Dispose()
     End Sub
 
     ' Alterar Usuário: the user changes his own record; a name another user has is refused.
