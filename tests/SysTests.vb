@@ -249,6 +249,36 @@ Public Class SysTests
         Assert.Contains(id & " - operador", texto)
     End Sub
 
+    ' Atualização Banco de Dados Script: the commands of bw_arr_script.txt beside the program run in
+    ' order, lines starting with "*" skipped, and the file goes.
+    <Fact>
+    Public Sub UpdateScriptRunsItsCommandsAndIsRemoved()
+        DatabaseFixture.Scalar("delete from tb_lembrete")
+        Dim arquivo = Path.Combine(Application.StartupPath, "bw_arr_script.txt")
+        File.WriteAllLines(arquivo, {"* versão de teste", "insert into tb_lembrete (lembrete, prioridade) values ('um', 'Alta')",
+                                     "update tb_lembrete set prioridade = 'Baixa' where lembrete = 'um'"})
+        Using f As New FrmAtualizacao
+            f.gerar()
+        End Using
+        Assert.False(File.Exists(arquivo))
+        Assert.Equal("Baixa", DatabaseFixture.Scalar("select prioridade from tb_lembrete where lembrete = 'um'"))
+        Assert.Equal(1, DatabaseFixture.Scalar("select count(*) from tb_lembrete"))
+    End Sub
+
+    ' Padrão de Cores: the screen shows each category's saved colour, its panel painted with it.
+    <Fact>
+    Public Sub ColourScreenShowsTheSavedColours()
+        Dim db As New dbConfigCores
+        Assert.Equal("sucesso", db.AtualizarCor("CDA", "Aqua"))
+        Assert.Equal("sucesso", db.AtualizarCor("Parcelamento", " "))
+        Using f As New FrmConfigCoresConsultaValores
+            f.Show()
+            Assert.Equal("Aqua", f.cmbCDA.SelectedValue)
+            Assert.Equal(System.Drawing.Color.Aqua.ToArgb, f.pnCDA.BackColor.ToArgb)
+            Assert.Equal(0, f.cmbParcelamento.SelectedIndex)
+        End Using
+    End Sub
+
     ' Lembretes: the notices of tb_lembrete, those with a link in bold.
     <Fact>
     Public Sub RemindersAreListedWithTheLinkedOnesInBold()
