@@ -372,7 +372,7 @@ Partial Public Class FrmCadlig_Agua
     ''' </summary>
     Private Sub TxtContribuinte_LostFocus(sender As Object, e As System.EventArgs) Handles TxtContribuinte.LostFocus
         If TxtContribuinte.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
         End If
     End Sub
 
@@ -414,7 +414,7 @@ Partial Public Class FrmCadlig_Agua
     ''' </summary>
     Private Sub TxtCod_Logradouro_LostFocus(sender As Object, e As System.EventArgs) Handles TxtCod_Logradouro.LostFocus
         If TxtCod_Logradouro.Text <> "" Then
-            CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+            CmbLogradouro.SelectedValue = CInt(TxtCod_Logradouro.Text)
             If TxtCod_Logradouro.Text <> "" Then
                 objCadLig_Agua.BuscaLogradouroBairro(TxtCod_Logradouro.Text)
             End If

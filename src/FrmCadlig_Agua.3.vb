@@ -209,7 +209,7 @@ Partial Public Class FrmCadlig_Agua
                 objCadLig_Agua.AlimentaContribuinte()
             End If
             TxtContribuinte.Text = WcodContrib
-            CmbContribuinte.SelectedValue = WcodContrib
+            CmbContribuinte.SelectedValue = CInt(WcodContrib)
         End If
 
     End Sub
@@ -357,7 +357,7 @@ Partial Public Class FrmCadlig_Agua
                 objCadLig_Agua.AlimentaLogradouro()
             End If
             TxtCod_Logradouro.Text = WcodContrib
-            CmbLogradouro.SelectedValue = WcodContrib
+            CmbLogradouro.SelectedValue = CInt(WcodContrib)
             TxtNumero.Focus()
         End If
     End Sub

@@ -716,25 +716,25 @@ Public Class dbCadlig_Agua
             ' Combo boxes are set only for non-null values, because assigning a value not in the
             ' bound list leaves the selection as limpar set it.
             If Not IsDBNull(row("contribuinte")) Then
-                FrmCadlig_Agua.CmbContribuinte.SelectedValue = row("contribuinte").ToString
+                FrmCadlig_Agua.CmbContribuinte.SelectedValue = CInt(row("contribuinte"))
             End If
             FrmCadlig_Agua.TxtCompromissario.Text = row("compromissario").ToString
             FrmCadlig_Agua.TxtCod_Logradouro.Text = row("cod_logradouro").ToString
             If Not IsDBNull(row("cod_logradouro")) Then
-                FrmCadlig_Agua.CmbLogradouro.SelectedValue = row("cod_logradouro").ToString
+                FrmCadlig_Agua.CmbLogradouro.SelectedValue = CInt(row("cod_logradouro"))
             End If
             FrmCadlig_Agua.TxtNumero.Text = row("numero").ToString
             FrmCadlig_Agua.TxtBairro.Text = row("bairro").ToString
             FrmCadlig_Agua.TxtComplemento.Text = row("complemento").ToString
             If Not IsDBNull(row("uf")) Then
-                FrmCadlig_Agua.CmbUf.SelectedValue = row("uf").ToString
+                FrmCadlig_Agua.CmbUf.SelectedValue = CInt(row("uf"))
             End If
             If Not IsDBNull(row("cidade")) Then
-                FrmCadlig_Agua.CmbCidade.SelectedValue = row("cidade").ToString
+                FrmCadlig_Agua.CmbCidade.SelectedValue = CInt(row("cidade"))
             End If
             FrmCadlig_Agua.TxtCep.Text = row("cep").ToString
             If Not IsDBNull(row("categoria")) Then
-                FrmCadlig_Agua.CmbCategoria.SelectedValue = row("categoria").ToString
+                FrmCadlig_Agua.CmbCategoria.SelectedValue = CInt(row("categoria"))
             Else
                 ' A null category explicitly clears the category selection.
                 FrmCadlig_Agua.CmbCategoria.SelectedValue = -1
@@ -747,7 +747,7 @@ Public Class dbCadlig_Agua
             FrmCadlig_Agua.TxtQuadra.Text = row("quadra").ToString
             FrmCadlig_Agua.TxtLote.Text = row("lote").ToString
             If Not IsDBNull(row("cod_setor")) Then
-                FrmCadlig_Agua.CmbCod_Setor.SelectedValue = row("cod_setor").ToString
+                FrmCadlig_Agua.CmbCod_Setor.SelectedValue = CInt(row("cod_setor"))
             End If
             FrmCadlig_Agua.CmbDebito_Automatico.SelectedItem = row("debito_automatico").ToString
             ' Both checks are needed: NULL and an empty string each mean that no bank was chosen,
@@ -763,15 +763,15 @@ Public Class dbCadlig_Agua
             FrmCadlig_Agua.TxtBairroEntrega.Text = row("bairro_entrega").ToString
             FrmCadlig_Agua.TxtComplementoEntrega.Text = row("complemento_entrega").ToString
             If Not IsDBNull(row("uf_entrega")) Then
-                FrmCadlig_Agua.CmbUfEntrega.SelectedValue = row("uf_entrega").ToString
+                FrmCadlig_Agua.CmbUfEntrega.SelectedValue = CInt(row("uf_entrega"))
             End If
             If Not IsDBNull(row("cidade_entrega")) Then
-                FrmCadlig_Agua.CmbCidadeEntrega.SelectedValue = row("cidade_entrega").ToString
+                FrmCadlig_Agua.CmbCidadeEntrega.SelectedValue = CInt(row("cidade_entrega"))
             End If
             FrmCadlig_Agua.TxtCepEntrega.Text = row("cep_entrega").ToString
             FrmCadlig_Agua.TxtVencimento_Opc.Text = row("vencimento_opc").ToString
             If Not IsDBNull(row("codigo_isencao")) Then
-                FrmCadlig_Agua.CmbCodigo_Isencao.SelectedValue = row("codigo_isencao").ToString
+                FrmCadlig_Agua.CmbCodigo_Isencao.SelectedValue = CInt(row("codigo_isencao"))
             End If
             ' Only the first 10 characters of the date text are kept, which drops the time part
             ' when the date comes first. A null value gives "", IsDate is false, and the box is
@@ -785,7 +785,7 @@ Public Class dbCadlig_Agua
             FrmCadlig_Agua.TxtRota.Text = row("rota").ToString
             FrmCadlig_Agua.TxtSequencia.Text = row("sequencia").ToString
             If Not IsDBNull(row("codigo_cobranca")) Then
-                FrmCadlig_Agua.CmbCodigo_Cobranca.SelectedValue = row("codigo_cobranca").ToString
+                FrmCadlig_Agua.CmbCodigo_Cobranca.SelectedValue = CInt(row("codigo_cobranca"))
             End If
             If Not IsDBNull(row("data_cadastro")) Then
                 FrmCadlig_Agua.TxtData_Cadastro.Value = row("data_cadastro")
@@ -985,8 +985,8 @@ Public Class dbCadlig_Agua
         FrmCadlig_Agua.TxtBairro.Text = ""
         FrmCadlig_Agua.TxtComplemento.Text = ""
         If WkCep_Unico = "Sim" And novo = "S" Then
-            FrmCadlig_Agua.CmbUf.SelectedValue = WkUF_Empresa
-            FrmCadlig_Agua.CmbCidade.SelectedValue = WkCidade_Empresa
+            FrmCadlig_Agua.CmbUf.SelectedValue = CInt(Val(WkUF_Empresa))
+            FrmCadlig_Agua.CmbCidade.SelectedValue = CInt(Val(WkCidade_Empresa))
             FrmCadlig_Agua.TxtCep.Text = WkCep_Empresa
         Else
             FrmCadlig_Agua.CmbCidade.SelectedValue = -1
