@@ -2412,6 +2412,24 @@ CREATE TABLE dbo.tb_exportacao_arquivos (
 )
 GO
 
+CREATE TABLE dbo.tb_extorno_cancelamento (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    data date NULL,
+    hora varchar(10) NULL,
+    usuario varchar(25) NULL,
+    data_extorno date NULL,
+    motivo varchar(max) NULL,
+    sistema int NULL,
+    cadastro bigint NULL,
+    ano int NULL,
+    mes int NULL,
+    parcela int NULL,
+    coddivida int NULL,
+    codsubdivida int NULL,
+    valor_extornado numeric(15,2) NULL
+)
+GO
+
 CREATE TABLE dbo.tb_extorno_baixa (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     contribuinte int NULL,
@@ -3016,6 +3034,7 @@ CREATE TABLE dbo.tb_movimento (
     data_extorno datetime NULL,
     data_fechamento datetime NULL,
     motivo varchar(255) NULL,
+    usuario_abertura int NULL,
     usuario_extorno int NULL,
     usuario_fechamento int NULL
 )
@@ -3310,25 +3329,53 @@ CREATE TABLE dbo.tb_param_debitocredito (
 GO
 
 CREATE TABLE dbo.tb_parametros (
+    acumula_multa varchar(10) NULL,
     agua_contrib_usuario varchar(255) NULL,
     alvara_sistema int NULL,
     alvara_tributo int NULL,
-    cadlig_herdar_debito numeric(15,2) NULL,
+    base_legal_parcelamento varchar(max) NULL,
+    cabecalho_notificacao varchar(max) NULL,
+    cabecalho_peticao varchar(max) NULL,
+    cadlig_herdar_debito varchar(3) NULL,
     calc_mobil_propor varchar(255) NULL,
     calculo_agua varchar(255) NULL,
+    cep_unico varchar(3) NULL,
     classitemfiscal varchar(255) NULL,
     codbar_inativo varchar(255) NULL,
+    condicoes_parcelamento varchar(max) NULL,
     daf_origem varchar(255) NULL,
     desconto_parcela_unica varchar(255) NULL,
     exercicio int NULL,
+    fiscal_razao_bloq varchar(3) NULL,
     honorarios_dam varchar(255) NULL,
     honorarios_parc varchar(255) NULL,
     id_tipo_arr_agua int NULL,
+    juros_m_parcela int NULL,
+    juros_moratorio numeric(15,2) NULL,
+    mensagem_dam varchar(max) NULL,
     minimo_agua int NULL,
     param_parc_dam varchar(255) NULL,
     parcelamento_fatura_agua varchar(255) NULL,
     processo_automatico varchar(255) NULL,
-    valor_honorarios_porc numeric(15,2) NULL
+    protesto_baixa_automatica varchar(3) NULL,
+    protesto_id_banco_baixa varchar(50) NULL,
+    rodape_notificacao varchar(max) NULL,
+    rodape_peticao varchar(max) NULL,
+    texto_certidao_alteracao varchar(max) NULL,
+    texto_certidao_negativa varchar(max) NULL,
+    texto_certidao_negativa_contribuinte varchar(max) NULL,
+    texto_certidao_positiva varchar(max) NULL,
+    texto_multa_juros varchar(max) NULL,
+    texto_paragrafo_ini_peticao varchar(max) NULL,
+    texto_recebimento_alvara varchar(max) NULL,
+    texto_rodape_certidao varchar(max) NULL,
+    tipo_correcao int NULL,
+    tributo_alvara int NULL,
+    tributo_certidao int NULL,
+    valor_alvara numeric(15,2) NULL,
+    valor_certidao numeric(15,2) NULL,
+    valor_honorarios_porc numeric(15,2) NULL,
+    vinculo_agua varchar(3) NULL
 )
 GO
 
