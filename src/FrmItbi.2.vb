@@ -31,7 +31,7 @@ Partial Public Class FrmItbi
         End If
     End Sub
 
-    Private Sub FrmItbi_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmItbi_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         objItbi.AlimentaCodigo_Cobranca()
         objItbi.AlimentaContribuinteComprador()
         objItbi.AlimentaContribuinteCorretor()

@@ -21,8 +21,8 @@ Partial Public Class FrmItbi
     ''' <summary>
     ''' Protected so that forms derived from this one can reach the same data objects.
     ''' </summary>
-    Protected objItbi As Arrecadacao.dbItbi
-    Protected objGeral As Arrecadacao.dbGeral
+    Protected objItbi As New Arrecadacao.dbItbi
+    Protected objGeral As New Arrecadacao.dbGeral
 
     ''' <summary>
     ''' A class-level Dim is private to this form, and the field is Nothing until first assigned.

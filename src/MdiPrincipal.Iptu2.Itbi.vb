@@ -1,0 +1,15 @@
+''' <summary>
+''' Menu handlers of the ITBI screens (part IPTU-2): the guide and the kinds of transaction. They
+''' come into the build with FrmItbi, which waits for the taxpayer search (FrmPesquisaContribuinte).
+''' </summary>
+Partial Class MdiPrincipal
+
+    Private Sub EmissãoDeGuiaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmissãoDeGuiaToolStripMenuItem.Click
+        AbrirIptu2(FrmItbi)
+    End Sub
+
+    Private Sub CadastroNaturezaDeTransaçõesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroNaturezaDeTransaçõesToolStripMenuItem.Click
+        AbrirIptu2(FrmNatureza_Itbi)
+    End Sub
+
+End Class
