@@ -2864,9 +2864,9 @@ CREATE TABLE dbo.tb_itens_iptu (
     calculo_valor_referencia varchar(255) NULL,
     exercicio int NULL,
     item varchar(255) NULL,
-    percent_ufm numeric(18,6) NULL,
+    percent_ufm varchar(20) NULL,
     ponto_iptu varchar(255) NULL,
-    quant_ufm numeric(15,2) NULL,
+    quant_ufm varchar(20) NULL,
     tabela_calculo varchar(255) NULL,
     tipo int NULL,
     tributo int NULL,
@@ -2889,8 +2889,8 @@ CREATE TABLE dbo.tb_itens_iptu_alteracoes (
     ponto_iptu varchar(255) NULL,
     ufm varchar(1) NULL,
     calculo_valor_referencia varchar(255) NULL,
-    quant_ufm numeric(15,2) NULL,
-    percent_ufm numeric(18,6) NULL,
+    quant_ufm varchar(20) NULL,
+    percent_ufm varchar(20) NULL,
     usuario int NULL,
     data_alteracao datetime NULL
 )
