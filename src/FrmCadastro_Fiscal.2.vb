@@ -917,16 +917,4 @@ Partial Public Class FrmCadastro_Fiscal
         End If
     End Sub
 
-    ''' <summary>
-    ''' Opens the web password of the business's CPF/CNPJ (Geração de Senha para Internet) for a
-    ''' saved record.
-    ''' </summary>
-    Private Sub BtAcessoInternet_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAcessoInternet.Click
-        If TxtCadastro.Text <> "" And TxtCpfCnpj.Text <> "" And BtNovo.Enabled = True Then
-            FrmNotaEletronica_Senha_Prestador.Show()
-            FrmNotaEletronica_Senha_Prestador.TxtCpfCnpj.Text = TxtCpfCnpj.Text
-            FrmNotaEletronica_Senha_Prestador.TxtSenha.Focus()
-        End If
-    End Sub
-
 End Class

@@ -11,10 +11,6 @@ Partial Class MdiPrincipal
         tela.BringToFront()
     End Sub
 
-    Public Sub Cadastro_Fiscal()
-        AbrirFisc(FrmCadastro_Fiscal)
-    End Sub
-
     Sub CNAE()
         AbrirFisc(FrmCNAE)
     End Sub
@@ -63,10 +59,6 @@ Partial Class MdiPrincipal
         AbrirFisc(FrmRelCadastroFiscalAbertura)
     End Sub
 
-    Sub RelComprovanteInscricao()
-        AbrirFisc(FrmRelComprovanteInscricao)
-    End Sub
-
     Sub RelItensdeCobranca()
         AbrirFisc(FrmRelItensCobranca_ISS)
     End Sub
@@ -77,10 +69,6 @@ Partial Class MdiPrincipal
 
     Sub RelRecebimentoAlvara()
         AbrirFisc(FrmRelRecebimentoAlvara)
-    End Sub
-
-    Private Sub CadastroFiscalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroFiscalToolStripMenuItem.Click
-        Cadastro_Fiscal()
     End Sub
 
     Private Sub TipoDeCadastroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TipoDeCadastroToolStripMenuItem.Click
