@@ -184,6 +184,8 @@ Public Class SqlServerDialectTests
         Assert.IsType(Of Integer)(ds.Tables(1).Rows(0)(0))
         Assert.Equal(6, Value("select sum(valor) from (select 1 as valor union all select 5) v"))
         Assert.IsType(Of Integer)(Value("select sum(valor) from (select 1 as valor union all select 5) v"))
+        ' A batch may open with ";WITH" common table expressions that the next SELECT uses (dbEstatistica).
+        Assert.Equal(6, Value(";WITH a AS (select 1 as v), b AS (select 5 as v) SELECT a.v + b.v FROM a, b"))
         Assert.Equal({"EstadoID", "EstadoSigla"}, Table("select top 1 * from tb_estados").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray)
         Assert.Equal("c", DatabaseFixture.Scalar("select top 1 observacoes from tb_observacoes where sistema = 81 order by cadastro desc"))
         ' Row counts of a batch add up for ExecuteNonQuery.
@@ -258,5 +260,22 @@ Public Class SqlServerDialectTests
         End Try
         Assert.Equal(2, Value("select count(*) from tb_observacoes where sistema = 83"))
         Assert.Equal("um", Value("select observacoes from tb_observacoes where sistema = 83 and cadastro = 1"))
+    End Sub
+
+    ' BACKUP DATABASE (BackupAutomatico) writes a dump of the catalog to the file named, whose folder
+    ' must exist, as SQL Server's must.
+    <Fact>
+    Public Sub BackupDatabaseWritesADumpAndRefusesAMissingFolder()
+        Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "sys_bak_" & Guid.NewGuid.ToString("N"))
+        Dim banco = Value("select db_name()")
+        Dim ex = Assert.Throws(Of SqlException)(Sub() DatabaseFixture.Scalar("BACKUP DATABASE [" & banco.ToString & "] TO DISK = N'" & pasta & "\x.bak'"))
+        Assert.Equal(3201, ex.Number)
+        IO.Directory.CreateDirectory(pasta)
+        Try
+            DatabaseFixture.Scalar("BACKUP DATABASE [" & banco.ToString & "] TO DISK = N'" & pasta & "\x.bak'")
+            Assert.Contains("CREATE TABLE dbo.tb_cadbanc", IO.File.ReadAllText(IO.Path.Combine(pasta, "x.bak")))
+        Finally
+            IO.Directory.Delete(pasta, True)
+        End Try
     End Sub
 End Class
