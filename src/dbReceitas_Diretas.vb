@@ -193,7 +193,7 @@ Public Class dbReceitas_Diretas
     Public Sub Limpar()
 
         FrmReceitas_Diretas.TxtGuia.Text = ""
-        FrmReceitas_Diretas.TxtDataEmissao.Text = Now
+        FrmReceitas_Diretas.TxtDataEmissao.Value = Now
         FrmReceitas_Diretas.TxtContribuinte.Text = ""
         FrmReceitas_Diretas.CmbContribuinte.SelectedValue = -1
         FrmReceitas_Diretas.CmbContribuinteCons.SelectedValue = -1

@@ -199,7 +199,7 @@ Public Class dbReceitas_Diversas
     ''' </summary>
     Public Sub Limpar()
         FrmReceitas_Diversas.TxtGuia.Text = ""
-        FrmReceitas_Diversas.TxtDataEmissao.Text = Now
+        FrmReceitas_Diversas.TxtDataEmissao.Value = Now
         FrmReceitas_Diversas.TxtContribuinte.Text = ""
         FrmReceitas_Diversas.CmbContribuinte.SelectedValue = -1
         FrmReceitas_Diversas.CmbContribuinteCons.SelectedValue = -1
@@ -215,7 +215,7 @@ Public Class dbReceitas_Diversas
         FrmReceitas_Diversas.TxtValor1.Text = "0,00"
         FrmReceitas_Diversas.TxtValorTotal.Text = "0,00"
         FrmReceitas_Diversas.TxtDescricao.Text = ""
-        FrmReceitas_Diversas.TxtVencimento.Text = Now
+        FrmReceitas_Diversas.TxtVencimento.Value = Now
         FrmReceitas_Diversas.TxtQtdParcela.Text = "1"
         FrmReceitas_Diversas.TxtValorBase.Text = "0,00"
         FrmReceitas_Diversas.TxtAliquota.Text = "0,00"

@@ -1,0 +1,71 @@
+''' <summary>
+''' Menu routines of part FIN whose screens search or register taxpayers (FrmPesquisaContribuinte,
+''' FrmContribuinte): they come into the build with those screens. Each opens its screen as an MDI
+''' child, the default instance that the screen's data class writes into.
+''' </summary>
+Partial Class MdiPrincipal
+
+    ''' <summary>
+    ''' Consulta geral de valores (also FrmMenu's debts button).
+    ''' </summary>
+    Public Sub Consulta_Valores()
+        AbrirFin(FrmConsulta_Valores)
+    End Sub
+
+    ''' <summary>
+    ''' Emissão DAM (also FrmMenu's DAM button).
+    ''' </summary>
+    Public Sub Extrato_Dam()
+        AbrirFin(FrmExtrato_Dam)
+    End Sub
+
+    ''' <summary>
+    ''' Emissão de receitas diversas (also FrmMenu's guides button).
+    ''' </summary>
+    Public Sub Receitas_Diversas()
+        AbrirFin(FrmReceitas_Diversas)
+    End Sub
+
+    Public Sub ReceitasDiretas()
+        AbrirFin(FrmReceitas_Diretas)
+    End Sub
+
+    Public Sub Desmembramento()
+        AbrirFin(FrmDesmembramentoTributos)
+    End Sub
+
+    ''' <summary>
+    ''' Consulta operações débito e crédito.
+    ''' </summary>
+    Public Sub ConsultaDebitoCredito()
+        AbrirFin(FrmDebitoCredito)
+    End Sub
+
+    Public Sub InclusaoDebitoCredito()
+        AbrirFin(FrmInclusaoDebitoCredito)
+    End Sub
+
+    Public Sub SimulacaoAtu()
+        AbrirFin(FrmSimulacaoAtu)
+    End Sub
+
+    ''' <summary>
+    ''' Manutenção financeira > Contribuinte: moves debts to another taxpayer.
+    ''' </summary>
+    Public Sub AlteraFinanContri()
+        AbrirFin(FrmAlteraContriFinan)
+    End Sub
+
+    Private Sub ConsultaGeralDeValoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaGeralDeValoresToolStripMenuItem.Click
+        Consulta_Valores()
+    End Sub
+
+    Private Sub EmissãoDAMToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmissãoDAMToolStripMenuItem.Click
+        Extrato_Dam()
+    End Sub
+
+    Private Sub EmissãoDeReceitasDiversasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmissãoDeReceitasDiversasToolStripMenuItem.Click
+        Receitas_Diversas()
+    End Sub
+
+End Class
