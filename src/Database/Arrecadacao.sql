@@ -1769,7 +1769,7 @@ CREATE TABLE dbo.tb_controle_debito_credito (
     ano_lancado int NULL,
     cddivida_lancado int NULL,
     cdsubdivida_lancado int NULL,
-    id int NULL,
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     mes_lancado int NULL,
     parcela_lancado int NULL
 )
