@@ -55,7 +55,8 @@ Public Class SysTests
         For Each f In abertos
             f.Close()
         Next
-        m.Hide()
+        ' Closing the main window would offer the backup on leaving; the test only lets it go.
+        m.Dispose()
     End Sub
 
     ' Alterar Usuário: the user changes his own record; a name another user has is refused.
@@ -220,7 +221,7 @@ Public Class SysTests
         End Try
     End Sub
 
-    ' Logs Operações: the cancellations of the period are gathered and printed with who made them.
+    ' Logs Operações: the cancellations of the period (a day) are gathered and printed with who made them.
     <Fact>
     Public Sub OperationsLogPrintsTheCancellationsOfThePeriod()
         Dim id = NovoUsuario("operador")
@@ -234,8 +235,9 @@ Public Class SysTests
         StiReport.LastRenderedText = ""
         Dim f = Forms.FrmRelLogOperacoes
         f.Show()
-        f.TxtDataInicial.Value = #3/1/2024#
-        f.TxtDataFinal.Value = #3/31/2024#
+        ' A one-day period, its end picked at an earlier hour than its start.
+        f.TxtDataInicial.Value = #3/5/2024 9:00:00 AM#
+        f.TxtDataFinal.Value = #3/5/2024 8:00:00 AM#
         f.Button1.PerformClick()
         f.Close()
         For Each viewer In Application.OpenForms.Cast(Of Form).Where(Function(v) v.GetType.Namespace.StartsWith("Stimulsoft")).ToList()
@@ -245,6 +247,36 @@ Public Class SysTests
         Assert.Contains("1-777-2024-1-1-0-0", texto)
         Assert.DoesNotContain("1-777-2024-2-1-0-0", texto)
         Assert.Contains(id & " - operador", texto)
+    End Sub
+
+    ' Atualização Banco de Dados Script: the commands of bw_arr_script.txt beside the program run in
+    ' order, lines starting with "*" skipped, and the file goes.
+    <Fact>
+    Public Sub UpdateScriptRunsItsCommandsAndIsRemoved()
+        DatabaseFixture.Scalar("delete from tb_lembrete")
+        Dim arquivo = Path.Combine(Application.StartupPath, "bw_arr_script.txt")
+        File.WriteAllLines(arquivo, {"* versão de teste", "insert into tb_lembrete (lembrete, prioridade) values ('um', 'Alta')",
+                                     "update tb_lembrete set prioridade = 'Baixa' where lembrete = 'um'"})
+        Using f As New FrmAtualizacao
+            f.gerar()
+        End Using
+        Assert.False(File.Exists(arquivo))
+        Assert.Equal("Baixa", DatabaseFixture.Scalar("select prioridade from tb_lembrete where lembrete = 'um'"))
+        Assert.Equal(1, DatabaseFixture.Scalar("select count(*) from tb_lembrete"))
+    End Sub
+
+    ' Padrão de Cores: the screen shows each category's saved colour, its panel painted with it.
+    <Fact>
+    Public Sub ColourScreenShowsTheSavedColours()
+        Dim db As New dbConfigCores
+        Assert.Equal("sucesso", db.AtualizarCor("CDA", "Aqua"))
+        Assert.Equal("sucesso", db.AtualizarCor("Parcelamento", " "))
+        Using f As New FrmConfigCoresConsultaValores
+            f.Show()
+            Assert.Equal("Aqua", f.cmbCDA.SelectedValue)
+            Assert.Equal(System.Drawing.Color.Aqua.ToArgb, f.pnCDA.BackColor.ToArgb)
+            Assert.Equal(0, f.cmbParcelamento.SelectedIndex)
+        End Using
     End Sub
 
     ' Lembretes: the notices of tb_lembrete, those with a link in bold.
