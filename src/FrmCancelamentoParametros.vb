@@ -30,7 +30,7 @@ Public Class FrmCancelamentoParametros
             If teste = "" Then
                 ' Selecting by value raises CmbContribuinte's change events, which write
                 ' SelectedValue back into TxtContribuinte.
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""
@@ -127,7 +127,7 @@ Public Class FrmCancelamentoParametros
         If TxtConsulta.Text = "" Then
             objCancelamentoParametros.Limpar()
         Else
-            CmbSistema.SelectedValue = TxtConsulta.Text
+            CmbSistema.SelectedValue = CInt(TxtConsulta.Text)
             objCancelamentoParametros.Limpar1()
             ChCorrecao.Checked = True
             ChMulta.Checked = True

@@ -90,7 +90,7 @@ Public Class FrmExclusaoDivida
             If Codigo = "" Then
                 ' Setting SelectedValue raises SelectedIndexChanged, which writes the same code
                 ' back into TxtContribuinte.
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

@@ -31,7 +31,7 @@ Public Class FrmGuiaPagamento
         If TxtContribuinte.Text <> "" Then
             WContribuinte = objGuiaPagamento.BuscaContribuinte(CInt(TxtContribuinte.Text))
             If WContribuinte = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

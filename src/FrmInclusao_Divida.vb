@@ -70,7 +70,7 @@ Public Class FrmInclusao_Divida
         If Not TxtContribuinte.Text = "" Then
             Dim Nome As String = objInclusao_Divida.BuscaContribuinte(CInt(TxtContribuinte.Text))
             If Nome = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""
@@ -180,7 +180,7 @@ Public Class FrmInclusao_Divida
     Private Sub TxtTributo_LostFocus(sender As Object, e As EventArgs) Handles TxtTributo.LostFocus
         If Not TxtTributo.Text = "" And Not TxtAno.Text = "" Then
             If objInclusao_Divida.BuscaTributo(CadSis.WkExercicio, CInt(CmbSistema.SelectedValue), CInt(TxtTributo.Text)) = "" Then
-                CmbTributo.SelectedValue = TxtTributo.Text
+                CmbTributo.SelectedValue = CInt(TxtTributo.Text)
             Else
                 MsgBox("Tributo Inválido!")
                 CmbTributo.SelectedValue = -1

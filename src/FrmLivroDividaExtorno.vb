@@ -33,8 +33,8 @@ Public Class FrmLivroDividaExtorno
             End If
 
             ' The text is converted for a numeric comparison; any year up to and including the
-            ' closed year is refused.
-            If txtExercicio.Text <= Year(CadSis.WkEncerrado) Then
+            ' closed year is refused; with no closed period every year passes.
+            If txtExercicio.Text <= Year(CadSis.WkEncerrado.GetValueOrDefault()) Then
                 MsgBox("Exercício Inválido, movimento encerrado!")
                 Exit Sub
             End If

@@ -56,9 +56,9 @@ Public Class dbInclusao_Divida
         FrmInclusao_Divida.TxtParcela.Text = ""
         FrmInclusao_Divida.TxtCodDivida.Text = ""
         FrmInclusao_Divida.TxtCodSubDivida.Text = ""
-        ' Assigning Now to Text converts the date-time to a string in the current culture's
+        ' Assigning today's date to Text converts it to a string in the current culture's
         ' format, unlike TxtData_Inclusao, which takes the Date value directly.
-        FrmInclusao_Divida.TxtVencimento.Text = Now
+        FrmInclusao_Divida.TxtVencimento.Text = Now.Date
         FrmInclusao_Divida.TxtTributo.Text = ""
         FrmInclusao_Divida.TxtValor.Text = "0,00"
         FrmInclusao_Divida.TxtValorTotal.Text = "0,00"
@@ -80,7 +80,7 @@ Public Class dbInclusao_Divida
         FrmInclusao_Divida.TxtParcela.Text = ""
         FrmInclusao_Divida.TxtCodDivida.Text = ""
         FrmInclusao_Divida.TxtCodSubDivida.Text = ""
-        FrmInclusao_Divida.TxtVencimento.Text = Now
+        FrmInclusao_Divida.TxtVencimento.Text = Now.Date
         FrmInclusao_Divida.TxtTributo.Text = ""
         FrmInclusao_Divida.TxtValor.Text = "0,00"
         FrmInclusao_Divida.TxtValorTotal.Text = "0,00"
