@@ -147,6 +147,12 @@ Public Class dbExportaLivroDividaTxt
             da.Fill(ds)
             ' With no rows, no file is opened or written.
             If ds.Tables(0).Rows.Count > 0 Then
+                ' A record is written when the next one starts, so a copy of the last row under
+                ' another taxpayer closes the loop and the last record is written too.
+                Dim fim As DataRow = ds.Tables(0).NewRow()
+                fim.ItemArray = ds.Tables(0).Rows(ds.Tables(0).Rows.Count - 1).ItemArray
+                fim("contribuinte") = -1
+                ds.Tables(0).Rows.Add(fim)
                 Dim saveFileDialog_Renamed As SaveFileDialog
                 ' Gera txt
                 saveFileDialog_Renamed = New SaveFileDialog
