@@ -38,11 +38,6 @@ Partial Class FrmDebitoAuto_AtuCad
         Me.BtLimpar = New System.Windows.Forms.Button()
         Me.GroupBox1.SuspendLayout()
         CType(Me.DtGrid, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.tipo, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.cadastro, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.banco, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.agencia, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.conta, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'GroupBox1
@@ -167,11 +162,6 @@ Partial Class FrmDebitoAuto_AtuCad
         Me.GroupBox1.ResumeLayout(False)
         Me.GroupBox1.PerformLayout()
         CType(Me.DtGrid, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.tipo, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.cadastro, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.banco, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.agencia, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.conta, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

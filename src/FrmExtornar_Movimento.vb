@@ -26,7 +26,7 @@ Public Class FrmExtornar_Movimento
 
         objExtornar_Movimento.Gravar(TxtMovimento.Text, TxtMotivo.Text)
         WkEncerrado = BuscaDataFechamento()
-        MdiPrincipal.BarraEncerrado.Text = WkEncerrado
+        If WkEncerrado Is Nothing Then MdiPrincipal.BarraEncerrado.Text = "" Else MdiPrincipal.BarraEncerrado.Text = CStr(WkEncerrado.Value)
 
         MsgBox("Operação Concluida!")
     End Sub

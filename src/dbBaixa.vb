@@ -615,7 +615,7 @@ div:
             If ds.Tables(0).Rows.Count > 0 Then
                 Dim drow As DataRow = ds.Tables(0).Rows(0)
                 If Not IsDBNull(drow("sistema")) Then
-                    frmBaixa.CmbSistema.SelectedValue = drow("sistema").ToString
+                    frmBaixa.CmbSistema.SelectedValue = drow("sistema")
                 End If
                 If Not IsDBNull(drow("seqsistema")) Then
                     frmBaixa.TxtCadastro.Text = drow("seqsistema").ToString

@@ -25,7 +25,7 @@ Public Class dbCaixa
             .PainelConfirma.Visible = False
             .GrupoGeral.Enabled = True
             .LblStatus.Text = "Caixa Liberado"
-            .LblUsuario.Text = WkCodUsuario & " - " & WkUsuario
+            .LblUsuario.Text = Format(WkCodUsuario, "00")
         End With
     End Sub
 

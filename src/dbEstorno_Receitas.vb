@@ -44,7 +44,7 @@ Public Class dbEstorno_Receitas
             ' Each field is copied only when its column is not null. A null column leaves whatever
             ' value the control already held, so calling Limpar first avoids mixing values from an
             ' earlier search.
-            If Not IsDBNull(RegTemp.Item("sistema")) Then FrmEstorno_Receitas.CmbSistema.SelectedValue = RegTemp.Item("sistema").ToString
+            If Not IsDBNull(RegTemp.Item("sistema")) Then FrmEstorno_Receitas.CmbSistema.SelectedValue = RegTemp.Item("sistema")
             If Not IsDBNull(RegTemp.Item("seqsistema")) Then FrmEstorno_Receitas.TxtCadastro.Text = RegTemp.Item("seqsistema").ToString
             If Not IsDBNull(RegTemp.Item("ano")) Then FrmEstorno_Receitas.TxtAno.Text = RegTemp.Item("ano").ToString
             If Not IsDBNull(RegTemp.Item("mes")) Then FrmEstorno_Receitas.TxtMes.Text = RegTemp.Item("mes").ToString

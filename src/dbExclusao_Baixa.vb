@@ -32,10 +32,9 @@ Public Class dbExclusao_Baixa
             Da.SelectCommand.Parameters.Add("@nossonumero", SqlDbType.Int).Value = nossonumero
             Da.Fill(Ds)
             Dim row As DataRow = Ds.Tables(0).Rows(0)
-            ' sistema is assigned as text while contribuinte below is assigned as the raw value;
-            ' each must match the type of its combo's ValueMember column for the selection to
-            ' take.
-            If IsDBNull(row.Item("sistema")) = False Then Arrecadacao.FrmExclusao_Baixa.CmbSistema.SelectedValue = row.Item("sistema").ToString()
+            ' sistema and contribuinte are assigned as the raw values, of the type of their combos'
+            ' ValueMember columns, so the selection takes.
+            If IsDBNull(row.Item("sistema")) = False Then Arrecadacao.FrmExclusao_Baixa.CmbSistema.SelectedValue = row.Item("sistema")
             If IsDBNull(row.Item("seqsistema")) = False Then Arrecadacao.FrmExclusao_Baixa.TxtCadastro.Text = row.Item("seqsistema").ToString()
             If IsDBNull(row.Item("ano")) = False Then Arrecadacao.FrmExclusao_Baixa.TxtAno.Text = row.Item("ano").ToString()
             If IsDBNull(row.Item("mes")) = False Then Arrecadacao.FrmExclusao_Baixa.TxtMes.Text = row.Item("mes").ToString()

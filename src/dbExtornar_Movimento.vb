@@ -12,13 +12,14 @@ Public Class dbExtornar_Movimento
         FrmExtornar_Movimento.TxtMotivo.Text = ""
     End Sub
     ''' <summary>
-    ''' Shows the highest-numbered movement that is closed and not reversed. With none, Rows(0)
-    ''' throws to the caller.
+    ''' Shows the highest-numbered movement that is closed and not reversed. With none, the
+    ''' fields stay empty and the screen says there is no closing to reverse.
     ''' </summary>
     Public Sub BuscaFechamento()
         Dim DataSet As New DataSet
         Dim DataAdapter As New SqlClient.SqlDataAdapter("Select movimento,data_fechamento from tb_movimento where not data_fechamento is null and data_extorno is null order by movimento desc", conn)
         DataAdapter.Fill(DataSet)
+        If DataSet.Tables(0).Rows.Count = 0 Then Exit Sub
         Dim datatable As DataRow
 
         datatable = DataSet.Tables(0).Rows(0)
