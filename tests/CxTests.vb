@@ -38,6 +38,9 @@ Public Class CxTests
         "DELETE FROM tb_retorno_remessa WHERE nome_arquivo = 'cx_remessa.ret'",
         "DELETE FROM tb_debitoautomatico_ocorrencias WHERE nome_arquivo = 'cx_cadastro_b.txt'",
         "DELETE FROM tb_debitoautomatico_cadastro_b WHERE nome_arquivo = 'cx_cadastro_b.txt'",
+        "DELETE FROM tb_debitoautomatico_retorno WHERE id_header_retorno IN (SELECT id FROM tb_debitoautomatico_header_retorno WHERE nome_arquivo LIKE '%cx_retorno_debito%')",
+        "DELETE FROM tb_debitoautomatico_header_retorno WHERE nome_arquivo LIKE '%cx_retorno_debito%'",
+        "DELETE FROM tb_debito_automatico WHERE cadastro = 88601",
         "DELETE FROM tb_cadlig_agua WHERE cadastro = 88601",
         "DELETE FROM tb_cadastro_fiscal WHERE cadastro = 88501",
         "DELETE FROM tb_tipo_arrecadacao WHERE codigo IN (881, 882)",
@@ -484,6 +487,42 @@ Public Class CxTests
         Assert.Equal("Sim|001|00000123456789|1234", N("SELECT debito_automatico + '|' + banco + '|' + numero_conta + '|' + agencia_debito FROM tb_cadlig_agua WHERE cadastro = 88601"))
         Assert.Equal("88699", Trim(CStr(N("SELECT campo2 FROM tb_debitoautomatico_ocorrencias WHERE nome_arquivo = 'cx_cadastro_b.txt' AND gerado IS NULL"))))
         atualizacao.Close()
+    End Sub
+
+    ' Automatic debit: the debits the program generates for the connections on automatic debit
+    ' (records E) come back from the bank debited (records F, return 00, the program's own
+    ' "uso da empresa"), and the import settles each debt on its debit date.
+    <Fact>
+    Public Sub DebitoAutomaticoGeradoEDebitadoPeloBanco()
+        AbrirMovimento()
+        DatabaseFixture.Scalar("INSERT INTO tb_cadlig_agua (cadastro, debito_automatico, banco, agencia_debito, numero_conta) VALUES (88601, 'Sim', '001', '1234', '00000123456789')")
+        Dim geral As New dbGeral
+        Dim vencimento As Date = Today.AddDays(3)
+        Assert.Equal("", geral.GravarFinanceiro(8801, 81, 88601, Today.Year, 11, 1, 0, 0, 45.5D, vencimento, 88000051))
+        Assert.Equal("", geral.GravarFinanceiroSeq(81, 88601, Today.Year, 11, 1, 0, 0, 1, 45.5D, vencimento))
+        Assert.Equal("", New dbDebitoAutomatico().GerarRegistro(81, "001", Today.Year, 11, 9))
+        Dim e As DataRow = Nothing
+        Using da As New SqlClient.SqlDataAdapter("SELECT * FROM tb_debito_automatico WHERE cadastro = 88601 AND sequencia = 9", CadSis.conn)
+            Dim dt As New DataTable
+            da.Fill(dt)
+            e = dt.Rows.Cast(Of DataRow).Single
+        End Using
+        Dim debito As String = Format(Today, "yyyyMMdd")
+        Dim arquivo As String = Path.Combine(Path.GetTempPath(), "cx_retorno_debito.txt")
+        File.WriteAllLines(arquivo, {
+            ("A2" & "1234567".PadRight(20) & "PREFEITURA CX".PadRight(20) & "001" & "BANCO DO BRASIL".PadRight(20) & debito & "000009" & "05" & "DEBITO AUTOMATICO").PadRight(150),
+            ("F" & CStr(e("cadastro")).PadLeft(10, "0"c).PadRight(25) & CStr(e("agencia")) & CStr(e("cliente_banco")).PadRight(14) & debito &
+             Format(CDec(e("valor")) * 100, "000000000000000") & "00" & CStr(e("uso_empresa")).PadRight(60)).PadRight(149) & "0",
+            ("Z" & "000003" & Format(CDec(e("valor")) * 100, "00000000000000000")).PadRight(150)})
+        Dim importacao = Forms.FrmImportaBaixas
+        importacao.Show()
+        importacao.CmbArrecadacao.SelectedValue = CInt(N("SELECT id FROM tb_tipo_arrecadacao WHERE codigo = 881"))
+        importacao.TxtArquivo.Text = arquivo
+        Assert.Equal({"Importação Concluída, tecle <ENTER> para visualizar relatório!"}, Caixas(Sub() importacao.BtDeletar.PerformClick()))
+        FecharRelatorios()
+        importacao.Close()
+        Assert.Equal(45.5D, CDec(N("SELECT valor_pago FROM tb_cadastro_financeiro WHERE nossonumero = 88000051 AND pagamento = '" & Format(Today, "yyyy-MM-dd") & "'")))
+        Assert.StartsWith("Sim-", N("SELECT r.observacao FROM tb_debitoautomatico_retorno r INNER JOIN tb_debitoautomatico_header_retorno h ON r.id_header_retorno = h.id WHERE h.nome_arquivo = '" & arquivo & "'"))
     End Sub
 
 End Class
