@@ -850,7 +850,6 @@ Partial Public Class FrmCadastro_Fiscal
             Exit Sub
         End If
         objCadastro_Fiscal.AdicionaCNAE(txtCNAE.Text, cmbCNAE.Text)
-        txtCNAE.Text = ""
     End Sub
 
     ''' <summary>
@@ -915,18 +914,6 @@ Partial Public Class FrmCadastro_Fiscal
     Private Sub ChAtivas_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChAtivas.CheckedChanged, ChViaRapida.CheckedChanged
         If PainelConsulta.Visible Then
             objCadastro_Fiscal.AlimentaGrid(GridConsulta, GridView1, ChAtivas.Checked, ChViaRapida.Checked)
-        End If
-    End Sub
-
-    ''' <summary>
-    ''' Opens the web password of the business's CPF/CNPJ (Geração de Senha para Internet) for a
-    ''' saved record.
-    ''' </summary>
-    Private Sub BtAcessoInternet_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAcessoInternet.Click
-        If TxtCadastro.Text <> "" And TxtCpfCnpj.Text <> "" And BtNovo.Enabled = True Then
-            FrmNotaEletronica_Senha_Prestador.Show()
-            FrmNotaEletronica_Senha_Prestador.TxtCpfCnpj.Text = TxtCpfCnpj.Text
-            FrmNotaEletronica_Senha_Prestador.TxtSenha.Focus()
         End If
     End Sub
 
