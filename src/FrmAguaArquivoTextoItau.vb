@@ -547,6 +547,14 @@ Partial Public Class FrmAguaArquivoTexto
     End Function
 
     ''' <summary>
+    ''' Firm 145's A12 lines: its return (D02) posts service 99 as the fee and 999 as the overdue
+    ''' difference, the two codes GerarStringA12LORRITEC writes, so it builds them.
+    ''' </summary>
+    Protected Function GerarStringA12RINCAO(ano As String, mes As String, dt As System.Data.DataTable, tipoCalculo As String)
+        Return GerarStringA12LORRITEC(ano, mes, dt, tipoCalculo)
+    End Function
+
+    ''' <summary>
     ''' Builds one service or credit line. The caller's tipo tells the two apart: 01 is a charge and
     ''' 05 is a credit.
     ''' </summary>
