@@ -1059,9 +1059,9 @@ Public Class dbImpressao_Agua
 
             count = 2
 
-            ' Both loops stop below qtdLista. With 13 pairs, valor1 to valor12 are written and the
-            ' last pair is not.
-            While count < qtdLista
+            ' Both loops stop at qtdLista or 12, the columns there are. With 13 pairs, valor1 to
+            ' valor12 are written and the last pair is not.
+            While count <= qtdLista And count <= 12
 
                 sql += ", valor" & count & " = @valor" & count & ", descricao" & count & " = @descricao" & count
 
@@ -1077,7 +1077,7 @@ Public Class dbImpressao_Agua
 
             count = 1
 
-            While count < qtdLista
+            While count <= qtdLista And count <= 12
 
                 cmConsumo.Parameters.Add("@valor" & count, SqlDbType.Int).Value = listaLeitura(countRecebidos)
                 cmConsumo.Parameters.Add("@descricao" & count, SqlDbType.VarChar).Value = listaLeitura(countRecebidos + 1)
