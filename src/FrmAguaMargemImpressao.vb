@@ -1,11 +1,11 @@
 Public Class FrmAguaMargemImpressao
 
     Private Sub FrmAguaMargemImpressao_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        TxtTopo.Text = GetSetting("BeldaTia", "Padrao", "agua_m_topo", -1)
-        TxtFundo.Text = GetSetting("BeldaTia", "Padrao", "agua_m_fundo", -1)
-        TxtDireita.Text = GetSetting("BeldaTia", "Padrao", "agua_m_direta", -1)
-        TxtEsquerda.Text = GetSetting("BeldaTia", "Padrao", "agua_m_esquerda", -1)
-        ChBandeja.Checked = GetSetting("BeldaTia", "Padrao", "agua_bandeja", False)
+        TxtTopo.Text = GetSetting("BWarrecadacao", "Padrao", "agua_m_topo", -1)
+        TxtFundo.Text = GetSetting("BWarrecadacao", "Padrao", "agua_m_fundo", -1)
+        TxtDireita.Text = GetSetting("BWarrecadacao", "Padrao", "agua_m_direta", -1)
+        TxtEsquerda.Text = GetSetting("BWarrecadacao", "Padrao", "agua_m_esquerda", -1)
+        ChBandeja.Checked = GetSetting("BWarrecadacao", "Padrao", "agua_bandeja", False)
         ' Only the top margin is tested for the -1 default; if it is missing, all four boxes take
         ' the template's margins.
         If TxtTopo.Text = "-1" Then BuscaValores()
@@ -16,12 +16,12 @@ Public Class FrmAguaMargemImpressao
             MsgBox("Favor preencher todos os campos para gravação!")
             Exit Sub
         End If
-        SaveSetting("BeldaTia", "Padrao", "agua_m_topo", TxtTopo.Text)
-        SaveSetting("BeldaTia", "Padrao", "agua_m_fundo", TxtFundo.Text)
-        SaveSetting("BeldaTia", "Padrao", "agua_m_direta", TxtDireita.Text)
-        SaveSetting("BeldaTia", "Padrao", "agua_m_esquerda", TxtEsquerda.Text)
+        SaveSetting("BWarrecadacao", "Padrao", "agua_m_topo", TxtTopo.Text)
+        SaveSetting("BWarrecadacao", "Padrao", "agua_m_fundo", TxtFundo.Text)
+        SaveSetting("BWarrecadacao", "Padrao", "agua_m_direta", TxtDireita.Text)
+        SaveSetting("BWarrecadacao", "Padrao", "agua_m_esquerda", TxtEsquerda.Text)
         ' Stored as the text "True" or "False"; the load converts it back.
-        SaveSetting("BeldaTia", "Padrao", "agua_bandeja", ChBandeja.Checked)
+        SaveSetting("BWarrecadacao", "Padrao", "agua_bandeja", ChBandeja.Checked)
         MsgBox("Gravação Realizada com Sucesso!")
     End Sub
 

@@ -35,6 +35,7 @@ Public Class Agua2Tests
             " insert into tb_cadminimo_agua (exercicio, quantidade, valor_agua_resid, valor_esgoto_resid, valor_expediente) values (2095, 10, 20, 10, 2.5);" &
             " insert into tb_cadexcesso_agua (exercicio, qtd_minima, qtd_maxima, valor_agua_resid, valor_esgoto_resid) values (2095, 1, 10, 3, 1.5), (2095, 11, 50, 4, 2);" &
             " insert into tb_movimento (data_abertura, usuario_abertura) select getdate(), 1 where not exists (select 1 from tb_movimento where data_fechamento is null)")
+        Call New dbAtualizacao().CriarControleNossoNumero()
         Ligacao(980001, 9801, 9801, 1)
         Ligacao(980002, 9802, 9801, 2)
         Ligacao(980003, 9801, 9802, 3)
@@ -108,6 +109,72 @@ Public Class Agua2Tests
         Assert.Equal(182.5D, N("select valor from tb_cadastro_financeiro where sistema = 1 and seqsistema = 980003 and ano = 2095 and mes = 3"))
         Assert.Equal(2.5D, N("select valor from tb_cadastro_financeiro_seq where sistema = 1 and seqsistema = 980003 and ano = 2095 and mes = 3 and tributo = 99"))
         f.Close()
+    End Sub
+
+    ''' <summary>Calculates and posts month 3 of 2095 for the three connections (4, 16 and 35 m³).</summary>
+    Private Shared Sub MesCalculado()
+        Leitura(980001, 3, 104, 4)
+        Leitura(980002, 3, 216, 16)
+        Leitura(980003, 3, 335, 35)
+        Dim f = Forms.FrmCalculo_Agua
+        f.Show()
+        f.TxtExercicio.Text = "2095"
+        f.TxtMes.Text = "3"
+        f.TxtVencimento.Value = New Date(2095, 4, 10)
+        Caixas(Sub() f.BtIncluir.PerformClick())
+        Caixas(Sub() f.Button1.PerformClick())
+        f.Close()
+    End Sub
+
+    ' Impressão térmica: the month's file for the reader's handheld ("Inovação" layout) carries a
+    ' bill line (A11) a connection, with its nosso número; the handheld's return (D01 lines, in the
+    ' positions the import reads) brings the reading, consumption and values back as the month's
+    ' reading, calculation and ledger entry of each connection.
+    <Fact>
+    Public Sub HandheldFileIsExportedAndItsReturnImported()
+        DatabaseFixture.Scalar("delete from tb_leiturista_agua where codigo = 98; insert into tb_leiturista_agua (codigo, nome) values (98, 'Leitor Dois');" &
+            " delete from tb_agua_categoria where codigo = 0; insert into tb_agua_categoria (codigo, descricao) values (0, 'Residencial');" &
+            " delete from tb_nossonumero where ano = 2095")
+        Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_termica") & IO.Path.DirectorySeparatorChar
+        If IO.Directory.Exists(pasta) Then IO.Directory.Delete(pasta, True)
+        Dim f = Forms.FrmAguaArquivoTexto
+        f.Show()
+        f.cmbTipo.SelectedIndex = 0
+        f.txtCaminho.Text = pasta
+        f.txtExercicio.Text = "2095"
+        f.txtMes.Text = "4"
+        f.txtVencimento.Value = New Date(2095, 5, 10)
+        f.CmbLeiturista.SelectedValue = 98
+        f.TxtRazao.Text = "1"
+        f.TxtRota.Text = "1"
+        f.Button4.PerformClick()
+        Assert.Contains("Final Da Operação!", Caixas(Sub() f.btnGerar.PerformClick()))
+        f.Close()
+        Dim arquivo = IO.Directory.GetFiles(pasta, "*.REM").Single()
+        Dim linhas = IO.File.ReadAllLines(arquivo)
+        Assert.StartsWith("A01", linhas(0))
+        Dim a11 = linhas.Where(Function(l) l.StartsWith("A11")).ToList
+        Assert.Equal({"000000000980001", "000000000980002", "000000000980003"}, a11.Select(Function(l) l.Substring(3, 15)))
+        Assert.Equal(3, N("select count(*) from tb_nossonumero where ano = 2095 and mes = 4 and vencimento = '2095-05-10'"))
+
+        ' The handheld's return: connection 980002 read 230 (14 m³), water 28,00, sewage 14,00, total 44,50.
+        Dim d01 = New String(" "c, 400).ToCharArray
+        Dim campo = Sub(posicao As Integer, texto As String) texto.CopyTo(0, d01, posicao - 1, texto.Length)
+        campo(1, "D01") : campo(4, "000000000980002") : campo(28, "12/04/2095") : campo(46, "0000") : campo(58, "N")
+        campo(71, "000000002800") : campo(95, "000000001400") : campo(131, "000000004450") : campo(148, "00014")
+        campo(153, "00000230") : campo(165, "04") : campo(168, "2095") : campo(223, "10/05/2095") : campo(304, "0098") : campo(372, "000098")
+        Dim retorno = IO.Path.Combine(pasta, "retorno.txt")
+        IO.File.WriteAllLines(retorno, {New String(d01)})
+        Dim imp = Forms.FrmAguaArquivoTexto_Importacao
+        imp.Show()
+        imp.cmbTipo.SelectedIndex = 0
+        imp.txtLocalArquivo.Text = retorno
+        Assert.Equal({"Final da Importação!"}, Caixas(Sub() imp.btnImportar.PerformClick()))
+        imp.Close()
+        Assert.Equal(14D, N("select consumo from tb_cadleitura_agua where exercicio = 2095 and mes = 4 and cadastro = 980002"))
+        Assert.Equal(230D, N("select leitura from tb_cadleitura_agua where exercicio = 2095 and mes = 4 and cadastro = 980002"))
+        Assert.Equal(28D, N("select valor_agua from tb_calculo_agua where exercicio = 2095 and mes = 4 and cadastro = 980002"))
+        Assert.Equal(44.5D, N("select valor from tb_cadastro_financeiro where sistema = 1 and seqsistema = 980002 and ano = 2095 and mes = 4"))
     End Sub
 
 End Class
