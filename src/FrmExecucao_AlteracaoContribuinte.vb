@@ -44,7 +44,7 @@ Public Class FrmExecucao_AlteracaoContribuinte
             ' means the taxpayer is not registered.
             key = objExecucao_AlteracaoContribuinte.BuscaContribuinte(TxtContribuinte.Text)
             If key = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

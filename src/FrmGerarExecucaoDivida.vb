@@ -364,7 +364,7 @@ Public Class FrmGerarExecucaoDivida
 
             If wconta = "" Then
 
-                Me.CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                Me.CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
 
 
             Else

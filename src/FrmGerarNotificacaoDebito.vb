@@ -247,7 +247,7 @@ Public Class FrmGerarNotificacaoDebito
         Retorno = objGerarNotificacaoDebito.ContaContribuinte(CDbl(TxtContribuinte.Text))
 
         If Retorno = "" Then
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
 
         Else
             MsgBox("Contribuinte não Cadastrado!")

@@ -1,0 +1,259 @@
+Imports System.Globalization
+Imports System.Threading
+Imports Arrecadacao
+Imports Stimulsoft.Report
+
+''' <summary>
+''' Part DA-2: executions (certificates of active debt for court), their cancellation, settlement
+''' and taxpayer update, court processes and costs, debt notices and notices to owners, each job
+''' through its screen's default instance (as MdiPrincipal opens it) and its data class, against
+''' the SQL Server stand-in's test catalog. The tests keep to certificate year 2042, taxpayers 8201
+''' and 8202 and their IPTU registrations 4201 and 4202, with debts of 2040 inscribed in active debt.
+''' </summary>
+<Collection("Database")>
+Public Class Da2Tests
+    Implements IDisposable
+
+    Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
+        Get
+            Return Global.Arrecadacao.My.MyProject.Forms
+        End Get
+    End Property
+
+    Public Sub New()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
+        CadSis.WkExercicio = 2042
+        CadSis.WkCodUsuario = 42
+        CadSis.WkUsuario = "DA2"
+        CadSis.WkTipoCorrecao = 0
+        CadSis.WkProcessoAutomatico = ""
+        CadSis.WkAcumulaMulta = ""
+        CadSis.rel_caminho = CadSis.conn.ConnectionString
+        CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
+        Sql("delete from tb_cadastro_financeiro where contribuinte in (8201, 8202); delete from tb_cadastro_financeiro_seq where seqsistema in (4201, 4202);" &
+            "delete from tb_execucao_tributos where ano_certidao = 2042; delete from tb_execucao_debitos_det where ano_certidao = 2042; delete from tb_execucao_debitos where certidao_exercicio = 2042;" &
+            "delete from tb_execucao_exclusao where exercicio_certidao = 2042; delete from tb_execucao_alteracao_contribuinte where certidao_exercicio = 2042;" &
+            "delete from tb_processo_custas where najuizamento in (select najuizamento from tb_processo where ano_certidao = 2042); delete from tb_processo_parcelas where najuizamento in (select najuizamento from tb_processo where ano_certidao = 2042); delete from tb_processo where ano_certidao = 2042;" &
+            "delete from tb_execucao_baixa where exercicio = 2042; delete from tb_execucao_movimento where cda_ano = 2042;" &
+            "delete from tb_notificacao_tributos where contribuinte in (8201, 8202); delete from tb_notificacao_debitos_det where contribuinte in (8201, 8202); delete from tb_notificacao_debitos where contribuinte in (8201, 8202);" &
+            "delete from tb_notificacao_aviso_det where contribuinte in (8201, 8202);" &
+            "delete from tb_contribuinte where codigo in (8201, 8202); delete from tb_tributos where exercicio = 2040; delete from tb_indice where exercicio = 2042;" &
+            "delete from tb_sistemas where codigo = 2; insert into tb_sistemas (codigo, descricao) values (2, 'IPTU');" &
+            "insert into tb_contribuinte (codigo, nome, cpf, cnpj, rg, logradouro, numero, bairro, cidade, uf) select 8201, 'CARLOS EXECUTADO', '11122233344', '', '12345', 'RUA DAS PEDRAS', '10', 'CENTRO', CidadeID, EstadoID from tb_cidades where CidadeID = (select min(CidadeID) from tb_cidades);" &
+            "insert into tb_contribuinte (codigo, nome, cpf, cnpj, rg, logradouro, numero, bairro, cidade, uf) select 8202, 'DORA NOTIFICADA', '55566677788', '', '', 'RUA NOVA', '20', 'JARDIM', CidadeID, EstadoID from tb_cidades where CidadeID = (select max(CidadeID) from tb_cidades);" &
+            "insert into tb_tributos (exercicio, sistema, tributo, descricao) values (2040, 2, 1, 'IPTU PREDIAL'), (2040, 2, 2, 'TAXA DE LIXO')")
+        ' Two unpaid debts of each taxpayer in 2040 (80% IPTU, 20% waste fee), inscribed in active
+        ' debt on 05/01/2041: Carlos 300 and 200, Dora 100 and 50.
+        For Each d In {New With {.c = 8201, .s = 4201, .v = 300D}, New With {.c = 8202, .s = 4202, .v = 100D}}
+            For parcela = 1 To 2
+                Dim valor = If(parcela = 1, d.v, d.v * 2 / 3)
+                Sql(String.Format(CultureInfo.InvariantCulture, "insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, data_inscricao_divida) values ({0}, 2, {1}, 2040, {2}, {2}, 0, 0, {3}, '2040-0{2}-10', '2041-01-05')", d.c, d.s, parcela, valor))
+                Sql(String.Format(CultureInfo.InvariantCulture, "insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, vencimento, valor) values (2, {0}, 2040, {1}, {1}, 0, 0, 1, '2040-0{1}-10', {2}), (2, {0}, 2040, {1}, {1}, 0, 0, 2, '2040-0{1}-10', {3})", d.s, parcela, valor * 0.8D, valor * 0.2D))
+            Next
+        Next
+    End Sub
+
+    Private Shared Sub Sql(comando As String)
+        DatabaseFixture.Scalar(comando)
+    End Sub
+
+    Private Shared Function Valor(comando As String) As Object
+        Return DatabaseFixture.Scalar(comando)
+    End Function
+
+    ''' <summary>
+    ''' Runs a job as a user would: each message box is read and closed with the next answer (No
+    ''' when they run out). Returns the messages; the report it shows is in StiReport.LastRenderedText.
+    ''' </summary>
+    Private Shared Function Caixas(job As Action, ParamArray respostas() As DialogResult) As List(Of String)
+        Dim textos As New List(Of String)
+        Dim fila As New Queue(Of DialogResult)(respostas)
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler relogio.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                    If f.GetType.Name.Contains("MessageBox") Then
+                        Dim campo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                        textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
+                        f.DialogResult = If(fila.Count > 0, fila.Dequeue(), DialogResult.No)
+                        f.Close()
+                    End If
+                Next
+            End Sub
+        relogio.Start()
+        Try
+            StiReport.LastRenderedText = ""
+            job()
+        Finally
+            relogio.Stop()
+        End Try
+        Return textos
+    End Function
+
+    ''' <summary>Leaving a box, as the user does with Tab: its LostFocus handler runs.</summary>
+    Private Shared Sub Sair(caixa As Control)
+        GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caixa, {EventArgs.Empty})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            f.Close()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Gerar Execuções for registrations 4201 and 4202 updated to 20/05/2042, every row selected:
+    ''' returns the first certificate number of the run.
+    ''' </summary>
+    Private Shared Function GerarExecucao() As Long
+        Dim f = Forms.FrmGerarExecucaoDivida
+        f.Show()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtCadastroIni.Text = "4201"
+        f.TxtCadastroFin.Text = "4202"
+        f.TxtVencimento.Value = #5/20/2042#
+        f.Button1.PerformClick()
+        f.ChSelecionar.Checked = True
+        Assert.Equal({"Geração Concluida!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Return CLng(Valor("select min(certidao_numero) from tb_execucao_debitos where certidao_exercicio = 2042 and contribuinte = 8201"))
+    End Function
+
+    ' Gerar Execuções: one certificate a registration, numbered on from the year's last; the debts
+    ' carry it, the certificate holds their total and its details and taxes are copied.
+    <Fact>
+    Public Sub ExecucaoGeradaDasDividas()
+        Sql("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, ano_certidao, numero_certidao) values (8202, 2, 4299, 2030, 1, 1, 0, 0, 1, '2030-01-10', 2042, 40)")
+        Dim f = Forms.FrmGerarExecucaoDivida
+        Dim primeira = GerarExecucao()
+        Assert.Equal(41, primeira)
+        Assert.Equal("2", f.LblRegistros.Text)
+        Assert.Equal(500D, CDec(Valor("select valor_corrigido from tb_execucao_debitos where certidao_exercicio = 2042 and certidao_numero = 41")))
+        Assert.Equal(8202, CInt(Valor("select contribuinte from tb_execucao_debitos where certidao_exercicio = 2042 and certidao_numero = 42")))
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_cadastro_financeiro where seqsistema = 4201 and ano_certidao = 2042 and numero_certidao = 41")))
+        Assert.Equal(4, CInt(Valor("select count(*) from tb_execucao_debitos_det where ano_certidao = 2042 and numero_certidao in (41, 42)")))
+        Assert.Equal(240D, CDec(Valor("select valor from tb_execucao_tributos where ano_certidao = 2042 and numero_certidao = 41 and parcela = 1 and tributo = 1")))
+        Assert.False(f.Button2.Enabled)
+    End Sub
+
+    ''' <summary>Double-clicks the row of a DevExpress grid whose column holds the value.</summary>
+    Private Shared Sub Duplo(grid As DevExpress.XtraGrid.GridControl, vista As DevExpress.XtraGrid.Views.Grid.GridView, coluna As String, valorColuna As Object)
+        Dim dgv = grid.Controls.Cast(Of Control)().SelectMany(Function(h) h.Controls.OfType(Of DataGridView)()).First()
+        Dim linha = Enumerable.Range(0, vista.RowCount).First(Function(i) CStr(vista.GetRowCellValue(i, coluna)) = CStr(valorColuna))
+        dgv.CurrentCell = dgv.Rows(linha).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Abertura Processo: the process of certificate 2042/numero, distributed on 10/06/2042.</summary>
+    Private Shared Function AbrirProcesso(numero As Long, processo As String) As Long
+        Dim f = Forms.FrmProcesso
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.txtAnoCertidao.Text = "2042"
+        f.txtNCertidao.Text = CStr(numero)
+        Sair(f.txtNCertidao)
+        f.txtAnoProcesso.Text = "2042"
+        f.txtNProcesso.Text = processo
+        f.dtDataDistribuicao.Value = #6/10/2042#
+        f.txtComarca.Text = "SEDE"
+        f.txtVara.Text = "1A"
+        Assert.Empty(Caixas(Sub() f.BtSalvar.PerformClick()))
+        Return CLng(f.txtNajuizamento.Text)
+    End Function
+
+    ' Cancelar Execução: the certificates of a range are cancelled, their debts free again for a
+    ' new execution and their process reversed; a range that ends before it starts is refused.
+    <Fact>
+    Public Sub ExecucaoCancelada()
+        Dim primeira = GerarExecucao()
+        Dim najuizamento = AbrirProcesso(primeira, "111")
+        Dim f = Forms.FrmExecucao_Exclusao
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtExercicio.Text = "2042"
+        f.TxtCertidao_Inicial.Text = CStr(primeira + 1)
+        Sair(f.TxtCertidao_Inicial)
+        f.TxtCertidao_Final.Text = CStr(primeira)
+        Sair(f.TxtCertidao_Final)
+        Assert.Equal("DORA NOTIFICADA", f.TxtContribuinteIni.Text)
+        f.TxtMotivo.Text = "AJUIZADA POR ENGANO"
+        Assert.Equal({"Número da Certidão Final Obrigatória ser maior ou igual a Certidão Inicial!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TxtCertidao_Inicial.Text = CStr(primeira)
+        Sair(f.TxtCertidao_Inicial)
+        f.TxtCertidao_Final.Text = CStr(primeira + 1)
+        Sair(f.TxtCertidao_Final)
+        Assert.Equal({"Confirma Exclusão?", "Final da Operação!"}, Caixas(Sub() f.BtSalvar.PerformClick(), DialogResult.Yes))
+        Assert.Equal(0, CInt(Valor("select count(*) from tb_cadastro_financeiro where seqsistema in (4201, 4202) and numero_certidao is not null")))
+        Assert.Equal(0, CInt(Valor("select count(*) from tb_execucao_debitos where certidao_exercicio = 2042 and data_exclusao is null")))
+        Assert.False(IsDBNull(Valor("select data_extorno from tb_processo where najuizamento = " & najuizamento)))
+        Assert.Equal(1, CInt(Valor("select count(*) from tb_execucao_exclusao where exercicio_certidao = 2042 and contribuinte_final = 8202")))
+    End Sub
+
+    ' Atualização de Contribuinte: the certificate passes to another taxpayer with his documents
+    ' and address; the former debtor is kept in the history.
+    <Fact>
+    Public Sub ContribuinteDaCdaAtualizado()
+        Dim primeira = GerarExecucao()
+        Dim f = Forms.FrmExecucao_AlteracaoContribuinte
+        f.Show()
+        f.TxtExercicio.Text = "2042"
+        f.TxtCda.Text = "999999"
+        Assert.Equal({"Número CDA não Encontrada!"}, Caixas(Sub() f.Button1.PerformClick()))
+        f.TxtCda.Text = CStr(primeira)
+        f.Button1.PerformClick()
+        Assert.Equal("CARLOS EXECUTADO", f.LblNomeContribuinte.Text)
+        f.TxtContribuinte.Text = "8202"
+        Sair(f.TxtContribuinte)
+        Assert.Equal("55566677788", f.LblCpfCnpj1.Text)
+        Assert.Equal({"Confirma Atualização da CDA 2042/" & primeira, "Atualização Efetuada com Sucesso!"}, Caixas(Sub() f.Button2.PerformClick(), DialogResult.Yes))
+        Assert.Equal(8202, CInt(Valor("select contribuinte from tb_execucao_debitos where certidao_exercicio = 2042 and certidao_numero = " & primeira)))
+        Assert.Equal("55566677788", CStr(Valor("select cpf_cnpj from tb_execucao_debitos where certidao_exercicio = 2042 and certidao_numero = " & primeira)))
+        Assert.Equal(8201, CInt(Valor("select contribuinte_anterior from tb_execucao_alteracao_contribuinte where certidao_exercicio = 2042 and certidao_numero = " & primeira)))
+    End Sub
+
+    ' Abertura Processo and Inclusão de Custas: the process holds the certificate's debts; a second
+    ' process of one certificate and a cost with both a percentage and a fixed value are refused;
+    ' the query of processes and costs and the list of processes show them.
+    <Fact>
+    Public Sub ProcessoComCustas()
+        Dim primeira = GerarExecucao()
+        Dim najuizamento = AbrirProcesso(primeira, "123")
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_processo_parcelas where najuizamento = " & najuizamento)))
+        Dim p = Forms.FrmProcesso
+        p.BtNovo.PerformClick()
+        p.txtAnoCertidao.Text = "2042"
+        p.txtNCertidao.Text = CStr(primeira)
+        Sair(p.txtNCertidao)
+        p.txtAnoProcesso.Text = "2042"
+        p.txtNProcesso.Text = "124"
+        Assert.Equal({"Combinação de ano e número de certidão já cadastrada!"}, Caixas(Sub() p.BtSalvar.PerformClick()))
+
+        Dim c = Forms.FrmProcessoCustas
+        c.Show()
+        c.Button1.PerformClick()
+        Duplo(c.GridConsulta, c.GridView1, "najuizamento", najuizamento)
+        Assert.Equal("123", c.txtNProcesso.Text)
+        c.TxtData.Text = "15/06/2042"
+        c.TxtDescricao.Text = "CUSTAS INICIAIS"
+        c.txtPercentual.Text = "1,00"
+        c.txtValorFixo.Text = "35,50"
+        Assert.Equal({"Erro - Valor Percentual e Valor Fixo maior que 0(zero), Favor Informar valor em apenas uma opção!"}, Caixas(Sub() c.Button3.PerformClick()))
+        c.txtPercentual.Text = "0,00"
+        Assert.Equal({"Inclusão de Custas efetuada com Sucesso!"}, Caixas(Sub() c.Button3.PerformClick()))
+        Assert.Equal(35.5D, CDec(Valor("select valor_fixo from tb_processo_custas where data_exclusao is null and najuizamento = " & najuizamento)))
+
+        Dim q = Forms.FrmProcessoConsulta
+        q.Show()
+        q.Button1.PerformClick()
+        Duplo(q.GridConsulta, q.GridView1, "najuizamento", najuizamento)
+        Assert.Equal("2042\" & primeira, q.TxtCertidao.Text)
+        Assert.Equal("CUSTAS INICIAIS", CStr(q.GridView2.GetRowCellValue(0, "descricao")))
+
+        Dim r = Forms.FrmRelRelacaoProcessos
+        r.Show()
+        r.TxtDataIni.Value = #6/1/2042#
+        r.TxtDataFin.Value = #6/30/2042#
+        Caixas(Sub() r.btImprimir.PerformClick())
+        Assert.Matches("2042/" & primeira & "\s+2042/123\s+10/06/2042\s+8201 CARLOS EXECUTADO\s+SEDE/1A\s+500,00\s+0,00\s+35,50", StiReport.LastRenderedText)
+    End Sub
+
+End Class
