@@ -146,6 +146,7 @@ Public Class SqlServerDialectTests
         Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where bairro = @b", New SqlParameter("@b", "SÃO JOSÉ")))
         Assert.Equal(800, Value("SELECT [dbo].[tb_logradouro_bairro].[codigo] FROM [dbo].[tb_logradouro_bairro] WHERE [dbo].[tb_logradouro_bairro].[bairro] LIKE '%' + @b + '%'", New SqlParameter("@b", "josé")))
         Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where cep = 5 and codigo = '800'"))
+        Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where cep = 5and codigo = 800"))
         Assert.Equal(800, Value("DECLARE @c INT = 800;" & vbCrLf & "select codigo from tb_logradouro_bairro where codigo = @c"))
         Assert.Equal("800 - São José - x", Value("SELECT (cast(codigo as varchar) + ' - ' + rtrim(bairro) + ' - ' + isnull(null, N'x')) as coluna12 FROM tb_logradouro_bairro where codigo = 800"))
         Assert.Equal("00000000000123", Value("select replicate('0', 14 - len(convert(char, @cpf))) + convert(char, @cpf)", New SqlParameter("@cpf", 123L)).ToString.TrimEnd)

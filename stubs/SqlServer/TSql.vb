@@ -168,8 +168,11 @@ Public Module TSql
 
     Public Function Render(toks As IEnumerable(Of Tok)) As String
         Dim sb As New StringBuilder
+        Dim prev As Tok = Nothing
         For Each t In toks
-            If sb.Length > 0 AndAlso t.Space Then sb.Append(" "c)
+            ' T-SQL takes a number run into a keyword ("0and"); PostgreSQL needs the space.
+            If sb.Length > 0 AndAlso (t.Space OrElse (prev IsNot Nothing AndAlso prev.Kind = TK.Num AndAlso t.Kind = TK.Word)) Then sb.Append(" "c)
+            prev = t
             Select Case t.Kind
                 Case TK.Word
                     If t.Quoted OrElse t.Text.Any(Function(ch) AscW(ch) > 127) Then
