@@ -9,6 +9,7 @@ Public Class FrmEncerramentoMovimento
     ''' One data helper for the form, shared by all handlers.
     ''' </summary>
     Dim obj As New dbEncerramentoMovimento
+    Dim objGeral As New dbGeral
 
     ''' <summary>
     ''' Maps a lower-cased Portuguese month name to 1–12. Any other name falls through and returns
@@ -196,7 +197,7 @@ Public Class FrmEncerramentoMovimento
                             ' The nosso número is read once per provider before any write. The
                             ' same value goes into the receivable, the slip, every invoice log and
                             ' the print queue.
-                            Dim lastBoleto = obj.BuscarNossoNumeroControle
+                            Dim lastBoleto = objGeral.BuscaNossoNumero
                             Dim gerarBoleto As Boolean = True
 
                             ' Only a positive amount creates a receivable and a slip. Zero or less

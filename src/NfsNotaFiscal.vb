@@ -3,6 +3,17 @@
 ''' every other member is a plain auto-property with no validation.
 ''' </summary>
 Public Class NfsNotaFiscal
+
+    ''' <summary>
+    ''' The states of nfs_nota.Status (and nfs_log.NfsStatus): open until the month is closed,
+    ''' cancelled, or closed into the month's slip.
+    ''' </summary>
+    Public Enum NfsNotaFiscalStatus
+        Aberta = 0
+        Cancelada = 1
+        Fechada = 3
+    End Enum
+
     Public Property ID() As Integer
 
     Public Property NumeroNfs As Integer

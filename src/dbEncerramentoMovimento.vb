@@ -863,6 +863,10 @@ Public Class dbEncerramentoMovimento
     End Function
 
 
+    ''' <summary>
+    ''' Logs a change of state of a note and gives the note that state (nfs_nota.Status), so a
+    ''' closed note leaves the open ones and is found under its slip.
+    ''' </summary>
     Friend Sub GravarLog(log As NfsLog)
         Try
             Dim cmd As New SqlClient.SqlCommand("INSERT INTO [dbo].[nfs_log] (
@@ -889,7 +893,7 @@ Public Class dbEncerramentoMovimento
 		                @ReferenciaAno, 
                         @IdBoleto, 
                         @IdEncerramento
-	                )", conn)
+	                ); UPDATE [dbo].[nfs_nota] SET Status = @NfsStatus WHERE ID = @NfsID", conn)
 
             ' LogData is sent as Date, so only the day is stored.
             cmd.Parameters.Add("@LogData", SqlDbType.Date).Value = log.LogData
