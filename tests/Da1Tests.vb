@@ -334,8 +334,8 @@ Public Class Da1Tests
     End Sub
 
     ' The certificate itself and its reissue set their query with @wid, which the report's data
-    ' source binds as a parameter; the Stimulsoft stand-in does not bind data source parameters yet.
-    <Fact(Skip:="the Stimulsoft stand-in binds no data source parameters (@wid) yet")>
+    ' source binds as a parameter.
+    <Fact>
     Public Sub CertificatePrints()
         Dim wid = NovaCertidao(919700)
         Dim c = Forms.FrmConsultaCertidaoDivida

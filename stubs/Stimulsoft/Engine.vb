@@ -192,6 +192,16 @@ Namespace Stimulsoft.Report
                         End If
                         Return "@" & name
                     End Function)
+                ' A data source parameter @name takes the report variable of the same name.
+                For Each m As Match In Regex.Matches(cmd.CommandText, "(?<![@\w])@(\w+)")
+                    Dim name = m.Groups(1).Value
+                    If report.Dictionary.Variables.Contains(name) AndAlso Not cmd.Parameters.Contains("@" & name) Then
+                        Dim p = cmd.CreateParameter()
+                        p.ParameterName = "@" & name
+                        p.Value = If(report.Dictionary.Variables(name).ValueObject, DBNull.Value)
+                        cmd.Parameters.Add(p)
+                    End If
+                Next
                 Dim t As New DataTable(src.Name)
                 db.CreateAdapter(cmd).Fill(t)
                 Return t

@@ -8,6 +8,7 @@
 '       SELECT codigo, nome FROM tb_logradouro WHERE nome LIKE {inicial}
 '     </DataSource>                                  SQL run on the connection the program adds under
 '                                                    that name; a {Variable} in it is sent as parameter
+'                                                    and an @name in it takes the variable of that name
 '     <DataSource name="itens" />                    data the program hands by RegData/RegBusinessObject
 '     <Page name="Page1" columns="100" lines="60" margins="1 1 1 1">
 '       <PageHeader name="..."> ... </PageHeader>    top of every page; PageFooter: its end
