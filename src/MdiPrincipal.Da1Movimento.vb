@@ -1,7 +1,6 @@
 ''' <summary>
 ''' The routine of Movimentação CDA (part DA-1): the certificate movement screen, captioned
-''' "Execução - Pagamento" and headed "MOVIMENTAÇÃO DE CDA". It waits out of the build until
-''' FrmExecucaoBaixaParcial compiles (its dbExecucaoBaixaParcial needs dbBaixa, which needs frmBaixa).
+''' "Execução - Pagamento" and headed "MOVIMENTAÇÃO DE CDA" (FrmExecucaoBaixaParcial).
 ''' </summary>
 Partial Class MdiPrincipal
 

@@ -370,7 +370,9 @@ Public Class Da1Tests
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+        ' The screens these tests showed and their report viewers; the main window, if another test
+        ' opened it, stays (closing it offers the daily backup).
+        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Name <> "MdiPrincipal").ToList()
             f.Close()
         Next
     End Sub
