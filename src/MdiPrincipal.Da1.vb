@@ -65,6 +65,11 @@ Partial Class MdiPrincipal
         AbrirDa1(FrmRelCertidoesDivAt)
     End Sub
 
+    ''' <summary>The certificate movement screen, headed "MOVIMENTAÇÃO DE CDA".</summary>
+    Public Sub MovimentacaoCDA()
+        AbrirDa1(FrmExecucaoBaixaParcial)
+    End Sub
+
     Private Sub CadastroDeMotivoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroDeMotivoToolStripMenuItem.Click
         AbrirDa1(FrmMotivo_Cancelamento)
     End Sub
