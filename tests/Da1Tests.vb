@@ -232,13 +232,13 @@ Public Class Da1Tests
     ' by hand even when already inscribed at inclusion.
     <Fact>
     Public Sub EarlierYearsAndManualInclusionsGoIntoTheirOwnBook()
-        Incluir(91901, 919200, 2077, 7, 1, 10D)
-        Incluir(91902, 919201, 2076, 7, 1, 10D)
+        Incluir(91901, 919200, 1901, 7, 1, 10D)
+        Incluir(91902, 919201, 1900, 7, 1, 10D)
         Exec("update tb_cadastro_financeiro set data_inscricao_divida = '2077-12-01' where seqsistema = 919201")
         Dim db As New dbLivroDivida
-        Assert.Equal(0, db.Gerar(1, 2077, New Date(2077, 12, 31), 2, "", "S", False, ""))
-        Assert.Equal(1, db.Gerar(1, 2077, New Date(2077, 12, 31), 2, "", "S", True, ""))
-        Assert.Equal(919201, CInt(Scalar("select seqsistema from tb_livro_divida where exercicio = 2077 and livro = 1")))
+        Assert.Equal(0, db.Gerar(1, 1901, New Date(2077, 12, 31), 2, "", "S", False, ""))
+        Assert.Equal(1, db.Gerar(1, 1901, New Date(2077, 12, 31), 2, "", "S", True, ""))
+        Assert.Equal(919201, CInt(Scalar("select seqsistema from tb_livro_divida where exercicio = 1901 and livro = 1")))
     End Sub
 
     ' Inscription of chosen debts (FrmLivroDividaParametro) and the change of their book and page
