@@ -148,6 +148,9 @@ Public Class SqlServerDialectTests
         Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where cep = 5 and codigo = '800'"))
         Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where cep = 5and codigo = 800"))
         Assert.Equal(800, Value("DECLARE @c INT = 800;" & vbCrLf & "select codigo from tb_logradouro_bairro where codigo = @c"))
+        Const apply As String = " l OUTER APPLY (select top 1 bairro from tb_logradouro_bairro where codigo_logradouro = l.codigo order by codigo) b"
+        Assert.Equal("São José", Value("select rtrim(b.bairro) from (select 80 as codigo)" & apply))
+        Assert.Equal(DBNull.Value, Value("select b.bairro from (select 81 as codigo)" & apply))
         Assert.Equal("800 - São José - x", Value("SELECT (cast(codigo as varchar) + ' - ' + rtrim(bairro) + ' - ' + isnull(null, N'x')) as coluna12 FROM tb_logradouro_bairro where codigo = 800"))
         Assert.Equal("00000000000123", Value("select replicate('0', 14 - len(convert(char, @cpf))) + convert(char, @cpf)", New SqlParameter("@cpf", 123L)).ToString.TrimEnd)
         Assert.Equal(8, Value("select len('São José  ') + charindex('jo', 'SÃO JOSÉ') - 5"))

@@ -478,7 +478,7 @@ Namespace XtraGrid.Views.Base
                 .Width = Math.Max(5, c.Width)
                 .FillWeight = Math.Max(1, c.Width)
                 .DataPropertyName = If(c.FieldName.Contains("."), "", c.FieldName)
-                .ReadOnly = Not c.OptionsColumn.AllowEdit OrElse c.OptionsColumn.ReadOnly
+                .ReadOnly = Not c.OptionsColumn.AllowEdit OrElse c.OptionsColumn.ReadOnly OrElse Not OptionsBehavior.Editable OrElse OptionsBehavior.ReadOnly
                 .SortMode = If(TypeOf c.Col Is DataGridViewTextBoxColumn AndAlso OptionsCustomization.AllowSort, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
             End With
             Dim lookup = TryCast(edit, RepositoryItemLookUpEdit)
@@ -625,7 +625,7 @@ Namespace XtraGrid.Views.Base
                 c.ColumnEdit.RaiseClick(Me)
                 DirectCast(c.ColumnEdit, RepositoryItemButtonEdit).RaiseButtonClick(Me)
             End If
-            If dc.ReadOnly OrElse TypeOf dc Is DataGridViewButtonColumn Then
+            If dc.ReadOnly OrElse Not OptionsBehavior.Editable OrElse OptionsBehavior.ReadOnly OrElse TypeOf dc Is DataGridViewButtonColumn Then
                 RaiseEvent RowCellClick(Me, New RowCellClickEventArgs(New MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), e.RowIndex, c))
             ElseIf Not TypeOf dc Is DataGridViewCheckBoxColumn Then
                 Grid.BeginEdit(True)
@@ -786,6 +786,9 @@ Namespace XtraGrid.Views.Grid
     End Class
 
     Public Class GridOptionsBehavior
+        ''' <summary>False, or ReadOnly True: no cell of the view is edited.</summary>
+        Public Property Editable As Boolean = True
+        Public Property [ReadOnly] As Boolean
         Public Property AllowAddRows As Utils.DefaultBoolean = Utils.DefaultBoolean.Default
         Public Property AllowDeleteRows As Utils.DefaultBoolean = Utils.DefaultBoolean.Default
     End Class

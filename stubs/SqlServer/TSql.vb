@@ -367,6 +367,7 @@ Public Module TSql
         End If
         Functions(t)
         TableHints(t)
+        Apply(t)
         Top(t)
         If r.Kind = "UPDATE" OrElse r.Kind = "DELETE" Then UpdateDelete(t, r.Kind)
         If r.Kind = "INSERT" Then InsertColumns(t)
@@ -401,6 +402,21 @@ Public Module TSql
         r.Sql = Render(t)
         Return r
     End Function
+
+    ''' <summary>OUTER APPLY (...) x is LEFT JOIN LATERAL (...) x ON TRUE; CROSS APPLY is CROSS JOIN LATERAL.</summary>
+    Private Sub Apply(t As List(Of Tok))
+        For i = t.Count - 3 To 0 Step -1
+            If t(i).IsWord("OUTER", "CROSS") AndAlso t(i + 1).IsWord("APPLY") AndAlso t(i + 2).IsOp("(") Then
+                Dim outer = t(i).IsWord("OUTER")
+                Dim close = CloseOf(t, i + 2), after = close + 1
+                If after < t.Count AndAlso t(after).IsWord("AS") Then after += 1
+                If after < t.Count AndAlso t(after).Kind = TK.Word AndAlso Not Keywords.Contains(t(after).Text) Then after += 1
+                If outer Then t.Insert(after, Raw("ON TRUE"))
+                t.RemoveRange(i, 2)
+                t.Insert(i, Raw(If(outer, "LEFT JOIN LATERAL", "CROSS JOIN LATERAL"), True))
+            End If
+        Next
+    End Sub
 
     ''' <summary>CONVERT, CAST, date parts, ISNULL, IIF and COUNT.</summary>
     Private Sub Functions(t As List(Of Tok))
