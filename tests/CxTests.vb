@@ -13,6 +13,7 @@ Imports Arrecadacao
 ''' </summary>
 <Collection("Database")>
 Public Class CxTests
+    Implements IDisposable
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get
@@ -79,6 +80,17 @@ Public Class CxTests
         Next
         DatabaseFixture.Scalar("DELETE FROM tb_indice WHERE exercicio = " & Today.Year & "; INSERT INTO tb_indice (exercicio, divida, qtd_dias, multa, juros, multa_diaria, limite_multa) VALUES (" & Today.Year & ", 'Não', 1, 2, 1, 'Não', 0)")
         CadSis.wIni_IdCaixa = Banco("CAIXA CX").ToString
+    End Sub
+
+    ''' <summary>
+    ''' The station goes back to no authenticator, and the shared connection is left closed (the
+    ''' remittance return's file check leaves it open) for the next test class.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CadSis.wautentic = 0
+        CadSis.wautentic_porta = ""
+        CadSis.wIni_IdCaixa = ""
+        CadSis.conn.Close()
     End Sub
 
     Private Shared Function Banco(descricao As String) As Integer
@@ -407,6 +419,34 @@ Public Class CxTests
         Next
         Assert.Equal({"Sim", "Sim", "Sim", "Não", "Não"}, detalhes.Values.ToArray)
         Assert.Equal("Erro - Valor Pago Diferente da DAM Gerada", N("SELECT observacoes FROM tb_importa_baixa_detalhes d INNER JOIN tb_importa_baixa_header h ON d.id_header = h.id WHERE h.nome_arquivo = '" & arquivo & "' AND d.sequencia_registro = 4"))
+    End Sub
+
+    ' A bank's CNAB 240 collection return (segments T and U, Banco do Brasil): the title's nosso
+    ' número (T, 45-54) is settled with the amount and dates of its U segment.
+    <Fact>
+    Public Sub ImportaRetornoCnab240DoBanco()
+        AbrirMovimento()
+        Divida(88061, 1, 90D, Today.AddDays(10), 8800000061)
+        Dim Linha = Function(partes As (Integer, String)()) As String
+                        Dim l As New Text.StringBuilder(New String(" "c, 240))
+                        For Each p In partes
+                            l.Remove(p.Item1 - 1, p.Item2.Length).Insert(p.Item1 - 1, p.Item2)
+                        Next
+                        Return l.ToString
+                    End Function
+        Dim arquivo As String = Path.Combine(Path.GetTempPath(), "cx_retorno_240.ret")
+        File.WriteAllLines(arquivo, {
+            Linha({(1, "00100000"), (59, "123456")}),
+            Linha({(1, "00100013"), (9, "00001"), (14, "T"), (16, "06"), (45, "8800000061"), (199, "000000000000000")}),
+            Linha({(1, "00100013"), (9, "00002"), (14, "U"), (16, "06"), (81, "000000009000"), (138, Format(Today, "ddMMyyyy")), (146, Format(Today, "ddMMyyyy"))})})
+        Dim importacao = Forms.FrmImportaBaixas
+        importacao.Show()
+        importacao.CmbArrecadacao.SelectedValue = CInt(N("SELECT id FROM tb_tipo_arrecadacao WHERE codigo = 882"))
+        importacao.TxtArquivo.Text = arquivo
+        Assert.Equal({"Importação Concluída, tecle <ENTER> para visualizar relatório!"}, Caixas(Sub() importacao.BtDeletar.PerformClick()))
+        FecharRelatorios()
+        importacao.Close()
+        Assert.Equal(90D, CDec(N("SELECT valor_pago FROM tb_cadastro_financeiro WHERE nossonumero = 8800000061 AND pagamento = '" & Format(Today, "yyyy-MM-dd") & "' AND id_banco_baixa = " & Banco("BANCO CX"))))
     End Sub
 
     ' A Simples Nacional (DAF) file: a collection of a known CNPJ becomes a paid debt of its fiscal
