@@ -79,16 +79,16 @@ Public Class FrmRelAutenticacao
 
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
             ' Characters 1-2 are the day, 4-5 the month and 7-10 the year, reassembled as
-            ' year-month-day, which the server reads whatever its date order.
+            ' month-day-year.
             Dim dt_ini_dia As String = Mid(txtDataInicial.Text, 1, 2)
             Dim dt_ini_mes As String = Mid(txtDataInicial.Text, 4, 2)
             Dim dt_ini_ano As String = Mid(txtDataInicial.Text, 7, 4)
-            Dim dt_completa As String = dt_ini_ano & "-" & dt_ini_mes & "-" & dt_ini_dia & " 00:00:00"
+            Dim dt_completa As String = dt_ini_mes & "-" & dt_ini_dia & "-" & dt_ini_ano & " 00:00:00"
             Dim dt_fin_dia As String = Mid(txtDataFinal.Text, 1, 2)
             Dim dt_fin_mes As String = Mid(txtDataFinal.Text, 4, 2)
             Dim dt_fin_ano As String = Mid(txtDataFinal.Text, 7, 4)
             ' 23:59:59 makes the final day count in full.
-            Dim dt_completa_fin As String = dt_fin_ano & "-" & dt_fin_mes & "-" & dt_fin_dia & " 23:59:59"
+            Dim dt_completa_fin As String = dt_fin_mes & "-" & dt_fin_dia & "-" & dt_fin_ano & " 23:59:59"
             sql = sql & " AND tb_autenticacao.data_hora >= '" & dt_completa & "' and tb_autenticacao.data_hora <= '" & dt_completa_fin & "' order by tb_autenticacao.id"
         End If
 

@@ -97,19 +97,18 @@ Public Class FrmRelExclusaoBaixas
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
 
             ' Fixed positions assume the dd/MM/yyyy layout. For example, "05/03/2024" becomes
-            ' "2024-03-05", the year-first text placed in the query, which the server reads
-            ' whatever its date order.
+            ' "03-05-2024", the month-first text placed in the query.
             Dim vDia As String = Mid(txtDataInicial.Text, 1, 2)
             Dim vMes As String = Mid(txtDataInicial.Text, 4, 2)
             Dim vAno As String = Mid(txtDataInicial.Text, 7, 4)
 
-            Dim WKDataRef As String = vAno & "-" & vMes & "-" & vDia
+            Dim WKDataRef As String = vMes & "-" & vDia & "-" & vAno
 
             Dim vDia1 As String = Mid(txtDataFinal.Text, 1, 2)
             Dim vMes1 As String = Mid(txtDataFinal.Text, 4, 2)
             Dim vAno1 As String = Mid(txtDataFinal.Text, 7, 4)
 
-            Dim WKDataRef1 As String = vAno1 & "-" & vMes1 & "-" & vDia1
+            Dim WKDataRef1 As String = vMes1 & "-" & vDia1 & "-" & vAno1
 
             ' Results are ordered by deletion date only when filtered.
             strsql = strsql & " AND tb_extorno_baixa.dt_exclusao >= '" & WKDataRef & "' and tb_extorno_baixa.dt_exclusao <= '" & WKDataRef1 & "' order by tb_extorno_baixa.dt_exclusao"

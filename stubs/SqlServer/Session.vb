@@ -112,7 +112,7 @@ Public Class Session
     ''' <summary>Opens the PostgreSQL database of a catalog and, once per run, gives it the compat script.</summary>
     Public Sub Open(catalog As String)
         db = catalog.ToLowerInvariant
-        pg = New NpgsqlConnection(PgServer & ";Database=" & db & ";Pooling=false;Command Timeout=0;Include Error Detail=true;Options=-c search_path=dbo,compat,pg_catalog,public -c DateStyle=ISO,DMY")
+        pg = New NpgsqlConnection(PgServer & ";Database=" & db & ";Pooling=false;Command Timeout=0;Include Error Detail=true;Options=-c search_path=dbo,compat,pg_catalog,public -c DateStyle=ISO,MDY")
         pg.Open()
         If Not Written.ContainsKey(db) Then
             SyncLock Written
