@@ -41,6 +41,7 @@ Partial Public Class CadTests
                      Caixas(Sub() f.BtExcluir.PerformClick(), DialogResult.Yes))
         Assert.Equal(1, N("select count(*) from tb_logradouro where codigo = 7001 and dt_exclusao is null"))
         f.Close()
+        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro in (7101, 7102)")
     End Sub
 
     ' The web approval and ViaRápida save a street with one neighbourhood given as text.
@@ -53,6 +54,7 @@ Partial Public Class CadTests
         db.Gravar(7003, "RUA", "RUA NOVA", "", "")
         Assert.Equal(0, N("select count(*) from tb_logradouro_bairro where codigo_logradouro = 7003"))
         Assert.Equal("RUA NOVA", DatabaseFixture.Scalar("select nome from tb_logradouro where codigo = 7003"))
+        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro in (7101, 7102)")
     End Sub
 
     ' Street maintenance: the registers of one street move to another, and the old street is
@@ -70,6 +72,7 @@ Partial Public Class CadTests
         Assert.Equal(2, N("select count(*) from tb_cadlig_agua where cadastro in (7101, 7102) and cod_logradouro = 7002"))
         Assert.Equal(0, N("select count(*) from tb_logradouro where codigo = 7001 and dt_exclusao is null"))
         f.Close()
+        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro in (7101, 7102)")
     End Sub
 
     ' Address update: the chosen water connections of a street get the new neighbourhood.
@@ -91,6 +94,7 @@ Partial Public Class CadTests
         Assert.Equal("JARDIM DAS FLORES", DatabaseFixture.Scalar("select bairro from tb_cadlig_agua where cadastro = 7101"))
         Assert.Equal("VELHO", DatabaseFixture.Scalar("select bairro from tb_cadlig_agua where cadastro = 7102"))
         f.Close()
+        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro in (7101, 7102)")
     End Sub
 
 End Class

@@ -171,7 +171,7 @@ Public Class SqlServerDialectTests
         Assert.Equal(#2024-03-01 13:45:10#, r("n"))
         Assert.Equal(#2024-02-29#, r("z"))
         Assert.Equal(#2024-12-31#, r("p"))
-        Assert.Equal(1, Value("select count(*) where @d between '29/02/2024' and '2024-03-01' and getdate() > '01/01/2000'", New SqlParameter("@d", SqlDbType.DateTime) With {.Value = #2024-02-29 13:45:10#}))
+        Assert.Equal(1, Value("select count(*) where @d between '02/29/2024' and '2024-03-01' and getdate() > '01/01/2000'", New SqlParameter("@d", SqlDbType.DateTime) With {.Value = #2024-02-29 13:45:10#}))
         Assert.Equal("fevereiro/2024", Value("SET LANGUAGE Portuguese SELECT TOP 1 datename(MONTH, CAST(CONVERT(datetime, CONVERT(VARCHAR (10), 2024) + '-' + CONVERT(VARCHAR (10), 2) + '-' + CONVERT(VARCHAR (10), 1), 101) AS DATE)) + '/' + CAST(2024 AS VARCHAR (4)) AS descricao"))
     End Sub
 
