@@ -909,6 +909,18 @@ Partial Public Class FrmCadastro_Fiscal
     End Sub
 
     ''' <summary>
+    ''' Opens the web password of the business's CPF/CNPJ (Geração de Senha para Internet) for a
+    ''' saved record.
+    ''' </summary>
+    Private Sub BtAcessoInternet_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAcessoInternet.Click
+        If TxtCadastro.Text <> "" And TxtCpfCnpj.Text <> "" And BtNovo.Enabled = True Then
+            FrmNotaEletronica_Senha_Prestador.Show()
+            FrmNotaEletronica_Senha_Prestador.TxtCpfCnpj.Text = TxtCpfCnpj.Text
+            FrmNotaEletronica_Senha_Prestador.TxtSenha.Focus()
+        End If
+    End Sub
+
+    ''' <summary>
     ''' The search's two filters redo an open search at once.
     ''' </summary>
     Private Sub ChAtivas_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChAtivas.CheckedChanged, ChViaRapida.CheckedChanged
