@@ -85,7 +85,7 @@ Public Class FrmAlteraContriFinan
             TxtContribuinte.Text = key
             ' Setting the combo value raises CmbContribuinte_SelectedIndexChanged, which writes
             ' the same code back into the text box.
-            CmbContribuinte.SelectedValue = key
+            CmbContribuinte.SelectedValue = CInt(key)
 
         End If
     End Sub
@@ -108,7 +108,7 @@ Public Class FrmAlteraContriFinan
         If TxtContribuinte.Text <> "" Then
             Dim contribuinte As String = objAlteraContriFinan.BuscaContribuinte(TxtContribuinte.Text)
             If contribuinte = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""
@@ -251,7 +251,7 @@ Public Class FrmAlteraContriFinan
             TxtContribuinteNovo.Focus()
         Else
             TxtContribuinteNovo.Text = key
-            CmbContribuinteNovo.SelectedValue = key
+            CmbContribuinteNovo.SelectedValue = CInt(key)
 
         End If
     End Sub
@@ -270,7 +270,7 @@ Public Class FrmAlteraContriFinan
         If TxtContribuinteNovo.Text <> "" Then
             Dim contribuinte As String = objAlteraContriFinan.BuscaContribuinte(TxtContribuinteNovo.Text)
             If contribuinte = "" Then
-                CmbContribuinteNovo.SelectedValue = TxtContribuinteNovo.Text
+                CmbContribuinteNovo.SelectedValue = CInt(TxtContribuinteNovo.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinteNovo.Text = ""

@@ -47,7 +47,7 @@ Public Class FrmConsultaDAM
         If TxtContribuinte.Text = "" Then Exit Sub
         Dim BuscaNome As String = objConsultaDAM.BuscaContribuinte(TxtContribuinte.Text)
         If BuscaNome = "" Then
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
         Else
             MsgBox("Contribuinte não Cadastrado!")
             TxtContribuinte.Text = ""

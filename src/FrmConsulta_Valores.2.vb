@@ -37,7 +37,7 @@ Public Class FrmConsulta_Valores
             ' An empty result from BuscaContribuinte is taken as "taxpayer exists". Any other text
             ' shows the not-registered message and clears the code.
             If wk_contrib = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""
@@ -189,7 +189,7 @@ Public Class FrmConsulta_Valores
         If TxtConsulta.Text = "" Then
             objConsulta_Valores.Limpar()
         Else
-            pnParcelamento.SelectedValue = TxtConsulta.Text
+            pnParcelamento.SelectedValue = CInt(Val(TxtConsulta.Text))
             objConsulta_Valores.Limpar1()
             RaReceber.Checked = True
             ChCorrecao.Checked = True
@@ -204,7 +204,7 @@ Public Class FrmConsulta_Valores
                 CmbContribuinte.SelectedValue = wk_contrib
             Else
                 If TxtContribuinte.Text <> "" Then
-                    CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                    CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
                 End If
             End If
             ' Cleared so the preset is applied only once.
@@ -634,7 +634,7 @@ Public Class FrmConsulta_Valores
             TxtContribuinte.Focus()
         Else
             TxtContribuinte.Text = Pecodigo
-            CmbContribuinte.SelectedValue = Pecodigo
+            CmbContribuinte.SelectedValue = CInt(Pecodigo)
         End If
     End Sub
 

@@ -19,7 +19,7 @@ Public Class FrmDebitoCredito
         If Not TxtContribuinte.Text = "" Then
             Dim NomeContribuinte As String = objDebitoCreditoConsulta.BuscaContribuinte(TxtContribuinte.Text)
             If NomeContribuinte = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""
@@ -77,7 +77,7 @@ Public Class FrmDebitoCredito
             TxtContribuinte.Focus()
         Else
             TxtContribuinte.Text = codContribuinte
-            CmbContribuinte.SelectedValue = codContribuinte
+            CmbContribuinte.SelectedValue = CInt(codContribuinte)
         End If
     End Sub
 

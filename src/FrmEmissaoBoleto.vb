@@ -61,20 +61,20 @@ Partial Public Class FrmEmissaoBoleto
         If strSistema <> "agua" Then
             TxtMensagem.Text = GetSetting("BWarrecadacao", "Padrao", "instrucoes", "")
             ' A bank placed in TxtTipoArrecadacao before loading takes priority over the saved
-            ' default.
+            ' default. The combo holds Integer ids, so the text is converted for its entry to be found.
             If TxtTipoArrecadacao.Text = "" Then
-                CmbArrecadacao.SelectedValue = GetSetting("BWarrecadacao", "Padrao", "idbanco", "0")
+                CmbArrecadacao.SelectedValue = CInt(Val(GetSetting("BWarrecadacao", "Padrao", "idbanco", "0")))
             Else
-                CmbArrecadacao.SelectedValue = TxtTipoArrecadacao.Text
+                CmbArrecadacao.SelectedValue = CInt(Val(TxtTipoArrecadacao.Text))
             End If
         Else
             TxtMensagem.Text = GetSetting("BWarrecadacaoagua", "Padrao", "instrucoes", "")
             If TxtTipoArrecadacao.Text = "" Then
                 ' The water-billing default falls back to an empty string here, where the other
                 ' branch falls back to "0".
-                CmbArrecadacao.SelectedValue = GetSetting("BWarrecadacaoagua", "Padrao", "idbanco", "")
+                CmbArrecadacao.SelectedValue = CInt(Val(GetSetting("BWarrecadacaoagua", "Padrao", "idbanco", "")))
             Else
-                CmbArrecadacao.SelectedValue = TxtTipoArrecadacao.Text
+                CmbArrecadacao.SelectedValue = CInt(Val(TxtTipoArrecadacao.Text))
             End If
         End If
 

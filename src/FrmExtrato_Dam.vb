@@ -67,7 +67,7 @@ Public Class FrmExtrato_Dam
             ' box as typed. Any other result shows the message, clears the box and returns focus
             ' to it.
             If nome = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
                 Exit Sub
             Else
                 MsgBox("Contribuinte não Cadastrado!")
@@ -167,7 +167,7 @@ Public Class FrmExtrato_Dam
         Else
             WGeraDam = ""
             Frame.Enabled = True
-            CmbSistema.SelectedValue = TxtConsulta.Text
+            CmbSistema.SelectedValue = CInt(Val(TxtConsulta.Text))
             objExtrato_Dam.Limpar1()
             ChCorrecao.Checked = True
             ChMulta.Checked = True
@@ -531,7 +531,7 @@ Public Class FrmExtrato_Dam
             TxtContribuinte.Focus()
         Else
             TxtContribuinte.Text = WCod
-            CmbContribuinte.SelectedValue = WCod
+            CmbContribuinte.SelectedValue = CInt(WCod)
         End If
     End Sub
 

@@ -58,7 +58,7 @@ Public Class FrmInclusaoDebitoCredito
             ' An empty return from BuscaContribuinte is taken as a match and selects the combo by
             ' code. Any other return is reported as not registered, and the code is cleared.
             If nome = "" Then
-                cmbContribuinte.SelectedValue = txtContribuinte.Text
+                cmbContribuinte.SelectedValue = CInt(txtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 txtContribuinte.Text = ""
@@ -80,7 +80,7 @@ Public Class FrmInclusaoDebitoCredito
             ' Same convention as LostFocus: empty means found. Otherwise the combo is deselected
             ' but the typed code is kept.
             If nome = "" Then
-                cmbContribuinte.SelectedValue = txtContribuinte.Text
+                cmbContribuinte.SelectedValue = CInt(txtContribuinte.Text)
             Else
                 cmbContribuinte.SelectedIndex = -1
             End If
@@ -571,7 +571,7 @@ Public Class FrmInclusaoDebitoCredito
                 txtContribuinte.Focus()
             Case Else
                 txtContribuinte.Text = fPesqContrib.codContrib
-                cmbContribuinte.SelectedValue = fPesqContrib.codContrib
+                cmbContribuinte.SelectedValue = CInt(fPesqContrib.codContrib)
         End Select
     End Sub
 

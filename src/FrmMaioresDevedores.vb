@@ -38,7 +38,7 @@ Public Class FrmMaioresDevedores
         If TxtContribuinte.Text <> "" Then
             cont = objMaiores_Devedores.BuscaContribuinte(TxtContribuinte.Text)
             If cont = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""
@@ -144,7 +144,7 @@ Public Class FrmMaioresDevedores
         If TxtConsulta.Text = "" Then
             objMaiores_Devedores.Limpar()
         Else
-            CmbSistema.SelectedValue = TxtConsulta.Text
+            CmbSistema.SelectedValue = CInt(TxtConsulta.Text)
             objMaiores_Devedores.Limpar1()
             ChCorrecao.Checked = True
             ChMulta.Checked = True

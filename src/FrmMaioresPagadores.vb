@@ -28,7 +28,7 @@ Public Class FrmMaioresPagadores
             ' An empty string from BuscaContribuinte is taken as found, and the code is then
             ' selected in the combo. Any other result clears the field.
             If nome_contri = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""
@@ -117,7 +117,7 @@ Public Class FrmMaioresPagadores
         If TxtConsulta.Text = "" Then
             objMaiores_Pagadores.Limpar()
         Else
-            CmbSistema.SelectedValue = TxtConsulta.Text
+            CmbSistema.SelectedValue = CInt(TxtConsulta.Text)
             objMaiores_Pagadores.Limpar1()
             Dim contri As Integer = objMaiores_Pagadores.BuscaContribuinteCadastro(CmbSistema.SelectedValue, TxtCadastro.Text)
             ' For an Integer, comparing with Nothing means comparing with 0, so a result of 0

@@ -89,7 +89,7 @@ Public Class FrmReceitas_Diretas
         ' BuscaTributo returns "" when the code is found; any other result clears both the text
         ' box and the combo and keeps focus here.
         If objReceitas_Diretas.BuscaTributo(TxtTributo.Text) = "" Then
-            CmbTributo.SelectedValue = TxtTributo.Text
+            CmbTributo.SelectedValue = CInt(TxtTributo.Text)
         Else
             MsgBox("Tributo Inválido!")
             CmbTributo.SelectedValue = -1
@@ -153,7 +153,7 @@ Public Class FrmReceitas_Diretas
         ' Pushes the typed taxpayer code into the combo; an empty box leaves the current selection
         ' alone.
         If TxtContribuinte.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
         End If
     End Sub
 

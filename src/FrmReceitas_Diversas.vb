@@ -55,7 +55,7 @@ Public Class FrmReceitas_Diversas
             ' BuscaTributo answers "" when the code exists. Selecting the combo item then raises
             ' CmbTributo_SelectedIndexChanged.
             If objReceitas_Diversas.BuscaTributo(TxtTributo.Text) = "" Then
-                CmbTributo.SelectedValue = TxtTributo.Text
+                CmbTributo.SelectedValue = CInt(TxtTributo.Text)
             Else
                 MsgBox("Tributo Inválido!")
                 ' The combo selection is cleared first. Emptying the text then raises
@@ -119,7 +119,7 @@ Public Class FrmReceitas_Diversas
     Private Sub TxtContribuinte_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtContribuinte.LostFocus
         If TxtContribuinte.Text <> "" Then
             If objReceitas_Diversas.BuscaContribuinte(TxtContribuinte.Text) = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte Inválido!")
                 CmbContribuinte.SelectedValue = -1
@@ -593,7 +593,7 @@ Public Class FrmReceitas_Diversas
             TxtContribuinte.Focus()
         Else
             TxtContribuinte.Text = cod_contrib
-            CmbContribuinte.SelectedValue = cod_contrib
+            CmbContribuinte.SelectedValue = CInt(cod_contrib)
         End If
     End Sub
 
@@ -606,7 +606,7 @@ Public Class FrmReceitas_Diversas
             TxtContribuinte.Focus()
         Else
             ' The pick goes to the query combo, whose SelectedIndexChanged fills TxtCodContrib.
-            CmbContribuinteCons.SelectedValue = cod_contrib
+            CmbContribuinteCons.SelectedValue = CInt(cod_contrib)
         End If
     End Sub
 
@@ -623,7 +623,7 @@ Public Class FrmReceitas_Diversas
             Dim retorno As String = ""
             retorno = objReceitas_Diversas.BuscaContribuinte(TxtCodContrib.Text)
             If retorno = "" Then
-                CmbContribuinteCons.SelectedValue = TxtCodContrib.Text
+                CmbContribuinteCons.SelectedValue = CInt(TxtCodContrib.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtCodContrib.Text = ""

@@ -31,7 +31,7 @@ Public Class FrmSimulacaoAtu
         If TxtContribuinte.Text <> "" Then
             Dim rnome As String = objSimulacaoAtu.BuscaContribuinte(TxtContribuinte.Text)
             If rnome = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""
@@ -606,7 +606,7 @@ Public Class FrmSimulacaoAtu
 
         Else
             TxtContribuinte.Text = codContrib
-            CmbContribuinte.SelectedValue = codContrib
+            CmbContribuinte.SelectedValue = CInt(codContrib)
         End If
 
     End Sub

@@ -434,7 +434,7 @@ Public Class dbInclusaoDebitoCredito
                 .txtContribuinte.Text = Dr("contribuinte").ToString
                 ' The system is chosen by value, not by index, so the match depends on the list
                 ' AlimentaSistema bound.
-                .cmbSistema.SelectedValue = Dr("sistema").ToString
+                .cmbSistema.SelectedValue = CInt(Val(Dr("sistema").ToString))
                 .txtCadastro.Text = Dr("seqsistema").ToString
                 .txtAno.Text = Dr("ano").ToString
                 .txtMes.Text = Dr("mes").ToString

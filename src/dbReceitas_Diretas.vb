@@ -367,10 +367,10 @@ Public Class dbReceitas_Diretas
         ' filled before the items are loaded.
         FrmReceitas_Diretas.TxtDataEmissao.Text = row("data_emissao").ToString
         FrmReceitas_Diretas.TxtContribuinte.Text = row("contribuinte").ToString
-        FrmReceitas_Diretas.CmbContribuinte.SelectedValue = row("contribuinte").ToString
+        FrmReceitas_Diretas.CmbContribuinte.SelectedValue = CInt(Val(row("contribuinte").ToString))
         FrmReceitas_Diretas.TxtValorTotal.Text = row("valor_total").ToString
         FrmReceitas_Diretas.TxtDescricao.Text = row("descricao").ToString
-        FrmReceitas_Diretas.CmbBanco.SelectedValue = row("id_banco").ToString
+        FrmReceitas_Diretas.CmbBanco.SelectedValue = CInt(Val(row("id_banco").ToString))
 
 
         Call CarregaItens(numero_guia)

@@ -120,8 +120,8 @@ Public Class dbReceitas_Diversas
             Dim row As DataRow = ds.Tables(0).Rows(0)
             If Not IsDBNull(row("logradouro")) Then FrmReceitas_Diversas.TxtEndereco.Text = row("logradouro").ToString
             If Not IsDBNull(row("bairro")) Then FrmReceitas_Diversas.TxtBairro.Text = row("bairro").ToString
-            If Not IsDBNull(row("uf")) Then FrmReceitas_Diversas.CmbUf.SelectedValue = row("uf").ToString
-            If Not IsDBNull(row("cidade")) Then FrmReceitas_Diversas.CmbCidade.SelectedValue = row("cidade").ToString
+            If Not IsDBNull(row("uf")) Then FrmReceitas_Diversas.CmbUf.SelectedValue = CInt(row("uf"))
+            If Not IsDBNull(row("cidade")) Then FrmReceitas_Diversas.CmbCidade.SelectedValue = CInt(row("cidade"))
             If Not IsDBNull(row("cep")) Then FrmReceitas_Diversas.TxtCep.Text = row("cep").ToString
             Return ""
         Catch ex As Exception
@@ -385,7 +385,7 @@ Public Class dbReceitas_Diversas
         FrmReceitas_Diversas.TxtGuia.Text = row("numero_guia").ToString
         FrmReceitas_Diversas.TxtDataEmissao.Text = row("data_emissao").ToString
         FrmReceitas_Diversas.TxtContribuinte.Text = row("contribuinte").ToString
-        FrmReceitas_Diversas.CmbContribuinte.SelectedValue = row("contribuinte").ToString
+        FrmReceitas_Diversas.CmbContribuinte.SelectedValue = CInt(Val(row("contribuinte").ToString))
         FrmReceitas_Diversas.TxtValorTotal.Text = row("valor_total").ToString
         FrmReceitas_Diversas.TxtDescricao.Text = row("descricao").ToString
         FrmReceitas_Diversas.TxtVencimento.Text = row("data_vencimento").ToString

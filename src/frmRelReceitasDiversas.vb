@@ -137,7 +137,7 @@ Public Class frmRelReceitasDiversas
             ' doesn't. Typing is limited to digits and 10 characters.
             Dim existe As String = CStr(BuscaContribuinte(CDbl(TxtContribuinte.Text)))
             If existe = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

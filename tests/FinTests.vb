@@ -121,7 +121,7 @@ Partial Public Class FinTests
             f.TxtSeqSistema.Text = CStr(id)
             f.TxtTipoArrecadacao.Text = CStr(tipo)
             f.Show()
-            f.CmbArrecadacao.SelectedValue = tipo
+            Assert.Equal(tipo, f.CmbArrecadacao.SelectedValue)
             Caixas(Sub() f.BtCarne.PerformClick())
         Finally
             If instrucoes = vbNullChar Then DeleteSetting("BWarrecadacao", "Padrao", "instrucoes") Else SaveSetting("BWarrecadacao", "Padrao", "instrucoes", instrucoes)
