@@ -8,7 +8,7 @@ Public Class FrmRelCobrancaAgua
         ' and nothing carries over from an earlier run.
         Dim report = New StiReport
 
-        report.Load(wk_caminho_rel & "\rel_cons_min_agua.mrt") 'carrega o relatório
+        report.Load(wk_caminho_rel & "\rel_cobranca_agua.mrt") 'carrega o relatório
         report.Dictionary.Databases.Clear() 'limpa o database
         ' Any connection saved in the template is dropped and replaced by one named fonte_dados,
         ' built from the connection string in rel_caminho.

@@ -111,6 +111,195 @@ Public Class Agua2Tests
         f.Close()
     End Sub
 
+    ''' <summary>Runs a job that prints and returns the printed text.</summary>
+    Private Shared Function Impresso(job As Action) As String
+        Stimulsoft.Report.StiReport.LastRenderedText = ""
+        Caixas(job)
+        Return Stimulsoft.Report.StiReport.LastRenderedText
+    End Function
+
+    ' Parâmetros de consumo mínimo: a year's minimum is saved, listed by its report, and the same
+    ' year and quantity again are refused.
+    <Fact>
+    Public Sub MinimumParametersAreSavedPrintedAndNotDuplicated()
+        Dim f = Forms.FrmCadMinimo_Agua
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtExercicio.Text = "2095"
+        f.TxtQuantidade.Text = "15"
+        f.TxtValor_agua_resid.Text = "27,50"
+        Assert.Equal({"Consumo mínimo salvo com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.BtNovo.PerformClick()
+        f.TxtExercicio.Text = "2095"
+        f.TxtQuantidade.Text = "15"
+        Assert.Equal({"Registro Duplicado!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.Close()
+        Assert.Equal(27.5D, N("select valor_agua_resid from tb_cadminimo_agua where exercicio = 2095 and quantidade = 15"))
+        Dim r = Forms.FrmRelConsumoMinAgua
+        r.Show()
+        r.TxtExercicio.Text = "2095"
+        Dim texto = Impresso(Sub() r.btnImprimir.PerformClick())
+        Assert.Contains("27,50", texto)
+        r.Close()
+    End Sub
+
+    ' Parâmetros de consumo em excesso: a band is saved and listed by its report.
+    <Fact>
+    Public Sub ExcessBandIsSavedAndPrinted()
+        Dim f = Forms.FrmCadExcesso_Agua
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtExercicio.Text = "2095"
+        f.TxtQtdMinima.Text = "51"
+        f.TxtQtdMaxima.Text = "99"
+        f.TxtValor_agua_resid.Text = "5,25"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        f.Close()
+        Assert.Equal(5.25D, N("select valor_agua_resid from tb_cadexcesso_agua where exercicio = 2095 and qtd_minima = 51"))
+        Dim r = Forms.FrmRelConsumoExcAgua
+        r.Show()
+        r.TxtExercicio.Text = "2095"
+        Assert.Contains("5,25", Impresso(Sub() r.btnImprimir.PerformClick()))
+        r.Close()
+    End Sub
+
+    ' Tabela código de cobrança: a category's band is saved, its fee updated for the whole year,
+    ' and the table printed with its own columns.
+    <Fact>
+    Public Sub BillingCodeIsSavedItsFeeUpdatedAndPrinted()
+        DatabaseFixture.Scalar("delete from tb_cobranca_agua where exercicio = 2095; delete from tb_agua_categoria where codigo = 7; insert into tb_agua_categoria (codigo, descricao) values (7, 'Pública')")
+        Dim f = Forms.FrmCobranca_Agua
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtExercicio.Text = "2095"
+        f.CmbCategoria.SelectedValue = 7
+        f.TxtConsumo_Minimo.Text = "0"
+        f.TxtConsumoMaximo.Text = "10"
+        f.TxtValor_agua.Text = "3,10"
+        f.TxtValor_Esgoto.Text = "1,55"
+        f.TxtValor_Expediente.Text = "1,00"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        f.Close()
+        Assert.Equal(3.1D, N("select valor_agua from tb_cobranca_agua where exercicio = 2095 and codigo = 7"))
+        Dim x = Forms.FrmAguaAtuExpedienteCobranca
+        x.Show()
+        x.TxtExercicio.Text = "2095"
+        x.TxtExpediente.Text = "4,75"
+        Assert.Contains("Expediente Atualizado!", Caixas(Sub() x.Button1.PerformClick()))
+        x.Close()
+        Assert.Equal(4.75D, N("select valor_expediente from tb_cobranca_agua where exercicio = 2095 and codigo = 7"))
+        Dim r = Forms.FrmRelCobrancaAgua
+        r.Show()
+        r.txtExercicio.Text = "2095"
+        Dim texto = Impresso(Sub() r.btnImprimir.PerformClick())
+        Assert.Contains("Pública", texto)
+        Assert.Contains("3,10", texto)
+        r.Close()
+    End Sub
+
+    ' Parâmetros de isenção: a consumption range exempted by law for a period; the month's
+    ' calculation then bills nothing in the range and records the exempted values and the law.
+    <Fact>
+    Public Sub ExemptionRangeIsSavedAndZeroesTheBillsInIt()
+        DatabaseFixture.Scalar("update tb_agua_isencao set data_exclusao = getdate() where data_exclusao is null")
+        Dim f = Forms.FrmAguaIsencao
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtPeriodoIni.Value = New Date(2095, 3, 1)
+        f.TxtPeriodoFin.Value = New Date(2095, 3, 31)
+        f.TxtConsumoIni.Text = "0"
+        f.TxtConsumoFin.Text = "10"
+        Assert.Equal({"Lei\Decreto Obrigatório!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TxtLei_Decreto.Text = "Lei 123/2095"
+        Assert.Equal({"Gravado com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.Close()
+        Try
+            MesCalculado()
+            Assert.Equal(0D, N("select valor_agua + valor_esgoto + valor_expediente from tb_calculo_agua where exercicio = 2095 and mes = 3 and cadastro = 980001 and data_exclusao is null"))
+            Assert.Equal(20D, N("select valor_agua_isento from tb_calculo_agua where exercicio = 2095 and mes = 3 and cadastro = 980001 and data_exclusao is null"))
+            Assert.Equal("Lei 123/2095", DatabaseFixture.Scalar("select observacao from tb_calculo_agua where exercicio = 2095 and mes = 3 and cadastro = 980001 and data_exclusao is null"))
+            Assert.Equal(38D, N("select valor_agua from tb_calculo_agua where exercicio = 2095 and mes = 3 and cadastro = 980002 and data_exclusao is null"))
+        Finally
+            DatabaseFixture.Scalar("update tb_agua_isencao set data_exclusao = getdate() where data_exclusao is null")
+        End Try
+    End Sub
+
+    ' Conferência de cálculo: the simulation of a consumption gives the bill the calculation gives,
+    ' and stores nothing; the check report lists the month's bills and their total.
+    <Fact>
+    Public Sub SimulationAgreesWithTheCalculationAndTheCheckReportTotals()
+        Dim s = Forms.FrmCalculo_Agua_Simulacao
+        s.Show()
+        s.TxtExercicio.Text = "2095"
+        s.TxtMes.Text = "3"
+        s.TxtCadastro.Text = "980002"
+        s.TxtQuantidade.Text = "16"
+        Caixas(Sub() s.BtIncluir.PerformClick())
+        Assert.Equal(1, s.DtGrid.Rows.Count)
+        Assert.Equal(59.5D, CDec(s.DtGrid.Rows(0).Cells(3).Value))
+        s.Close()
+        Assert.Equal(0D, N("select count(*) from tb_calculo_agua where exercicio = 2095"))
+        MesCalculado()
+        Dim r = Forms.FrmRelConfCalculoAgua
+        r.Show()
+        r.TxtExercicio.Text = "2095"
+        r.cmbMes.SelectedIndex = 2
+        Dim texto = Impresso(Sub() r.btImprimir.PerformClick())
+        Assert.Contains("Carla Cisterna", texto)
+        Assert.Contains("Total: 274,50", texto)
+        r.Close()
+    End Sub
+
+    ' Consumo/Lançamento: the month's consumption, posted value and consumption by street.
+    <Fact>
+    Public Sub MonthPostingsAreSummed()
+        MesCalculado()
+        Dim f = Forms.FrmAguaConsultaLancamento
+        f.Show()
+        f.TxtExercicio.Text = "2095"
+        f.TxtMes.Text = "3"
+        f.Button1.PerformClick()
+        Assert.Equal("55", f.TxtConsumo.Text)
+        Assert.Contains("274,50", f.TxtValorLancado.Text)
+        Assert.Equal(2, f.GridItens.Rows.Count)
+        f.Close()
+    End Sub
+
+    ' Extrato and relatório de lançamentos: the posted bills of a period, by connection and in total.
+    <Fact>
+    Public Sub PostingStatementAndReportListTheBills()
+        MesCalculado()
+        Dim f = Forms.FrmAguaExtratoLancamento
+        f.Show()
+        f.TxtMes.Text = "3" : f.TxtAno.Text = "2095" : f.TxtMes1.Text = "3" : f.TxtAno1.Text = "2095"
+        f.TxtCadastro.Text = "980003" : f.TxtCadastro1.Text = "980003"
+        Dim texto = Impresso(Sub() f.BtRequerimento.PerformClick())
+        Assert.Contains("182,50", texto)
+        Assert.DoesNotContain("59,50", texto)
+        f.Close()
+        Dim r = Forms.FrmAguaRelLancamentos
+        r.Show()
+        r.TxtAnoIni.Text = "2095" : r.TxtMesIni.Text = "3" : r.TxtAnoFin.Text = "2095" : r.TxtMesFin.Text = "2"
+        Assert.Equal({"Erro - Ano\Mês Final menor que Ano\Mês Inicial!"}, Caixas(Sub() r.Button1.PerformClick()))
+        r.TxtMesFin.Text = "3"
+        r.ChPagos.Checked = False
+        Assert.Contains("Lançado: 274,50", Impresso(Sub() r.Button1.PerformClick()))
+        r.Close()
+    End Sub
+
+    ' Bills of a connection under automatic debit are listed in its register report.
+    <Fact>
+    Public Sub AutomaticDebitConnectionsAreListed()
+        DatabaseFixture.Scalar("update tb_cadlig_agua set debito_automatico = 'Sim', codigo_isencao = 98 where cadastro = 980002;" &
+            " delete from tb_tipoisencao where codigo = 98; insert into tb_tipoisencao (codigo, codigo_sistema, descricao) values (98, 1, 'Normal')")
+        Dim f = Forms.FrmAguaRelDebitoAuto
+        f.Show()
+        Dim texto = Impresso(Sub() f.Button1.PerformClick())
+        Assert.Contains("Davi Represa", texto)
+        Assert.DoesNotContain("Carla Cisterna", texto)
+        f.Close()
+    End Sub
+
     ''' <summary>Calculates and posts month 3 of 2095 for the three connections (4, 16 and 35 m³).</summary>
     Private Shared Sub MesCalculado()
         Leitura(980001, 3, 104, 4)
