@@ -300,6 +300,130 @@ Public Class Agua2Tests
         f.Close()
     End Sub
 
+    ' Leitura e consumo: the month's readings in detail, by category, and the year's by connection.
+    <Fact>
+    Public Sub ReadingReportsListTheMonthByCategoryAndTheYear()
+        Leitura(980001, 2, 100, 9)
+        Leitura(980001, 3, 104, 4)
+        Leitura(980003, 3, 335, 35)
+        DatabaseFixture.Scalar("delete from tb_agua_categoria where codigo = 0; insert into tb_agua_categoria (codigo, descricao) values (0, 'Residencial')")
+        Dim f = Forms.FrmRelLeituraConsumo
+        f.Show()
+        f.TxtExercicio.Text = "2095"
+        f.TxtMes.Text = "3"
+        f.RaDet.Checked = True
+        f.RaConsumoTodos.Checked = True
+        Dim texto = Impresso(Sub() f.Button1.PerformClick())
+        Assert.Contains("Carla Cisterna", texto)
+        Assert.Contains("Consumo total: 39 m³", texto)
+        f.RaCategoria.Checked = True
+        Assert.Contains("Categoria: 0 - Residencial", Impresso(Sub() f.Button1.PerformClick()))
+        f.TxtMes.Text = ""
+        f.RaDet.Checked = True
+        Assert.Contains("Consumo do ano: 13 m³", Impresso(Sub() f.Button1.PerformClick()))
+        f.Close()
+    End Sub
+
+    ' Estatística de consumo: connections counted by consumption in a range of months; the first
+    ' month may not come after the last.
+    <Fact>
+    Public Sub ConsumptionStatisticsCountTheConnections()
+        Leitura(980001, 3, 104, 12)
+        Leitura(980002, 3, 216, 12)
+        Leitura(980003, 4, 335, 12)
+        Dim f = Forms.FrmRelConsumoLeitura
+        f.Show()
+        f.txtAno.Value = 2095
+        f.cmbMesInicial.SelectedIndex = 3
+        f.cmbMesFinal.SelectedIndex = 2
+        Assert.Equal({"Mês Inicial não pode ser maior que o Mês Final!"}, Caixas(Sub() f.btnImprimir.PerformClick()))
+        f.cmbMesInicial.SelectedIndex = 2
+        f.cmbMesFinal.SelectedIndex = 3
+        Assert.Contains("Ligações: 3", Impresso(Sub() f.btnImprimir.PerformClick()))
+        f.Close()
+    End Sub
+
+    ' Relação de consumo: each connection's consumption history before a month.
+    <Fact>
+    Public Sub ConsumptionHistoryIsListed()
+        Leitura(980002, 1, 200, 21)
+        Leitura(980002, 2, 230, 30)
+        Dim f = Forms.FrmAguaRelConsumo
+        f.Show()
+        f.TxtExercicio.Text = "2095"
+        f.cmbMes.SelectedIndex = 2
+        f.TxtCadastroIni.Text = "980002"
+        f.TxtCadastroFin.Text = "980002"
+        Dim texto = Impresso(Sub() f.btnImprimir.PerformClick())
+        Assert.Contains("Davi Represa", texto)
+        Assert.Contains(" 30", texto)
+        Assert.Contains(" 21", texto)
+        f.Close()
+    End Sub
+
+    ' Análise de tratamento: the analysis values of a month, for one sector.
+    <Fact>
+    Public Sub TreatmentAnalysisIsPrinted()
+        DatabaseFixture.Scalar("delete from tb_analise_agua where exercicio = 2095; insert into tb_analise_agua (exercicio, mes, setor, valor1) values (2095, 3, 1, '0,7'), (2095, 3, 2, '0,9')")
+        Dim f = Forms.FrmRelAnalise_Agua
+        f.Show()
+        f.TxtExercicio.Text = "2095"
+        f.TxtMes.Text = "3"
+        Dim texto = Impresso(Sub() f.btnImprimir.PerformClick())
+        Assert.Contains("Março", texto)
+        Assert.Contains("0,7", texto)
+        Assert.Contains("0,9", texto)
+        f.Close()
+    End Sub
+
+    ' Margens da conta: the margins offered are the pre-printed bill's until saved, and they are
+    ' saved under the settings name the bill printing reads.
+    <Fact>
+    Public Sub BillMarginsAreSavedWhereTheBillPrintingReadsThem()
+        Dim chaves = {"agua_m_topo", "agua_m_fundo", "agua_m_direta", "agua_m_esquerda", "agua_bandeja"}
+        For Each c In chaves
+            If GetSetting("BWarrecadacao", "Padrao", c, vbNullChar) <> vbNullChar Then DeleteSetting("BWarrecadacao", "Padrao", c)
+        Next
+        Try
+            Dim f = Forms.FrmAguaMargemImpressao
+            f.Show()
+            Assert.Equal("1", f.TxtTopo.Text)
+            f.TxtTopo.Text = "3"
+            Assert.Equal({"Gravação Realizada com Sucesso!"}, Caixas(Sub() f.Button1.PerformClick()))
+            f.Close()
+            Assert.Equal("3", GetSetting("BWarrecadacao", "Padrao", "agua_m_topo"))
+        Finally
+            For Each c In chaves
+                If GetSetting("BWarrecadacao", "Padrao", c, vbNullChar) <> vbNullChar Then DeleteSetting("BWarrecadacao", "Padrao", c)
+            Next
+        End Try
+    End Sub
+
+    ' Vincular parcelamento: the instalments of an agreement from the first chosen one on are
+    ' linked to the water bills of consecutive months.
+    <Fact>
+    Public Sub InstalmentsAreLinkedToConsecutiveBills()
+        DatabaseFixture.Scalar("delete from tb_agua_vinculo_parcelamento where cadastro = 980002; delete from tb_parcelamento where cadastro = 980002;" &
+            " insert into tb_parcelamento (contribuinte, sistema, cadastro, cddivida_parc, cdsubdivida_parc, qtd_parcela) values (9802, 1, 980002, 5, 0, 3)")
+        Dim id = CInt(DatabaseFixture.Scalar("select max(id) from tb_parcelamento where cadastro = 980002"))
+        For p = 1 To 3
+            DatabaseFixture.Scalar(String.Format("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, nossonumero)" &
+                " values (9802, 1, 980002, 2095, 0, {0}, 5, 0, 40, '2095-0{0}-15', 77{0})", p))
+        Next
+        Dim f = Forms.FrmAguaVincularParcelamento
+        f.TxtParcelamento.Text = CStr(id)
+        f.TxtCadastro.Text = "980002"
+        f.TxtQtdParcelas.Text = "3"
+        f.TxtParcela.Value = 2
+        f.TxtMes.Value = 11
+        f.TxtAno.Value = 2040
+        f.Show()
+        Assert.Equal(3, f.GridItens.Rows.Count)
+        Assert.Equal({"Operação Concluida com sucesso!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Assert.Equal("2040-11 2; 2040-12", DatabaseFixture.Scalar("select min(cast(ano_vencimento as varchar) + '-' + cast(mes_vencimento as varchar)) + ' ' + cast(count(*) as varchar) from tb_agua_vinculo_parcelamento where cadastro = 980002").ToString & "; " &
+            DatabaseFixture.Scalar("select cast(ano_vencimento as varchar) + '-' + cast(mes_vencimento as varchar) from tb_agua_vinculo_parcelamento where cadastro = 980002 and parcela = 3").ToString)
+    End Sub
+
     ''' <summary>Calculates and posts month 3 of 2095 for the three connections (4, 16 and 35 m³).</summary>
     Private Shared Sub MesCalculado()
         Leitura(980001, 3, 104, 4)
