@@ -42,8 +42,8 @@ Public Class Agua2Tests
     End Sub
 
     Private Shared Sub Ligacao(cadastro As Integer, contribuinte As Integer, logradouro As Integer, sequencia As Integer)
-        DatabaseFixture.Scalar(String.Format("insert into tb_cadlig_agua (cadastro, contribuinte, cod_logradouro, numero, situacao, esgoto, categoria, numero_hidrometro, sequencia, razao, rota, data_cadastro)" &
-            " values ({0}, {1}, {2}, '{3}', '0 - Funcionando', 'S', 0, 'H{0}', {3}, 1, 1, '2095-01-01')", cadastro, contribuinte, logradouro, sequencia))
+        DatabaseFixture.Scalar(String.Format("insert into tb_cadlig_agua (cadastro, contribuinte, cod_logradouro, numero, situacao, esgoto, categoria, numero_hidrometro, sequencia, razao, rota, cod_setor, data_cadastro)" &
+            " values ({0}, {1}, {2}, '{3}', '0 - Funcionando', 'S', 0, 'H{0}', {3}, 1, 1, 1, '2095-01-01')", cadastro, contribuinte, logradouro, sequencia))
     End Sub
 
     Private Shared Sub Leitura(cadastro As Integer, mes As Integer, leitura As Integer, consumo As Integer)
@@ -55,10 +55,11 @@ Public Class Agua2Tests
     End Function
 
     ''' <summary>
-    ''' Runs a job, closing each message box as it opens with Yes; an InputBox gets the text given. Returns the messages shown.
+    ''' Runs a job, closing each message box as it opens with Yes; an InputBox gets the text given, another dialog goes to dialogo. Returns the messages shown.
     ''' </summary>
-    Private Shared Function Caixas(job As Action, Optional texto As String = "") As List(Of String)
+    Private Shared Function Caixas(job As Action, Optional texto As String = "", Optional dialogo As Action(Of Form) = Nothing) As List(Of String)
         Dim textos As New List(Of String)
+        Dim tratados As New List(Of Form)
         Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler relogio.Tick,
             Sub()
@@ -71,6 +72,9 @@ Public Class Agua2Tests
                     ElseIf f.GetType Is GetType(Form) AndAlso f.AcceptButton IsNot Nothing Then
                         f.Controls.OfType(Of TextBox).First().Text = texto
                         f.AcceptButton.PerformClick()
+                    ElseIf dialogo IsNot Nothing AndAlso f.Modal AndAlso f.Visible AndAlso Not tratados.Contains(f) Then
+                        tratados.Add(f)
+                        dialogo(f)
                     End If
                 Next
             End Sub
@@ -423,6 +427,76 @@ Public Class Agua2Tests
         Assert.Equal("2040-11 2; 2040-12", DatabaseFixture.Scalar("select min(cast(ano_vencimento as varchar) + '-' + cast(mes_vencimento as varchar)) + ' ' + cast(count(*) as varchar) from tb_agua_vinculo_parcelamento where cadastro = 980002").ToString & "; " &
             DatabaseFixture.Scalar("select cast(ano_vencimento as varchar) + '-' + cast(mes_vencimento as varchar) from tb_agua_vinculo_parcelamento where cadastro = 980002 and parcela = 3").ToString)
     End Sub
+
+    ' Impressão de contas: the month's posted bills are gathered for printing and printed, through
+    ' the slip screen, as water bills with their reading, values and consumption history.
+    <Fact>
+    Public Sub MonthBillsArePrinted()
+        Leitura(980003, 2, 300, 20)
+        MesCalculado()
+        DatabaseFixture.Scalar("delete from tb_tipo_arrecadacao where convenio_cedente = '9801'; delete from tb_cadbanc where banco = '981';" &
+            " insert into tb_cadbanc (banco, descricao) values ('981', 'Banco Água')")
+        DatabaseFixture.Scalar("insert into tb_tipo_arrecadacao (banco, tipo, convenio_cedente, segmento, inativo) select id, 'Arrecadação', '9801', 'Saneamento', 'N' from tb_cadbanc where banco = '981'")
+        Dim tipo = CInt(DatabaseFixture.Scalar("select id from tb_tipo_arrecadacao where convenio_cedente = '9801'"))
+        Dim f = Forms.FrmImpressao_Agua
+        f.Show()
+        f.TxtExercicio.Text = "2095"
+        f.TxtMes.Text = "3"
+        f.TxtCadastro.Text = "980003"
+        Stimulsoft.Report.StiReport.LastRenderedText = ""
+        Caixas(Sub() f.BtRequerimento.PerformClick(), , Sub(d)
+                                                             Dim e = DirectCast(d, FrmEmissaoBoleto)
+                                                             e.CmbArrecadacao.SelectedValue = tipo
+                                                             e.BtCarne.PerformClick()
+                                                             e.Close()
+                                                         End Sub)
+        f.Close()
+        Dim texto = Stimulsoft.Report.StiReport.LastRenderedText
+        Assert.Contains("Ligação: 980003 - Carla Cisterna", texto)
+        Assert.Contains("TOTAL A PAGAR: 182,50", texto)
+        Assert.Contains("fevereiro/2095 20", texto)
+    End Sub
+
+    ' Geração de arquivo de impressão: the month's posted bills become a batch with their bar codes,
+    ' and the batch a fixed-width file for the print shop, one line a bill.
+    <Fact>
+    Public Sub PrintFileIsGeneratedForTheMonthBills()
+        MesCalculado()
+        DatabaseFixture.Scalar("delete from tb_tipo_arrecadacao where convenio_cedente = '9802'; delete from tb_cadbanc where banco = '982';" &
+            " insert into tb_cadbanc (banco, descricao) values ('982', 'Banco Arquivo');" &
+            " delete from tb_analise_agua where exercicio = 2095; insert into tb_analise_agua (exercicio, mes, setor, valor1, valor2, valor3, valor4, valor5, valor6, valor7) values (2095, 3, 1, '0,7', '7,1', '0', '2', '1', '0', '0')")
+        DatabaseFixture.Scalar("insert into tb_tipo_arrecadacao (banco, tipo, convenio_cedente, segmento, inativo) select id, 'Arrecadação', '9802', 'Saneamento', 'N' from tb_cadbanc where banco = '982'")
+        Dim tipo = CInt(DatabaseFixture.Scalar("select id from tb_tipo_arrecadacao where convenio_cedente = '9802'"))
+        Dim f = Forms.FrmImpressao_AguaArq
+        f.Show()
+        f.TxtExercicio.Text = "2095"
+        f.TxtMes.Text = "3"
+        Assert.Equal({"Exercício, Mês e Tipo de Arrecadação Obrigatório!"}, Caixas(Sub() f.BtRequerimento.PerformClick()))
+        f.CmbArrecadacao.SelectedValue = tipo
+        Assert.Equal({"Final da Geração!"}, Caixas(Sub() f.BtRequerimento.PerformClick()))
+        Dim lote = f.TxtLote.Text
+        Assert.Equal(3D, N("select count(*) from tb_agua_impressao_arq_detalhe where lote = " & lote))
+        Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_imp_agua.txt")
+        IO.File.Delete(arquivo)
+        Dim avisos = Caixas(Sub() f.Button1.PerformClick(), , Sub(d)
+                                                      Todos(d).OfType(Of ComboBox).First(Function(c) c.Text.EndsWith("_imp_agua.txt")).Text = arquivo
+                                                      Todos(d).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                                  End Sub)
+        f.Close()
+        Dim linhas = IO.File.ReadAllLines(arquivo, Text.Encoding.Default)
+        Assert.Equal(arquivo & " gerado com sucesso!", avisos.Last())
+        Assert.Equal(3, linhas.Length)
+        Assert.StartsWith("980001".PadRight(25) & "9801".PadRight(25) & "Carla Cisterna", linhas(0))
+    End Sub
+
+    Private Shared Iterator Function Todos(c As Control) As IEnumerable(Of Control)
+        For Each x As Control In c.Controls
+            Yield x
+            For Each y In Todos(x)
+                Yield y
+            Next
+        Next
+    End Function
 
     ''' <summary>Calculates and posts month 3 of 2095 for the three connections (4, 16 and 35 m³).</summary>
     Private Shared Sub MesCalculado()
