@@ -498,6 +498,96 @@ Public Class Agua2Tests
         Next
     End Function
 
+    ' A credit left from an earlier month is taken off the next bill (checked by hand: 10,00 on a
+    ' 32,50 bill is 30,77 %, so water 20,00 gives up 6,15, sewage 10,00 gives 3,08 and the fee
+    ' 2,50 gives 0,77) and is marked as used by that month.
+    <Fact>
+    Public Sub EarlierCreditIsSpreadOverTheNextBill()
+        DatabaseFixture.Scalar("delete from tb_controle_debito_credito where seqsistema between 980001 and 980009; update tb_param_debitocredito set data_exclusao = getdate() where sistema = 1;" &
+            " insert into tb_param_debitocredito (sistema, vencimento_inicial, vencimento_final, credito) values (1, '2095-01-01', '2095-12-31', 'Sim');" &
+            " insert into tb_controle_debito_credito (credito_debito, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, vencimento_original, valor_diferenca)" &
+            " values ('C', 9801, 1, 980001, 2095, 2, 1, 0, 0, '2095-02-10', 10)")
+        Try
+            MesCalculado()
+            Assert.Equal(10D, N("select credito from tb_calculo_agua where exercicio = 2095 and mes = 3 and cadastro = 980001 and data_exclusao is null"))
+            Assert.Equal(22.5D, N("select valor from tb_cadastro_financeiro where sistema = 1 and seqsistema = 980001 and ano = 2095 and mes = 3"))
+            Assert.Equal(13.85D, N("select valor from tb_cadastro_financeiro_seq where sistema = 1 and seqsistema = 980001 and ano = 2095 and mes = 3 and tributo = 1"))
+            Assert.Equal(6.92D, N("select valor from tb_cadastro_financeiro_seq where sistema = 1 and seqsistema = 980001 and ano = 2095 and mes = 3 and tributo = 2"))
+            Assert.Equal(1.73D, N("select valor from tb_cadastro_financeiro_seq where sistema = 1 and seqsistema = 980001 and ano = 2095 and mes = 3 and tributo = 99"))
+            Assert.Equal(3D, N("select mes_lancado from tb_controle_debito_credito where seqsistema = 980001 and credito_debito = 'C'"))
+        Finally
+            DatabaseFixture.Scalar("update tb_param_debitocredito set data_exclusao = getdate() where sistema = 1")
+        End Try
+    End Sub
+
+    ' Without a minimum that its consumption reaches, a connection gets no bill and the user is told.
+    <Fact>
+    Public Sub ConsumptionBelowEveryMinimumGetsNoBill()
+        DatabaseFixture.Scalar("update tb_parametros set minimo_agua = 0 where exercicio = 2095")
+        Leitura(980001, 3, 104, 4)
+        Leitura(980002, 3, 216, 16)
+        Dim f = Forms.FrmCalculo_Agua
+        f.Show()
+        f.TxtExercicio.Text = "2095"
+        f.TxtMes.Text = "3"
+        f.TxtCadastro.Text = "980001"
+        Assert.Contains("Problemas no consumo do cadastro: 980001", Caixas(Sub() f.BtIncluir.PerformClick()))
+        f.Close()
+        Assert.Equal(0D, N("select count(*) from tb_calculo_agua where exercicio = 2095 and mes = 3 and cadastro = 980001"))
+    End Sub
+
+    ' A return line for a month already read is refused unless overwriting is chosen; then the
+    ' reading and bill are replaced and the change of consumption recorded.
+    <Fact>
+    Public Sub ReturnOverwritesAReadingOnlyWhenAllowed()
+        Leitura(980001, 4, 110, 6)
+        DatabaseFixture.Scalar("delete from tb_nossonumero where ano = 2095; delete from tb_agua_altconsumo where cadastro = 980001;" &
+            " insert into tb_nossonumero (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, nossonumero) values (9801, 1, 980001, 2095, 4, 1, 0, 0, 0, '2095-05-10', 4321)")
+        Dim d01 = New String(" "c, 400).ToCharArray
+        Dim campo = Sub(posicao As Integer, texto As String) texto.CopyTo(0, d01, posicao - 1, texto.Length)
+        campo(1, "D01") : campo(4, "000000000980001") : campo(28, "12/04/2095") : campo(46, "0000") : campo(58, "N")
+        campo(71, "000000002000") : campo(95, "000000001000") : campo(131, "000000003250") : campo(148, "00009")
+        campo(153, "00000113") : campo(165, "04") : campo(168, "2095") : campo(223, "10/05/2095") : campo(304, "0098") : campo(372, "000098")
+        Dim retorno = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_retorno2.txt")
+        IO.File.WriteAllLines(retorno, {New String(d01)})
+        Dim imp = Forms.FrmAguaArquivoTexto_Importacao
+        imp.Show()
+        imp.cmbTipo.SelectedIndex = 0
+        imp.txtLocalArquivo.Text = retorno
+        imp.rbNao.Checked = True
+        Caixas(Sub() imp.btnImportar.PerformClick())
+        Assert.Equal(6D, N("select consumo from tb_cadleitura_agua where exercicio = 2095 and mes = 4 and cadastro = 980001"))
+        Assert.Equal("Leitura do cadastro 980001 já cadastrada no sistema", DatabaseFixture.Scalar("select top 1 mensagem_erro from tb_agua_arquivo_log_erros where seqsistema = 980001 order by data_erro desc"))
+        imp.rbSim.Checked = True
+        Caixas(Sub() imp.btnImportar.PerformClick())
+        imp.Close()
+        Assert.Equal(9D, N("select consumo from tb_cadleitura_agua where exercicio = 2095 and mes = 4 and cadastro = 980001"))
+        Assert.Equal(6D, N("select consumo_ant from tb_agua_altconsumo where cadastro = 980001 and ano = 2095 and mes = 4"))
+        Assert.Equal(32.5D, N("select valor from tb_cadastro_financeiro where sistema = 1 and seqsistema = 980001 and ano = 2095 and mes = 4"))
+    End Sub
+
+    ' The other handheld layout ("JTDR Informática") is a .txt file of A to G lines, one E line a
+    ' connection.
+    <Fact>
+    Public Sub HandheldFileInTheOtherLayout()
+        DatabaseFixture.Scalar("delete from tb_leiturista_agua where codigo = 98; insert into tb_leiturista_agua (codigo, nome) values (98, 'Leitor Dois');" &
+            " delete from tb_agua_categoria where codigo = 0; insert into tb_agua_categoria (codigo, descricao) values (0, 'Residencial')")
+        Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_jtdr")
+        If IO.Directory.Exists(pasta) Then IO.Directory.Delete(pasta, True)
+        Dim f = Forms.FrmAguaArquivoTexto
+        f.Show()
+        f.cmbTipo.SelectedIndex = 1
+        f.txtCaminho.Text = pasta
+        f.txtExercicio.Text = "2095"
+        f.txtMes.Text = "5"
+        f.CmbLeiturista.SelectedValue = 98
+        f.chkSequenciaEntrega.Checked = True
+        Assert.Contains("Final Da Operação!", Caixas(Sub() f.btnGerar.PerformClick()))
+        f.Close()
+        Dim linhas = IO.File.ReadAllLines(IO.Directory.GetFiles(pasta, "*.txt").Single())
+        Assert.Equal(3, linhas.Count(Function(l) l.StartsWith("E")))
+    End Sub
+
     ''' <summary>Calculates and posts month 3 of 2095 for the three connections (4, 16 and 35 m³).</summary>
     Private Shared Sub MesCalculado()
         Leitura(980001, 3, 104, 4)
