@@ -41,7 +41,11 @@ Public Class Da2Tests
             "delete from tb_sistemas where codigo = 2; insert into tb_sistemas (codigo, descricao) values (2, 'IPTU');" &
             "insert into tb_contribuinte (codigo, nome, cpf, cnpj, rg, logradouro, numero, bairro, cidade, uf) select 8201, 'CARLOS EXECUTADO', '11122233344', '', '12345', 'RUA DAS PEDRAS', '10', 'CENTRO', CidadeID, EstadoID from tb_cidades where CidadeID = (select min(CidadeID) from tb_cidades);" &
             "insert into tb_contribuinte (codigo, nome, cpf, cnpj, rg, logradouro, numero, bairro, cidade, uf) select 8202, 'DORA NOTIFICADA', '55566677788', '', '', 'RUA NOVA', '20', 'JARDIM', CidadeID, EstadoID from tb_cidades where CidadeID = (select max(CidadeID) from tb_cidades);" &
-            "insert into tb_tributos (exercicio, sistema, tributo, descricao) values (2040, 2, 1, 'IPTU PREDIAL'), (2040, 2, 2, 'TAXA DE LIXO')")
+            "insert into tb_tributos (exercicio, sistema, tributo, descricao) values (2040, 2, 1, 'IPTU PREDIAL'), (2040, 2, 2, 'TAXA DE LIXO');" &
+            "delete from tb_cadastro_iptu where exercicio = 2042 and cadastro in (4201, 4202); delete from tb_logradouro where codigo = 8201;" &
+            "insert into tb_logradouro (codigo, tipo, nome) values (8201, 'RUA', 'RUA DAS PEDRAS');" &
+            "insert into tb_cadastro_iptu (exercicio, cadastro, contribuinte, codigo_logradouro, numero, bairro, inscricao, complemento, cep, quadra, lote_escritura, endereco_entrega, numero_entrega, bairro_entrega, cep_entrega) values " &
+            "(2042, 4201, 8201, 8201, '10', 'CENTRO', '01.02.003', '', '13000-000', 'Q1', 'L5', 'AV. BRASIL', '500', 'VILA NOVA', '13001-000'), (2042, 4202, 8202, 8201, '20', 'JARDIM', '01.02.004', '', '13000-000', 'Q2', 'L6', 'RUA NOVA', '20', 'JARDIM', '13000-000')")
         ' Two unpaid debts of each taxpayer in 2040 (80% IPTU, 20% waste fee), inscribed in active
         ' debt on 05/01/2041: Carlos 300 and 200, Dora 100 and 50.
         For Each d In {New With {.c = 8201, .s = 4201, .v = 300D}, New With {.c = 8202, .s = 4202, .v = 100D}}
@@ -254,6 +258,79 @@ Public Class Da2Tests
         r.TxtDataFin.Value = #6/30/2042#
         Caixas(Sub() r.btImprimir.PerformClick())
         Assert.Matches("2042/" & primeira & "\s+2042/123\s+10/06/2042\s+8201 CARLOS EXECUTADO\s+SEDE/1A\s+500,00\s+0,00\s+35,50", StiReport.LastRenderedText)
+    End Sub
+
+    ''' <summary>
+    ''' Gerar Notificação for registrations 4201 and 4202 updated to 20/05/2042, one notice a
+    ''' registration: returns the batch's id.
+    ''' </summary>
+    Private Shared Function GerarNotificacoes() As Integer
+        Dim f = Forms.FrmGerarNotificacaoDebito
+        f.Show()
+        f.Button3.PerformClick()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtCadastroIni.Text = "4201"
+        f.TxtCadastroFin.Text = "4202"
+        f.TxtVencimento.Value = #5/20/2042#
+        f.ChSimplificada.Checked = False
+        f.Button1.PerformClick()
+        f.ChSelecionar.Checked = True
+        Assert.Equal({"Geração Concluida!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Return CInt(Valor("select max(id_notificacao) from tb_notificacao_debitos where contribuinte = 8201"))
+    End Function
+
+    ' Gerar Notificação (full version): a notice a registration with its debts and their taxes.
+    <Fact>
+    Public Sub NotificacoesGeradas()
+        Dim id = GerarNotificacoes()
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_notificacao_debitos where id_notificacao = " & id)))
+        Assert.Equal(500D, CDec(Valor("select valor_corrigido from tb_notificacao_debitos where id_notificacao = " & id & " and contribuinte = 8201")))
+        Assert.Equal(4, CInt(Valor("select count(*) from tb_notificacao_debitos_det where id_notificacao = " & id)))
+        Assert.Equal(8, CInt(Valor("select count(*) from tb_notificacao_tributos where id_notificacao = " & id)))
+    End Sub
+
+    ' Consultar Imprimir: the batch is listed with its count and values, its detail shows its
+    ' notices; each notice prints with its debts, totals and receipt protocol, by tax when asked;
+    ' the batch list and the summary print; a batch of another year is not reversed.
+    <Fact>
+    Public Sub NotificacoesConsultadasEImpressas()
+        Dim id = GerarNotificacoes()
+        Dim f = Forms.FrmConsultaNotificacao
+        f.Show()
+        f.TxtDataIni.Text = Today.ToString("dd/MM/yyyy")
+        f.TxtDataFin.Text = ""
+        Assert.Equal({"Intervalo de Datas Obrigatório!"}, Caixas(Sub() f.Button1.PerformClick()))
+        f.TxtDataFin.Text = Today.ToString("dd/MM/yyyy")
+        f.Button1.PerformClick()
+        Dim linha = f.DtGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("ID").Value) = id)
+        Assert.Equal(2, CInt(linha.Cells("Qtd").Value))
+        Assert.Equal(666.67D, CDec(linha.Cells("VlrOrig").Value))
+        f.DtGrid.CurrentCell = linha.Cells(0)
+        f.Button4.PerformClick()
+        Assert.Equal(2, f.DtGrid1.Rows.Count)
+        f.Button2.PerformClick()
+
+        Assert.Empty(Caixas(Sub() f.Button3.PerformClick()))
+        Dim texto = StiReport.LastRenderedText
+        Assert.Matches("NOTIFICAÇÃO N.º 2042/\d+", texto)
+        Assert.Contains("Contribuinte: 8201 - CARLOS EXECUTADO", texto)
+        Assert.Contains("CPF/CNPJ:  11122233344", texto)
+        Assert.Contains("Endereço: AV. BRASIL, N.º 500 - VILA NOVA", texto)
+        Assert.Matches("TOTAL DA NOTIFICAÇÃO\s+500,00\s+0,00\s+0,00\s+0,00\s+500,00", texto)
+        Assert.Contains("PROTOCOLO - Recebi a notificação", texto)
+        Assert.DoesNotContain("Após o vencimento", texto)
+        f.ChDetTributo.Checked = True
+        f.ChProtocolo.Checked = False
+        Caixas(Sub() f.Button3.PerformClick())
+        Assert.Matches("IPTU\s+4201 2040/1\s+IPTU PREDIAL\s+10/01/2040\s+240,00", StiReport.LastRenderedText)
+        Assert.Contains("Após o vencimento", StiReport.LastRenderedText)
+
+        Caixas(Sub() f.Button5.PerformClick())
+        Assert.Matches("8202 DORA NOTIFICADA\s+IPTU 4202\s+RUA DAS PEDRAS, N.º 20\s+166,67", StiReport.LastRenderedText)
+        Caixas(Sub() f.Button7.PerformClick())
+        Assert.Matches(id & "\s+\S+ \S+\s+por contribuinte\s+2\s+666,67\s+666,67", StiReport.LastRenderedText)
+
+        Assert.Equal({"Não é possível estornar notificações, exercicio da geração inválida para estorno!"}, Caixas(Sub() f.Button6.PerformClick()))
     End Sub
 
 End Class
