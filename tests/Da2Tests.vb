@@ -333,4 +333,134 @@ Public Class Da2Tests
         Assert.Equal({"Não é possível estornar notificações, exercicio da geração inválida para estorno!"}, Caixas(Sub() f.Button6.PerformClick()))
     End Sub
 
+    ' Consulta Notificações Emitidas and Emissões Certidão DA Notificação: the notices of the day
+    ' with their payment situation and detail, printed; the issues of the year by kind; a range
+    ' that ends before it starts and an empty year are refused.
+    <Fact>
+    Public Sub NotificacoesECertidoesEmitidas()
+        Dim id = GerarNotificacoes()
+        Dim primeira = GerarExecucao()
+        Dim f = Forms.FrmConsultaNotificacaoEmitida
+        f.Show()
+        f.TxtDataIni.Text = Today.AddDays(1).ToString("dd/MM/yyyy")
+        Assert.Equal({"Data final menor que a data inicial."}, Caixas(Sub() f.btnConsultar.PerformClick()))
+        f.TxtDataIni.Text = Today.ToString("dd/MM/yyyy")
+        f.btnConsultar.PerformClick()
+        Dim linha = f.DtGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("id_notificacao").Value) = id AndAlso CInt(r.Cells("contribuinte").Value) = 8201)
+        Assert.Equal(500D, CDec(linha.Cells("valor_notificado").Value))
+        Assert.Equal("Não", CStr(linha.Cells("situacao_pagamento").Value))
+        f.DtGrid.CurrentCell = linha.Cells("contribuinte")
+        f.btnDetalhar.PerformClick()
+        Assert.Equal(2, f.DtGridDetalhe.Rows.Count)
+        Caixas(Sub() f.btnVisualizar.PerformClick())
+        Assert.Matches("8201 CARLOS EXECUTADO\s+IPTU\s+\d\d/\d\d/\d{4}\s+Não\s+Não\s+500,00\s+0,00", StiReport.LastRenderedText)
+
+        Dim c = Forms.FrmConsultaNotifCert
+        c.Show()
+        Assert.Equal({"Exercício Obrigatório!"}, Caixas(Sub() c.Button1.PerformClick()))
+        c.TxtExercicio.Text = "2042"
+        c.ChInscrito.Checked = True
+        c.Button1.PerformClick()
+        Dim numeros = Enumerable.Range(0, c.GridView1.RowCount).Where(Function(i) {8201, 8202}.Contains(CInt(c.GridView1.GetRowCellValue(i, "contribuinte")))).ToList()
+        Assert.Equal(2, numeros.Count)
+        c.RaCDA.Checked = True
+        Assert.False(c.ChInscrito.Enabled)
+        c.Button1.PerformClick()
+        Dim cda = Enumerable.Range(0, c.GridView1.RowCount).First(Function(i) CLng(c.GridView1.GetRowCellValue(i, "numero")) = primeira)
+        Assert.Equal(500D, CDec(c.GridView1.GetRowCellValue(cda, "valor_corrigido")))
+        Assert.Equal("CARLOS EXECUTADO", CStr(c.GridView1.GetRowCellValue(cda, "nome")))
+    End Sub
+
+    ' Gera Notificação Avisos and its printing: a notice a chosen registration with the text
+    ' chosen, numbered in the year, printed as a letter to the owner; without a text nothing is
+    ' generated.
+    <Fact>
+    Public Sub AvisosGeradosEImpressos()
+        Sql("delete from tb_corpotexto where tipo = 'NOTIFICACAO_TERRENO';" &
+            "insert into tb_corpotexto (tipo, observacao, texto) values ('NOTIFICACAO_TERRENO', 'Prazo de 30 dias.', 'Fica notificado a limpar o terreno.');" &
+            "delete from tb_usuario where id = 42; insert into tb_usuario (id, usuario, nome, cargo) values (42, 'da2', 'ANA FISCAL', 'FISCAL DE POSTURAS')")
+        Dim texto = CInt(Valor("select id from tb_corpotexto where tipo = 'NOTIFICACAO_TERRENO'"))
+        Dim f = Forms.FrmNotificacao
+        f.Show()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtCadastroIni.Text = "4201"
+        f.TxtCadastroFin.Text = "4202"
+        f.Button1.PerformClick()
+        Assert.Equal(2, f.GridView1.RowCount)
+        f.cmbCorpoTexto.SelectedIndex = -1
+        Assert.Equal({"Por favor, selecione um corpo de texto!"}, Caixas(Sub() f.Button2.PerformClick()))
+        f.cmbCorpoTexto.SelectedValue = texto
+        Assert.Equal({"Operação concluída com sucesso!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Dim id = CInt(Valor("select max(id_notificacao_aviso) from tb_notificacao_aviso_det where contribuinte = 8201"))
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_notificacao_aviso_det where id_notificacao_aviso = " & id)))
+
+        Dim c = Forms.FrmNotificacaoConsulta
+        c.Show()
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        c.GridView1.FocusedRowHandle = Enumerable.Range(0, c.GridView1.RowCount).First(Function(i) CInt(c.GridView1.GetRowCellValue(i, "id")) = id)
+        Caixas(Sub() c.Button5.PerformClick())
+        Dim carta = StiReport.LastRenderedText
+        Assert.Contains("NOTIFICACAO_TERRENO N.º 2042/", carta)
+        Assert.Contains("Sr(a). CARLOS EXECUTADO - CPF/CNPJ 11122233344", carta)
+        Assert.Contains("Fica notificado a limpar o terreno.", carta)
+        Assert.Contains("ANA FISCAL", carta)
+    End Sub
+
+    ''' <summary>The bank of the settlements, and an open cash movement.</summary>
+    Private Shared Function NovoBanco() As Integer
+        Sql("delete from tb_cadbanc where banco = '998'; insert into tb_cadbanc (banco, agencia, descricao) values ('998', '0001', 'BANCO DA2');" &
+            "insert into tb_movimento (data_abertura) select '2042-06-01' where not exists (select 1 from tb_movimento where data_fechamento is null)")
+        Return CInt(Valor("select id from tb_cadbanc where banco = '998'"))
+    End Function
+
+    ' Baixa Certidão de Dívida: every debt of the certificate is paid on the day, the settlement
+    ' recorded; a certificate already paid is refused.
+    <Fact>
+    Public Sub CertidaoBaixada()
+        Dim primeira = GerarExecucao()
+        Dim banco = NovoBanco()
+        Dim f = Forms.FrmBaixaCertidao
+        f.Show()
+        f.TxtAno.Text = "2042"
+        f.TxtCertidao.Text = CStr(primeira)
+        f.btnImprimir.PerformClick()
+        Assert.Equal("CARLOS EXECUTADO", f.TxtContribuinte.Text)
+        Assert.Equal(500D, CDec(f.TxtValorPago.Text))
+        f.CmbBanco.SelectedValue = banco
+        f.TxtPagamento.Value = #6/20/2042#
+        f.TxtDataCredito.Value = #6/21/2042#
+        Assert.Equal({"Observação Obrigatória!"}, Caixas(Sub() f.Button3.PerformClick()))
+        f.TxtObservacoes.Text = "PAGO EM JUIZO"
+        Assert.Empty(Caixas(Sub() f.Button3.PerformClick()))
+        Assert.Equal({"Certidão Baixada com Sucesso!"}, Caixas(Sub() f.BtConfirma.PerformClick()))
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_cadastro_financeiro where seqsistema = 4201 and pagamento = '2042-06-20' and id_banco_baixa = " & banco)))
+        Assert.Equal(500D, CDec(Valor("select valor_pago from tb_execucao_baixa where exercicio = 2042 and certidao = " & primeira)))
+        Assert.Equal({"Erro - 2 registro(s) da Certidão consta pagamento!"}, Caixas(Sub() f.BtConfirma.PerformClick()))
+    End Sub
+
+    ' Movimentação CDA (partial payment): 100,00 paid on a certificate of 500,00 settles the oldest
+    ' debt in part and records the movement; paying the whole or more is refused.
+    <Fact>
+    Public Sub CdaPagaEmParte()
+        Dim primeira = GerarExecucao()
+        Dim banco = NovoBanco()
+        Dim f = Forms.FrmExecucaoBaixaParcial
+        f.Show()
+        f.TxtAno.Text = "2042"
+        f.TxtNumeroCDA.Text = CStr(primeira)
+        f.TxtPagamento.Text = "20/06/2042"
+        f.TxtValorPago.Text = "500,00"
+        f.buscarButton.PerformClick()
+        Assert.Equal(2, f.notasGridView.RowCount)
+        f.TxtCredito.Text = "21/06/2042"
+        f.CmbBanco.SelectedValue = banco
+        Assert.Equal({"Operação não permitida!"}, Caixas(Sub() f.Button1.PerformClick()))
+        f.TxtValorPago.Text = "100,00"
+        f.buscarButton.PerformClick()
+        f.TxtObservacao.Text = "ACORDO"
+        Assert.Equal({"Operação Concluída com Sucesso!"}, Caixas(Sub() f.Button1.PerformClick()))
+        Assert.Equal(100D, CDec(Valor("select valor_pago from tb_execucao_movimento where cda_ano = 2042 and cda_numero = " & primeira)))
+        Assert.Equal(100D, CDec(Valor("select sum(valor_pago) from tb_cadastro_financeiro where seqsistema = 4201 and pagamento is not null")))
+    End Sub
+
 End Class
