@@ -1770,7 +1770,7 @@ CREATE TABLE dbo.tb_controle_debito_credito (
     ano_lancado int NULL,
     cddivida_lancado int NULL,
     cdsubdivida_lancado int NULL,
-    id int NULL,
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     mes_lancado int NULL,
     parcela_lancado int NULL
 )
@@ -2564,7 +2564,7 @@ CREATE TABLE dbo.tb_fiscal_valor_area (
 GO
 
 CREATE TABLE dbo.tb_formularios (
-    id varchar(255) NULL,
+    id int NULL,
     nameForm varchar(255) NULL,
     textForm varchar(255) NULL
 )
