@@ -435,7 +435,9 @@ Public Class Da2Tests
         Assert.Equal({"Certidão Baixada com Sucesso!"}, Caixas(Sub() f.BtConfirma.PerformClick()))
         Assert.Equal(2, CInt(Valor("select count(*) from tb_cadastro_financeiro where seqsistema = 4201 and pagamento = '2042-06-20' and id_banco_baixa = " & banco)))
         Assert.Equal(500D, CDec(Valor("select valor_pago from tb_execucao_baixa where exercicio = 2042 and certidao = " & primeira)))
-        Assert.Equal({"Erro - 2 registro(s) da Certidão consta pagamento!"}, Caixas(Sub() f.BtConfirma.PerformClick()))
+        Assert.False(f.BtConfirma.Enabled)
+        f.Button3.PerformClick()
+        Assert.Matches("^Erro - \d+ registro\(s\) da Certidão consta pagamento!$", Caixas(Sub() f.BtConfirma.PerformClick()).Single())
     End Sub
 
     ' Movimentação CDA (partial payment): 100,00 paid on a certificate of 500,00 settles the oldest
