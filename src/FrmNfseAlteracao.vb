@@ -121,7 +121,7 @@ Partial Public Class FrmNfseAlteracao
         End If
     End Sub
 
-    Private Sub FrmNfseAlteracao_Load(sender As Object, e As EventArgs)
+    Private Sub FrmNfseAlteracao_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Me.PainelConsulta.Top = 28
         Me.PainelConsulta.Left = 2
