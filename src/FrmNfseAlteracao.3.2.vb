@@ -217,7 +217,7 @@ Partial Public Class FrmNfseAlteracao
         cboServicos.DataSource = dtServicos
         cboServicos.ValueMember = "SubItemLista"
         cboServicos.DisplayMember = "DescItemLista"
-        cboServicos.SelectedValue = servicoSelecionado
+        cboServicos.SelectedValue = CInt(servicoSelecionado)
 
     End Sub
 

@@ -392,7 +392,7 @@ Partial Public Class FrmNfseAlteracao
         Me.PainelConsulta.Controls.Add(Me.GroupBox1)
         Me.PainelConsulta.Controls.Add(Me.GridConsulta)
         Me.PainelConsulta.Location = New System.Drawing.Point(2, 28)
-        Me.PainelConsulta.Size = New System.Drawing.Size(1000, 596)
+        Me.PainelConsulta.Size = New System.Drawing.Size(984, 560)
         Me.PainelConsulta.Name = "PainelConsulta"
         '
         'GroupBox1
@@ -408,7 +408,7 @@ Partial Public Class FrmNfseAlteracao
         Me.GroupBox1.Controls.Add(Me.BtnPesquisar)
         Me.GroupBox1.Controls.Add(Me.BtnLimpar)
         Me.GroupBox1.Location = New System.Drawing.Point(6, 4)
-        Me.GroupBox1.Size = New System.Drawing.Size(988, 74)
+        Me.GroupBox1.Size = New System.Drawing.Size(972, 74)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Text = "Pesquisar notas"
         '
@@ -490,7 +490,7 @@ Partial Public Class FrmNfseAlteracao
         Me.GridConsulta.MainView = Me.GridView1
         Me.GridConsulta.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.GridView1})
         Me.GridConsulta.Location = New System.Drawing.Point(6, 84)
-        Me.GridConsulta.Size = New System.Drawing.Size(988, 506)
+        Me.GridConsulta.Size = New System.Drawing.Size(972, 470)
         Me.GridConsulta.Name = "GridConsulta"
         '
         'GridView1
@@ -504,7 +504,7 @@ Partial Public Class FrmNfseAlteracao
         Me.PainelAlteracao.Controls.Add(Me.pnlAtualizarDadosFiscais)
         Me.PainelAlteracao.Controls.Add(Me.TcAlteracao)
         Me.PainelAlteracao.Location = New System.Drawing.Point(2, 28)
-        Me.PainelAlteracao.Size = New System.Drawing.Size(1000, 596)
+        Me.PainelAlteracao.Size = New System.Drawing.Size(984, 560)
         Me.PainelAlteracao.Name = "PainelAlteracao"
         Me.PainelAlteracao.Visible = False
         '
@@ -592,7 +592,7 @@ Partial Public Class FrmNfseAlteracao
         Me.TcAlteracao.Controls.Add(Me.TabPage3)
         Me.TcAlteracao.Controls.Add(Me.TabPage4)
         Me.TcAlteracao.Location = New System.Drawing.Point(0, 0)
-        Me.TcAlteracao.Size = New System.Drawing.Size(1000, 596)
+        Me.TcAlteracao.Size = New System.Drawing.Size(984, 560)
         Me.TcAlteracao.Name = "TcAlteracao"
         '
         'TabPage1
@@ -666,7 +666,7 @@ Partial Public Class FrmNfseAlteracao
         Me.groupNfse.Controls.Add(Me.dtpEmissao)
         Me.groupNfse.Controls.Add(Me.txtNfseID)
         Me.groupNfse.Location = New System.Drawing.Point(6, 4)
-        Me.groupNfse.Size = New System.Drawing.Size(978, 64)
+        Me.groupNfse.Size = New System.Drawing.Size(964, 64)
         Me.groupNfse.Name = "groupNfse"
         Me.groupNfse.Text = "Nota"
         '
@@ -816,7 +816,7 @@ Partial Public Class FrmNfseAlteracao
         Me.GroupBox5.Controls.Add(Me.txtTomadorCidadeCod)
         Me.GroupBox5.Controls.Add(Me.txtTomadorCidadeIbge)
         Me.GroupBox5.Location = New System.Drawing.Point(498, 72)
-        Me.GroupBox5.Size = New System.Drawing.Size(486, 420)
+        Me.GroupBox5.Size = New System.Drawing.Size(472, 420)
         Me.GroupBox5.Name = "GroupBox5"
         Me.GroupBox5.Text = "Tomador"
         '
@@ -1035,12 +1035,12 @@ Partial Public Class FrmNfseAlteracao
         'txtTomadorInscricaoMunicipal
         '
         Me.txtTomadorInscricaoMunicipal.Location = New System.Drawing.Point(168, 34)
-        Me.txtTomadorInscricaoMunicipal.Size = New System.Drawing.Size(140, 22)
+        Me.txtTomadorInscricaoMunicipal.Size = New System.Drawing.Size(136, 22)
         Me.txtTomadorInscricaoMunicipal.Name = "txtTomadorInscricaoMunicipal"
         '
         'Label8
         '
-        Me.Label8.Location = New System.Drawing.Point(316, 18)
+        Me.Label8.Location = New System.Drawing.Point(312, 18)
         Me.Label8.Size = New System.Drawing.Size(200, 16)
         Me.Label8.Name = "Label8"
         Me.Label8.Text = "Inscrição estadual"
@@ -1048,8 +1048,8 @@ Partial Public Class FrmNfseAlteracao
         '
         'txtTomadorInscricaoEstadual
         '
-        Me.txtTomadorInscricaoEstadual.Location = New System.Drawing.Point(316, 34)
-        Me.txtTomadorInscricaoEstadual.Size = New System.Drawing.Size(150, 22)
+        Me.txtTomadorInscricaoEstadual.Location = New System.Drawing.Point(312, 34)
+        Me.txtTomadorInscricaoEstadual.Size = New System.Drawing.Size(140, 22)
         Me.txtTomadorInscricaoEstadual.Name = "txtTomadorInscricaoEstadual"
         '
         'lblTomadorRazaoSocial
@@ -1063,7 +1063,7 @@ Partial Public Class FrmNfseAlteracao
         'txtTomadorRazaoSocial
         '
         Me.txtTomadorRazaoSocial.Location = New System.Drawing.Point(10, 78)
-        Me.txtTomadorRazaoSocial.Size = New System.Drawing.Size(462, 22)
+        Me.txtTomadorRazaoSocial.Size = New System.Drawing.Size(450, 22)
         Me.txtTomadorRazaoSocial.Name = "txtTomadorRazaoSocial"
         '
         'Label26
@@ -1077,12 +1077,12 @@ Partial Public Class FrmNfseAlteracao
         'txtTomadorLogradouro
         '
         Me.txtTomadorLogradouro.Location = New System.Drawing.Point(10, 122)
-        Me.txtTomadorLogradouro.Size = New System.Drawing.Size(300, 22)
+        Me.txtTomadorLogradouro.Size = New System.Drawing.Size(290, 22)
         Me.txtTomadorLogradouro.Name = "txtTomadorLogradouro"
         '
         'Label27
         '
-        Me.Label27.Location = New System.Drawing.Point(318, 106)
+        Me.Label27.Location = New System.Drawing.Point(308, 106)
         Me.Label27.Size = New System.Drawing.Size(200, 16)
         Me.Label27.Name = "Label27"
         Me.Label27.Text = "Número"
@@ -1090,13 +1090,13 @@ Partial Public Class FrmNfseAlteracao
         '
         'txtTomadorNumero
         '
-        Me.txtTomadorNumero.Location = New System.Drawing.Point(318, 122)
+        Me.txtTomadorNumero.Location = New System.Drawing.Point(308, 122)
         Me.txtTomadorNumero.Size = New System.Drawing.Size(70, 22)
         Me.txtTomadorNumero.Name = "txtTomadorNumero"
         '
         'Label28
         '
-        Me.Label28.Location = New System.Drawing.Point(396, 106)
+        Me.Label28.Location = New System.Drawing.Point(386, 106)
         Me.Label28.Size = New System.Drawing.Size(200, 16)
         Me.Label28.Name = "Label28"
         Me.Label28.Text = "Complemento"
@@ -1104,8 +1104,8 @@ Partial Public Class FrmNfseAlteracao
         '
         'txtTomadorComplemento
         '
-        Me.txtTomadorComplemento.Location = New System.Drawing.Point(396, 122)
-        Me.txtTomadorComplemento.Size = New System.Drawing.Size(76, 22)
+        Me.txtTomadorComplemento.Location = New System.Drawing.Point(386, 122)
+        Me.txtTomadorComplemento.Size = New System.Drawing.Size(74, 22)
         Me.txtTomadorComplemento.Name = "txtTomadorComplemento"
         '
         'Label29
@@ -1119,12 +1119,12 @@ Partial Public Class FrmNfseAlteracao
         'txtTomadorBairro
         '
         Me.txtTomadorBairro.Location = New System.Drawing.Point(10, 166)
-        Me.txtTomadorBairro.Size = New System.Drawing.Size(200, 22)
+        Me.txtTomadorBairro.Size = New System.Drawing.Size(190, 22)
         Me.txtTomadorBairro.Name = "txtTomadorBairro"
         '
         'Label30
         '
-        Me.Label30.Location = New System.Drawing.Point(218, 150)
+        Me.Label30.Location = New System.Drawing.Point(208, 150)
         Me.Label30.Size = New System.Drawing.Size(200, 16)
         Me.Label30.Name = "Label30"
         Me.Label30.Text = "Cidade-UF"
@@ -1132,13 +1132,13 @@ Partial Public Class FrmNfseAlteracao
         '
         'txtTomadorCidade
         '
-        Me.txtTomadorCidade.Location = New System.Drawing.Point(218, 166)
+        Me.txtTomadorCidade.Location = New System.Drawing.Point(208, 166)
         Me.txtTomadorCidade.Size = New System.Drawing.Size(170, 22)
         Me.txtTomadorCidade.Name = "txtTomadorCidade"
         '
         'Label31
         '
-        Me.Label31.Location = New System.Drawing.Point(396, 150)
+        Me.Label31.Location = New System.Drawing.Point(386, 150)
         Me.Label31.Size = New System.Drawing.Size(200, 16)
         Me.Label31.Name = "Label31"
         Me.Label31.Text = "CEP"
@@ -1146,8 +1146,8 @@ Partial Public Class FrmNfseAlteracao
         '
         'txtTomadorCep
         '
-        Me.txtTomadorCep.Location = New System.Drawing.Point(396, 166)
-        Me.txtTomadorCep.Size = New System.Drawing.Size(76, 22)
+        Me.txtTomadorCep.Location = New System.Drawing.Point(386, 166)
+        Me.txtTomadorCep.Size = New System.Drawing.Size(74, 22)
         Me.txtTomadorCep.Name = "txtTomadorCep"
         '
         'Label32
@@ -1175,7 +1175,7 @@ Partial Public Class FrmNfseAlteracao
         'txtTomadorEmail
         '
         Me.txtTomadorEmail.Location = New System.Drawing.Point(168, 210)
-        Me.txtTomadorEmail.Size = New System.Drawing.Size(304, 22)
+        Me.txtTomadorEmail.Size = New System.Drawing.Size(292, 22)
         Me.txtTomadorEmail.Name = "txtTomadorEmail"
         '
         'btnAtualizarTomador
@@ -1229,7 +1229,7 @@ Partial Public Class FrmNfseAlteracao
         Me.GroupBox4.Controls.Add(Me.cboPrestacaoCidade)
         Me.GroupBox4.Controls.Add(Me.txtPrestacao)
         Me.GroupBox4.Location = New System.Drawing.Point(6, 4)
-        Me.GroupBox4.Size = New System.Drawing.Size(978, 156)
+        Me.GroupBox4.Size = New System.Drawing.Size(964, 156)
         Me.GroupBox4.Name = "GroupBox4"
         Me.GroupBox4.Text = "Dados fiscais"
         '
@@ -1273,7 +1273,7 @@ Partial Public Class FrmNfseAlteracao
         'cboRegime
         '
         Me.cboRegime.Location = New System.Drawing.Point(556, 28)
-        Me.cboRegime.Size = New System.Drawing.Size(410, 24)
+        Me.cboRegime.Size = New System.Drawing.Size(396, 24)
         Me.cboRegime.Name = "cboRegime"
         Me.cboRegime.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
@@ -1380,7 +1380,7 @@ Partial Public Class FrmNfseAlteracao
         Me.GroupBox3.Controls.Add(Me.Label17)
         Me.GroupBox3.Controls.Add(Me.grdServicos)
         Me.GroupBox3.Location = New System.Drawing.Point(6, 164)
-        Me.GroupBox3.Size = New System.Drawing.Size(978, 330)
+        Me.GroupBox3.Size = New System.Drawing.Size(964, 330)
         Me.GroupBox3.Name = "GroupBox3"
         Me.GroupBox3.Text = "Serviço"
         '
@@ -1395,13 +1395,13 @@ Partial Public Class FrmNfseAlteracao
         'cboCNAE
         '
         Me.cboCNAE.Location = New System.Drawing.Point(10, 28)
-        Me.cboCNAE.Size = New System.Drawing.Size(470, 24)
+        Me.cboCNAE.Size = New System.Drawing.Size(464, 24)
         Me.cboCNAE.Name = "cboCNAE"
         Me.cboCNAE.FormattingEnabled = True
         '
         'Label11
         '
-        Me.Label11.Location = New System.Drawing.Point(488, 12)
+        Me.Label11.Location = New System.Drawing.Point(482, 12)
         Me.Label11.Size = New System.Drawing.Size(200, 16)
         Me.Label11.Name = "Label11"
         Me.Label11.Text = "Serviço (item da lista)"
@@ -1409,8 +1409,8 @@ Partial Public Class FrmNfseAlteracao
         '
         'cboServico
         '
-        Me.cboServico.Location = New System.Drawing.Point(488, 28)
-        Me.cboServico.Size = New System.Drawing.Size(470, 24)
+        Me.cboServico.Location = New System.Drawing.Point(482, 28)
+        Me.cboServico.Size = New System.Drawing.Size(464, 24)
         Me.cboServico.Name = "cboServico"
         Me.cboServico.FormattingEnabled = True
         '
@@ -1427,7 +1427,7 @@ Partial Public Class FrmNfseAlteracao
         Me.grdServicos.MainView = Me.grdViewServicos
         Me.grdServicos.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.grdViewServicos})
         Me.grdServicos.Location = New System.Drawing.Point(10, 76)
-        Me.grdServicos.Size = New System.Drawing.Size(956, 244)
+        Me.grdServicos.Size = New System.Drawing.Size(944, 244)
         Me.grdServicos.Name = "grdServicos"
         '
         'grdViewServicos
@@ -1765,7 +1765,7 @@ Partial Public Class FrmNfseAlteracao
         Me.GroupBox6.Controls.Add(Me.Label53)
         Me.GroupBox6.Controls.Add(Me.txtValorLiquido)
         Me.GroupBox6.Location = New System.Drawing.Point(498, 4)
-        Me.GroupBox6.Size = New System.Drawing.Size(486, 420)
+        Me.GroupBox6.Size = New System.Drawing.Size(472, 420)
         Me.GroupBox6.Name = "GroupBox6"
         Me.GroupBox6.Text = "ISS e totais"
         '
@@ -1903,7 +1903,7 @@ Partial Public Class FrmNfseAlteracao
         Me.GroupBox7.Controls.Add(Me.Label59)
         Me.GroupBox7.Controls.Add(Me.txtArt)
         Me.GroupBox7.Location = New System.Drawing.Point(6, 4)
-        Me.GroupBox7.Size = New System.Drawing.Size(978, 70)
+        Me.GroupBox7.Size = New System.Drawing.Size(964, 70)
         Me.GroupBox7.Name = "GroupBox7"
         Me.GroupBox7.Text = "Construção civil"
         '
@@ -1940,7 +1940,7 @@ Partial Public Class FrmNfseAlteracao
         Me.GroupBox8.Controls.Add(Me.Label60)
         Me.GroupBox8.Controls.Add(Me.txtInformacoesAdicionais)
         Me.GroupBox8.Location = New System.Drawing.Point(6, 80)
-        Me.GroupBox8.Size = New System.Drawing.Size(978, 200)
+        Me.GroupBox8.Size = New System.Drawing.Size(964, 200)
         Me.GroupBox8.Name = "GroupBox8"
         Me.GroupBox8.Text = "Informações adicionais"
         '
@@ -1955,7 +1955,7 @@ Partial Public Class FrmNfseAlteracao
         'txtInformacoesAdicionais
         '
         Me.txtInformacoesAdicionais.Location = New System.Drawing.Point(10, 38)
-        Me.txtInformacoesAdicionais.Size = New System.Drawing.Size(956, 150)
+        Me.txtInformacoesAdicionais.Size = New System.Drawing.Size(944, 150)
         Me.txtInformacoesAdicionais.Name = "txtInformacoesAdicionais"
         Me.txtInformacoesAdicionais.Multiline = True
         Me.txtInformacoesAdicionais.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
@@ -2411,7 +2411,7 @@ Partial Public Class FrmNfseAlteracao
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1006, 628)
+        Me.ClientSize = New System.Drawing.Size(990, 592)
         Me.Controls.Add(Me.ToolBotoes)
         Me.Controls.Add(Me.PainelConsulta)
         Me.Controls.Add(Me.PainelAlteracao)
