@@ -62,7 +62,7 @@ Public Class dbNfse
     ''' incidence (null when it has none) and of the service, and the provider's register number.
     ''' </summary>
     Public Function BuscarNotas(ByVal idNfse As Integer) As DataTable
-        Return Tabela("SELECT n.ID, n.NumeroNfs, ISNULL(n.NumeroNfsSubstituida, 0) AS NumeroNfsSubstituida, ISNULL(n.CodigoVerificacao, '') AS CodigoVerificacao, " &
+        Return Tabela("SELECT n.ID, n.NumeroNfs, ISNULL(n.NumeroNfsSubstituida, '0') AS NumeroNfsSubstituida, ISNULL(n.CodigoVerificacao, '') AS CodigoVerificacao, " &
             "n.Competencia, n.DataEmissaoNfs, n.PrestadorCpfCnpj, ISNULL(n.PrestadorNomeFantasia, '') AS PrestadorNomeFantasia, ISNULL(n.PrestadorRazaoSocial, '') AS PrestadorRazaoSocial, " &
             "ISNULL(n.PrestadorInscricaoMunicipal, '') AS PrestadorInscricaoMunicipal, ISNULL(n.PrestadorInscricaoEstadual, '') AS PrestadorInscricaoEstadual, " &
             "ISNULL(n.PrestadorEndereco, '') AS PrestadorEndereco, ISNULL(n.PrestadorEnderecoNumero, '') AS PrestadorEnderecoNumero, " &
@@ -78,7 +78,7 @@ Public Class dbNfse
             "ISNULL(n.RegimeEspecialTributacao, 0) AS RegimeEspecialTributacao, ISNULL(n.IncentivoFiscal, 2) AS IncentivoFiscal, ISNULL(n.OptanteSimplesNacional, 2) AS OptanteSimplesNacional, " &
             "ei.EstadoSigla AS MunicipioIncidenciaUF, n.MunicipioIncidenciaCod, n.MunicipioIncidencia, " &
             "ISNULL(es.EstadoSigla, '') AS MunicipioPrestacaoServicoUF, ISNULL(n.MunicipioPrestacaoServicoCod, 0) AS MunicipioPrestacaoServicoCod, ISNULL(n.MunicipioPrestacaoServico, 0) AS MunicipioPrestacaoServico, " &
-            "ISNULL(cf.cadastro, 0) AS PrestadorCodigo, ISNULL(n.CodigoCnae, 0) AS CodigoCnae, ISNULL(n.ItemListaServico, 0) AS ItemListaServico, " &
+            "ISNULL(cf.cadastro, 0) AS PrestadorCodigo, ISNULL(n.CodigoCnae, 0) AS CodigoCnae, ISNULL(n.ItemListaServico, '0') AS ItemListaServico, " &
             "ISNULL(n.ValorServicos, 0) AS ValorServicos, n.BaseCalculoPis, ISNULL(n.AliquotaPis, 0) AS AliquotaPis, ISNULL(n.ValorPis, 0) AS ValorPis, " &
             "n.BaseCalculoCofins, ISNULL(n.AliquotaCofins, 0) AS AliquotaCofins, ISNULL(n.ValorCofins, 0) AS ValorCofins, " &
             "n.BaseCalculoInss, ISNULL(n.AliquotaInss, 0) AS AliquotaInss, ISNULL(n.ValorInss, 0) AS ValorInss, " &

@@ -265,7 +265,7 @@ GO
 CREATE TABLE dbo.nfs_nota (
     ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     NumeroNfs int NULL,
-    NumeroNfsSubstituida int NULL,
+    NumeroNfsSubstituida varchar(20) NULL,
     CodigoVerificacao varchar(255) NULL,
     Competencia datetime NULL,
     DataEmissaoNfs datetime NULL,
@@ -310,7 +310,7 @@ CREATE TABLE dbo.nfs_nota (
     MunicipioPrestacaoServicoCod int NULL,
     PaisPrestacaoServico int NULL,
     CodigoCnae int NULL,
-    ItemListaServico int NULL,
+    ItemListaServico varchar(20) NULL,
     CodigoTributacaoMunicipio varchar(255) NULL,
     ValorServicos numeric(15,2) NULL,
     ValorDeducoes numeric(15,2) NULL,
@@ -354,7 +354,7 @@ CREATE TABLE dbo.nfs_nota_log (
     NfsID int NULL,
     Usuario int NULL,
     NumeroNfs int NULL,
-    NumeroNfsSubstituida int NULL,
+    NumeroNfsSubstituida varchar(20) NULL,
     CodigoVerificacao varchar(255) NULL,
     Competencia datetime NULL,
     DataEmissaoNfs datetime NULL,
@@ -399,7 +399,7 @@ CREATE TABLE dbo.nfs_nota_log (
     MunicipioPrestacaoServicoCod int NULL,
     PaisPrestacaoServico int NULL,
     CodigoCnae int NULL,
-    ItemListaServico int NULL,
+    ItemListaServico varchar(20) NULL,
     CodigoTributacaoMunicipio varchar(255) NULL,
     ValorServicos numeric(15,2) NULL,
     ValorDeducoes numeric(15,2) NULL,
@@ -4591,7 +4591,7 @@ GO
 
 CREATE TABLE dbo.web_tb_banco (
     ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    agua bit NULL,
+    agua int NULL,
     descricao_complementar varchar(255) NULL,
     Mensagem varchar(max) NULL
 )
