@@ -454,7 +454,7 @@ Public Class dbNotaEletronica_Movimentacao
             erro = proxy.Wsimpnota(parametro)
         End If
         If cod_sistema = "NFS" And CadSis.WkCodFirma = 15 Then
-            Dim proxy As New SeldeLias.NFSServicesClient
+            Dim proxy As New SeldeLia.NFSServicesClient
             erro = proxy.Wsimpnota(parametro)
         End If
         If cod_sistema = "NFS" And CadSis.WkCodFirma = 19 Then
