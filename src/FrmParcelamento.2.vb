@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Partial Public Class FrmParcelamento
     Inherits System.Windows.Forms.Form
 
-    Protected objParcelamento As dbParcelamento
+    Protected objParcelamento As New dbParcelamento
     ''' <summary>
     ''' Tracks the first-instalment prompt: empty means not yet decided, "N" means the 400,00 offer
     ''' was declined, and "S" means the share was derived from a down payment. Any non-empty value

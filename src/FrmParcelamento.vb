@@ -105,7 +105,7 @@ Partial Public Class FrmParcelamento
         End If
     End Sub
 
-    Private Sub FrmParcelamento_Load(sender As Object, e As System.EventArgs)
+    Private Sub FrmParcelamento_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         WVerificaParametros = objParcelamento.VerificaParametros(CadSis.WkExercicio, "")
         WFaturaAgua = objParcelamento.VerificaParametrosFaturaAgua(CadSis.WkExercicio)
 
