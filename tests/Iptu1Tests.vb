@@ -5,7 +5,9 @@ Imports Arrecadacao
 ''' Part IPTU-1: the property register and its tables through their data classes, as the screens
 ''' call them, against the SQL Server stand-in; SINTER through its stand-in.
 ''' </summary>
+<Collection("Database")>
 Public Class Iptu1Tests
+    Implements IDisposable
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get
@@ -13,18 +15,15 @@ Public Class Iptu1Tests
         End Get
     End Property
 
-    ' The tests' catalog on the SQL Server stand-in; these tests keep to years 2091-2092 and keys
-    ' from 9100 (cadastros from 910000).
+    ' The tests' catalog comes from the database fixture; these tests keep to years 2091-2092 and
+    ' keys from 9100 (cadastros from 910000).
     Public Sub New()
-        Dim porta As String = Environment.GetEnvironmentVariable("SQLSERVER_PORT")
-        Dim conexao = "Data Source=127.0.0.1" & If(String.IsNullOrEmpty(porta), "", "," & porta) & ";Initial Catalog=" &
-                      If(Environment.GetEnvironmentVariable("ARRECADACAO_TESTES"), "arrecadacao_testes") & ";User ID=sa;Password=sa"
-        If CadSis.conn.ConnectionString <> conexao Then
-            CadSis.conn.Close() : CadSis.conn_temp.Close()
-            CadSis.conn.ConnectionString = conexao
-            CadSis.conn_temp.ConnectionString = conexao
-        End If
         CadSis.WkCodUsuario = 7
+    End Sub
+
+    ' The register keeps conn_temp open while its screen is open (its points' temporary table).
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CadSis.conn_temp.Close()
     End Sub
 
     Private Shared Function Scalar(sql As String) As Object

@@ -1568,6 +1568,38 @@ CREATE TABLE dbo.tb_cartorio (
 )
 GO
 
+CREATE TABLE dbo.tb_certidao (
+    id bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    exercicio int NULL,
+    nr_certidao bigint NULL,
+    cod_contrib_requerente int NULL,
+    finalidade varchar(200) NULL,
+    dataemissao date NULL,
+    validade date NULL,
+    contribuinte int NULL,
+    sistema int NULL,
+    cadastro bigint NULL,
+    endereco_imovel varchar(200) NULL,
+    numero varchar(10) NULL,
+    bairro varchar(100) NULL,
+    cep varchar(10) NULL,
+    cidade varchar(150) NULL,
+    uf varchar(2) NULL,
+    localizacao varchar(200) NULL,
+    inscricao_municipal varchar(50) NULL,
+    data_abertura varchar(10) NULL,
+    dados_adicionais varchar(255) NULL,
+    numero_protocolo varchar(50) NULL,
+    registro_cartorio varchar(50) NULL,
+    quadra varchar(10) NULL,
+    lote_escritura varchar(10) NULL,
+    tipo varchar(1) NULL,
+    corpotexto varchar(max) NULL,
+    emissao datetime NULL,
+    codusuario int NULL
+)
+GO
+
 CREATE TABLE dbo.tb_certidao_intervalo_cad (
     id bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     data_emissao date NULL,
@@ -1623,7 +1655,8 @@ CREATE TABLE dbo.tb_certidao_negativa (
     compromissario varchar(150) NULL,
     observacao varchar(max) NULL,
     cnpj varchar(14) NULL,
-    inscr_estadual varchar(30) NULL
+    inscr_estadual varchar(30) NULL,
+    incluir_exercicio varchar(1) NULL
 )
 GO
 
@@ -1703,7 +1736,8 @@ CREATE TABLE dbo.tb_certidao_valorvenal (
     testada_principal numeric(18,6) NULL,
     geracao datetime NULL,
     usuario int NULL,
-    exercicio_base int NULL
+    exercicio_base int NULL,
+    compromissario varchar(150) NULL
 )
 GO
 
