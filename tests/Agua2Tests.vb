@@ -7,7 +7,8 @@ Imports Arrecadacao
 ''' Part AGUA-2: water billing parameters, the monthly calculation, bills, the handheld billing file
 ''' and its return, postings and reports, through the screens' default instances (as MdiPrincipal
 ''' opens them) and their data classes, against the SQL Server stand-in's test catalog. These tests
-''' keep to connections 980001-980009, taxpayers and streets 9801-9802 and the year 2095.
+''' keep to connections 980001-980009 (the month's calculation takes every connection, so other tests'
+''' connections are cleared first), taxpayers and streets 9801-9802 and the year 2095.
 ''' </summary>
 <Collection("Database")>
 Public Class Agua2Tests
@@ -24,7 +25,7 @@ Public Class Agua2Tests
         CadSis.WkCodUsuario = 1
         CadSis.WkCodFirma = 1
         CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
-        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro between 980001 and 980009; delete from tb_cadleitura_agua where exercicio = 2095;" &
+        DatabaseFixture.Scalar("delete from tb_cadlig_agua; delete from tb_cadleitura_agua where exercicio = 2095;" &
             " delete from tb_calculo_agua where exercicio = 2095; delete from tb_cadastro_financeiro where sistema = 1 and ano = 2095;" &
             " delete from tb_cadastro_financeiro_seq where sistema = 1 and ano = 2095;" &
             " delete from tb_contribuinte where codigo in (9801, 9802); delete from tb_logradouro where codigo in (9801, 9802);" &
