@@ -3766,13 +3766,13 @@ GO
 CREATE TABLE dbo.tb_protesto_cancelamento_hdc (
     id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     H01 varchar(255) NULL,
-    H02 int NULL,
+    H02 varchar(255) NULL,
     H03 varchar(255) NULL,
     H04 varchar(255) NULL,
     H05 varchar(255) NULL,
     H06 varchar(255) NULL,
     id_cancelamento int NULL,
-    tipo int NULL
+    tipo varchar(1) NULL
 )
 GO
 
@@ -3817,7 +3817,7 @@ CREATE TABLE dbo.tb_protesto_cancelamento_tr (
     t10 varchar(255) NULL,
     t11 varchar(255) NULL,
     t12 varchar(255) NULL,
-    tipo int NULL
+    tipo varchar(1) NULL
 )
 GO
 
@@ -3845,7 +3845,7 @@ CREATE TABLE dbo.tb_protesto_controle (
     data_remessa datetime NULL,
     data_transmissao date NULL,
     ibge varchar(255) NULL,
-    id int NULL,
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     nome_arq_webservice varchar(255) NULL,
     nome_arquivo varchar(255) NULL,
     nome_praca varchar(255) NULL,
@@ -3861,16 +3861,33 @@ CREATE TABLE dbo.tb_protesto_detalhe (
     certidao int NULL,
     contribuinte varchar(255) NULL,
     exercicio int NULL,
-    id int NULL,
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     id_protesto int NULL,
     sistema int NULL,
-    status int NULL,
+    status varchar(2) NULL,
     valor numeric(15,2) NULL
 )
 GO
 
 CREATE TABLE dbo.tb_protesto_header (
-    id_protesto int NULL
+    id_protesto int NULL,
+    c1 varchar(500) NULL,
+    c2 varchar(500) NULL,
+    c3 varchar(500) NULL,
+    c4 varchar(500) NULL,
+    c5 varchar(500) NULL,
+    c6 varchar(500) NULL,
+    c7 varchar(500) NULL,
+    c8 varchar(500) NULL,
+    c9 varchar(500) NULL,
+    c10 varchar(500) NULL,
+    c11 varchar(500) NULL,
+    c12 varchar(500) NULL,
+    c13 varchar(500) NULL,
+    c14 varchar(500) NULL,
+    c15 varchar(500) NULL,
+    c16 varchar(500) NULL,
+    c17 varchar(500) NULL
 )
 GO
 
@@ -3879,21 +3896,28 @@ CREATE TABLE dbo.tb_protesto_log (
     data datetime NULL,
     id_protesto_controle int NULL,
     nome_arquivo varchar(255) NULL,
-    tipo_procedimento varchar(255) NULL
+    tipo_procedimento varchar(255) NULL,
+    usuario int NULL
 )
 GO
 
 CREATE TABLE dbo.tb_protesto_log_detalhes (
     certidao int NULL,
     codigo_cartorio int NULL,
+    codigo_irregularidade varchar(2) NULL,
+    codigo_irregularidade_complemento varchar(8) NULL,
+    data_log datetime NULL,
     data_protocolo date NULL,
     data_status datetime NULL,
     exercicio int NULL,
-    id int NULL,
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     id_log int NULL,
     id_protesto_detalhe int NULL,
+    importado varchar(3) NULL,
+    log varchar(500) NULL,
     numero_protocolo varchar(10) NULL,
     status varchar(255) NULL,
+    tipo_cancelamento varchar(30) NULL,
     valor_titulo numeric(15,2) NULL
 )
 GO
@@ -3905,13 +3929,73 @@ CREATE TABLE dbo.tb_protesto_status (
 GO
 
 CREATE TABLE dbo.tb_protesto_trailler (
-    id_protesto int NULL
+    id_protesto int NULL,
+    c1 varchar(600) NULL,
+    c2 varchar(600) NULL,
+    c3 varchar(600) NULL,
+    c4 varchar(600) NULL,
+    c5 varchar(600) NULL,
+    c6 varchar(600) NULL,
+    c7 varchar(600) NULL,
+    c8 varchar(600) NULL
 )
 GO
 
 CREATE TABLE dbo.tb_protesto_transacao (
     id_protesto int NULL,
-    linha int NULL
+    linha int NULL,
+    c1 varchar(50) NULL,
+    c2 varchar(50) NULL,
+    c3 varchar(50) NULL,
+    c4 varchar(50) NULL,
+    c5 varchar(50) NULL,
+    c6 varchar(50) NULL,
+    c7 varchar(50) NULL,
+    c8 varchar(50) NULL,
+    c9 varchar(50) NULL,
+    c10 varchar(50) NULL,
+    c11 varchar(50) NULL,
+    c12 varchar(50) NULL,
+    c13 varchar(50) NULL,
+    c14 varchar(50) NULL,
+    c15 varchar(50) NULL,
+    c16 varchar(50) NULL,
+    c17 varchar(50) NULL,
+    c18 varchar(50) NULL,
+    c19 varchar(50) NULL,
+    c20 varchar(50) NULL,
+    c21 varchar(50) NULL,
+    c22 varchar(50) NULL,
+    c23 varchar(50) NULL,
+    c24 varchar(50) NULL,
+    c25 varchar(50) NULL,
+    c26 varchar(50) NULL,
+    c27 varchar(50) NULL,
+    c28 varchar(50) NULL,
+    c29 varchar(50) NULL,
+    c30 varchar(50) NULL,
+    c31 varchar(50) NULL,
+    c32 varchar(50) NULL,
+    c33 varchar(50) NULL,
+    c34 varchar(50) NULL,
+    c35 varchar(50) NULL,
+    c36 varchar(50) NULL,
+    c37 varchar(50) NULL,
+    c38 varchar(50) NULL,
+    c39 varchar(50) NULL,
+    c40 varchar(50) NULL,
+    c41 varchar(50) NULL,
+    c42 varchar(50) NULL,
+    c43 varchar(50) NULL,
+    c44 varchar(50) NULL,
+    c45 varchar(50) NULL,
+    c46 varchar(50) NULL,
+    c47 varchar(50) NULL,
+    c48 varchar(50) NULL,
+    c49 varchar(50) NULL,
+    c50 varchar(50) NULL,
+    c51 varchar(50) NULL,
+    c52 varchar(50) NULL
 )
 GO
 
