@@ -198,6 +198,15 @@ Public Class dbProtesto
         conn.Close()
     End Sub
 
+    ''' <summary>
+    ''' Exercise (4) and certificate (10 digits) in the 15 columns of the bearer's number, the last
+    ''' one blank: the return file reads the certificate from columns 203-213, the confirmation
+    ''' from the number's characters 5-14. The blank keeps Campos from padding it as a number.
+    ''' </summary>
+    Private Shared Function NossoNumero(ByVal d As DataRow) As String
+        Return d("certidao_exercicio").ToString & CStr(d("certidao_numero")).PadLeft(10, "0"c) & " "
+    End Function
+
     Private Shared Function Centavos(ByVal valor As Decimal) As String
         Return Math.Round(valor * 100).ToString("0")
     End Function
@@ -227,7 +236,7 @@ Public Class dbProtesto
             total += valor
             Dim doc As String = d("cpf_cnpj").ToString
             Dim t As String() = Campos({"1", codigobp, "", emp("nome").ToString, emp("nome").ToString, emp("cnpj").ToString, emp("endereco").ToString & " " & emp("numero").ToString,
-                emp("cep").ToString.Replace("-", ""), nomepraca, "SP", d("certidao_exercicio").ToString & CStr(d("certidao_numero")).PadLeft(11, "0"c), "CDA", d("certidao_numero").ToString,
+                emp("cep").ToString.Replace("-", ""), nomepraca, "SP", NossoNumero(d), "CDA", d("certidao_numero").ToString,
                 data.ToString("ddMMyyyy"), data.ToString("ddMMyyyy"), "001", Centavos(valor), Centavos(valor), nomepraca, "", "N", "1", d("nome").ToString, If(doc.Length = 14, "002", "001"),
                 doc, "", d("endereco").ToString, d("cep").ToString.Replace("-", ""), d("CidNome").ToString, d("EstadoSigla").ToString, "", "", "", "", "", "", "", "", d("bairro").ToString,
                 "", "", "", "", "", "", "", "", "", "", "", "", CStr(linhas.Count + 1)}, LargTransacao)
@@ -350,14 +359,15 @@ Public Class dbProtesto
                                 ByVal complemento As String, ByVal log As String, ByVal importado As String, ByVal dataLog As Date, ByVal valor As Object, ByVal tipoCancelamento As Object)
         Executar("INSERT INTO tb_protesto_log_detalhes (id_log, id_protesto_detalhe, exercicio, certidao, codigo_cartorio, numero_protocolo, data_protocolo, status, data_status," &
                  " codigo_irregularidade, codigo_irregularidade_complemento, log, importado, data_log, valor_titulo, tipo_cancelamento) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p15)",
-                 idLog, Nulo(idProtestoDetalhe), Nulo(exercicio), Nulo(certidao), Nulo(codigoCartorio), If(numeroProtocolo, ""), Nulo(dataProtocolo), Nulo(status), Nulo(dataStatus),
-                 irregularidade, complemento, log, importado, dataLog, Nulo(valor), Nulo(tipoCancelamento))
+                 idLog, Tipo(idProtestoDetalhe, Function(v) CInt(v)), Tipo(exercicio, Function(v) CInt(v)), Tipo(certidao, Function(v) CLng(v)), Tipo(codigoCartorio, Function(v) CInt(v)), If(numeroProtocolo, "").ToString,
+                 Tipo(dataProtocolo, Function(v) CDate(v)), Tipo(status, Function(v) CStr(v)), Tipo(dataStatus, Function(v) CDate(v)), irregularidade, complemento, log, importado, dataLog,
+                 Tipo(valor, Function(v) CDec(v)), Tipo(tipoCancelamento, Function(v) CStr(v)))
     End Sub
 
     ''' <summary>Grid cells and optional dates arrive as "" or Nothing when empty; both are stored as NULL.</summary>
-    Private Shared Function Nulo(ByVal valor As Object) As Object
+    Private Shared Function Tipo(Of T)(ByVal valor As Object, ByVal converter As Func(Of Object, T)) As Object
         If valor Is Nothing OrElse IsDBNull(valor) OrElse valor.ToString.Trim = "" Then Return Nothing
-        Return valor
+        Return converter(valor)
     End Function
 
     ''' <summary>The id of an earlier import of this file (a log of that name with lines), 0 when none.</summary>
