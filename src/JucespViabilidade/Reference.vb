@@ -1,5 +1,6 @@
 Namespace JucespViabilidade
     
+#If False Then ' AnaliseOrgao: a repeat of the class in EstruturaViabilidade.vb, which the build takes (README).
     ''' <summary>
     ''' Data contract for one agency's analysis. Its Name and Namespace set the XML element the
     ''' serializer reads and writes; the class name does not. Both must stay exactly as the service
@@ -218,6 +219,7 @@ Namespace JucespViabilidade
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
+#End If
     
     ''' <summary>
     ''' Response contract whose Resultado holds an array of RequestResult, whereas the other
