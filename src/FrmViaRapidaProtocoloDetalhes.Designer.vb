@@ -183,6 +183,6 @@ Partial Class FrmViaRapidaProtocoloDetalhes
     Friend WithEvents Label63 As System.Windows.Forms.Label
     Friend WithEvents txtTelefoneContador As System.Windows.Forms.TextBox
     Friend WithEvents Label64 As System.Windows.Forms.Label
-    Protected objViaRapidaProtocoloDetalhes As dbViaRapidaProtocoloDetalhes
-    Protected objViaRapidaImportaProtocolos As dbViaRapidaImportaProtocolos
+    Protected objViaRapidaProtocoloDetalhes As New dbViaRapidaProtocoloDetalhes
+    Protected objViaRapidaImportaProtocolos As New dbViaRapidaImportaProtocolos
 End Class

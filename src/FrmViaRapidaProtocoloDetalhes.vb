@@ -7,7 +7,7 @@ Partial Public Class FrmViaRapidaProtocoloDetalhes
     ''' </summary>
     Public Property DadosProtocolo As dbViaRapidaApiMap.DadosRetorno
 
-    Private Sub FrmViaRapidaProtocoloDetalhes_Load(sender As Object, e As EventArgs)
+    Private Sub FrmViaRapidaProtocoloDetalhes_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         CarregarCampos(_DadosProtocolo)
     End Sub
 

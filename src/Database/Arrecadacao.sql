@@ -4589,6 +4589,18 @@ CREATE TABLE dbo.viarapida_config (
 )
 GO
 
+CREATE TABLE dbo.viarapida_protocolo (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    protocolo varchar(50) NULL,
+    cnpj varchar(20) NULL,
+    dados varchar(max) NULL,
+    data_importacao datetime NULL,
+    data_incorporacao datetime NULL,
+    data_analise datetime NULL,
+    resultado_analise int NULL
+)
+GO
+
 CREATE TABLE dbo.web_tb_banco (
     ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     agua int NULL,

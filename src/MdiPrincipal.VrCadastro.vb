@@ -1,0 +1,19 @@
+''' <summary>
+''' Menu routines of part VR whose screens use the taxpayer and fiscal registers' data classes
+''' (dbContribuinte, dbCadastro_Fiscal); this piece joins the build with them.
+''' </summary>
+Partial Class MdiPrincipal
+
+    Public Sub ViaRapidaImportaProtocolos()
+        AbrirViaRapida(New FrmViaRapidaImportaProtocolos)
+    End Sub
+
+    Public Sub ViaRapidaConsultaEmpresa()
+        AbrirViaRapida(New FrmViaRapida_ConsultaEmpresas)
+    End Sub
+
+    Public Sub ViaRapidaConsultaEmpresaRedeSim()
+        AbrirViaRapida(New FrmViaRapida_ConsultaEmpresas_RedeSim)
+    End Sub
+
+End Class
