@@ -29,9 +29,10 @@ Public Class dbViaRapidaApi
                             Continue For
                         End If
 
-                        ' Columns map to properties by exact name. A column with no matching
-                        ' writable property is ignored.
-                        Dim prop = config.GetType().GetProperty(name)
+                        ' Columns map to properties by name, in any letter case (the SQL Server
+                        ' stand-in may spell a result column as another table writes it). A column
+                        ' with no matching writable property is ignored.
+                        Dim prop = config.GetType().GetProperty(name, Reflection.BindingFlags.IgnoreCase Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
                         If prop IsNot Nothing AndAlso prop.CanWrite Then
                             ' A value that cannot convert to the property type throws, and the
                             ' whole load then returns Nothing.

@@ -20,7 +20,7 @@ Public Class dbViaRapidaImportaProtocolos
     Private Function ObterToken(config As ViaRapidaConfig) As String
         Dim cliente As New RestClient(config.url_token)
         Dim pedido As New RestRequest(Method.POST)
-        pedido.AddJsonBody(New With {.usuario = config.usuario, .senha = config.senha})
+        pedido.AddParameter("application/json", JsonConvert.SerializeObject(New With {.usuario = config.usuario, .senha = config.senha}), ParameterType.RequestBody)
         Dim resposta = cliente.Execute(pedido)
         If Not resposta.IsSuccessful Then Throw New Exception("Token não obtido: " & MensagemErro(resposta))
         Return CStr(Linq.JObject.Parse(resposta.Content)("token"))
@@ -35,7 +35,7 @@ Public Class dbViaRapidaImportaProtocolos
         Dim cliente As New RestClient(url)
         Dim pedido As New RestRequest(metodo)
         pedido.AddHeader("Authorization", "Bearer " & token)
-        If corpo IsNot Nothing Then pedido.AddJsonBody(corpo)
+        If corpo IsNot Nothing Then pedido.AddParameter("application/json", JsonConvert.SerializeObject(corpo), ParameterType.RequestBody)
         Return cliente.Execute(pedido)
     End Function
 
@@ -201,7 +201,7 @@ Public Class dbViaRapidaImportaProtocolos
         Dim prot As New ViaRapidaProt
         For Each coluna As DataColumn In tabela.Columns
             Dim valor = tabela.Rows(0)(coluna)
-            Dim prop = prot.GetType().GetProperty(coluna.ColumnName)
+            Dim prop = prot.GetType().GetProperty(coluna.ColumnName, Reflection.BindingFlags.IgnoreCase Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
             If valor IsNot DBNull.Value AndAlso prop IsNot Nothing Then prop.SetValue(prot, Convert.ChangeType(valor, prop.PropertyType), Nothing)
         Next
         Return prot

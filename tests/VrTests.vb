@@ -1,0 +1,283 @@
+''' <summary>
+''' Part VR: Via Rápida. The API settings, the protocols' import, details and analysis against the
+''' Via Rápida stand-in (stubs/ViaRapida, port 18297, started here with the protocol it holds), the
+''' web-service settings and the import report, each through its screen or the data class its
+''' screen calls, on the SQL Server stand-in's test catalog. Protocols SPP2091*, CNPJ 97000000000197.
+''' </summary>
+<Collection("Database")>
+Public Class VrTests
+    Implements IDisposable, IClassFixture(Of VrStandIn)
+
+    Private Const Porta As Integer = VrStandIn.Porta
+    Private Const Cnpj As String = "97000000000197"
+    Private ReadOnly Base As String = "http://127.0.0.1:" & Porta & "/redesim/"
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        CadSis.WkCodUsuario = 25
+        CadSis.WkUsuario = "VR"
+        CadSis.WkExercicio = 2091
+        CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
+        CadSis.rel_caminho = CadSis.conn.ConnectionString
+        DatabaseFixture.Scalar("delete from viarapida_config; delete from viarapida_protocolo; delete from tb_viarapida_log; delete from tb_viarapida_configs;" &
+                               "delete from tb_cadastro_fiscal where cpfcnpj = '" & Cnpj & "'")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name.StartsWith("FrmViaRapida") Then f.Close()
+        Next
+    End Sub
+
+    ''' <summary>A protocol as the REDESIM holds it, sent to the stand-in (a new number each call).</summary>
+    Private Function NovoProtocolo(Optional data As String = "2091-03-10") As String
+        Dim numero = "SPP2091" & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
+        Dim json = "{""solicitacao"":{""protocoloRedesim"":""" & numero & """,""cnpj"":""" & Cnpj & """,""nrInscricao"":"""",""fgBaixa"":""0"",""dataSolicitacao"":""" & data & """}," &
+                   """dadosEmpresa"":{""nomeEmpresarial"":""Gama Comércio Ltda"",""nomeFantasia"":""Gama"",""cnpj"":""" & Cnpj & """,""dataSolicitacao"":""" & data & "T09:30:00"",""dataInicioOperacao"":""" & data & """,""dataCriacao"":""" & data & """,""matriz"":""True"",""opcaoSimei"":""false"",""opcaoSimplesNacional"":""false""}," &
+                   """dadosEstabelecimento"":{""telefone"":""1933334444"",""email"":""gama@teste.br"",""enderecos"":[{""tipoLogradouro"":{""dsTipoLogradouro"":""RUA""},""logradouro"":""das Palmeiras"",""numero"":""45"",""cep"":""13010000"",""bairro"":""Centro"",""municipio"":{""dsMunicipio"":""CAMPINAS""},""estado"":""SP""}]}," &
+                   """socios"":[{""nome"":""Ana Souza"",""cpf"":""11144477735"",""cpfCnpj"":""11144477735"",""qualificacao"":""Sócio-Administrador"",""capitalSocialSocio"":""10000"",""contato"":{""telefone1"":""1999990000"",""correioEletronico"":""ana@teste.br""}}]}"
+        Using cliente As New Net.WebClient()
+            cliente.Headers("Authorization") = "Bearer " & Token()
+            cliente.Encoding = Text.Encoding.UTF8
+            cliente.UploadString(Base & "protocolos", json)
+        End Using
+        Return numero
+    End Function
+
+    Private Function Token() As String
+        Using cliente As New Net.WebClient()
+            Dim resposta = cliente.UploadString(Base & "token", "{""usuario"":""prefeitura"",""senha"":""segredo""}")
+            Return Newtonsoft.Json.Linq.JObject.Parse(resposta)("token").ToString()
+        End Using
+    End Function
+
+    Private Sub Configurar(Optional senha As String = "segredo")
+        Dim config As New dbViaRapidaApiMap.ViaRapidaConfig With {.id = "0", .usuario = "prefeitura", .senha = senha, .url_token = Base & "token",
+            .url_inscricao = Base & "inscricoes", .url_consulta = Base & "consulta", .url_analise = Base & "analise", .user_criacao = CadSis.WkCodUsuario}
+        Assert.Equal(1, New dbViaRapidaApi().SalvarConfiguracao(config))
+    End Sub
+
+    ''' <summary>Runs a job that ends in message boxes, closing each as it opens; returns their texts.</summary>
+    Private Shared Function Mensagens(job As Action) As List(Of String)
+        Dim textos As New List(Of String)
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick, Sub()
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                         If f.GetType.Name.Contains("MessageBox") Then
+                                             Dim campo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                             textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
+                                             f.Close()
+                                         End If
+                                     Next
+                                 End Sub
+        relogio.Start()
+        Try
+            job()
+        Finally
+            relogio.Stop()
+        End Try
+        Return textos
+    End Function
+
+    ' API settings job (Via Rapida API > Configurações): a new setting is saved from the screen; saved
+    ' by another user it retires the first and becomes the only active one.
+    <Fact>
+    Public Sub ApiSettingsAreSavedFromTheScreenAndAnotherUserReplacesThem()
+        Dim f As New FrmViaRapidaApiConfig
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.txtUsuario.Text = "prefeitura" : f.txtSenha.Text = "segredo" : f.txtUrlToken.Text = Base & "token"
+        f.txtUrlInscricao.Text = Base & "inscricoes" : f.txtUrlConsulta.Text = Base & "consulta" : f.txtUrlAnalise.Text = Base & "analise"
+        Assert.Contains("Configuração salva com sucesso!", Mensagens(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal(Base & "consulta", New dbViaRapidaApi().CarregarConfiguracao().url_consulta)
+        CadSis.WkCodUsuario = 26
+        f.BtAlterar.PerformClick()
+        f.txtUrlConsulta.Text = Base & "consulta2"
+        Assert.Contains("Configuração salva com sucesso!", Mensagens(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal(2, CInt(DatabaseFixture.Scalar("select count(*) from viarapida_config")))
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from viarapida_config where data_exclusao is null")))
+        Assert.Equal(26, New dbViaRapidaApi().CarregarConfiguracao().user_criacao)
+        f.Close()
+    End Sub
+
+    ' Protocol import job (Via Rapida API > Protocolos): the period's protocols come from the service,
+    ' are kept once, and are listed with their action icons.
+    <Fact>
+    Public Sub ProtocolsOfThePeriodAreImportedKeptAndListed()
+        Configurar()
+        Dim numero = NovoProtocolo("2091-03-10")
+        Dim db As New dbViaRapidaImportaProtocolos
+        Dim lista = db.ImportaListaProtocolosDetalhados(#3/1/2091#, #3/31/2091#)
+        Dim dados = lista.OfType(Of dbViaRapidaApiMap.DadosRetorno)().ToList()
+        Assert.Contains(dados, Function(d) d.solicitacao.protocoloRedesim = numero)
+        Dim protocolos = db.CarregarProtocolos(#3/1/2091#, #3/31/2091#, dados)
+        Assert.Equal(protocolos.Count, db.SalvarListaProtocolos(protocolos))
+        Assert.Equal(protocolos.Count, db.SalvarListaProtocolos(protocolos))
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from viarapida_protocolo where protocolo = '" & numero & "'")))
+        Dim grade = db.MontarListaGrid(protocolos).Single(Function(g) g.protocolo = numero)
+        Assert.Equal("Gama Comércio Ltda", grade.nomeEmpresarial)
+        Assert.Equal("Não", grade.incorporado)
+        Assert.NotNull(grade.img_detalhar)
+    End Sub
+
+    ' Protocol details job: the details screen shows the kept protocol, the inscription found in the
+    ' fiscal register when the protocol has none, and its partner, whose own screen opens from it.
+    <Fact>
+    Public Sub DetailsScreensShowTheKeptProtocolAndItsPartner()
+        Configurar()
+        Dim numero = NovoProtocolo()
+        Dim db As New dbViaRapidaImportaProtocolos
+        db.SalvarListaProtocolos(db.ImportaListaProtocolosDetalhados(#3/1/2091#, #3/31/2091#).OfType(Of dbViaRapidaApiMap.DadosRetorno)().ToList())
+        DatabaseFixture.Scalar("insert into tb_cadastro_fiscal (cadastro, contribuinte, razaosocial, cpfcnpj, inscr_municipal) values (970001, 970001, 'Gama Comércio Ltda', '" & Cnpj & "', '55123')")
+        Dim f As New FrmViaRapidaProtocoloDetalhes With {.DadosProtocolo = db.CarregarProtocolo(numero)}
+        f.Show()
+        Assert.Equal(numero, f.txtSolicitacaoProtocolo.Text)
+        Assert.Equal("55123", f.txtSolicitacaoNumInscricao.Text)
+        Assert.Equal("13010-000", f.txtCEP.Text)
+        Assert.Equal("CAMPINAS - SP", f.txtMunicipio.Text)
+        Assert.Equal(1, f.GridViewSocios.RowCount)
+        Dim s As New FrmViaRapidaSocioDetalhes With {.DadosSocio = f.DadosProtocolo.socios(0)}
+        s.Show()
+        Assert.Equal("Ana Souza", s.txtNome.Text)
+        Assert.Equal("ana@teste.br", s.txtEmail.Text)
+        s.Close()
+        f.Close()
+    End Sub
+
+    ' Analysis job: the approval goes to the service, which takes it once; the protocol is marked
+    ' analysed, and a second analysis of it is refused by the service.
+    <Fact>
+    Public Sub AnalysisIsSentFromTheScreenAndMarkedOnce()
+        Configurar()
+        Dim numero = NovoProtocolo()
+        Dim db As New dbViaRapidaImportaProtocolos
+        db.SalvarListaProtocolos(db.ImportaListaProtocolosDetalhados(#3/1/2091#, #3/31/2091#).OfType(Of dbViaRapidaApiMap.DadosRetorno)().ToList())
+        DatabaseFixture.Scalar("insert into tb_cadastro_fiscal (cadastro, contribuinte, razaosocial, cpfcnpj) values (970002, 970002, 'Gama Comércio Ltda', '" & Cnpj & "')")
+        Dim f As New FrmViaRapidaAnaliseProtocolos With {.DadosProtocolo = db.CarregarProtocolo(numero)}
+        f.Show()
+        Assert.Equal("970002", f.txtSolicitacaoNumInscricao.Text)
+        f.rbAprovada.Checked = True
+        Assert.Equal("16", f.txtCodigoMotivo.Text)
+        f.txtCodigoComplemento.Text = "1" : f.txtDescricaoComplemento.Text = "Inscrição concedida"
+        Dim textos = Mensagens(Sub() f.btnEnviarAnalise.PerformClick())
+        Assert.Contains(textos, Function(t) t.Contains("recebida: Aprovada"))
+        Assert.Contains("Análise do protocolo enviada com sucesso!", textos)
+        Assert.Equal(5, CInt(DatabaseFixture.Scalar("select resultado_analise from viarapida_protocolo where protocolo = '" & numero & "'")))
+        Assert.NotEqual(Date.MinValue, db.CarregarProtocoloMap(numero).data_analise)
+        Dim denovo = db.EnviarAnaliseProtocolo(numero, 6, "", "18", "1", "x")
+        Assert.Contains(denovo.OfType(Of String)(), Function(t) t.Contains("já recebida"))
+    End Sub
+
+    ' Web-service settings job (Via Rapida Empresa > Configurações): the screen creates the four keys
+    ' on first opening and keeps what is saved.
+    <Fact>
+    Public Sub WebServiceSettingsAreCreatedAndSaved()
+        Dim f As New FrmViaRapida_Configuracoes
+        f.Show()
+        Assert.Equal(4, CInt(DatabaseFixture.Scalar("select count(*) from tb_viarapida_configs")))
+        f.txtUsuarioWebService.Text = "ws" : f.txtPasswordWebService.Text = "p1" : f.txtUsuarioMunicipio.Text = "mun" : f.txtPasswordMunicipio.Text = "p2"
+        Assert.Contains("Configuração Salva com sucesso!", Mensagens(Sub() f.btnSalvar.PerformClick()))
+        Assert.Equal("mun", CStr(New dbViaRapida().BuscarConfig("usuarioMunicipio")))
+        f.Close()
+    End Sub
+
+    ' Import report job: the period's import log lines print with the fiscal register's name.
+    <Fact>
+    Public Sub ImportReportListsThePeriodsLog()
+        DatabaseFixture.Scalar("insert into tb_cadastro_fiscal (cadastro, contribuinte, razaosocial, cpfcnpj) values (970003, 970003, 'Gama Comércio Ltda', '" & Cnpj & "');" &
+                               "insert into tb_viarapida_log (data_importacao, cpfcnpj, cadastro, contribuinte, log_tipo, log) values ('2091-03-10 10:00', '" & Cnpj & "', 970003, 970003, 'OK', 'CADASTRO IMPORTADO')," &
+                               "('2091-05-10 10:00', '" & Cnpj & "', 970003, 970003, 'ERRO', 'FORA DO PERIODO')")
+        Dim f As New FrmViaRapida_RelatorioImportacao
+        f.Show()
+        f.txtPeriodoInicial.Value = #3/1/2091# : f.txtPeriodoFinal.Value = #3/31/2091#
+        Stimulsoft.Report.StiReport.LastRenderedText = ""
+        f.btnImprimir.PerformClick()
+        Assert.Contains("CADASTRO IMPORTADO", Stimulsoft.Report.StiReport.LastRenderedText)
+        Assert.Contains("Gama Comércio", Stimulsoft.Report.StiReport.LastRenderedText)
+        Assert.DoesNotContain("FORA DO PERIODO", Stimulsoft.Report.StiReport.LastRenderedText)
+        f.Close()
+    End Sub
+
+    ' Rules and error paths of the import and the analysis.
+
+    ' A password the service refuses comes back as a message, and no protocol is read.
+    <Fact>
+    Public Sub RefusedPasswordIsReportedAndNothingIsImported()
+        Configurar()
+        NovoProtocolo()
+        DatabaseFixture.Scalar("update viarapida_config set senha = 'errada'")
+        Dim lista = New dbViaRapidaImportaProtocolos().ImportaListaProtocolosDetalhados(#3/1/2091#, #3/31/2091#)
+        Assert.Empty(lista.OfType(Of dbViaRapidaApiMap.DadosRetorno)())
+        Assert.Contains(lista.OfType(Of String)(), Function(t) t.Contains("Token não obtido") AndAlso t.Contains("401"))
+    End Sub
+
+    ' Without settings the import says so instead of calling anything.
+    <Fact>
+    Public Sub ImportWithoutSettingsSaysSo()
+        Assert.Equal({"Configuração da API não encontrada!"}, New dbViaRapidaImportaProtocolos().ImportaListaProtocolosDetalhados(#3/1/2091#, #3/31/2091#).OfType(Of String)().ToArray())
+    End Sub
+
+    ' Protocols kept from earlier imports of the period join the list once; others stay out.
+    <Fact>
+    Public Sub KeptProtocolsOfThePeriodJoinTheListOnce()
+        Configurar()
+        NovoProtocolo()
+        Dim db As New dbViaRapidaImportaProtocolos
+        Dim lidos = db.ImportaListaProtocolosDetalhados(#3/1/2091#, #3/31/2091#).OfType(Of dbViaRapidaApiMap.DadosRetorno)().ToList()
+        db.SalvarListaProtocolos(lidos)
+        Dim hoje = Date.Today
+        Assert.Equal(lidos.Count, db.CarregarProtocolos(hoje, hoje, New List(Of dbViaRapidaApiMap.DadosRetorno)).Count)
+        Assert.Equal(lidos.Count, db.CarregarProtocolos(hoje, hoje, lidos).Count)
+        Assert.Empty(db.CarregarProtocolos(hoje.AddDays(-10), hoje.AddDays(-1), New List(Of dbViaRapidaApiMap.DadosRetorno)))
+    End Sub
+
+    ' An approval without the municipal inscription is stopped by the screen; nothing is sent.
+    <Fact>
+    Public Sub ApprovalWithoutInscriptionIsStoppedByTheScreen()
+        Configurar()
+        Dim numero = NovoProtocolo()
+        Dim db As New dbViaRapidaImportaProtocolos
+        db.SalvarListaProtocolos(db.ImportaListaProtocolosDetalhados(#3/1/2091#, #3/31/2091#).OfType(Of dbViaRapidaApiMap.DadosRetorno)().ToList())
+        Dim f As New FrmViaRapidaAnaliseProtocolos With {.DadosProtocolo = db.CarregarProtocolo(numero)}
+        f.Show()
+        Assert.Equal("", f.txtSolicitacaoNumInscricao.Text)
+        f.rbAprovada.Checked = True
+        Assert.Equal({"Número de inscrição municipal obrigatório para aprovação da análise!"}, Mensagens(Sub() f.btnEnviarAnalise.PerformClick()).ToArray())
+        Assert.Equal(Date.MinValue, db.CarregarProtocoloMap(numero).data_analise)
+        ' The service keeps the same rule: an approval without inscription is refused there too.
+        Assert.Contains(db.EnviarAnaliseProtocolo(numero, 5, "", "16", "1", "x").OfType(Of String)(), Function(t) t.Contains("Inscrição municipal obrigatória"))
+    End Sub
+
+End Class
+
+''' <summary>The Via Rápida stand-in on port 18297 while VrTests run.</summary>
+Public Class VrStandIn
+    Implements IDisposable
+
+    Public Const Porta As Integer = 18297
+    Private ReadOnly servidor As Process
+
+    Public Sub New()
+        Dim raiz = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not IO.Directory.Exists(IO.Path.Combine(raiz.FullName, "stubs", "ViaRapida"))
+            raiz = raiz.Parent
+        End While
+        Dim projeto = IO.Path.Combine(raiz.FullName, "stubs", "ViaRapida")
+        Dim dll = IO.Path.Combine(projeto, "bin", "Debug", "net10.0", "ViaRapida.dll")
+        If Not IO.File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
+        servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & Porta) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        For i = 1 To 50
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", Porta)
+                    Exit For
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(200)
+            End Try
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not servidor.HasExited Then servidor.Kill()
+    End Sub
+End Class
