@@ -233,15 +233,16 @@ Public Class dbPixBB
 
 
     ''' <summary>
-    ''' Reports connectivity from one ICMP ping to google.com with a 32-byte buffer and a one-second
-    ''' timeout. Only a Success reply returns True; a timeout, an unreachable host or an exception
+    ''' Reports connectivity from one ICMP ping with a 32-byte buffer and a one-second timeout, to
+    ''' google.com unless the program's setting host_internet (BWarrecadacao/Padrao) names another
+    ''' host. Only a Success reply returns True; a timeout, an unreachable host or an exception
     ''' such as a failed name lookup returns False.
     ''' </summary>
     Private Function VerificaConexaoInternet() As Boolean
 
         Try
             Dim ping As New System.Net.NetworkInformation.Ping()
-            Dim hostNameOrAddress As String = "google.com"
+            Dim hostNameOrAddress As String = GetSetting("BWarrecadacao", "Padrao", "host_internet", "google.com")
             Dim buffer As Byte() = New Byte(31) {}
             Dim timeout As Integer = 1000
             Dim pingOptions As New System.Net.NetworkInformation.PingOptions()
