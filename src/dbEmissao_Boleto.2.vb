@@ -7,7 +7,7 @@ Imports System.Text
 
 Partial Public Class dbEmissao_Boleto
 
-    Protected objUtils As Utils
+    Protected objUtils As New Utils
     Protected objGeral As New dbGeral
     Protected objPixBB As New dbPixBB
     Protected objImpressaoArq As New dbImpressaoArq

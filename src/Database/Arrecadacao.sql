@@ -3235,7 +3235,7 @@ CREATE TABLE dbo.tb_nossonumero (
     nossonumero bigint NULL,
     usuario int NULL,
     data_geracao datetime NULL,
-    seq_remessa_registro bigint NULL
+    seq_remessa_registro varchar(20) NULL
 )
 GO
 
