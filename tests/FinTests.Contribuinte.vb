@@ -211,4 +211,24 @@ Partial Public Class FinTests
         Assert.Equal(2, CInt(Valor("select count(*) from tb_cadastro_financeiro where contribuinte = 8102 and seqsistema = 4101")))
     End Sub
 
+    ' Simulação de valores atualizados: Ana's two open debts of 500,00 updated to 20/04/2041 by 2041's
+    ' parameters (the one of 10/02 as ConsultaGeralDeValores's 100,00, five times), with its report;
+    ' a simulation without taxpayer is refused.
+    <Fact>
+    Public Sub SimulacaoDeAtualizacao()
+        Dim f = Forms.FrmSimulacaoAtu
+        f.Show()
+        Assert.Equal({"Contribuinte Obrigatório!"}, Caixas(Sub() f.Button1.PerformClick()))
+        f.CmbContribuinte.SelectedValue = 8101
+        f.CmbSistema.SelectedValue = 2
+        f.TxtCadastro.Text = "4101"
+        f.ChCorrente.Checked = True
+        f.TxtVencimento.Value = #4/20/2041#
+        f.Button1.PerformClick()
+        Assert.Equal(2, f.GridItens.Rows.Count)
+        Caixas(Sub() f.Button7.PerformClick())
+        Assert.Matches("4101 2041/2/2 0/0\s+20/04/2041\s+500,00\s+14,85\s+51,48\s+16,99\s+0,00\s+583,32", StiReport.LastRenderedText)
+        Assert.Matches("Total: 2 d.bito\(s\)\s+1.000,00\s+34,85\s+103,48\s+39,87\s+0,00\s+1.178,20", StiReport.LastRenderedText)
+    End Sub
+
 End Class
