@@ -231,4 +231,35 @@ Partial Public Class FinTests
         Assert.Matches("Total: 2 d.bito\(s\)\s+1.000,00\s+34,85\s+103,48\s+39,87\s+0,00\s+1.178,20", StiReport.LastRenderedText)
     End Sub
 
+    ' The simulation's rules: without fine the interest runs on the corrected value alone (4% of
+    ' 520,00 for Ana's January debt) and a 50% discount halves it; only debts in active debt are
+    ' listed unless current ones are asked for; up to the due date nothing is added.
+    <Fact>
+    Public Sub SimulacaoSemMultaComDescontoEDividaAtiva()
+        Dim f = Forms.FrmSimulacaoAtu
+        Dim consulta =
+            Sub(vencimento As Date, corrente As Boolean)
+                f.CmbContribuinte.SelectedValue = 8101
+                f.CmbSistema.SelectedValue = 2
+                f.TxtCadastro.Text = "4101"
+                f.ChCorrente.Checked = corrente
+                f.TxtVencimento.Value = vencimento
+                f.Button1.PerformClick()
+            End Sub
+        f.Show()
+        f.ChMulta.Checked = False
+        f.TxtDesconto.Text = "50,00"
+        consulta(#4/20/2041#, True)
+        Dim janeiro = f.GridItens.Rows(0)
+        Assert.Equal({0D, 20.8D, 10.4D}, {CDec(janeiro.Cells("multa").Value), CDec(janeiro.Cells("juros_original").Value), CDec(janeiro.Cells("juros").Value)})
+        Assert.Equal(1052.98D, CDec(f.TxtValorCorrigido.Text))
+        f.BtLimpar.PerformClick()
+        consulta(#4/20/2041#, False)
+        Assert.Equal(0, f.GridItens.Rows.Count)
+        f.BtLimpar.PerformClick()
+        consulta(#1/5/2041#, True)
+        Assert.Equal(2, f.GridItens.Rows.Count)
+        Assert.Equal(1000D, CDec(f.TxtValorCorrigido.Text))
+    End Sub
+
 End Class
