@@ -304,7 +304,7 @@ Public Class Iptu1Tests
 
     ' SINTER job: a property of the year goes to the SINTER stand-in, which answers with a CIB that
     ' lands in the register; sent again, the unit is refused as already included.
-    <Fact(Skip:="The SQL Server stand-in does not yet take the DECLARE of dbValidacaoImovel's grid query")>
+    <Fact>
     Public Sub PropertyIsSentToSinterAndGetsItsCib()
         Const porta As Integer = 18089
         Dim servidor = SinterNoAr(porta)

@@ -144,6 +144,7 @@ Public Class SqlServerDialectTests
     Public Sub StringsCompareWithoutCaseOrTrailingSpacesAndJoinWithPlus()
         DatabaseFixture.Scalar("insert into tb_logradouro_bairro (codigo_logradouro, bairro, cep, codigo) values (80, 'São José ', '5', 800)")
         Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where bairro = @b", New SqlParameter("@b", "SÃO JOSÉ")))
+        Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where bairro COLLATE Latin1_General_CI_AI = UPPER(@b) COLLATE Latin1_General_CI_AI", New SqlParameter("@b", "são josé")))
         Assert.Equal(800, Value("SELECT [dbo].[tb_logradouro_bairro].[codigo] FROM [dbo].[tb_logradouro_bairro] WHERE [dbo].[tb_logradouro_bairro].[bairro] LIKE '%' + @b + '%'", New SqlParameter("@b", "josé")))
         Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where cep = 5 and codigo = '800'"))
         Assert.Equal(800, Value("select codigo from tb_logradouro_bairro where cep = 5and codigo = 800"))

@@ -496,8 +496,11 @@ Public Module TSql
         End While
     End Sub
 
-    ''' <summary>Drops table hints such as WITH (NOLOCK).</summary>
+    ''' <summary>Drops table hints such as WITH (NOLOCK), and an expression's COLLATE name (the catalog's own comparison stands in).</summary>
     Private Sub TableHints(t As List(Of Tok))
+        For i = t.Count - 2 To 0 Step -1
+            If t(i).IsWord("COLLATE") AndAlso t(i + 1).Kind = TK.Word Then t.RemoveRange(i, 2)
+        Next
         For i = t.Count - 2 To 1 Step -1
             If t(i).IsWord("WITH") AndAlso t(i + 1).IsOp("(") AndAlso i + 2 < t.Count AndAlso
                t(i + 2).IsWord("NOLOCK", "ROWLOCK", "UPDLOCK", "HOLDLOCK", "READPAST", "TABLOCK", "TABLOCKX", "XLOCK", "PAGLOCK", "INDEX", "READUNCOMMITTED", "NOWAIT", "READCOMMITTED", "SERIALIZABLE") Then
