@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports Arrecadacao
+Imports Stimulsoft.Report
 
 ''' <summary>
 ''' Part PARC: installment agreements through their data classes and screens as the program joins
@@ -8,7 +9,7 @@ Imports Arrecadacao
 ''' registrations from 922000, taxpayers from 92200 and the years 2076-2078.
 ''' </summary>
 <Collection("Database")>
-Partial Public Class ParcTests
+Public Class ParcTests
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get
@@ -77,4 +78,256 @@ Partial Public Class ParcTests
         Return textos
     End Function
 
+    ''' <summary>
+    ''' Parcelamento as the clerk makes it on FrmParcelamento: taxpayer, system and registration,
+    ''' the debts looked up, the number of instalments chosen, confirmed and generated. Returns the
+    ''' messages shown.
+    ''' </summary>
+    Private Shared Function Parcelar(qtd As Integer, Optional vencimento As Date = #2/10/2078#, Optional cadastro As Integer = 922001, Optional manter As Boolean = False) As List(Of String)
+        Dim f = Forms.FrmParcelamento
+        Dim textos = Caixas(Sub()
+                                f.Show()
+                                f.TxtVencimento.Value = vencimento
+                                f.TxtDataParcelamento.Value = vencimento.AddDays(-9)
+                                f.CmbContribuinte.SelectedValue = 92201
+                                f.CmbSistema.SelectedValue = 2
+                                f.TxtCadastro.Text = cadastro
+                                f.Button1.PerformClick()
+                                f.TxtQtdParcela.Value = qtd
+                                f.BtConfirma.PerformClick()
+                                f.BtGerar.PerformClick()
+                            End Sub)
+        If Not manter Then f.Close()
+        Return textos
+    End Function
+
+    Private Shared Function Parcelas() As String
+        Dim ds As New DataSet
+        Dim da As New SqlClient.SqlDataAdapter("select parcela, valor, vencimento from tb_cadastro_financeiro where seqsistema = 922001 and cddivida > 0 order by parcela", CadSis.conn)
+        da.Fill(ds)
+        Return String.Join(" ", ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("parcela") & ":" & CDec(r("valor")).ToString("0.00") & "@" & CDate(r("vencimento")).ToString("dd/MM/yyyy")))
+    End Function
+
+    ' Parcelamento: two inscribed debts with their fine (10%) and interest (1% a month) come to
+    ' 403,70; three instalments a month apart, the cents on the last ones. The debts are settled
+    ' by the agreement, which records them and has its own ledger.
+    <Fact>
+    Public Sub AgreementSettlesTheChosenDebtsInMonthlyInstalments()
+        Debito(922001, 2076, 3, 100D)
+        Debito(922001, 2076, 4, 200D)
+        Dim textos = Parcelar(3)
+        Assert.Contains("Parcelamento Gerado com Sucesso!", textos)
+        Assert.Equal("1:134,56@10/02/2078 2:134,57@10/03/2078 3:134,57@10/04/2078", Parcelas())
+        Dim id = CLng(Scalar("select max(id) from tb_parcelamento where contribuinte = 92201"))
+        Assert.Equal(403.7D, CDec(Scalar("select valor_corrigido from tb_parcelamento where id = " & id)))
+        Assert.Equal(30D, CDec(Scalar("select multa from tb_parcelamento where id = " & id)))
+        Assert.Equal(2, CInt(Scalar("select count(*) from tb_parcelamento_det where id = " & id)))
+        Assert.Equal(2, CInt(Scalar("select count(*) from tb_cadastro_financeiro where seqsistema = 922001 and cddivida = 0 and pagamento = '2078-02-01'")))
+    End Sub
+
+    ' Parâmetros: the year's rule (two instalments at most) grants its discount on fine and
+    ' interest; more instalments than the rule allows lose it.
+    <Fact>
+    Public Sub RuleDiscountsFineAndInterestUpToItsInstalments()
+        Debito(922001, 2076, 3, 100D)
+        Regra(2, 100, 50, 0)
+        Dim textos = Parcelar(2)
+        Assert.Contains("Deseja aplicar parametros de desconto no parcelamento?", textos)
+        Assert.Equal("1:56,33@10/02/2078 2:56,32@10/03/2078", Parcelas())
+        Assert.Equal(112.65D, CDec(Scalar("select valor_corrigido from tb_parcelamento where contribuinte = 92201")))
+        Assert.Equal(22.65D, CDec(Scalar("select valor_desconto from tb_parcelamento where contribuinte = 92201")))
+        Assert.Equal("LEI 1/2078", Scalar("select lei from tb_parcelamento where contribuinte = 92201"))
+    End Sub
+
+    ' Exclusão: an agreement with nothing paid is excluded; its instalments go and the debts are
+    ' open again.
+    <Fact>
+    Public Sub ExcludedAgreementReopensItsDebts()
+        Debito(922001, 2076, 3, 100D)
+        Parcelar(2)
+        Dim x = Forms.FrmExclusao_Parcelamento
+        Dim textos = Caixas(Sub()
+                                x.Show()
+                                x.CmbContribuinte.SelectedValue = 92201
+                                x.CmbSistema.SelectedValue = 2
+                                x.TxtCadastro.Text = "922001"
+                                x.Button1.PerformClick()
+                                x.BtConfirma.PerformClick()
+                            End Sub)
+        x.Close()
+        Assert.Contains("Exclusão Efetuada com Sucesso!", textos)
+        Assert.Equal("", Parcelas())
+        Assert.True(IsDBNull(Scalar("select pagamento from tb_cadastro_financeiro where seqsistema = 922001")))
+        Assert.False(IsDBNull(Scalar("select data_exclusao from tb_parcelamento where contribuinte = 92201")))
+    End Sub
+
+    ' Estorno: an agreement with its first instalment paid is reversed; the unpaid instalments are
+    ' cancelled and the debts come back less what was paid.
+    <Fact>
+    Public Sub ReversedAgreementBringsBackTheDebtsLessWhatWasPaid()
+        Debito(922001, 2076, 3, 100D)
+        Parcelar(2, New Date(2026, 10, 10))
+        Exec("update tb_cadastro_financeiro set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
+        Exec("update tb_cadastro_financeiro_seq set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
+        Dim e = Forms.FrmParcelamentoEstorno
+        Dim textos = Caixas(Sub()
+                                e.Show()
+                                e.TxtContribuinte.Text = "92201"
+                                e.Button1.PerformClick()
+                                e.Button5.PerformClick()
+                            End Sub)
+        e.Close()
+        Assert.Contains("Operação Concluída com Sucesso!", textos)
+        Assert.Equal("Sim", Scalar("select estorno from tb_parcelamento where contribuinte = 92201"))
+        Assert.Equal(50D, CDec(Scalar("select valor from tb_cadastro_financeiro where seqsistema = 922001 and cddivida = 0 and pagamento is null")))
+        Assert.Equal(Today, CDate(Scalar("select data_cancelamento from tb_cadastro_financeiro where seqsistema = 922001 and cddivida > 0 and parcela = 2")))
+    End Sub
+
+    ' The agreement's request prints with its values; the query screen lists it with its debts.
+    <Fact>
+    Public Sub AgreementIsPrintedAndListedByTheQuery()
+        Debito(922001, 2076, 3, 100D)
+        Debito(922001, 2076, 4, 200D)
+        Parcelar(3, manter:=True)
+        Dim f = Forms.FrmParcelamento
+        StiReport.LastRenderedText = ""
+        f.BtRequerimento.PerformClick()
+        f.Close()
+        Assert.Contains("CARLA PARCELADA", StiReport.LastRenderedText)
+        Assert.Contains("Valor total parcelado: 403,70", StiReport.LastRenderedText)
+
+        Dim c = Forms.FrmConsultaParcelamento
+        c.Show()
+        c.TxtContribuinte.Text = "92201"
+        c.BtConsultar.PerformClick()
+        Assert.Equal(1, c.GridParcelamentos.Rows.Count)
+        Assert.Equal(403.7D, CDec(c.GridParcelamentos.Rows(0).Cells(15).Value))
+        c.GetType.GetMethod("GridParcelamentos_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {c, New DataGridViewCellEventArgs(0, 0)})
+        Assert.Equal(2, c.GridDetalhes.Rows.Count)
+        Assert.Contains("2076/3/1/0/0 -- 2076/4/1/0/0", c.LblDebitos.Text)
+        c.TxtDataIni.Text = "01/03/2078"
+        c.TxtDataFin.Text = "31/03/2078"
+        c.BtConsultar.PerformClick()
+        Assert.Equal(0, c.GridParcelamentos.Rows.Count)
+        c.Close()
+
+        Dim r = Forms.FrmRelParcelamentos
+        r.Show()
+        r.TxtContribuinte.Text = "92201"
+        r.TxtDataIni.Text = "01/01/2078"
+        r.TxtDataFin.Text = "28/02/2078"
+        r.TxtReferencia.Text = "28/02/2078"
+        StiReport.LastRenderedText = ""
+        r.Button1.PerformClick()
+        r.Close()
+        Assert.Contains("CARLA PARCELADA", StiReport.LastRenderedText)
+        Assert.Contains("Total 403,70", StiReport.LastRenderedText)
+    End Sub
+
+    ' The simulation prints the updated debts and what each rule of the year would make of them.
+    <Fact>
+    Public Sub SimulationPrintsTheDebtsAndTheRules()
+        Debito(922001, 2076, 3, 100D)
+        Regra(2, 100, 50, 0)
+        Dim f = Forms.FrmParcelamento
+        Caixas(Sub()
+                   f.Show()
+                   f.TxtVencimento.Value = New Date(2078, 2, 10)
+                   f.TxtDataParcelamento.Value = New Date(2078, 2, 1)
+                   f.CmbContribuinte.SelectedValue = 92201
+                   f.CmbSistema.SelectedValue = 2
+                   f.TxtCadastro.Text = "922001"
+                   f.Button1.PerformClick()
+                   StiReport.LastRenderedText = ""
+                   f.Button7.PerformClick()
+               End Sub)
+        f.Close()
+        Dim texto = StiReport.LastRenderedText
+        Assert.Contains("SIMULAÇÃO DE PARCELAMENTO", texto)
+        Assert.Contains("922001 2076/3/1 0/0", texto)
+        Assert.Contains("Até 2 parcela(s) - LEI 1/2078", texto)
+        Assert.Contains("112,65", texto)
+    End Sub
+
+    ' The rule's least instalment: a number of instalments that would make them smaller is refused
+    ' and taken back by one.
+    <Fact>
+    Public Sub InstalmentBelowTheRulesLimitIsRefused()
+        Debito(922001, 2076, 3, 100D)
+        Regra(12, 0, 0, 50)
+        Dim f = Forms.FrmParcelamento
+        Dim textos = Caixas(Sub()
+                                f.Show()
+                                f.TxtVencimento.Value = New Date(2078, 2, 10)
+                                f.TxtDataParcelamento.Value = New Date(2078, 2, 1)
+                                f.CmbContribuinte.SelectedValue = 92201
+                                f.CmbSistema.SelectedValue = 2
+                                f.TxtCadastro.Text = "922001"
+                                f.Button1.PerformClick()
+                                f.TxtQtdParcela.Value = 2
+                                f.TxtQtdParcela.Value = 3
+                            End Sub)
+        Dim qtd = f.TxtQtdParcela.Value
+        f.Close()
+        Assert.Contains("Valor da parcela inferior ao valor limite configurado no sistema!", textos)
+        Assert.Equal(2, qtd)
+    End Sub
+
+    ' What the screens check before they start: the taxpayer and the registration are required; an
+    ' agreement with an instalment paid is not excluded.
+    <Fact>
+    Public Sub MissingFieldsAndPaidAgreementsAreRefused()
+        Dim f = Forms.FrmParcelamento
+        Dim textos = Caixas(Sub()
+                                f.Show()
+                                f.Button1.PerformClick()
+                                f.CmbContribuinte.SelectedValue = 92201
+                                f.CmbSistema.SelectedValue = 2
+                                f.Button1.PerformClick()
+                            End Sub)
+        f.Close()
+        Assert.Equal({"Contribuinte Obrigatório!", "Cadastro Obrigatório!"}, textos.ToArray())
+
+        Debito(922001, 2076, 3, 100D)
+        Parcelar(2)
+        Exec("update tb_cadastro_financeiro set pagamento = '2078-02-10' where seqsistema = 922001 and cddivida > 0 and parcela = 1")
+        Dim x = Forms.FrmExclusao_Parcelamento
+        textos = Caixas(Sub()
+                            x.Show()
+                            x.CmbContribuinte.SelectedValue = 92201
+                            x.CmbSistema.SelectedValue = 2
+                            x.TxtCadastro.Text = "922001"
+                            x.Button1.PerformClick()
+                            x.BtConfirma.PerformClick()
+                        End Sub)
+        x.Close()
+        Assert.Equal({"Erro - Consta pagamento em alguma parcela do parcelamento!"}, textos.ToArray())
+        Assert.True(IsDBNull(Scalar("select data_exclusao from tb_parcelamento where contribuinte = 92201")))
+    End Sub
+
+    ' Estorno em massa: the taxpayer's agreements in arrears are reversed together.
+    <Fact>
+    Public Sub AgreementsInArrearsAreReversedTogether()
+        Debito(922001, 2076, 3, 100D)
+        Debito(922002, 2076, 3, 80D)
+        Parcelar(2, New Date(2026, 10, 10))
+        Parcelar(2, New Date(2026, 10, 10), 922002)
+        Dim m = Forms.FrmParcelamentoEstornoMassa
+        Dim textos = Caixas(Sub()
+                                m.Show()
+                                m.TxtContribuinte.Text = "92201"
+                                m.Button1.PerformClick()
+                                m.ChTodos.Checked = True
+                                m.GetType.GetMethod("ChTodos_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m, {m, EventArgs.Empty})
+                                m.Button5.PerformClick()
+                            End Sub)
+        m.Close()
+        Assert.Contains("Estorno Efetuado com Sucesso!", textos)
+        Assert.Equal(2, CInt(Scalar("select count(*) from tb_parcelamento where contribuinte = 92201 and estorno = 'Sim'")))
+        Assert.Equal(180D, CDec(Scalar("select sum(valor) from tb_cadastro_financeiro where contribuinte = 92201 and cddivida = 0 and pagamento is null")))
+    End Sub
+
+    Private Shared Sub Regra(parcelas As Integer, descMulta As Decimal, descJuros As Decimal, limite As Decimal)
+        Exec("insert into tb_parcelamento_parametros(exercicio,lei,data_limite,max_parcela,desc_correcao,desc_multa,desc_juros,corrente,parcelamento,valor_limite,sistema,pessoa,parcela_final) values (2078,'LEI 1/2078','2078-12-31',1,0," & descMulta & "," & descJuros & ",'N','S'," & limite & ",2,'T'," & parcelas & ")")
+    End Sub
 End Class
