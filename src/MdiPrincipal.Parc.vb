@@ -31,4 +31,20 @@ Partial Class MdiPrincipal
         AbrirParc(FrmConsulta_Parc)
     End Sub
 
+    Public Sub ParcelamentoEstorno()
+        AbrirParc(FrmParcelamentoEstorno)
+    End Sub
+
+    Public Sub EstornoParcelamentoMassa()
+        AbrirParc(FrmParcelamentoEstornoMassa)
+    End Sub
+
+    Private Sub ParcelamentoDeDébitosInscritoEmDívidaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ParcelamentoDeDébitosInscritoEmDívidaToolStripMenuItem.Click
+        AbrirParc(FrmParcelamento)
+    End Sub
+
+    Private Sub ExclusãoDeParcelamentosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExclusãoDeParcelamentosToolStripMenuItem.Click
+        AbrirParc(FrmExclusao_Parcelamento)
+    End Sub
+
 End Class

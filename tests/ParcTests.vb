@@ -327,7 +327,48 @@ Public Class ParcTests
         Assert.Equal(180D, CDec(Scalar("select sum(valor) from tb_cadastro_financeiro where contribuinte = 92201 and cddivida = 0 and pagamento is null")))
     End Sub
 
+    ' Estatística: an agreement of 403,70 with its first instalment paid; the period's figures and
+    ' their print.
+    <Fact>
+    Public Sub StatisticsShowWhatTheAgreementsReceivedAndStillOwe()
+        Debito(922001, 2076, 3, 100D)
+        Debito(922001, 2076, 4, 200D)
+        Parcelar(3)
+        Exec("update tb_cadastro_financeiro set pagamento = '2078-02-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
+        Dim s = Forms.FrmParcelamentoEstatistica
+        s.Show()
+        s.TxtDataInicial.Text = "01/01/2078"
+        s.TxtDataFinal.Text = "28/02/2078"
+        s.TxtReferencia.Value = New Date(2078, 3, 31)
+        s.btnConsultar.PerformClick()
+        Assert.Equal("1 300,00 403,70 134,56 134,57 269,13 50,00%", String.Join(" ", {s.TxtQuantidade.Text, s.TxtOrigem.Text, s.TxtValorAtualizado.Text, s.TxtValorPago.Text, s.TxtValorNaoPagas.Text, s.TxtReceber.Text, s.lblInadimplencia.Text}).Replace("R$ ", ""))
+        StiReport.LastRenderedText = ""
+        s.btnImpirmir.PerformClick()
+        s.Close()
+        Assert.Contains("Inadimplência: 50,00%", StiReport.LastRenderedText)
+        Assert.Contains("2078/4                          134,57", StiReport.LastRenderedText)
+    End Sub
+
+    ''' <summary>A rule of 2078 for IPTU, saved on FrmParcelamentoParametros as the clerk does.</summary>
     Private Shared Sub Regra(parcelas As Integer, descMulta As Decimal, descJuros As Decimal, limite As Decimal)
-        Exec("insert into tb_parcelamento_parametros(exercicio,lei,data_limite,max_parcela,desc_correcao,desc_multa,desc_juros,corrente,parcelamento,valor_limite,sistema,pessoa,parcela_final) values (2078,'LEI 1/2078','2078-12-31',1,0," & descMulta & "," & descJuros & ",'N','S'," & limite & ",2,'T'," & parcelas & ")")
+        Dim p = Forms.FrmParcelamentoParametros
+        p.Show()
+        p.TxtExercicio.Text = "2078"
+        p.TxtLei.Text = "LEI 1/2078"
+        p.TxtDataLimite.Value = New Date(2078, 12, 31)
+        p.TxtMax_Parcela.Text = "1"
+        p.TxtParcFinal.Text = parcelas
+        p.TxtDesc_correcao.Text = "0,00"
+        p.TxtDesc_multa.Text = descMulta.ToString("0.00")
+        p.TxtDesc_juros.Text = descJuros.ToString("0.00")
+        p.TxtValorLimite.Text = limite.ToString("0.00")
+        p.TxtJurosMoratorio.Text = "0,00"
+        p.CmbCorrente.Text = "N"
+        p.CmbParcelamento.Text = "S"
+        p.CmbSistema.SelectedValue = 2
+        p.CmbPessoa.Text = "Todas"
+        p.BtIncluir.PerformClick()
+        Assert.Equal(1, p.DtGrid.Rows.Count)
+        p.Close()
     End Sub
 End Class
