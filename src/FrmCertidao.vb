@@ -24,7 +24,7 @@ Public Class FrmCertidao
 
             ' The system must be selected before BuscaDados, which reads it; selecting it
             ' afterwards would fire LimparDados and wipe the loaded data.
-            CmbSistema.SelectedValue = TxtConsulta.Text
+            CmbSistema.SelectedValue = CInt(TxtConsulta.Text)
             objCertidao.BuscaDados(TxtExercicio.Text, CmbSistema.SelectedValue, TxtCadastro.Text)
             CmbContribuinte.SelectedValue = TxtContribuinte.Text
             TxtCod_Contrib_Requerente.Text = TxtContribuinte.Text

@@ -16,7 +16,7 @@ Public Class FrmCertidaoNegativa
             Status = "N"
             BotaoNovoAlterar(ToolBotoes, Frame)
             TxtDataEmissao.Focus()
-            CmbSistema.SelectedValue = TxtConsulta.Text
+            CmbSistema.SelectedValue = CInt(TxtConsulta.Text)
             objCertidaoNegativa.BuscaDados(TxtExercicio.Text, CmbSistema.SelectedValue, TxtCadastro.Text, TxtCod_Contrib_Requerente.Text)
             CmbContribuinte.SelectedValue = TxtContribuinte.Text
             TxtCod_Contrib_Requerente.Text = TxtContribuinte.Text

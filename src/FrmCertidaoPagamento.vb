@@ -76,7 +76,7 @@ Public Class FrmCertidaoPagamento
         ' An empty result from BuscaContribuinte leads to selecting the matching combo item; any
         ' other result shows the message and clears the box.
         If (existe = "") Then
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
         Else
             MsgBox("Contribuinte não Cadastrado!")
             TxtContribuinte.Text = ""
@@ -188,7 +188,7 @@ Public Class FrmCertidaoPagamento
             TxtContribuinte.Focus()
         Else
             TxtContribuinte.Text = Aux
-            CmbContribuinte.SelectedValue = Aux
+            CmbContribuinte.SelectedValue = CInt(Aux)
         End If
 
     End Sub

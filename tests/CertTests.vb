@@ -24,7 +24,8 @@ Public Class CertTests
         " delete from tb_certidao where cadastro between 950001 and 950002; delete from tb_certidao_valorvenal where cadastro between 950001 and 950002;" &
         " delete from tb_cadastro_financeiro where seqsistema between 950001 and 950002; delete from tb_vinculo_cadastros where cadastro_origem between 950001 and 950002;" &
         " delete from tb_cadastro_iptu where cadastro between 950001 and 950002; delete from tb_contribuinte where codigo in (9501, 9502);" &
-        " delete from tb_corpotexto where tipo like 'CERTIDAO_%'; delete from tb_mensagens where codigo = 95"
+        " delete from tb_corpotexto where tipo like 'CERTIDAO_%'; delete from tb_mensagens where codigo = 95;" &
+        " delete from tb_certidao_pagamento_det where contribuinte = 9501; delete from tb_certidao_pagamento where ano = 2096"
 
     Public Sub New()
         Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
@@ -58,6 +59,31 @@ Public Class CertTests
     Private Shared Sub Debito(ano As Integer, vencimento As String, Optional cddivida As Integer = 0, Optional cadastro As Integer = 950001)
         DatabaseFixture.Scalar("insert into tb_cadastro_financeiro (sistema, seqsistema, contribuinte, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento)" &
             " values (2, " & cadastro & ", 9501, " & ano & ", 3, 1, " & cddivida & ", 0, 100, '" & vencimento & "')")
+    End Sub
+
+    ' Certidão de pagamento: the taxpayer's paid instalments are listed; with none ticked nothing is
+    ' issued; the ticked payment is kept under the year's next number and printed.
+    <Fact>
+    Public Sub PaymentCertificateOfTheTickedPayments()
+        Debito(2095, "2020-03-10")
+        DatabaseFixture.Scalar("update tb_cadastro_financeiro set pagamento = '2020-03-09', valor_pago = 100 where seqsistema = 950001;" &
+                               " delete from tb_usuario where usuario = 'cert'; insert into tb_usuario (usuario, senha, nome, cargo) values ('cert', 'c', 'Célia Certa', 'Escriturária')")
+        CadSis.WkCodUsuario = CInt(DatabaseFixture.Scalar("select id from tb_usuario where usuario = 'cert'"))
+        Dim f = Forms.FrmCertidaoPagamento
+        f.Show()
+        f.TxtContribuinte.Text = "9501"
+        Sai(f.TxtContribuinte)
+        Assert.Equal("Eva Certa", f.CmbContribuinte.Text)
+        f.CmbSistema.SelectedValue = 2
+        f.Button1.PerformClick()
+        Assert.Equal(1, f.GridItens.Rows.Count)
+        Assert.Equal({"Nenhum registro selecionado para geração da certidão!"}, Caixas(Sub() f.Button3.PerformClick()))
+        f.GridItens.Rows(0).Cells("seleciona").Value = True
+        Dim texto = Impresso(Sub() f.Button3.PerformClick())
+        Assert.Equal(100D, CDec(DatabaseFixture.Scalar("select valor_pago from tb_certidao_pagamento_det where contribuinte = 9501")))
+        Assert.Contains("CERTIDÃO DE PAGAMENTO Nº 1/2096", texto)
+        Assert.Contains("Célia Certa", texto)
+        DatabaseFixture.Scalar("delete from tb_usuario where usuario = 'cert'")
     End Sub
 
     ''' <summary>Runs a job, answering its message boxes in turn (then No), and returns their texts.</summary>
