@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Menu routines of part FIN whose screens search or register taxpayers (FrmPesquisaContribuinte,
-''' FrmContribuinte): they come into the build with those screens. Each opens its screen as an MDI
+''' FrmContribuinte). Each opens its screen as an MDI
 ''' child, the default instance that the screen's data class writes into.
 ''' </summary>
 Partial Class MdiPrincipal

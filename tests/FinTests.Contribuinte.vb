@@ -3,7 +3,7 @@ Imports Stimulsoft.Report
 
 ''' <summary>
 ''' Part FIN, the jobs whose screens search or register taxpayers (FrmPesquisaContribuinte,
-''' FrmContribuinte): out of the test build until those screens come into the program.
+''' FrmContribuinte).
 ''' </summary>
 Partial Public Class FinTests
 
