@@ -33,7 +33,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarDeclaracoes", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarDeclaracoesRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarDeclaracoesRequest
         
         '''<remarks/>
@@ -56,7 +56,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarPerguntas", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarPerguntasRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarPerguntasRequest
         
         '''<remarks/>
@@ -79,7 +79,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarOrientacoes", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarOrientacoesRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarOrientacoesRequest
         
         '''<remarks/>
@@ -102,7 +102,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarRestricoesOperacaoViabilidade", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarRestricoesOperacaoViabilidadeRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarRestricoesOperacaoViabilidadeRequest
         
         '''<remarks/>
@@ -125,7 +125,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarRestricoesOperacaoLicenciamento", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarRestricoesOperacaoLicenciamentoRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarRestricoesOperacaoLicenciamentoRequest
         
         '''<remarks/>
@@ -148,7 +148,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMotivosCassacao", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMotivosCassacaoRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarMotivosCassacaoRequest
         
         '''<remarks/>
@@ -171,7 +171,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMotivosCancelamentoCassacao", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMotivosCancelamentoCassacaoRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarMotivosCancelamentoCassacaoRequest
         
         '''<remarks/>
@@ -194,7 +194,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarPorCep", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarPorCepRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarPorCepRequest
         
         '''<remarks/>
@@ -222,7 +222,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarPais", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarPaisRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarPaisRequest
         
         '''<remarks/>
@@ -245,7 +245,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarAtividadesCNAE", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarAtividadesCNAERequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarAtividadesCNAERequest
         
         '''<remarks/>
@@ -273,7 +273,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarAtividadesAuxiliares", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarAtividadesAuxiliaresRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarAtividadesAuxiliaresRequest
         
         '''<remarks/>
@@ -296,7 +296,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarNaturezasJuridicas", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarNaturezasJuridicasRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarNaturezasJuridicasRequest
         
         '''<remarks/>
@@ -319,7 +319,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarStatusSolicitacaoLicenca", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarStatusSolicitacaoLicencaRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarStatusSolicitacaoLicencaRequest
         
         '''<remarks/>
@@ -342,7 +342,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarStatusLicenciamento", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarStatusLicenciamentoRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarStatusLicenciamentoRequest
         
         '''<remarks/>
@@ -365,7 +365,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMotivosIndeferimentoMunicipal", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMotivosIndeferimentoMunicipalRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarMotivosIndeferimentoMunicipalRequest
         
         '''<remarks/>
@@ -388,7 +388,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarIrregularidadesLicenciamento", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarIrregularidadesLicenciamentoRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarIrregularidadesLicenciamentoRequest
         
         '''<remarks/>
@@ -411,7 +411,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMunicipios", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMunicipiosRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarMunicipiosRequest
         
         '''<remarks/>
@@ -439,7 +439,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMunicipiosCONCLA", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarMunicipiosCONCLARequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarMunicipiosCONCLARequest
         
         '''<remarks/>
@@ -467,7 +467,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarDadosCeritificadoDigital", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarDadosCertificadoDigitalRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarDadosCertificadoDigitalRequest
         
         '''<remarks/>
@@ -495,7 +495,7 @@ Namespace GalmeVel
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarLicenca", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarLicencaRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarLicencaRequest
         
         '''<remarks/>

@@ -9,7 +9,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarEmpresaPorCNPJ", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarEmpresaPorCNPJRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarEmpresaPorCNPJRequest
         
         '''<remarks/>
@@ -37,7 +37,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarProtocolo", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarProtocoloRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarProtocoloRequest
         
         '''<remarks/>
@@ -66,7 +66,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarProtocoloPorCNPJ", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarProtocoloPorCNPJRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarProtocoloPorCNPJRequest
         
         '''<remarks/>
@@ -95,7 +95,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarNumeroProtocolosPorCNPJ", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarNumeroProtocolosPorCNPJRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarNumeroProtocolosPorCNPJRequest
         
         '''<remarks/>
@@ -123,7 +123,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarResultadoViabilidade", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarResultadoViabilidadeRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class InformarResultadoViabilidadeRequest
         
         '''<remarks/>
@@ -152,7 +152,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarInicioLicenciamentoAltoRisco", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarInicioLicenciamentoAltoRiscoRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class InformarInicioLicenciamentoAltoRiscoRequest
         
         '''<remarks/>
@@ -181,7 +181,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarResultadoLicenciamentoAltoRisco", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarResultadoLicenciamentoAltoRiscoRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class InformarResultadoLicenciamentoAltoRiscoRequest
         
         '''<remarks/>
@@ -210,7 +210,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarResultadoLicenciamento", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarResultadoLicenciamentoRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class InformarResultadoLicenciamentoRequest
         
         '''<remarks/>
@@ -238,7 +238,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="CassarLicencaAtiva", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="CassarLicencaAtivaRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class CassarLicencaAtivaRequest
         
         '''<remarks/>
@@ -267,7 +267,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="LiberarLicencaCassada", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="LiberarLicencaCassadaRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class LiberarLicencaCassadaRequest
         
         '''<remarks/>
@@ -296,7 +296,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="CancelarCassacaoLicenca", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="CancelarCassacaoLicencaRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class CancelarCassacaoLicencaRequest
         
         '''<remarks/>
@@ -325,7 +325,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConfirmarViabilidade", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConfirmarViabilidadeRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConfirmarViabilidadeRequest
         
         '''<remarks/>
@@ -354,7 +354,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarStatusViabilidade", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="ConsultarStatusViabilidadeRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class ConsultarStatusViabilidadeRequest
         
         '''<remarks/>
@@ -382,7 +382,7 @@ Namespace SILOperacionais_webservice
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
      System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced),  _
-     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarResultadoViabilidadePrevia", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
+     System.ServiceModel.MessageContractAttribute(WrapperName:="InformarResultadoViabilidadePreviaRequest", WrapperNamespace:="http://tempuri.org/", IsWrapped:=true)>  _
     Public Class InformarResultadoViabilidadePreviaRequest
         
         '''<remarks/>

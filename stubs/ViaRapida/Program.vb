@@ -13,11 +13,11 @@
 ' the screen's rules say (5 approved needs the inscription; 5, 6 and 8 need reason, complement and
 ' description; one analysis a protocol) and lands in the protocol: its inscription number and a new
 ' situation with the reason sent.
-' SOAP (POST, the operation is the body's first element): ConsultarNumeroProtocolos,
-' ConsultarProtocolo and ConsultarStatusLicenciamento answer from the licensing requests held (sent
-' with ConsultarProtocolo's own shape to .../solicitacoes as XML); ListarProtcolosViabilidade,
+' SOAP (POST, the operation is the body's first element, less a "Request" ending): ConsultarNumeroProtocolos,
+' ConsultarProtocolo and ConsultarStatusLicenciamento answer from the licensing requests held (each
+' sent as a Solicitacao in a SOAP body to .../solicitacoes); ListarProtcolosViabilidade,
 ' ConsultarDadosProtocoloViabilidade and ConsultarStatusViabilidade from the viability protocols
-' held (.../viabilidades). What it holds lives in memory; a second argument may name a JSON file
+' held (each a ConsultarDadosProtocoloViabilidadeOut sent to .../viabilidades, dated on arrival). What it holds lives in memory; a second argument may name a JSON file
 ' with an array of protocols' details to hold from the start.
 Imports System.Net
 Imports System.Text.Json
@@ -30,7 +30,7 @@ Module Program
     Private ReadOnly Tokens As New HashSet(Of String)
     Private ReadOnly Protocolos As New SortedDictionary(Of String, JsonObject)
     Private ReadOnly Solicitacoes As New List(Of XElement)
-    Private ReadOnly Viabilidades As New List(Of XElement)
+    Private ReadOnly Viabilidades As New List(Of (Chegada As Date, Dados As XElement))
     Private ReadOnly Opcoes As New JsonSerializerOptions With {.Encoder = JavaScriptEncoder.UnsafeRelaxedJsonEscaping}
     Private ReadOnly Soap As XNamespace = "http://schemas.xmlsoap.org/soap/envelope/"
     Private ReadOnly Resultados As New Dictionary(Of Integer, String) From {{5, "Aprovada"}, {6, "Indeferida"}, {7, "Não se aplica"}, {8, "Baixada"}}
@@ -196,7 +196,7 @@ Module Program
         Dim operacao = pedido.Root.Element(Soap + "Body")?.Elements().FirstOrDefault()
         If recurso = "solicitacoes" OrElse recurso = "viabilidades" Then
             ' Held as sent: a licensing request (Solicitacao) or a viability protocol (its data).
-            If recurso = "solicitacoes" Then Solicitacoes.Add(operacao) Else Viabilidades.Add(operacao)
+            If recurso = "solicitacoes" Then Solicitacoes.Add(operacao) Else Viabilidades.Add((Now, operacao))
             Responder(ctx, 200, "text/xml", Envelope(New XElement(operacao.Name.Namespace + "Guardado", "1")))
             Return
         End If
@@ -205,8 +205,11 @@ Module Program
             Return
         End If
         Dim ns = operacao.Name.Namespace
-        Dim resposta As New XElement(ns + (operacao.Name.LocalName & "Response"))
-        Select Case operacao.Name.LocalName
+        ' The licensing services' request wrappers are named after their contracts (...Request).
+        Dim nome = operacao.Name.LocalName
+        If nome.EndsWith("Request") Then nome = nome.Substring(0, nome.Length - 7)
+        Dim resposta As New XElement(ns + (nome & "Response"))
+        Select Case nome
             Case "ConsultarNumeroProtocolos"
                 Dim inicio = Date.Parse(Valor(operacao, "DataInicial"), Globalization.CultureInfo.InvariantCulture)
                 Dim fim = Date.Parse(Valor(operacao, "DataFinal"), Globalization.CultureInfo.InvariantCulture)
@@ -214,13 +217,13 @@ Module Program
                 Dim achadas = Solicitacoes.Where(Function(s)
                                                      Dim d = Date.Parse(Valor(s, "DataHoraInclusao"), Globalization.CultureInfo.InvariantCulture)
                                                      Return d.Date >= inicio.Date AndAlso d.Date <= fim.Date AndAlso
-                                                            (String.IsNullOrEmpty(status) OrElse Filho(s, "Licencas")?.Descendants().Any(Function(x) x.Name.LocalName = "SituacaoLicenca" AndAlso Valor(x, "Id") = status))
+                                                            (String.IsNullOrEmpty(status) OrElse s.Descendants().Any(Function(x) x.Name.LocalName = "SituacaoLicenca" AndAlso Valor(x, "Id") = status))
                                                  End Function)
-                resposta.Add(New XElement(ns + "ConsultarNumeroProtocolosResult", achadas.Select(Function(s) New XElement(ns + "string", Valor(s, "NumeroProtocolo")))))
+                resposta.Add(New XElement(ns + "solicitacoes", achadas.Select(Function(s) New XElement(ns + "string", Valor(s, "NumeroProtocolo")))))
                 Resultado(resposta, ns)
             Case "ConsultarProtocolo"
                 Dim pedidos = Filho(operacao, "protocolos")?.Elements().Select(Function(x) x.Value).ToList()
-                resposta.Add(New XElement(ns + "ConsultarProtocoloResult",
+                resposta.Add(New XElement(ns + "solicitacoes",
                                           Solicitacoes.Where(Function(s) pedidos IsNot Nothing AndAlso pedidos.Contains(Valor(s, "NumeroProtocolo"))).Select(Function(s) Renomear(s, ns + "Solicitacao"))))
                 Resultado(resposta, ns)
             Case "ConsultarStatusLicenciamento"
@@ -231,38 +234,39 @@ Module Program
             Case "ListarProtcolosViabilidade", "ConsultarDadosProtocoloViabilidade", "ConsultarStatusViabilidade"
                 Viabilidade(operacao, resposta, ns)
             Case Else
-                Falhar(ctx, "Operação desconhecida: " & operacao.Name.LocalName)
+                Falhar(ctx, "Operação desconhecida: " & nome)
                 Return
         End Select
         Responder(ctx, 200, "text/xml", Envelope(resposta))
     End Sub
 
     Private Function Renomear(e As XElement, nome As XName) As XElement
-        Return New XElement(nome, e.Elements().Select(Function(x) Renomear(x, nome.Namespace + x.Name.LocalName)), If(e.HasElements, Nothing, e.Value))
+        Return New XElement(nome, e.Attributes().Where(Function(a) Not a.IsNamespaceDeclaration),
+                            e.Elements().Select(Function(x) Renomear(x, nome.Namespace + x.Name.LocalName)), If(e.HasElements, Nothing, e.Value))
     End Function
 
     Private Sub Resultado(resposta As XElement, ns As XNamespace)
         resposta.Add(New XElement(ns + "ResultCode", 100), New XElement(ns + "ResultDescription", "Sucesso"))
     End Sub
 
-    ''' <summary>The viability service: its request is one "request" element; the answer one "...Result".</summary>
+    ''' <summary>
+    ''' The viability service: its request is one "request" element, its answer one "...Result". The
+    ''' protocols are held as sent (a ConsultarDadosProtocoloViabilidadeOut) and dated on arrival.
+    ''' </summary>
     Private Sub Viabilidade(operacao As XElement, resposta As XElement, ns As XNamespace)
         Dim pedido = Filho(operacao, "request")
         Dim resultado As New XElement(ns + (operacao.Name.LocalName & "Result"))
-        Dim d As XNamespace = "Jucesp.Services.Viabilidades.Viabilidade/01"
         Select Case operacao.Name.LocalName
             Case "ListarProtcolosViabilidade"
                 Dim inicio = Date.Parse(Valor(pedido, "DataInicial"), Globalization.CultureInfo.InvariantCulture)
                 Dim fim = Date.Parse(Valor(pedido, "DataFinal"), Globalization.CultureInfo.InvariantCulture)
-                Dim achados = Viabilidades.Where(Function(v)
-                                                     Dim data As Date
-                                                     Return Date.TryParse(Valor(v, "DataSolicitacao"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, data) AndAlso data.Date >= inicio.Date AndAlso data.Date <= fim.Date
-                                                 End Function)
                 Dim arr As XNamespace = "http://schemas.microsoft.com/2003/10/Serialization/Arrays"
-                resultado.Add(New XElement(d + "Protocolos", achados.Select(Function(v) New XElement(arr + "string", Valor(v, "Protocolo")))))
+                resultado.Add(New XElement(ns + "Protocolos", Viabilidades.Where(Function(v) v.Chegada.Date >= inicio.Date AndAlso v.Chegada.Date <= fim.Date).
+                                                               Select(Function(v) New XElement(arr + "string", Valor(v.Dados, "ProtocoloViabilidade")))))
             Case "ConsultarDadosProtocoloViabilidade", "ConsultarStatusViabilidade"
-                Dim achado = Viabilidades.FirstOrDefault(Function(v) Valor(v, "Protocolo") = Valor(pedido, "Protocolo"))
-                If achado IsNot Nothing Then resultado.Add(achado.Elements().Select(Function(x) Renomear(x, d + x.Name.LocalName)))
+                Dim achado = Viabilidades.FirstOrDefault(Function(v) Valor(v.Dados, "ProtocoloViabilidade") = Valor(pedido, "Protocolo"))
+                Dim campos = If(operacao.Name.LocalName = "ConsultarStatusViabilidade", {"Eventos", "ProtocoloViabilidade", "ValidadeViabilidade"}, Nothing)
+                If achado.Dados IsNot Nothing Then resultado.Add(achado.Dados.Elements().Where(Function(x) campos Is Nothing OrElse campos.Contains(x.Name.LocalName)))
         End Select
         resposta.Add(resultado)
     End Sub
