@@ -25,7 +25,7 @@ Public Class VrTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name.StartsWith("FrmViaRapida") Then f.Close()
+            If f.GetType().Name.StartsWith("FrmViaRapida") OrElse f.GetType().Name.StartsWith("StiViewer") Then f.Close()
         Next
     End Sub
 
@@ -79,12 +79,20 @@ Public Class VrTests
         Return textos
     End Function
 
-    ' API settings job (Via Rapida API > Configurações): a new setting is saved from the screen; saved
-    ' by another user it retires the first and becomes the only active one.
+    ''' <summary>
+    ''' Opens a screen through MdiPrincipal's routine, as its menu item does (the main window itself
+    ''' is not shown, so the screen's Load waits for it).
+    ''' </summary>
+    Private Shared Function Abrir(Of T As Form)(rotina As Action(Of MdiPrincipal)) As T
+        rotina(Global.Arrecadacao.My.MyProject.Forms.MdiPrincipal)
+        Return Global.Arrecadacao.My.MyProject.Forms.MdiPrincipal.MdiChildren.OfType(Of T)().Last()
+    End Function
+
+    ' API settings job (Via Rápida API Importações > Configurações): a new setting is saved from the
+    ' screen; saved by another user it retires the first and becomes the only active one.
     <Fact>
     Public Sub ApiSettingsAreSavedFromTheScreenAndAnotherUserReplacesThem()
-        Dim f As New FrmViaRapidaApiConfig
-        f.Show()
+        Dim f = Abrir(Of FrmViaRapidaApiConfig)(Sub(m) m.ViaRapidaApiConfig())
         f.BtNovo.PerformClick()
         f.txtUsuario.Text = "prefeitura" : f.txtSenha.Text = "segredo" : f.txtUrlToken.Text = Base & "token"
         f.txtUrlInscricao.Text = Base & "inscricoes" : f.txtUrlConsulta.Text = Base & "consulta" : f.txtUrlAnalise.Text = Base & "analise"
@@ -168,7 +176,7 @@ Public Class VrTests
         Assert.Contains(denovo.OfType(Of String)(), Function(t) t.Contains("já recebida"))
     End Sub
 
-    ' Web-service settings job (Via Rapida Empresa > Configurações): the screen creates the four keys
+    ' Web-service settings job (Via Rápida Empresa > Configurações): the screen creates the four keys
     ' on first opening and keeps what is saved.
     <Fact>
     Public Sub WebServiceSettingsAreCreatedAndSaved()
