@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Menu routines of part VR whose screens use the taxpayer and fiscal registers' data classes
-''' (dbContribuinte, dbCadastro_Fiscal); this piece joins the build with them.
+''' (dbContribuinte, dbCadastro_Fiscal).
 ''' </summary>
 Partial Class MdiPrincipal
 

@@ -242,9 +242,12 @@ Public Class dbViaRapidaImportaProtocolos
         Return grid
     End Function
 
+    ''' <summary>A listing: its cells are clicked (the screen's actions), not edited.</summary>
     Public Sub AlimentaGrid(gridControl As DevExpress.XtraGrid.GridControl, gridView As DevExpress.XtraGrid.Views.Grid.GridView, lista As List(Of DadosRetornoGrid))
+        gridView.OptionsBehavior.Editable = False
         gridControl.DataSource = lista
         gridView.PopulateColumns()
+        gridView.BestFitColumns()
     End Sub
 
 #End Region

@@ -12,7 +12,9 @@ Public Class dbViaRapidaProtocoloDetalhes
         Return lista IsNot Nothing AndAlso lista.Any(Function(item) item IsNot Nothing)
     End Function
 
+    ''' <summary>Read-only listings; the details columns open on a click.</summary>
     Private Sub Alimentar(gridControl As GridControl, gridView As GridView, lista As Object)
+        gridView.OptionsBehavior.Editable = False
         gridControl.DataSource = lista
         gridView.PopulateColumns()
         gridView.BestFitColumns()

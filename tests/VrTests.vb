@@ -2,14 +2,14 @@
 ''' Part VR: Via Rápida. The API settings, the protocols' import, details and analysis against the
 ''' Via Rápida stand-in (stubs/ViaRapida, port 18297, started here with the protocol it holds), the
 ''' web-service settings and the import report, each through its screen or the data class its
-''' screen calls, on the SQL Server stand-in's test catalog. Protocols SPP2091*, CNPJ 97000000000197.
+''' screen calls, on the SQL Server stand-in's test catalog. Protocols SPP2091*, CNPJ 97000000000123.
 ''' </summary>
 <Collection("Database")>
 Public Class VrTests
     Implements IDisposable, IClassFixture(Of VrStandIn)
 
     Private Const Porta As Integer = VrStandIn.Porta
-    Private Const Cnpj As String = "97000000000197"
+    Private Const Cnpj As String = "97000000000123"
     Private ReadOnly Base As String = "http://127.0.0.1:" & Porta & "/redesim/"
 
     Public Sub New()
@@ -57,7 +57,9 @@ Public Class VrTests
         Assert.Equal(1, New dbViaRapidaApi().SalvarConfiguracao(config))
     End Sub
 
-    ''' <summary>Runs a job that ends in message boxes, closing each as it opens; returns their texts.</summary>
+    ''' <summary>
+    ''' Runs a job that ends in message boxes, answering each Yes as it opens; returns their texts.
+    ''' </summary>
     Private Shared Function Mensagens(job As Action) As List(Of String)
         Dim textos As New List(Of String)
         Dim relogio As New Timer With {.Interval = 100}
@@ -66,6 +68,7 @@ Public Class VrTests
                                          If f.GetType.Name.Contains("MessageBox") Then
                                              Dim campo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                              textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
+                                             f.DialogResult = DialogResult.Yes
                                              f.Close()
                                          End If
                                      Next
@@ -126,6 +129,59 @@ Public Class VrTests
         Assert.Equal("Gama Comércio Ltda", grade.nomeEmpresarial)
         Assert.Equal("Não", grade.incorporado)
         Assert.NotNull(grade.img_detalhar)
+    End Sub
+
+    ''' <summary>A click on a cell of a grid's row, as the mouse gives it.</summary>
+    Private Shared Sub Clicar(grid As Control, linha As Integer, coluna As Integer)
+        Dim dgv = Tabela(grid)
+        GetType(DataGridView).GetMethod("OnCellMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(dgv, {New DataGridViewCellMouseEventArgs(coluna, linha, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})
+    End Sub
+
+    Private Shared Function Tabela(grid As Control) As DataGridView
+        Return If(TryCast(grid, DataGridView), grid.Controls.Cast(Of Control).Select(Function(c) Tabela(c)).FirstOrDefault(Function(d) d IsNot Nothing))
+    End Function
+
+    ''' <summary>The import screen after a search of March 2091, and the grid row of a protocol.</summary>
+    Private Function Pesquisar(numero As String, ByRef linha As Integer) As FrmViaRapidaImportaProtocolos
+        Dim f As New FrmViaRapidaImportaProtocolos
+        f.Show()
+        f.dtpDataInicial.Value = #3/1/2091# : f.dtpDataFinal.Value = #3/31/2091#
+        Assert.Empty(Mensagens(Sub() f.btnPesquisar.PerformClick()))
+        linha = Enumerable.Range(0, f.GridViewProtocolo.RowCount).First(Function(i) CStr(f.GridViewProtocolo.GetRowCellValue(i, f.GridViewProtocolo.Columns(3))) = numero)
+        Return f
+    End Function
+
+    ' Protocol import and incorporation job (Via Rápida API Importações > Protocolos): the period's
+    ' protocols fill the screen's grid; "Incorporar" writes the company as taxpayer, its fiscal
+    ' register and its partner, and marks the protocol, which is then refused a second time.
+    <Fact>
+    Public Sub ProtocolIsFoundOnTheScreenAndIncorporated()
+        Configurar()
+        Dim numero = NovoProtocolo()
+        DatabaseFixture.Scalar("delete from tb_contribuinte where cnpj in ('" & Cnpj & "', '11144477735'); delete from tb_socios where sistema = 3 and exercicio = 2091")
+        Dim linha As Integer
+        Dim f = Pesquisar(numero, linha)
+        Dim textos = Mensagens(Sub() Clicar(f.GridControlProtocolo, linha, 1))
+        Assert.Equal("Protocolo incorporado com sucesso!", textos.Last())
+        Dim codigo = CInt(DatabaseFixture.Scalar("select codigo from tb_contribuinte where cnpj = '" & Cnpj & "'"))
+        Assert.Equal("Gama Comércio Ltda", CStr(DatabaseFixture.Scalar("select razaosocial from tb_cadastro_fiscal where contribuinte = " & codigo)))
+        Dim socio = CInt(DatabaseFixture.Scalar("select codigo from tb_contribuinte where cnpj = '11144477735'"))
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from tb_socios where sistema = 3 and contribuinte = " & socio)))
+        Assert.NotEqual(Date.MinValue, New dbViaRapidaImportaProtocolos().CarregarProtocoloMap(numero).data_incorporacao)
+        Assert.Equal({"Protocolo já incorporado ao sistema!"}, Mensagens(Sub() Clicar(f.GridControlProtocolo, linha, 1)).ToArray())
+        f.Close()
+    End Sub
+
+    ' "Enviar Análise" on a protocol not yet incorporated is refused.
+    <Fact>
+    Public Sub AnalysisWaitsForTheIncorporation()
+        Configurar()
+        Dim numero = NovoProtocolo()
+        Dim linha As Integer
+        Dim f = Pesquisar(numero, linha)
+        Assert.Equal({"É necessário realizar a incorporação do protocolo antes de realizar a análise!"}, Mensagens(Sub() Clicar(f.GridControlProtocolo, linha, 2)).ToArray())
+        f.Close()
     End Sub
 
     ' Protocol details job: the details screen shows the kept protocol, the inscription found in the
