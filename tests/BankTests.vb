@@ -36,10 +36,11 @@ Public Class BankTests
         If servidor Is Nothing OrElse servidor.HasExited Then servidor = Bancos()
         Sql("delete from tb_pix_controle where ano = 2047; delete from tb_codigo_de_barras where id_usuario = 47;" &
             "delete from tb_cadastro_financeiro where ano = 2047; delete from tb_contribuinte where codigo in (2301, 2302);" &
-            "delete from tb_tipo_arrecadacao where convenioPix like '230470_'; delete from tb_cadbanc where descricao = 'BB BANK';" &
+            "delete from tb_tipo_arrecadacao where convenioPix like '230470_' or convenio_cedente = '23047'; delete from tb_cadbanc where descricao in ('BB BANK', 'SICREDI BANK');" &
+            "delete from tb_retorno_remessa where nossonumero_bw in ('2301001', '2301002'); delete from tb_nossonumero_depara where banco = 748 and exercicio = 2047;" &
             "delete from tb_sistemas where codigo = 2; insert into tb_sistemas (codigo, descricao) values (2, 'IPTU');" &
             "insert into tb_contribuinte (codigo, nome, cpf, cnpj) values (2301, 'PEDRO PIX', '12345678909', ''), (2302, 'SEM DOCUMENTO', '', '');" &
-            "insert into tb_cadbanc (banco, agencia, conta, descricao) values ('001', '1234', '99999', 'BB BANK');" &
+            "insert into tb_cadbanc (banco, agencia, conta, descricao) values ('001', '1234', '99999', 'BB BANK'), ('748', '0747', '12345', 'SICREDI BANK');" &
             "insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, nossonumero) values " &
             "(2301, 2, 2301, 2047, 1, 1, 0, 0, 150, '2047-03-10', 2301001), (2301, 2, 2301, 2047, 2, 2, 0, 0, 160, '2047-04-10', 2301002), " &
             "(2302, 2, 2302, 2047, 1, 1, 0, 0, 170, '2047-03-10', 2302001)")
@@ -220,6 +221,32 @@ Public Class BankTests
         Assert.Equal(44, barras.Length)
         Assert.StartsWith("8", barras)
         Assert.Equal({"Não Foi Encontrado Registro para Geração!"}, Caixas(Sub() f.Button2.PerformClick()))
+    End Sub
+
+    ' Sicredi slip: registered at the bank (token with the beneficiary's access code, then the slip
+    ' with its number, due date, value and payer), the slip prints the Pix code of the bank's answer,
+    ' kept as the title's return (P1); printed again it is not registered twice. With a wrong access
+    ' code the bank gives no token: the user is told and the slip prints without Pix.
+    <Fact>
+    Public Sub SicrediSlipIsRegisteredAndPrintsItsPix()
+        Sql("insert into tb_tipo_arrecadacao (banco, tipo, convenio_cedente, carteira, agencia, conta, inativo, registrowebservice, codigoacesso, tokenEndpoint, urlApi, appKey) " &
+            "select id, 'Cob. Simples Com Registro 17/19', '23047', '01', '0747', '12345', 'N', 'S', 'acesso', 'http://127.0.0.1:" & porta & "/auth/openapi/token', " &
+            "'http://127.0.0.1:" & porta & "/cobranca/boleto/v1/boletos', 'app-key' from tb_cadbanc where descricao = 'SICREDI BANK'")
+        Dim tipo = CInt(Valor("select id from tb_tipo_arrecadacao where convenio_cedente = '23047'"))
+        Assert.Equal(New String() {}, Guia(tipo, 2301, 1))
+        Dim pix = CStr(Valor("select url_qrcode from tb_retorno_remessa where nossonumero_bw = '2301001' and ocorrencia = 'P1'"))
+        Assert.StartsWith("000201010212", pix)
+        Assert.Contains("127.0.0.1:" & porta & "/pix/", pix)
+        Assert.Contains("5406150.00", pix)
+        Assert.Contains("SICREDI | 748-X", Impresso())
+        Assert.Contains(pix, Impresso())
+        Assert.Equal(New String() {}, Guia(tipo, 2301, 1))
+        Assert.Contains(pix, Impresso())
+
+        Sql("update tb_tipo_arrecadacao set codigoacesso = 'errado' where id = " & tipo)
+        Assert.Equal({"Erro no Registro do Boleto!"}, Guia(tipo, 2301, 2))
+        Assert.Contains("Parcela 2", Impresso())
+        Assert.Equal(1, CInt(Valor("select count(*) from tb_retorno_remessa where nossonumero_bw in ('2301001', '2301002')")))
     End Sub
 
 End Class
