@@ -12,9 +12,8 @@ Imports Stimulsoft.Report
 ''' </summary>
 <Collection("Database")>
 Public Class BankTests
-    Implements IDisposable
+    Implements IDisposable, IClassFixture(Of BancosNoAr)
 
-    Private Shared servidor As Process
     Private Shared porta As Integer
     Private ReadOnly hostAntes As String
 
@@ -24,7 +23,8 @@ Public Class BankTests
         End Get
     End Property
 
-    Public Sub New()
+    Public Sub New(bancos As BancosNoAr)
+        porta = bancos.Porta
         Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
         CadSis.WkExercicio = 2047
         CadSis.WkCodUsuario = 47
@@ -33,7 +33,6 @@ Public Class BankTests
         CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
         hostAntes = GetSetting("BWarrecadacao", "Padrao", "host_internet", vbNullChar)
         SaveSetting("BWarrecadacao", "Padrao", "host_internet", "127.0.0.1")
-        If servidor Is Nothing OrElse servidor.HasExited Then servidor = Bancos()
         Sql("delete from tb_pix_controle where ano = 2047; delete from tb_codigo_de_barras where id_usuario = 47;" &
             "delete from tb_cadastro_financeiro where ano = 2047; delete from tb_contribuinte where codigo in (2301, 2302);" &
             "delete from tb_tipo_arrecadacao where convenioPix like '230470_' or convenio_cedente = '23047'; delete from tb_cadbanc where descricao in ('BB BANK', 'SICREDI BANK');" &
@@ -63,34 +62,6 @@ Public Class BankTests
 
     Private Shared Function Valor(comando As String) As Object
         Return DatabaseFixture.Scalar(comando)
-    End Function
-
-    ''' <summary>The banks' stand-in on a free port, built first if need be; it ends with the tests.</summary>
-    Private Shared Function Bancos() As Process
-        Dim livre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        livre.Start()
-        porta = CType(livre.LocalEndpoint, Net.IPEndPoint).Port
-        livre.Stop()
-        Dim raiz = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.Directory.Exists(IO.Path.Combine(raiz.FullName, "stubs", "Bancos"))
-            raiz = raiz.Parent
-        End While
-        Dim projeto = IO.Path.Combine(raiz.FullName, "stubs", "Bancos")
-        Dim dll = IO.Path.Combine(projeto, "bin", "Debug", "net10.0", "Bancos.dll")
-        If Not IO.File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
-        Dim p = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & porta) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        p.BeginOutputReadLine()
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not p.HasExited Then p.Kill()
-        For i = 1 To 50
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", porta)
-                    Exit For
-                End Using
-            Catch ex As Net.Sockets.SocketException
-                Thread.Sleep(200)
-            End Try
-        Next
-        Return p
     End Function
 
     ''' <summary>
@@ -201,6 +172,7 @@ Public Class BankTests
     ' Geração URL Pix API: the open installments of the year on a collection agreement get their Pix
     ' charge at the bank (bar code of the guide, value, due date), one row each in the Pix control;
     ' those that already hold a Pix of the bank (the slip's) are left, and a second run finds none.
+    ' An installment already past due gets no charge (the bank refuses it) and the run says so.
     <Fact>
     Public Sub PixControleCreatesTheChargesOfTheYear()
         Dim slip = TipoBB("Cobrança Sem Registro", "2304704", "2304704", "segredo")
@@ -221,6 +193,10 @@ Public Class BankTests
         Assert.Equal(44, barras.Length)
         Assert.StartsWith("8", barras)
         Assert.Equal({"Não Foi Encontrado Registro para Geração!"}, Caixas(Sub() f.Button2.PerformClick()))
+
+        Sql("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, nossonumero) values (2302, 2, 2302, 2047, 3, 3, 0, 0, 180, '2020-01-10', 2302003)")
+        Assert.Equal({"Operação concluida com erros, favor REPETIR A OPERAÇÃO!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Assert.Equal(3, CInt(Valor("select count(*) from tb_pix_controle where ano = 2047")))
     End Sub
 
     ' Sicredi slip: registered at the bank (token with the beneficiary's access code, then the slip
@@ -249,4 +225,41 @@ Public Class BankTests
         Assert.Equal(1, CInt(Valor("select count(*) from tb_retorno_remessa where nossonumero_bw in ('2301001', '2301002')")))
     End Sub
 
+End Class
+
+''' <summary>The banks' stand-in (stubs/Bancos, built first if need be) on a free port while BankTests run.</summary>
+Public Class BancosNoAr
+    Implements IDisposable
+
+    Public ReadOnly Porta As Integer
+    Private ReadOnly servidor As Process
+
+    Public Sub New()
+        Dim livre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        livre.Start()
+        Porta = CType(livre.LocalEndpoint, Net.IPEndPoint).Port
+        livre.Stop()
+        Dim raiz = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not IO.Directory.Exists(IO.Path.Combine(raiz.FullName, "stubs", "Bancos"))
+            raiz = raiz.Parent
+        End While
+        Dim projeto = IO.Path.Combine(raiz.FullName, "stubs", "Bancos")
+        Dim dll = IO.Path.Combine(projeto, "bin", "Debug", "net10.0", "Bancos.dll")
+        If Not IO.File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
+        servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & Porta) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        servidor.BeginOutputReadLine()
+        For i = 1 To 50
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", Porta)
+                    Exit For
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Thread.Sleep(200)
+            End Try
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not servidor.HasExited Then servidor.Kill()
+    End Sub
 End Class
