@@ -7,8 +7,9 @@ Imports Arrecadacao
 ''' Part AGUA-2: water billing parameters, the monthly calculation, bills, the handheld billing file
 ''' and its return, postings and reports, through the screens' default instances (as MdiPrincipal
 ''' opens them) and their data classes, against the SQL Server stand-in's test catalog. These tests
-''' keep to connections 980001-980009 (the month's calculation takes every connection, so other tests'
-''' connections are cleared first), taxpayers and streets 9801-9802 and the year 2095.
+''' keep to connections 980001-980009 on reading route 95/95 (the month's calculation and the handheld
+''' files take them by that route, so other tests' connections stay out), taxpayers and streets
+''' 9801-9802 and the year 2095.
 ''' </summary>
 <Collection("Database")>
 Public Class Agua2Tests
@@ -25,7 +26,7 @@ Public Class Agua2Tests
         CadSis.WkCodUsuario = 1
         CadSis.WkCodFirma = 1
         CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
-        DatabaseFixture.Scalar("delete from tb_cadlig_agua; delete from tb_cadleitura_agua where exercicio = 2095;" &
+        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro between 980001 and 980009; delete from tb_cadleitura_agua where exercicio = 2095;" &
             " delete from tb_calculo_agua where exercicio = 2095; delete from tb_cadastro_financeiro where sistema = 1 and ano = 2095;" &
             " delete from tb_cadastro_financeiro_seq where sistema = 1 and ano = 2095;" &
             " delete from tb_contribuinte where codigo in (9801, 9802); delete from tb_logradouro where codigo in (9801, 9802);" &
@@ -44,7 +45,7 @@ Public Class Agua2Tests
 
     Private Shared Sub Ligacao(cadastro As Integer, contribuinte As Integer, logradouro As Integer, sequencia As Integer)
         DatabaseFixture.Scalar(String.Format("insert into tb_cadlig_agua (cadastro, contribuinte, cod_logradouro, numero, situacao, esgoto, categoria, numero_hidrometro, sequencia, razao, rota, cod_setor, data_cadastro)" &
-            " values ({0}, {1}, {2}, '{3}', '0 - Funcionando', 'S', 0, 'H{0}', {3}, 1, 1, 1, '2095-01-01')", cadastro, contribuinte, logradouro, sequencia))
+            " values ({0}, {1}, {2}, '{3}', '0 - Funcionando', 'S', 0, 'H{0}', {3}, 95, 95, 1, '2095-01-01')", cadastro, contribuinte, logradouro, sequencia))
     End Sub
 
     Private Shared Sub Leitura(cadastro As Integer, mes As Integer, leitura As Integer, consumo As Integer)
@@ -102,6 +103,7 @@ Public Class Agua2Tests
         f.Show()
         f.TxtExercicio.Text = "2095"
         f.TxtMes.Text = "3"
+        f.TxtRazao.Text = "95" : f.TxtRota.Text = "95"
         f.TxtVencimento.Value = New Date(2095, 4, 10)
         Assert.Equal({"Confirma Cálculo da Água Referente ao Exercício: 2095 Mês: 3?", "Concluído com Sucesso!"}, Caixas(Sub() f.BtIncluir.PerformClick()))
         Assert.Equal(3, f.DtGrid.Rows.Count)
@@ -586,7 +588,7 @@ Public Class Agua2Tests
         Assert.Contains("Final Da Operação!", Caixas(Sub() f.btnGerar.PerformClick()))
         f.Close()
         Dim linhas = IO.File.ReadAllLines(IO.Directory.GetFiles(pasta, "*.txt").Single())
-        Assert.Equal(3, linhas.Count(Function(l) l.StartsWith("E")))
+        Assert.Equal(3, linhas.Count(Function(l) l.StartsWith("E") AndAlso l.Contains("98000")))
     End Sub
 
     ''' <summary>Calculates and posts month 3 of 2095 for the three connections (4, 16 and 35 m³).</summary>
@@ -598,6 +600,7 @@ Public Class Agua2Tests
         f.Show()
         f.TxtExercicio.Text = "2095"
         f.TxtMes.Text = "3"
+        f.TxtRazao.Text = "95" : f.TxtRota.Text = "95"
         f.TxtVencimento.Value = New Date(2095, 4, 10)
         Caixas(Sub() f.BtIncluir.PerformClick())
         Caixas(Sub() f.Button1.PerformClick())
@@ -623,8 +626,8 @@ Public Class Agua2Tests
         f.txtMes.Text = "4"
         f.txtVencimento.Value = New Date(2095, 5, 10)
         f.CmbLeiturista.SelectedValue = 98
-        f.TxtRazao.Text = "1"
-        f.TxtRota.Text = "1"
+        f.TxtRazao.Text = "95"
+        f.TxtRota.Text = "95"
         f.Button4.PerformClick()
         Assert.Contains("Final Da Operação!", Caixas(Sub() f.btnGerar.PerformClick()))
         f.Close()
