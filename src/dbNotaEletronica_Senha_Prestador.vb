@@ -169,6 +169,7 @@ Public Class dbNotaEletronica_Senha_Prestador
 
                         If retorno.StartsWith("Erro") Then
                             MsgBox("Erro na Incorporação!")
+                            wretorno = retorno
                         End If
                     End If
                 End If
