@@ -27,7 +27,7 @@ Partial Class MdiPrincipal
         da.SelectCommand.Parameters.Add("@nota", SqlDbType.VarChar).Value = "Sim"
         da.Fill(ds)
         Dim linhas = ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) String.Join(";", r.ItemArray.Select(Function(v) v.ToString.Trim)))
-        IO.File.WriteAllLines(dialogo.FileName, linhas, System.Text.Encoding.Default)
+        IO.File.WriteAllLines(dialogo.FileName, linhas)
         MsgBox(ds.Tables(0).Rows.Count & " prestador(es) exportado(s) para " & dialogo.FileName, MsgBoxStyle.Information)
     End Sub
 
