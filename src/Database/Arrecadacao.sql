@@ -4717,7 +4717,7 @@ CREATE TABLE dbo.web_tb_escrituracao (
     Nome varchar(255) NULL,
     Observacao varchar(max) NULL,
     Telefone varchar(255) NULL,
-    Tipo int NULL
+    Tipo varchar(1) NULL
 )
 GO
 
