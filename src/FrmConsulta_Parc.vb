@@ -39,7 +39,7 @@ Public Class FrmConsulta_Parc
             If WkNumero = ("") Then
                 ' Selecting the matching combo item fires the combo's change handlers, which write
                 ' the same value back into this textbox.
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ("")
@@ -322,7 +322,7 @@ Public Class FrmConsulta_Parc
         If TxtConsulta.Text = ("") Then
             objConsulta_Parc.Limpar()
         Else
-            CmbSistema.SelectedValue = TxtConsulta.Text
+            CmbSistema.SelectedValue = CInt(TxtConsulta.Text)
             objConsulta_Parc.Limpar1()
             RaReceber.Checked = True
             ChCorrecao.Checked = True

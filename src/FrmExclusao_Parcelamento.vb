@@ -33,7 +33,7 @@ Public Class FrmExclusao_Parcelamento
         If TxtContribuinte.Text <> "" Then
             Dim nome As String = objExclusao_Parcelamento.BuscaContribuinte(TxtContribuinte.Text)
             If nome = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

@@ -529,7 +529,7 @@ Partial Public Class FrmParcelamento
             Me.TxtContribuinte.Focus()
         Else
             Me.TxtContribuinte.Text = strValorRetorno
-            CmbContribuinte.SelectedValue = strValorRetorno
+            CmbContribuinte.SelectedValue = CInt(strValorRetorno)
 
         End If
 

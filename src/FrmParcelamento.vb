@@ -27,7 +27,7 @@ Partial Public Class FrmParcelamento
         If TxtContribuinte.Text <> "" Then
             Dim WMsgContribuinte As String = objParcelamento.BuscaContribuinte(CInt(TxtContribuinte.Text))
             If WMsgContribuinte = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

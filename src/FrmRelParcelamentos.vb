@@ -104,7 +104,7 @@ Public Class FrmRelParcelamentos
             ' a match and selects the taxpayer in the combo. Any other result rejects the code.
             Dim pesq As String = CStr(objRelParcelamentos.BuscaContribuinte(CDbl(TxtContribuinte.Text)))
             If pesq = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

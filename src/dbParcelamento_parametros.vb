@@ -239,7 +239,7 @@ Public Class dbParcelamento_Parametros
             End If
 
             If Not IsDBNull(row.Item("sistema")) Then
-                FrmParcelamentoParametros.CmbSistema.SelectedValue = row.Item("sistema").ToString
+                FrmParcelamentoParametros.CmbSistema.SelectedValue = CInt(row.Item("sistema"))
             Else
                 FrmParcelamentoParametros.CmbSistema.SelectedValue = -1
             End If

@@ -31,7 +31,7 @@ Public Class FrmParcelamentoEstorno
             Dim vRetorno As String
             vRetorno = objParcelamentoEstorno.BuscaContribuinte(TxtContribuinte.Text)
             If vRetorno = ("") Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 ' Clearing the text also raises TextChanged, which clears the combo.
@@ -405,7 +405,7 @@ Public Class FrmParcelamentoEstorno
             TxtContribuinte.Focus()
         Else
             TxtContribuinte.Text = vCodigo
-            CmbContribuinte.SelectedValue = vCodigo
+            CmbContribuinte.SelectedValue = CInt(vCodigo)
         End If
     End Sub
 

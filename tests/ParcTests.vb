@@ -89,7 +89,8 @@ Public Class ParcTests
                                 f.Show()
                                 f.TxtVencimento.Value = vencimento
                                 f.TxtDataParcelamento.Value = vencimento.AddDays(-9)
-                                f.CmbContribuinte.SelectedValue = 92201
+                                f.TxtContribuinte.Text = "92201"
+                                Evento(f, "TxtContribuinte_LostFocus")
                                 f.CmbSistema.SelectedValue = 2
                                 f.TxtCadastro.Text = cadastro
                                 f.Button1.PerformClick()
@@ -100,6 +101,10 @@ Public Class ParcTests
         If Not manter Then f.Close()
         Return textos
     End Function
+
+    Private Shared Sub Evento(f As Form, nome As String)
+        f.GetType.GetMethod(nome, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+    End Sub
 
     Private Shared Function Parcelas() As String
         Dim ds As New DataSet
@@ -148,7 +153,8 @@ Public Class ParcTests
         Dim x = Forms.FrmExclusao_Parcelamento
         Dim textos = Caixas(Sub()
                                 x.Show()
-                                x.CmbContribuinte.SelectedValue = 92201
+                                x.TxtContribuinte.Text = "92201"
+                                Evento(x, "TxtContribuinte_LostFocus")
                                 x.CmbSistema.SelectedValue = 2
                                 x.TxtCadastro.Text = "922001"
                                 x.Button1.PerformClick()
