@@ -189,7 +189,8 @@ Public Class ParcTests
         Assert.Equal(Today, CDate(Scalar("select data_cancelamento from tb_cadastro_financeiro where seqsistema = 922001 and cddivida > 0 and parcela = 2")))
     End Sub
 
-    ' The agreement's request prints with its values; the query screen lists it with its debts.
+    ' The agreement's request prints with its values and its slips are asked for it; the query
+    ' screen and the agreements' report list it with its debts.
     <Fact>
     Public Sub AgreementIsPrintedAndListedByTheQuery()
         Debito(922001, 2076, 3, 100D)
@@ -198,9 +199,23 @@ Public Class ParcTests
         Dim f = Forms.FrmParcelamento
         StiReport.LastRenderedText = ""
         f.BtRequerimento.PerformClick()
-        f.Close()
         Assert.Contains("CARLA PARCELADA", StiReport.LastRenderedText)
         Assert.Contains("Valor total parcelado: 403,70", StiReport.LastRenderedText)
+        Dim boleto As String = ""
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 80}
+        AddHandler relogio.Tick,
+            Sub()
+                Dim b = Application.OpenForms.OfType(Of FrmEmissaoBoleto).FirstOrDefault(Function(x) x.Visible)
+                If b Is Nothing OrElse boleto <> "" Then Return
+                boleto = String.Join(";", {b.TxtContribuinte.Text, b.TxtSistema.Text, b.TxtSeqSistema.Text, b.TxtCdDivida.Text, b.TxtCdSubDivida.Text}) & " " & b.TxtDescricao_Debito.Text
+                b.Close()
+            End Sub
+        relogio.Start()
+        f.BtCarne.PerformClick()
+        relogio.Stop()
+        Assert.StartsWith("92201;2;922001;1;1 PARCELAMENTO DÉBITOS", boleto)
+        Assert.Contains("Débitos: Ano/Mês/Parcela/D/SB: 2076/3/1/0/0 -- 2076/4/1/0/0", boleto)
+        f.Close()
 
         Dim c = Forms.FrmConsultaParcelamento
         c.Show()
