@@ -370,6 +370,22 @@ Public Class ParcTests
         Assert.Contains("2078/4                          134,57", StiReport.LastRenderedText)
     End Sub
 
+    ' Consulta Parcelamentos: the taxpayer's open instalments of the agreement, updated to a date.
+    <Fact>
+    Public Sub InstalmentsOfTheAgreementAreLookedUp()
+        Debito(922001, 2076, 3, 100D)
+        Parcelar(2)
+        Dim c = Forms.FrmConsulta_Parc
+        c.Show()
+        c.TxtContribuinte.Text = "92201"
+        Evento(c, "TxtContribuinte_LostFocus")
+        c.RaReceber.Checked = True
+        c.Button1.PerformClick()
+        Dim linhas = c.GridItens.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("parcela").Value & ":" & r.Cells("valor").Value & "@" & CDate(r.Cells("vencimento").Value).ToString("dd/MM/yyyy")).ToArray()
+        c.Close()
+        Assert.Equal({"1:67,65@10/02/2078", "2:67,65@10/03/2078"}, linhas)
+    End Sub
+
     ''' <summary>A rule of 2078 for IPTU, saved on FrmParcelamentoParametros as the clerk does.</summary>
     Private Shared Sub Regra(parcelas As Integer, descMulta As Decimal, descJuros As Decimal, limite As Decimal)
         Dim p = Forms.FrmParcelamentoParametros
