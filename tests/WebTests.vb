@@ -1,0 +1,120 @@
+Imports System.IO
+Imports Arrecadacao
+Imports Stimulsoft.Report
+
+''' <summary>
+''' Part WEB: the taxpayer web portal's data. The e-mail that answers a taxpayer's registration goes
+''' through the SMTP stand-in (stubs/Smtp), which the "administracao" settings point at and which keeps
+''' what it receives; the approvals' log prints its report. Against the SQL Server stand-in; these
+''' tests keep to web taxpayers and taxpayers from 9500.
+''' </summary>
+<Collection("Database")>
+Public Class WebTests
+    Implements IDisposable
+
+    Private Const PortaSmtp As Integer = 25254
+    Private servidor As Process
+    Private Shared ReadOnly Caixa As String = Path.Combine(Path.GetTempPath(), "arrecadacao_smtp_" & PortaSmtp)
+
+    Public Sub New()
+        CadSis.WkCodUsuario = 7
+        CadSis.WkUsuario = "ANA"
+        CadSis.WkDescricaoFirma = "PREFEITURA DE TESTE"
+        CadSis.rel_caminho = CadSis.conn.ConnectionString
+        CadSis.wk_caminho_rel = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
+        Configurar("'adm@prefeitura.test'")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            f.Close()
+        Next
+        If servidor IsNot Nothing AndAlso Not servidor.HasExited Then servidor.Kill()
+        DatabaseFixture.Scalar("DELETE FROM tb_usuario WHERE usuario = 'aprovadora'; DELETE FROM tb_configuracao_web_adm WHERE nome = 'administracao'; DELETE FROM tb_contribuinte_log WHERE contribuinte >= 9500; DELETE FROM tb_contribuinte WHERE codigo >= 9500")
+    End Sub
+
+    ''' <summary>The portal's mail settings as FrmConfiguracaoWeb_Adm keeps them, the password through Crypt.</summary>
+    Private Shared Sub Configurar(remetente As String)
+        DatabaseFixture.Scalar("DELETE FROM tb_configuracao_web_adm WHERE nome = 'administracao'; " &
+                               "INSERT INTO tb_configuracao_web_adm (nome, email_email, senha_email, porta_email, smtp_email) VALUES ('administracao', " &
+                               remetente & ", '" & CadSis.Crypt("segredo") & "', '" & PortaSmtp & "', '127.0.0.1')")
+    End Sub
+
+    Private Sub SmtpNoAr()
+        Dim raiz = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not Directory.Exists(Path.Combine(raiz.FullName, "stubs", "Smtp"))
+            raiz = raiz.Parent
+        End While
+        Dim projeto = Path.Combine(raiz.FullName, "stubs", "Smtp")
+        Dim dll = Path.Combine(projeto, "bin", "Debug", "net10.0", "Smtp.dll")
+        If Not File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
+        servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & PortaSmtp & " """ & Caixa & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        For i = 1 To 50
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", PortaSmtp)
+                    Exit For
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(200)
+            End Try
+        Next
+    End Sub
+
+    ' The e-mail job: the approval's message screen opens with the approved wording for a new
+    ' CPF/CNPJ, and Send hands it to the configured server, which keeps it for the taxpayer.
+    <Fact>
+    Public Sub ApprovalEmailReachesTheTaxpayer()
+        If Directory.Exists(Caixa) Then Directory.Delete(Caixa, True)
+        SmtpNoAr()
+        Assert.True(New dbContribuinteEmail().VerificaConexao())
+        Dim f As New FrmContribuinteEmail With {.destinatario = "joana@contribuinte.test", .aprovado = True, .nome = "JOANA", .contarcpfcnpj = 0}
+        f.Show()
+        Assert.Equal("Seu Credenciamento foi efetuado com sucesso na PREFEITURA DE TESTE", f.txtMensagem.Text)
+        f.txtMensagem.AppendText(" Senha liberada")
+        f.btnEnviar.PerformClick()
+        Assert.True(f.IsDisposed)
+        Dim recebidas = Directory.GetFiles(Caixa)
+        Assert.Single(recebidas)
+        Dim texto = File.ReadAllText(recebidas(0))
+        Assert.Contains("X-Envelope-To: <joana@contribuinte.test>", texto)
+        Assert.Contains("Credenciamento aprovado - PREFEITURA DE TESTE", texto)
+        Assert.Contains("Prezado(a) JOANA", texto)
+        Assert.Contains("Senha liberada", texto)
+    End Sub
+
+    ' Without the portal's mail settings, or with one of them blank, no mail goes and the reason is
+    ' given; a server that does not answer holds the approval back.
+    <Fact>
+    Public Sub EmailNeedsTheMailSettingsAndTheServer()
+        Dim email As New dbContribuinteEmail
+        Configurar("''")
+        Assert.Equal("EMAIL - Parâmetros de configuração inválido!", email.EnviarEmail("joana@contribuinte.test", "x", "JOANA", False))
+        DatabaseFixture.Scalar("DELETE FROM tb_configuracao_web_adm WHERE nome = 'administracao'")
+        Assert.Equal("Configurar Parâmetros para envio de email! - Nome: administracao", email.EnviarEmail("joana@contribuinte.test", "x", "JOANA", False))
+        Assert.False(email.VerificaConexao())
+        DatabaseFixture.Scalar("INSERT INTO tb_configuracao_web_adm (nome, email_email, senha_email, porta_email, smtp_email) VALUES ('administracao', 'adm@prefeitura.test', 's', '1', '127.0.0.1')")
+        Assert.False(email.VerificaConexao())
+    End Sub
+
+    ' The approvals' report: the log of one taxpayer in the period, with the user who approved it.
+    <Fact>
+    Public Sub ApprovalLogPrintsTheTaxpayersEntries()
+        DatabaseFixture.Scalar("DELETE FROM tb_contribuinte WHERE codigo >= 9500; INSERT INTO tb_contribuinte (codigo, nome, cpf) VALUES (9500, 'JOANA WEB', '11122233396'), (9501, 'PEDRO WEB', '22233344405')")
+        DatabaseFixture.Scalar("DELETE FROM tb_usuario WHERE usuario = 'aprovadora'; INSERT INTO tb_usuario (usuario, nome) VALUES ('aprovadora', 'APROVADORA WEB')")
+        Dim usuario = CInt(DatabaseFixture.Scalar("SELECT id FROM tb_usuario WHERE usuario = 'aprovadora'"))
+        Dim log As New dbContribuinteLog
+        log.InserirLog(Date.Now, usuario, 950001, 9500, "NOVO", "NOVO", "Aprovado pela web")
+        log.InserirLog(Date.Now, usuario, 950002, 9501, "NOVO", "NOVO", "Outro aprovado")
+        StiReport.LastRenderedText = ""
+        Dim f As New FrmRelAprovaContribuinte
+        f.Show()
+        f.TxtContribuinte.Text = "9500"
+        f.btnImprimir.PerformClick()
+        Dim texto = StiReport.LastRenderedText
+        Assert.Contains("9500 - JOANA WEB", texto)
+        Assert.Contains("APROVADORA", texto)
+        Assert.Contains("Aprovado pela web", texto)
+        Assert.DoesNotContain("PEDRO WEB", texto)
+    End Sub
+
+End Class
