@@ -11,6 +11,7 @@ Imports Arrecadacao
 ''' </summary>
 <Collection("Database")>
 Public Class ConvTests
+    Implements IDisposable
 
     Public Sub New()
         Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
@@ -72,6 +73,11 @@ Public Class ConvTests
         f.Close()
         Assert.Equal(2, CInt(Campo("codigo_isencao", 9501)))
         Assert.Equal(2, CInt(Campo("codigo_isencao", 9502)))
+    End Sub
+
+    ' The rows and source tables go, so that other parts' tests don't meet them.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DatabaseFixture.Scalar("delete from tb_cadastro_fiscal where cadastro in (9501, 9502); DROP TABLE IF EXISTS _Contribuinte; DROP TABLE IF EXISTS [_Contribuintes-Telefones]")
     End Sub
 
 End Class

@@ -12,6 +12,7 @@ Imports Arrecadacao
 ''' </summary>
 <Collection("Database")>
 Public Class ProtTests
+    Implements IDisposable
 
     Private Const Porta As Integer = 18096
 
@@ -173,9 +174,9 @@ Public Class ProtTests
         f.Close()
     End Sub
 
-    ' Transmissão, confirmação, desistência: the batch goes to the notaries' stand-in (once: the same
-    ' file again is refused), its confirmation brings office and protocol into the log, and a
-    ' withdrawal of one title is written to its file and transmitted.
+    ' Transmissão, confirmação, consulta, desistência: the batch goes to the notaries' stand-in (once:
+    ' the same file again is refused), its confirmation brings office and protocol into the log, the
+    ' query finds the protocolled title, and a withdrawal of one title is written to its file and transmitted.
     <Fact>
     Public Sub RemittanceIsTransmittedConfirmedAndWithdrawn()
         Remessa("701", "702")
@@ -197,6 +198,17 @@ Public Class ProtTests
                 Assert.Equal({"Deseja Iniciar a Importação dos Registros?", "Arquivo ja importado! ** Operação Cancelada **"}, Caixas(Sub() c.Button2.PerformClick()))
                 c.Close()
                 Assert.Equal(2, CInt(DatabaseFixture.Scalar("select count(*) from tb_protesto_log_detalhes where exercicio = 2094 and codigo_cartorio = 1 and numero_protocolo <> ''")))
+
+                Dim q = Forms.FrmProtestoConsulta
+                q.Show()
+                q.TxtNumeroCertidao.Text = "701"
+                q.TxtAnoCertidao.Text = "2094"
+                q.RaProtocolados.Checked = True
+                q.buscarButton.PerformClick()
+                Dim achados = CType(q.ProtestoGridControl.DataSource, DataSet).Tables(0)
+                Assert.Equal(1, achados.Rows.Count)
+                Assert.Equal("9401 - Paula Protesto", achados.Rows(0)("contribuinte"))
+                q.Close()
 
                 Dim f = Forms.FrmProtestoCancelamento
                 f.Show()
@@ -268,6 +280,12 @@ Public Class ProtTests
         Assert.Contains("Paula Protesto", Stimulsoft.Report.StiReport.LastRenderedText)
         Assert.Contains("CERTIDÃO 799/2094", Stimulsoft.Report.StiReport.LastRenderedText)
         l.Close()
+    End Sub
+
+    ' The company, taxpayers and certificates go, so that other parts' tests don't meet them.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DatabaseFixture.Scalar("delete from tb_empresa where exercicio_corrente = 2094; delete from tb_contribuinte where codigo in (9401, 9402);" &
+            " delete from tb_execucao_debitos where certidao_exercicio = 2094; delete from tb_cadastro_financeiro where ano_certidao = 2094")
     End Sub
 
 End Class
