@@ -31,7 +31,7 @@ Public Class FrmCertidaoNegativaVarios
         ' An empty return from BuscaContribuinte counts as a valid contributor. Any other return
         ' clears the code and puts focus back on it.
         If objCertidaoNegativaVarios.BuscaContribuinte(TxtCod_Contrib_Requerente.Text) = "" Then
-            CmbContribuinte.SelectedValue = TxtCod_Contrib_Requerente.Text
+            CmbContribuinte.SelectedValue = CInt(TxtCod_Contrib_Requerente.Text)
         Else
             MsgBox("Contribuinte Inválido!")
             CmbContribuinte.SelectedValue = -1

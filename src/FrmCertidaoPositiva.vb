@@ -18,11 +18,11 @@ Public Class FrmCertidaoPositiva
             Status = "N"
             BotaoNovoAlterar(ToolBotoes, Frame)
             TxtDataEmissao.Focus()
-            CmbSistema.SelectedValue = TxtConsulta.Text
+            CmbSistema.SelectedValue = CInt(TxtConsulta.Text)
             objCertidaoPositiva.BuscaDados(TxtExercicio.Text, CmbSistema.SelectedValue, TxtCadastro.Text, TxtCod_Contrib_Requerente.Text)
             ' If BuscaDados left no requester, the cadastro's own taxpayer is used.
             If CmbContribuinte.Text = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             End If
             ' Validity defaults to one month after emission, and AddMonths clamps to the month's
             ' last day. For example, 31/01 becomes 28/02, or 29/02 in a leap year.
@@ -47,7 +47,7 @@ Public Class FrmCertidaoPositiva
             ' An empty return from BuscaContribuinte means the taxpayer was found; anything else
             ' is treated as invalid.
             If objCertidaoPositiva.BuscaContribuinte(TxtCod_Contrib_Requerente.Text) = "" Then
-                CmbContribuinte.SelectedValue = TxtCod_Contrib_Requerente.Text
+                CmbContribuinte.SelectedValue = CInt(TxtCod_Contrib_Requerente.Text)
             Else
                 MsgBox("Contribuinte Inválido!")
                 CmbContribuinte.SelectedValue = -1

@@ -125,11 +125,11 @@ Public Class dbCertidaoNegativaVarios
         FrmCertidaoNegativaVarios.TxtNr_CertidaoFinal.Text = ""
         FrmCertidaoNegativaVarios.TxtCod_Contrib_Requerente.Text = ""
         FrmCertidaoNegativaVarios.TxtFinalidade.Text = ""
-        FrmCertidaoNegativaVarios.TxtDataEmissao.Text = Now()
+        FrmCertidaoNegativaVarios.TxtDataEmissao.Value = Now()
         ' Validity is the emission date plus one calendar month. DateTime.AddMonths clamps to the
         ' end of a shorter month, so an emission on the 31st ends on the last day of a 30-day next
         ' month.
-        FrmCertidaoNegativaVarios.TxtValidade.Text = FrmCertidaoNegativaVarios.TxtDataEmissao.Value.Date.AddMonths(1)
+        FrmCertidaoNegativaVarios.TxtValidade.Value = FrmCertidaoNegativaVarios.TxtDataEmissao.Value.Date.AddMonths(1)
         FrmCertidaoNegativaVarios.TxtContribuinte.Text = ""
         FrmCertidaoNegativaVarios.TxtNomeContribuinte.Text = ""
         ' All three combos get SelectedValue -1 here, along with the text boxes, so the
@@ -1149,8 +1149,8 @@ Public Class dbCertidaoNegativaVarios
         FrmCertidaoNegativaVarios.CmbContribuinte.SelectedValue = dr("contribuinte_req").ToString
         FrmCertidaoNegativaVarios.TxtFinalidade.Text = dr("finalidade").ToString
         FrmCertidaoNegativaVarios.TxtNumero_Protocolo.Text = dr("protocolo").ToString
-        FrmCertidaoNegativaVarios.TxtDataEmissao.Text = dr("data_emissao").ToString
-        FrmCertidaoNegativaVarios.TxtValidade.Text = dr("validade").ToString
+        FrmCertidaoNegativaVarios.TxtDataEmissao.Value = dr("data_emissao").ToString
+        FrmCertidaoNegativaVarios.TxtValidade.Value = dr("validade").ToString
         FrmCertidaoNegativaVarios.CmbSistema.SelectedValue = dr("sistema").ToString
         FrmCertidaoNegativaVarios.TxtCadastro.Text = dr("cadastro_ini").ToString
 

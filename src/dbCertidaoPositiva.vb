@@ -350,11 +350,11 @@ Public Class dbCertidaoPositiva
         FrmCertidaoPositiva.TxtNr_Certidao.Text = ""
         FrmCertidaoPositiva.TxtCod_Contrib_Requerente.Text = ""
         FrmCertidaoPositiva.TxtFinalidade.Text = ""
-        FrmCertidaoPositiva.TxtDataEmissao.Text = Now
+        FrmCertidaoPositiva.TxtDataEmissao.Value = Now
         ' Validity defaults to one month after the issue date. AddMonths keeps the day where it
         ' exists and otherwise uses the last day of the month, so the 31st maps to the 30th of a
         ' 30-day month.
-        FrmCertidaoPositiva.TxtValidade.Text = FrmCertidaoPositiva.TxtDataEmissao.Value.Date.AddMonths(1)
+        FrmCertidaoPositiva.TxtValidade.Value = FrmCertidaoPositiva.TxtDataEmissao.Value.Date.AddMonths(1)
         FrmCertidaoPositiva.TxtContribuinte.Text = ""
         FrmCertidaoPositiva.TxtNomeContribuinte.Text = ""
         FrmCertidaoPositiva.CmbContribuinte.SelectedValue = -1
@@ -1195,8 +1195,8 @@ Public Class dbCertidaoPositiva
         FrmCertidaoPositiva.TxtCod_Contrib_Requerente.Text = row("cod_contrib_requerente").ToString
         FrmCertidaoPositiva.CmbContribuinte.SelectedValue = row("cod_contrib_requerente").ToString
         FrmCertidaoPositiva.TxtFinalidade.Text = row("finalidade").ToString
-        FrmCertidaoPositiva.TxtDataEmissao.Text = row("dataemissao").ToString
-        FrmCertidaoPositiva.TxtValidade.Text = row("validade").ToString
+        FrmCertidaoPositiva.TxtDataEmissao.Value = row("dataemissao").ToString
+        FrmCertidaoPositiva.TxtValidade.Value = row("validade").ToString
         FrmCertidaoPositiva.TxtContribuinte.Text = row("contribuinte").ToString
         FrmCertidaoPositiva.TxtNomeContribuinte.Text = BuscaNomeContribuinte(CInt(row("contribuinte")))
         FrmCertidaoPositiva.CmbSistema.SelectedValue = row("sistema").ToString

@@ -123,11 +123,11 @@ Public Class dbCertidaoValorVenalVarios
         FrmCertidaoValorVenalVarios.TxtExercicio.Text = WkExercicio
         FrmCertidaoValorVenalVarios.TxtNr_Certidao.Text = ""
         FrmCertidaoValorVenalVarios.TxtCod_Contrib_Requerente.Text = ""
-        FrmCertidaoValorVenalVarios.TxtDataEmissao.Text = Now()
+        FrmCertidaoValorVenalVarios.TxtDataEmissao.Value = Now()
         ' Validity is one month after the date part of the emission value just set. AddMonths
         ' clamps to the month's length, so an emission on 31 January gives a validity on the last
         ' day of February.
-        FrmCertidaoValorVenalVarios.TxtValidade.Text = FrmCertidaoValorVenalVarios.TxtDataEmissao.Value.Date.AddMonths(1)
+        FrmCertidaoValorVenalVarios.TxtValidade.Value = FrmCertidaoValorVenalVarios.TxtDataEmissao.Value.Date.AddMonths(1)
         FrmCertidaoValorVenalVarios.CmbContribuinte.SelectedValue = -1
         FrmCertidaoValorVenalVarios.CmbContribuinteCons.SelectedValue = -1
         FrmCertidaoValorVenalVarios.TxtCadastro.Text = ""
@@ -550,8 +550,8 @@ Public Class dbCertidaoValorVenalVarios
         FrmCertidaoValorVenalVarios.TxtNr_Certidao.Text = dr("nr_certidao").ToString
         FrmCertidaoValorVenalVarios.TxtCod_Contrib_Requerente.Text = dr("contribuinte_requerente").ToString
         FrmCertidaoValorVenalVarios.CmbContribuinte.SelectedValue = dr("contribuinte_requerente").ToString
-        FrmCertidaoValorVenalVarios.TxtDataEmissao.Text = dr("data_emissao").ToString
-        FrmCertidaoValorVenalVarios.TxtValidade.Text = dr("data_validade").ToString
+        FrmCertidaoValorVenalVarios.TxtDataEmissao.Value = dr("data_emissao").ToString
+        FrmCertidaoValorVenalVarios.TxtValidade.Value = dr("data_validade").ToString
         FrmCertidaoValorVenalVarios.TxtCadastro.Text = dr("cadastro").ToString
         FrmCertidaoValorVenalVarios.TxtProtocolo.Text = dr("protocolo").ToString
 

@@ -23,7 +23,8 @@ Public Class CertTests
     Private Const Limpeza As String = "delete from tb_certidao_positiva where seqsistema between 950001 and 950002; delete from tb_certidao_negativa where cadastro between 950001 and 950002;" &
         " delete from tb_certidao where cadastro between 950001 and 950002; delete from tb_certidao_valorvenal where cadastro between 950001 and 950002;" &
         " delete from tb_cadastro_financeiro where seqsistema between 950001 and 950002; delete from tb_vinculo_cadastros where cadastro_origem between 950001 and 950002;" &
-        " delete from tb_cadastro_iptu where cadastro between 950001 and 950002; delete from tb_contribuinte where codigo in (9501, 9502);" &
+        " delete from tb_cadastro_iptu where cadastro between 950001 and 950002; delete from tb_contribuinte where codigo in (9501, 9502); delete from tb_logradouro where codigo = 9501;" &
+        " delete from tb_cidades where cidadeid = 9501; delete from tb_estados where estadoid = 95;" &
         " delete from tb_corpotexto where tipo like 'CERTIDAO_%'; delete from tb_mensagens where codigo = 95;" &
         " delete from tb_certidao_pagamento_det where contribuinte = 9501; delete from tb_certidao_pagamento where ano = 2096"
 
@@ -40,9 +41,10 @@ Public Class CertTests
         For Each s In {"1 - Água", "2 - IPTU", "3 - ISS", "6 - Contribuinte"}
             DatabaseFixture.Scalar("insert into tb_sistemas (codigo, descricao) select " & s.Split("-"c)(0) & ", '" & s.Split("-"c)(1).Trim & "' where not exists (select 1 from tb_sistemas where codigo = " & s.Split("-"c)(0) & ")")
         Next
-        DatabaseFixture.Scalar("insert into tb_contribuinte (codigo, nome) values (9501, 'Eva Certa'), (9502, 'Ivo Vizinho');" &
-            " insert into tb_cadastro_iptu (exercicio, cadastro, contribuinte, numero, bairro, inscricao, quadra, lote_escritura, valor_venal_territorial, valor_venal_predial, terreno, edificacao, testada_imovel)" &
-            " values (2096, 950001, 9501, '12', 'Centro', '01.02.003', 'Q4', 'L7', 30000, 45500.50, 300, 120, 12), (2096, 950002, 9502, '14', 'Centro', '01.02.004', 'Q4', 'L8', 1000, 0, 300, 0, 12);" &
+        DatabaseFixture.Scalar("insert into tb_contribuinte (codigo, nome) values (9501, 'Eva Certa'), (9502, 'Ivo Vizinho'); insert into tb_logradouro (codigo, tipo, nome) values (9501, 'Rua', 'das Certidões');" &
+            " insert into tb_estados (estadoid, estadosigla) values (95, 'CT'); insert into tb_cidades (cidadeid, cidnome, estadoid) values (9501, 'Vila Certa', 95);" &
+            " insert into tb_cadastro_iptu (exercicio, cadastro, contribuinte, codigo_logradouro, cidade, uf, numero, bairro, inscricao, quadra, lote_escritura, valor_venal_territorial, valor_venal_predial, terreno, edificacao, testada_imovel)" &
+            " values (2096, 950001, 9501, 9501, 9501, 95, '12', 'Centro', '01.02.003', 'Q4', 'L7', 30000, 45500.50, 300, 120, 12), (2096, 950002, 9502, 9501, 9501, 95, '14', 'Centro', '01.02.004', 'Q4', 'L8', 1000, 0, 300, 0, 12);" &
             " insert into tb_corpotexto (tipo, texto) values ('CERTIDAO_NEGATIVA_IMOBILIARIO', 'Certificamos que nada consta.'), ('CERTIDAO_POSITIVA_IMOBILIARIO', 'Constam parcelas a vencer.');" &
             " insert into tb_mensagens (codigo, descricao) values (95, 'Certificamos a mudança de endereço do imóvel.');" &
             " insert into tb_movimento (data_abertura, usuario_abertura) select getdate(), 1 where not exists (select 1 from tb_movimento where data_fechamento is null)")
@@ -59,6 +61,32 @@ Public Class CertTests
     Private Shared Sub Debito(ano As Integer, vencimento As String, Optional cddivida As Integer = 0, Optional cadastro As Integer = 950001)
         DatabaseFixture.Scalar("insert into tb_cadastro_financeiro (sistema, seqsistema, contribuinte, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento)" &
             " values (2, " & cadastro & ", 9501, " & ano & ", 3, 1, " & cddivida & ", 0, 100, '" & vencimento & "')")
+    End Sub
+
+    ' Certidões de valor venal de vários imóveis: a range of one register is refused; a range gives
+    ' one certificate a property, numbered in turn, which the print screen prints by number.
+    <Fact>
+    Public Sub SaleValueCertificatesOfARangePrintByNumber()
+        Dim f = Forms.FrmCertidaoValorVenalVarios
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.CmbContribuinte.SelectedValue = 9501
+        f.TxtCadastro.Text = "950001"
+        f.TxtCadastroFinal.Text = "950001"
+        Assert.Equal({"Favor Digitar Intervalo de Cadastro para geração!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TxtCadastroFinal.Text = "950002"
+        f.TxtExercicio_Base.Text = "2096"
+        Assert.Equal({"Certidões Gravada com Sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal(2, CInt(DatabaseFixture.Scalar("select max(nr_certidao) from tb_certidao_valorvenal where exercicio = 2096 and cadastro between 950001 and 950002")))
+        Dim r = Forms.FrmRelCertidaoValorVenal
+        r.Show()
+        r.TxtExercicio.Text = "2096"
+        r.TxtCetidaoIni.Text = "1"
+        r.TxtCertidaoFin.Text = "2"
+        Dim texto = Impresso(Sub() r.Button1.PerformClick())
+        Assert.Contains("CERTIDÃO DE VALOR VENAL Nº 2/2096", texto)
+        Assert.Contains("total 1.000,00", texto)
+        Assert.Contains("total 75.500,50", texto)
     End Sub
 
     ' Certidão de pagamento: the taxpayer's paid instalments are listed; with none ticked nothing is
@@ -180,6 +208,28 @@ Public Class CertTests
         Dim texto = Impresso(Sub() f.Button2.PerformClick())
         Assert.Contains("CERTIDÃO POSITIVA COM EFEITO DE NEGATIVA", texto)
         Assert.Contains("10/01/2099", texto)
+    End Sub
+
+    ' Certidão positiva: refused for a register without debts; issued with the overdue debts listed,
+    ' brought up to date to its validity, and printed.
+    <Fact>
+    Public Sub PositiveCertificateListsTheOverdueDebts()
+        Dim f = Forms.FrmCertidaoPositiva
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.CmbContribuinte.SelectedValue = 9501
+        f.CmbSistema.SelectedValue = 2
+        f.TxtCadastro.Text = "950001"
+        Sai(f.TxtCadastro)
+        Assert.Equal("Eva Certa", f.TxtNomeContribuinte.Text)
+        Assert.Equal({"Débitos não encontrado para geração da certidão, Emissão Cancelada!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        Debito(2095, "2020-03-10")
+        Assert.Equal({"Certidao Gravada com Sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal("D", f.TxtTipo.Text)
+        Assert.True(CDec(DatabaseFixture.Scalar("select valor_atualizado from tb_certidao_positiva where id_certidao = " & f.TxtId.Text)) >= 100D)
+        Dim texto = Impresso(Sub() f.BtImprimir.PerformClick())
+        Assert.Contains("CERTIDÃO POSITIVA", texto)
+        Assert.Contains("10/03/2020", texto)
     End Sub
 
     ' Certidão de atualização de endereço: the body comes from a standard message, the certificate
