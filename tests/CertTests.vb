@@ -232,6 +232,27 @@ Public Class CertTests
         Assert.Contains("10/03/2020", texto)
     End Sub
 
+    ' Certidões negativas de vários cadastros: a register with overdue debts gets a positive
+    ' certificate; the negative ones of the range print together, the positive ones apart.
+    <Fact>
+    Public Sub NegativeCertificatesOfARange()
+        Debito(2095, "2020-03-10", cadastro:=950002)
+        Dim f = Forms.FrmCertidaoNegativaVarios
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.CmbContribuinte.SelectedValue = 9501
+        f.CmbSistema.SelectedValue = 2
+        f.TxtCadastro.Text = "950001"
+        f.TxtCadastroFinal.Text = "950002"
+        Assert.Equal("Certidao Gravada com Sucesso!", Caixas(Sub() f.BtSalvar.PerformClick()).Last())
+        Assert.Equal("D", CStr(DatabaseFixture.Scalar("select tipo from tb_certidao_negativa where cadastro = 950002")))
+        f.BtImprimir.PerformClick()
+        Dim negativas = Impresso(Sub() f.btnImpirmir.PerformClick())
+        Assert.Contains("Cadastro: 950001", negativas)
+        Assert.DoesNotContain("Cadastro: 950002", negativas)
+        Assert.Contains("Cadastro: 950002", Impresso(Sub() f.Button2.PerformClick()))
+    End Sub
+
     ' Certidão de atualização de endereço: the body comes from a standard message, the certificate
     ' is saved with it and printed; a certificate without a protocol number is refused.
     <Fact>
