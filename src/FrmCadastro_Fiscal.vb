@@ -576,7 +576,7 @@ Partial Public Class FrmCadastro_Fiscal
     ''' </summary>
     Private Sub TxtContribuinte_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtContribuinte.LostFocus
         If TxtContribuinte.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
         End If
     End Sub
 
@@ -715,7 +715,7 @@ Partial Public Class FrmCadastro_Fiscal
     Private Sub TxtLogradouro_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLogradouro.LostFocus
 
         If TxtLogradouro.Text <> "" Then
-            CmbLogradouro.SelectedValue = TxtLogradouro.Text
+            CmbLogradouro.SelectedValue = CInt(TxtLogradouro.Text)
             If TxtLogradouro.Text <> "" Then
                 objCadastro_Fiscal.BuscaLogradouroBairro(TxtLogradouro.Text)
             End If

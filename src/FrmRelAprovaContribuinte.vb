@@ -51,7 +51,7 @@ Public Class FrmRelAprovaContribuinte
         Try
             ' Looks up the typed code in the combo. If that fails, both taxpayer fields are
             ' cleared.
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
         Catch ex As Exception
             LimparContribuinte()
         End Try

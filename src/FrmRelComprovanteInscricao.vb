@@ -94,7 +94,7 @@ Public Class FrmRelComprovanteInscricao
     ''' </summary>
     Private Sub TxtCadastro_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCadastro.LostFocus
         If TxtCadastro.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtCadastro.Text
+            CmbContribuinte.SelectedValue = CLng(TxtCadastro.Text)
         Else
             CmbContribuinte.SelectedValue = -1
         End If

@@ -1,6 +1,7 @@
 ''' <summary>
-''' The Fiscal menu's routines whose screens wait for the register screen (FrmCadastro_Fiscal and
-''' the registration receipt that reads its data class); out of the build until they come in.
+''' The routines whose screens wait for the register screen (FrmCadastro_Fiscal, the registration
+''' receipt and the web portal's approval of taxpayers, which read its data class); out of the build
+''' until they come in.
 ''' </summary>
 Partial Class MdiPrincipal
 
@@ -10,6 +11,10 @@ Partial Class MdiPrincipal
 
     Sub RelComprovanteInscricao()
         AbrirFisc(FrmRelComprovanteInscricao)
+    End Sub
+
+    Sub AprovaContribuinte()
+        AbrirFisc(New FrmAprovaContribuinte)
     End Sub
 
     Private Sub CadastroFiscalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroFiscalToolStripMenuItem.Click

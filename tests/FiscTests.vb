@@ -9,7 +9,7 @@ Imports Stimulsoft.Report
 ''' These tests keep to the year 2093, registers 930001-930009 and offices from 9300.
 ''' </summary>
 <Collection("Database")>
-Public Class FiscTests
+Partial Public Class FiscTests
     Implements IDisposable
 
     Private Shared ReadOnly Limpeza As String() = {

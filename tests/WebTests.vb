@@ -9,7 +9,7 @@ Imports Stimulsoft.Report
 ''' tests keep to web taxpayers and taxpayers from 9500.
 ''' </summary>
 <Collection("Database")>
-Public Class WebTests
+Partial Public Class WebTests
     Implements IDisposable
 
     Private Const PortaSmtp As Integer = 25254
@@ -108,7 +108,10 @@ Public Class WebTests
         StiReport.LastRenderedText = ""
         Dim f As New FrmRelAprovaContribuinte
         f.Show()
+        f.TxtContribuinte.Focus()
         f.TxtContribuinte.Text = "9500"
+        f.btnImprimir.Focus()
+        Assert.Equal("JOANA WEB", f.CmbContribuinte.Text)
         f.btnImprimir.PerformClick()
         Dim texto = StiReport.LastRenderedText
         Assert.Contains("9500 - JOANA WEB", texto)

@@ -4627,7 +4627,7 @@ CREATE TABLE dbo.web_tb_contribuinte (
     nacionalidade varchar(255) NULL,
     nome varchar(255) NULL,
     nomeFantasia varchar(255) NULL,
-    numero int NULL,
+    numero varchar(20) NULL,
     observacao varchar(max) NULL,
     optante_simples varchar(255) NULL,
     pessoa varchar(255) NULL,
@@ -4675,7 +4675,7 @@ CREATE TABLE dbo.web_tb_contribuinte_socio (
     email varchar(255) NULL,
     logradouro varchar(255) NULL,
     nome varchar(255) NULL,
-    numero int NULL,
+    numero varchar(20) NULL,
     UF varchar(255) NULL
 )
 GO

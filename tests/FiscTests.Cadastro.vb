@@ -1,0 +1,125 @@
+Imports Arrecadacao
+
+''' <summary>
+''' Part FISC, the business register (FrmCadastro_Fiscal) and its registration receipt (see
+''' FiscTests.vb for the clean-up). Business 930001-930002, taxpayer 9301, street 93001.
+''' </summary>
+Partial Public Class FiscTests
+
+    Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
+        Get
+            Return Global.Arrecadacao.My.MyProject.Forms
+        End Get
+    End Property
+
+    ''' <summary>Runs a job, closing each message box as it opens with the next answer (No when none is left); returns their texts.</summary>
+    Private Shared Function Caixas(job As Action, ParamArray respostas() As DialogResult) As List(Of String)
+        Dim textos As New List(Of String)
+        Dim fila As New Queue(Of DialogResult)(respostas)
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler relogio.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                    If f.GetType.Name.Contains("MessageBox") Then
+                        Dim campo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                        textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
+                        f.DialogResult = If(fila.Count > 0, fila.Dequeue(), DialogResult.No)
+                        f.Close()
+                    End If
+                Next
+            End Sub
+        relogio.Start()
+        Try
+            job()
+        Finally
+            relogio.Stop()
+        End Try
+        Return textos
+    End Function
+
+    Private Shared Sub Cadastros()
+        DatabaseFixture.Scalar("DELETE FROM tb_contribuinte WHERE codigo = 9301; DELETE FROM tb_cnae_fiscal WHERE codigo IN ('9399999', '9399998'); " &
+                               "INSERT INTO tb_contribuinte (codigo, nome, cnpj) VALUES (9301, 'COMERCIAL FISC TESTE LTDA', '11444777000161'); " &
+                               "INSERT INTO tb_logradouro (codigo, tipo, nome, bairro, cep) VALUES (93001, 'RUA', 'RUA DO COMERCIO FISC', 'CENTRO', '13000-000'); " &
+                               "INSERT INTO tb_cnae_fiscal (codigo, descricao) VALUES ('9399999', 'ATIVIDADE FISC A'), ('9399998', 'ATIVIDADE FISC B')")
+    End Sub
+
+    ' The register job: a business without its street is refused, then saved with its two CNAE
+    ' codes and loaded back; a second business under the same number is refused.
+    <Fact>
+    Public Sub BusinessIsRegisteredWithItsCnaes()
+        Cadastros()
+        Dim f = Forms.FrmCadastro_Fiscal
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtCadastro.Text = "930001"
+        f.CmbContribuinte.SelectedValue = 9301
+        Assert.Equal("9301", f.TxtContribuinte.Text)
+        f.TxtRazaoSocial.Text = "COMERCIAL FISC TESTE LTDA"
+        f.CmbPessoa.Text = "J - Jurídica"
+        f.TxtCpfCnpj.Text = "11444777000161"
+        f.TxtData_Abertura.Text = "10/02/2093"
+        f.TxtArea_Predio.Text = "120"
+        f.CmbRegime.Text = "FIXO ANUAL"
+        f.CmbNotaEletronica.Text = "Sim"
+        Assert.Equal({"Logradouro Obrigatório!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.TabControl1.SelectedTab = f.TabPage2
+        For Each cnae In {"9399999", "9399998"}
+            f.cmbCNAE.SelectedValue = cnae
+            f.btnCNAEAdd.PerformClick()
+        Next
+        f.cmbCNAE.SelectedValue = "9399999"
+        Assert.Equal({"CNAE já incluído!"}, Caixas(Sub() f.btnCNAEAdd.PerformClick()))
+        f.TabControl1.SelectedTab = f.TabPage1
+        f.CmbLogradouro.SelectedValue = 93001
+        Assert.Equal("CENTRO", f.TxtBairro.Text)
+        Assert.Empty(Caixas(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal("COMERCIAL FISC TESTE LTDA", DatabaseFixture.Scalar("SELECT razaosocial FROM tb_cadastro_fiscal WHERE cadastro = 930001"))
+        Assert.Equal(2, CInt(DatabaseFixture.Scalar("SELECT count(*) FROM tb_cadastro_fiscal_cnae WHERE cadastro = 930001")))
+
+        ' The codes typed in their boxes choose the taxpayer and the street.
+        f.BtNovo.PerformClick()
+        f.TxtCadastro.Text = "930001"
+        f.TxtContribuinte.Focus()
+        f.TxtContribuinte.Text = "9301"
+        f.TxtLogradouro.Focus()
+        f.TxtLogradouro.Text = "93001"
+        f.TxtNumero.Focus()
+        Assert.Equal("COMERCIAL FISC TESTE LTDA", f.CmbContribuinte.Text)
+        Assert.Equal("RUA DO COMERCIO FISC", f.CmbLogradouro.Text)
+        f.TxtCpfCnpj.Text = "52998224725"
+        f.CmbPessoa.Text = "F - Física"
+        f.TxtData_Abertura.Text = "10/02/2093"
+        f.TxtArea_Predio.Text = "0"
+        f.CmbRegime.Text = "FIXO ANUAL"
+        f.CmbNotaEletronica.Text = "Não"
+        Assert.Equal({"Registro Duplicado!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.BtCancela.PerformClick()
+
+        Call (New dbCadastro_Fiscal).Carregar(930001)
+        Assert.Equal("11444777000161", f.TxtCpfCnpj.Text)
+        Assert.Equal("93001", f.TxtLogradouro.Text)
+        Assert.Equal(2, f.GridCNAE.RowCount)
+        f.Close()
+    End Sub
+
+    ' The registration receipt prints the business chosen, with its CNAE codes.
+    <Fact>
+    Public Sub RegistrationReceiptPrintsTheBusinessAndItsCnaes()
+        Cadastros()
+        Empresa(930002, "FIXO ANUAL", "2093-03-01")
+        DatabaseFixture.Scalar("UPDATE tb_cadastro_fiscal SET logradouro = 93001, razaosocial = 'RECIBO FISC LTDA' WHERE cadastro = 930002; " &
+                               "INSERT INTO tb_cadastro_fiscal_cnae (cadastro, cnae) VALUES (930002, '9399998')")
+        Stimulsoft.Report.StiReport.LastRenderedText = ""
+        Dim f = Forms.FrmRelComprovanteInscricao
+        f.Show()
+        f.TxtCadastro.Text = "930002"
+        f.btnImprimir.PerformClick()
+        Dim texto = Stimulsoft.Report.StiReport.LastRenderedText
+        Assert.Contains("RECIBO FISC LTDA", texto)
+        Assert.Contains("RUA DO COMERCIO FISC", texto)
+        Assert.Contains("ATIVIDADE FISC B", texto)
+        f.Close()
+    End Sub
+
+End Class
