@@ -11,6 +11,7 @@ Public Class VrTests
     Private Const Porta As Integer = VrStandIn.Porta
     Private Const Cnpj As String = "97000000000123"
     Private ReadOnly Base As String = "http://127.0.0.1:" & Porta & "/redesim/"
+    Private ReadOnly contexto As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
 
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
@@ -27,6 +28,8 @@ Public Class VrTests
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name.StartsWith("FrmViaRapida") OrElse f.GetType().Name.StartsWith("StiViewer") Then f.Close()
         Next
+        WindowsFormsSynchronizationContext.AutoInstall = True
+        Threading.SynchronizationContext.SetSynchronizationContext(contexto)
     End Sub
 
     ''' <summary>A protocol as the REDESIM holds it, sent to the stand-in (a new number each call).</summary>
@@ -259,6 +262,102 @@ Public Class VrTests
         Assert.Contains("CADASTRO IMPORTADO", Stimulsoft.Report.StiReport.LastRenderedText)
         Assert.Contains("Gama Comércio", Stimulsoft.Report.StiReport.LastRenderedText)
         Assert.DoesNotContain("FORA DO PERIODO", Stimulsoft.Report.StiReport.LastRenderedText)
+        f.Close()
+    End Sub
+
+    ''' <summary>Sends the stand-in a licensing request or a viability protocol to hold, as XML.</summary>
+    Private Sub Semear(caminho As String, dados As Object)
+        Dim texto As New IO.StringWriter
+        If TypeOf dados Is SILOperacionais_webservice.Solicitacao Then
+            Call New Xml.Serialization.XmlSerializer(dados.GetType()).Serialize(texto, dados)
+        Else
+            Using escritor = Xml.XmlWriter.Create(texto)
+                Call New Runtime.Serialization.DataContractSerializer(dados.GetType()).WriteObject(escritor, dados)
+            End Using
+        End If
+        Dim corpo = Xml.Linq.XDocument.Parse(texto.ToString()).Root.ToString()
+        Using cliente As New Net.WebClient()
+            cliente.Encoding = Text.Encoding.UTF8
+            cliente.UploadString("http://127.0.0.1:" & Porta & "/" & caminho, "<s:Envelope xmlns:s=""http://schemas.xmlsoap.org/soap/envelope/""><s:Body>" & corpo & "</s:Body></s:Envelope>")
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Mono's WCF client hands its answer back through the thread's synchronization context, which a
+    ''' screen's thread, blocked in the call, never runs: the SOAP screens are opened here on a thread
+    ''' without the Windows Forms context (Dispose puts it back).
+    ''' </summary>
+    Private Sub SemContextoDeJanelas()
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+    End Sub
+
+    Private Sub ConfigurarWebService(senhaMunicipio As String)
+        Dim db As New dbViaRapida
+        For Each chave In {"usuarioWebService", "passwordWebService", "usuarioMunicipio", "passwordMunicipio"}
+            db.InserirConfig(chave)
+        Next
+        db.AtualizarConfigs("usuarioWebService", "ws") : db.AtualizarConfigs("passwordWebService", "ws1")
+        db.AtualizarConfigs("usuarioMunicipio", "municipio") : db.AtualizarConfigs("passwordMunicipio", senhaMunicipio)
+    End Sub
+
+    ' Company query job (Via Rápida Empresa > Importação de Cadastros): the screen lists the licence
+    ' situations and the period's licensing requests that the state service holds.
+    <Fact>
+    Public Sub CompaniesOfThePeriodComeFromTheLicensingService()
+        ConfigurarWebService("mun1")
+        Dim protocolo = "SIL" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Semear("licenciamento/solicitacoes", New SILOperacionais_webservice.Solicitacao With {
+            .NumeroProtocolo = protocolo, .DataHoraInclusao = Date.Now, .NomeSolicitante = "Ana Souza",
+            .StatusSolicitacao = New SILOperacionais_webservice.StatusSolicitacaoLicenca With {.Id = 5, .Status = "Concluída"},
+            .Empresa = New SILOperacionais_webservice.Empresa With {.Cpnj = Cnpj, .NomeEmpresa = "Gama Comércio Ltda"},
+            .Licencas = {New SILOperacionais_webservice.Licenca With {.Numero = "L-1", .SituacaoLicenca = New SILOperacionais_webservice.StatusInformarLicenca With {.Id = 5, .Descricao = "Deferida"}}}})
+        SemContextoDeJanelas()
+        Dim f As New FrmViaRapida_ConsultaEmpresas
+        f.Show()
+        Assert.Equal(5, CInt(f.cmbStatusLicenca.SelectedValue))
+        Assert.Equal("Deferida", f.cmbStatusLicenca.Text)
+        f.txtPeriodoInicial.Value = Date.Today.AddDays(-1) : f.txtPeriodoFinal.Value = Date.Today
+        f.btnConsultar.PerformClick()
+        Dim linhas = Enumerable.Range(0, f.GridView1.RowCount).Select(Function(i) DirectCast(f.GridView1.GetRow(i), SILOperacionais_webservice.Solicitacao)).ToList()
+        Assert.Contains(linhas, Function(s) s.NumeroProtocolo = protocolo AndAlso s.Empresa.NomeEmpresa = "Gama Comércio Ltda")
+        f.Close()
+    End Sub
+
+    ' A municipal password the state service refuses is reported when the screen opens.
+    <Fact>
+    Public Sub RefusedMunicipalPasswordIsReported()
+        SemContextoDeJanelas()
+        ConfigurarWebService("mun1")
+        Dim f As New FrmViaRapida_ConsultaEmpresas
+        Mensagens(Sub() f.Show())
+        f.Close()
+        ConfigurarWebService("outra")
+        Dim g As New FrmViaRapida_ConsultaEmpresas
+        Assert.Contains("Usuário ou Senha Inválida!", Mensagens(Sub() g.Show()))
+        g.Close()
+    End Sub
+
+    ' RedeSim query job (Via Rápida Empresa > Importação de Cadastros Rede Sim): a viability protocol
+    ' is found by its number; an unknown number is reported as not found.
+    <Fact>
+    Public Sub ViabilityProtocolIsFoundByItsNumber()
+        ConfigurarWebService("mun1")
+        Dim protocolo = "SPV" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Semear("jucesp/viabilidades", New JucespViabilidade.ConsultarDadosProtocoloViabilidadeOut With {
+            .ProtocoloViabilidade = protocolo, .CNPJ = Cnpj, .RazaoSocial = "Gama Comércio Ltda",
+            .Estabelecimento = New JucespViabilidade.Estabelecimento With {
+                .EnderecosViabilidade = {New JucespViabilidade.EnderecoViabilidade With {.Logradouro = "das Palmeiras", .Numero = "45", .Bairro = "Centro", .CEP = "13010000"}},
+                .Cnaes = {New JucespViabilidade.Cnae With {.Codigo = 4712100, .Descricao = "Comércio varejista", .Principal = True}}}})
+        SemContextoDeJanelas()
+        Dim f As New FrmViaRapida_ConsultaEmpresas_RedeSim
+        f.Show()
+        f.rbProtocolo.Checked = True
+        f.txtNumeroProtocolo.Text = protocolo
+        Assert.Empty(Mensagens(Sub() f.btnConsultar.PerformClick()))
+        Assert.Equal("Gama Comércio Ltda", DirectCast(f.gvProcotolo.GetRow(0), JucespViabilidade.ConsultarDadosProtocoloViabilidadeOut).RazaoSocial)
+        f.txtNumeroProtocolo.Text = "SPV-DESCONHECIDO"
+        Assert.Equal({"Nenhum registro encontrado!"}, Mensagens(Sub() f.btnConsultar.PerformClick()).ToArray())
         f.Close()
     End Sub
 

@@ -4,7 +4,7 @@
 ' and JucespViabilidade clients). It listens on http://127.0.0.1:{port}/ (argument, default 8097).
 ' REST, at the addresses the Via Rápida API settings screen stores (each call is told by the last
 ' segment of its path):
-'   POST .../token      {"usuario","senha"}          -> {"token"}; a user keeps the first password
+'   POST .../token      {"usuario","senha"}          -> {"token"}
 '   GET  .../inscricoes?dataInicial=&dataFinal=      -> the numbers of the protocols requested then
 '   GET  .../consulta?protocolo=N                    -> the protocol's details as held
 '   POST .../analise    {"protocolo","resultado",...} -> {"protocolo","validacao":{"codigo","mensagens"}}
@@ -13,12 +13,15 @@
 ' the screen's rules say (5 approved needs the inscription; 5, 6 and 8 need reason, complement and
 ' description; one analysis a protocol) and lands in the protocol: its inscription number and a new
 ' situation with the reason sent.
-' SOAP (POST, the operation is the body's first element, less a "Request" ending): ConsultarNumeroProtocolos,
-' ConsultarProtocolo and ConsultarStatusLicenciamento answer from the licensing requests held (each
-' sent as a Solicitacao in a SOAP body to .../solicitacoes); ListarProtcolosViabilidade,
-' ConsultarDadosProtocoloViabilidade and ConsultarStatusViabilidade from the viability protocols
-' held (each a ConsultarDadosProtocoloViabilidadeOut sent to .../viabilidades, dated on arrival). What it holds lives in memory; a second argument may name a JSON file
-' with an array of protocols' details to hold from the start.
+' SOAP (POST, the operation is the body's first element, less a "Request" ending):
+' ConsultarNumeroProtocolos, ConsultarProtocolo and ConsultarStatusLicenciamento answer from the
+' licensing requests held (each sent as a Solicitacao in a SOAP body to .../solicitacoes);
+' ListarProtcolosViabilidade, ConsultarDadosProtocoloViabilidade and ConsultarStatusViabilidade from
+' the viability protocols held (each a ConsultarDadosProtocoloViabilidadeOut sent to
+' .../viabilidades, dated on arrival). Users: a user keeps the first password it used, for the token
+' and for the SOAP services' AuthenticationHeader alike (a refused one gets ResultCode 99, or a fault
+' from the viability service). What it holds lives in memory; a second argument may name a JSON
+' file with an array of protocols' details to hold from the start.
 Imports System.Net
 Imports System.Text.Json
 Imports System.Text.Json.Nodes
@@ -114,15 +117,22 @@ Module Program
             Responder(ctx, 400, "application/json", Erro("Usuário e senha são obrigatórios."))
             Return
         End If
-        If Senhas.ContainsKey(usuario) AndAlso Senhas(usuario) <> senha Then
+        If Not Credencial(usuario, senha) Then
             Responder(ctx, 401, "application/json", Erro("Usuário ou senha inválidos."))
             Return
         End If
-        Senhas(usuario) = senha
         Dim novo = Guid.NewGuid().ToString("N")
         Tokens.Add(novo)
         Responder(ctx, 200, "application/json", Json(New JsonObject From {{"token", novo}}))
     End Sub
+
+    ''' <summary>A user keeps the first password it used; an empty user or password is refused.</summary>
+    Private Function Credencial(usuario As String, senha As String) As Boolean
+        If String.IsNullOrEmpty(usuario) OrElse String.IsNullOrEmpty(senha) Then Return False
+        If Senhas.ContainsKey(usuario) AndAlso Senhas(usuario) <> senha Then Return False
+        Senhas(usuario) = senha
+        Return True
+    End Function
 
     Private Function Autorizado(ctx As HttpListenerContext) As Boolean
         Dim autorizacao = If(ctx.Request.Headers("Authorization"), "")
@@ -191,6 +201,11 @@ Module Program
         Return Filho(e, nome)?.Value
     End Function
 
+    ''' <summary>An entity's Id, written as an attribute (as the licensing contracts do) or an element.</summary>
+    Private Function Ident(e As XElement) As String
+        Return If(e?.Attribute("Id")?.Value, Valor(e, "Id"))
+    End Function
+
     Private Sub SoapPedido(ctx As HttpListenerContext, recurso As String, corpo As String)
         Dim pedido = XDocument.Parse(corpo)
         Dim operacao = pedido.Root.Element(Soap + "Body")?.Elements().FirstOrDefault()
@@ -209,15 +224,29 @@ Module Program
         Dim nome = operacao.Name.LocalName
         If nome.EndsWith("Request") Then nome = nome.Substring(0, nome.Length - 7)
         Dim resposta As New XElement(ns + (nome & "Response"))
+        If operacao.Name.NamespaceName = "http://tempuri.org/" Then
+            Dim cabecalho = pedido.Root.Element(Soap + "Header")?.Descendants().FirstOrDefault(Function(x) x.Name.LocalName = "AuthenticationHeader")
+            ' The header comes as its properties (Username, Password) or, as Mono writes it, its fields.
+            Dim campo = Function(chave As String) cabecalho?.Elements().FirstOrDefault(Function(x) x.Name.LocalName.Equals(chave, StringComparison.OrdinalIgnoreCase) OrElse x.Name.LocalName.Equals(chave & "Field", StringComparison.OrdinalIgnoreCase))?.Value
+            If Not Credencial(campo("Username"), campo("Password")) Then
+                resposta.Add(New XElement(ns + "ResultCode", 99), New XElement(ns + "ResultDescription", "Usuário ou senha inválidos"))
+                Responder(ctx, 200, "text/xml", Envelope(resposta))
+                Return
+            End If
+        ElseIf Not Credencial(Valor(Filho(Filho(operacao, "request"), "AuthenticationHeader"), "Username"), Valor(Filho(Filho(operacao, "request"), "AuthenticationHeader"), "Password")) Then
+            Falhar(ctx, "Usuário ou senha inválidos.")
+            Return
+        End If
         Select Case nome
             Case "ConsultarNumeroProtocolos"
                 Dim inicio = Date.Parse(Valor(operacao, "DataInicial"), Globalization.CultureInfo.InvariantCulture)
                 Dim fim = Date.Parse(Valor(operacao, "DataFinal"), Globalization.CultureInfo.InvariantCulture)
-                Dim status = Valor(operacao, "StatusLicenca")
+                Dim status = Valor(operacao, "StatusLicenca"), situacao = Valor(operacao, "StatusSolicitacao")
                 Dim achadas = Solicitacoes.Where(Function(s)
                                                      Dim d = Date.Parse(Valor(s, "DataHoraInclusao"), Globalization.CultureInfo.InvariantCulture)
                                                      Return d.Date >= inicio.Date AndAlso d.Date <= fim.Date AndAlso
-                                                            (String.IsNullOrEmpty(status) OrElse s.Descendants().Any(Function(x) x.Name.LocalName = "SituacaoLicenca" AndAlso Valor(x, "Id") = status))
+                                                            (String.IsNullOrEmpty(status) OrElse s.Descendants().Any(Function(x) x.Name.LocalName = "SituacaoLicenca" AndAlso Ident(x) = status)) AndAlso
+                                                            (String.IsNullOrEmpty(situacao) OrElse Ident(Filho(s, "StatusSolicitacao")) = situacao)
                                                  End Function)
                 resposta.Add(New XElement(ns + "solicitacoes", achadas.Select(Function(s) New XElement(ns + "string", Valor(s, "NumeroProtocolo")))))
                 Resultado(resposta, ns)
@@ -228,7 +257,7 @@ Module Program
                 Resultado(resposta, ns)
             Case "ConsultarStatusLicenciamento"
                 Dim situacoes = Solicitacoes.SelectMany(Function(s) s.Descendants().Where(Function(x) x.Name.LocalName = "SituacaoLicenca")).
-                                GroupBy(Function(x) Valor(x, "Id")).Select(Function(g) Renomear(g.First(), ns + "StatusInformarLicenca"))
+                                GroupBy(Function(x) Ident(x)).Select(Function(g) Renomear(g.First(), ns + "StatusInformarLicenca"))
                 resposta.Add(New XElement(ns + "StatusLicencimento", situacoes))
                 Resultado(resposta, ns)
             Case "ListarProtcolosViabilidade", "ConsultarDadosProtocoloViabilidade", "ConsultarStatusViabilidade"
