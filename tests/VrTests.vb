@@ -1,8 +1,9 @@
 ''' <summary>
-''' Part VR: Via Rápida. The API settings, the protocols' import, details and analysis against the
-''' Via Rápida stand-in (stubs/ViaRapida, port 18297, started here with the protocol it holds), the
-''' web-service settings and the import report, each through its screen or the data class its
-''' screen calls, on the SQL Server stand-in's test catalog. Protocols SPP2091*, CNPJ 97000000000123.
+''' Part VR: Via Rápida. The API settings, the protocols' import, incorporation, details and
+''' analysis, and the two company queries, against the Via Rápida stand-in (stubs/ViaRapida, on the
+''' port of the program's app.config); the web-service settings and the import report; each through
+''' its screen or the data class its screen calls, on the SQL Server stand-in's test catalog.
+''' Protocols SPP2091*, CNPJ 97000000000123.
 ''' </summary>
 <Collection("Database")>
 Public Class VrTests
@@ -413,11 +414,11 @@ Public Class VrTests
 
 End Class
 
-''' <summary>The Via Rápida stand-in on port 18297 while VrTests run.</summary>
+''' <summary>The Via Rápida stand-in, on the port the program's app.config names, while VrTests run.</summary>
 Public Class VrStandIn
     Implements IDisposable
 
-    Public Const Porta As Integer = 18297
+    Public Const Porta As Integer = 8097
     Private ReadOnly servidor As Process
 
     Public Sub New()
