@@ -32,7 +32,7 @@ Public Class FrmViaRapida_ConsultaEmpresas
         objProxy.ClientCredentials.UserName.Password = password_sil
 
         'CHAMAR METODO DO WEB SERVICE
-        Dim Status As GalmeVel.StatusInformarLicenca() = objProxy.ConsultarStatusLicenciamento(objHeader, Retorno, erro)
+        Dim Status As GalmeVel.StatusInformarLicenca() = SemContexto(Function() objProxy.ConsultarStatusLicenciamento(objHeader, Retorno, erro))
 
         'CARREGAR NO VIEW COMO COMBOBOX
         cmbStatusLicenca.DataSource = Status
@@ -92,7 +92,7 @@ Public Class FrmViaRapida_ConsultaEmpresas
         DevExpress.XtraSplashScreen.SplashScreenManager.Default.SetWaitFormDescription("Buscando protocolos")
         ' The query has two steps. This call gets protocol numbers for the period and status, and
         ' ConsultarProtocolo then loads the full requests for those numbers.
-        Dim ProtColeta As String() = objProxy.ConsultarNumeroProtocolos(objHeader, txtPeriodoInicial.Value, txtPeriodoFinal.Value, Nothing, cmbStatusLicenca.SelectedValue, Nothing, Nothing, Nothing, Retorno, erro)
+        Dim ProtColeta As String() = SemContexto(Function() objProxy.ConsultarNumeroProtocolos(objHeader, txtPeriodoInicial.Value, txtPeriodoFinal.Value, Nothing, cmbStatusLicenca.SelectedValue, Nothing, Nothing, Nothing, Retorno, erro))
         Application.DoEvents()
 
         ' Only 100 counts as success. Any other code closes the wait form and returns without a
@@ -104,7 +104,7 @@ Public Class FrmViaRapida_ConsultaEmpresas
             Exit Sub
         End If
 
-        Dim Empresa As SILOperacionais_webservice.Solicitacao() = objProxy.ConsultarProtocolo(objHeader, ProtColeta, Retorno, erro)
+        Dim Empresa As SILOperacionais_webservice.Solicitacao() = SemContexto(Function() objProxy.ConsultarProtocolo(objHeader, ProtColeta, Retorno, erro))
         Application.DoEvents()
 
         'ASSOCIAR CONSULTA À GRID

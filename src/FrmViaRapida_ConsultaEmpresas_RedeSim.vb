@@ -49,7 +49,7 @@ Public Class FrmViaRapida_ConsultaEmpresas_RedeSim
         proxy.ClientCredentials.UserName.UserName = usuario_proxy
         proxy.ClientCredentials.UserName.Password = password_proxy
         Dim protocolosCol_viabiliade As New List(Of ConsultarDadosProtocoloViabilidadeOut)
-        Dim response = proxy.ListarProtcolosViabilidade(ConsultaProtocolosViabilidadeEn)
+        Dim response = SemContexto(Function() proxy.ListarProtcolosViabilidade(ConsultaProtocolosViabilidadeEn))
 
         If Not IsNothing(response.Protocolos) Then
             For Each protocolo As String In response.Protocolos
@@ -77,7 +77,7 @@ Public Class FrmViaRapida_ConsultaEmpresas_RedeSim
         proxy.ClientCredentials.UserName.UserName = usuario_proxy
         proxy.ClientCredentials.UserName.Password = password_proxy
 
-        Dim response = proxy.ConsultarDadosProtocoloViabilidade(ConsultarProtocolosViabilidadeEn)
+        Dim response = SemContexto(Function() proxy.ConsultarDadosProtocoloViabilidade(ConsultarProtocolosViabilidadeEn))
         Return response
     End Function
 
@@ -93,7 +93,7 @@ Public Class FrmViaRapida_ConsultaEmpresas_RedeSim
 
         proxy.ClientCredentials.UserName.UserName = usuario_proxy
         proxy.ClientCredentials.UserName.Password = password_proxy
-        Dim response = proxy.ConsultarStatusViabilidade(ConsultarStatusViabilidadeEn)
+        Dim response = SemContexto(Function() proxy.ConsultarStatusViabilidade(ConsultarStatusViabilidadeEn))
         Return response
     End Function
 

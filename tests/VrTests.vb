@@ -12,7 +12,6 @@ Public Class VrTests
     Private Const Porta As Integer = VrStandIn.Porta
     Private Const Cnpj As String = "97000000000123"
     Private ReadOnly Base As String = "http://127.0.0.1:" & Porta & "/redesim/"
-    Private ReadOnly contexto As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
 
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
@@ -29,8 +28,6 @@ Public Class VrTests
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name.StartsWith("FrmViaRapida") OrElse f.GetType().Name.StartsWith("StiViewer") Then f.Close()
         Next
-        WindowsFormsSynchronizationContext.AutoInstall = True
-        Threading.SynchronizationContext.SetSynchronizationContext(contexto)
     End Sub
 
     ''' <summary>A protocol as the REDESIM holds it, sent to the stand-in (a new number each call).</summary>
@@ -283,16 +280,6 @@ Public Class VrTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' Mono's WCF client hands its answer back through the thread's synchronization context, which a
-    ''' screen's thread, blocked in the call, never runs: the SOAP screens are opened here on a thread
-    ''' without the Windows Forms context (Dispose puts it back).
-    ''' </summary>
-    Private Sub SemContextoDeJanelas()
-        WindowsFormsSynchronizationContext.AutoInstall = False
-        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
-    End Sub
-
     Private Sub ConfigurarWebService(senhaMunicipio As String)
         Dim db As New dbViaRapida
         For Each chave In {"usuarioWebService", "passwordWebService", "usuarioMunicipio", "passwordMunicipio"}
@@ -313,7 +300,6 @@ Public Class VrTests
             .StatusSolicitacao = New SILOperacionais_webservice.StatusSolicitacaoLicenca With {.Id = 5, .Status = "Concluída"},
             .Empresa = New SILOperacionais_webservice.Empresa With {.Cpnj = Cnpj, .NomeEmpresa = "Gama Comércio Ltda"},
             .Licencas = {New SILOperacionais_webservice.Licenca With {.Numero = "L-1", .SituacaoLicenca = New SILOperacionais_webservice.StatusInformarLicenca With {.Id = 5, .Descricao = "Deferida"}}}})
-        SemContextoDeJanelas()
         Dim f As New FrmViaRapida_ConsultaEmpresas
         f.Show()
         Assert.Equal(5, CInt(f.cmbStatusLicenca.SelectedValue))
@@ -328,7 +314,6 @@ Public Class VrTests
     ' A municipal password the state service refuses is reported when the screen opens.
     <Fact>
     Public Sub RefusedMunicipalPasswordIsReported()
-        SemContextoDeJanelas()
         ConfigurarWebService("mun1")
         Dim f As New FrmViaRapida_ConsultaEmpresas
         Mensagens(Sub() f.Show())
@@ -350,7 +335,6 @@ Public Class VrTests
             .Estabelecimento = New JucespViabilidade.Estabelecimento With {
                 .EnderecosViabilidade = {New JucespViabilidade.EnderecoViabilidade With {.Logradouro = "das Palmeiras", .Numero = "45", .Bairro = "Centro", .CEP = "13010000"}},
                 .Cnaes = {New JucespViabilidade.Cnae With {.Codigo = 4712100, .Descricao = "Comércio varejista", .Principal = True}}}})
-        SemContextoDeJanelas()
         Dim f As New FrmViaRapida_ConsultaEmpresas_RedeSim
         f.Show()
         f.rbProtocolo.Checked = True
