@@ -1,7 +1,7 @@
 Partial Public Class FrmConversao
     Inherits System.Windows.Forms.Form
 
-    Protected objPixBB As dbPixBB
+    Protected objPixBB As New dbPixBB
 
     ''' <summary>
     ''' Copies each active commercial phone into tb_cadastro_fiscal as ddd-numero. The select has no

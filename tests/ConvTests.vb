@@ -4,21 +4,35 @@ Imports System.Threading
 Imports Arrecadacao
 
 ''' <summary>
-''' Part CONV: conversion of another system's data. The source tables that the conversion screen reads
-''' (the other system's _Contribuinte and _Contribuintes-Telefones) are made in the stand-in's test
-''' catalog beside the program's own; the conversions run through the screen's buttons, as the
-''' menu opens it, and the converted rows are read back. Business registers 9501-9502.
+''' Part CONV: conversion of another system's data. The source tables that the conversion screens read
+''' (the other system's _Contribuinte with its addresses and phones, _notas, _itens) are made in the
+''' stand-in's test catalog beside the program's own; the conversions run through the screens' buttons,
+''' as the menu opens them, and the converted rows are read back. Business registers 9501-9512; the
+''' Pix charges go to the banks' stand-in.
 ''' </summary>
 <Collection("Database")>
 Public Class ConvTests
-    Implements IDisposable
+    Implements IDisposable, IClassFixture(Of BancosNoAr)
 
-    Public Sub New()
+    Private ReadOnly porta As Integer
+    Private ReadOnly hostAntes As String
+
+    Public Sub New(bancos As BancosNoAr)
+        porta = bancos.Porta
         Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
-        DatabaseFixture.Scalar("DROP TABLE IF EXISTS _Contribuinte; CREATE TABLE _Contribuinte (codigo int NULL, situacao varchar(20) NULL)")
-        DatabaseFixture.Scalar("DROP TABLE IF EXISTS [_Contribuintes-Telefones]; CREATE TABLE [_Contribuintes-Telefones] (CodigoContribuinte int NULL, tipo varchar(20) NULL, ddd varchar(3) NULL, numero varchar(12) NULL, ativo bit NULL)")
-        DatabaseFixture.Scalar("delete from tb_cadastro_fiscal where cadastro in (9501, 9502);" &
-            " insert into tb_cadastro_fiscal (cadastro) values (9501), (9502);" &
+        hostAntes = GetSetting("BWarrecadacao", "Padrao", "host_internet", vbNullChar)
+        SaveSetting("BWarrecadacao", "Padrao", "host_internet", "127.0.0.1")
+        Limpar()
+        Dim texto = " varchar(60) NULL, "
+        DatabaseFixture.Scalar("CREATE TABLE _Contribuinte (codigo int NULL, Mei int NULL, Simples int NULL, Ativo int NULL, DtaCad datetime NULL, " &
+            String.Join(texto, "situacao,Tipo,Tributacao,TributacaoAlvara,Regime,contador,Nome,NomeFantasia,Email,CpfCnpj,InscricaoMunicipal,Aprovado,AdesaoSimples,IsentoAlvara,DataAbertura,DtaEncerramento,Obs,Nire,RegistroProfissional,InscricaoEstadual,CadastroCevs,CapitalRegistrado,NumeroFuncionario,TamanhoEstabelecimento,Avulso,ValorAlvara,DataExclusaoSimples,ChavePrestador,NfSemTomador,[DataAbertura (1)],DataSituacaoCadastral,DataBaixa,LiberadoCupom".Split(","c)) & texto.TrimEnd(" "c, ","c) & ")")
+        DatabaseFixture.Scalar("CREATE TABLE [_Contribuinte-Endereco] (CodigoContribuinte int NULL, Ativo int NULL, DtaCad datetime NULL, " &
+            String.Join(texto, "Tipo,Cep,cidade,uf,Logradouro,Numero,Bairro,Complemento,Obs".Split(","c)) & texto.TrimEnd(" "c, ","c) & ")")
+        DatabaseFixture.Scalar("CREATE TABLE [_Contribuintes-Telefones] (CodigoContribuinte int NULL, tipo varchar(20) NULL, ddd varchar(3) NULL, numero varchar(12) NULL, ativo bit NULL)")
+        DatabaseFixture.Scalar("CREATE TABLE _notas (ativo varchar(1) NULL, CodigoContribuinte int NULL, numero int NULL, dtaServico datetime NULL, " &
+            String.Join(texto, "valor,cpfcnpj,tomador,tomadorcpfcnpj,tomadorinscricaomunicipal,tomadorinscricaoestadual,tomadorcep,TomadorRua,TomadorNumero,estadotomador,cidadeTomador".Split(","c)) & texto.TrimEnd(" "c, ","c) & ");" &
+            " CREATE TABLE _itens (cpfcnpj varchar(14) NULL, numero int NULL, descricao varchar(200) NULL, valor varchar(20) NULL, quantidade int NULL)")
+        DatabaseFixture.Scalar("insert into tb_cadastro_fiscal (cadastro) values (9501), (9502);" &
             " insert into _Contribuinte (codigo, situacao) values (9501, 'Baixada'), (9502, 'Outra');" &
             " insert into [_Contribuintes-Telefones] (CodigoContribuinte, tipo, ddd, numero, ativo) values (9501, 'Comercial', '11', '33334444', 1), (9502, 'Comercial', '19', '55556666', 0), (9502, 'Celular', '19', '987654321', 1)")
     End Sub
@@ -75,9 +89,95 @@ Public Class ConvTests
         Assert.Equal(2, CInt(Campo("codigo_isencao", 9502)))
     End Sub
 
-    ' The rows and source tables go, so that other parts' tests don't meet them.
+    ' Cadastros: each taxpayer with an active address becomes a business register and a taxpayer
+    ' (code + 1000) with its web password and access rights; the kind, regime and Simples come from
+    ' the source, a known street keeps its code and a new one is added; the city and state become
+    ' their codes.
+    <Fact>
+    Public Sub TaxpayersAreConvertedWithTheirAddress()
+        DatabaseFixture.Scalar("insert into tb_logradouro (codigo, tipo, nome) values (9511, 'RUA', 'RUA CONVERSAO UM');" &
+            " insert into _Contribuinte (codigo, Tipo, Regime, Nome, NomeFantasia, Email, CpfCnpj, InscricaoMunicipal, InscricaoEstadual, Simples, Mei, Ativo, DtaCad) values" &
+            " (9511, 'Comércio', 'Simples Nacional', 'PADARIA CONVERTIDA LTDA', 'PADARIA', 'pad@conv.br', '12345678000195', '511', '111', 0, 0, 1, '2019-05-02')," &
+            " (9512, 'Prestador de Serviço', 'Autônomo', 'ANA AUTONOMA', '', '', '12345678909', '512', '', 0, 1, 0, '2020-01-15');" &
+            " insert into [_Contribuinte-Endereco] (CodigoContribuinte, Tipo, Cep, cidade, uf, Logradouro, Numero, Bairro, Ativo) values" &
+            " (9511, 'Comercial', '11000-000', 'Santos', 'SP', 'RUA CONVERSAO UM', '10', 'CENTRO', 1), (9512, 'Comercial', '13000-000', 'Campinas', 'SP', 'RUA CONVERSAO NOVA', '20', 'VILA', 1)," &
+            " (9513, 'Comercial', '13000-000', 'Campinas', 'SP', 'RUA INATIVA', '30', 'VILA', 0)")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
+        f.Show()
+        Assert.Equal({"fim"}, Executar(f.Button32))
+        f.Close()
+        Assert.Equal("10511 J 4 OUTROS S 9511 3548500 35 Sim 02/05/2019", Linha(9511))
+        Dim nova = CInt(DatabaseFixture.Scalar("select codigo from tb_logradouro where nome = 'RUA CONVERSAO NOVA'"))
+        Assert.Equal("10512 F 1 MEI  " & nova & " 3509502 35 Não 15/01/2020", Linha(9512))
+        Assert.Null(DatabaseFixture.Scalar("select cadastro from tb_cadastro_fiscal where cadastro = 9513"))
+        Assert.Equal("12345678000195 1234 Tomador", DatabaseFixture.Scalar("select cnpj + ' ' + senha + ' ' + tipo_contribuinte from tb_contribuinte where codigo = 10511"))
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from web_tb_DireitosAcesso where cpfcnpj = '12345678909' and NotaFiscal = 1")))
+    End Sub
+
+    Private Shared Function Linha(cadastro As Integer) As String
+        Return String.Join(" ", From c In "contribuinte pessoa cod_tipocadastro regime optante_simples logradouro cidade uf notaeletronica data_abertura".Split(" "c)
+                                Select v = Campo(c, cadastro) Select If(TypeOf v Is Date, CDate(v).ToString("dd/MM/yyyy"), v.ToString))
+    End Function
+
+    ' Notas: the active invoices of the other system become electronic invoices (value with decimal
+    ' comma, the taker's city and state as codes); their items join them by provider and number, and
+    ' an item of an invoice that isn't there is left out.
+    <Fact>
+    Public Sub InvoicesAndItemsAreConverted()
+        DatabaseFixture.Scalar("insert into _notas (ativo, CodigoContribuinte, numero, dtaServico, valor, cpfcnpj, tomador, tomadorcpfcnpj, TomadorRua, TomadorNumero, tomadorcep, estadotomador, cidadeTomador) values" &
+            " ('1', 9521, 951, '2023-03-04', '150,75', '99888777000166', 'TOMADOR UM', '12345678909', 'RUA A', '1', '13000-000', 'SP', 'Campinas')," &
+            " ('0', 9521, 952, '2023-03-05', '99,00', '99888777000166', 'TOMADOR DOIS', '12345678909', 'RUA B', '2', '13000-000', 'SP', 'Campinas');" &
+            " insert into _itens (cpfcnpj, numero, descricao, valor, quantidade) values ('99888777000166', 951, 'CONSULTORIA', '150,75', 1), ('99888777000166', 952, 'SEM NOTA', '99,00', 1)")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversaoNota
+        f.Show()
+        Assert.Equal({"final da operação"}, Executar(f.Button4))
+        Assert.Equal({"final da operação"}, Executar(f.Button5))
+        f.Close()
+        Assert.Equal("951 04/03/2023 150,75 TOMADOR UM 3509502 SP", DatabaseFixture.Scalar("select cast(NumeroNfs as varchar(10)) + ' ' + convert(varchar(10), DataEmissaoNfs, 103) + ' ' + replace(cast(ValorServicos as varchar(20)), '.', ',') + ' ' + TomadorRazaoSocial + ' ' + cast(TomadorEnderecoCidadeCod as varchar(10)) + ' ' + TomadorEnderecoUF from nfs_nota where PrestadorCpfCnpj = '99888777000166'"))
+        Assert.Equal("CONSULTORIA", DatabaseFixture.Scalar("select s.discriminacao from nfs_servicos s inner join nfs_nota n on n.ID = s.IdNfs where n.PrestadorCpfCnpj = '99888777000166' and s.valorunitario = 150.75 and s.quantidade = 1"))
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from nfs_servicos s inner join nfs_nota n on n.ID = s.IdNfs where n.PrestadorCpfCnpj = '99888777000166'")))
+    End Sub
+
+    ' Gerar Pix: each bar code of a collection agreement without a Pix gets its charge at the bank
+    ' (value and due date read from the bar code), and the copy-and-paste code is stored with it; one
+    ' that holds a Pix already is left.
+    <Fact>
+    Public Sub PixIsGeneratedForBarCodesWithoutOne()
+        DatabaseFixture.Scalar("insert into tb_cadbanc (banco, agencia, conta, descricao) values ('001', '1234', '99999', 'CONV BANK');" &
+            " set identity_insert tb_tipo_arrecadacao on;" &
+            " insert into tb_tipo_arrecadacao (id, banco, tipo, convenio_cedente, carteira, agencia, conta, recebe_aposvencto, segmento, convenioPix, chaveAleatoria, clientId, clientSecret, tokenEndpoint, urlApi, appKey)" &
+            " select 11, id, 'Arrecadação', '2347', '17', '1234', '99999', 'S', '1', '2304711', 'chave-pix-prefeitura', 'conv-2304711', 'segredo', 'http://127.0.0.1:" & porta & "/oauth/token'," &
+            " 'http://127.0.0.1:" & porta & "/pix-bb/v1/arrecadacao-qrcodes?gw-dev-app-key=', 'app-key' from tb_cadbanc where descricao = 'CONV BANK';" &
+            " set identity_insert tb_tipo_arrecadacao off;" &
+            " insert into tb_codigo_barras (cadastro, codigobarras, nparcela, seqsistema, tipoParcela, urlPix) values" &
+            " ('9521', '81670000001234500012047031012345678901234567', '1', 9521, 1, NULL), ('9521', '81670000009900000012047041012345678901234567', '2', 9521, 1, 'JA TEM')")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
+        f.Show()
+        Assert.Empty(Executar(f.Button46))
+        f.Close()
+        Dim pix = CStr(DatabaseFixture.Scalar("select urlPix from tb_codigo_barras where cadastro = '9521' and nparcela = '1'"))
+        Assert.StartsWith("000201010212", pix)
+        Assert.Contains("5406123.45", pix)
+        Assert.Equal("JA TEM", DatabaseFixture.Scalar("select urlPix from tb_codigo_barras where cadastro = '9521' and nparcela = '2'"))
+    End Sub
+
+    ''' <summary>The test rows and the source tables go, so that other parts' tests don't meet them.</summary>
+    Private Shared Sub Limpar()
+        DatabaseFixture.Scalar("delete from tb_cadastro_fiscal where cadastro between 9501 and 9513; delete from tb_contribuinte where codigo between 10511 and 10513;" &
+            " delete from web_tb_contribuinte_log where contribuinte between 10511 and 10513; delete from web_tb_DireitosAcesso where cpfcnpj in ('12345678000195', '12345678909');" &
+            " delete from tb_logradouro where nome like 'RUA CONVERSAO%'; delete from nfs_servicos where IdNfs in (select ID from nfs_nota where PrestadorCpfCnpj = '99888777000166');" &
+            " delete from nfs_nota where PrestadorCpfCnpj = '99888777000166'; delete from tb_codigo_barras where cadastro = '9521';" &
+            " delete from tb_tipo_arrecadacao where id = 11; delete from tb_cadbanc where descricao = 'CONV BANK';" &
+            " DROP TABLE IF EXISTS _Contribuinte; DROP TABLE IF EXISTS [_Contribuinte-Endereco]; DROP TABLE IF EXISTS [_Contribuintes-Telefones]; DROP TABLE IF EXISTS _notas; DROP TABLE IF EXISTS _itens")
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
-        DatabaseFixture.Scalar("delete from tb_cadastro_fiscal where cadastro in (9501, 9502); DROP TABLE IF EXISTS _Contribuinte; DROP TABLE IF EXISTS [_Contribuintes-Telefones]")
+        Limpar()
+        If hostAntes = vbNullChar Then
+            DeleteSetting("BWarrecadacao", "Padrao", "host_internet")
+        Else
+            SaveSetting("BWarrecadacao", "Padrao", "host_internet", hostAntes)
+        End If
     End Sub
 
 End Class
