@@ -22,23 +22,17 @@ Public Class ConvTests
         Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
         hostAntes = GetSetting("BWarrecadacao", "Padrao", "host_internet", vbNullChar)
         SaveSetting("BWarrecadacao", "Padrao", "host_internet", "127.0.0.1")
+        CadSis.WkCodUsuario = 95
+        CadSis.rel_caminho = CadSis.conn.ConnectionString
+        CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
         Limpar()
-        Dim texto = " varchar(60) NULL, "
-        DatabaseFixture.Scalar("CREATE TABLE _Contribuinte (codigo int NULL, Mei int NULL, Simples int NULL, Ativo int NULL, DtaCad datetime NULL, " &
-            String.Join(texto, "situacao,Tipo,Tributacao,TributacaoAlvara,Regime,contador,Nome,NomeFantasia,Email,CpfCnpj,InscricaoMunicipal,Aprovado,AdesaoSimples,IsentoAlvara,DataAbertura,DtaEncerramento,Obs,Nire,RegistroProfissional,InscricaoEstadual,CadastroCevs,CapitalRegistrado,NumeroFuncionario,TamanhoEstabelecimento,Avulso,ValorAlvara,DataExclusaoSimples,ChavePrestador,NfSemTomador,[DataAbertura (1)],DataSituacaoCadastral,DataBaixa,LiberadoCupom".Split(","c)) & texto.TrimEnd(" "c, ","c) & ")")
-        DatabaseFixture.Scalar("CREATE TABLE [_Contribuinte-Endereco] (CodigoContribuinte int NULL, Ativo int NULL, DtaCad datetime NULL, " &
-            String.Join(texto, "Tipo,Cep,cidade,uf,Logradouro,Numero,Bairro,Complemento,Obs".Split(","c)) & texto.TrimEnd(" "c, ","c) & ")")
-        DatabaseFixture.Scalar("CREATE TABLE [_Contribuintes-Telefones] (CodigoContribuinte int NULL, tipo varchar(20) NULL, ddd varchar(3) NULL, numero varchar(12) NULL, ativo bit NULL)")
-        DatabaseFixture.Scalar("CREATE TABLE _notas (ativo varchar(1) NULL, CodigoContribuinte int NULL, numero int NULL, dtaServico datetime NULL, " &
-            String.Join(texto, "valor,cpfcnpj,tomador,tomadorcpfcnpj,tomadorinscricaomunicipal,tomadorinscricaoestadual,tomadorcep,TomadorRua,TomadorNumero,estadotomador,cidadeTomador".Split(","c)) & texto.TrimEnd(" "c, ","c) & ");" &
-            " CREATE TABLE _itens (cpfcnpj varchar(14) NULL, numero int NULL, descricao varchar(200) NULL, valor varchar(20) NULL, quantidade int NULL)")
         DatabaseFixture.Scalar("insert into tb_cadastro_fiscal (cadastro) values (9501), (9502);" &
             " insert into _Contribuinte (codigo, situacao) values (9501, 'Baixada'), (9502, 'Outra');" &
             " insert into [_Contribuintes-Telefones] (CodigoContribuinte, tipo, ddd, numero, ativo) values (9501, 'Comercial', '11', '33334444', 1), (9502, 'Comercial', '19', '55556666', 0), (9502, 'Celular', '19', '987654321', 1)")
     End Sub
 
-    ''' <summary>Runs a conversion button, closing its closing message; returns the messages shown.</summary>
-    Private Shared Function Executar(botao As Button) As List(Of String)
+    ''' <summary>Runs a conversion button, closing its closing message; an InputBox gets the answer given; returns the messages shown.</summary>
+    Private Shared Function Executar(botao As Button, Optional resposta As String = "") As List(Of String)
         Dim textos As New List(Of String)
         Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler relogio.Tick,
@@ -48,6 +42,9 @@ Public Class ConvTests
                         Dim campo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                         textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
                         f.Close()
+                    ElseIf f.GetType Is GetType(Form) AndAlso f.AcceptButton IsNot Nothing Then
+                        f.Controls.OfType(Of TextBox).First().Text = resposta
+                        f.AcceptButton.PerformClick()
                     End If
                 Next
             End Sub
@@ -100,8 +97,8 @@ Public Class ConvTests
             " (9511, 'Comércio', 'Simples Nacional', 'PADARIA CONVERTIDA LTDA', 'PADARIA', 'pad@conv.br', '12345678000195', '511', '111', 0, 0, 1, '2019-05-02')," &
             " (9512, 'Prestador de Serviço', 'Autônomo', 'ANA AUTONOMA', '', '', '12345678909', '512', '', 0, 1, 0, '2020-01-15');" &
             " insert into [_Contribuinte-Endereco] (CodigoContribuinte, Tipo, Cep, cidade, uf, Logradouro, Numero, Bairro, Ativo) values" &
-            " (9511, 'Comercial', '11000-000', 'Santos', 'SP', 'RUA CONVERSAO UM', '10', 'CENTRO', 1), (9512, 'Comercial', '13000-000', 'Campinas', 'SP', 'RUA CONVERSAO NOVA', '20', 'VILA', 1)," &
-            " (9513, 'Comercial', '13000-000', 'Campinas', 'SP', 'RUA INATIVA', '30', 'VILA', 0)")
+            " (9511, 1, '11000-000', 'Santos', 'SP', 'RUA CONVERSAO UM', '10', 'CENTRO', 1), (9512, 1, '13000-000', 'Campinas', 'SP', 'RUA CONVERSAO NOVA', '20', 'VILA', 1)," &
+            " (9513, 1, '13000-000', 'Campinas', 'SP', 'RUA INATIVA', '30', 'VILA', 0)")
         Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
         f.Show()
         Assert.Equal({"fim"}, Executar(f.Button32))
@@ -114,6 +111,13 @@ Public Class ConvTests
         Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from web_tb_DireitosAcesso where cpfcnpj = '12345678909' and NotaFiscal = 1")))
     End Sub
 
+    ''' <summary>The first column of each row, joined with spaces.</summary>
+    Private Shared Function Lista(sql As String) As String
+        Dim t As New DataTable
+        Call New SqlClient.SqlDataAdapter(sql, CadSis.conn).Fill(t)
+        Return String.Join(" ", From r In t.Rows.Cast(Of DataRow) Select v = r(0).ToString)
+    End Function
+
     Private Shared Function Linha(cadastro As Integer) As String
         Return String.Join(" ", From c In "contribuinte pessoa cod_tipocadastro regime optante_simples logradouro cidade uf notaeletronica data_abertura".Split(" "c)
                                 Select v = Campo(c, cadastro) Select If(TypeOf v Is Date, CDate(v).ToString("dd/MM/yyyy"), v.ToString))
@@ -125,9 +129,9 @@ Public Class ConvTests
     <Fact>
     Public Sub InvoicesAndItemsAreConverted()
         DatabaseFixture.Scalar("insert into _notas (ativo, CodigoContribuinte, numero, dtaServico, valor, cpfcnpj, tomador, tomadorcpfcnpj, TomadorRua, TomadorNumero, tomadorcep, estadotomador, cidadeTomador) values" &
-            " ('1', 9521, 951, '2023-03-04', '150,75', '99888777000166', 'TOMADOR UM', '12345678909', 'RUA A', '1', '13000-000', 'SP', 'Campinas')," &
-            " ('0', 9521, 952, '2023-03-05', '99,00', '99888777000166', 'TOMADOR DOIS', '12345678909', 'RUA B', '2', '13000-000', 'SP', 'Campinas');" &
-            " insert into _itens (cpfcnpj, numero, descricao, valor, quantidade) values ('99888777000166', 951, 'CONSULTORIA', '150,75', 1), ('99888777000166', 952, 'SEM NOTA', '99,00', 1)")
+            " ('1', 9521, 951, '2023-03-04', 150.75, '99888777000166', 'TOMADOR UM', '12345678909', 'RUA A', '1', '13000-000', 'SP', 'Campinas')," &
+            " ('0', 9521, 952, '2023-03-05', 99, '99888777000166', 'TOMADOR DOIS', '12345678909', 'RUA B', '2', '13000-000', 'SP', 'Campinas');" &
+            " insert into _itens (cpfcnpj, numero, descricao, valor, quantidade) values ('99888777000166', 951, 'CONSULTORIA', 150.75, 1), ('99888777000166', 952, 'SEM NOTA', 99, 1)")
         Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversaoNota
         f.Show()
         Assert.Equal({"final da operação"}, Executar(f.Button4))
@@ -161,14 +165,81 @@ Public Class ConvTests
         Assert.Equal("JA TEM", DatabaseFixture.Scalar("select urlPix from tb_codigo_barras where cadastro = '9521' and nparcela = '2'"))
     End Sub
 
-    ''' <summary>The test rows and the source tables go, so that other parts' tests don't meet them.</summary>
+    ' Recadastramento: a surveyed built area replaces the property's; a property that had none becomes
+    ' built (construction type and state 2, four fixed points in place of its own); the record and its
+    ' points are kept in the history first; a survey without a built area changes nothing.
+    <Fact>
+    Public Sub SurveyedBuiltAreaIsApplied()
+        DatabaseFixture.Scalar("insert into tb_cadastro_iptu (exercicio, cadastro, edificacao, codigo_tipodeconstrucao) values (2019, 9541, 0, 1), (2019, 9542, 80, 1), (2019, 9543, 50, 1);" &
+            " insert into tb_cadastro_iptu_pontos (exercicio, cadastro, ponto, subponto) values (2019, 9541, 1, 3);" &
+            " insert into recadastramento (cadastro, edificacao) values (9541, 120), (9542, 95.5), (9543, 0)")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
+        f.Show()
+        Assert.Equal({"Final da Operação "}, Executar(f.Button26))
+        f.Close()
+        Assert.Equal("120,00 2 2|95,50 1 |50,00 1 ", String.Join("|", From c In {9541, 9542, 9543}
+            Select DatabaseFixture.Scalar("select replace(cast(edificacao as varchar(20)), '.', ',') + ' ' + cast(codigo_tipodeconstrucao as varchar(5)) + ' ' + coalesce(cast(codigo_estadoconservacao as varchar(5)), '') from tb_cadastro_iptu where exercicio = 2019 and cadastro = " & c)))
+        Assert.Equal("1-7 2-10 3-17 4-21", Lista("select cast(ponto as varchar(5)) + '-' + cast(subponto as varchar(5)) from tb_cadastro_iptu_pontos where exercicio = 2019 and cadastro = 9541 order by ponto"))
+        Assert.Equal("0,00 80,00", Lista("select replace(cast(edificacao as varchar(20)), '.', ',') from tb_cadastro_iptu_alteracoes where cadastro between 9541 and 9543 order by cadastro"))
+        Assert.Equal(3, CInt(DatabaseFixture.Scalar("select subponto from tb_cadastro_iptu_pontos_alteracoes where cadastro = 9541")))
+    End Sub
+
+    ' Boletos: each Santander slip of the other system gets the bar code, typed line, agency/agreement
+    ' and nosso número with its check digit of the collection type set for it; an older one is left.
+    <Fact>
+    Public Sub SlipsGetTheirBarCodes()
+        DatabaseFixture.Scalar("insert into tb_cadbanc (banco, agencia, conta, descricao) values ('033', '4321', '13000123', 'CONV BANK');" &
+            " set identity_insert tb_tipo_arrecadacao on;" &
+            " insert into tb_tipo_arrecadacao (id, banco, tipo, convenio_cedente, carteira, agencia, conta) select 2, id, 'Cobrança 240 Posições', '7654321', '101', '4321', '13000123' from tb_cadbanc where descricao = 'CONV BANK';" &
+            " set identity_insert tb_tipo_arrecadacao off;" &
+            " insert into boletos (numerodoc, banco, valortotal, datavencto, nossonumero) values (1168201, 33, 250.40, '2030-06-15', 4501), (1168101, 33, 99, '2030-06-15', 4502)")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
+        f.Show()
+        Assert.Equal({"fim"}, Executar(f.Button8))
+        f.Close()
+        Dim barra = CStr(DatabaseFixture.Scalar("select barracompensacao from boletos where numerodoc = 1168201"))
+        Assert.Equal(44, barra.Length)
+        Assert.StartsWith("0339", barra)
+        Assert.Equal("0000025040", barra.Substring(9, 10))
+        Assert.Equal("4321 / 7654321", DatabaseFixture.Scalar("select codigocedente from boletos where numerodoc = 1168201"))
+        Assert.StartsWith("4501 ", CStr(DatabaseFixture.Scalar("select nossonumero1 from boletos where numerodoc = 1168201")))
+        Assert.Equal(47, CStr(DatabaseFixture.Scalar("select linhadigitavel from boletos where numerodoc = 1168201")).Count(Function(c) Char.IsDigit(c)))
+        Assert.True(IsDBNull(DatabaseFixture.Scalar("select barracompensacao from boletos where numerodoc = 1168101")))
+    End Sub
+
+    ' Parcela única paga: for the year typed in, a paid single payment whose installments are still
+    ' open is listed in the query table and report, and (Corrigir checked) the installments take its
+    ' payment date; one without open installments is not listed; no year typed stops the job.
+    <Fact>
+    Public Sub PaidSinglePaymentSettlesOpenInstallments()
+        DatabaseFixture.Scalar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, pagamento, valor_pago) values" &
+            " (9531, 2, 9531, 2046, 1, 0, 0, 0, 300, '2046-02-10', '2046-02-05', 300), (9531, 2, 9531, 2046, 1, 1, 0, 0, 100, '2046-02-10', NULL, 0)," &
+            " (9532, 2, 9532, 2046, 1, 0, 0, 0, 200, '2046-02-10', '2046-02-06', 200)")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
+        f.Show()
+        Assert.Equal({"Exercicio Inválido!"}, Executar(f.Button9, ""))
+        f.ChCorrigir.Checked = True
+        Assert.Equal({"Final da Operação , Teclhe Enter para Visualizar o relatório"}, Executar(f.Button9, "2046"))
+        For Each v As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "StiViewerForm").ToList
+            v.Close()
+        Next
+        f.Close()
+        Assert.Equal(#2/5/2046#, CDate(DatabaseFixture.Scalar("select pagamento from tb_cadastro_financeiro where seqsistema = 9531 and parcela = 1")))
+        Assert.Equal("9531", Lista("select seqsistema from tb_consulta_debito where usuario = 95 and codigo_geracao = 1"))
+    End Sub
+
+    ''' <summary>The test rows go, so that other parts' tests don't meet them.</summary>
     Private Shared Sub Limpar()
         DatabaseFixture.Scalar("delete from tb_cadastro_fiscal where cadastro between 9501 and 9513; delete from tb_contribuinte where codigo between 10511 and 10513;" &
             " delete from web_tb_contribuinte_log where contribuinte between 10511 and 10513; delete from web_tb_DireitosAcesso where cpfcnpj in ('12345678000195', '12345678909');" &
             " delete from tb_logradouro where nome like 'RUA CONVERSAO%'; delete from nfs_servicos where IdNfs in (select ID from nfs_nota where PrestadorCpfCnpj = '99888777000166');" &
             " delete from nfs_nota where PrestadorCpfCnpj = '99888777000166'; delete from tb_codigo_barras where cadastro = '9521';" &
-            " delete from tb_tipo_arrecadacao where id = 11; delete from tb_cadbanc where descricao = 'CONV BANK';" &
-            " DROP TABLE IF EXISTS _Contribuinte; DROP TABLE IF EXISTS [_Contribuinte-Endereco]; DROP TABLE IF EXISTS [_Contribuintes-Telefones]; DROP TABLE IF EXISTS _notas; DROP TABLE IF EXISTS _itens")
+            " delete from tb_tipo_arrecadacao where id in (2, 11); delete from tb_cadbanc where descricao = 'CONV BANK'; delete from boletos where numerodoc in (1168201, 1168101);" &
+            " delete from tb_cadastro_iptu where cadastro between 9541 and 9543; delete from tb_cadastro_iptu_pontos where cadastro between 9541 and 9543;" &
+            " delete from tb_cadastro_iptu_alteracoes where cadastro between 9541 and 9543; delete from tb_cadastro_iptu_pontos_alteracoes where cadastro between 9541 and 9543;" &
+            " delete from recadastramento where cadastro between 9541 and 9543; delete from tb_cadastro_financeiro where seqsistema in (9531, 9532); delete from tb_consulta_debito where usuario = 95;" &
+            " delete from _Contribuinte where codigo between 9501 and 9513; delete from [_Contribuinte-Endereco] where CodigoContribuinte between 9501 and 9513;" &
+            " delete from [_Contribuintes-Telefones] where CodigoContribuinte between 9501 and 9513; delete from _notas where CodigoContribuinte = 9521; delete from _itens where cpfcnpj = '99888777000166'")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -47,7 +47,7 @@ CREATE TABLE dbo._contribuinte (
     Simples varchar(255) NULL,
     situacao varchar(255) NULL,
     TamanhoEstabelecimento varchar(255) NULL,
-    Tipo int NULL,
+    Tipo varchar(255) NULL,
     Tributacao varchar(255) NULL,
     TributacaoAlvara varchar(255) NULL,
     ValorAlvara numeric(15,2) NULL
