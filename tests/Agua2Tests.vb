@@ -8,8 +8,8 @@ Imports Arrecadacao
 ''' and its return, postings and reports, through the screens' default instances (as MdiPrincipal
 ''' opens them) and their data classes, against the SQL Server stand-in's test catalog. These tests
 ''' keep to connections 980001-980009 on reading route 95/95 (the month's calculation and the handheld
-''' files take them by that route, so other tests' connections stay out), taxpayers and streets
-''' 9801-9802 and the year 2095.
+''' file take them by that route, and the other layout's file is read for them only, so other tests'
+''' connections stay out), taxpayers and streets 9801-9802 and the year 2095.
 ''' </summary>
 <Collection("Database")>
 Public Class Agua2Tests
