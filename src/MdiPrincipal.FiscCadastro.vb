@@ -1,7 +1,6 @@
 ''' <summary>
-''' The routines whose screens wait for the register screen (FrmCadastro_Fiscal, the registration
-''' receipt and the web portal's approval of taxpayers, which read its data class); out of the build
-''' until they come in.
+''' The routines of the register screen (FrmCadastro_Fiscal) and of the screens that read its data
+''' class: the registration receipt and the web portal's approval of taxpayers.
 ''' </summary>
 Partial Class MdiPrincipal
 

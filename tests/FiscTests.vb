@@ -29,7 +29,9 @@ Partial Public Class FiscTests
         "DELETE FROM tb_vencimento WHERE exercicio = 2093",
         "DELETE FROM tb_parametros WHERE exercicio = 2093",
         "DELETE FROM tb_escritorio_fiscal WHERE codigo >= 9300",
-        "DELETE FROM tb_logradouro WHERE codigo = 93001"}
+        "DELETE FROM tb_logradouro WHERE codigo = 93001",
+        "DELETE FROM tb_contribuinte WHERE codigo = 9301",
+        "DELETE FROM tb_cnae_fiscal WHERE codigo IN ('9399999', '9399998')"}
 
     Public Sub New()
         For Each comando In Limpeza
@@ -47,6 +49,9 @@ Partial Public Class FiscTests
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
+        Next
+        For Each comando In Limpeza
+            DatabaseFixture.Scalar(comando)
         Next
     End Sub
 

@@ -14,7 +14,7 @@ Partial Public Class WebTests
                                "DELETE FROM tb_contribuinte_log WHERE contribuinte IN (SELECT codigo FROM tb_contribuinte WHERE cnpj = '" & Cnpj & "'); " &
                                "DELETE FROM tb_cadastro_fiscal WHERE cpfcnpj = '" & Cnpj & "'; DELETE FROM tb_contribuinte WHERE cnpj = '" & Cnpj & "'; " &
                                "DELETE FROM tb_logradouro WHERE nome = 'RUA DO PORTAL WEB'; DELETE FROM tb_cnae_fiscal WHERE codigo = '0950001'; " &
-                               "DELETE FROM web_tb_contribuinte_cnae WHERE contribuinte_web = 9510; DELETE FROM web_tb_contribuinte WHERE codigo = 9510")
+                               "DELETE FROM web_tb_contribuinte_cnae WHERE contribuinte_web = 9510; DELETE FROM web_tb_contribuinte WHERE codigo = 9510; DELETE FROM tb_empresa WHERE exercicio_corrente = 2095")
     End Sub
 
     ''' <summary>Runs a job, answering each message box with Yes and sending the e-mail screen as it opens; returns the messages.</summary>
@@ -52,6 +52,9 @@ Partial Public Class WebTests
         LimparAprovacao()
         If Directory.Exists(Caixa) Then Directory.Delete(Caixa, True)
         SmtpNoAr()
+        ' The firm of the year is in city 1, the web taxpayer's.
+        CadSis.WkExercicio = 2095
+        DatabaseFixture.Scalar("INSERT INTO tb_empresa (exercicio_corrente, cidade) VALUES (2095, 1)")
         DatabaseFixture.Scalar("INSERT INTO web_tb_contribuinte (codigo, nome, cnpj, pessoa, logradouro, numero, bairro, cidade, uf, cep, email, senha, tipo_contribuinte, regime) " &
                                "VALUES (9510, 'Servicos do Portal Ltda', '" & Cnpj & "', 'Juridica', 'Rua do Portal Web', 45, 'CENTRO', 1, 1, '13000-000', 'portal@empresa.test', 'abc', 'Tomador', 'OUTROS'); " &
                                "INSERT INTO web_tb_contribuinte_cnae (codigo, contribuinte_web, descricao) VALUES (950001, 9510, 'SERVICOS DO PORTAL')")
@@ -73,7 +76,6 @@ Partial Public Class WebTests
         Assert.Equal(7, CInt(DatabaseFixture.Scalar("SELECT usuario FROM tb_contribuinte_log WHERE contribuinte = " & contribuinte)))
         Assert.Contains("X-Envelope-To: <portal@empresa.test>", File.ReadAllText(Directory.GetFiles(Caixa).Single()))
         Assert.Empty(f.DtGrid.Rows.Cast(Of DataGridViewRow).Where(Function(r) CStr(r.Cells(0).Value) = "9510"))
-        LimparAprovacao()
     End Sub
 
 End Class

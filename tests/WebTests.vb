@@ -30,6 +30,7 @@ Partial Public Class WebTests
             f.Close()
         Next
         If servidor IsNot Nothing AndAlso Not servidor.HasExited Then servidor.Kill()
+        LimparAprovacao()
         DatabaseFixture.Scalar("DELETE FROM tb_usuario WHERE usuario = 'aprovadora'; DELETE FROM tb_configuracao_web_adm WHERE nome = 'administracao'; DELETE FROM tb_contribuinte_log WHERE contribuinte >= 9500; DELETE FROM tb_contribuinte WHERE codigo >= 9500")
     End Sub
 
@@ -118,6 +119,67 @@ Partial Public Class WebTests
         Assert.Contains("APROVADORA", texto)
         Assert.Contains("Aprovado pela web", texto)
         Assert.DoesNotContain("PEDRO WEB", texto)
+    End Sub
+
+    Private Const BaseWeb As String = "fisc_web_testes"
+    Private Shared webPronta As Boolean
+
+    ''' <summary>Runs SQL on MariaDB as this machine's database administrator (the mysql client).</summary>
+    Private Shared Sub Mysql(base As String, comando As String)
+        Dim psi As New ProcessStartInfo("mysql", If(base, "mysql")) With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardError = True}
+        Using p = Process.Start(psi)
+            p.StandardInput.Write(comando)
+            p.StandardInput.Close()
+            Dim erro = p.StandardError.ReadToEnd()
+            p.WaitForExit()
+            Assert.True(p.ExitCode = 0, erro)
+        End Using
+    End Sub
+
+    ' The administration panel's job: the opening requests a firm sent on the portal are brought
+    ' from the web database (with their partners and CNAE) into the register's database, listed,
+    ' marked as imported on the portal, and printed.
+    <Fact>
+    Public Sub WebOpeningRequestsAreImportedListedAndPrinted()
+        If Not webPronta Then
+            Mysql(Nothing, "DROP DATABASE IF EXISTS " & BaseWeb & "; CREATE DATABASE " & BaseWeb & "; GRANT ALL ON " & BaseWeb & ".* TO 'arrecadacao'@'localhost'")
+            Mysql(BaseWeb, File.ReadAllText(Path.Combine(CadSis.wk_caminho_rel, "..", "Database", "ArrecadacaoWeb.sql")))
+            webPronta = True
+        End If
+        Mysql(BaseWeb, "DELETE FROM tb_abertura; DELETE FROM tb_cnae_abertura; DELETE FROM tb_socios_abertura; " &
+                       "INSERT INTO tb_abertura (cod_empresa, data_geracao, tipo_abertura, cpf_cnpj, nome_raz, email, status) VALUES (1, NOW(), 1, '11444777000161', 'PADARIA DO PORTAL', 'padaria@portal.test', 'aberto'); " &
+                       "INSERT INTO tb_cnae_abertura (id, id_abertura) VALUES (1071600, LAST_INSERT_ID()); INSERT INTO tb_socios_abertura (id, id_abertura) SELECT 9501, max(id) FROM tb_abertura; " &
+                       "INSERT INTO tb_abertura (cod_empresa, data_geracao, tipo_abertura, cpf_cnpj, nome_raz, status) VALUES (2, NOW(), 1, '22333444000155', 'OUTRA FIRMA', 'aberto')")
+        DatabaseFixture.Scalar("DELETE FROM tb_web_abertura; DELETE FROM tb_web_cnae_abertura; DELETE FROM tb_web_socios_abertura; DELETE FROM tb_web_tipoabertura WHERE codigo = 1; " &
+                               "INSERT INTO tb_web_tipoabertura (codigo, descricao) VALUES (1, 'ABERTURA DE EMPRESA'); " &
+                               "UPDATE tb_configuracao_web_adm SET host_name = '127.0.0.1', data_base = '" & BaseWeb & "', usuario = 'arrecadacao', senha = '" & CadSis.Crypt("arrecadacao") & "', porta = '3306' WHERE nome = 'administracao'")
+        CadSis.WkCodFirma = 1
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmFiscalWeb
+        f.Show()
+        ' The panel points the program's one web connection at this database; the other parts' tests keep theirs.
+        Dim webAntes = CadSis.conn_internet.ConnectionString
+        Try
+            Assert.Empty(Responder(Sub() f.Button4.PerformClick()))
+        Finally
+            CadSis.conn_internet.ConnectionString = webAntes
+        End Try
+        Assert.Equal(1, f.GridAbertura.Rows.Count)
+        Assert.Equal("PADARIA DO PORTAL", CStr(f.GridAbertura.Rows(0).Cells(4).Value))
+        Assert.Equal(1071600, CInt(DatabaseFixture.Scalar("SELECT id FROM tb_web_cnae_abertura")))
+        Assert.Equal(9501, CInt(DatabaseFixture.Scalar("SELECT id FROM tb_web_socios_abertura")))
+        Using c As New MySql.Data.MySqlClient.MySqlConnection("server=127.0.0.1;port=3306;user id=arrecadacao;password=arrecadacao;database=" & BaseWeb)
+            c.Open()
+            Assert.Equal("importado", New MySql.Data.MySqlClient.MySqlCommand("SELECT status FROM tb_abertura WHERE cod_empresa = 1", c).ExecuteScalar())
+            Assert.Equal("aberto", New MySql.Data.MySqlClient.MySqlCommand("SELECT status FROM tb_abertura WHERE cod_empresa = 2", c).ExecuteScalar())
+        End Using
+
+        StiReport.LastRenderedText = ""
+        f.GridAbertura.CurrentCell = f.GridAbertura.Rows(0).Cells(0)
+        f.Button5.PerformClick()
+        Dim texto = StiReport.LastRenderedText
+        Assert.Contains("Nome/Razão Social: PADARIA DO PORTAL", texto)
+        Assert.Contains("Tipo: ABERTURA DE EMPRESA", texto)
+        f.Close()
     End Sub
 
 End Class

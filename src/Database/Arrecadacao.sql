@@ -4668,6 +4668,18 @@ CREATE TABLE dbo.tb_web_anexos (
 )
 GO
 
+CREATE TABLE dbo.tb_web_cnae_abertura (
+    id int NULL,
+    id_abertura int NULL
+)
+GO
+
+CREATE TABLE dbo.tb_web_socios_abertura (
+    id int NULL,
+    id_abertura int NULL
+)
+GO
+
 CREATE TABLE dbo.tb_web_tipoabertura (
     codigo int NULL,
     descricao varchar(255) NULL
