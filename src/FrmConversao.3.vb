@@ -5,7 +5,7 @@ Imports System.Math
 Partial Public Class FrmConversao
     Inherits System.Windows.Forms.Form
 
-    Protected objGeral As dbGeral
+    Protected objGeral As New dbGeral
 
     Sub atualiza_multa(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal tributo As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal diferenca As Decimal)
         Dim strSQL As New SqlCommand("", CadSis.conn)

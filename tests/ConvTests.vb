@@ -16,6 +16,7 @@ Public Class ConvTests
 
     Private ReadOnly porta As Integer
     Private ReadOnly hostAntes As String
+    Private ReadOnly acumulaAntes As String = CadSis.WkAcumulaMulta
 
     Public Sub New(bancos As BancosNoAr)
         porta = bancos.Porta
@@ -228,6 +229,40 @@ Public Class ConvTests
         Assert.Equal("9531", Lista("select seqsistema from tb_consulta_debito where usuario = 95 and codigo_geracao = 1"))
     End Sub
 
+    ' Dívidas: each financial row keyed by the other system's debt (tp_par, wcddivida) hands its debt
+    ' and subdebt codes to its per-tax row; a row with no per-tax row is passed over.
+    <Fact>
+    Public Sub DebtCodesReachThePerTaxRows()
+        DatabaseFixture.Scalar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tp_par, wcddivida) values" &
+            " (9561, 9, 9561, 2045, 1, 1, 3, 4, 9, 9561), (9561, 9, 9562, 2045, 1, 1, 5, 6, 9, 9562);" &
+            " insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tp_par, cod_divida) values (9, 9561, 2045, 1, 1, 0, 0, 9, 9561)")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
+        f.Show()
+        Assert.Equal({"Conversão Gerada com Sucesso!"}, Executar(f.Button1))
+        f.Close()
+        Assert.Equal("3-4", Lista("select cast(cddivida as varchar(5)) + '-' + cast(cdsubdivida as varchar(5)) from tb_cadastro_financeiro_seq where cod_divida in (9561, 9562)"))
+    End Sub
+
+    ' Desconto de multa e juros do DAM: an item paid by a slip due after it, with correction and no
+    ' fine or interest, gets as discount the fine and interest of its delay (tb_indice of the slip's
+    ' year, interest apart from the fine); an item with its fine recorded, or a slip outside the
+    ' dates chosen, is left.
+    <Fact>
+    Public Sub LateSlipItemsGetTheirFineAndInterestAsDiscount()
+        CadSis.WkAcumulaMulta = "1"
+        DatabaseFixture.Scalar("insert into tb_indice (exercicio, divida, qtd_dias, multa, juros, multa_diaria, limite_multa) values (2045, 'Sim', 1, 2, 1, 'Não', 0);" &
+            " set identity_insert tb_dam on; insert into tb_dam (id, contribuinte, vencimento_dam) values (9551, 9551, '2045-03-15'), (9552, 9551, '2045-05-15'); set identity_insert tb_dam off;" &
+            " insert into tb_dam_detalhes (id, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, valor_correcao, valor_multa, valor_juros) values" &
+            " (9551, 9551, 2, 9551, 2045, 1, 1, 0, 0, 100, '2045-02-10', 5, 0, 0), (9551, 9551, 2, 9551, 2045, 2, 2, 0, 0, 100, '2045-02-10', 5, 1, 0), (9552, 9551, 2, 9551, 2045, 3, 3, 0, 0, 100, '2045-02-10', 5, 0, 0)")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
+        f.Show()
+        f.TxtDataIni.Value = #3/1/2045#
+        f.TxtDataFin.Value = #3/31/2045#
+        Assert.Equal({"Final da geração!"}, Executar(f.Button27))
+        f.Close()
+        Assert.Equal("4,20 - -", Lista("select coalesce(replace(cast(valor_desconto as varchar(20)), '.', ','), '-') from tb_dam_detalhes where contribuinte = 9551 order by parcela"))
+    End Sub
+
     ''' <summary>The test rows go, so that other parts' tests don't meet them.</summary>
     Private Shared Sub Limpar()
         DatabaseFixture.Scalar("delete from tb_cadastro_fiscal where cadastro between 9501 and 9513; delete from tb_contribuinte where codigo between 10511 and 10513;" &
@@ -238,12 +273,15 @@ Public Class ConvTests
             " delete from tb_cadastro_iptu where cadastro between 9541 and 9543; delete from tb_cadastro_iptu_pontos where cadastro between 9541 and 9543;" &
             " delete from tb_cadastro_iptu_alteracoes where cadastro between 9541 and 9543; delete from tb_cadastro_iptu_pontos_alteracoes where cadastro between 9541 and 9543;" &
             " delete from recadastramento where cadastro between 9541 and 9543; delete from tb_cadastro_financeiro where seqsistema in (9531, 9532); delete from tb_consulta_debito where usuario = 95;" &
+            " delete from tb_cadastro_financeiro where seqsistema in (9561, 9562); delete from tb_cadastro_financeiro_seq where cod_divida in (9561, 9562); delete from tb_indice where exercicio = 2045;" &
+            " delete from tb_dam where id in (9551, 9552); delete from tb_dam_detalhes where contribuinte = 9551;" &
             " delete from _Contribuinte where codigo between 9501 and 9513; delete from [_Contribuinte-Endereco] where CodigoContribuinte between 9501 and 9513;" &
             " delete from [_Contribuintes-Telefones] where CodigoContribuinte between 9501 and 9513; delete from _notas where CodigoContribuinte = 9521; delete from _itens where cpfcnpj = '99888777000166'")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Limpar()
+        CadSis.WkAcumulaMulta = acumulaAntes
         If hostAntes = vbNullChar Then
             DeleteSetting("BWarrecadacao", "Padrao", "host_internet")
         Else
