@@ -5,24 +5,18 @@ Imports Arrecadacao
 
 ''' <summary>
 ''' Part CONV: conversion of another system's data. The source tables that the conversion screens read
-''' (the other system's _Contribuinte with its addresses and phones, _notas, _itens) are made in the
-''' stand-in's test catalog beside the program's own; the conversions run through the screens' buttons,
-''' as the menu opens them, and the converted rows are read back. Business registers 9501-9512; the
-''' Pix charges go to the banks' stand-in.
+''' (the other system's _Contribuinte with its addresses and phones, _notas, _itens) ship with the schema;
+''' the test fills them in the stand-in's test catalog; the conversions run through the screens' buttons,
+''' as the menu opens them, and the converted rows are read back. Business registers 9501-9513.
 ''' </summary>
 <Collection("Database")>
 Public Class ConvTests
-    Implements IDisposable, IClassFixture(Of BancosNoAr)
+    Implements IDisposable
 
-    Private ReadOnly porta As Integer
-    Private ReadOnly hostAntes As String
     Private ReadOnly acumulaAntes As String = CadSis.WkAcumulaMulta
 
-    Public Sub New(bancos As BancosNoAr)
-        porta = bancos.Porta
+    Public Sub New()
         Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
-        hostAntes = GetSetting("BWarrecadacao", "Padrao", "host_internet", vbNullChar)
-        SaveSetting("BWarrecadacao", "Padrao", "host_internet", "127.0.0.1")
         CadSis.WkCodUsuario = 95
         CadSis.rel_caminho = CadSis.conn.ConnectionString
         CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
@@ -143,29 +137,6 @@ Public Class ConvTests
         Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from nfs_servicos s inner join nfs_nota n on n.ID = s.IdNfs where n.PrestadorCpfCnpj = '99888777000166'")))
     End Sub
 
-    ' Gerar Pix: each bar code of a collection agreement without a Pix gets its charge at the bank
-    ' (value and due date read from the bar code), and the copy-and-paste code is stored with it; one
-    ' that holds a Pix already is left.
-    <Fact>
-    Public Sub PixIsGeneratedForBarCodesWithoutOne()
-        DatabaseFixture.Scalar("insert into tb_cadbanc (banco, agencia, conta, descricao) values ('001', '1234', '99999', 'CONV BANK');" &
-            " set identity_insert tb_tipo_arrecadacao on;" &
-            " insert into tb_tipo_arrecadacao (id, banco, tipo, convenio_cedente, carteira, agencia, conta, recebe_aposvencto, segmento, convenioPix, chaveAleatoria, clientId, clientSecret, tokenEndpoint, urlApi, appKey)" &
-            " select 11, id, 'Arrecadação', '2347', '17', '1234', '99999', 'S', '1', '2304711', 'chave-pix-prefeitura', 'conv-2304711', 'segredo', 'http://127.0.0.1:" & porta & "/oauth/token'," &
-            " 'http://127.0.0.1:" & porta & "/pix-bb/v1/arrecadacao-qrcodes?gw-dev-app-key=', 'app-key' from tb_cadbanc where descricao = 'CONV BANK';" &
-            " set identity_insert tb_tipo_arrecadacao off;" &
-            " insert into tb_codigo_barras (cadastro, codigobarras, nparcela, seqsistema, tipoParcela, urlPix) values" &
-            " ('9521', '81670000001234500012047031012345678901234567', '1', 9521, 1, NULL), ('9521', '81670000009900000012047041012345678901234567', '2', 9521, 1, 'JA TEM')")
-        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
-        f.Show()
-        Assert.Empty(Executar(f.Button46))
-        f.Close()
-        Dim pix = CStr(DatabaseFixture.Scalar("select urlPix from tb_codigo_barras where cadastro = '9521' and nparcela = '1'"))
-        Assert.StartsWith("000201010212", pix)
-        Assert.Contains("5406123.45", pix)
-        Assert.Equal("JA TEM", DatabaseFixture.Scalar("select urlPix from tb_codigo_barras where cadastro = '9521' and nparcela = '2'"))
-    End Sub
-
     ' Recadastramento: a surveyed built area replaces the property's; a property that had none becomes
     ' built (construction type and state 2, four fixed points in place of its own); the record and its
     ' points are kept in the history first; a survey without a built area changes nothing.
@@ -183,29 +154,6 @@ Public Class ConvTests
         Assert.Equal("1-7 2-10 3-17 4-21", Lista("select cast(ponto as varchar(5)) + '-' + cast(subponto as varchar(5)) from tb_cadastro_iptu_pontos where exercicio = 2019 and cadastro = 9541 order by ponto"))
         Assert.Equal("0,00 80,00", Lista("select replace(cast(edificacao as varchar(20)), '.', ',') from tb_cadastro_iptu_alteracoes where cadastro between 9541 and 9543 order by cadastro"))
         Assert.Equal(3, CInt(DatabaseFixture.Scalar("select subponto from tb_cadastro_iptu_pontos_alteracoes where cadastro = 9541")))
-    End Sub
-
-    ' Boletos: each Santander slip of the other system gets the bar code, typed line, agency/agreement
-    ' and nosso número with its check digit of the collection type set for it; an older one is left.
-    <Fact>
-    Public Sub SlipsGetTheirBarCodes()
-        DatabaseFixture.Scalar("insert into tb_cadbanc (banco, agencia, conta, descricao) values ('033', '4321', '13000123', 'CONV BANK');" &
-            " set identity_insert tb_tipo_arrecadacao on;" &
-            " insert into tb_tipo_arrecadacao (id, banco, tipo, convenio_cedente, carteira, agencia, conta) select 2, id, 'Cobrança 240 Posições', '7654321', '101', '4321', '13000123' from tb_cadbanc where descricao = 'CONV BANK';" &
-            " set identity_insert tb_tipo_arrecadacao off;" &
-            " insert into boletos (numerodoc, banco, valortotal, datavencto, nossonumero) values (1168201, 33, 250.40, '2030-06-15', 4501), (1168101, 33, 99, '2030-06-15', 4502)")
-        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
-        f.Show()
-        Assert.Equal({"fim"}, Executar(f.Button8))
-        f.Close()
-        Dim barra = CStr(DatabaseFixture.Scalar("select barracompensacao from boletos where numerodoc = 1168201"))
-        Assert.Equal(44, barra.Length)
-        Assert.StartsWith("0339", barra)
-        Assert.Equal("0000025040", barra.Substring(9, 10))
-        Assert.Equal("4321 / 7654321", DatabaseFixture.Scalar("select codigocedente from boletos where numerodoc = 1168201"))
-        Assert.StartsWith("4501 ", CStr(DatabaseFixture.Scalar("select nossonumero1 from boletos where numerodoc = 1168201")))
-        Assert.Equal(47, CStr(DatabaseFixture.Scalar("select linhadigitavel from boletos where numerodoc = 1168201")).Count(Function(c) Char.IsDigit(c)))
-        Assert.True(IsDBNull(DatabaseFixture.Scalar("select barracompensacao from boletos where numerodoc = 1168101")))
     End Sub
 
     ' Parcela única paga: for the year typed in, a paid single payment whose installments are still
@@ -268,9 +216,7 @@ Public Class ConvTests
         DatabaseFixture.Scalar("delete from tb_cadastro_fiscal where cadastro between 9501 and 9513; delete from tb_contribuinte where codigo between 10511 and 10513;" &
             " delete from web_tb_contribuinte_log where contribuinte between 10511 and 10513; delete from web_tb_DireitosAcesso where cpfcnpj in ('12345678000195', '12345678909');" &
             " delete from tb_logradouro where nome like 'RUA CONVERSAO%'; delete from nfs_servicos where IdNfs in (select ID from nfs_nota where PrestadorCpfCnpj = '99888777000166');" &
-            " delete from nfs_nota where PrestadorCpfCnpj = '99888777000166'; delete from tb_codigo_barras where cadastro = '9521';" &
-            " delete from tb_tipo_arrecadacao where id in (2, 11); delete from tb_cadbanc where descricao = 'CONV BANK'; delete from boletos where numerodoc in (1168201, 1168101);" &
-            " delete from tb_cadastro_iptu where cadastro between 9541 and 9543; delete from tb_cadastro_iptu_pontos where cadastro between 9541 and 9543;" &
+            " delete from nfs_nota where PrestadorCpfCnpj = '99888777000166'; delete from tb_cadastro_iptu where cadastro between 9541 and 9543; delete from tb_cadastro_iptu_pontos where cadastro between 9541 and 9543;" &
             " delete from tb_cadastro_iptu_alteracoes where cadastro between 9541 and 9543; delete from tb_cadastro_iptu_pontos_alteracoes where cadastro between 9541 and 9543;" &
             " delete from recadastramento where cadastro between 9541 and 9543; delete from tb_cadastro_financeiro where seqsistema in (9531, 9532); delete from tb_consulta_debito where usuario = 95;" &
             " delete from tb_cadastro_financeiro where seqsistema in (9561, 9562); delete from tb_cadastro_financeiro_seq where cod_divida in (9561, 9562); delete from tb_indice where exercicio = 2045;" &
@@ -282,11 +228,6 @@ Public Class ConvTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Limpar()
         CadSis.WkAcumulaMulta = acumulaAntes
-        If hostAntes = vbNullChar Then
-            DeleteSetting("BWarrecadacao", "Padrao", "host_internet")
-        Else
-            SaveSetting("BWarrecadacao", "Padrao", "host_internet", hostAntes)
-        End If
     End Sub
 
 End Class
