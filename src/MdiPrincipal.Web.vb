@@ -22,4 +22,11 @@ Partial Class MdiPrincipal
         AbrirFisc(FrmFiscalWeb)
     End Sub
 
+    ''' <summary>
+    ''' Consultar Alteração de Cadastro: the screen this item opens is not in the source, so the routine
+    ''' is declared without a body and the item does nothing.
+    ''' </summary>
+    Partial Private Sub ConsultarAlteracaoCadastro()
+    End Sub
+
 End Class
