@@ -6,97 +6,91 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirAgua(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub AguaCategoria()
-        AbrirAgua(FrmAguaCategoria)
+        Abrir(FrmAguaCategoria)
     End Sub
 
     Public Sub AguaRotaLeitura()
-        AbrirAgua(FrmAguaRotaLeitura)
+        Abrir(FrmAguaRotaLeitura)
     End Sub
 
     Public Sub AguaAlteracaoLeitura()
-        AbrirAgua(Frm_Agua_AltConsumo)
+        Abrir(Frm_Agua_AltConsumo)
     End Sub
 
     Public Sub ImportaLeitura()
-        AbrirAgua(FrmImportaLeitura)
+        Abrir(FrmImportaLeitura)
     End Sub
 
     Public Sub AguaRelInconsistencia()
-        AbrirAgua(FrmAgua_RelInconsistencias)
+        Abrir(FrmAgua_RelInconsistencias)
     End Sub
 
     Public Sub AguaRelAnormalidade()
-        AbrirAgua(FrmAguaRelAnormalidade)
+        Abrir(FrmAguaRelAnormalidade)
     End Sub
 
     Public Sub AguaConsConsumo()
-        AbrirAgua(FrmAguaConsConsumo)
+        Abrir(FrmAguaConsConsumo)
     End Sub
 
     Public Sub AberturaOS()
-        AbrirAgua(FrmAguaOS)
+        Abrir(FrmAguaOS)
     End Sub
 
     Public Sub EncerramentoOrdemServico()
-        AbrirAgua(FrmAguaOSEncerramento)
+        Abrir(FrmAguaOSEncerramento)
     End Sub
 
     Public Sub ConsultaOrdemServico()
-        AbrirAgua(FrmAguaOSConsulta)
+        Abrir(FrmAguaOSConsulta)
     End Sub
 
     Public Sub AguaControleCorte()
-        AbrirAgua(FrmAgua_ControleCorte)
+        Abrir(FrmAgua_ControleCorte)
     End Sub
 
     Public Sub AguaConsultaNotificacaoCorte()
-        AbrirAgua(FrmAguaConsultaNotificacaoCorte)
+        Abrir(FrmAguaConsultaNotificacaoCorte)
     End Sub
 
     Public Sub AguaDadosEstatistico()
-        AbrirAgua(FrmAguaDadosEstatisticos)
+        Abrir(FrmAguaDadosEstatisticos)
     End Sub
 
     ''' <summary>
     ''' Outras Informações: the water statistics screen (FrmDadosAgua).
     ''' </summary>
     Public Sub DadosAgua()
-        AbrirAgua(FrmDadosAgua)
+        Abrir(FrmDadosAgua)
     End Sub
 
     Private Sub SetorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetorToolStripMenuItem.Click
-        AbrirAgua(FrmSetor_Agua)
+        Abrir(FrmSetor_Agua)
     End Sub
 
     Private Sub LeituristaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LeituristaToolStripMenuItem.Click
-        AbrirAgua(FrmLeiturista_Agua)
+        Abrir(FrmLeiturista_Agua)
     End Sub
 
     Private Sub AnormalidadesDeLeituraToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AnormalidadesDeLeituraToolStripMenuItem.Click
-        AbrirAgua(FrmAnormalidade_Agua)
+        Abrir(FrmAnormalidade_Agua)
     End Sub
 
     Private Sub AnáliseDeTratamentoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AnáliseDeTratamentoToolStripMenuItem.Click
-        AbrirAgua(FrmAnalise_Agua)
+        Abrir(FrmAnalise_Agua)
     End Sub
 
     Private Sub LeituraMensalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LeituraMensalToolStripMenuItem.Click
-        AbrirAgua(FrmCadLeitura_Agua)
+        Abrir(FrmCadLeitura_Agua)
     End Sub
 
     Private Sub GeraçãoBoletimLeituraToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GeraçãoBoletimLeituraToolStripMenuItem.Click
-        AbrirAgua(FrmBoletimLeitura)
+        Abrir(FrmBoletimLeitura)
     End Sub
 
     Private Sub ConsultaGeraçãoBoletimLeituraToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaGeraçãoBoletimLeituraToolStripMenuItem.Click
-        AbrirAgua(FrmBoletimLeitura_Consulta)
+        Abrir(FrmBoletimLeitura_Consulta)
     End Sub
 
 End Class

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Menu routines of part AGUA-1 whose screens wait on the general registers' search forms
 ''' (FrmPesquisaContribuinte, FrmPesquisaLogradouro, FrmContribuinte, FrmCadastros); the rest and
-''' the shared AbrirAgua are in MdiPrincipal.Agua1.vb.
+''' are in MdiPrincipal.Agua1.vb.
 ''' </summary>
 Partial Class MdiPrincipal
 
@@ -9,11 +9,11 @@ Partial Class MdiPrincipal
     ''' The water connection register (FrmMenu's quick access and Água > Cadastro de Ligação).
     ''' </summary>
     Public Sub CadLig_Agua()
-        AbrirAgua(FrmCadlig_Agua)
+        Abrir(FrmCadlig_Agua)
     End Sub
 
     Public Sub AguaImportaImoveis()
-        AbrirAgua(frmAguaImportaImoveis)
+        Abrir(frmAguaImportaImoveis)
     End Sub
 
     Private Sub CadastroDeLigaçãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroDeLigaçãoToolStripMenuItem.Click

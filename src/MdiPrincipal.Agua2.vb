@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Menu routines of water billing, bills, the handheld billing file and the water reports (part
-''' AGUA-2). Each opens its screen as an MDI child through AbrirAgua (MdiPrincipal.Agua1.vb); the
+''' AGUA-2). Each opens its screen as an MDI child through Abrir (MdiPrincipal.Start.vb); the
 ''' screens' data classes write into the forms' default instances, so the default instance is the
 ''' one shown. MdiPrincipal.Agua2Ligacoes.vb holds the routine whose screen waits on the taxpayer
 ''' search form.
@@ -8,99 +8,99 @@
 Partial Class MdiPrincipal
 
     Public Sub CalculoAguaSimulacao()
-        AbrirAgua(FrmCalculo_Agua_Simulacao)
+        Abrir(FrmCalculo_Agua_Simulacao)
     End Sub
 
     Public Sub conf_calculo_agua()
-        AbrirAgua(FrmRelConfCalculoAgua)
+        Abrir(FrmRelConfCalculoAgua)
     End Sub
 
     Public Sub MargensContaAgua()
-        AbrirAgua(FrmAguaMargemImpressao)
+        Abrir(FrmAguaMargemImpressao)
     End Sub
 
     Public Sub RelConsumoLeitura()
-        AbrirAgua(FrmRelConsumoLeitura)
+        Abrir(FrmRelConsumoLeitura)
     End Sub
 
     Public Sub AnaliseTratamento()
-        AbrirAgua(FrmRelAnalise_Agua)
+        Abrir(FrmRelAnalise_Agua)
     End Sub
 
     Public Sub RelConsumoMinimo()
-        AbrirAgua(FrmRelConsumoMinAgua)
+        Abrir(FrmRelConsumoMinAgua)
     End Sub
 
     Public Sub RelConsumoExcesso()
-        AbrirAgua(FrmRelConsumoExcAgua)
+        Abrir(FrmRelConsumoExcAgua)
     End Sub
 
     Public Sub RelTabelaCobranca()
-        AbrirAgua(FrmRelCobrancaAgua)
+        Abrir(FrmRelCobrancaAgua)
     End Sub
 
     Public Sub AguaArquivoTexto()
-        AbrirAgua(FrmAguaArquivoTexto)
+        Abrir(FrmAguaArquivoTexto)
     End Sub
 
     Public Sub AguaArquivoTextoImportacao()
-        AbrirAgua(FrmAguaArquivoTexto_Importacao)
+        Abrir(FrmAguaArquivoTexto_Importacao)
     End Sub
 
     Public Sub RelConsumoMensal()
-        AbrirAgua(FrmAguaRelConsumo)
+        Abrir(FrmAguaRelConsumo)
     End Sub
 
     Public Sub AguaConsumoLancamento()
-        AbrirAgua(FrmAguaConsultaLancamento)
+        Abrir(FrmAguaConsultaLancamento)
     End Sub
 
     Public Sub AguaRelDebitoAutomatico()
-        AbrirAgua(FrmAguaRelDebitoAuto)
+        Abrir(FrmAguaRelDebitoAuto)
     End Sub
 
     Public Sub AguaParametrosIsencao()
-        AbrirAgua(FrmAguaIsencao)
+        Abrir(FrmAguaIsencao)
     End Sub
 
     Public Sub AguaExtratoLancamento()
-        AbrirAgua(FrmAguaExtratoLancamento)
+        Abrir(FrmAguaExtratoLancamento)
     End Sub
 
     Public Sub RelLancamentosAgua()
-        AbrirAgua(FrmAguaRelLancamentos)
+        Abrir(FrmAguaRelLancamentos)
     End Sub
 
     Public Sub AguaAtuExpedienteCobranca()
-        AbrirAgua(FrmAguaAtuExpedienteCobranca)
+        Abrir(FrmAguaAtuExpedienteCobranca)
     End Sub
 
     Private Sub ParâmetrosDeConsumoMinimoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ParâmetrosDeConsumoMinimoToolStripMenuItem.Click
-        AbrirAgua(FrmCadMinimo_Agua)
+        Abrir(FrmCadMinimo_Agua)
     End Sub
 
     Private Sub ParâmetrosDeConsumoEmExcessoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ParâmetrosDeConsumoEmExcessoToolStripMenuItem.Click
-        AbrirAgua(FrmCadExcesso_Agua)
+        Abrir(FrmCadExcesso_Agua)
     End Sub
 
     Private Sub TabelaCodigoDeCobrançaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TabelaCodigoDeCobrançaToolStripMenuItem.Click
-        AbrirAgua(FrmCobranca_Agua)
+        Abrir(FrmCobranca_Agua)
     End Sub
 
     Private Sub CálculoMensalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CálculoMensalToolStripMenuItem.Click
-        AbrirAgua(FrmCalculo_Agua)
+        Abrir(FrmCalculo_Agua)
     End Sub
 
     Private Sub RelatorioLeituraConsumoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RelatorioLeituraConsumoToolStripMenuItem.Click
-        AbrirAgua(FrmRelLeituraConsumo)
+        Abrir(FrmRelLeituraConsumo)
     End Sub
 
     Private Sub ImpressãoDeContasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImpressãoDeContasToolStripMenuItem.Click
-        AbrirAgua(FrmImpressao_Agua)
+        Abrir(FrmImpressao_Agua)
     End Sub
 
     Private Sub GeraçãoDeArquivoImpressãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GeraçãoDeArquivoImpressãoToolStripMenuItem.Click
-        AbrirAgua(FrmImpressao_AguaArq)
+        Abrir(FrmImpressao_AguaArq)
     End Sub
 
 End Class

@@ -5,7 +5,7 @@
 Partial Class MdiPrincipal
 
     Private Sub LigaçõesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LigaçõesToolStripMenuItem.Click
-        AbrirAgua(frmRelLigacoesAgua)
+        Abrir(frmRelLigacoesAgua)
     End Sub
 
 End Class

@@ -6,7 +6,7 @@
 Partial Class MdiPrincipal
 
     Public Sub contribuinte()
-        AbrirCad(FrmContribuinte)
+        Abrir(FrmContribuinte)
     End Sub
 
     Private Sub ContribuintesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ContribuintesToolStripMenuItem.Click

@@ -6,15 +6,15 @@
 Partial Class MdiPrincipal
 
     Public Sub AtualizacaoEnderecos()
-        AbrirCad(FrmAtualizaEnderecos)
+        Abrir(FrmAtualizaEnderecos)
     End Sub
 
     Public Sub ManutencaoLogradouro()
-        AbrirCad(FrmAlteracaoRuas)
+        Abrir(FrmAlteracaoRuas)
     End Sub
 
     Private Sub LogradourosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LogradourosToolStripMenuItem.Click
-        AbrirCad(FrmLogradouro)
+        Abrir(FrmLogradouro)
     End Sub
 
 End Class

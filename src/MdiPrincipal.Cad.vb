@@ -5,66 +5,60 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirCad(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub EditorCorpoTexto()
-        AbrirCad(FrmEditorCorpoTexto)
+        Abrir(FrmEditorCorpoTexto)
     End Sub
 
     Public Sub Equiparacao_Endereco()
-        AbrirCad(FrmEquiparacaoEndereco)
+        Abrir(FrmEquiparacaoEndereco)
     End Sub
 
     Private Sub CadastroBancárioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroBancárioToolStripMenuItem.Click
-        AbrirCad(FrmCadBanc)
+        Abrir(FrmCadBanc)
     End Sub
 
     Private Sub TipoDeArrecadaçãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TipoDeArrecadaçãoToolStripMenuItem.Click
-        AbrirCad(FrmTipoArrecadacao)
+        Abrir(FrmTipoArrecadacao)
     End Sub
 
     Private Sub SistemasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SistemasToolStripMenuItem.Click
-        AbrirCad(FrmSistema)
+        Abrir(FrmSistema)
     End Sub
 
     Private Sub TipoDeIsençõesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TipoDeIsençõesToolStripMenuItem.Click
-        AbrirCad(FrmTipoIsencao)
+        Abrir(FrmTipoIsencao)
     End Sub
 
     Private Sub VencimentosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VencimentosToolStripMenuItem.Click
-        AbrirCad(FrmVencimento)
+        Abrir(FrmVencimento)
     End Sub
 
     Private Sub IndiceMunicípioUFMToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles IndiceMunicípioUFMToolStripMenuItem.Click
-        AbrirCad(FrmUfm)
+        Abrir(FrmUfm)
     End Sub
 
     Private Sub FToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FToolStripMenuItem.Click
-        AbrirCad(FrmIndice)
+        Abrir(FrmIndice)
     End Sub
 
     Private Sub ReferênciaCorreçãoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ReferênciaCorreçãoToolStripMenuItem1.Click
-        AbrirCad(FrmReferencia)
+        Abrir(FrmReferencia)
     End Sub
 
     Private Sub PlanoDeContasToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PlanoDeContasToolStripMenuItem1.Click
-        AbrirCad(FrmPlanodeContas)
+        Abrir(FrmPlanodeContas)
     End Sub
 
     Private Sub PlanoLocalToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles PlanoLocalToolStripMenuItem1.Click
-        AbrirCad(FrmPlanoLocal)
+        Abrir(FrmPlanoLocal)
     End Sub
 
     Private Sub TributosToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles TributosToolStripMenuItem1.Click
-        AbrirCad(FrmTributos)
+        Abrir(FrmTributos)
     End Sub
 
     Private Sub MensagensPadrãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MensagensPadrãoToolStripMenuItem.Click
-        AbrirCad(FrmMensagens)
+        Abrir(FrmMensagens)
     End Sub
 
 End Class

@@ -6,42 +6,36 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirCert(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub Certidao()
-        AbrirCert(FrmCertidao)
+        Abrir(FrmCertidao)
     End Sub
 
     Public Sub CertidaoValorVenal()
-        AbrirCert(FrmCertidaoValorVenal)
+        Abrir(FrmCertidaoValorVenal)
     End Sub
 
     Public Sub CertidaoValorVenalVarios()
-        AbrirCert(FrmCertidaoValorVenalVarios)
+        Abrir(FrmCertidaoValorVenalVarios)
     End Sub
 
     Public Sub RelCertidaoValorVenal()
-        AbrirCert(FrmRelCertidaoValorVenal)
+        Abrir(FrmRelCertidaoValorVenal)
     End Sub
 
     Public Sub CertidaoPagamento()
-        AbrirCert(FrmCertidaoPagamento)
+        Abrir(FrmCertidaoPagamento)
     End Sub
 
     Private Sub CertidãoNegativaDeDébitoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CertidãoNegativaDeDébitoToolStripMenuItem.Click
-        AbrirCert(FrmCertidaoNegativa)
+        Abrir(FrmCertidaoNegativa)
     End Sub
 
     Private Sub CertidãoNegativaVáriosCadastrosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CertidãoNegativaVáriosCadastrosToolStripMenuItem.Click
-        AbrirCert(FrmCertidaoNegativaVarios)
+        Abrir(FrmCertidaoNegativaVarios)
     End Sub
 
     Private Sub CertidãoPositivaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CertidãoPositivaToolStripMenuItem.Click
-        AbrirCert(FrmCertidaoPositiva)
+        Abrir(FrmCertidaoPositiva)
     End Sub
 
 End Class

@@ -5,106 +5,100 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirCx(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub Extorno_Fechamento()
-        AbrirCx(FrmExtornar_Movimento)
+        Abrir(FrmExtornar_Movimento)
     End Sub
 
     Public Sub ConfAutenticadora()
-        AbrirCx(FrmConfAutenticadora)
+        Abrir(FrmConfAutenticadora)
     End Sub
 
     Public Sub Caixa()
-        AbrirCx(FrmCaixa)
+        Abrir(FrmCaixa)
     End Sub
 
     Public Sub EstornoReceita()
-        AbrirCx(FrmEstorno_Receitas)
+        Abrir(FrmEstorno_Receitas)
     End Sub
 
     Public Sub RemessaCnab240()
-        AbrirCx(FrmRemessaCNAB240)
+        Abrir(FrmRemessaCNAB240)
     End Sub
 
     Public Sub AutenticarGuia()
-        AbrirCx(FrmAutenticar)
+        Abrir(FrmAutenticar)
     End Sub
 
     Public Sub RelExclusaoBaixa()
-        AbrirCx(FrmRelExclusaoBaixas)
+        Abrir(FrmRelExclusaoBaixas)
     End Sub
 
     Public Sub RelAutenticacao()
-        AbrirCx(FrmRelAutenticacao)
+        Abrir(FrmRelAutenticacao)
     End Sub
 
     Public Sub RetornoRemessa()
-        AbrirCx(FrmRetornoRemessa)
+        Abrir(FrmRetornoRemessa)
     End Sub
 
     Public Sub PixControle()
-        AbrirCx(FrmPixControle)
+        Abrir(FrmPixControle)
     End Sub
 
     Private Sub AberturaDeMovimentoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AberturaDeMovimentoToolStripMenuItem.Click
-        AbrirCx(FrmAbertura_Movimento)
+        Abrir(FrmAbertura_Movimento)
     End Sub
 
     Private Sub FechamentoCaixaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FechamentoCaixaToolStripMenuItem.Click
-        AbrirCx(FrmFechamento_Movimento)
+        Abrir(FrmFechamento_Movimento)
     End Sub
 
     Private Sub BaixaManualDeDividaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BaixaManualDeDividaToolStripMenuItem.Click
-        AbrirCx(FrmBaixa)
+        Abrir(FrmBaixa)
     End Sub
 
     Private Sub ExclusãoDeBaixaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExclusãoDeBaixaToolStripMenuItem.Click
-        AbrirCx(FrmExclusao_Baixa)
+        Abrir(FrmExclusao_Baixa)
     End Sub
 
     Private Sub BaixaManualDAMToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BaixaManualDAMToolStripMenuItem.Click
-        AbrirCx(FrmBaixaDam)
+        Abrir(FrmBaixaDam)
     End Sub
 
     Private Sub ExclusãoDeBaixaDAMToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExclusãoDeBaixaDAMToolStripMenuItem.Click
-        AbrirCx(FrmExclusaoBaixaDam)
+        Abrir(FrmExclusaoBaixaDam)
     End Sub
 
     Private Sub ConfiguraçõesDébitoAutomáticoHeaderAToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConfiguraçõesDébitoAutomáticoHeaderAToolStripMenuItem.Click
-        AbrirCx(FrmConfiguracao_DebitoAuto)
+        Abrir(FrmConfiguracao_DebitoAuto)
     End Sub
 
     Private Sub AtualizaçõesDeCadastrosDébitoAutomáticoBToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AtualizaçõesDeCadastrosDébitoAutomáticoBToolStripMenuItem.Click
-        AbrirCx(FrmDebitoAuto_AtuCad)
+        Abrir(FrmDebitoAuto_AtuCad)
     End Sub
 
     Private Sub GeraçãoDoArquivoDébitoAutomáticoEToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GeraçãoDoArquivoDébitoAutomáticoEToolStripMenuItem.Click
-        AbrirCx(FrmDebitoAutomatico)
+        Abrir(FrmDebitoAutomatico)
     End Sub
 
     Private Sub ImportarToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImportarToolStripMenuItem.Click
-        AbrirCx(FrmImportaBaixas)
+        Abrir(FrmImportaBaixas)
     End Sub
 
     Private Sub ConsultarToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultarToolStripMenuItem.Click
-        AbrirCx(FrmConsultaImportacao)
+        Abrir(FrmConsultaImportacao)
     End Sub
 
     Private Sub ImportarToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ImportarToolStripMenuItem1.Click
-        AbrirCx(FrmImportaDaf)
+        Abrir(FrmImportaDaf)
     End Sub
 
     Private Sub ConsultaImportaçãoDAFToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaImportaçãoDAFToolStripMenuItem.Click
-        AbrirCx(FrmConsultaDaf)
+        Abrir(FrmConsultaDaf)
     End Sub
 
     Private Sub ConsultaNossoNúmeroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaNossoNúmeroToolStripMenuItem.Click
-        AbrirCx(FrmConsultaNossoNumero)
+        Abrir(FrmConsultaNossoNumero)
     End Sub
 
 End Class

@@ -6,80 +6,74 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirDa1(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub Inclusao_Divida()
-        AbrirDa1(FrmInclusao_Divida)
+        Abrir(FrmInclusao_Divida)
     End Sub
 
     Public Sub Rel_InclusaoDivida()
-        AbrirDa1(FrmRelInclusaoDivida)
+        Abrir(FrmRelInclusaoDivida)
     End Sub
 
     Public Sub CancelamentoParametros()
-        AbrirDa1(FrmCancelamentoParametros)
+        Abrir(FrmCancelamentoParametros)
     End Sub
 
     Public Sub ExclusaoDivida()
-        AbrirDa1(FrmExclusaoDivida)
+        Abrir(FrmExclusaoDivida)
     End Sub
 
     Public Sub RelCancelamentos()
-        AbrirDa1(FrmRelCancelamento_Debitos)
+        Abrir(FrmRelCancelamento_Debitos)
     End Sub
 
     ''' <summary>The debt position; the menu entries that preset its type set CmbTipo afterwards.</summary>
     Public Sub PosicaoDivida()
-        AbrirDa1(FrmPosicaoDivida)
+        Abrir(FrmPosicaoDivida)
     End Sub
 
     Public Sub GuiaPagamento()
-        AbrirDa1(FrmGuiaPagamento)
+        Abrir(FrmGuiaPagamento)
     End Sub
 
     Public Sub LivroDividaParametro()
-        AbrirDa1(FrmLivroDividaParametro)
+        Abrir(FrmLivroDividaParametro)
     End Sub
 
     Public Sub ExecucaoLivroFolha()
-        AbrirDa1(FrmExecucao_LivroFolha)
+        Abrir(FrmExecucao_LivroFolha)
     End Sub
 
     Public Sub ExportaLivroDividaTXT()
-        AbrirDa1(FrmExportaLivroDividaTxt)
+        Abrir(FrmExportaLivroDividaTxt)
     End Sub
 
     Public Sub ReemissaoCDA()
-        AbrirDa1(FrmReemissaoCDA)
+        Abrir(FrmReemissaoCDA)
     End Sub
 
     Public Sub ExecucaoAlteracaoDivida()
-        AbrirDa1(FrmExecucao_AlteracaoDivida)
+        Abrir(FrmExecucao_AlteracaoDivida)
     End Sub
 
     Public Sub RelCertidoesDivAt()
-        AbrirDa1(FrmRelCertidoesDivAt)
+        Abrir(FrmRelCertidoesDivAt)
     End Sub
 
     ''' <summary>The certificate movement screen, headed "MOVIMENTAÇÃO DE CDA".</summary>
     Public Sub MovimentacaoCDA()
-        AbrirDa1(FrmExecucaoBaixaParcial)
+        Abrir(FrmExecucaoBaixaParcial)
     End Sub
 
     Private Sub CadastroDeMotivoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroDeMotivoToolStripMenuItem.Click
-        AbrirDa1(FrmMotivo_Cancelamento)
+        Abrir(FrmMotivo_Cancelamento)
     End Sub
 
     Private Sub CancelarDívidaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CancelarDívidaToolStripMenuItem.Click
-        AbrirDa1(FrmCancelamento_Divida)
+        Abrir(FrmCancelamento_Divida)
     End Sub
 
     Private Sub ExtornoDeCancelamentoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExtornoDeCancelamentoToolStripMenuItem.Click
-        AbrirDa1(FrmExtorno_Cancelamento)
+        Abrir(FrmExtorno_Cancelamento)
     End Sub
 
     Private Sub EmissãoDeGuiasParaPagamentoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmissãoDeGuiasParaPagamentoToolStripMenuItem.Click
@@ -87,7 +81,7 @@ Partial Class MdiPrincipal
     End Sub
 
     Private Sub ConsultaImpressãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaImpressãoToolStripMenuItem.Click
-        AbrirDa1(FrmConsultaCertidaoDivida)
+        Abrir(FrmConsultaCertidaoDivida)
     End Sub
 
     ''' <summary>The unfiltered debt position: the type is free again after a preset entry.</summary>
@@ -97,19 +91,19 @@ Partial Class MdiPrincipal
     End Sub
 
     Private Sub GeraçãoLivroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GeraçãoLivroToolStripMenuItem.Click
-        AbrirDa1(FrmLivroDivida)
+        Abrir(FrmLivroDivida)
     End Sub
 
     Private Sub ImpressãoLivroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImpressãoLivroToolStripMenuItem.Click
-        AbrirDa1(FrmRelLivroDivida)
+        Abrir(FrmRelLivroDivida)
     End Sub
 
     Private Sub ExtornarGeraçãoDoLivroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExtornarGeraçãoDoLivroToolStripMenuItem.Click
-        AbrirDa1(FrmLivroDividaExtorno)
+        Abrir(FrmLivroDividaExtorno)
     End Sub
 
     Private Sub PagamentosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PagamentosToolStripMenuItem.Click
-        AbrirDa1(FrmRelResumoDivida)
+        Abrir(FrmRelResumoDivida)
     End Sub
 
 End Class

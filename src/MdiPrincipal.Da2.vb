@@ -6,66 +6,60 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirDa2(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub Cancelar_Execucao()
-        AbrirDa2(FrmExecucao_Exclusao)
+        Abrir(FrmExecucao_Exclusao)
     End Sub
 
     Public Sub ExecucaoAtualizaContribuinte()
-        AbrirDa2(FrmExecucao_AlteracaoContribuinte)
+        Abrir(FrmExecucao_AlteracaoContribuinte)
     End Sub
 
     Public Sub Processo()
-        AbrirDa2(FrmProcesso)
+        Abrir(FrmProcesso)
     End Sub
 
     Public Sub ProcessoCustas()
-        AbrirDa2(FrmProcessoCustas)
+        Abrir(FrmProcessoCustas)
     End Sub
 
     Public Sub ProcessoConsulta()
-        AbrirDa2(FrmProcessoConsulta)
+        Abrir(FrmProcessoConsulta)
     End Sub
 
     Public Sub RelProcesso()
-        AbrirDa2(FrmRelRelacaoProcessos)
+        Abrir(FrmRelRelacaoProcessos)
     End Sub
 
     Public Sub Notificacao()
-        AbrirDa2(FrmNotificacao)
+        Abrir(FrmNotificacao)
     End Sub
 
     Public Sub NotificacaoConsulta()
-        AbrirDa2(FrmNotificacaoConsulta)
+        Abrir(FrmNotificacaoConsulta)
     End Sub
 
     Public Sub ConsultaNotifCert()
-        AbrirDa2(FrmConsultaNotifCert)
+        Abrir(FrmConsultaNotifCert)
     End Sub
 
     Public Sub BaixaCertidao()
-        AbrirDa2(FrmBaixaCertidao)
+        Abrir(FrmBaixaCertidao)
     End Sub
 
     Private Sub GerarExecuçõesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GerarExecuçõesToolStripMenuItem.Click
-        AbrirDa2(FrmGerarExecucaoDivida)
+        Abrir(FrmGerarExecucaoDivida)
     End Sub
 
     Private Sub GerarNotificaçãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GerarNotificaçãoToolStripMenuItem.Click
-        AbrirDa2(FrmGerarNotificacaoDebito)
+        Abrir(FrmGerarNotificacaoDebito)
     End Sub
 
     Private Sub ConsultarImprimirToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultarImprimirToolStripMenuItem.Click
-        AbrirDa2(FrmConsultaNotificacao)
+        Abrir(FrmConsultaNotificacao)
     End Sub
 
     Private Sub ConsultaNotificacoesEmitidasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaNotificacoesEmitidasToolStripMenuItem.Click
-        AbrirDa2(FrmConsultaNotificacaoEmitida)
+        Abrir(FrmConsultaNotificacaoEmitida)
     End Sub
 
 End Class

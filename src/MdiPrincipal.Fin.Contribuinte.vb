@@ -9,51 +9,51 @@ Partial Class MdiPrincipal
     ''' Consulta geral de valores (also FrmMenu's debts button).
     ''' </summary>
     Public Sub Consulta_Valores()
-        AbrirFin(FrmConsulta_Valores)
+        Abrir(FrmConsulta_Valores)
     End Sub
 
     ''' <summary>
     ''' Emissão DAM (also FrmMenu's DAM button).
     ''' </summary>
     Public Sub Extrato_Dam()
-        AbrirFin(FrmExtrato_Dam)
+        Abrir(FrmExtrato_Dam)
     End Sub
 
     ''' <summary>
     ''' Emissão de receitas diversas (also FrmMenu's guides button).
     ''' </summary>
     Public Sub Receitas_Diversas()
-        AbrirFin(FrmReceitas_Diversas)
+        Abrir(FrmReceitas_Diversas)
     End Sub
 
     Public Sub ReceitasDiretas()
-        AbrirFin(FrmReceitas_Diretas)
+        Abrir(FrmReceitas_Diretas)
     End Sub
 
     Public Sub Desmembramento()
-        AbrirFin(FrmDesmembramentoTributos)
+        Abrir(FrmDesmembramentoTributos)
     End Sub
 
     ''' <summary>
     ''' Consulta operações débito e crédito.
     ''' </summary>
     Public Sub ConsultaDebitoCredito()
-        AbrirFin(FrmDebitoCredito)
+        Abrir(FrmDebitoCredito)
     End Sub
 
     Public Sub InclusaoDebitoCredito()
-        AbrirFin(FrmInclusaoDebitoCredito)
+        Abrir(FrmInclusaoDebitoCredito)
     End Sub
 
     Public Sub SimulacaoAtu()
-        AbrirFin(FrmSimulacaoAtu)
+        Abrir(FrmSimulacaoAtu)
     End Sub
 
     ''' <summary>
     ''' Manutenção financeira > Contribuinte: moves debts to another taxpayer.
     ''' </summary>
     Public Sub AlteraFinanContri()
-        AbrirFin(FrmAlteraContriFinan)
+        Abrir(FrmAlteraContriFinan)
     End Sub
 
     Private Sub ConsultaGeralDeValoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaGeralDeValoresToolStripMenuItem.Click

@@ -5,53 +5,47 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirFin(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub ConsultaLancamento()
-        AbrirFin(FrmConsultaLancamento)
+        Abrir(FrmConsultaLancamento)
     End Sub
 
     Public Sub MaioresDevedores()
-        AbrirFin(FrmMaioresDevedores)
+        Abrir(FrmMaioresDevedores)
     End Sub
 
     Public Sub MaioresPagadores()
-        AbrirFin(FrmMaioresPagadores)
+        Abrir(FrmMaioresPagadores)
     End Sub
 
     Public Sub RelDevedores()
-        AbrirFin(FrmRelDevedores)
+        Abrir(FrmRelDevedores)
     End Sub
 
     Public Sub AlteracaodeValores()
-        AbrirFin(FrmAlteracaoValores)
+        Abrir(FrmAlteracaoValores)
     End Sub
 
     Public Sub RelAlteracaodeValores()
-        AbrirFin(FrmRelAlteracaoValores)
+        Abrir(FrmRelAlteracaoValores)
     End Sub
 
     Public Sub AlteracaoVencimento()
-        AbrirFin(FrmAlteracaoVencimento)
+        Abrir(FrmAlteracaoVencimento)
     End Sub
 
     ''' <summary>
     ''' Configuração Débito e Crédito: the parameters of debit and credit operations.
     ''' </summary>
     Public Sub DebitoCredito()
-        AbrirFin(FrmDebitoCredito_Parametros)
+        Abrir(FrmDebitoCredito_Parametros)
     End Sub
 
     Private Sub ConsultaDAMEmitidasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaDAMEmitidasToolStripMenuItem.Click
-        AbrirFin(FrmConsultaDAM)
+        Abrir(FrmConsultaDAM)
     End Sub
 
     Private Sub RelaçãoDeGuiasEmitidasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RelaçãoDeGuiasEmitidasToolStripMenuItem.Click
-        AbrirFin(frmRelReceitasDiversas)
+        Abrir(frmRelReceitasDiversas)
     End Sub
 
 End Class

@@ -5,110 +5,104 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirFisc(ByVal tela As Form)
-        tela.MdiParent = Me
-        tela.Show()
-        tela.BringToFront()
-    End Sub
-
     Sub CNAE()
-        AbrirFisc(FrmCNAE)
+        Abrir(FrmCNAE)
     End Sub
 
     Sub FiscalArea()
-        AbrirFisc(FrmFiscalValorArea)
+        Abrir(FrmFiscalValorArea)
     End Sub
 
     Sub FiscalGrupoItem()
-        AbrirFisc(FrmFiscalGrupoItem)
+        Abrir(FrmFiscalGrupoItem)
     End Sub
 
     Sub FiscalItemServico()
-        AbrirFisc(FrmFiscalItemServico)
+        Abrir(FrmFiscalItemServico)
     End Sub
 
     Sub FiscalTipoDocumento()
-        AbrirFisc(FrmFiscalTipoDocumento)
+        Abrir(FrmFiscalTipoDocumento)
     End Sub
 
     Sub FiscalDocumentosAlvara()
-        AbrirFisc(FrmFiscalDocumentosAlvara)
+        Abrir(FrmFiscalDocumentosAlvara)
     End Sub
 
     Sub FiscalGeracaoAlvara()
-        AbrirFisc(FrmFiscalGeracaoAlvara)
+        Abrir(FrmFiscalGeracaoAlvara)
     End Sub
 
     Sub FiscalImpressaoAlvara()
-        AbrirFisc(FrmFiscalImpressaoAlvara)
+        Abrir(FrmFiscalImpressaoAlvara)
     End Sub
 
     Sub FrmFiscalResponsavelAlvara1()
-        AbrirFisc(FrmFiscalResponsavelAlvara)
+        Abrir(FrmFiscalResponsavelAlvara)
     End Sub
 
     Sub ConsultaTipoCadFiscal()
-        AbrirFisc(FrmConsultaTipoCadastro)
+        Abrir(FrmConsultaTipoCadastro)
     End Sub
 
     Sub FiscalRelFinanceiro()
-        AbrirFisc(FrmFiscalRelFinanceiro)
+        Abrir(FrmFiscalRelFinanceiro)
     End Sub
 
     Sub RelCadFiscalAberturaCancelamento()
-        AbrirFisc(FrmRelCadastroFiscalAbertura)
+        Abrir(FrmRelCadastroFiscalAbertura)
     End Sub
 
     Sub RelItensdeCobranca()
-        AbrirFisc(FrmRelItensCobranca_ISS)
+        Abrir(FrmRelItensCobranca_ISS)
     End Sub
 
     Sub RelAlvarasEmitidos()
-        AbrirFisc(FrmRelAlvarasEmitidos)
+        Abrir(FrmRelAlvarasEmitidos)
     End Sub
 
     Sub RelRecebimentoAlvara()
-        AbrirFisc(FrmRelRecebimentoAlvara)
+        Abrir(FrmRelRecebimentoAlvara)
     End Sub
 
     Private Sub TipoDeCadastroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TipoDeCadastroToolStripMenuItem.Click
-        AbrirFisc(FrmFiscalTipoCadastro)
+        Abrir(FrmFiscalTipoCadastro)
     End Sub
 
     Private Sub CadatroDeEscritóriosResponsáveisToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadatroDeEscritóriosResponsáveisToolStripMenuItem.Click
-        AbrirFisc(FrmEscritorio_Fiscal)
+        Abrir(FrmEscritorio_Fiscal)
     End Sub
 
     Private Sub ItensDeCobrançaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ItensDeCobrançaToolStripMenuItem.Click
-        AbrirFisc(FrmItens_Fiscal)
+        Abrir(FrmItens_Fiscal)
     End Sub
 
     Private Sub BaseDeCobrançaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BaseDeCobrançaToolStripMenuItem.Click
-        AbrirFisc(FrmBaseTab_Fiscal)
+        Abrir(FrmBaseTab_Fiscal)
     End Sub
 
     Private Sub CálculoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CálculoToolStripMenuItem.Click
-        AbrirFisc(FrmCalculoIssTx)
+        Abrir(FrmCalculoIssTx)
     End Sub
 
     Private Sub ConferênciaDeCálculoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConferênciaDeCálculoToolStripMenuItem.Click
-        AbrirFisc(FrmRelConferenciaISSTX)
+        Abrir(FrmRelConferenciaISSTX)
     End Sub
 
     Private Sub ImpressãoDeCarnêToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImpressãoDeCarnêToolStripMenuItem.Click
-        AbrirFisc(FrmImpressaoIssTx)
+        Abrir(FrmImpressaoIssTx)
     End Sub
 
     Private Sub RelatórioDeLançamentosToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles RelatórioDeLançamentosToolStripMenuItem1.Click
-        AbrirFisc(FrmRolLancamentoIsstx)
+        Abrir(FrmRolLancamentoIsstx)
     End Sub
 
     Private Sub EmissãoDeAlvaráToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmissãoDeAlvaráToolStripMenuItem.Click
-        AbrirFisc(FrmFiscalAlvara)
+        Abrir(FrmFiscalAlvara)
     End Sub
 
     Private Sub CadastrosToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles CadastrosToolStripMenuItem1.Click
-        AbrirFisc(FrmRelCadastroFiscal)
+        Abrir(FrmRelCadastroFiscal)
     End Sub
 
 End Class

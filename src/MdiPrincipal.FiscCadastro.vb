@@ -5,15 +5,15 @@
 Partial Class MdiPrincipal
 
     Public Sub Cadastro_Fiscal()
-        AbrirFisc(FrmCadastro_Fiscal)
+        Abrir(FrmCadastro_Fiscal)
     End Sub
 
     Sub RelComprovanteInscricao()
-        AbrirFisc(FrmRelComprovanteInscricao)
+        Abrir(FrmRelComprovanteInscricao)
     End Sub
 
     Sub AprovaContribuinte()
-        AbrirFisc(New FrmAprovaContribuinte)
+        Abrir(New FrmAprovaContribuinte)
     End Sub
 
     Private Sub CadastroFiscalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroFiscalToolStripMenuItem.Click

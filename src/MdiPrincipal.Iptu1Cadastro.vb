@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Menu routines of part IPTU-1 whose screens wait on forms of other parts (the property register
-''' and the service orders); MdiPrincipal.Iptu1.vb holds the rest and the shared AbrirIptu.
+''' and the service orders); MdiPrincipal.Iptu1.vb holds the rest; screens open through Abrir (MdiPrincipal.Start.vb).
 ''' </summary>
 Partial Class MdiPrincipal
 
@@ -9,23 +9,23 @@ Partial Class MdiPrincipal
     ''' </summary>
     Public Sub Cadastro_Iptu(ByVal exercicio As String)
         FrmCadastro_Iptu.TxtExercicio.Text = exercicio
-        AbrirIptu(FrmCadastro_Iptu)
+        Abrir(FrmCadastro_Iptu)
     End Sub
 
     Public Sub IptuDuplicarCadastro()
-        AbrirIptu(FrmIptuDuplicarCadastro)
+        Abrir(FrmIptuDuplicarCadastro)
     End Sub
 
     Public Sub IptuOS()
-        AbrirIptu(FrmIptuOS)
+        Abrir(FrmIptuOS)
     End Sub
 
     Public Sub ConsultaIptuOS()
-        AbrirIptu(FrmIptuOSConsulta)
+        Abrir(FrmIptuOSConsulta)
     End Sub
 
     Public Sub EncerramentoIptuOS()
-        AbrirIptu(FrmIptuOSEncerramento)
+        Abrir(FrmIptuOSEncerramento)
     End Sub
 
     Private Sub CadastroImobiliárioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroImobiliárioToolStripMenuItem.Click

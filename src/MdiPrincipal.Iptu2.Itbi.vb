@@ -5,11 +5,11 @@
 Partial Class MdiPrincipal
 
     Private Sub EmissãoDeGuiaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmissãoDeGuiaToolStripMenuItem.Click
-        AbrirIptu2(FrmItbi)
+        Abrir(FrmItbi)
     End Sub
 
     Private Sub CadastroNaturezaDeTransaçõesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroNaturezaDeTransaçõesToolStripMenuItem.Click
-        AbrirIptu2(FrmNatureza_Itbi)
+        Abrir(FrmNatureza_Itbi)
     End Sub
 
 End Class

@@ -5,107 +5,101 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirIptu2(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     ''' <summary>The rural property register (FrmMenu's road picture and TCEM > Cadastro Propriedade).</summary>
     Public Sub Cadastro_Estrada()
-        AbrirIptu2(FrmCadastro_Estrada)
+        Abrir(FrmCadastro_Estrada)
     End Sub
 
     Public Sub EstatisticaIptu()
-        AbrirIptu2(FrmEstatistica)
+        Abrir(FrmEstatistica)
     End Sub
 
     Public Sub ImpressaoArq()
-        AbrirIptu2(FrmImpressaoArq)
+        Abrir(FrmImpressaoArq)
     End Sub
 
     Public Sub NaoDevedoresIptu()
-        AbrirIptu2(FrmIptuRelQuitesDebitos)
+        Abrir(FrmIptuRelQuitesDebitos)
     End Sub
 
     Public Sub RelCadastroImobiliarioBairro()
-        AbrirIptu2(FrmRelCadastroImobiliarioBairro)
+        Abrir(FrmRelCadastroImobiliarioBairro)
     End Sub
 
     Public Sub RelCadastroImobiliarioInformacoes()
-        AbrirIptu2(FrmRelCadastroImobiliario_Informacoes)
+        Abrir(FrmRelCadastroImobiliario_Informacoes)
     End Sub
 
     Public Sub RelImobiliarioIsentos()
-        AbrirIptu2(FrmRelImobiliarioIsentos)
+        Abrir(FrmRelImobiliarioIsentos)
     End Sub
 
     Public Sub RelImobiliarioQuadra()
-        AbrirIptu2(FrmRelCadastroImobiliarioQuadra)
+        Abrir(FrmRelCadastroImobiliarioQuadra)
     End Sub
 
     Public Sub RelImoveisMetros()
-        AbrirIptu2(FrmRelImovelMetros)
+        Abrir(FrmRelImovelMetros)
     End Sub
 
     Public Sub RelIptuSecao()
-        AbrirIptu2(FrmRelIptuSecao)
+        Abrir(FrmRelIptuSecao)
     End Sub
 
     Public Sub RelItbi()
-        AbrirIptu2(FrmRelITBI)
+        Abrir(FrmRelITBI)
     End Sub
 
     Public Sub RelSubpontosIPTU()
-        AbrirIptu2(FrmRelIptuSubpontos)
+        Abrir(FrmRelIptuSubpontos)
     End Sub
 
     Public Sub RelTransfProprietario()
-        AbrirIptu2(FrmRelTransfProprietario)
+        Abrir(FrmRelTransfProprietario)
     End Sub
 
     Private Sub CálculoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles CálculoToolStripMenuItem1.Click
-        AbrirIptu2(FrmCalculoIptu)
+        Abrir(FrmCalculoIptu)
     End Sub
 
     Private Sub ConferênciaDeCálculoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ConferênciaDeCálculoToolStripMenuItem1.Click
-        AbrirIptu2(frmRelCalculoIPTU)
+        Abrir(frmRelCalculoIPTU)
     End Sub
 
     Private Sub EmissãoDeCarnêToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmissãoDeCarnêToolStripMenuItem.Click
-        AbrirIptu2(FrmImpressaoIptu)
+        Abrir(FrmImpressaoIptu)
     End Sub
 
     Private Sub ConferênciaÍndiceAumentoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConferênciaÍndiceAumentoToolStripMenuItem.Click
-        AbrirIptu2(FrmIndiceAumento)
+        Abrir(FrmIndiceAumento)
     End Sub
 
     Private Sub RelatórioDeLançamentosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RelatórioDeLançamentosToolStripMenuItem.Click
-        AbrirIptu2(FrmRolLancamento)
+        Abrir(FrmRolLancamento)
     End Sub
 
     Private Sub SetorToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SetorToolStripMenuItem1.Click
-        AbrirIptu2(frmRelSetorIPTU)
+        Abrir(frmRelSetorIPTU)
     End Sub
 
     Private Sub TipoDeConstruçãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TipoDeConstruçãoToolStripMenuItem.Click
-        AbrirIptu2(frmRelTipoConstrucaoIPTU)
+        Abrir(frmRelTipoConstrucaoIPTU)
     End Sub
 
     Private Sub QuadrasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuadrasToolStripMenuItem.Click
-        AbrirIptu2(frmRelQuadraIPTU)
+        Abrir(frmRelQuadraIPTU)
     End Sub
 
     Private Sub EstadoDeConservaçãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EstadoDeConservaçãoToolStripMenuItem.Click
-        AbrirIptu2(frmRelEstadoConservacaoIPTU)
+        Abrir(frmRelEstadoConservacaoIPTU)
     End Sub
 
     Private Sub CadastrosToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles CadastrosToolStripMenuItem2.Click
-        AbrirIptu2(FrmRelCadastroImobiliario)
+        Abrir(FrmRelCadastroImobiliario)
     End Sub
 
     Private Sub CadastroDeCartórioDeRegistroToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroDeCartórioDeRegistroToolStripMenuItem.Click
-        AbrirIptu2(FrmCartorio)
+        Abrir(FrmCartorio)
     End Sub
 
     Private Sub CadastroPropriedadeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroPropriedadeToolStripMenuItem.Click
@@ -113,11 +107,11 @@ Partial Class MdiPrincipal
     End Sub
 
     Private Sub BaseDeCobrançaToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles BaseDeCobrançaToolStripMenuItem1.Click
-        AbrirIptu2(FrmValorBase_Estrada)
+        Abrir(FrmValorBase_Estrada)
     End Sub
 
     Private Sub CadastrosToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles CadastrosToolStripMenuItem3.Click
-        AbrirIptu2(FrmRelCadastroEstradas)
+        Abrir(FrmRelCadastroEstradas)
     End Sub
 
 End Class

@@ -6,126 +6,120 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirNfse(ByVal tela As Form)
-        tela.MdiParent = Me
-        tela.Show()
-        tela.BringToFront()
-    End Sub
-
     Sub Nota_RelNotasEmitidas()
-        AbrirNfse(FrmRelNotasEmitidas)
+        Abrir(FrmRelNotasEmitidas)
     End Sub
 
     Sub Nota_RelEscrituracoes()
-        AbrirNfse(frmRelEscrituracaoFiscal)
+        Abrir(frmRelEscrituracaoFiscal)
     End Sub
 
     Sub Nota_RelDeclaracao()
-        AbrirNfse(FrmRelDeclaracaoServicos)
+        Abrir(FrmRelDeclaracaoServicos)
     End Sub
 
     Sub NotaEletronica_Termo()
-        AbrirNfse(FrmNotaEletronica_Termo)
+        Abrir(FrmNotaEletronica_Termo)
     End Sub
 
     Sub nota_eletronica_termo()
-        AbrirNfse(FrmNotaEletronica_Termo)
+        Abrir(FrmNotaEletronica_Termo)
     End Sub
 
     Sub EscrituracaoNota()
-        AbrirNfse(Frm_NotaEletronica_Escrituracao)
+        Abrir(Frm_NotaEletronica_Escrituracao)
     End Sub
 
     Sub NotaEletronicaConsBoleto()
-        AbrirNfse(FrmNotaEletronica_ConsBoleto)
+        Abrir(FrmNotaEletronica_ConsBoleto)
     End Sub
 
     Sub NotaEletronica_SoliFechamento()
-        AbrirNfse(FrmNotaEletronica_SoliFechamento)
+        Abrir(FrmNotaEletronica_SoliFechamento)
     End Sub
 
     Sub NotaEletronica_Declaracao()
-        AbrirNfse(FrmNotaEletronica_Declaracao)
+        Abrir(FrmNotaEletronica_Declaracao)
     End Sub
 
     Sub NotaEletronica_PagamentoBoletos()
-        AbrirNfse(FrmNotaEletronica_PagamentoBoletos)
+        Abrir(FrmNotaEletronica_PagamentoBoletos)
     End Sub
 
     Sub NotaEletronica_Fiscaliza()
-        AbrirNfse(FrmNotaEletronica_Fiscaliza)
+        Abrir(FrmNotaEletronica_Fiscaliza)
     End Sub
 
     Sub NFseAlteracaoNota()
-        AbrirNfse(FrmNfseAlteracao)
+        Abrir(FrmNfseAlteracao)
     End Sub
 
     Sub NFseFiscaliza()
-        AbrirNfse(FrmNfseFiscaliza)
+        Abrir(FrmNfseFiscaliza)
     End Sub
 
     Sub EncerramentoMovimento()
-        AbrirNfse(FrmEncerramentoMovimento)
+        Abrir(FrmEncerramentoMovimento)
     End Sub
 
     Sub FiscalNotasEmitidas()
-        AbrirNfse(FrmFiscalNotasEmitidas)
+        Abrir(FrmFiscalNotasEmitidas)
     End Sub
 
     Sub NotaFiscalDeclaracao()
-        AbrirNfse(FrmNotaFiscalDeclaracao)
+        Abrir(FrmNotaFiscalDeclaracao)
     End Sub
 
     Sub NotaFiscalEscrituracao()
-        AbrirNfse(FrmNotaFiscalEscrituracao)
+        Abrir(FrmNotaFiscalEscrituracao)
     End Sub
 
     Sub NfseBoletos()
-        AbrirNfse(FrmNfseBoletos)
+        Abrir(FrmNfseBoletos)
     End Sub
 
     Sub NFseMovimento()
-        AbrirNfse(FrmNfseMovimento)
+        Abrir(FrmNfseMovimento)
     End Sub
 
     Sub ConfiguracaoADN()
-        AbrirNfse(FrmConfigADN)
+        Abrir(FrmConfigADN)
     End Sub
 
     Private Sub GeraçãoDeSenhaParaInternetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GeraçãoDeSenhaParaInternetToolStripMenuItem.Click
-        AbrirNfse(FrmNotaEletronica_Senha_Prestador)
+        Abrir(FrmNotaEletronica_Senha_Prestador)
     End Sub
 
     Private Sub ConfiguraçõesDoServidorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConfiguraçõesDoServidorToolStripMenuItem.Click
-        AbrirNfse(FrmConfiguracaoWeb)
+        Abrir(FrmConfiguracaoWeb)
     End Sub
 
     Private Sub IncorporaçãoDePrestadorNoServidorWEBToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles IncorporaçãoDePrestadorNoServidorWEBToolStripMenuItem.Click
-        AbrirNfse(FrmNotaEletronica_Incorporacao)
+        Abrir(FrmNotaEletronica_Incorporacao)
     End Sub
 
     Private Sub ListaDeBloqueioAcessoWEBToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ListaDeBloqueioAcessoWEBToolStripMenuItem.Click
-        AbrirNfse(FrmNotaEletronica_Bloqueados)
+        Abrir(FrmNotaEletronica_Bloqueados)
     End Sub
 
     Private Sub FechamentoMensalGeraçãoDeBoletoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FechamentoMensalGeraçãoDeBoletoToolStripMenuItem.Click
-        AbrirNfse(FrmNotaEletronica_FaturaMensal)
+        Abrir(FrmNotaEletronica_FaturaMensal)
     End Sub
 
     Private Sub ExtornoFechamentoExclusãoDeBoletosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExtornoFechamentoExclusãoDeBoletosToolStripMenuItem.Click
-        AbrirNfse(FrmNotaEletronica_ExclusaoFaturamento)
+        Abrir(FrmNotaEletronica_ExclusaoFaturamento)
     End Sub
 
     Private Sub NotificaçãoDeCadastramentoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NotificaçãoDeCadastramentoToolStripMenuItem.Click
-        AbrirNfse(FrmNotaEletronica_Notificacao)
+        Abrir(FrmNotaEletronica_Notificacao)
     End Sub
 
     Private Sub InclusãoManualNúmeroNotaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InclusãoManualNúmeroNotaToolStripMenuItem.Click
-        AbrirNfse(FrmNotaEletronica_NumeroNota)
+        Abrir(FrmNotaEletronica_NumeroNota)
     End Sub
 
     Private Sub MovimentaçõesEscrituraçãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MovimentaçõesEscrituraçãoToolStripMenuItem.Click
-        AbrirNfse(FrmNotaEletronica_Escrituracao)
+        Abrir(FrmNotaEletronica_Escrituracao)
     End Sub
 
 End Class

@@ -5,46 +5,40 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirParc(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub ParcelamentoParametros()
-        AbrirParc(FrmParcelamentoParametros)
+        Abrir(FrmParcelamentoParametros)
     End Sub
 
     Public Sub ParcelamentoEstatistica()
-        AbrirParc(FrmParcelamentoEstatistica)
+        Abrir(FrmParcelamentoEstatistica)
     End Sub
 
     Public Sub RelParcelamentos()
-        AbrirParc(FrmRelParcelamentos)
+        Abrir(FrmRelParcelamentos)
     End Sub
 
     Private Sub ConsultaParcelamentoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaParcelamentoToolStripMenuItem.Click
-        AbrirParc(FrmConsultaParcelamento)
+        Abrir(FrmConsultaParcelamento)
     End Sub
 
     Private Sub ConsultaParcelamentosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConsultaParcelamentosToolStripMenuItem.Click
-        AbrirParc(FrmConsulta_Parc)
+        Abrir(FrmConsulta_Parc)
     End Sub
 
     Public Sub ParcelamentoEstorno()
-        AbrirParc(FrmParcelamentoEstorno)
+        Abrir(FrmParcelamentoEstorno)
     End Sub
 
     Public Sub EstornoParcelamentoMassa()
-        AbrirParc(FrmParcelamentoEstornoMassa)
+        Abrir(FrmParcelamentoEstornoMassa)
     End Sub
 
     Private Sub ParcelamentoDeDébitosInscritoEmDívidaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ParcelamentoDeDébitosInscritoEmDívidaToolStripMenuItem.Click
-        AbrirParc(FrmParcelamento)
+        Abrir(FrmParcelamento)
     End Sub
 
     Private Sub ExclusãoDeParcelamentosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExclusãoDeParcelamentosToolStripMenuItem.Click
-        AbrirParc(FrmExclusao_Parcelamento)
+        Abrir(FrmExclusao_Parcelamento)
     End Sub
 
 End Class

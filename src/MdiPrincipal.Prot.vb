@@ -5,42 +5,36 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirProt(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub Protesto()
-        AbrirProt(FrmProtesto)
+        Abrir(FrmProtesto)
     End Sub
 
     Public Sub ProtestoCancelamento()
-        AbrirProt(FrmProtestoCancelamento)
+        Abrir(FrmProtestoCancelamento)
     End Sub
 
     Public Sub ProtestoImportacao()
-        AbrirProt(FrmProtestoImportacao)
+        Abrir(FrmProtestoImportacao)
     End Sub
 
     Public Sub ProtestoLog()
-        AbrirProt(FrmProtestoLog)
+        Abrir(FrmProtestoLog)
     End Sub
 
     Public Sub ProtestoTransmissao()
-        AbrirProt(FrmProtesto_Transmissao)
+        Abrir(FrmProtesto_Transmissao)
     End Sub
 
     Public Sub TransmissaoCancelamentoWebService()
-        AbrirProt(FrmProtesto_Transmissao_Cancelamento)
+        Abrir(FrmProtesto_Transmissao_Cancelamento)
     End Sub
 
     Public Sub ProtestoConfirmacaoRemessa()
-        AbrirProt(FrmProtestoConfirmacaoRemessa)
+        Abrir(FrmProtestoConfirmacaoRemessa)
     End Sub
 
     Public Sub ProtestoConsulta()
-        AbrirProt(FrmProtestoConsulta)
+        Abrir(FrmProtestoConsulta)
     End Sub
 
     ' The query item's Click sub in the menu handlers has no Handles clause; this joins it.

@@ -5,105 +5,88 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    ' The electoral-court export has no item in the menu designer; it joins Relatórios here.
-    Friend WithEvents ExportaçãoTSEToolStripMenuItem As New ToolStripMenuItem("Exportação TSE") With {.Name = "ExportaçãoTSEToolStripMenuItem"}
-
-    Private Sub AbrirRel(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub Conferencia_Rubricas()
-        AbrirRel(FrmConferencia_Rubrica_da_Receita)
+        Abrir(FrmConferencia_Rubrica_da_Receita)
     End Sub
 
     Public Sub RelPagDesconto()
-        AbrirRel(FrmRelPagamentoDesconto)
+        Abrir(FrmRelPagamentoDesconto)
     End Sub
 
     Public Sub RelPagamentosLancados()
-        AbrirRel(FrmRelPagamentoLancados)
+        Abrir(FrmRelPagamentoLancados)
     End Sub
 
     Public Sub RelLancamentos()
-        AbrirRel(FrmRelLancamentos)
+        Abrir(FrmRelLancamentos)
     End Sub
 
     Public Sub RelBaixaTributos()
-        AbrirRel(FrmRelBaixasFinanTributos)
+        Abrir(FrmRelBaixasFinanTributos)
     End Sub
 
     Public Sub ResumoExportacao()
-        AbrirRel(FrmResumoExportacao)
+        Abrir(FrmResumoExportacao)
     End Sub
 
     Public Sub InconsistenciaResumoFinanceiro()
-        AbrirRel(FrmInconsistenciaResumoFinanceiro)
-    End Sub
-
-    Private Sub RelMenuLoad(sender As Object, e As EventArgs) Handles MyBase.Load
-        RelatóriosToolStripMenuItem.DropDownItems.Add(ExportaçãoTSEToolStripMenuItem)
-    End Sub
-
-    Private Sub ExportaçãoTSEToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportaçãoTSEToolStripMenuItem.Click
-        AbrirRel(FrmExportaTSE)
+        Abrir(FrmInconsistenciaResumoFinanceiro)
     End Sub
 
     Private Sub RelaçãoDeContribuintesToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles RelaçãoDeContribuintesToolStripMenuItem1.Click
-        AbrirRel(FrmRelContribuintes)
+        Abrir(FrmRelContribuintes)
     End Sub
 
     Private Sub RelaçãoDeLogradourosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RelaçãoDeLogradourosToolStripMenuItem.Click
-        AbrirRel(FrmRelLogradouros)
+        Abrir(FrmRelLogradouros)
     End Sub
 
     Private Sub RelaçãoDeBancosAgênciasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RelaçãoDeBancosAgênciasToolStripMenuItem.Click
-        AbrirRel(FrmRelBancos)
+        Abrir(FrmRelBancos)
     End Sub
 
     Private Sub ToolStripMenuItem16_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem16.Click
-        AbrirRel(FrmRelTiposArrecadacao)
+        Abrir(FrmRelTiposArrecadacao)
     End Sub
 
     Private Sub TipoDeIsençõesToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles TipoDeIsençõesToolStripMenuItem1.Click
-        AbrirRel(FrmRelTiposIsencoes)
+        Abrir(FrmRelTiposIsencoes)
     End Sub
 
     Private Sub CadastroDeMensagensToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroDeMensagensToolStripMenuItem.Click
-        AbrirRel(FrmRelMensagens)
+        Abrir(FrmRelMensagens)
     End Sub
 
     Private Sub PlanoDeContasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PlanoDeContasToolStripMenuItem.Click
-        AbrirRel(FrmRelPlanodeContas)
+        Abrir(FrmRelPlanodeContas)
     End Sub
 
     Private Sub PlanoLocalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PlanoLocalToolStripMenuItem.Click
-        AbrirRel(FrmRelPlanoLocal)
+        Abrir(FrmRelPlanoLocal)
     End Sub
 
     Private Sub TributosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TributosToolStripMenuItem.Click
-        AbrirRel(FrmRelTributos)
+        Abrir(FrmRelTributos)
     End Sub
 
     Private Sub ResumoContábilSetorContabilidadeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResumoContábilSetorContabilidadeToolStripMenuItem.Click
-        AbrirRel(FrmRelResumo)
+        Abrir(FrmRelResumo)
     End Sub
 
     Private Sub RelaçãoDeBaixasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RelaçãoDeBaixasToolStripMenuItem.Click
-        AbrirRel(FrmRelBaixasFinan)
+        Abrir(FrmRelBaixasFinan)
     End Sub
 
     Private Sub FinanceiroPorTributoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FinanceiroPorTributoToolStripMenuItem.Click
-        AbrirRel(FrmRelCadFinanceiro)
+        Abrir(FrmRelCadFinanceiro)
     End Sub
 
     Private Sub EstatisticaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EstatisticaToolStripMenuItem.Click
-        AbrirRel(FrmRelEstatisticaFinanceira)
+        Abrir(FrmRelEstatisticaFinanceira)
     End Sub
 
     Private Sub InconsistênciaDeValoresFinanceiroEQToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InconsistênciaDeValoresFinanceiroEQToolStripMenuItem.Click
-        AbrirRel(FrmInconsistenciaValor)
+        Abrir(FrmInconsistenciaValor)
     End Sub
 
 End Class

@@ -53,6 +53,13 @@ Partial Public Class MdiPrincipal
         End If
     End Sub
 
+    ''' <summary>Opens a menu routine's screen as an MDI child of the main window.</summary>
+    Private Sub Abrir(ByVal f As Form)
+        f.MdiParent = Me
+        f.Show()
+        f.BringToFront()
+    End Sub
+
     Private Sub EncerrarToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EncerrarToolStripMenuItem.Click
         End
     End Sub

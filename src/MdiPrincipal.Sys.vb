@@ -6,38 +6,32 @@
 ''' </summary>
 Partial Class MdiPrincipal
 
-    Private Sub AbrirSys(ByVal f As Form)
-        f.MdiParent = Me
-        f.Show()
-        f.BringToFront()
-    End Sub
-
     Public Sub AbrirBackup()
-        AbrirSys(FrmBackup)
+        Abrir(FrmBackup)
     End Sub
 
     Public Sub AlteraUsuario()
-        AbrirSys(FrmAlterarUsuario)
+        Abrir(FrmAlterarUsuario)
     End Sub
 
     Public Sub Atualizacao()
-        AbrirSys(FrmAtualizacao)
+        Abrir(FrmAtualizacao)
     End Sub
 
     Public Sub ConfigCoresConsulta()
-        AbrirSys(FrmConfigCoresConsultaValores)
+        Abrir(FrmConfigCoresConsultaValores)
     End Sub
 
     Public Sub ControleAcessoMenu()
-        AbrirSys(FrmControleAcessoMenu)
+        Abrir(FrmControleAcessoMenu)
     End Sub
 
     Public Sub ControleUsuario()
-        AbrirSys(FrmControleUsuario)
+        Abrir(FrmControleUsuario)
     End Sub
 
     Public Sub LogOperacoes()
-        AbrirSys(FrmRelLogOperacoes)
+        Abrir(FrmRelLogOperacoes)
     End Sub
 
     ''' <summary>
@@ -56,7 +50,7 @@ Partial Class MdiPrincipal
             End If
             Dim tela As New Form With {.Text = "Comando SQL - " & registros & " registro(s)", .Size = New Size(800, 450)}
             tela.Controls.Add(New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .DataSource = resultado})
-            AbrirSys(tela)
+            Abrir(tela)
         Catch ex As Exception
             conn.Close()
             MsgBox("Erro no comando SQL!" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
@@ -64,27 +58,27 @@ Partial Class MdiPrincipal
     End Sub
 
     Private Sub UsuáriosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UsuáriosToolStripMenuItem.Click
-        AbrirSys(FrmUsuario)
+        Abrir(FrmUsuario)
     End Sub
 
     Private Sub EmpresaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmpresaToolStripMenuItem.Click
-        AbrirSys(FrmEmpresa)
+        Abrir(FrmEmpresa)
     End Sub
 
     Private Sub ParâmetrosDeConfiguraçãoInicialToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ParâmetrosDeConfiguraçãoInicialToolStripMenuItem.Click
-        AbrirSys(FrmConfiguracaoInicial)
+        Abrir(FrmConfiguracaoInicial)
     End Sub
 
     Private Sub ParâmetrosDoSistemaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ParâmetrosDoSistemaToolStripMenuItem.Click
-        AbrirSys(FrmParametros)
+        Abrir(FrmParametros)
     End Sub
 
     Private Sub ParâmetrosDeAberturaExercícioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ParâmetrosDeAberturaExercícioToolStripMenuItem.Click
-        AbrirSys(FrmAberturaExercicio)
+        Abrir(FrmAberturaExercicio)
     End Sub
 
     Private Sub LiberarChaveDeAcessoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LiberarChaveDeAcessoToolStripMenuItem.Click
-        AbrirSys(FrmLiberacaoChave)
+        Abrir(FrmLiberacaoChave)
     End Sub
 
     ''' <summary>The version check of the start, run again on request.</summary>

@@ -7,19 +7,19 @@
 Partial Class MdiPrincipal
 
     Sub RelAprovacaoCadastro()
-        AbrirFisc(New FrmRelAprovaContribuinte)
+        Abrir(New FrmRelAprovaContribuinte)
     End Sub
 
     Sub WebPermissao()
-        AbrirFisc(New FrmWeb_PermissaoUsuario)
+        Abrir(New FrmWeb_PermissaoUsuario)
     End Sub
 
     Private Sub ConfiguraçõesDosServidoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConfiguraçõesDosServidoresToolStripMenuItem.Click
-        AbrirFisc(FrmConfiguracaoWeb_Adm)
+        Abrir(FrmConfiguracaoWeb_Adm)
     End Sub
 
     Private Sub PainelAdministradorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PainelAdministradorToolStripMenuItem.Click
-        AbrirFisc(FrmFiscalWeb)
+        Abrir(FrmFiscalWeb)
     End Sub
 
     ''' <summary>
