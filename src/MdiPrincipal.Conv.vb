@@ -5,15 +5,11 @@
 Partial Class MdiPrincipal
 
     Public Sub Conversao()
-        FrmConversao.MdiParent = Me
-        FrmConversao.Show()
-        FrmConversao.BringToFront()
+        Abrir(FrmConversao)
     End Sub
 
     Public Sub ConversaoNota()
-        FrmConversaoNota.MdiParent = Me
-        FrmConversaoNota.Show()
-        FrmConversaoNota.BringToFront()
+        Abrir(FrmConversaoNota)
     End Sub
 
 End Class
