@@ -190,7 +190,7 @@ Partial Public Class FrmConversao
         Dim daConta As SqlDataAdapter
         daConta = New SqlDataAdapter(sworddadosreceita, conn)
         daConta.SelectCommand.Parameters.Add("@inicio", SqlDbType.VarChar).Value = exercicio_verifica & "-01-01"
-        daConta.SelectCommand.Parameters.Add("@fim", SqlDbType.VarChar).Value = exercicio_verifica & "-12-30"
+        daConta.SelectCommand.Parameters.Add("@fim", SqlDbType.VarChar).Value = exercicio_verifica & "-12-31"
         daConta.Fill(ds_dados_receita)
         For Each solicitante_row1 As DataRow In ds_dados_receita.Tables(0).Rows
 

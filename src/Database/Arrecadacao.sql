@@ -500,7 +500,9 @@ GO
 CREATE TABLE dbo.recadastramento (
     cadastro int NULL,
     edificacao numeric(15,2) NULL,
-    terreno numeric(15,2) NULL
+    terreno numeric(15,2) NULL,
+    testada numeric(15,2) NULL,
+    tipo_imove int NULL
 )
 GO
 
@@ -1936,7 +1938,11 @@ GO
 
 CREATE TABLE dbo.tb_contribuinte_agua (
     codigo int NULL,
-    importar varchar(255) NULL
+    importar varchar(255) NULL,
+    nome varchar(150) NULL,
+    cpf varchar(14) NULL,
+    rg varchar(14) NULL,
+    cnpj varchar(14) NULL
 )
 GO
 
