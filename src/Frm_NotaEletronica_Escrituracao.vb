@@ -118,7 +118,7 @@ Public Class Frm_NotaEletronica_Escrituracao
             If obj_NotaEletronica_Escrituracao.BuscaTributo(TxtTributo.Text) = "" Then
                 ' An empty return from BuscaTributo means the code exists. Any other return
                 ' rejects the code and clears it.
-                CmbTributo.SelectedValue = TxtTributo.Text
+                CmbTributo.SelectedValue = CInt(TxtTributo.Text)
             Else
                 MsgBox("Tributo Inválido!")
                 CmbTributo.SelectedValue = -1
@@ -483,7 +483,7 @@ Public Class Frm_NotaEletronica_Escrituracao
             ' An empty return from BuscaContribuinte means the contribuinte exists. Any other
             ' return rejects the code and clears it.
             If obj_NotaEletronica_Escrituracao.BuscaContribuinte(TxtContribuinte.Text) = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(TxtContribuinte.Text)
             Else
                 MsgBox("Contribuinte Inválido!")
                 CmbContribuinte.SelectedValue = -1

@@ -846,7 +846,7 @@ Public Class db_NotaEletronica_Escrituracao
         End If
         Frm_NotaEletronica_Escrituracao.TxtGuia.Text = rows("id").ToString
         Frm_NotaEletronica_Escrituracao.TxtContribuinte.Text = rows("contribuinte").ToString
-        Frm_NotaEletronica_Escrituracao.CmbContribuinte.SelectedValue = rows("contribuinte").ToString
+        Frm_NotaEletronica_Escrituracao.CmbContribuinte.SelectedValue = CInt(rows("contribuinte"))
         Frm_NotaEletronica_Escrituracao.txtNumeroNota.Text = rows("numero_nota").ToString
         Frm_NotaEletronica_Escrituracao.txtSerieNota.Text = rows("serie_nf").ToString
         Frm_NotaEletronica_Escrituracao.txtValorTotalNota.Text = rows("valor_total_nota").ToString

@@ -151,7 +151,8 @@ Partial Public Class NfseTests
     End Sub
 
     ' Escrituração de Notas: a note of contributor 9101 with its tax item is saved with its guide
-    ' and debt; the contributor is required and the same note is refused a second time.
+    ' and debt (the codes typed find the contributor and the tax); the contributor is required and the
+    ' same note is refused a second time.
     <Fact>
     Public Sub NotaEscrituradaComGuia()
         Try
@@ -163,13 +164,19 @@ Partial Public Class NfseTests
             f.Show()
             f.BtNovo.PerformClick()
             Assert.Equal({"Campo Contribuinte Obrigatório!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+            f.TxtContribuinte.Focus()
             f.TxtContribuinte.Text = "9101"
+            f.txtNumeroNota.Focus()
+            Assert.Equal("Alfa Serviços Ltda", f.CmbContribuinte.Text)
             f.txtNumeroNota.Text = "555"
             f.txtValorTotalNota.Text = "100000"
             f.dtpDataEmissao.Value = New Date(2041, 3, 10)
             f.dtpDataRecolhimentoGuia.Value = New Date(2041, 3, 10)
             f.TxtVencimento.Value = New Date(2041, 3, 10)
-            f.CmbTributo.SelectedValue = 1
+            f.TxtTributo.Focus()
+            f.TxtTributo.Text = "1"
+            f.txtValorBase.Focus()
+            Assert.Equal("1 - ISS Escriturado", f.CmbTributo.Text)
             f.txtValorBase.Text = "100000"
             f.txtAliquota.Text = "200"
             f.TxtValor.Text = "2000"
