@@ -160,6 +160,10 @@ Public Class SqlServerDialectTests
         ' Untyped text parameters: an empty string read as a number, a NULL test.
         Assert.Equal(0, Value("select @c + 0", New SqlParameter("@c", "")))
         Assert.Equal(1, Value("select case when @p is null then 1 else 0 end", New SqlParameter("@p", DBNull.Value)))
+        ' A text parameter as a CASE result beside an int column is an int (the declaration consultation's status filter).
+        Const caso As String = "select case @s when '99' then codigo else @s end from tb_logradouro_bairro where codigo = 800"
+        Assert.Equal(7, Value(caso, New SqlParameter("@s", "7")))
+        Assert.Equal(800, Value(caso, New SqlParameter("@s", "99")))
     End Sub
 
     <Fact>

@@ -383,7 +383,10 @@ Public Module TSql
             Dim x = t(i)
             If x.Kind = TK.Param Then
                 Dim k = r.Params.FindIndex(Function(p) String.Equals(p, x.Text, StringComparison.OrdinalIgnoreCase))
-                If k < 0 Then r.Params.Add(x.Text) : k = r.Params.Count - 1
+                ' A parameter standing alone as a CASE result gets a number of its own, so PostgreSQL types it
+                ' from the other results (text '2' beside an int column is an int), as SQL Server's precedence does.
+                Dim caseResult = i > 0 AndAlso t(i - 1).IsWord("THEN", "ELSE") AndAlso i + 1 < t.Count AndAlso t(i + 1).IsWord("END", "WHEN", "ELSE")
+                If k < 0 OrElse caseResult Then r.Params.Add(x.Text) : k = r.Params.Count - 1
                 t(i) = New Tok(TK.Raw, "$" & (k + 1).ToString, x.Space)
             ElseIf x.Kind = TK.Var Then
                 Dim v As String
