@@ -23,12 +23,17 @@ for i in $(seq 30); do as_pg pg_isready -q && break; sleep 1; done
 [ "$(psql_q "SELECT 1 FROM pg_roles WHERE rolname = 'arrecadacao'")" = 1 ] ||
   psql_q "CREATE ROLE arrecadacao LOGIN SUPERUSER PASSWORD 'arrecadacao'"
 
-# MariaDB
+# MariaDB, comparing table names and aliases without regard to case as the Windows MySQL the program
+# targets does (lower_case_table_names=1, read when the server starts; .ci/run sets it before installing).
+cnf=/etc/mysql/mariadb.conf.d/99-arrecadacao.cnf
+[ -f $cnf ] || printf '[mariadbd]\nlower_case_table_names = 1\n' > $cnf
 if ! mysqladmin ping --silent >/dev/null 2>&1; then
   install -d -o mysql /run/mysqld
   (setsid mysqld_safe --user=mysql --pid-file=/run/mysqld/arrecadacao.pid >/dev/null 2>&1 &)
   for i in $(seq 30); do mysqladmin ping --silent >/dev/null 2>&1 && break; sleep 1; done
 fi
+[ "$(mysql -NBe 'SELECT @@lower_case_table_names')" = 1 ] ||
+  echo "note: the running MariaDB was started before $cnf; it compares names by case until its next start"
 if ! mysql -e "USE arrecadacao_web" 2>/dev/null; then
   mysql -e "CREATE DATABASE arrecadacao_web; CREATE USER IF NOT EXISTS 'arrecadacao'@'localhost' IDENTIFIED BY 'arrecadacao'; GRANT ALL ON arrecadacao_web.* TO 'arrecadacao'@'localhost'"
   [ -f src/Database/ArrecadacaoWeb.sql ] && mysql arrecadacao_web < src/Database/ArrecadacaoWeb.sql
