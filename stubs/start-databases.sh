@@ -26,7 +26,7 @@ for i in $(seq 30); do as_pg pg_isready -q && break; sleep 1; done
 # MariaDB, comparing table names and aliases without regard to case as the Windows MySQL the program
 # targets does (lower_case_table_names=1, read when the server starts; .ci/run sets it before installing).
 cnf=/etc/mysql/mariadb.conf.d/99-arrecadacao.cnf
-[ -f $cnf ] || printf '[mariadbd]\nlower_case_table_names = 1\n' > $cnf
+[ -f $cnf ] || printf '[mysqld]\nlower_case_table_names = 1\n' > $cnf
 if ! mysqladmin ping --silent >/dev/null 2>&1; then
   install -d -o mysql /run/mysqld
   (setsid mysqld_safe --user=mysql --pid-file=/run/mysqld/arrecadacao.pid >/dev/null 2>&1 &)
