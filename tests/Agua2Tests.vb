@@ -417,18 +417,22 @@ Public Class Agua2Tests
             DatabaseFixture.Scalar(String.Format("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, nossonumero)" &
                 " values (9802, 1, 980002, 2095, 0, {0}, 5, 0, 40, '2095-0{0}-15', 77{0})", p))
         Next
-        Dim f = Forms.FrmAguaVincularParcelamento
-        f.TxtParcelamento.Text = CStr(id)
-        f.TxtCadastro.Text = "980002"
-        f.TxtQtdParcelas.Text = "3"
-        f.TxtParcela.Value = 2
-        f.TxtMes.Value = 11
-        f.TxtAno.Value = 2040
-        f.Show()
-        Assert.Equal(3, f.GridItens.Rows.Count)
-        Assert.Equal({"Operação Concluida com sucesso!"}, Caixas(Sub() f.Button2.PerformClick()))
-        Assert.Equal("2040-11 2; 2040-12", DatabaseFixture.Scalar("select min(cast(ano_vencimento as varchar) + '-' + cast(mes_vencimento as varchar)) + ' ' + cast(count(*) as varchar) from tb_agua_vinculo_parcelamento where cadastro = 980002").ToString & "; " &
-            DatabaseFixture.Scalar("select cast(ano_vencimento as varchar) + '-' + cast(mes_vencimento as varchar) from tb_agua_vinculo_parcelamento where cadastro = 980002 and parcela = 3").ToString)
+        Try
+            Dim f = Forms.FrmAguaVincularParcelamento
+            f.TxtParcelamento.Text = CStr(id)
+            f.TxtCadastro.Text = "980002"
+            f.TxtQtdParcelas.Text = "3"
+            f.TxtParcela.Value = 2
+            f.TxtMes.Value = 11
+            f.TxtAno.Value = 2040
+            f.Show()
+            Assert.Equal(3, f.GridItens.Rows.Count)
+            Assert.Equal({"Operação Concluida com sucesso!"}, Caixas(Sub() f.Button2.PerformClick()))
+            Assert.Equal("2040-11 2; 2040-12", DatabaseFixture.Scalar("select min(cast(ano_vencimento as varchar) + '-' + cast(mes_vencimento as varchar)) + ' ' + cast(count(*) as varchar) from tb_agua_vinculo_parcelamento where cadastro = 980002").ToString & "; " &
+                DatabaseFixture.Scalar("select cast(ano_vencimento as varchar) + '-' + cast(mes_vencimento as varchar) from tb_agua_vinculo_parcelamento where cadastro = 980002 and parcela = 3").ToString)
+        Finally
+            DatabaseFixture.Scalar("delete from tb_parcelamento where cadastro = 980002")
+        End Try
     End Sub
 
     ' Impressão de contas: the month's posted bills are gathered for printing and printed, through

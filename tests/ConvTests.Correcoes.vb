@@ -95,6 +95,21 @@ Partial Public Class ConvTests
         End Try
     End Sub
 
+    ' Recálculo IPTU x financeiro, for the year typed in: an active calculation that the installments
+    ' don't match is excluded and the excluded one whose total matches them is restored (Button12).
+    <Fact>
+    Public Sub MatchingExcludedIptuCalculationIsRestored()
+        Try
+            Rodar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor) values" &
+                " (9622, 2, 9622, 2042, 1, 1, 0, 0, 100), (9622, 2, 9622, 2042, 1, 2, 0, 0, 200);" &
+                " insert into tb_calculo_iptu (exercicio, cadastro, tributo, valor, data_exclusao) values (2042, 9622, 1, 250, null), (2042, 9622, 1, 300, '2041-05-02 10:11:12.123'), (2042, 9622, 1, 280, '2041-06-02 10:11:12.456')",
+                Function(t) t.Button12, {"Conversão Gerada com Sucesso: "}, "2042")
+            Assert.Equal("250X 280X 300-", Lista("select cast(cast(valor as int) as varchar(10)) + case when data_exclusao is null then '-' else 'X' end from tb_calculo_iptu where cadastro = 9622 order by valor"))
+        Finally
+            LimparCorrecoes()
+        End Try
+    End Sub
+
     ' Nota eletrônica antiga: the invoiced financial rows (sistema 8) of a provider move, with their
     ' per-tax rows, to its business register found by CPF/CNPJ; an unknown one is told and left.
     <Fact>

@@ -54,6 +54,7 @@ End Class
 ''' Against the SQL Server stand-in (catalog arrecadacao_testes, made anew by
 ''' stubs/start-databases.sh): each test keeps to its own years and keys.
 ''' </summary>
+<Collection("Database")>
 Public Class MoneyDataTests
 
     Private Shared Sub Conectar()
@@ -190,12 +191,16 @@ Public Class MoneyDataTests
         Conectar()
         Executar("INSERT INTO tb_parcelamento_parametros(exercicio,data_limite,max_parcela,parcela_final,anula_desc_parcela_atraso) VALUES (2036,'2036-12-31',1,12,2)")
         Executar("INSERT INTO tb_parcelamento(data_parcelamento,qtd_parcela,sistema,cadastro,cddivida_parc,cdsubdivida_parc) VALUES ('2036-01-15',10,2,9002,5,1)")
-        Dim geral As New dbGeral
-        For parcela As Integer = 1 To 3
-            geral.GravarFinanceiro(77, 2, 9002, 2036, parcela + 1, parcela, 5, 1, 50D, New Date(2036, parcela + 1, 10), 0)
-        Next
-        Assert.Equal("N", geral.VerificaCancelamentoDesconto(2, 9002, 5, 1, #3/1/2036#))
-        Assert.Equal("S", geral.VerificaCancelamentoDesconto(2, 9002, 5, 1, #3/20/2036#))
+        Try
+            Dim geral As New dbGeral
+            For parcela As Integer = 1 To 3
+                geral.GravarFinanceiro(77, 2, 9002, 2036, parcela + 1, parcela, 5, 1, 50D, New Date(2036, parcela + 1, 10), 0)
+            Next
+            Assert.Equal("N", geral.VerificaCancelamentoDesconto(2, 9002, 5, 1, #3/1/2036#))
+            Assert.Equal("S", geral.VerificaCancelamentoDesconto(2, 9002, 5, 1, #3/20/2036#))
+        Finally
+            Executar("DELETE FROM tb_parcelamento WHERE cadastro = 9002; DELETE FROM tb_parcelamento_parametros WHERE exercicio = 2036")
+        End Try
     End Sub
 
 End Class

@@ -173,6 +173,8 @@ Public Class SqlServerDialectTests
                       "DATEADD(DAY, 1, @d) n, dateadd(dd, datediff(dd, 0, @d), 0) z, datediff(month, '2023-12-31', @d) dm, CONVERT(DATE, '31/12/2024', 103) p", d).Rows(0)
         Assert.Equal({"29/02/2024", "2024-02-29", "20240229"}, {r("a"), r("b"), r("c")})
         Assert.Equal({2024, 2, 29, 2}, {r("y"), r("m"), r("dd"), r("dm")})
+        ' A converted value named by a quoted alias (the conversion's excluded IPTU calculations).
+        Assert.Equal("2024-02-29 13:45:10.000", Table("select CONVERT(VARCHAR(23), cast('2024-02-29 13:45:10' as datetime), 121) 'yyyy-MM-dd HH:mm:ss.fff'").Rows(0)("yyyy-MM-dd HH:mm:ss.fff"))
         Assert.Equal(#2024-03-01 13:45:10#, r("n"))
         Assert.Equal(#2024-02-29#, r("z"))
         Assert.Equal(#2024-12-31#, r("p"))
