@@ -95,6 +95,54 @@ Partial Public Class ConvTests
         End Try
     End Sub
 
+    ' Correção de multa e juros: installments paid on a debt's inscription date that pass the debt
+    ' by more than their charges take the gap off the debt's per-tax interest (Button2).
+    <Fact>
+    Public Sub InstallmentGapComesOffTheDebtInterest()
+        Try
+            Rodar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, wcddivida, wcoddivlan, data_inscricao_divida, pagamento, data_parcelamento, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values" &
+                " (9650, 2, 9650, 2043, 1, 1, 0, 0, 1000, 9650, null, '2044-03-01', null, null, 0, 0, 0), (9650, 2, 9650, 2044, 1, 1, 96, 1, 1050, null, 9650, null, '2044-03-01', '2044-02-01', 0, 0, 0);" &
+                " insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, valor, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values (2, 9650, 2043, 1, 1, 0, 0, 1, 1000, 0, 80, 0)",
+                Function(t) t.Button2, {"Conversão Gerada com Sucesso: -50,00"})
+            Assert.Equal(30D, CDec(DatabaseFixture.Scalar("select juros_parcelamento from tb_cadastro_financeiro_seq where seqsistema = 9650")))
+        Finally
+            LimparCorrecoes()
+        End Try
+    End Sub
+
+    ' Correção por tributo: the plans from the picked date on whose installments pass the debts they
+    ' took in spread each tax's excess as correction over the first and the other installments, and
+    ' sum it into the installments (Button4).
+    <Fact>
+    Public Sub PlanExcessIsSpreadOverItsInstallments()
+        Try
+            Rodar("insert into tb_parcelamento (contribuinte, sistema, cadastro, cddivida_parc, cdsubdivida_parc, qtd_parcela, data_parcelamento) values (9670, 2, 9670, 96, 1, 2, '2044-02-01');" &
+                " insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, cddivida_parc, cdsubdivida_parc, data_parcelamento, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values" &
+                " (9670, 2, 9670, 2043, 1, 1, 0, 0, 1000, 96, 1, '2044-02-01', 0, 0, 0), (9670, 2, 9670, 2044, 1, 1, 96, 1, 525, null, null, null, 0, 0, 0), (9670, 2, 9670, 2044, 2, 2, 96, 1, 525, null, null, null, 0, 0, 0);" &
+                " insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, valor, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values" &
+                " (2, 9670, 2043, 1, 1, 0, 0, 1, 1000, 0, 0, 0), (2, 9670, 2044, 1, 1, 96, 1, 1, 525, 0, 0, 0), (2, 9670, 2044, 2, 2, 96, 1, 1, 525, 0, 0, 0)",
+                Function(t) t.Button4, {"Conversão Gerada com Sucesso: 50,00 parcelamento menor: 0"})
+            Assert.Equal("25,00 25,00", Lista("select replace(cast(correcao_parcelamento as varchar(20)), '.', ',') from tb_cadastro_financeiro where seqsistema = 9670 and cddivida = 96 order by parcela"))
+        Finally
+            LimparCorrecoes()
+        End Try
+    End Sub
+
+    ' Correção pelo novo cadastro: an agreement whose new installments pass the debts it took in
+    ' puts the excess into its per-tax correction (Button6).
+    <Fact>
+    Public Sub AgreementExcessBecomesPerTaxCorrection()
+        Try
+            Rodar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, cddivida_parc, cdsubdivida_parc, data_parcelamento, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values" &
+                " (9660, 2, 9660, 2043, 1, 1, 0, 0, 1000, 96, 1, '2044-02-01', 0, 0, 0), (9660, 2, 9660, 2044, 1, 1, 96, 1, 1050, null, null, null, 0, 0, 0);" &
+                " insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, valor, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values (2, 9660, 2044, 1, 1, 96, 1, 1, 1050, 0, 0, 0)",
+                Function(t) t.Button6, {"Conversão Gerada com Sucesso: 50,00 parcelamento menor: 0"})
+            Assert.Equal(50D, CDec(DatabaseFixture.Scalar("select correcao_parcelamento from tb_cadastro_financeiro_seq where seqsistema = 9660")))
+        Finally
+            LimparCorrecoes()
+        End Try
+    End Sub
+
     ' Recálculo IPTU x financeiro, for the year typed in: an active calculation that the installments
     ' don't match is excluded and the excluded one whose total matches them is restored (Button12).
     <Fact>
