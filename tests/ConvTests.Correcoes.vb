@@ -6,32 +6,12 @@ Imports Arrecadacao
 ''' </summary>
 Partial Public Class ConvTests
 
-    ''' <summary>
-    ''' Opens the screen through the menu's routine; the main window is not shown (its start offers a
-    ''' backup), so the screen is opened again on its own to take clicks.
-    ''' </summary>
-    Private Shared Function Tela() As FrmConversao
-        Dim m = Global.Arrecadacao.My.MyProject.Forms.MdiPrincipal
-        m.Conversao()
-        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
-        Assert.Same(m, f.MdiParent)
-        f.Close()
-        f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
-        f.Show()
-        Return f
-    End Function
-
     Private Shared Sub Rodar(sql As String, botao As Func(Of FrmConversao, Button), mensagens As String(), Optional resposta As String = "")
         LimparCorrecoes()
-        Try
-            DatabaseFixture.Scalar(sql)
-            Dim f = Tela()
-            Assert.Equal(mensagens, Executar(botao(f), resposta))
-            f.Close()
-        Catch
-            LimparCorrecoes()
-            Throw
-        End Try
+        DatabaseFixture.Scalar(sql)
+        Dim f = Conversao()
+        Assert.Equal(mensagens, Executar(botao(f), resposta))
+        f.Close()
     End Sub
 
     ' Parcelamentos: each active plan stamps its date on the debt rows inscribed from 2014 on and,
@@ -50,7 +30,7 @@ Partial Public Class ConvTests
             Assert.Equal("2044-06-10 2044-06-10 2044-06-10", Lista("select convert(varchar(10), pagamento, 120) + ' ' + convert(varchar(10), data_parcelamento, 120) + ' ' + (select convert(varchar(10), pagamento, 120) from tb_cadastro_financeiro_seq where seqsistema = 9601 and ano = 2043) from tb_cadastro_financeiro where seqsistema = 9601 and ano = 2043"))
             Assert.Equal("2044-06-10 2013-03-01", Lista("select convert(varchar(10), data_inscricao_divida, 120) from tb_cadastro_financeiro where seqsistema = 9601 and ano = 2042 order by parcela"))
             DatabaseFixture.Scalar("update tb_cadastro_financeiro set cddivida_parc = 7, cdsubdivida_parc = 1, data_parcelamento = '2044-06-10', data_inscricao_divida = case parcela when 1 then data_inscricao_divida end where seqsistema = 9601 and ano = 2042")
-            Dim f = Tela()
+            Dim f = Conversao()
             Assert.Equal({"Conversão Gerada com Sucesso: foram atualizados : 1 parcelamentos"}, Executar(f.Button16))
             Assert.Equal("2044-06-10 2044-06-10", Lista("select convert(varchar(10), data_inscricao_divida, 120) + ' ' + convert(varchar(10), data_inclusao_divida, 120) from tb_cadastro_financeiro where seqsistema = 9601 and ano = 2042 and parcela = 2"))
             Assert.Equal({"Conversão Gerada com Sucesso: foram atualizados"}, Executar(f.Button17))
@@ -71,7 +51,7 @@ Partial Public Class ConvTests
                 " insert into tb_cadastro_iptu_pontos (exercicio, cadastro, ponto, subponto) values (2016, 9610, 1, 5), (2016, 9610, 1, 3), (2016, 9610, 2, 7), (2015, 9610, 1, 9)",
                 Function(t) t.Button10, {"Final da Operação "})
             Assert.Equal("4390 4391 77", Lista("select nossonumero from tb_cadastro_financeiro where seqsistema in (9610, 9611) order by seqsistema, parcela"))
-            Dim f = Tela()
+            Dim f = Conversao()
             Assert.Equal({"Final da Operação "}, Executar(f.Button11))
             f.Close()
             Assert.Equal("2016-1-3 2016-2-7 2015-1-9", Lista("select cast(exercicio as varchar(4)) + '-' + cast(ponto as varchar(2)) + '-' + cast(subponto as varchar(2)) from tb_cadastro_iptu_pontos where cadastro = 9610 order by exercicio desc, ponto"))

@@ -783,7 +783,7 @@ Public Module TSql
                 r.Names(lastTok.Text.ToLowerInvariant) = lastTok.Text
                 Continue For
             End If
-            If lastTok.Kind = TK.Str AndAlso b - a >= 2 AndAlso (t(b - 2).IsWord("AS") OrElse Not (t(b - 2).Kind = TK.Op OrElse t(b - 2).Kind = TK.Raw) OrElse t(b - 2).IsOp(")") OrElse (t(b - 2).Kind = TK.Raw AndAlso t(b - 2).Text.EndsWith(")"))) Then
+            If lastTok.Kind = TK.Str AndAlso b - a >= 2 AndAlso (t(b - 2).IsWord("AS") OrElse Not (t(b - 2).Kind = TK.Op OrElse t(b - 2).Kind = TK.Raw) OrElse t(b - 2).Text.EndsWith(")")) Then
                 ' [AS] 'alias'
                 Dim nm = lastTok.Text.Substring(1, lastTok.Text.Length - 2).Replace("''", "'")
                 t(b - 1) = New Tok(TK.Word, nm, lastTok.Space) With {.Quoted = True}
