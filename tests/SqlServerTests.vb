@@ -254,6 +254,31 @@ Public Class SqlServerDialectTests
         Assert.Equal(1, Value("select count(*) from tb_observacoes where sistema = 82 and observacoes = 'topo'"))
     End Sub
 
+    ' A common table expression ahead of UPDATE ... FROM ... JOIN (Validação de Imóveis' Load,
+    ' AtualizarCibsExistentes: each register takes its latest non-blank CIB), DELETE and INSERT
+    ' goes through whole, and the batch goes on after it.
+    <Fact>
+    Public Sub CommonTableExpressionGoesWithTheStatementAfterIt()
+        DatabaseFixture.Scalar("delete from tb_log_sinter_imovel where exercicio = 2093; delete from tb_cadastro_iptu where exercicio = 2093; delete from tb_observacoes where sistema = 84; " &
+                               "insert into tb_cadastro_iptu (exercicio, cadastro, cib) values (2093, 930001, NULL); insert into tb_cadastro_iptu (exercicio, cadastro, cib) values (2093, 930002, 'X'); " &
+                               "insert into tb_log_sinter_imovel (exercicio, cadastro, cib) values (2093, 930001, 'ANTIGO'); insert into tb_log_sinter_imovel (exercicio, cadastro, cib) values (2093, 930001, 'NOVO'); " &
+                               "insert into tb_log_sinter_imovel (exercicio, cadastro, cib) values (2093, 930001, ' ')")
+        Try
+            Call New dbValidacaoImovel().AtualizarCibsExistentes()
+        Finally
+            CadSis.conn.Close()
+        End Try
+        Assert.Equal({"NOVO", "X"}, Table("select cib from tb_cadastro_iptu where exercicio = 2093 order by cadastro").Rows.Cast(Of DataRow).Select(Function(x) CStr(x(0))).ToArray)
+        CadSis.conn.Open()
+        Try
+            Assert.Equal(3, New SqlCommand(";WITH c AS (select cadastro from tb_cadastro_iptu where exercicio = 2093) INSERT INTO tb_observacoes (sistema, cadastro, observacoes) SELECT 84, cadastro, 'o' FROM c; " &
+                                           "WITH d AS (select cadastro from tb_cadastro_iptu where cib = 'X') DELETE FROM tb_observacoes WHERE sistema = 84 AND cadastro IN (SELECT cadastro FROM d)", CadSis.conn).ExecuteNonQuery())
+        Finally
+            CadSis.conn.Close()
+        End Try
+        Assert.Equal(930001L, Value("select cadastro from tb_observacoes where sistema = 84"))
+    End Sub
+
     ' dbFiscalWeb copies a reader into a table with SqlBulkCopy, columns by position.
     <Fact>
     Public Sub BulkCopyWritesEveryRowOfAReader()

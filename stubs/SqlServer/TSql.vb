@@ -46,7 +46,7 @@ End Class
 ''' <summary>One statement ready for PostgreSQL.</summary>
 Public Class PgStatement
     Public Sql As String
-    ''' <summary>Upper-case first word of the T-SQL statement (SELECT, INSERT, SET, ...).</summary>
+    ''' <summary>Upper-case first word of the T-SQL statement (SELECT, INSERT, SET, ...); after a WITH list, that of the statement using it.</summary>
     Public Kind As String
     Public Tokens As List(Of Tok)
     ''' <summary>T-SQL parameter names in the order of $1, $2, ...</summary>
@@ -196,29 +196,33 @@ Public Module TSql
         Dim all As New List(Of List(Of Tok))
         Dim cur As New List(Of Tok)
         Dim depth As Integer = 0, sawValues As Boolean = False, sawSelect As Boolean = False, sawSet As Boolean = False
+        ' The statement that follows a WITH list of common table expressions (WITH x AS (...) UPDATE ...).
+        Dim main As String = Nothing
         For Each t In toks
             If t.IsOp("(") Then depth += 1
             If t.IsOp(")") Then depth -= 1
             If depth = 0 Then
                 If t.IsOp(";") Then
                     If cur.Count > 0 Then all.Add(cur)
-                    cur = New List(Of Tok) : sawValues = False : sawSelect = False : sawSet = False
+                    cur = New List(Of Tok) : sawValues = False : sawSelect = False : sawSet = False : main = Nothing
                     Continue For
                 End If
                 If cur.Count > 0 AndAlso t.Kind = TK.Word AndAlso Not t.Quoted Then
-                    Dim first = cur(0).Text.ToUpperInvariant
+                    Dim first = If(main, cur(0).Text.ToUpperInvariant)
                     Dim prev = cur(cur.Count - 1)
                     Dim split As Boolean = False
-                    If StatementStarts.Contains(t.Text) Then
+                    If first = "WITH" AndAlso t.IsWord("SELECT", "INSERT", "UPDATE", "DELETE", "MERGE") Then
+                        ' A common table expression (WITH x AS (...)) goes on into the one statement that uses it.
+                        main = t.Text.ToUpperInvariant
+                    ElseIf StatementStarts.Contains(t.Text) Then
                         split = Not prev.IsWord("ON", "FOR", "INSTEAD", "AFTER", "OR") AndAlso
                             Not (first = "BEGIN" AndAlso cur.Count = 1) AndAlso
                             Not (t.IsWord("IF") AndAlso prev.IsWord("DROP", "TABLE")) AndAlso
                             Not (first = "IF" OrElse (first = "CREATE" AndAlso cur.Any(Function(x) x.IsWord("PROCEDURE", "PROC", "FUNCTION", "TRIGGER"))))
                     ElseIf t.IsWord("SELECT") Then
-                        ' A common table expression (WITH x AS (...)) goes on into the one query that uses it.
                         split = Not prev.IsWord("UNION", "ALL", "EXCEPT", "INTERSECT", "AS", "FOR", "DISTINCT") AndAlso
-                            Not ((first = "INSERT" OrElse first = "WITH") AndAlso Not sawValues AndAlso Not sawSelect) AndAlso first <> "IF"
-                        If first = "INSERT" OrElse first = "WITH" Then sawSelect = True
+                            Not (first = "INSERT" AndAlso Not sawValues AndAlso Not sawSelect) AndAlso first <> "IF"
+                        If first = "INSERT" Then sawSelect = True
                     ElseIf t.IsWord("SET") Then
                         split = Not (first = "UPDATE" AndAlso Not sawSet) AndAlso Not prev.IsWord("ON", "DELETE", "UPDATE") AndAlso first <> "IF"
                         If first = "UPDATE" Then sawSet = True
@@ -227,7 +231,7 @@ Public Module TSql
                     End If
                     If split Then
                         all.Add(cur)
-                        cur = New List(Of Tok) : sawValues = False : sawSelect = False : sawSet = False
+                        cur = New List(Of Tok) : sawValues = False : sawSelect = False : sawSet = False : main = Nothing
                     End If
                 End If
             End If
@@ -369,6 +373,13 @@ Public Module TSql
         TableHints(t)
         Apply(t)
         Top(t)
+        ' WITH x AS (...) ahead of a statement: the list stays in front, the statement is rewritten as its kind.
+        Dim ctes As New List(Of Tok)
+        Dim main = If(r.Kind = "WITH", FindWord(t, 1, "SELECT", "INSERT", "UPDATE", "DELETE", "MERGE"), -1)
+        If main > 0 Then
+            ctes = t.GetRange(0, main) : t.RemoveRange(0, main)
+            r.Kind = t(0).Text.ToUpperInvariant
+        End If
         If r.Kind = "UPDATE" OrElse r.Kind = "DELETE" Then UpdateDelete(t, r.Kind)
         If r.Kind = "INSERT" Then InsertColumns(t)
         If r.Kind = "INSERT" OrElse r.Kind = "UPDATE" OrElse r.Kind = "DELETE" Then Output(t)
@@ -377,6 +388,7 @@ Public Module TSql
             Dim into = FindWord(t, 0, "INTO")
             If into > 0 AndAlso into + 1 < t.Count AndAlso t(into + 1).Kind = TK.Temp Then t.Insert(into + 1, Raw("TEMP"))
         End If
+        t.InsertRange(0, ctes)
         OrderBy(t)
         ' Variables and parameters last, once the tokens have settled.
         For i = 0 To t.Count - 1
