@@ -311,6 +311,43 @@ Public Class VrTests
         f.Close()
     End Sub
 
+    ' Company import job ("Importar Empresas Selecionadas"): a ticked company of the municipality
+    ' becomes taxpayer and fiscal register with its CNAE and partner; imported again, the register
+    ' is updated. Its optante_simples goes out as Char Nothing and reads back as SQL Server keeps it.
+    <Fact>
+    Public Sub SelectedCompanyGetsItsFiscalRegisterAndIsUpdatedOnTheNextImport()
+        ConfigurarWebService("mun1")
+        Dim limpar = "delete from tb_contribuinte where cnpj = '" & Cnpj & "' or cpf = '11144477735'; delete from tb_socios where sistema = 3 and exercicio = 2091; delete from tb_empresa where exercicio_corrente = 2099"
+        DatabaseFixture.Scalar(limpar & "; insert into tb_empresa (exercicio_corrente, cidade) values (2099, 3509502)")
+        Try
+            Semear("licenciamento/solicitacoes", New SILOperacionais_webservice.Solicitacao With {
+                .NumeroProtocolo = "SIL" & Guid.NewGuid().ToString("N").Substring(0, 8), .DataHoraInclusao = Date.Now,
+                .StatusSolicitacao = New SILOperacionais_webservice.StatusSolicitacaoLicenca With {.Id = 5, .Status = "Concluída"},
+                .Empresa = New SILOperacionais_webservice.Empresa With {.Cpnj = Cnpj, .NomeEmpresa = "Gama Comércio Ltda", .HoraInclusao = Date.Now,
+                    .Municipio = New SILOperacionais_webservice.Municipio With {.Nome = "Campinas", .Estado = New SILOperacionais_webservice.Estado With {.Sigla = "SP"}},
+                    .TipoLogradouro = New SILOperacionais_webservice.TipoLogradouro With {.NomeLogradouro = "Rua"}, .Logradouro = "das Palmeiras", .Numero = "45",
+                    .Bairro = "Centro", .Complemento = "", .Cep = "13010000", .DDD1 = "19", .Telefone1 = "33334444", .DDD2 = "", .Telefone2 = "", .Email = "gama@teste.br",
+                    .AtividadesCNAE = {New SILOperacionais_webservice.AtividadeCNAE With {.Id = 4712100}},
+                    .Socios = {New SILOperacionais_webservice.ResponsavelEmpresa With {.NomeResponsavel = "Ana Souza", .CPFResponsavel = "11144477735"}}}})
+            Dim f As New FrmViaRapida_ConsultaEmpresas
+            f.Show()
+            f.txtPeriodoInicial.Value = Date.Today.AddDays(-1) : f.txtPeriodoFinal.Value = Date.Today
+            f.btnConsultar.PerformClick()
+            Dim linha = Enumerable.Range(0, f.GridView1.RowCount).Last(Function(i) DirectCast(f.GridView1.GetRow(i), SILOperacionais_webservice.Solicitacao).Empresa.Cpnj = Cnpj)
+            Clicar(f.GridConsulta, linha, Tabela(f.GridConsulta).Columns.OfType(Of DataGridViewCheckBoxColumn)().First(Function(c) c.HeaderText = "").Index)
+            f.btnImportar.PerformClick()
+            Dim cadastro = CInt(DatabaseFixture.Scalar("select cadastro from tb_cadastro_fiscal where cpfcnpj = '" & Cnpj & "'"))
+            Assert.Equal(vbNullChar, DatabaseFixture.Scalar("select optante_simples from tb_cadastro_fiscal where cadastro = " & cadastro))
+            Assert.Equal("4712100", CStr(DatabaseFixture.Scalar("select cnae from tb_cadastro_fiscal_cnae where cadastro = " & cadastro)))
+            Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from tb_socios s inner join tb_contribuinte c on c.codigo = s.contribuinte where s.sistema = 3 and s.exercicio = 2091 and c.cpf = '11144477735'")))
+            f.btnImportar.PerformClick()
+            Assert.Equal(cadastro, CInt(DatabaseFixture.Scalar("select cadastro from tb_cadastro_fiscal where cpfcnpj = '" & Cnpj & "' and viarapida_dataatualizacao is not null")))
+            f.Close()
+        Finally
+            DatabaseFixture.Scalar(limpar)
+        End Try
+    End Sub
+
     ' A municipal password the state service refuses is reported when the screen opens.
     <Fact>
     Public Sub RefusedMunicipalPasswordIsReported()

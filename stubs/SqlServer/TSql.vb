@@ -1,8 +1,8 @@
 ' SQL Server stand-in: reads the T-SQL that the program sends, splits a batch into statements and
 ' rewrites each one into PostgreSQL, changing only what PostgreSQL does not take (TOP, [brackets],
 ' #temp tables, CONVERT and CAST to T-SQL types, date parts, @@IDENTITY, OUTPUT INSERTED, UPDATE and
-' DELETE with a FROM join, T-SQL types in CREATE TABLE). The functions and operators that PostgreSQL
-' can be given (ISNULL, LEN, string +, ...) live in compat.sql instead.
+' DELETE with a FROM join, also after a WITH list, T-SQL types in CREATE TABLE). The functions and
+' operators that PostgreSQL can be given (ISNULL, LEN, string +, ...) live in compat.sql instead.
 
 Public Enum TK
     Word

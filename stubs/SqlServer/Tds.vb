@@ -13,6 +13,9 @@ Public Module TdsConst
     Public ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
     Public ReadOnly Latin1 As Encoding = Encoding.GetEncoding(1252)
     Public ReadOnly Epoch1900 As New DateTime(1900, 1, 1)
+    ' SQL Server keeps a NUL character in a string and gives it back as sent (a Char Nothing in a VarChar
+    ' parameter); PostgreSQL's text holds none, so here it is kept as U+FFFF, which no text holds.
+    Public Const KeptNul As Char = ChrW(&HFFFF)
 End Module
 
 ''' <summary>One TDS message: its type, the status of its first packet, its bytes.</summary>
@@ -220,7 +223,7 @@ Public Class TdsColumn
     End Sub
 
     Public Shared Function TextOf(v As Object) As String
-        If TypeOf v Is String Then Return CStr(v)
+        If TypeOf v Is String Then Return CStr(v).Replace(KeptNul, ChrW(0))
         If TypeOf v Is IFormattable Then Return CType(v, IFormattable).ToString(Nothing, CultureInfo.InvariantCulture)
         Return v.ToString
     End Function
@@ -430,6 +433,7 @@ Public Class TdsIn
         Else
             v.Value = Latin1.GetString(data)
         End If
+        If v.Kind = "string" AndAlso data IsNot Nothing Then v.Value = CStr(v.Value).Replace(ChrW(0), KeptNul)
         Return v
     End Function
 
