@@ -23,10 +23,10 @@ Partial Class MdiPrincipal
     End Sub
 
     ''' <summary>
-    ''' Consultar Alteração de Cadastro: the screen this item opens is not in the source, so the routine
-    ''' is declared without a body and the item does nothing.
+    ''' Consultar Alteração de Cadastro: the changes of a business register (FrmConsultaAlteracaoCadastro).
     ''' </summary>
-    Partial Private Sub ConsultarAlteracaoCadastro()
+    Sub ConsultarAlteracaoCadastro()
+        Abrir(New FrmConsultaAlteracaoCadastro)
     End Sub
 
 End Class
