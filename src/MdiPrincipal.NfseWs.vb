@@ -16,10 +16,22 @@ Partial Class MdiPrincipal
     End Sub
 
     ''' <summary>
-    ''' Exportação Prestador CNC: the screen or file this item produces is not in the source, so the
-    ''' routine is declared without a body and the item does nothing.
+    ''' Exportação Prestador CNC: the providers that issue electronic invoices, each with the data the
+    ''' invoice screens read for a provider (dbNfse.BuscarPrestador), to the file the user names: a
+    ''' line with the fields' names, then one line a provider, the fields separated by ";".
     ''' </summary>
-    Partial Private Sub ExportacaoCadastroFiscal()
+    Sub ExportacaoCadastroFiscal()
+        Dim salva As New SaveFileDialog With {.FileName = "PrestadoresCNC.txt", .Filter = "(*txt)|*.txt|Todos os Arquivos (*.*)|*.*"}
+        If salva.ShowDialog <> DialogResult.OK Then Exit Sub
+        Dim notas As New dbNfse
+        Dim prestadores As New DataTable
+        For Each cpfcnpj In notas.BuscarPrestadores().Rows.Cast(Of DataRow).Select(Function(r) CStr(r("cpfcnpj"))).Distinct()
+            prestadores.Merge(notas.BuscarPrestador(cpfcnpj))
+        Next
+        Dim linhas = {String.Join(";", prestadores.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))}.
+            Concat(prestadores.Rows.Cast(Of DataRow).Select(Function(r) String.Join(";", r.ItemArray.Select(Function(v) v.ToString.Trim))))
+        IO.File.WriteAllLines(salva.FileName, linhas)
+        MsgBox("Arquivo Gerado com sucesso!", MsgBoxStyle.Information)
     End Sub
 
 End Class
