@@ -122,4 +122,20 @@ Partial Public Class FiscTests
         f.Close()
     End Sub
 
+    ' A business's building area reads back as it was saved (50,00), so an edit and save keep it.
+    <Fact>
+    Public Sub BuildingAreaKeepsItsValueThroughEditAndSave()
+        Cadastros()
+        DatabaseFixture.Scalar("INSERT INTO tb_cadastro_fiscal (cadastro, contribuinte, razaosocial, pessoa, cpfcnpj, logradouro, regime, notaeletronica, area_predio) " &
+                               "VALUES (930003, 9301, 'AREA FISC LTDA', 'J - Jurídica', '11444777000161', 93001, 'FIXO ANUAL', 'Sim', 50)")
+        Dim f = Forms.FrmCadastro_Fiscal
+        f.Show()
+        Call (New dbCadastro_Fiscal).Carregar(930003)
+        Assert.Equal("50,00", f.TxtArea_Predio.Text)
+        f.BtAlterar.PerformClick()
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        Assert.Equal(50D, CDec(DatabaseFixture.Scalar("SELECT area_predio FROM tb_cadastro_fiscal WHERE cadastro = 930003")))
+        f.Close()
+    End Sub
+
 End Class

@@ -1007,7 +1007,7 @@ CREATE TABLE dbo.tb_cadastro_fiscal (
     atividade_principal varchar(255) NULL,
     data_cancelamento date NULL,
     qtd_funcionario int NULL,
-    area_predio numeric(18,6) NULL,
+    area_predio numeric(15,2) NULL,
     codigo_isencao int NULL,
     codigo_mensagem int NULL,
     endereco_entrega varchar(200) NULL,
@@ -1069,7 +1069,7 @@ CREATE TABLE dbo.tb_cadastro_fiscal_alter (
     atividade_principal varchar(255) NULL,
     data_cancelamento date NULL,
     qtd_funcionario int NULL,
-    area_predio numeric(18,6) NULL,
+    area_predio numeric(15,2) NULL,
     codigo_isencao int NULL,
     codigo_mensagem int NULL,
     endereco_entrega varchar(200) NULL,
@@ -1156,7 +1156,7 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     endereco_entrega varchar(255) NULL,
     exercicio int NULL,
     face varchar(255) NULL,
-    fracao_terreno numeric(18,6) NULL,
+    fracao_terreno numeric(15,2) NULL,
     frente numeric(15,2) NULL,
     inativo varchar(255) NULL,
     inscricao varchar(255) NULL,
@@ -1174,8 +1174,8 @@ CREATE TABLE dbo.tb_cadastro_iptu (
     secao varchar(255) NULL,
     telefone_contato varchar(255) NULL,
     terreno numeric(15,2) NULL,
-    testada_imovel numeric(18,6) NULL,
-    testada_taxa numeric(18,6) NULL,
+    testada_imovel numeric(15,2) NULL,
+    testada_taxa numeric(15,2) NULL,
     topografia numeric(15,2) NULL,
     uf int NULL,
     uf_entrega int NULL,
@@ -1221,11 +1221,11 @@ CREATE TABLE dbo.tb_cadastro_iptu_alteracoes (
     desconto_tsu numeric(15,2) NULL,
     codigo_isencao int NULL,
     terreno numeric(15,2) NULL,
-    fracao_terreno numeric(18,6) NULL,
+    fracao_terreno numeric(15,2) NULL,
     edificacao numeric(15,2) NULL,
     edificacao_unidade numeric(15,2) NULL,
-    testada_imovel numeric(18,6) NULL,
-    testada_taxa numeric(18,6) NULL,
+    testada_imovel numeric(15,2) NULL,
+    testada_taxa numeric(15,2) NULL,
     topografia numeric(15,2) NULL,
     pedologia numeric(15,2) NULL,
     frente numeric(15,2) NULL,
@@ -1652,7 +1652,7 @@ CREATE TABLE dbo.tb_certidao_negativa (
     lote_escritura varchar(10) NULL,
     terreno numeric(15,2) NULL,
     edificacao numeric(15,2) NULL,
-    testada_principal numeric(18,6) NULL,
+    testada_principal numeric(15,2) NULL,
     tipo varchar(1) NULL,
     compromissario varchar(150) NULL,
     observacao varchar(max) NULL,
@@ -1735,7 +1735,7 @@ CREATE TABLE dbo.tb_certidao_valorvenal (
     lote_escritura varchar(10) NULL,
     terreno numeric(15,2) NULL,
     edificacao numeric(15,2) NULL,
-    testada_principal numeric(18,6) NULL,
+    testada_principal numeric(15,2) NULL,
     geracao datetime NULL,
     usuario int NULL,
     exercicio_base int NULL,
@@ -3041,9 +3041,9 @@ CREATE TABLE dbo.tb_itbi (
     bairro_imovel varchar(150) NULL,
     data datetime NULL,
     usuario int NULL,
-    aliquota_instrumento numeric(18,6) NULL,
-    aliquota_finan numeric(18,6) NULL,
-    aliquota_naofinan numeric(18,6) NULL,
+    aliquota_instrumento numeric(15,2) NULL,
+    aliquota_finan numeric(15,2) NULL,
+    aliquota_naofinan numeric(15,2) NULL,
     data_exclusao datetime NULL,
     lote_imovel varchar(255) NULL,
     quadra_imovel varchar(255) NULL,
@@ -3115,7 +3115,7 @@ CREATE TABLE dbo.tb_itens_prestador (
     id_fiscal_atividades_det int NULL,
     data_inclusao date NULL,
     usuario int NULL,
-    aliquota numeric(18,6) NULL
+    aliquota numeric(15,2) NULL
 )
 GO
 
@@ -3362,7 +3362,7 @@ CREATE TABLE dbo.tb_notaeletronica_escrituracao_trib (
     id_escrituracao int NULL,
     tributo int NULL,
     valor_base numeric(15,2) NULL,
-    aliquota numeric(18,6) NULL,
+    aliquota numeric(15,2) NULL,
     valor numeric(15,2) NULL,
     correcao numeric(15,2) NULL,
     multa numeric(15,2) NULL,
@@ -3734,7 +3734,7 @@ CREATE TABLE dbo.tb_processo (
     comarca varchar(255) NULL,
     vara varchar(255) NULL,
     honorarios numeric(15,2) NULL,
-    percentual_honorarios numeric(18,6) NULL,
+    percentual_honorarios numeric(15,2) NULL,
     observacao varchar(max) NULL,
     data_geracao datetime NULL,
     usuario int NULL,
@@ -3748,7 +3748,7 @@ CREATE TABLE dbo.tb_processo_custas (
     id bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     najuizamento bigint NULL,
     data_custas date NULL,
-    percentual_cobranca numeric(18,6) NULL,
+    percentual_cobranca numeric(15,2) NULL,
     valor_fixo numeric(15,2) NULL,
     descricao varchar(255) NULL,
     data_inclusao datetime NULL,
@@ -4093,7 +4093,7 @@ CREATE TABLE dbo.tb_receitas_diversas_tributos (
     quantidade int NULL,
     valor numeric(15,2) NULL,
     valor_base numeric(15,2) NULL,
-    aliquota numeric(18,6) NULL
+    aliquota numeric(15,2) NULL
 )
 GO
 
@@ -4240,7 +4240,7 @@ CREATE TABLE dbo.tb_subpontos_iptu (
     codigo_ponto int NULL,
     codigo_subponto int NULL,
     descricao varchar(255) NULL,
-    peso numeric(18,6) NULL,
+    peso numeric(15,2) NULL,
     tipo_construcao int NULL
 )
 GO
@@ -4932,7 +4932,7 @@ CREATE TABLE dbo.web_tb_servico (
     grupo int NULL,
     subitemlista int NULL,
     DescItemLista varchar(1024) NULL,
-    Aliquota numeric(18,6) NULL,
+    Aliquota numeric(15,2) NULL,
     exercicio int NULL,
     ISSRetido bit NULL,
     lei_municipal varchar(30) NULL
