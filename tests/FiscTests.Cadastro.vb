@@ -138,4 +138,21 @@ Partial Public Class FiscTests
         f.Close()
     End Sub
 
+    ' Relatórios > Cadastros with no code range lists every business, one without an exemption
+    ' type (code 0, as Via Rápida imports them) among them.
+    <Fact>
+    Public Sub RegisterReportWithoutARangeListsTheBusinesses()
+        Empresa(930004, "FIXO ANUAL", "2093-03-01")
+        Empresa(930005, "FIXO ANUAL", "2093-03-01")
+        DatabaseFixture.Scalar("UPDATE tb_cadastro_fiscal SET codigo_isencao = 0 WHERE cadastro = 930005")
+        Stimulsoft.Report.StiReport.LastRenderedText = ""
+        Dim f = Forms.FrmRelCadastroFiscal
+        f.Show()
+        f.cmbTodas.Checked = True
+        f.Button1.PerformClick()
+        Assert.Contains("Cadastro 930004 - EMPRESA 930004", Stimulsoft.Report.StiReport.LastRenderedText)
+        Assert.Contains("Cadastro 930005 - EMPRESA 930005", Stimulsoft.Report.StiReport.LastRenderedText)
+        f.Close()
+    End Sub
+
 End Class

@@ -4,6 +4,7 @@
 ' Template format (src/Relatorios/<name>.mrt)
 '   <Report>
 '     <Variable name="usuario" value="" />          a variable and its default; the program sets it
+'     <Variable name="Codigo_Inicial" />             one without a value is null (sent as NULL) until set
 '     <DataSource name="logradouros" database="fonte_dados">
 '       SELECT codigo, nome FROM tb_logradouro WHERE nome LIKE {inicial}
 '     </DataSource>                                  SQL run on the connection the program adds under
@@ -49,7 +50,7 @@ Namespace Stimulsoft.Report
             For Each el In root.Elements()
                 Select Case el.Name.LocalName
                     Case "Variable"
-                        report.Dictionary.Variables(Attr(el, "name")).ValueObject = Attr(el, "value")
+                        report.Dictionary.Variables(Attr(el, "name")).ValueObject = el.Attribute("value")?.Value
                     Case "DataSource"
                         If Attr(el, "database") = "" Then
                             report.Dictionary.DataSources.Add(New StiDataSource With {.Name = Attr(el, "name")})
