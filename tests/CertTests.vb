@@ -294,4 +294,57 @@ Public Class CertTests
         Assert.Contains("total 75.500,50", texto)
     End Sub
 
+    ' A positive certificate found by the search shows its frontage as stored (12,00) and reprints
+    ' as a certificate of the overdue debts it lists.
+    <Fact>
+    Public Sub StoredPositiveCertificateReprintsAsOneOfOverdueDebts()
+        DatabaseFixture.Scalar("insert into tb_certidao_negativa (exercicio, nr_certidao, cod_contrib_requerente, dataemissao, validade, contribuinte, sistema, cadastro, testada_principal, tipo)" &
+            " values (2096, 7, 9501, '2096-05-02', '2096-06-01', 9501, 2, 950001, 12, 'D')")
+        DatabaseFixture.Scalar("insert into tb_certidao_positiva (id_certidao, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento)" &
+            " select id, 2, 950001, 2095, 3, 1, 0, 0, 100, '2020-03-10' from tb_certidao_negativa where cadastro = 950001")
+        Dim f = Forms.FrmCertidaoPositiva
+        f.Show()
+        f.BtPesquisar.PerformClick()
+        f.TxtDataInicial.Value = New Date(2096, 5, 1)
+        f.TxtDataFinal.Value = New Date(2096, 5, 31)
+        f.Button1.PerformClick()
+        f.DtGrid.Rows(0).Selected = True
+        f.Carregar()
+        Assert.Equal("12,00", f.TxtTestadaPrincipal.Text)
+        Dim texto = Impresso(Sub() f.BtImprimir.PerformClick())
+        Assert.Contains("CERTIDÃO POSITIVA DE DÉBITOS Nº 7/2096", texto)
+        Assert.Contains("Débitos vencidos", texto)
+        Assert.DoesNotContain("a vencer", texto)
+    End Sub
+
+    ' A batch found by the search reprints its positive certificates, each with the overdue debts
+    ' it lists; the negative one of the batch stays out.
+    <Fact>
+    Public Sub BatchReprintListsTheOverdueDebtsOfItsPositiveCertificates()
+        DatabaseFixture.Scalar("insert into tb_certidao_negativa (exercicio, nr_certidao, cod_contrib_requerente, dataemissao, validade, contribuinte, sistema, cadastro, tipo)" &
+            " values (2096, 1, 9501, '2096-05-02', '2096-06-01', 9501, 2, 950001, ''), (2096, 2, 9501, '2096-05-02', '2096-06-01', 9502, 2, 950002, 'D');" &
+            " insert into tb_certidao_positiva (id_certidao, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento)" &
+            " select id, 2, 950002, 2095, 3, 1, 0, 0, 100, '2020-03-10' from tb_certidao_negativa where cadastro = 950002;" &
+            " insert into tb_certidao_intervalo_cad (data_emissao, validade, contribuinte_req, sistema, cadastro_ini, cadastro_fin, certidao_ini, certidao_fin, exercicio)" &
+            " values ('2096-05-02', '2096-06-01', 9501, 2, 950001, 950002, 1, 2, 2096)")
+        Try
+            Dim f = Forms.FrmCertidaoNegativaVarios
+            f.Show()
+            f.BtPesquisar.PerformClick()
+            f.TxtDataInicial.Value = New Date(2096, 5, 1)
+            f.TxtDataFinal.Value = New Date(2096, 5, 31)
+            f.Button1.PerformClick()
+            f.DtGrid.Rows(0).Selected = True
+            f.Carregar()
+            f.BtImprimir.PerformClick()
+            Dim texto = Impresso(Sub() f.Button2.PerformClick())
+            Assert.Contains("CERTIDÃO POSITIVA DE DÉBITOS Nº 2/2096", texto)
+            Assert.Contains("10/03/2020", texto)
+            Assert.DoesNotContain("não constam débitos vencidos", texto)
+            Assert.DoesNotContain("Cadastro: 950001", texto)
+        Finally
+            DatabaseFixture.Scalar("delete from tb_certidao_intervalo_cad where exercicio = 2096")
+        End Try
+    End Sub
+
 End Class
