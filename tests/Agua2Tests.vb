@@ -662,4 +662,15 @@ Public Class Agua2Tests
         Assert.Equal(44.5D, N("select valor from tb_cadastro_financeiro where sistema = 1 and seqsistema = 980002 and ano = 2095 and mes = 4"))
     End Sub
 
+    ' Relatórios > Ligações: the connections without an exemption type are counted.
+    <Fact>
+    Public Sub ConnectionsReportCountsTheConnections()
+        Dim f = Forms.frmRelLigacoesAgua
+        f.Show()
+        f.TxtCodigoIni.Text = "980001"
+        f.TxtCodigoFin.Text = "980003"
+        Assert.Contains("Ligações: 3", Impresso(Sub() f.Button1.PerformClick()))
+        f.Close()
+    End Sub
+
 End Class

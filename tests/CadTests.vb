@@ -227,7 +227,7 @@ Public Class CadTests
     ' Exemption types: every starred field is required, the coverage among them.
     <Fact>
     Public Sub TipoDeIsencao()
-        DatabaseFixture.Scalar("delete from tb_tipoisencao; delete from tb_sistemas where codigo = 2; insert into tb_sistemas (codigo, descricao) values (2, 'IPTU')")
+        DatabaseFixture.Scalar("delete from tb_tipoisencao where codigo <> 0; delete from tb_sistemas where codigo = 2; insert into tb_sistemas (codigo, descricao) values (2, 'IPTU')")
         Dim f = Forms.FrmTipoIsencao
         f.Show()
         f.BtNovo.PerformClick()

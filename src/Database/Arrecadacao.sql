@@ -10564,3 +10564,12 @@ INSERT INTO dbo.nfs_simples_faixa (Anexo, Faixa, ReceitaInicial, ReceitaFinal, A
     (3, 5, 1800000.01, 3600000, 21, 125640, 33.5),
     (3, 6, 3600000.01, 4800000, 33, 648000, 0)
 GO
+
+-- Exemption type 0, "no exemption": the water connections' reports join a connection without one
+-- (NULL) to code 0 of system 1, and Via Rápida saves the businesses it imports with code 0, which
+-- the fiscal register report joins among those of system 3. Its text is one the water calculation
+-- and the handheld return read as not exempt.
+INSERT INTO dbo.tb_tipoisencao (codigo, descricao, observacao, codigo_sistema) VALUES
+    (0, 'Não Isento', 'Não Isento', 1),
+    (0, 'Não Isento', 'Não Isento', 3)
+GO
