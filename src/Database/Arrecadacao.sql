@@ -10565,6 +10565,12 @@ INSERT INTO dbo.nfs_simples_faixa (Anexo, Faixa, ReceitaInicial, ReceitaFinal, A
     (3, 6, 3600000.01, 4800000, 33, 648000, 0)
 GO
 
+-- The day of the month after the competence on which the ISS falls due, which the NFS-e month
+-- closing (FrmEncerramentoMovimento) and the invoice change screens read and no screen sets;
+-- Exercicio 0 stands for every year.
+INSERT INTO dbo.web_tb_configs (Chave, Exercicio, Valor) VALUES ('DiaRecolhimentoImposto', 0, '10')
+GO
+
 -- Exemption type 0, "no exemption": the water connections' reports join a connection without one
 -- (NULL) to code 0 of system 1, and Via Rápida saves the businesses it imports with code 0, which
 -- the fiscal register report joins among those of system 3. Its text is one the water calculation
