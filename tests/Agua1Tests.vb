@@ -272,4 +272,23 @@ Public Class Agua1Tests
         f.Close()
     End Sub
 
+    ' Outras Informações: a figure put in (its query, with @ANO and @MES) shows with its result.
+    <Fact>
+    Public Sub OtherInformationShowsAStoredFigure()
+        DatabaseFixture.Scalar("insert into tb_dados_agua (tipo, descricao, consulta, medida) values ('Ligações', 'Ligações de teste Agua1'," &
+            " 'SELECT count(*) FROM tb_cadlig_agua WHERE cadastro BETWEEN 970001 AND 970009 AND year(data_cadastro) = @ANO', 'un')")
+        Try
+            Dim f = Forms.FrmDadosAgua
+            f.Show()
+            f.anoTextBox.Text = "2093"
+            f.mesComboBox.SelectedIndex = 2
+            f.certificadoButton.PerformClick()
+            Dim linha = Enumerable.Range(0, f.GridView1.RowCount).First(Function(i) CStr(f.GridView1.GetRowCellValue(i, "descricao")) = "Ligações de teste Agua1")
+            Assert.Equal("3", CStr(f.GridView1.GetRowCellValue(linha, "resultado")))
+            f.Close()
+        Finally
+            DatabaseFixture.Scalar("delete from tb_dados_agua where descricao = 'Ligações de teste Agua1'")
+        End Try
+    End Sub
+
 End Class

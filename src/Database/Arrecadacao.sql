@@ -2022,7 +2022,11 @@ CREATE TABLE dbo.tb_corpotexto (
 GO
 
 CREATE TABLE dbo.tb_dados_agua (
-    id int IDENTITY(1,1) NOT NULL PRIMARY KEY
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    consulta varchar(max) NULL,
+    descricao varchar(255) NULL,
+    medida varchar(50) NULL,
+    tipo varchar(50) NULL
 )
 GO
 
