@@ -122,4 +122,37 @@ Partial Public Class FiscTests
         f.Close()
     End Sub
 
+    ' A business's building area reads back as it was saved (50,00), so an edit and save keep it.
+    <Fact>
+    Public Sub BuildingAreaKeepsItsValueThroughEditAndSave()
+        Cadastros()
+        DatabaseFixture.Scalar("INSERT INTO tb_cadastro_fiscal (cadastro, contribuinte, razaosocial, pessoa, cpfcnpj, logradouro, regime, notaeletronica, area_predio) " &
+                               "VALUES (930003, 9301, 'AREA FISC LTDA', 'J - Jurídica', '11444777000161', 93001, 'FIXO ANUAL', 'Sim', 50)")
+        Dim f = Forms.FrmCadastro_Fiscal
+        f.Show()
+        Call (New dbCadastro_Fiscal).Carregar(930003)
+        Assert.Equal("50,00", f.TxtArea_Predio.Text)
+        f.BtAlterar.PerformClick()
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        Assert.Equal(50D, CDec(DatabaseFixture.Scalar("SELECT area_predio FROM tb_cadastro_fiscal WHERE cadastro = 930003")))
+        f.Close()
+    End Sub
+
+    ' Relatórios > Cadastros with no code range lists every business, one without an exemption
+    ' type (code 0, as Via Rápida imports them) among them.
+    <Fact>
+    Public Sub RegisterReportWithoutARangeListsTheBusinesses()
+        Empresa(930004, "FIXO ANUAL", "2093-03-01")
+        Empresa(930005, "FIXO ANUAL", "2093-03-01")
+        DatabaseFixture.Scalar("UPDATE tb_cadastro_fiscal SET codigo_isencao = 0 WHERE cadastro = 930005")
+        Stimulsoft.Report.StiReport.LastRenderedText = ""
+        Dim f = Forms.FrmRelCadastroFiscal
+        f.Show()
+        f.cmbTodas.Checked = True
+        f.Button1.PerformClick()
+        Assert.Contains("Cadastro 930004 - EMPRESA 930004", Stimulsoft.Report.StiReport.LastRenderedText)
+        Assert.Contains("Cadastro 930005 - EMPRESA 930005", Stimulsoft.Report.StiReport.LastRenderedText)
+        f.Close()
+    End Sub
+
 End Class
