@@ -148,7 +148,7 @@ Module CadSis
         ' Any download or conversion failure leaves versaoUp as it was and still returns an empty
         ' string.
         Try
-            WkVersaoSite = webclient1.DownloadString("http://www.versao-sistema.example/versao_sis/versao.php")
+            WkVersaoSite = webclient1.DownloadString(GetSetting("BWarrecadacao", "Padrao", "url_versao", "http://www.versao-sistema.example/versao_sis/versao.php"))
             ' DownloadString blocks the UI thread. DoEvents then lets the window messages queued
             ' meanwhile run.
             My.Application.DoEvents()

@@ -293,7 +293,7 @@ Partial Public Class MdiPrincipal
             ' The protocol is set on ServicePointManager before the download, so it applies to
             ' this request. It is a process-wide setting, so every later request in the program
             ' also uses it.
-            CadSis.WkVersaoSite = webclient1.DownloadString("http://www.telbenix.example/versao_sis/versao.php")
+            CadSis.WkVersaoSite = webclient1.DownloadString(GetSetting("BWarrecadacao", "Padrao", "url_versao", "http://www.telbenix.example/versao_sis/versao.php"))
 
             My.Application.DoEvents()
             ' The site reply is compared only when it is numeric. An empty or non-numeric reply

@@ -290,6 +290,56 @@ Public Class SysTests
         Assert.True(f.GridItens.Rows(1).Cells(0).Style.Font.Bold)
     End Sub
 
+    ' Verifica Versão do Sistema (and the start's check): the version the site publishes is compared
+    ' with the running one; the same version says nothing, a newer one is told to the user.
+    <Fact>
+    Public Sub VersionCheckTellsOfANewerPublishedVersion()
+        Dim site = Path.Combine(Path.GetTempPath(), "site-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Path.Combine(site, "versao_sis"))
+        Dim versao = Global.Arrecadacao.My.MyProject.Application.Info.Version
+        File.WriteAllText(Path.Combine(site, "versao_sis", "versao.php"), versao.ToString)
+        Dim porta As Integer
+        Dim servidor = StandIns.NoAr("Versao", porta, """" & site & """")
+        SaveSetting("BWarrecadacao", "Padrao", "url_versao", "http://127.0.0.1:" & porta & "/versao_sis/versao.php")
+        DatabaseFixture.Scalar("delete from tb_backup_automatico; insert into tb_backup_automatico (data, ip, hostname) values ('" &
+                               Today.AddDays(-1).ToString("yyyy-MM-dd") & "', '" & CadSis.ObtemEnderecoIP() & "', '" & Environment.MachineName & "')")
+        Dim m = Forms.MdiPrincipal
+        Dim textos As New List(Of String)
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler relogio.Tick, Sub()
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                         If f.GetType.Name.Contains("MessageBox") Then
+                                             textos.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                             f.Close()
+                                         End If
+                                     Next
+                                 End Sub
+        Dim verifica = Sub(acao As Action)
+                           acao()
+                           While m.BackgroundWorker1.IsBusy
+                               Application.DoEvents()
+                               Threading.Thread.Sleep(20)
+                           End While
+                       End Sub
+        relogio.Start()
+        Try
+            verifica(AddressOf m.Show)
+            Assert.Empty(textos)
+            Assert.False(CadSis.versaoUp)
+            Dim nova = New Version(versao.Major, versao.Minor, versao.Build, versao.Revision + 1).ToString
+            File.WriteAllText(Path.Combine(site, "versao_sis", "versao.php"), nova)
+            verifica(AddressOf m.VerificaVersãoDoSistemaToolStripMenuItem.PerformClick)
+            Assert.Equal({"Nova versão do sistema disponível: " & nova}, textos)
+        Finally
+            relogio.Stop()
+            CadSis.versaoUp = False
+            DeleteSetting("BWarrecadacao", "Padrao", "url_versao")
+            servidor.Kill()
+            m.Dispose()
+            Directory.Delete(site, True)
+        End Try
+    End Sub
+
     ' Liberar Chave de Acesso: a key the entity's code does not yield is refused.
     <Fact>
     Public Sub AWrongAccessKeyReleasesNothing()

@@ -1,0 +1,33 @@
+''' <summary>
+''' Starts a stand-in server of stubs/ (a net10.0 program, built first if need be) on a free port of
+''' 127.0.0.1 with the arguments given after the port, and waits until it listens.
+''' </summary>
+Friend Module StandIns
+
+    Friend Function NoAr(projeto As String, ByRef porta As Integer, Optional argumentos As String = "") As Process
+        Dim livre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        livre.Start()
+        porta = CType(livre.LocalEndpoint, Net.IPEndPoint).Port
+        livre.Stop()
+        Dim raiz = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not IO.Directory.Exists(IO.Path.Combine(raiz.FullName, "stubs", projeto))
+            raiz = raiz.Parent
+        End While
+        Dim pasta = IO.Path.Combine(raiz.FullName, "stubs", projeto)
+        Dim dll = IO.Path.Combine(pasta, "bin", "Debug", "net10.0", projeto & ".dll")
+        If Not IO.File.Exists(dll) Then Process.Start("dotnet", "build """ & pasta & """ -nologo -v q").WaitForExit()
+        Dim servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & porta & " " & argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        servidor.BeginOutputReadLine()
+        For i = 1 To 50
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", porta)
+                    Exit For
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(200)
+            End Try
+        Next
+        Return servidor
+    End Function
+
+End Module
