@@ -79,7 +79,7 @@ Public Class dbLogradouroBairro
             ' calls anywhere in the application also use TLS 1.2.
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
-            Dim baseUrl As String = "https://viacep.com.br/ws/" & cepSomenteNumeros & "/json/"
+            Dim baseUrl As String = GetSetting("BWarrecadacao", "Padrao", "url_cep", "https://viacep.com.br/ws/") & cepSomenteNumeros & "/json/"
             Dim client As New RestClient(baseUrl)
             Dim request As New RestRequest(Method.GET)
             request.AddHeader("Accept", "application/json")

@@ -44,6 +44,39 @@ Partial Public Class CadTests
         DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro in (7101, 7102)")
     End Sub
 
+    ' Logradouros: a neighbourhood's CEP is asked of the CEP service (its stand-in, holding one CEP):
+    ' the CEP it knows goes in with the neighbourhood and is saved, one it does not know is refused.
+    <Fact>
+    Public Sub NeighbourhoodCepIsCheckedAtTheCepService()
+        Ruas()
+        Dim lista = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(lista, "13000-100;Rua dos Ipes;Centro;Cidade Teste;SP;3500000" & vbLf)
+        Dim porta As Integer
+        Dim servidor = StandIns.NoAr("Cep", porta, """" & lista & """")
+        SaveSetting("BWarrecadacao", "Padrao", "url_cep", "http://127.0.0.1:" & porta & "/ws/")
+        Try
+            Dim f = Forms.FrmLogradouro
+            f.Show()
+            f.BtNovo.PerformClick()
+            f.TxtCodigo.Text = "7003"
+            f.TxtNome.Text = "RUA DOS IPES"
+            f.TxtBairro.Text = "CENTRO"
+            f.TxtCep.Text = "13000100"
+            Assert.Empty(Caixas(Sub() f.btnAdicionarBairro.PerformClick()))
+            f.TxtBairro.Text = "VILA NOVA"
+            f.TxtCep.Text = "13000999"
+            Assert.Equal({"CEP inválido! Verifique o CEP informado."}, Caixas(Sub() f.btnAdicionarBairro.PerformClick()))
+            Assert.Equal({"Logradouro salvo com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+            Assert.Equal("13000-100", DatabaseFixture.Scalar("select cep from tb_logradouro_bairro where codigo_logradouro = 7003 and bairro = 'CENTRO'"))
+            Assert.Equal(1, N("select count(*) from tb_logradouro_bairro where codigo_logradouro = 7003"))
+            f.Close()
+        Finally
+            DeleteSetting("BWarrecadacao", "Padrao", "url_cep")
+            servidor.Kill()
+            IO.File.Delete(lista)
+        End Try
+    End Sub
+
     ' The web approval and ViaRápida save a street with one neighbourhood given as text.
     <Fact>
     Public Sub LogradouroComUmBairro()
