@@ -663,7 +663,7 @@ Public Class dbPixControle
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
             ' TLS 1.2 is set process-wide just before this. The envelope is posted with
             ' SOAPAction and Operation headers both naming INCLUI_BOLETO.
-            Dim request1 As HttpWebRequest = WebRequest.Create("https://barramento.caixa.gov.br/sibar/ManutencaoCobrancaBancaria/Boleto/Externo")
+            Dim request1 As HttpWebRequest = WebRequest.Create(GetSetting("BWarrecadacao", "Padrao", "url_caixa", "https://barramento.caixa.gov.br/sibar/ManutencaoCobrancaBancaria/Boleto/Externo"))
             request1.Headers.Add("SOAPAction", "INCLUI_BOLETO")
             request1.Headers.Add("Operation", varOperacao)
             request1.ContentType = "text/xml; charset=utf-8"

@@ -199,6 +199,41 @@ Public Class BankTests
         Assert.Equal(3, CInt(Valor("select count(*) from tb_pix_controle where ano = 2047")))
     End Sub
 
+    ' Geração URL Pix API on a Caixa hybrid slip type (bank 104, carteira RG): each open installment of
+    ' the year is registered at the bank (its stand-in, which knows the entity's beneficiary and checks
+    ' the request's authentication), and the Pix control keeps the bank's copy-and-paste code with
+    ' the slip's bar code; a second run finds none left.
+    <Fact>
+    Public Sub PixControleRegistersCaixaHybridSlips()
+        Dim portaCaixa As Integer
+        Dim caixa = StandIns.NoAr("Bancos", portaCaixa, "234705=12345678000190")
+        SaveSetting("BWarrecadacao", "Padrao", "url_caixa", "http://127.0.0.1:" & portaCaixa & "/sibar/ManutencaoCobrancaBancaria/Boleto/Externo")
+        Sql("delete from tb_empresa where exercicio_corrente = 2047; insert into tb_empresa (codigo, nome, cnpj, exercicio_corrente) values (1, 'PREFEITURA CAIXA', '12345678000190', 2047);" &
+            "update tb_contribuinte set cnpj = '11222333000181' where codigo = 2302; insert into tb_cadbanc (banco, agencia, conta, descricao) values ('104', '1234', '99999', 'CAIXA BANK');" &
+            "insert into tb_tipo_arrecadacao (banco, tipo, convenio_cedente, carteira, agencia, conta, recebe_aposvencto, segmento, inativo) " &
+            "select id, 'Cobrança 240 Posições', '2347051', 'RG', '1234', '99999', 'S', 'HIBRIDO', 'N' from tb_cadbanc where descricao = 'CAIXA BANK'")
+        Try
+            Dim f = Forms.FrmPixControle
+            f.Show()
+            f.CmbBanco.SelectedValue = CInt(Valor("select id from tb_tipo_arrecadacao where convenio_cedente = '2347051'"))
+            f.CmbSistema.SelectedValue = 2
+            f.TxtExercicio.Text = "2047"
+            Assert.Equal({"Geração Concluída com Sucesso!"}, Caixas(Sub() f.Button2.PerformClick()))
+            Assert.Equal("Erro: 0 de 3", f.LblErro.Text)
+            Assert.Equal(3, CInt(Valor("select count(*) from tb_pix_controle where ano = 2047 and banco = '104'")))
+            Dim pix = CStr(Valor("select codepix from tb_pix_controle where seqsistema = 2301 and parcela = 2 and banco = '104'"))
+            Assert.StartsWith("000201010212", pix)
+            Assert.Contains("127.0.0.1:" & portaCaixa & "/pix/", pix)
+            Assert.Contains("5406160.00", pix)
+            Assert.StartsWith("1049", CStr(Valor("select codigodebarras from tb_pix_controle where seqsistema = 2301 and parcela = 2 and banco = '104'")))
+            Assert.Equal({"Não Foi Encontrado Registro para Geração!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Finally
+            DeleteSetting("BWarrecadacao", "Padrao", "url_caixa")
+            caixa.Kill()
+            Sql("delete from tb_empresa where exercicio_corrente = 2047; delete from tb_tipo_arrecadacao where convenio_cedente = '2347051'; delete from tb_cadbanc where descricao = 'CAIXA BANK'")
+        End Try
+    End Sub
+
     ' Sicredi slip: registered at the bank (token with the beneficiary's access code, then the slip
     ' with its number, due date, value and payer), the slip prints the Pix code of the bank's answer,
     ' kept as the title's return (P1); printed again it is not registered twice. With a wrong access

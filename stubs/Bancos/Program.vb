@@ -1,12 +1,19 @@
 ' Stand-in for the banks' HTTP APIs that the program calls through dbPixBB, which can't be reached from
 ' here: Banco do Brasil's OAuth token, collection registration (slip with Pix) and Pix charge on a
-' collection agreement's bar code, and Sicredi's token and slip registration. It listens on
-' http://127.0.0.1:{port}/ (argument, default 8097); the program reaches it through the addresses
-' each collection type holds (tb_tipo_arrecadacao: tokenEndpoint, urlApi, appKey), for example
+' collection agreement's bar code, and Sicredi's token and slip registration; and Caixa's SOAP slip
+' registration (INCLUI_BOLETO, hybrid slip with Pix) that dbPixControle.RegistroWebServiceCaixa posts.
+' It listens on http://127.0.0.1:{port}/ (first argument, default 8097); the program reaches it
+' through the addresses each collection type holds (tb_tipo_arrecadacao: tokenEndpoint, urlApi,
+' appKey), for example
 '   Banco do Brasil  token http://127.0.0.1:8097/oauth/token
 '                    urlApi http://127.0.0.1:8097/cobrancas/v2/  (the program adds "boletos?gw-dev-app-key=...")
 '                    Pix: urlApi http://127.0.0.1:8097/pix-bb/v1/arrecadacao-qrcodes?gw-dev-app-key=  (it adds the key)
 '   Sicredi          token http://127.0.0.1:8097/auth/openapi/token, urlApi http://127.0.0.1:8097/cobranca/boleto/v1/boletos
+'   Caixa            http://127.0.0.1:8097/sibar/ManutencaoCobrancaBancaria/Boleto/Externo (the setting url_caixa)
+' Caixa knows the beneficiaries it was started with, each argument after the port one
+' CODIGO_BENEFICIARIO=CNPJ of the entity (e.g. 234705=12345678000190): a slip of another beneficiary is
+' refused (35), one whose AUTENTICACAO is not the SHA-256 of beneficiary, nosso número, due date, value
+' in cents and that CNPJ is refused, a nosso número already registered is refused (38).
 ' Tokens: client credentials with the client in a Basic header (Banco do Brasil) or a password grant
 ' with x-api-key (Sicredi); a client or user keeps the secret it first used, another is refused.
 ' Calls answer from what was sent: a registered slip gets its number, bar code and typed line (FEBRABAN
@@ -17,6 +24,8 @@ Imports System.Net
 Imports System.Text.Json
 Imports System.Text.Json.Nodes
 Imports System.Text.Encodings.Web
+Imports System.Xml
+Imports System.Security.Cryptography
 
 Module Program
 
@@ -43,6 +52,10 @@ Module Program
 
     Sub Main(args As String())
         Porta = If(args.Length > 0, CInt(args(0)), 8097)
+        For Each a In args.Skip(1)
+            Dim par = a.Split("="c, 2)
+            BeneficiariosCaixa(par(0).PadLeft(7, "0"c)) = If(par.Length > 1, par(1), "")
+        Next
         Dim ouvinte As New HttpListener()
         ouvinte.Prefixes.Add($"http://127.0.0.1:{Porta}/")
         ouvinte.Start()
@@ -74,6 +87,12 @@ Module Program
         ElseIf If(req.ContentType, "").StartsWith("application/x-www-form-urlencoded") Then
             Dim campos = Formulario(corpo)
             Responder(ctx, 200, If(Campo(campos, "grant_type") = "password", TokenSicredi(req, campos), TokenBB(req, campos)))
+        ElseIf caminho.EndsWith("/Boleto/Externo") Then
+            Dim bytes = Encoding.UTF8.GetBytes(BoletoCaixa(corpo))
+            ctx.Response.ContentType = "text/xml; charset=utf-8"
+            ctx.Response.ContentLength64 = bytes.Length
+            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
+            ctx.Response.Close()
         ElseIf caminho.EndsWith("/arrecadacao-qrcodes") Then
             Responder(ctx, 201, PixArrecadacao(req, Objeto(corpo)))
         ElseIf caminho.EndsWith("/boletos") AndAlso req.Headers("cooperativa") IsNot Nothing Then
@@ -259,6 +278,52 @@ Module Program
     Private Sub ErroSicredi(status As Integer, parametro As String, mensagem As String)
         Throw New Recusa(status, New JsonObject From {{"codigo", status.ToString()}, {"mensagem", mensagem}, {"parametro", parametro}})
     End Sub
+
+    ' ---- Caixa ----
+
+    Private ReadOnly BeneficiariosCaixa As New Dictionary(Of String, String)
+    Private ReadOnly NossosNumerosCaixa As New HashSet(Of String)
+
+    ''' <summary>INCLUI_BOLETO: the SOAP reply, with the slip's bar code, typed line and (hybrid) Pix, or the refusal.</summary>
+    Private Function BoletoCaixa(corpo As String) As String
+        Dim xml As New XmlDocument()
+        xml.LoadXml(corpo)
+        Dim campo = Function(nome As String) If(xml.SelectSingleNode("//*[local-name()='" & nome & "']")?.InnerText, "").Trim()
+        Dim beneficiario = campo("CODIGO_BENEFICIARIO"), nosso = campo("NOSSO_NUMERO"), cnpj As String = Nothing
+        Dim vencimento As Date, valor As Decimal
+        If campo("OPERACAO") <> "INCLUI_BOLETO" Then Return RespostaCaixa(1, "(1) OPERACAO INVALIDA: " & campo("OPERACAO"), "")
+        If Not BeneficiariosCaixa.TryGetValue(beneficiario, cnpj) Then Return RespostaCaixa(1, "(35) BENEFICIARIO INFORMADO NAO CADASTRADO", "")
+        If Not Digitos(nosso, 17) Then Return RespostaCaixa(1, "(8) NOSSO NUMERO INVALIDO", "")
+        If Not Date.TryParseExact(campo("DATA_VENCIMENTO"), "yyyy-MM-dd", Inv, DateTimeStyles.None, vencimento) Then Return RespostaCaixa(1, "(10) DATA DE VENCIMENTO INVALIDA", "")
+        If Not Decimal.TryParse(campo("VALOR"), NumberStyles.Number, Inv, valor) OrElse valor <= 0 Then Return RespostaCaixa(1, "(11) VALOR DO TITULO INVALIDO", "")
+        Dim esperada = Convert.ToBase64String(SHA256.HashData(Encoding.UTF8.GetBytes(
+            beneficiario & nosso & vencimento.ToString("ddMMyyyy") & CLng(valor * 100).ToString("000000000000000") & cnpj)))
+        If campo("AUTENTICACAO") <> esperada Then Return RespostaCaixa(1, "(2) AUTENTICACAO INVALIDA", "")
+        Dim cpf = campo("CPF"), cnpjPagador = campo("CNPJ")
+        If Not (Digitos(cpf, 11) AndAlso campo("NOME") <> "") AndAlso Not (Digitos(cnpjPagador, 14) AndAlso campo("RAZAO_SOCIAL") <> "") Then Return RespostaCaixa(1, "(19) PAGADOR INVALIDO", "")
+        If Not NossosNumerosCaixa.Add(beneficiario & nosso) Then Return RespostaCaixa(1, "(38) NOSSO NUMERO JA CADASTRADO PARA O BENEFICIARIO", "")
+
+        ' Free field of the SIGCB layout: beneficiary (6) and its digit, the nosso número's digits 3-5,
+        ' its first digit, digits 6-8, its second digit, digits 9-17, and the field's own digit.
+        Dim livre = beneficiario.Substring(1) & Modulo11(beneficiario.Substring(1), 0) & nosso.Substring(2, 3) & nosso(0) &
+            nosso.Substring(5, 3) & nosso(1) & nosso.Substring(8, 9)
+        livre &= Modulo11(livre, 0)
+        Dim barras = CodigoBarras("104", valor, vencimento, livre)
+        Dim dados = $"<CODIGO_BARRAS>{barras}</CODIGO_BARRAS><LINHA_DIGITAVEL>{LinhaDigitavel(barras)}</LINHA_DIGITAVEL><NOSSO_NUMERO>{nosso}</NOSSO_NUMERO>"
+        If campo("TIPO") = "HIBRIDO" Then
+            Dim qr = Pix(valor, If(cpf <> "", campo("NOME"), campo("RAZAO_SOCIAL")))
+            dados &= $"<URL>{qr("url").GetValue(Of String)()}</URL><QRCODE>{qr("emv").GetValue(Of String)()}</QRCODE>"
+        End If
+        Return RespostaCaixa(0, "(0) OPERACAO EFETUADA", $"<INCLUI_BOLETO>{dados}</INCLUI_BOLETO>")
+    End Function
+
+    Private Function RespostaCaixa(codigo As Integer, mensagem As String, dados As String) As String
+        Return "<?xml version=""1.0"" encoding=""utf-8""?><soapenv:Envelope xmlns:soapenv=""http://schemas.xmlsoap.org/soap/envelope/""><soapenv:Body>" &
+            "<manutencaocobrancabancaria:SERVICO_SAIDA xmlns:manutencaocobrancabancaria=""http://caixa.gov.br/sibar/manutencao_cobranca_bancaria/boleto/externo"">" &
+            $"<COD_RETORNO>{codigo:00}</COD_RETORNO><ORIGEM_RETORNO>MANUTENCAO_COBRANCA_BANCARIA</ORIGEM_RETORNO><MSG_RETORNO></MSG_RETORNO>" &
+            $"<DADOS><CONTROLE_NEGOCIAL><ORIGEM_RETORNO>SIGCB</ORIGEM_RETORNO><COD_RETORNO>{codigo}</COD_RETORNO><MENSAGENS><RETORNO>{mensagem}</RETORNO></MENSAGENS></CONTROLE_NEGOCIAL>{dados}</DADOS>" &
+            "</manutencaocobrancabancaria:SERVICO_SAIDA></soapenv:Body></soapenv:Envelope>"
+    End Function
 
     ' ---- bar code and typed line (FEBRABAN) ----
 
