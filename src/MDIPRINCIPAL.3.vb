@@ -926,7 +926,7 @@ Partial Public Class MdiPrincipal
         DadosAgua()
     End Sub
 
-    Private Sub LogsOperaçõesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LogsOperaçõesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LogsOperaçõesToolStripMenuItem.Click
         LogOperacoes()
     End Sub
 

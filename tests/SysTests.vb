@@ -45,7 +45,7 @@ Public Class SysTests
         abre(AddressOf m.ControleAcessoMenu, Function() Forms.FrmControleAcessoMenu)
         Assert.True(Forms.FrmControleAcessoMenu.treeMenus.Nodes.Count = m.MenuStrip1.Items.Count)
         abre(AddressOf m.AbrirBackup, Function() Forms.FrmBackup)
-        abre(AddressOf m.LogOperacoes, Function() Forms.FrmRelLogOperacoes)
+        abre(Sub() m.LogsOperaçõesToolStripMenuItem.PerformClick(), Function() Forms.FrmRelLogOperacoes)
         abre(AddressOf m.ConfigCoresConsulta, Function() Forms.FrmConfigCoresConsultaValores)
         abre(Sub() m.ParâmetrosDoSistemaToolStripMenuItem.PerformClick(), Function() Forms.FrmParametros)
         abre(Sub() m.ParâmetrosDeAberturaExercícioToolStripMenuItem.PerformClick(), Function() Forms.FrmAberturaExercicio)
