@@ -15,6 +15,13 @@ Public Class FrmProtesto_Transmissao
 
     End Sub
 
+    Private Sub ch_sel_Click(sender As Object, e As EventArgs) Handles ch_sel.Click
+        For Each row As DataGridViewRow In GridItens.Rows
+            row.Cells("seleciona").Value = ch_sel.Checked
+        Next
+        objProtesto_Transmissao.contaSelecionado()
+    End Sub
+
     Private Sub TxtExercicio_TextChanged(sender As Object, e As EventArgs) Handles TxtExercicio.TextChanged
 
     End Sub

@@ -232,6 +232,21 @@ Public Class ProtTests
         End Using
     End Sub
 
+    ' Transmissão WEB Service: "Sel. Tudo" ticks every remittance listed for transmission, and the count shows them.
+    <Fact>
+    Public Sub SelectAllTicksEveryRemittanceToTransmit()
+        Remessa("701")
+        Dim f = Forms.FrmProtesto_Transmissao
+        f.Show()
+        f.TxtExercicio.Text = CStr(Today.Year)
+        f.btConsultar.PerformClick()
+        Assert.NotEqual(0, f.GridItens.Rows.Count)
+        GetType(CheckBox).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.ch_sel, {EventArgs.Empty})
+        Assert.True(f.ch_sel.Checked)
+        Assert.Equal(CStr(f.GridItens.Rows.Count), f.txtQtdeSelecionada.Text)
+        f.Close()
+    End Sub
+
     ' Cancelamento: a title without protocol is unticked with a message and nothing is written.
     <Fact>
     Public Sub CancellationOfTitleWithoutProtocolIsRefused()
