@@ -426,10 +426,10 @@ Public Class dbExpotacaTSE
 
     End Function
     ''' <summary>
-    ''' Builds the export in two passes. The first writes only the detail lines to C:\checksumm.txt
-    ''' and takes their CRC-32. The second writes the header, the same details and a trailer
-    ''' carrying that CRC to the file the user picks. Both detail loops must stay identical, or the
-    ''' trailer checksum will not match the detail lines in the export.
+    ''' Builds the export in two passes. The first writes only the detail lines to checksumm.txt in
+    ''' the temporary folder and takes their CRC-32. The second writes the header, the same details
+    ''' and a trailer carrying that CRC to the file the user picks. Both detail loops must stay
+    ''' identical, or the trailer checksum will not match the detail lines in the export.
     ''' </summary>
     Public Function GeraArquivoTxt(ByVal id As Double, ByVal tipo As String)
         Dim detalhes As String = ""
@@ -443,7 +443,7 @@ Public Class dbExpotacaTSE
             ' file.
             salva.InitialDirectory = "C:\checksumm.txt"
             salva.Filter = "(*txt)|*.txt|Todos os Arquivos (*.*)|*.*"
-            salva.FileName = "C:\checksumm.txt"
+            salva.FileName = Path.GetTempPath & "checksumm.txt"
             Dim arquivo As New StreamWriter(New FileStream(salva.FileName, FileMode.Create), Encoding.Default)
             Dim ds As New DataSet
             Dim sql As String
@@ -523,7 +523,7 @@ Public Class dbExpotacaTSE
 
             ' The checksum covers the detail lines exactly as written above, including the
             ' Encoding.Default bytes and the line breaks added by WriteLine.
-            resultado = GetCRC32("C:\checksumm.txt")
+            resultado = GetCRC32(salva.FileName)
             If resultado = "" Then
                 resultado = "CheckSum não calculado."
             End If

@@ -440,13 +440,9 @@ Public Class RelTests
     End Sub
 
     ' Permit holders opened in the batch's period go to a fixed-width file: header (entity, batch),
-    ' one 232-character line each, and a trailer with the count and the details' CRC-32. The details
-    ' are first written to C:\checksumm.txt, which Mono opens as C:/checksumm.txt under the current
-    ' directory: a folder C: stands in for the drive.
+    ' one 232-character line each, and a trailer with the count and the details' CRC-32.
     <Fact>
     Public Sub PermitHoldersOfTheBatchPeriodExportToTheCourtFile()
-        Dim unidade = Not Directory.Exists("C:")
-        If unidade Then Directory.CreateDirectory("C:")
         Exec("INSERT INTO tb_empresa (codigo, nome, cnpj, uf, exercicio_corrente) VALUES (1, 'PREFEITURA TESTE', '12345678000190', 35, 2041)",
              "INSERT INTO tb_cadastro_fiscal (cadastro, razaosocial, pessoa, data_abertura, cpfcnpj, permissionario, atividade_principal) VALUES (990001, 'JOAO PERMISSIONARIO', 'F - Física', '2026-08-01', '52998224725', 'S', 'AMBULANTE')")
         Dim arquivo = Path.Combine(Path.GetTempPath(), "ArquivoTSE_teste.txt")
@@ -465,7 +461,6 @@ Public Class RelTests
         Assert.Equal("0108202631122041AMBULANTE", linhas(1).Substring(116, 25))
         Assert.Matches("^9000000001[0-9A-F]{1,8} +$", linhas(2))
         File.Delete(arquivo)
-        If unidade Then Directory.Delete("C:", True)
     End Sub
 
     ' --- reports behind the access key ---
