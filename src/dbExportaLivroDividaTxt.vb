@@ -156,12 +156,12 @@ Public Class dbExportaLivroDividaTxt
                 Dim saveFileDialog_Renamed As SaveFileDialog
                 ' Gera txt
                 saveFileDialog_Renamed = New SaveFileDialog
-                ' The dialog is never shown; FileName only carries the output path. Year and book
-                ' are appended with no separator, so year 2020, book 5 gives
-                ' ...LivroDivida20205.txt.
+                ' The dialog is never shown; FileName only carries the output path, in the
+                ' program's folder. Year and book are appended with no separator, so year 2020,
+                ' book 5 gives ...LivroDivida20205.txt.
                 saveFileDialog_Renamed.InitialDirectory = "C:\NorlevoSoftware\LivroDivida" & exercicio & livro & ".txt"
                 saveFileDialog_Renamed.Filter = "(*txt)|*.txt|Todos os Arquivos (*.*)|*.*"
-                saveFileDialog_Renamed.FileName = "C:\NorlevoSoftware\LivroDivida" & exercicio & livro & ".txt"
+                saveFileDialog_Renamed.FileName = Application.StartupPath & "\LivroDivida" & exercicio & livro & ".txt"
                 ' FileMode.Create replaces an existing file of the same name. Encoding.Default is
                 ' the system ANSI code page. On a single-byte code page every character, accented
                 ' ones included, takes one byte, so column widths in characters equal widths in

@@ -252,16 +252,14 @@ Public Class Da1Tests
         db.ATUALIZAR_CADASTRO_FINANCEIRO(2077, 5)
         Assert.Equal(5, CInt(Financeiro(919300, "livro_numero")))
 
-        Dim pasta = Path.Combine(Environment.CurrentDirectory, "C:", "NorlevoSoftware")
-        Directory.CreateDirectory(pasta)
+        Dim livro = Path.Combine(Application.StartupPath, "LivroDivida20775.txt")
         Try
             Dim tx As New dbExportaLivroDividaTxt
             Assert.Equal(1, CInt(tx.ContarLivro(2077, 5)))
             Assert.Equal("", tx.Gerar(2077, 5))
-            Dim arquivo = File.ReadAllText(Path.Combine(pasta, "LivroDivida20775.txt"))
-            Assert.Contains("ANA DEVEDORA", arquivo)
+            Assert.Contains("ANA DEVEDORA", File.ReadAllText(livro))
         Finally
-            Directory.Delete(Path.Combine(Environment.CurrentDirectory, "C:"), True)
+            File.Delete(livro)
         End Try
 
         NovaCertidao(919310)
