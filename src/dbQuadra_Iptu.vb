@@ -5,20 +5,22 @@
 ''' </summary>
 Public Class dbQuadra_Iptu
 
+    ' The screen's Primeiro button calls MoveUltimo, Último MovePrimeiro, Próximo moveanterior and
+    ' Anterior moveproximo: each move lands where the button calling it says.
     Public Sub MovePrimeiro()
-        Navegar("Select top 1 exercicio,quadra,codigo_logradouro from tb_quadra_iptu order by exercicio,quadra,codigo_logradouro", 0, "", 0)
+        Navegar("Select top 1 exercicio,quadra,codigo_logradouro from tb_quadra_iptu order by exercicio desc,quadra desc,codigo_logradouro desc", 0, "", 0)
     End Sub
 
     Public Sub moveanterior(ByVal exercicio As Integer, ByVal quadra As String, ByVal logradouro As Integer)
-        Navegar("Select top 1 exercicio,quadra,codigo_logradouro from tb_quadra_iptu where exercicio < @exercicio or (exercicio = @exercicio and (quadra < @quadra or (quadra = @quadra and codigo_logradouro < @logradouro))) order by exercicio desc,quadra desc,codigo_logradouro desc", exercicio, quadra, logradouro)
-    End Sub
-
-    Public Sub moveproximo(ByVal exercicio As Integer, ByVal quadra As String, ByVal logradouro As Integer)
         Navegar("Select top 1 exercicio,quadra,codigo_logradouro from tb_quadra_iptu where exercicio > @exercicio or (exercicio = @exercicio and (quadra > @quadra or (quadra = @quadra and codigo_logradouro > @logradouro))) order by exercicio,quadra,codigo_logradouro", exercicio, quadra, logradouro)
     End Sub
 
+    Public Sub moveproximo(ByVal exercicio As Integer, ByVal quadra As String, ByVal logradouro As Integer)
+        Navegar("Select top 1 exercicio,quadra,codigo_logradouro from tb_quadra_iptu where exercicio < @exercicio or (exercicio = @exercicio and (quadra < @quadra or (quadra = @quadra and codigo_logradouro < @logradouro))) order by exercicio desc,quadra desc,codigo_logradouro desc", exercicio, quadra, logradouro)
+    End Sub
+
     Public Sub MoveUltimo()
-        Navegar("Select top 1 exercicio,quadra,codigo_logradouro from tb_quadra_iptu order by exercicio desc,quadra desc,codigo_logradouro desc", 0, "", 0)
+        Navegar("Select top 1 exercicio,quadra,codigo_logradouro from tb_quadra_iptu order by exercicio,quadra,codigo_logradouro", 0, "", 0)
     End Sub
 
     ''' <summary>

@@ -95,8 +95,28 @@ Public Class Iptu1Tests
         db.Gravar(2091, "A", 8, "Quadra A", "")
         Assert.Equal(1250.5D, CDec(Scalar("select valor from tb_quadra_iptu where exercicio = 2091 and quadra = 'A' and codigo_logradouro = 7")))
         Assert.Equal(0D, CDec(Scalar("select valor from tb_quadra_iptu where exercicio = 2091 and codigo_logradouro = 8")))
-        db.moveproximo(2091, "A", 7)
-        Assert.Equal("8", Forms.FrmQuadra_Iptu.TxtLogradouro.Text)
+    End Sub
+
+    ' Cadastro de Quadras: each button of the screen lands where it says, from the block shown.
+    <Fact>
+    Public Sub BlockButtonsMoveTheWayTheySay()
+        Scalar("delete from tb_quadra_iptu where exercicio in (2091, 2092)")
+        Dim db As New dbQuadra_Iptu
+        db.Gravar(2091, "A", 7, "Quadra A", "")
+        db.Gravar(2091, "A", 8, "Quadra A", "")
+        db.Gravar(2092, "A", 7, "Quadra A", "")
+        Dim f = Forms.FrmQuadra_Iptu
+        f.Show()
+        db.Carregar(2091, "A", 7)
+        f.BtProximo.PerformClick()
+        Assert.Equal("8", f.TxtLogradouro.Text)
+        f.BtAnterior.PerformClick()
+        Assert.Equal("7", f.TxtLogradouro.Text)
+        f.BtPrimeiro.PerformClick()
+        Assert.Equal(N("select min(exercicio) from tb_quadra_iptu"), CInt(f.TxtExercicio.Text))
+        f.BtUltimo.PerformClick()
+        Assert.Equal(N("select max(exercicio) from tb_quadra_iptu"), CInt(f.TxtExercicio.Text))
+        f.Close()
     End Sub
 
     ' Points: an empty calculation option is stored as NULL (the calculation skips such points);
