@@ -977,7 +977,7 @@ Public Class dbFiscalWeb
     ''' </summary>
     Private Function CaminhoAnexo(ByVal arquivo As String) As String
         Try
-            Dim pasta As String = IO.Path.GetFullPath("C:\norlevosoftware\anexoweb\")
+            Dim pasta As String = IO.Path.GetFullPath(Application.StartupPath & "\anexoweb\")
             Dim caminho As String = IO.Path.GetFullPath(IO.Path.Combine(pasta, arquivo))
             ' The length test rejects names that resolve to the folder itself, such as "." or an
             ' empty name, and the prefix test, which ignores case, rejects paths outside the
@@ -1004,7 +1004,7 @@ Public Class dbFiscalWeb
 
         ' CreateDirectory does nothing when the folder already exists, so calling it before every
         ' download is harmless.
-        IO.Directory.CreateDirectory("C:\norlevosoftware\anexoweb\")
+        IO.Directory.CreateDirectory(Application.StartupPath & "\anexoweb\")
         Dim uriString As String = endereco
         Dim ftpRequest As System.Net.FtpWebRequest = DirectCast(System.Net.WebRequest.Create(uriString), System.Net.FtpWebRequest)
 

@@ -51,7 +51,7 @@ Partial Public Class WebTests
     Public Sub WebTaxpayerIsApprovedAndRegistered()
         LimparAprovacao()
         If Directory.Exists(Caixa) Then Directory.Delete(Caixa, True)
-        SmtpNoAr()
+        NoAr("Smtp", PortaSmtp, Caixa)
         ' The firm of the year is in city 1, the web taxpayer's.
         CadSis.WkExercicio = 2095
         DatabaseFixture.Scalar("INSERT INTO tb_empresa (exercicio_corrente, cidade) VALUES (2095, 1)")

@@ -13,6 +13,7 @@ Partial Public Class WebTests
     Implements IDisposable
 
     Private Const PortaSmtp As Integer = 25254
+    Private Const PortaFtp As Integer = 25221
     Private servidor As Process
     Private Shared ReadOnly Caixa As String = Path.Combine(Path.GetTempPath(), "arrecadacao_smtp_" & PortaSmtp)
 
@@ -41,18 +42,19 @@ Partial Public Class WebTests
                                remetente & ", '" & CadSis.Crypt("segredo") & "', '" & PortaSmtp & "', '127.0.0.1')")
     End Sub
 
-    Private Sub SmtpNoAr()
+    ''' <summary>Starts the stand-in server of stubs/ that nome names on its port, keeping its files in pasta.</summary>
+    Private Sub NoAr(nome As String, porta As Integer, pasta As String)
         Dim raiz = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not Directory.Exists(Path.Combine(raiz.FullName, "stubs", "Smtp"))
+        While Not Directory.Exists(Path.Combine(raiz.FullName, "stubs", nome))
             raiz = raiz.Parent
         End While
-        Dim projeto = Path.Combine(raiz.FullName, "stubs", "Smtp")
-        Dim dll = Path.Combine(projeto, "bin", "Debug", "net10.0", "Smtp.dll")
+        Dim projeto = Path.Combine(raiz.FullName, "stubs", nome)
+        Dim dll = Path.Combine(projeto, "bin", "Debug", "net10.0", nome & ".dll")
         If Not File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
-        servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & PortaSmtp & " """ & Caixa & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & porta & " """ & pasta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         For i = 1 To 50
             Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", PortaSmtp)
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", porta)
                     Exit For
                 End Using
             Catch ex As Net.Sockets.SocketException
@@ -66,7 +68,7 @@ Partial Public Class WebTests
     <Fact>
     Public Sub ApprovalEmailReachesTheTaxpayer()
         If Directory.Exists(Caixa) Then Directory.Delete(Caixa, True)
-        SmtpNoAr()
+        NoAr("Smtp", PortaSmtp, Caixa)
         Assert.True(New dbContribuinteEmail().VerificaConexao())
         Dim f As New FrmContribuinteEmail With {.destinatario = "joana@contribuinte.test", .aprovado = True, .nome = "JOANA", .contarcpfcnpj = 0}
         f.Show()
@@ -180,6 +182,23 @@ Partial Public Class WebTests
         Assert.Contains("Nome/Razão Social: PADARIA DO PORTAL", texto)
         Assert.Contains("Tipo: ABERTURA DE EMPRESA", texto)
         f.Close()
+    End Sub
+
+    ' The open requests' attachments come from the portal's FTP server (stubs/Ftp): each file is
+    ' downloaded, stored in tb_web_anexos and deleted there, and the request's emptied folder goes.
+    <Fact>
+    Public Sub OpenRequestAttachmentsComeFromTheFtpServer()
+        Dim pasta = Path.Combine(Path.GetTempPath(), "arrecadacao_ftp_" & PortaFtp)
+        If Directory.Exists(pasta) Then Directory.Delete(pasta, True)
+        Directory.CreateDirectory(Path.Combine(pasta, "11444777000161"))
+        File.WriteAllBytes(Path.Combine(pasta, "11444777000161", "contrato.pdf"), {37, 80, 68, 70, 0, 255})
+        NoAr("Ftp", PortaFtp, pasta)
+        DatabaseFixture.Scalar("DELETE FROM tb_web_anexos; DELETE FROM tb_web_abertura; INSERT INTO tb_web_abertura (cpf_cnpj, status) VALUES ('11444777000161', 'aberto'); " &
+                               "UPDATE tb_configuracao_web_adm SET end_ftp_anexo = 'ftp://127.0.0.1:" & PortaFtp & "/', usuario_ftp_anexo = 'portal', senha_ftp_anexo = '" & CadSis.Crypt("segredo") & "'")
+        Assert.Equal("", New dbFiscalWeb().ImportaAnexos())
+        Assert.Equal(New Byte() {37, 80, 68, 70, 0, 255}, DatabaseFixture.Scalar("SELECT arquivo FROM tb_web_anexos WHERE cpfcnpj = '11444777000161' AND nome = 'contrato.pdf'"))
+        Assert.False(Directory.Exists(Path.Combine(pasta, "11444777000161")))
+        DatabaseFixture.Scalar("DELETE FROM tb_web_anexos; DELETE FROM tb_web_abertura")
     End Sub
 
 End Class

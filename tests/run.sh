@@ -3,8 +3,8 @@
 set -e
 cd "$(dirname "$0")/.."
 dotnet build tests/Arrecadacao.Tests.vbproj -nologo -v q
-# The stand-in servers the tests start (stubs/Bancos, NfseWs, Protesto, Sinter, Smtp, ViaRapida), rebuilt if their source changed.
-for p in Bancos NfseWs Protesto Sinter Smtp ViaRapida; do dotnet build stubs/$p -nologo -v q; done
+# The stand-in servers the tests start (stubs/Bancos, Ftp, NfseWs, Protesto, Sinter, Smtp, ViaRapida), rebuilt if their source changed.
+for p in Bancos Ftp NfseWs Protesto Sinter Smtp ViaRapida; do dotnet build stubs/$p -nologo -v q; done
 if [ -x stubs/start-databases.sh ]; then stubs/start-databases.sh; fi
 export MONO_IOMAP=all LANG=pt_BR.UTF-8
 xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe tests/bin/Debug/net48/Arrecadacao.Tests.dll "$@"
