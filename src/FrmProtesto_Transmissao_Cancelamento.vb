@@ -21,6 +21,13 @@ Public Class FrmProtesto_Transmissao_Cancelamento
         End If
     End Sub
 
+    Private Sub ch_sel_Click(sender As Object, e As EventArgs) Handles ch_sel.Click
+        For Each row As DataGridViewRow In GridItens.Rows
+            row.Cells("seleciona").Value = ch_sel.Checked
+        Next
+        objProtesto_Transmissao_Cancelamento.contaSelecionado()
+    End Sub
+
     Private Sub TxtExercicio_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtExercicio.TextChanged
 
     End Sub

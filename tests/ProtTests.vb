@@ -226,6 +226,16 @@ Public Class ProtTests
                 Dim lote = CInt(DatabaseFixture.Scalar("select max(id) from tb_protesto_cancelamento_desis where tipo = 'D'"))
                 Dim tc As New dbProtesto_Transmissao_Cancelamento
                 Assert.Contains("<codigo>00000</codigo>", tc.CriaArquivoRemessa("DP999X", lote, "3550308", 1, "D"))
+                ' Transmissão de cancelamento/desistência: "Sel. Tudo" ticks the batches listed.
+                Dim t = Forms.FrmProtesto_Transmissao_Cancelamento
+                t.Show()
+                t.RaDesistencia.Checked = True
+                t.TxtExercicio.Text = CStr(Today.Year)
+                t.btConsultar.PerformClick()
+                GetType(CheckBox).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t.ch_sel, {EventArgs.Empty})
+                Assert.NotEqual("0", t.txtQtdeSelecionada.Text)
+                Assert.Equal(CStr(t.GridItens.Rows.Count), t.txtQtdeSelecionada.Text)
+                t.Close()
             Finally
                 servidor.Kill()
             End Try

@@ -317,7 +317,8 @@ Public Class VrTests
     <Fact>
     Public Sub SelectedCompanyGetsItsFiscalRegisterAndIsUpdatedOnTheNextImport()
         ConfigurarWebService("mun1")
-        Dim limpar = "delete from tb_contribuinte where cnpj = '" & Cnpj & "' or cpf = '11144477735'; delete from tb_socios where sistema = 3 and exercicio = 2091; delete from tb_empresa where exercicio_corrente = 2099"
+        Dim limpar = "delete from tb_cadastro_fiscal_cnae where cadastro in (select cadastro from tb_cadastro_fiscal where cpfcnpj = '" & Cnpj & "'); delete from tb_cadastro_fiscal where cpfcnpj = '" & Cnpj & "'; " &
+            "delete from tb_contribuinte where cnpj = '" & Cnpj & "' or cpf = '11144477735'; delete from tb_socios where sistema = 3 and exercicio = 2091; delete from tb_empresa where exercicio_corrente = 2099"
         DatabaseFixture.Scalar(limpar & "; insert into tb_empresa (exercicio_corrente, cidade) values (2099, 3509502)")
         Try
             Semear("licenciamento/solicitacoes", New SILOperacionais_webservice.Solicitacao With {
