@@ -452,7 +452,7 @@ Namespace XtraGrid.Views.Base
 
 
         ''' <summary>Makes the grid column of c match it: a combo for combo and look-up editors, a
-        ''' button for button editors, a check box for Boolean fields, else text.</summary>
+        ''' button for button editors, a check box for Boolean fields, a picture for images, else text.</summary>
         Friend Sub SyncColumn(c As GridColumn, Optional index As Integer = -1)
             Dim edit = c.ColumnEdit
             Dim kind As Type
@@ -462,12 +462,18 @@ Namespace XtraGrid.Views.Base
                 kind = GetType(DataGridViewButtonColumn)
             ElseIf FieldType(c.FieldName) Is GetType(Boolean) Then
                 kind = GetType(DataGridViewCheckBoxColumn)
+            ElseIf GetType(Image).IsAssignableFrom(If(FieldType(c.FieldName), GetType(Object))) Then
+                kind = GetType(DataGridViewImageColumn)
             Else
                 kind = GetType(DataGridViewTextBoxColumn)
             End If
-            If c.Col Is Nothing OrElse c.Col.GetType() IsNot kind Then
+            ' Mono's DataGridView finds a column's field when the column is added, not when its
+            ' DataPropertyName changes later: a column whose field changes is made anew.
+            Dim field = If(c.FieldName.Contains("."), "", c.FieldName)
+            If c.Col Is Nothing OrElse c.Col.GetType() IsNot kind OrElse c.Col.DataPropertyName <> field Then
                 Dim col = DirectCast(Activator.CreateInstance(kind), DataGridViewColumn)
                 col.Tag = c
+                col.DataPropertyName = field
                 Dim at = If(c.Col IsNot Nothing, c.Col.Index, If(index >= 0, index, Columns.IndexOf(c)))
                 If c.Col IsNot Nothing Then Grid.Columns.Remove(c.Col)
                 Grid.Columns.Insert(Math.Min(at, Grid.Columns.Count - If(m_selector Is Nothing, 0, 1)), col)
@@ -477,7 +483,6 @@ Namespace XtraGrid.Views.Base
                 .HeaderText = c.HeaderText
                 .Width = Math.Max(5, c.Width)
                 .FillWeight = Math.Max(1, c.Width)
-                .DataPropertyName = If(c.FieldName.Contains("."), "", c.FieldName)
                 .ReadOnly = Not c.OptionsColumn.AllowEdit OrElse c.OptionsColumn.ReadOnly OrElse Not OptionsBehavior.Editable OrElse OptionsBehavior.ReadOnly
                 .SortMode = If(TypeOf c.Col Is DataGridViewTextBoxColumn AndAlso OptionsCustomization.AllowSort, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
             End With
