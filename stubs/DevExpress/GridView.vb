@@ -76,6 +76,68 @@ Namespace XtraGrid.Views.Base
         End Function
     End Class
 
+    ''' <summary>The column of a look-up editor.</summary>
+    Friend Class LookUpGridColumn
+        Inherits DataGridViewComboBoxColumn
+        Public Sub New()
+            CellTemplate = New LookUpGridCell
+        End Sub
+    End Class
+
+    ''' <summary>A cell of a look-up editor: it lists the editor's items, shows the DisplayMember of
+    ''' the item whose ValueMember is its value, and a pick stores that item's ValueMember. Mono's
+    ''' combo cells neither translate so nor take the column's list once the rows exist.</summary>
+    Friend Class LookUpGridCell
+        Inherits DataGridViewComboBoxCell
+        Private ReadOnly Property Edit As RepositoryItemLookUpEdit
+            Get
+                Return TryCast(TryCast(OwningColumn?.Tag, GridColumn)?.ColumnEdit, RepositoryItemLookUpEdit)
+            End Get
+        End Property
+        Public Overrides Property DataSource As Object
+            Get
+                Return If(Edit Is Nothing, MyBase.DataSource, Edit.DataSource)
+            End Get
+            Set(value As Object)
+                MyBase.DataSource = value
+            End Set
+        End Property
+        Public Overrides Property ValueMember As String
+            Get
+                Return If(Edit Is Nothing, MyBase.ValueMember, Edit.ValueMember)
+            End Get
+            Set(value As String)
+                MyBase.ValueMember = value
+            End Set
+        End Property
+        Public Overrides Property DisplayMember As String
+            Get
+                Return If(Edit Is Nothing, MyBase.DisplayMember, Edit.DisplayMember)
+            End Get
+            Set(value As String)
+                MyBase.DisplayMember = value
+            End Set
+        End Property
+
+        ''' <summary>The field result of the editor's item whose field has the text of value.</summary>
+        Private Function Find(field As String, value As Object, result As String) As Object
+            If Edit Is Nothing OrElse value Is Nothing OrElse IsDBNull(value) Then Return Nothing
+            For Each item In DirectCast(ListBindingHelper.GetList(Edit.DataSource), IEnumerable)
+                If Convert.ToString(ColumnView.FieldValue(item, field)) = Convert.ToString(value) Then Return ColumnView.FieldValue(item, result)
+            Next
+            Return Nothing
+        End Function
+
+        Protected Overrides Function GetFormattedValue(value As Object, rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, valueTypeConverter As TypeConverter, formattedValueTypeConverter As TypeConverter, context As DataGridViewDataErrorContexts) As Object
+            Dim shown = MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
+            Return If(Convert.ToString(shown) = Convert.ToString(value), If(Find(ValueMember, value, DisplayMember), shown), shown)
+        End Function
+
+        Public Overrides Function ParseFormattedValue(formattedValue As Object, cellStyle As DataGridViewCellStyle, formattedValueTypeConverter As TypeConverter, valueTypeConverter As TypeConverter) As Object
+            Return If(Find(DisplayMember, formattedValue, ValueMember), MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter))
+        End Function
+    End Class
+
     Public Class ColumnView
         Inherits BaseView
         Private Const Invalid As Integer = Integer.MinValue
@@ -456,7 +518,9 @@ Namespace XtraGrid.Views.Base
         Friend Sub SyncColumn(c As GridColumn, Optional index As Integer = -1)
             Dim edit = c.ColumnEdit
             Dim kind As Type
-            If TypeOf edit Is RepositoryItemComboBox OrElse TypeOf edit Is RepositoryItemLookUpEdit Then
+            If TypeOf edit Is RepositoryItemLookUpEdit Then
+                kind = GetType(LookUpGridColumn)
+            ElseIf TypeOf edit Is RepositoryItemComboBox Then
                 kind = GetType(DataGridViewComboBoxColumn)
             ElseIf TypeOf edit Is RepositoryItemButtonEdit Then
                 kind = GetType(DataGridViewButtonColumn)
@@ -486,12 +550,6 @@ Namespace XtraGrid.Views.Base
                 .ReadOnly = Not c.OptionsColumn.AllowEdit OrElse c.OptionsColumn.ReadOnly OrElse Not OptionsBehavior.Editable OrElse OptionsBehavior.ReadOnly
                 .SortMode = If(TypeOf c.Col Is DataGridViewTextBoxColumn AndAlso OptionsCustomization.AllowSort, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
             End With
-            Dim lookup = TryCast(edit, RepositoryItemLookUpEdit)
-            If lookup IsNot Nothing Then
-                With DirectCast(c.Col, DataGridViewComboBoxColumn)
-                    .ValueMember = lookup.ValueMember : .DisplayMember = lookup.DisplayMember : .DataSource = lookup.DataSource
-                End With
-            End If
             If TypeOf c.Col Is DataGridViewButtonColumn Then
                 DirectCast(c.Col, DataGridViewButtonColumn).Text = c.HeaderText
                 DirectCast(c.Col, DataGridViewButtonColumn).UseColumnTextForButtonValue = c.FieldName = ""
