@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The property search (FrmPesquisaIptu, a DevExpress grid screen) as frmRelReceitasDiversas opens
 ''' it: Button5 shows it modally, the grid lists the properties of the current exercise from the
-''' database, and the user's gesture on the grid decides what comes back into TxtImovel.
+''' database, and the user's gesture on the grid decides what comes back into TxtImovel. Also a
+''' look-up cell of a grid (Exportação para o SINTER).
 ''' </summary>
 <Collection("Database")>
 Public Class DevExpressTests
@@ -70,5 +71,25 @@ Public Class DevExpressTests
         Assert.True(fechou)
         Assert.Equal("", frm.TxtImovel.Text)
         frm.Close()
+    End Sub
+
+    ' Exportação para o SINTER: a SINTER code picked in a row's look-up cell shows its text, and the
+    ' row holds the code that Salvar stores.
+    <Fact>
+    Public Sub LookUpPickShowsItsTextAndHoldsItsCode()
+        DatabaseFixture.Scalar("delete from tb_tipoimovel_iptu where codigo = 9302; insert into tb_tipoimovel_iptu (codigo, descricao) values (9302, 'Apartamento')")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmValidacaoCamposImovel
+        f.Show()
+        f.btnPesquisar.PerformClick()
+        Dim dgv = f.imovelGridControl.Controls.Cast(Of Control)().SelectMany(Function(h) h.Controls.OfType(Of DataGridView)()).First()
+        Dim linha = Enumerable.Range(0, f.imovelGridView.RowCount).First(Function(i) CStr(f.imovelGridView.GetRowCellValue(i, "codigo")) = "9302 - Apartamento")
+        Dim coluna = dgv.Columns.OfType(Of DataGridViewComboBoxColumn)().Single(Function(c) c.Visible).Index
+        dgv.CurrentCell = dgv(coluna, linha)
+        dgv.BeginEdit(True)
+        DirectCast(dgv.EditingControl, ComboBox).SelectedIndex = 1
+        dgv.EndEdit()
+        Assert.Equal("02 - Apartamento", dgv(coluna, linha).FormattedValue)
+        Assert.Equal(2, CInt(f.imovelGridView.GetRowCellValue(linha, "codigoNovoId")))
+        f.Close()
     End Sub
 End Class

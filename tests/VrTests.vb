@@ -174,6 +174,18 @@ Public Class VrTests
         f.Close()
     End Sub
 
+    ' The protocols' grid gets its columns after its list (PopulateColumns after DataSource): the
+    ' row shows the protocol's number, not blank cells.
+    <Fact>
+    Public Sub ProtocolGridShowsItsRowsValues()
+        Configurar()
+        Dim numero = NovoProtocolo()
+        Dim linha As Integer
+        Dim f = Pesquisar(numero, linha)
+        Assert.Contains(numero, Tabela(f.GridControlProtocolo).Rows(linha).Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.FormattedValue)))
+        f.Close()
+    End Sub
+
     ' "Enviar Análise" on a protocol not yet incorporated is refused.
     <Fact>
     Public Sub AnalysisWaitsForTheIncorporation()
