@@ -76,6 +76,68 @@ Namespace XtraGrid.Views.Base
         End Function
     End Class
 
+    ''' <summary>The column of a look-up editor.</summary>
+    Friend Class LookUpGridColumn
+        Inherits DataGridViewComboBoxColumn
+        Public Sub New()
+            CellTemplate = New LookUpGridCell
+        End Sub
+    End Class
+
+    ''' <summary>A cell of a look-up editor: it lists the editor's items, shows the DisplayMember of
+    ''' the item whose ValueMember is its value, and a pick stores that item's ValueMember. Mono's
+    ''' combo cells neither translate so nor take the column's list once the rows exist.</summary>
+    Friend Class LookUpGridCell
+        Inherits DataGridViewComboBoxCell
+        Private ReadOnly Property Edit As RepositoryItemLookUpEdit
+            Get
+                Return TryCast(TryCast(OwningColumn?.Tag, GridColumn)?.ColumnEdit, RepositoryItemLookUpEdit)
+            End Get
+        End Property
+        Public Overrides Property DataSource As Object
+            Get
+                Return If(Edit Is Nothing, MyBase.DataSource, Edit.DataSource)
+            End Get
+            Set(value As Object)
+                MyBase.DataSource = value
+            End Set
+        End Property
+        Public Overrides Property ValueMember As String
+            Get
+                Return If(Edit Is Nothing, MyBase.ValueMember, Edit.ValueMember)
+            End Get
+            Set(value As String)
+                MyBase.ValueMember = value
+            End Set
+        End Property
+        Public Overrides Property DisplayMember As String
+            Get
+                Return If(Edit Is Nothing, MyBase.DisplayMember, Edit.DisplayMember)
+            End Get
+            Set(value As String)
+                MyBase.DisplayMember = value
+            End Set
+        End Property
+
+        ''' <summary>The field result of the editor's item whose field has the text of value.</summary>
+        Private Function Find(field As String, value As Object, result As String) As Object
+            If Edit Is Nothing OrElse value Is Nothing OrElse IsDBNull(value) Then Return Nothing
+            For Each item In DirectCast(ListBindingHelper.GetList(Edit.DataSource), IEnumerable)
+                If Convert.ToString(ColumnView.FieldValue(item, field)) = Convert.ToString(value) Then Return ColumnView.FieldValue(item, result)
+            Next
+            Return Nothing
+        End Function
+
+        Protected Overrides Function GetFormattedValue(value As Object, rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, valueTypeConverter As TypeConverter, formattedValueTypeConverter As TypeConverter, context As DataGridViewDataErrorContexts) As Object
+            Dim shown = MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
+            Return If(Convert.ToString(shown) = Convert.ToString(value), If(Find(ValueMember, value, DisplayMember), shown), shown)
+        End Function
+
+        Public Overrides Function ParseFormattedValue(formattedValue As Object, cellStyle As DataGridViewCellStyle, formattedValueTypeConverter As TypeConverter, valueTypeConverter As TypeConverter) As Object
+            Return If(Find(DisplayMember, formattedValue, ValueMember), MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter))
+        End Function
+    End Class
+
     Public Class ColumnView
         Inherits BaseView
         Private Const Invalid As Integer = Integer.MinValue
@@ -452,22 +514,30 @@ Namespace XtraGrid.Views.Base
 
 
         ''' <summary>Makes the grid column of c match it: a combo for combo and look-up editors, a
-        ''' button for button editors, a check box for Boolean fields, else text.</summary>
+        ''' button for button editors, a check box for Boolean fields, a picture for images, else text.</summary>
         Friend Sub SyncColumn(c As GridColumn, Optional index As Integer = -1)
             Dim edit = c.ColumnEdit
             Dim kind As Type
-            If TypeOf edit Is RepositoryItemComboBox OrElse TypeOf edit Is RepositoryItemLookUpEdit Then
+            If TypeOf edit Is RepositoryItemLookUpEdit Then
+                kind = GetType(LookUpGridColumn)
+            ElseIf TypeOf edit Is RepositoryItemComboBox Then
                 kind = GetType(DataGridViewComboBoxColumn)
             ElseIf TypeOf edit Is RepositoryItemButtonEdit Then
                 kind = GetType(DataGridViewButtonColumn)
             ElseIf FieldType(c.FieldName) Is GetType(Boolean) Then
                 kind = GetType(DataGridViewCheckBoxColumn)
+            ElseIf GetType(Image).IsAssignableFrom(If(FieldType(c.FieldName), GetType(Object))) Then
+                kind = GetType(DataGridViewImageColumn)
             Else
                 kind = GetType(DataGridViewTextBoxColumn)
             End If
-            If c.Col Is Nothing OrElse c.Col.GetType() IsNot kind Then
+            ' Mono's DataGridView finds a column's field when the column is added, not when its
+            ' DataPropertyName changes later: a column whose field changes is made anew.
+            Dim field = If(c.FieldName.Contains("."), "", c.FieldName)
+            If c.Col Is Nothing OrElse c.Col.GetType() IsNot kind OrElse c.Col.DataPropertyName <> field Then
                 Dim col = DirectCast(Activator.CreateInstance(kind), DataGridViewColumn)
                 col.Tag = c
+                col.DataPropertyName = field
                 Dim at = If(c.Col IsNot Nothing, c.Col.Index, If(index >= 0, index, Columns.IndexOf(c)))
                 If c.Col IsNot Nothing Then Grid.Columns.Remove(c.Col)
                 Grid.Columns.Insert(Math.Min(at, Grid.Columns.Count - If(m_selector Is Nothing, 0, 1)), col)
@@ -477,16 +547,9 @@ Namespace XtraGrid.Views.Base
                 .HeaderText = c.HeaderText
                 .Width = Math.Max(5, c.Width)
                 .FillWeight = Math.Max(1, c.Width)
-                .DataPropertyName = If(c.FieldName.Contains("."), "", c.FieldName)
                 .ReadOnly = Not c.OptionsColumn.AllowEdit OrElse c.OptionsColumn.ReadOnly OrElse Not OptionsBehavior.Editable OrElse OptionsBehavior.ReadOnly
                 .SortMode = If(TypeOf c.Col Is DataGridViewTextBoxColumn AndAlso OptionsCustomization.AllowSort, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
             End With
-            Dim lookup = TryCast(edit, RepositoryItemLookUpEdit)
-            If lookup IsNot Nothing Then
-                With DirectCast(c.Col, DataGridViewComboBoxColumn)
-                    .ValueMember = lookup.ValueMember : .DisplayMember = lookup.DisplayMember : .DataSource = lookup.DataSource
-                End With
-            End If
             If TypeOf c.Col Is DataGridViewButtonColumn Then
                 DirectCast(c.Col, DataGridViewButtonColumn).Text = c.HeaderText
                 DirectCast(c.Col, DataGridViewButtonColumn).UseColumnTextForButtonValue = c.FieldName = ""
