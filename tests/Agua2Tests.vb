@@ -435,28 +435,49 @@ Public Class Agua2Tests
         End Try
     End Sub
 
-    ' Impressão de contas: the month's posted bills are gathered for printing and printed, through
-    ' the slip screen, as water bills with their reading, values and consumption history.
+    ''' <summary>
+    ''' Registers the collection type the water bills print through, as a user does on Cadastros >
+    ''' Tipo de Arrecadação: a collection agreement (Tipo "Arrecadação", segment Saneamento) on a new
+    ''' bank. Returns its id.
+    ''' </summary>
+    Private Shared Function TipoArrecadacao(banco As String, convenio As String) As Integer
+        DatabaseFixture.Scalar("delete from tb_tipo_arrecadacao where convenio_cedente = '" & convenio & "'; delete from tb_cadbanc where banco = '" & banco & "';" &
+            " insert into tb_cadbanc (banco, descricao) values ('" & banco & "', 'Banco Água')")
+        Dim f = Forms.FrmTipoArrecadacao
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.CmbBanco.SelectedValue = CInt(N("select id from tb_cadbanc where banco = '" & banco & "'"))
+        f.CmbTipo.SelectedItem = "Arrecadação"
+        f.TxtConvenio_Cedente.Text = convenio
+        f.CmbSegmento.SelectedItem = "Saneamento"
+        f.CmbInativo.SelectedItem = "N"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        f.Close()
+        Return CInt(N("select id from tb_tipo_arrecadacao where convenio_cedente = '" & convenio & "'"))
+    End Function
+
+    ' Impressão de contas: after the month's calculation the posted bills are gathered for printing
+    ' and printed, through the slip screen on the collection type made on its screen, as water
+    ' bills with their reading, values and consumption history.
     <Fact>
     Public Sub MonthBillsArePrinted()
         Leitura(980003, 2, 300, 20)
         MesCalculado()
-        DatabaseFixture.Scalar("delete from tb_tipo_arrecadacao where convenio_cedente = '9801'; delete from tb_cadbanc where banco = '981';" &
-            " insert into tb_cadbanc (banco, descricao) values ('981', 'Banco Água')")
-        DatabaseFixture.Scalar("insert into tb_tipo_arrecadacao (banco, tipo, convenio_cedente, segmento, inativo) select id, 'Arrecadação', '9801', 'Saneamento', 'N' from tb_cadbanc where banco = '981'")
-        Dim tipo = CInt(DatabaseFixture.Scalar("select id from tb_tipo_arrecadacao where convenio_cedente = '9801'"))
+        Dim tipo = TipoArrecadacao("981", "9801")
         Dim f = Forms.FrmImpressao_Agua
         f.Show()
         f.TxtExercicio.Text = "2095"
         f.TxtMes.Text = "3"
         f.TxtCadastro.Text = "980003"
         Stimulsoft.Report.StiReport.LastRenderedText = ""
-        Caixas(Sub() f.BtRequerimento.PerformClick(), , Sub(d)
-                                                             Dim e = DirectCast(d, FrmEmissaoBoleto)
-                                                             e.CmbArrecadacao.SelectedValue = tipo
-                                                             e.BtCarne.PerformClick()
-                                                             e.Close()
-                                                         End Sub)
+        ' The slip screen's click runs after the tick that found it, so its message boxes are answered.
+        Dim avisos = Caixas(Sub() f.BtRequerimento.PerformClick(), , Sub(d) d.BeginInvoke(Sub()
+                                                                                            Dim e = DirectCast(d, FrmEmissaoBoleto)
+                                                                                            e.CmbArrecadacao.SelectedValue = tipo
+                                                                                            e.BtCarne.PerformClick()
+                                                                                            e.Close()
+                                                                                        End Sub))
+        Assert.Empty(avisos)
         f.Close()
         Dim texto = Stimulsoft.Report.StiReport.LastRenderedText
         Assert.Contains("Ligação: 980003 - Carla Cisterna", texto)
@@ -464,16 +485,14 @@ Public Class Agua2Tests
         Assert.Contains("fevereiro/2095 20", texto)
     End Sub
 
-    ' Geração de arquivo de impressão: the month's posted bills become a batch with their bar codes,
-    ' and the batch a fixed-width file for the print shop, one line a bill.
+    ' Geração de arquivo de impressão: the month's posted bills become a batch with their bar codes
+    ' on the collection type made on its screen, and the batch a fixed-width file for the print
+    ' shop, one line a bill.
     <Fact>
     Public Sub PrintFileIsGeneratedForTheMonthBills()
         MesCalculado()
-        DatabaseFixture.Scalar("delete from tb_tipo_arrecadacao where convenio_cedente = '9802'; delete from tb_cadbanc where banco = '982';" &
-            " insert into tb_cadbanc (banco, descricao) values ('982', 'Banco Arquivo');" &
-            " delete from tb_analise_agua where exercicio = 2095; insert into tb_analise_agua (exercicio, mes, setor, valor1, valor2, valor3, valor4, valor5, valor6, valor7) values (2095, 3, 1, '0,7', '7,1', '0', '2', '1', '0', '0')")
-        DatabaseFixture.Scalar("insert into tb_tipo_arrecadacao (banco, tipo, convenio_cedente, segmento, inativo) select id, 'Arrecadação', '9802', 'Saneamento', 'N' from tb_cadbanc where banco = '982'")
-        Dim tipo = CInt(DatabaseFixture.Scalar("select id from tb_tipo_arrecadacao where convenio_cedente = '9802'"))
+        DatabaseFixture.Scalar("delete from tb_analise_agua where exercicio = 2095; insert into tb_analise_agua (exercicio, mes, setor, valor1, valor2, valor3, valor4, valor5, valor6, valor7) values (2095, 3, 1, '0,7', '7,1', '0', '2', '1', '0', '0')")
+        Dim tipo = TipoArrecadacao("982", "9802")
         Dim f = Forms.FrmImpressao_AguaArq
         f.Show()
         f.TxtExercicio.Text = "2095"
