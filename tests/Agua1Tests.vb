@@ -223,10 +223,11 @@ Public Class Agua1Tests
         Forms.FrmAguaOS.Close()
     End Sub
 
-    ' Análise de tratamento: a sector is required unless the values go to every sector.
+    ' Análise de tratamento: a sector is required unless the values go to every sector. Último goes
+    ' to the latest year's analysis, so other tests' later years are removed first.
     <Fact>
     Public Sub TreatmentAnalysisForOneOrEverySector()
-        DatabaseFixture.Scalar("delete from tb_analise_agua where exercicio = 2093; delete from tb_setor_agua; insert into tb_setor_agua (codigo, descricao) values (1, 'Centro'), (2, 'Vila')")
+        DatabaseFixture.Scalar("delete from tb_analise_agua where exercicio >= 2093; delete from tb_setor_agua; insert into tb_setor_agua (codigo, descricao) values (1, 'Centro'), (2, 'Vila')")
         Dim f = Forms.FrmAnalise_Agua
         f.Show()
         f.BtNovo.PerformClick()
