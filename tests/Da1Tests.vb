@@ -29,7 +29,7 @@ Public Class Da1Tests
         Next
         Exec("delete from tb_livro_divida where exercicio in (2076, 2077)")
         Exec("delete from tb_contribuinte where codigo between 91900 and 91999")
-        Exec("insert into tb_contribuinte(codigo,nome,cpf) values (91901,'ANA DEVEDORA','11111111111'),(91902,'BRUNO DEVEDOR','22222222222')")
+        Exec("insert into tb_contribuinte(codigo,nome,cpf) values (91901,'ANA DEVEDORA CONCEIÇÃO','11111111111'),(91902,'BRUNO DEVEDOR','22222222222')")
         If Scalar("select count(*) from tb_sistemas where codigo = 2") = 0 Then Exec("insert into tb_sistemas(codigo,descricao) values (2,'IPTU')")
         Exec("delete from tb_tributos where exercicio in (2076, 2077) and sistema = 2")
         Exec("insert into tb_tributos(exercicio,sistema,tributo,descricao) values (2076,2,1,'IMPOSTO PREDIAL'),(2076,2,3,'EXPEDIENTE'),(2077,2,1,'IMPOSTO PREDIAL'),(2077,2,3,'EXPEDIENTE')")
@@ -257,7 +257,8 @@ Public Class Da1Tests
             Dim tx As New dbExportaLivroDividaTxt
             Assert.Equal(1, CInt(tx.ContarLivro(2077, 5)))
             Assert.Equal("", tx.Gerar(2077, 5))
-            Assert.Contains("ANA DEVEDORA", File.ReadAllText(livro))
+            ' Written in the system's code page (Windows-1252 for pt-BR), accents and all.
+            Assert.Contains("ANA DEVEDORA CONCEIÇÃO", File.ReadAllText(livro, Text.Encoding.GetEncoding(1252)))
         Finally
             File.Delete(livro)
         End Try
