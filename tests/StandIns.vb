@@ -1,14 +1,17 @@
 ''' <summary>
-''' Starts a stand-in server of stubs/ (a net10.0 program, built first if need be) on a free port of
-''' 127.0.0.1 with the arguments given after the port, and waits until it listens.
+''' Starts a stand-in server of stubs/ (a net10.0 program, built first if need be) on 127.0.0.1, on
+''' the port given or, with none (0), on a free one, with the arguments given after the port, and
+''' waits until it listens.
 ''' </summary>
 Friend Module StandIns
 
     Friend Function NoAr(projeto As String, ByRef porta As Integer, Optional argumentos As String = "") As Process
-        Dim livre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        livre.Start()
-        porta = CType(livre.LocalEndpoint, Net.IPEndPoint).Port
-        livre.Stop()
+        If porta = 0 Then
+            Dim livre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            livre.Start()
+            porta = CType(livre.LocalEndpoint, Net.IPEndPoint).Port
+            livre.Stop()
+        End If
         Dim raiz = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         While Not IO.Directory.Exists(IO.Path.Combine(raiz.FullName, "stubs", projeto))
             raiz = raiz.Parent

@@ -44,23 +44,7 @@ Partial Public Class WebTests
 
     ''' <summary>Starts the stand-in server of stubs/ that nome names on its port, keeping its files in pasta.</summary>
     Private Sub NoAr(nome As String, porta As Integer, pasta As String)
-        Dim raiz = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not Directory.Exists(Path.Combine(raiz.FullName, "stubs", nome))
-            raiz = raiz.Parent
-        End While
-        Dim projeto = Path.Combine(raiz.FullName, "stubs", nome)
-        Dim dll = Path.Combine(projeto, "bin", "Debug", "net10.0", nome & ".dll")
-        If Not File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
-        servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & porta & " """ & pasta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        For i = 1 To 50
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", porta)
-                    Exit For
-                End Using
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(200)
-            End Try
-        Next
+        servidor = StandIns.NoAr(nome, porta, """" & pasta & """")
     End Sub
 
     ' The e-mail job: the approval's message screen opens with the approved wording for a new
