@@ -270,28 +270,7 @@ Public Class BancosNoAr
     Private ReadOnly servidor As Process
 
     Public Sub New()
-        Dim livre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        livre.Start()
-        Porta = CType(livre.LocalEndpoint, Net.IPEndPoint).Port
-        livre.Stop()
-        Dim raiz = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.Directory.Exists(IO.Path.Combine(raiz.FullName, "stubs", "Bancos"))
-            raiz = raiz.Parent
-        End While
-        Dim projeto = IO.Path.Combine(raiz.FullName, "stubs", "Bancos")
-        Dim dll = IO.Path.Combine(projeto, "bin", "Debug", "net10.0", "Bancos.dll")
-        If Not IO.File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
-        servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & Porta) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        servidor.BeginOutputReadLine()
-        For i = 1 To 50
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", Porta)
-                    Exit For
-                End Using
-            Catch ex As Net.Sockets.SocketException
-                Thread.Sleep(200)
-            End Try
-        Next
+        servidor = StandIns.NoAr("Bancos", Porta)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -302,24 +302,7 @@ Public Class Iptu1Tests
     End Function
 
     Private Shared Function SinterNoAr(porta As Integer) As Process
-        Dim raiz = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.Directory.Exists(IO.Path.Combine(raiz.FullName, "stubs", "Sinter"))
-            raiz = raiz.Parent
-        End While
-        Dim projeto = IO.Path.Combine(raiz.FullName, "stubs", "Sinter")
-        Dim dll = IO.Path.Combine(projeto, "bin", "Debug", "net10.0", "Sinter.dll")
-        If Not IO.File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
-        Dim servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & porta) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        For i = 1 To 50
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", porta)
-                    Exit For
-                End Using
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(200)
-            End Try
-        Next
-        Return servidor
+        Return StandIns.NoAr("Sinter", porta)
     End Function
 
     ' SINTER job: a property of the year goes to the SINTER stand-in, which answers with a CIB that

@@ -106,24 +106,7 @@ Public Class ProtTests
     End Function
 
     Private Shared Function Servidor() As Process
-        Dim raiz = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.Directory.Exists(IO.Path.Combine(raiz.FullName, "stubs", "Protesto"))
-            raiz = raiz.Parent
-        End While
-        Dim projeto = IO.Path.Combine(raiz.FullName, "stubs", "Protesto")
-        Dim dll = IO.Path.Combine(projeto, "bin", "Debug", "net10.0", "Protesto.dll")
-        If Not IO.File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
-        Dim p = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & Porta) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        For i = 1 To 50
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", Porta)
-                    Exit For
-                End Using
-            Catch ex As Net.Sockets.SocketException
-                Thread.Sleep(200)
-            End Try
-        Next
-        Return p
+        Return StandIns.NoAr("Protesto", Porta)
     End Function
 
     ' Remessa: two certificates go into a 600-column file (header, one line each, trailer) with the

@@ -456,23 +456,7 @@ Public Class VrStandIn
     Private ReadOnly servidor As Process
 
     Public Sub New()
-        Dim raiz = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.Directory.Exists(IO.Path.Combine(raiz.FullName, "stubs", "ViaRapida"))
-            raiz = raiz.Parent
-        End While
-        Dim projeto = IO.Path.Combine(raiz.FullName, "stubs", "ViaRapida")
-        Dim dll = IO.Path.Combine(projeto, "bin", "Debug", "net10.0", "ViaRapida.dll")
-        If Not IO.File.Exists(dll) Then Process.Start("dotnet", "build """ & projeto & """ -nologo -v q").WaitForExit()
-        servidor = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ " & Porta) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        For i = 1 To 50
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", Porta)
-                    Exit For
-                End Using
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(200)
-            End Try
-        Next
+        servidor = StandIns.NoAr("ViaRapida", Porta)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
