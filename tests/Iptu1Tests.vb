@@ -301,16 +301,12 @@ Public Class Iptu1Tests
         Return textos
     End Function
 
-    Private Shared Function SinterNoAr(porta As Integer) As Process
-        Return StandIns.NoAr("Sinter", porta)
-    End Function
-
     ' SINTER job: a property of the year goes to the SINTER stand-in, which answers with a CIB that
     ' lands in the register; sent again, the unit is refused as already included.
     <Fact>
     Public Sub PropertyIsSentToSinterAndGetsItsCib()
         Const porta As Integer = 18089
-        Dim servidor = SinterNoAr(porta)
+        Dim servidor = StandIns.NoAr("Sinter", porta)
         Try
             Scalar("delete from tb_parametros_sinter; delete from tb_log_sinter_imovel where exercicio = 2091; delete from tb_cadastro_iptu where exercicio = 2091; " &
                    "delete from nfs_municipio_ibge where IBGE = '3550308'; delete from tb_logradouro where codigo = 910005")

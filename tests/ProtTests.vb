@@ -105,10 +105,6 @@ Public Class ProtTests
         Return arquivo
     End Function
 
-    Private Shared Function Servidor() As Process
-        Return StandIns.NoAr("Protesto", Porta)
-    End Function
-
     ' Remessa: two certificates go into a 600-column file (header, one line each, trailer) with the
     ' debtor's data, and into the batch's tables; the nosso número carries year and certificate
     ' where the return file reads them.
@@ -164,7 +160,7 @@ Public Class ProtTests
     Public Sub RemittanceIsTransmittedConfirmedAndWithdrawn()
         Remessa("701", "702")
         Dim id = CInt(DatabaseFixture.Scalar("select max(id_protesto) from tb_protesto_detalhe where exercicio = 2094"))
-        Using servidor = ProtTests.Servidor()
+        Using servidor = StandIns.NoAr("Protesto", Porta)
             Try
                 Dim tr As New dbProtesto_Transmissao
                 Dim nome = "B999" & Now.ToString("ddMM") & "." & Now.ToString("yy") & id
