@@ -295,9 +295,10 @@ Public Class dbExportaLivroDividaTxt
 
                             ArqSaida.WriteLine(wdados)
 
-                            ' Clearing the slot codes is required. The Else branch fills the first
-                            ' slot whose code is empty, so leftover codes would push the next
-                            ' record's items toward slot 10.
+                            ' Every slot starts free again, as declared: the Else branch fills the
+                            ' first slot whose code is empty, so leftover codes would push the next
+                            ' record's items toward slot 10, and a slot the next record leaves free
+                            ' is written with a blank description and a zero value.
                             wdados = ""
                             wqual = ""
 
@@ -311,6 +312,8 @@ Public Class dbExportaLivroDividaTxt
                             wtrib8 = ""
                             wtrib9 = ""
                             wtrib10 = ""
+                            wdescr_trib2 = "" : wdescr_trib3 = "" : wdescr_trib4 = "" : wdescr_trib5 = "" : wdescr_trib6 = "" : wdescr_trib7 = "" : wdescr_trib8 = "" : wdescr_trib9 = "" : wdescr_trib10 = ""
+                            wvlr_trib2 = "0,00" : wvlr_trib3 = "0,00" : wvlr_trib4 = "0,00" : wvlr_trib5 = "0,00" : wvlr_trib6 = "0,00" : wvlr_trib7 = "0,00" : wvlr_trib8 = "0,00" : wvlr_trib9 = "0,00" : wvlr_trib10 = "0,00"
 
 
                         End If

@@ -242,12 +242,15 @@ Public Class Da1Tests
     End Sub
 
     ' Inscription of chosen debts (FrmLivroDividaParametro) and the change of their book and page
-    ' on a certificate (FrmExecucao_LivroFolha), and the book exported to text.
+    ' on a certificate (FrmExecucao_LivroFolha), and the book exported to text: each debt's line
+    ' holds its own taxes only, though the debt before it had more.
     <Fact>
     Public Sub InscriptionByParametersPageUpdateAndExport()
+        Incluir(91902, 919299, 2077, 8, 1, 100D, 3, 20D)
         Incluir(91901, 919300, 2077, 8, 1, 40D)
         Dim db As New dbLivroDividaParametro
         Assert.Equal(1, db.BuscaDebitos(2, "919300", "", "", "", "", ""))
+        db.Gerar(5, 2077, New Date(2077, 12, 20), 2, "919299", "", "", "", "", "", "manual", "")
         db.Gerar(5, 2077, New Date(2077, 12, 20), 2, "919300", "", "", "", "", "", "manual", "")
         db.ATUALIZAR_CADASTRO_FINANCEIRO(2077, 5)
         Assert.Equal(5, CInt(Financeiro(919300, "livro_numero")))
@@ -255,10 +258,15 @@ Public Class Da1Tests
         Dim livro = Path.Combine(Application.StartupPath, "LivroDivida20775.txt")
         Try
             Dim tx As New dbExportaLivroDividaTxt
-            Assert.Equal(1, CInt(tx.ContarLivro(2077, 5)))
+            Assert.Equal(2, CInt(tx.ContarLivro(2077, 5)))
             Assert.Equal("", tx.Gerar(2077, 5))
             ' Written in the system's code page (Windows-1252 for pt-BR), accents and all.
-            Assert.Contains("ANA DEVEDORA CONCEIÇÃO", File.ReadAllText(livro, Text.Encoding.GetEncoding(1252)))
+            Dim linhas = File.ReadAllLines(livro, Text.Encoding.GetEncoding(1252))
+            Assert.Contains("ANA DEVEDORA CONCEIÇÃO", linhas(1))
+            ' Ten tax slots of 70 after 723 characters: code, description, value; free ones blank.
+            Dim livre = "00000" & Space(50) & New String("0"c, 15)
+            Assert.Equal("00003" & "EXPEDIENTE".PadRight(50) & "000000000002000", linhas(0).Substring(793, 70))
+            Assert.Equal("00001" & "IMPOSTO PREDIAL".PadRight(50) & "000000000004000" & String.Concat(Enumerable.Repeat(livre, 9)), linhas(1).Substring(723, 700))
         Finally
             File.Delete(livro)
         End Try
