@@ -17,8 +17,7 @@ Public Class FrmRelLogOperacoes
 
         Dim rnd As New Random
 
-        ' Runs with the logged-in user's code before any generation step, even when no generation
-        ' branch is taken below.
+        ' Runs with the logged-in user's code before any generation step.
         objRelLogOperacoes.Deletar_LogOperacoes(WkCodUsuario)
 
         ' Next(999) yields 0 through 998. The same number goes to all three generation calls in
@@ -32,16 +31,20 @@ Public Class FrmRelLogOperacoes
         lblStatus.Text = "gerando.."
         lblStatus.Refresh()
 
-        If CmbTipo.Text = "" Or CmbTipo.Text = "Todos" Then
+        If CmbTipo.Text = "" Or CmbTipo.Text = "Todos" Or CmbTipo.Text = "Cancelada(s)" Then
 
             lblStatus.Text = "gerando cancelamentos.."
             lblStatus.Refresh()
             objRelLogOperacoes.GerarCancelamento(TxtDataInicial.Value, TxtDataFinal.Value, wrandomico, CmbUsuario.Text,
                                                  CInt(CmbUsuario.SelectedValue))
+        End If
+        If CmbTipo.Text = "" Or CmbTipo.Text = "Todos" Or CmbTipo.Text = "Inscrita(s)" Then
             lblStatus.Text = "gerando inscrições.."
             lblStatus.Refresh()
             objRelLogOperacoes.GerarInscricoes(TxtDataInicial.Value, TxtDataFinal.Value, wrandomico, CmbUsuario.Text,
                                                CInt(CmbUsuario.SelectedValue))
+        End If
+        If CmbTipo.Text = "" Or CmbTipo.Text = "Todos" Or CmbTipo.Text = "Paga(s)" Then
             lblStatus.Text = "gerando baixas.."
             lblStatus.Refresh()
             objRelLogOperacoes.GerarPagamentos(TxtDataInicial.Value, TxtDataFinal.Value, wrandomico, CmbUsuario.Text,

@@ -221,32 +221,47 @@ Public Class SysTests
         End Try
     End Sub
 
-    ' Logs Operações: the cancellations of the period (a day) are gathered and printed with who made them.
+    ' Logs Operações: the operations of the period (a day) are gathered and printed with who made them,
+    ' those of the chosen kind only (Cancelada(s)), or of every kind (Todos).
     <Fact>
-    Public Sub OperationsLogPrintsTheCancellationsOfThePeriod()
+    Public Sub OperationsLogPrintsTheChosenKindOfThePeriod()
         Dim id = NovoUsuario("operador")
         CadSis.WkCodUsuario = id
         CadSis.WkUsuario = "operador"
         CadSis.rel_caminho = CadSis.StringConexao
         CadSis.wk_caminho_rel = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
-        DatabaseFixture.Scalar("delete from tb_cancelamento_divida where cadastro = 777; " &
+        DatabaseFixture.Scalar("delete from tb_cancelamento_divida where cadastro = 777; delete from tb_livro_divida where seqsistema = 777; delete from tb_cadastro_financeiro where seqsistema = 777; " &
                                "insert into tb_cancelamento_divida (data, hora, usuario, data_cancelamento, sistema, cadastro, ano, mes, parcela, coddivida, codsubdivida) " &
-                               "values ('2024-03-05', '10:15', 'operador', '2024-03-05', 1, 777, 2024, 1, 1, 0, 0), ('2024-05-05', '10:15', 'operador', '2024-05-05', 1, 777, 2024, 2, 1, 0, 0)")
-        StiReport.LastRenderedText = ""
-        Dim f = Forms.FrmRelLogOperacoes
-        f.Show()
-        ' A one-day period, its end picked at an earlier hour than its start.
-        f.TxtDataInicial.Value = #3/5/2024 9:00:00 AM#
-        f.TxtDataFinal.Value = #3/5/2024 8:00:00 AM#
-        f.Button1.PerformClick()
-        f.Close()
-        For Each viewer In Application.OpenForms.Cast(Of Form).Where(Function(v) v.GetType.Namespace.StartsWith("Stimulsoft")).ToList()
-            viewer.Close()
-        Next
-        Dim texto = StiReport.LastRenderedText
+                               "values ('2024-03-05', '10:15', 'operador', '2024-03-05', 1, 777, 2024, 1, 1, 0, 0), ('2024-05-05', '10:15', 'operador', '2024-05-05', 1, 777, 2024, 2, 1, 0, 0); " &
+                               "insert into tb_livro_divida (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, data_inscricao_divida, dt_geracao, usuario) " &
+                               "values (1, 777, 2024, 3, 1, 0, 0, '2024-03-05', '2024-03-05 11:00', " & id & "); " &
+                               "insert into tb_cadastro_financeiro (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor_pago, pagamento, data_inscricao_divida, id_usuario_baixa, hora_baixa) " &
+                               "values (1, 777, 2024, 4, 1, 0, 0, 50, '2024-03-05', '2024-01-10', " & id & ", '2024-03-05 12:00')")
+        Dim imprime = Function(tipo As String) As String
+                          StiReport.LastRenderedText = ""
+                          Dim f = Forms.FrmRelLogOperacoes
+                          f.Show()
+                          ' A one-day period, its end picked at an earlier hour than its start.
+                          f.TxtDataInicial.Value = #3/5/2024 9:00:00 AM#
+                          f.TxtDataFinal.Value = #3/5/2024 8:00:00 AM#
+                          f.CmbTipo.SelectedItem = tipo
+                          f.Button1.PerformClick()
+                          f.Close()
+                          For Each viewer In Application.OpenForms.Cast(Of Form).Where(Function(v) v.GetType.Namespace.StartsWith("Stimulsoft")).ToList()
+                              viewer.Close()
+                          Next
+                          Return StiReport.LastRenderedText
+                      End Function
+        Dim texto = imprime("Cancelada(s)")
         Assert.Contains("1-777-2024-1-1-0-0", texto)
         Assert.DoesNotContain("1-777-2024-2-1-0-0", texto)
         Assert.Contains(id & " - operador", texto)
+        Assert.DoesNotContain("1-777-2024-3-1-0-0", texto)
+        Assert.DoesNotContain("1-777-2024-4-1-0-0", texto)
+        texto = imprime("Todos")
+        Assert.Contains("1-777-2024-1-1-0-0", texto)
+        Assert.Contains("1-777-2024-3-1-0-0", texto)
+        Assert.Contains("1-777-2024-4-1-0-0", texto)
     End Sub
 
     ' Atualização Banco de Dados Script: the commands of bw_arr_script.txt beside the program run in
