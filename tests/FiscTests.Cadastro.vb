@@ -2,7 +2,7 @@ Imports Arrecadacao
 
 ''' <summary>
 ''' Part FISC, the business register (FrmCadastro_Fiscal) and its registration receipt (see
-''' FiscTests.vb for the clean-up). Business 930001-930002, taxpayer 9301, street 93001.
+''' FiscTests.vb for the clean-up). Business 930001-930008, taxpayer 9301, street 93001.
 ''' </summary>
 Partial Public Class FiscTests
 
@@ -135,6 +135,22 @@ Partial Public Class FiscTests
         f.BtAlterar.PerformClick()
         Caixas(Sub() f.BtSalvar.PerformClick())
         Assert.Equal(50D, CDec(DatabaseFixture.Scalar("SELECT area_predio FROM tb_cadastro_fiscal WHERE cadastro = 930003")))
+        f.Close()
+    End Sub
+
+    ' Próximo after the next business was edited (PostgreSQL writes the row anew at the end of the
+    ' table) lands on it, as SQL Server reads the register in the order of its key.
+    <Fact>
+    Public Sub NextAfterAnEditLandsOnTheFollowingBusiness()
+        For Each cadastro In {930006, 930007, 930008}
+            Empresa(cadastro, "FIXO ANUAL", "2093-03-01")
+        Next
+        DatabaseFixture.Scalar("UPDATE tb_cadastro_fiscal SET razaosocial = 'EMPRESA ALTERADA' WHERE cadastro = 930007")
+        Dim f = Forms.FrmCadastro_Fiscal
+        f.Show()
+        Call (New dbCadastro_Fiscal).MoveProximo(930006)
+        Assert.Equal("930007", f.TxtCadastro.Text)
+        Assert.Equal("EMPRESA ALTERADA", f.TxtRazaoSocial.Text)
         f.Close()
     End Sub
 

@@ -5,6 +5,8 @@
 -- values they carry). Tables are in alphabetical order, one column per line.
 -- Some tables take INSERT ... VALUES without a column list (or SqlBulkCopy without mappings):
 -- their columns stand in the order those statements use, and an identity key stands last.
+-- A table whose records a screen numbers, finds and steps through by a code has that code (with
+-- the system, for exemption types) as its primary key, as the program treats it.
 -- The tables whose names start with "_" (and boletos, notas_faturadas, recadastramento,
 -- ip_his_vvenal, fi_itens) hold the data that the conversion screens
 -- (FrmConversao, FrmConversaoNota, dbImportaBaixas) read from a former system's export.
@@ -984,7 +986,7 @@ CREATE TABLE dbo.tb_cadastro_financeiro_seq (
 GO
 
 CREATE TABLE dbo.tb_cadastro_fiscal (
-    cadastro bigint NULL,
+    cadastro bigint NOT NULL PRIMARY KEY,
     contribuinte int NULL,
     razaosocial varchar(200) NULL,
     nomefantasia varchar(200) NULL,
@@ -3239,7 +3241,7 @@ CREATE TABLE dbo.tb_mensagens (
 GO
 
 CREATE TABLE dbo.tb_motivo_cancelamento (
-    codigo int NULL,
+    codigo int NOT NULL PRIMARY KEY,
     descricao varchar(150) NULL,
     observacao varchar(max) NULL
 )
@@ -3258,7 +3260,7 @@ CREATE TABLE dbo.tb_movimento (
 GO
 
 CREATE TABLE dbo.tb_natureza_itbi (
-    codigo int NULL,
+    codigo int NOT NULL PRIMARY KEY,
     descricao varchar(150) NULL,
     observacao varchar(max) NULL
 )
@@ -4300,10 +4302,11 @@ CREATE TABLE dbo.tb_tipoimovel_iptu (
 GO
 
 CREATE TABLE dbo.tb_tipoisencao (
-    codigo int NULL,
+    codigo int NOT NULL,
     descricao varchar(150) NULL,
     observacao varchar(max) NULL,
-    codigo_sistema int NULL
+    codigo_sistema int NOT NULL,
+    PRIMARY KEY (codigo, codigo_sistema)
 )
 GO
 

@@ -357,7 +357,23 @@ Public Class Session
             Case "BACKUP"
                 If w(1) = "DATABASE" Then Return BackupDatabase(stmt, params, tok, doneFlag)
         End Select
-        Return RunPg(Rewrite(stmt), params, tok, doneFlag)
+        Return RunPg(Rewrite(stmt, AddressOf KeyOf), params, tok, doneFlag)
+    End Function
+
+    ''' <summary>Primary key columns of the tables, by catalog and name as written ("" for none), read once from PostgreSQL's catalog.</summary>
+    Private Shared ReadOnly Keys As New ConcurrentDictionary(Of String, String)
+
+    ''' <summary>The primary key columns of a table (quoted, joined by commas), or Nothing when it has none.</summary>
+    Private Function KeyOf(table As String) As String
+        Dim key = Keys.GetOrAdd(db & "|" & table,
+            Function(k)
+                Using cmd As New NpgsqlCommand("SELECT string_agg(quote_ident(a.attname), ',' ORDER BY c.n) FROM pg_index i, unnest(i.indkey) WITH ORDINALITY c(att, n), pg_attribute a " &
+                                               "WHERE i.indrelid = to_regclass($1) AND i.indisprimary AND a.attrelid = i.indrelid AND a.attnum = c.att", pg)
+                    cmd.Parameters.Add(New NpgsqlParameter With {.Value = table})
+                    Return If(TryCast(cmd.ExecuteScalar(), String), "")
+                End Using
+            End Function)
+        Return If(key = "", Nothing, key)
     End Function
 
     ''' <summary>
@@ -449,6 +465,7 @@ Public Class Session
                     End Using
                     If inTran Then Exec("RELEASE SAVEPOINT stand_in")
                     If st.NewColumns.Count > 0 Then RememberNames(st.NewColumns)
+                    If st.Kind = "CREATE" OrElse st.Kind = "ALTER" OrElse st.Kind = "DROP" Then Keys.Clear()
                     Dim dml = st.Kind = "INSERT" OrElse st.Kind = "UPDATE" OrElse st.Kind = "DELETE" OrElse st.Kind = "MERGE" OrElse
                               (st.Kind = "SELECT" AndAlso Not rows)
                     Dim curcmd = If(st.Kind = "INSERT" OrElse (st.Kind = "SELECT" AndAlso Not rows), &HC3, If(st.Kind = "DELETE", &HC4, If(st.Kind = "UPDATE", &HC5, If(rows, &HC1, 0))))

@@ -1,7 +1,8 @@
 ' SQL Server stand-in: reads the T-SQL that the program sends, splits a batch into statements and
 ' rewrites each one into PostgreSQL, changing only what PostgreSQL does not take (TOP, [brackets],
 ' #temp tables, CONVERT and CAST to T-SQL types, date parts, @@IDENTITY, OUTPUT INSERTED, UPDATE and
-' DELETE with a FROM join, also after a WITH list, T-SQL types in CREATE TABLE). The functions and
+' DELETE with a FROM join, also after a WITH list, T-SQL types in CREATE TABLE), and gives a one-table
+' SELECT without ORDER BY the order of the table's key, as SQL Server reads it. The functions and
 ' operators that PostgreSQL can be given (ISNULL, LEN, string +, ...) live in compat.sql instead.
 
 Public Enum TK
@@ -361,7 +362,8 @@ Public Module TSql
     '-------------------------------------------------------------------------------------------------
     ' The rewrite
     '-------------------------------------------------------------------------------------------------
-    Public Function Rewrite(stmt As List(Of Tok)) As PgStatement
+    ''' <summary>The T-SQL statement as PostgreSQL takes it; keyOf names a table's primary key columns (Nothing for none).</summary>
+    Public Function Rewrite(stmt As List(Of Tok), Optional keyOf As Func(Of String, String) = Nothing) As PgStatement
         Dim t As New List(Of Tok)(stmt)
         Dim r As New PgStatement With {.Kind = If(t.Count > 0 AndAlso t(0).Kind = TK.Word, t(0).Text.ToUpperInvariant, "")}
         If r.Kind = "CREATE" AndAlso t.Count > 2 AndAlso t(1).IsWord("TABLE") Then
@@ -390,6 +392,7 @@ Public Module TSql
         End If
         t.InsertRange(0, ctes)
         OrderBy(t)
+        If r.Kind = "SELECT" AndAlso ctes.Count = 0 AndAlso keyOf IsNot Nothing Then KeyOrder(t, keyOf)
         ' Variables and parameters last, once the tokens have settled.
         For i = 0 To t.Count - 1
             Dim x = t(i)
@@ -827,6 +830,33 @@ Public Module TSql
                 End If
             Next
         Next
+    End Sub
+
+    ''' <summary>
+    ''' A query of one table without ORDER BY reads in the order of the table's primary key, as SQL
+    ''' Server reads a clustered key (PostgreSQL puts an updated row at the end of the table). A query
+    ''' that joins, groups, aggregates or takes DISTINCT stays as it is, as does one of a table without a key.
+    ''' </summary>
+    Private Sub KeyOrder(t As List(Of Tok), keyOf As Func(Of String, String))
+        Dim fromAt = FindWord(t, 1, "FROM")
+        If fromAt < 0 OrElse t(1).IsWord("DISTINCT") OrElse FindWord(t, 1, "ORDER", "GROUP", "HAVING", "UNION", "EXCEPT", "INTERSECT") >= 0 Then Return
+        For k = 1 To fromAt - 1
+            If t(k).IsWord("COUNT", "SUM", "MIN", "MAX", "AVG", "STRING_AGG") AndAlso t(k + 1).IsOp("(") Then Return
+        Next
+        ' FROM name [[AS] alias], then WHERE, LIMIT or the end.
+        Dim p = fromAt + 1
+        If p >= t.Count OrElse t(p).Kind <> TK.Word Then Return
+        If p + 2 < t.Count AndAlso t(p + 1).IsOp(".") Then p += 2
+        Dim table = Render(t.GetRange(fromAt + 1, p - fromAt))
+        Dim qualifier = Render({t(p)})
+        p += 1
+        If p < t.Count AndAlso t(p).IsWord("AS") Then p += 1
+        If p < t.Count AndAlso t(p).Kind = TK.Word AndAlso (t(p).Quoted OrElse Not Keywords.Contains(t(p).Text)) Then qualifier = Render({t(p)}) : p += 1
+        If p < t.Count AndAlso Not t(p).IsWord("WHERE", "LIMIT") Then Return
+        Dim key = keyOf(table)
+        If key Is Nothing Then Return
+        Dim at = FindWord(t, p, "LIMIT")
+        t.Insert(If(at < 0, t.Count, at), Raw("ORDER BY " & String.Join(", ", key.Split(","c).Select(Function(c) qualifier & "." & c))))
     End Sub
 
     ''' <summary>CREATE TABLE with T-SQL types, IDENTITY, CLUSTERED keys and filegroups.</summary>
