@@ -185,7 +185,10 @@ Public Class dbAberturaExercicio
     End Function
 
     Public Function GerarSecaoFace(ByVal exercicio As Integer, ByVal indice As Decimal, ByVal decimais As Boolean, ByVal base As Integer) As String
-        Return Copiar("tb_iptu_secao", "seções / faces", exercicio, base, indice, decimais, Reajuste("valor_predial", "valor_territorial"))
+        ' The screen numbers sections by codigo across the years: the copies take the next free codes.
+        Dim ajustes = Reajuste("valor_predial", "valor_territorial")
+        ajustes("codigo") = "(SELECT ISNULL(MAX(codigo), 0) FROM tb_iptu_secao) + ROW_NUMBER() OVER (ORDER BY t.codigo)"
+        Return Copiar("tb_iptu_secao", "seções / faces", exercicio, base, indice, decimais, ajustes)
     End Function
 
     Public Function ExcluirSecaoFaceIptu(ByVal exercicio As Integer) As String

@@ -363,7 +363,7 @@ Public Class Iptu2Tests
     ' Seção/face, sub-points, owner transfers and the paid-up list.
     <Fact>
     Public Sub OtherIptuReportsPrintTheirRows()
-        Exec("delete from tb_iptu_secao where exercicio = 2081; insert into tb_iptu_secao (exercicio, logradouro, secao, face, valor_territorial, valor_predial) values (2081, 8101, 'S1', 'F2', '55,00', '44,00')")
+        Exec("delete from tb_iptu_secao where exercicio = 2081; insert into tb_iptu_secao (codigo, exercicio, logradouro, secao, face, valor_territorial, valor_predial) values (8101, 2081, 8101, 'S1', 'F2', '55,00', '44,00')")
         Dim secao = Imprime(Sub()
                                 Dim f = Forms.FrmRelIptuSecao
                                 f.Show()

@@ -3002,7 +3002,7 @@ CREATE TABLE dbo.tb_iptu_os_parcelas (
 GO
 
 CREATE TABLE dbo.tb_iptu_secao (
-    codigo int NULL,
+    codigo int NOT NULL PRIMARY KEY,
     exercicio int NULL,
     logradouro int NULL,
     face varchar(50) NULL,
