@@ -74,7 +74,7 @@ Public Class DevExpressTests
     End Sub
 
     ' Exportação para o SINTER: a SINTER code picked in a row's look-up cell shows its text, and the
-    ' row holds the code that Salvar stores.
+    ' row holds the code that Salvar stores, also when the look-up is open again with no pick.
     <Fact>
     Public Sub LookUpPickShowsItsTextAndHoldsItsCode()
         DatabaseFixture.Scalar("delete from tb_tipoimovel_iptu where codigo = 9302; insert into tb_tipoimovel_iptu (codigo, descricao) values (9302, 'Apartamento')")
@@ -90,6 +90,18 @@ Public Class DevExpressTests
         dgv.EndEdit()
         Assert.Equal("02 - Apartamento", dgv(coluna, linha).FormattedValue)
         Assert.Equal(2, CInt(f.imovelGridView.GetRowCellValue(linha, "codigoNovoId")))
+        ' Saved, listed again and opened, the look-up is saved with no pick (each message box closed).
+        Dim caixa As New Timer With {.Interval = 50}
+        AddHandler caixa.Tick, Sub() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(m) m.GetType().Name.Contains("MessageBox"))?.Close()
+        caixa.Start()
+        f.btnSalvar.PerformClick()
+        f.btnPesquisar.PerformClick()
+        coluna = dgv.Columns.OfType(Of DataGridViewComboBoxColumn)().Single(Function(c) c.Visible).Index
+        dgv.CurrentCell = dgv(coluna, linha)
+        dgv.BeginEdit(True)
+        f.btnSalvar.PerformClick()
+        caixa.Dispose()
+        Assert.Equal(2, CInt(DatabaseFixture.Scalar("select codigo_novo from tb_depara_codigo where tipo_validacao = 0 and codigo_antigo = 9302")))
         f.Close()
     End Sub
 End Class

@@ -136,12 +136,19 @@ Namespace XtraGrid.Views.Base
         Public Overrides Function ParseFormattedValue(formattedValue As Object, cellStyle As DataGridViewCellStyle, formattedValueTypeConverter As TypeConverter, valueTypeConverter As TypeConverter) As Object
             Return If(Find(DisplayMember, formattedValue, ValueMember), MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter))
         End Function
+
+        ''' <summary>The editor opens at the cell's item (at none when the cell is empty); Mono's
+        ''' combo opens a bound list at its first item.</summary>
+        Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
+            MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+            Dim combo = DirectCast(DataGridView.EditingControl, ComboBox)
+            combo.SelectedIndex = combo.FindStringExact(Convert.ToString(initialFormattedValue))
+        End Sub
     End Class
 
     Public Class ColumnView
         Inherits BaseView
         Private Const Invalid As Integer = Integer.MinValue
-        Private Shared ReadOnly NoToggle As New Object
         Friend ReadOnly Host As New Panel
         Friend ReadOnly Grid As New ViewGrid
         Private ReadOnly m_findPanel As New Panel, m_find As New TextBox, m_findLabel As New Label, m_footer As New Panel
@@ -152,7 +159,7 @@ Namespace XtraGrid.Views.Base
         Private m_focused As Integer = Invalid
         Private m_curCol As GridColumn
         Private m_binding As Boolean
-        Private m_editOld As Object, m_editCell As New Point(-1, -1), m_downValue As Object, m_changing As Boolean
+        Private m_editOld As Object, m_editCell As New Point(-1, -1), m_changing As Boolean
 
         Public ReadOnly Property Columns As GridColumnCollection
         Public ReadOnly Property OptionsView As New GridOptionsView
@@ -207,12 +214,8 @@ Namespace XtraGrid.Views.Base
             Host.Controls.AddRange({Grid, m_footer, m_findPanel})
             AddHandler m_find.TextChanged, Sub() ApplyFind()
             AddHandler Grid.CellFormatting, AddressOf OnCellFormatting
+            AddHandler Grid.CellPainting, AddressOf OnCellPainting
             AddHandler Grid.CellMouseClick, AddressOf OnCellMouseClick
-            AddHandler Grid.MouseDown, Sub(s, e)
-                                           Dim hit = Grid.HitTest(e.X, e.Y)
-                                           Dim cell = If(hit.RowIndex >= 0 AndAlso hit.ColumnIndex >= 0, Grid(hit.ColumnIndex, hit.RowIndex), Nothing)
-                                           m_downValue = If(cell Is Nothing OrElse hit.RowIndex = If(Grid.CurrentCell?.RowIndex, -1), NoToggle, cell.Value)
-                                       End Sub
             AddHandler Grid.CellValueChanged, AddressOf OnCellValueChanged
             AddHandler Grid.CurrentCellDirtyStateChanged, AddressOf OnDirty
             AddHandler Grid.CurrentCellChanged, AddressOf OnCurrentCellChanged
@@ -651,9 +654,7 @@ Namespace XtraGrid.Views.Base
             If e.RowIndex < 0 OrElse e.RowIndex >= RowCount Then Return
             Dim dc = Grid.Columns(e.ColumnIndex)
             Dim c = TryCast(dc.Tag, GridColumn)
-            If dc Is m_selector Then
-                e.Value = m_checked.Contains(RowKey(m_list(e.RowIndex)))
-            ElseIf c IsNot Nothing Then
+            If c IsNot Nothing Then
                 If dc.DataPropertyName = "" AndAlso Not TypeOf dc Is DataGridViewButtonColumn Then e.Value = FieldValue(m_list(e.RowIndex), c.FieldName)
                 Dim cb = TryCast(Grid(e.ColumnIndex, e.RowIndex), DataGridViewComboBoxCell)
                 If cb IsNot Nothing AndAlso cb.DataSource Is Nothing AndAlso e.Value IsNot Nothing AndAlso Not IsDBNull(e.Value) AndAlso Not cb.Items.Contains(e.Value) Then cb.Items.Add(e.Value)
@@ -669,6 +670,17 @@ Namespace XtraGrid.Views.Base
             If ap.BackColor <> Color.Empty Then e.CellStyle.BackColor = ap.BackColor
             If ap.ForeColor <> Color.Empty Then e.CellStyle.ForeColor = ap.ForeColor
             If ap.Font IsNot Nothing Then e.CellStyle.Font = ap.Font
+        End Sub
+
+        ''' <summary>Draws a check box ticked when its row is ticked (the selector) or its value is
+        ''' True; Mono draws it from its own last click, and the selector's always empty.</summary>
+        Private Sub OnCellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs)
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse e.RowIndex >= RowCount OrElse Not TypeOf Grid.Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn Then Return
+            Dim ticked = If(Grid.Columns(e.ColumnIndex) Is m_selector, m_checked.Contains(RowKey(m_list(e.RowIndex))), Object.Equals(e.Value, True))
+            e.Paint(e.ClipBounds, e.PaintParts And Not DataGridViewPaintParts.ContentForeground)
+            CheckBoxRenderer.DrawCheckBox(e.Graphics, New Point(e.CellBounds.X + (e.CellBounds.Width - 13) \ 2, e.CellBounds.Y + (e.CellBounds.Height - 13) \ 2),
+                                          If(ticked, VisualStyles.CheckBoxState.CheckedNormal, VisualStyles.CheckBoxState.UncheckedNormal))
+            e.Handled = True
         End Sub
 
         Private Sub OnCellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs)
@@ -692,9 +704,11 @@ Namespace XtraGrid.Views.Base
                 RaiseEvent RowCellClick(Me, New RowCellClickEventArgs(New MouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta), e.RowIndex, c))
             ElseIf Not TypeOf dc Is DataGridViewCheckBoxColumn Then
                 Grid.BeginEdit(True)
-            ElseIf Object.Equals(Grid(e.ColumnIndex, e.RowIndex).Value, m_downValue) Then
-                ' A check box toggles on its first click, also in a row that was not focused.
-                Grid(e.ColumnIndex, e.RowIndex).Value = Not Object.Equals(m_downValue, True)
+            Else
+                ' A check box toggles on each click, in any row, and holds its value at once.
+                Dim a As New CancelEventArgs
+                RaiseEvent ShowingEditor(Me, a)
+                If Not a.Cancel Then Grid(e.ColumnIndex, e.RowIndex).Value = Not Object.Equals(Grid(e.ColumnIndex, e.RowIndex).Value, True)
             End If
         End Sub
 
@@ -746,6 +760,9 @@ Namespace XtraGrid.Views.Base
         End Sub
 
         Private Sub OnCellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs)
+            ' A check box is the view's to toggle (OnCellMouseClick): Mono's edit of it would hold a
+            ' click's tick apart and store it only when the cell is left.
+            If TypeOf Grid(e.ColumnIndex, e.RowIndex) Is DataGridViewCheckBoxCell Then e.Cancel = True : Return
             Dim a As New CancelEventArgs
             RaiseEvent ShowingEditor(Me, a)
             If a.Cancel Then e.Cancel = True : Return
