@@ -216,6 +216,12 @@ Namespace XtraGrid.Views.Base
             AddHandler Grid.CellFormatting, AddressOf OnCellFormatting
             AddHandler Grid.CellPainting, AddressOf OnCellPainting
             AddHandler Grid.CellMouseClick, AddressOf OnCellMouseClick
+            ' Space toggles the focused check box as a click does.
+            AddHandler Grid.KeyDown, Sub(s, e)
+                                         If e.KeyCode <> Keys.Space OrElse Not TypeOf Grid.CurrentCell Is DataGridViewCheckBoxCell Then Return
+                                         OnCellMouseClick(s, New DataGridViewCellMouseEventArgs(Grid.CurrentCell.ColumnIndex, Grid.CurrentCell.RowIndex, 0, 0, New MouseEventArgs(MouseButtons.None, 1, 0, 0, 0)))
+                                         e.Handled = True
+                                     End Sub
             AddHandler Grid.CellValueChanged, AddressOf OnCellValueChanged
             AddHandler Grid.CurrentCellDirtyStateChanged, AddressOf OnDirty
             AddHandler Grid.CurrentCellChanged, AddressOf OnCurrentCellChanged
