@@ -844,19 +844,14 @@ Public Module TSql
             If t(k).IsWord("COUNT", "SUM", "MIN", "MAX", "AVG", "STRING_AGG") AndAlso t(k + 1).IsOp("(") Then Return
         Next
         ' FROM name [[AS] alias], then WHERE, LIMIT or the end.
-        Dim p = fromAt + 1
-        If p >= t.Count OrElse t(p).Kind <> TK.Word Then Return
-        If p + 2 < t.Count AndAlso t(p + 1).IsOp(".") Then p += 2
-        Dim table = Render(t.GetRange(fromAt + 1, p - fromAt))
-        Dim qualifier = Render({t(p)})
-        p += 1
-        If p < t.Count AndAlso t(p).IsWord("AS") Then p += 1
-        If p < t.Count AndAlso t(p).Kind = TK.Word AndAlso (t(p).Quoted OrElse Not Keywords.Contains(t(p).Text)) Then qualifier = Render({t(p)}) : p += 1
-        If p < t.Count AndAlso Not t(p).IsWord("WHERE", "LIMIT") Then Return
-        Dim key = keyOf(table)
+        Dim whereAt = FindWord(t, fromAt, "WHERE"), limitAt = FindWord(t, fromAt, "LIMIT")
+        Dim fromEnd = If(whereAt > 0, whereAt, If(limitAt > 0, limitAt, ScopeEnd(t, fromAt)))
+        Dim items = FromItems(t, fromAt + 1, fromEnd)
+        If items.Count <> 1 OrElse items(0).Name Is Nothing OrElse items(0).End <> fromEnd Then Return
+        Dim key = keyOf(items(0).Name)
         If key Is Nothing Then Return
-        Dim at = FindWord(t, p, "LIMIT")
-        t.Insert(If(at < 0, t.Count, at), Raw("ORDER BY " & String.Join(", ", key.Split(","c).Select(Function(c) qualifier & "." & c))))
+        Dim qualifier = If(items(0).Alias, items(0).Name)
+        t.Insert(If(limitAt < 0, t.Count, limitAt), Raw("ORDER BY " & String.Join(", ", key.Split(","c).Select(Function(c) qualifier & "." & c))))
     End Sub
 
     ''' <summary>CREATE TABLE with T-SQL types, IDENTITY, CLUSTERED keys and filegroups.</summary>
