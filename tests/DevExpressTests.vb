@@ -74,10 +74,11 @@ Public Class DevExpressTests
     End Sub
 
     ' Exportação para o SINTER: a SINTER code picked in a row's look-up cell shows its text, and the
-    ' row holds the code that Salvar stores, also when the look-up is open again with no pick.
+    ' row holds the code that Salvar stores, also when the look-up is open again with no pick; an
+    ' unmapped row's look-up opened after it stays empty, so Salvar stores nothing for that row.
     <Fact>
     Public Sub LookUpPickShowsItsTextAndHoldsItsCode()
-        DatabaseFixture.Scalar("delete from tb_tipoimovel_iptu where codigo = 9302; insert into tb_tipoimovel_iptu (codigo, descricao) values (9302, 'Apartamento')")
+        DatabaseFixture.Scalar("delete from tb_tipoimovel_iptu where codigo in (9302, 9303); delete from tb_depara_codigo where codigo_antigo = 9303; insert into tb_tipoimovel_iptu (codigo, descricao) values (9302, 'Apartamento'), (9303, 'Sala')")
         Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmValidacaoCamposImovel
         f.Show()
         f.btnPesquisar.PerformClick()
@@ -90,7 +91,8 @@ Public Class DevExpressTests
         dgv.EndEdit()
         Assert.Equal("02 - Apartamento", dgv(coluna, linha).FormattedValue)
         Assert.Equal(2, CInt(f.imovelGridView.GetRowCellValue(linha, "codigoNovoId")))
-        ' Saved, listed again and opened, the look-up is saved with no pick (each message box closed).
+        ' Saved, listed again and opened, then the unmapped row's, the look-up is saved with no pick
+        ' (each message box closed).
         Dim caixa As New Timer With {.Interval = 50}
         AddHandler caixa.Tick, Sub() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(m) m.GetType().Name.Contains("MessageBox"))?.Close()
         caixa.Start()
@@ -99,9 +101,12 @@ Public Class DevExpressTests
         coluna = dgv.Columns.OfType(Of DataGridViewComboBoxColumn)().Single(Function(c) c.Visible).Index
         dgv.CurrentCell = dgv(coluna, linha)
         dgv.BeginEdit(True)
+        dgv.CurrentCell = dgv(coluna, Enumerable.Range(0, f.imovelGridView.RowCount).First(Function(i) CStr(f.imovelGridView.GetRowCellValue(i, "codigo")) = "9303 - Sala"))
+        dgv.BeginEdit(True)
         f.btnSalvar.PerformClick()
         caixa.Dispose()
         Assert.Equal(2, CInt(DatabaseFixture.Scalar("select codigo_novo from tb_depara_codigo where tipo_validacao = 0 and codigo_antigo = 9302")))
+        Assert.Equal(0, CInt(DatabaseFixture.Scalar("select count(*) from tb_depara_codigo where codigo_antigo = 9303")))
         f.Close()
     End Sub
 End Class

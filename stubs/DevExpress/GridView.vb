@@ -138,10 +138,12 @@ Namespace XtraGrid.Views.Base
         End Function
 
         ''' <summary>The editor opens at the cell's item (at none when the cell is empty); Mono's
-        ''' combo opens a bound list at its first item.</summary>
+        ''' combo opens a bound list at its first item, and from another item goes to none only by
+        ''' way of the first, so the index is set twice.</summary>
         Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
             MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
             Dim combo = DirectCast(DataGridView.EditingControl, ComboBox)
+            combo.SelectedIndex = combo.FindStringExact(Convert.ToString(initialFormattedValue))
             combo.SelectedIndex = combo.FindStringExact(Convert.ToString(initialFormattedValue))
         End Sub
     End Class
