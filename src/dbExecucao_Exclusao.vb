@@ -66,7 +66,7 @@ Public Class dbExecucao_Exclusao
 
             Dim dTable As DataRow
             Dim ds As New DataSet
-            Dim da As New SqlClient.SqlDataAdapter("Select * from tb_execucao_exclusao where id < @id", conn)
+            Dim da As New SqlClient.SqlDataAdapter("Select * from tb_execucao_exclusao where id < @id order by id desc", conn)
 
             da.SelectCommand.Parameters.Add("@id", SqlDbType.Int).Value = id
 

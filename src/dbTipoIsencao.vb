@@ -57,6 +57,10 @@ Public Class dbTipoIsencao
                 cmd.Connection = conn
 
                 If conn.State = ConnectionState.Closed Then conn.Open()
+                Dim cod As Integer = cmd.ExecuteScalar
+                cmd.CommandText = "Select codigo_sistema from tb_tipoisencao where codigo = @codigo"
+                cmd.Parameters.Add("@codigo", SqlDbType.Int).Value = cod
+                Carregar(cod, cmd.ExecuteScalar)
                 conn.Close()
             End If
         Catch ex As Exception
@@ -79,6 +83,10 @@ Public Class dbTipoIsencao
                 cmd.Connection = conn
 
                 If conn.State = ConnectionState.Closed Then conn.Open()
+                Dim cod As Integer = cmd.ExecuteScalar
+                cmd.CommandText = "Select codigo_sistema from tb_tipoisencao where codigo = @codigo"
+                cmd.Parameters.Add("@codigo", SqlDbType.Int).Value = cod
+                Carregar(cod, cmd.ExecuteScalar)
                 conn.Close()
             End If
         Catch ex As Exception
@@ -101,6 +109,10 @@ Public Class dbTipoIsencao
                 cmd.Connection = conn
 
                 If conn.State = ConnectionState.Closed Then conn.Open()
+                Dim cod As Integer = cmd.ExecuteScalar
+                cmd.CommandText = "Select codigo_sistema from tb_tipoisencao where codigo = @codigo"
+                cmd.Parameters.Add("@codigo", SqlDbType.Int).Value = cod
+                Carregar(cod, cmd.ExecuteScalar)
                 conn.Close()
             End If
         Catch ex As Exception
@@ -123,6 +135,10 @@ Public Class dbTipoIsencao
                 cmd.Connection = conn
 
                 If conn.State = ConnectionState.Closed Then conn.Open()
+                Dim cod As Integer = cmd.ExecuteScalar
+                cmd.CommandText = "Select codigo_sistema from tb_tipoisencao where codigo = @codigo"
+                cmd.Parameters.Add("@codigo", SqlDbType.Int).Value = cod
+                Carregar(cod, cmd.ExecuteScalar)
                 conn.Close()
             End If
         Catch ex As Exception

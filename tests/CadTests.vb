@@ -240,6 +240,21 @@ Public Class CadTests
         f.Close()
     End Sub
 
+    ' Exemption types: Próximo and Anterior load the next and previous code with its own system.
+    <Fact>
+    Public Sub TipoDeIsencaoMoves()
+        DatabaseFixture.Scalar("delete from tb_tipoisencao where codigo between 71 and 73; delete from tb_sistemas where codigo in (2, 3); insert into tb_sistemas (codigo, descricao) values (2, 'IPTU'), (3, 'ISS'); " &
+            "insert into tb_tipoisencao (codigo, descricao, observacao, codigo_sistema) values (71, 'APOSENTADO', '1 - Impostos', 2), (72, 'RELIGIOSA', '1 - Impostos', 3), (73, 'DEFICIENTE', '1 - Impostos', 2)")
+        Dim f = Forms.FrmTipoIsencao
+        f.Show()
+        Dim db As New dbTipoIsencao
+        db.MoveProximo(71)
+        Assert.Equal({"72", "RELIGIOSA", "3"}, {f.TxtCodigo.Text, f.TxtDescricao.Text, CStr(f.CmbSistema.SelectedValue)})
+        db.MoveAnterior(72)
+        Assert.Equal({"71", "APOSENTADO", "2"}, {f.TxtCodigo.Text, f.TxtDescricao.Text, CStr(f.CmbSistema.SelectedValue)})
+        f.Close()
+    End Sub
+
     ' Due dates: as many dates as instalments are required; one row a year and system.
     <Fact>
     Public Sub Vencimentos()

@@ -192,6 +192,16 @@ Public Class Da2Tests
         Assert.Equal(1, CInt(Valor("select count(*) from tb_execucao_exclusao where exercicio_certidao = 2042 and contribuinte_final = 8202")))
     End Sub
 
+    ' Cancelar Execução: Anterior from the third cancellation loads the second.
+    <Fact>
+    Public Sub ExecucaoCanceladaAnterior()
+        Sql("insert into tb_execucao_exclusao (exercicio_certidao, certidao_inicial, certidao_final, motivo) values (2042, 1, 1, 'PRIMEIRA'), (2042, 2, 2, 'SEGUNDA'), (2042, 3, 3, 'TERCEIRA')")
+        Dim f = Forms.FrmExecucao_Exclusao
+        f.Show()
+        Call (New dbExecucao_Exclusao).moveanterior(CDbl(Valor("select max(id) from tb_execucao_exclusao")))
+        Assert.Equal("SEGUNDA", f.TxtMotivo.Text)
+    End Sub
+
     ' Atualização de Contribuinte: the certificate passes to another taxpayer with his documents
     ' and address; the former debtor is kept in the history.
     <Fact>
