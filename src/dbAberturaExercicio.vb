@@ -186,7 +186,11 @@ Public Class dbAberturaExercicio
 
     Public Function GerarSecaoFace(ByVal exercicio As Integer, ByVal indice As Decimal, ByVal decimais As Boolean, ByVal base As Integer) As String
         ' The screen numbers sections by codigo across the years: the copies take the next free codes.
-        Dim ajustes = Reajuste("valor_predial", "valor_territorial")
+        ' Its values are text with a decimal comma, as typed (and read by the calculation) in pt-BR: read and written back so.
+        Dim ajustes As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        For Each c In {"valor_predial", "valor_territorial"}
+            ajustes(c) = "REPLACE(LTRIM(STR(ROUND(CAST(REPLACE(REPLACE(t." & c & ", '.', ''), ',', '.') AS numeric(15,2)) * (1 + @indice / 100), @casas), 15, @casas)), '.', ',')"
+        Next
         ajustes("codigo") = "(SELECT ISNULL(MAX(codigo), 0) FROM tb_iptu_secao) + ROW_NUMBER() OVER (ORDER BY t.codigo)"
         Return Copiar("tb_iptu_secao", "seções / faces", exercicio, base, indice, decimais, ajustes)
     End Function

@@ -171,10 +171,11 @@ Public Class SysTests
         Assert.Equal("", db.GerarSetorIptu(2041, 10D, False, 2040))
         Assert.Equal(37D, CDec(DatabaseFixture.Scalar("select valor_territorial from tb_setor_iptu where exercicio = 2041")))
         Assert.StartsWith("Não há registros", db.GerarSetorIptu(2043, 10D, True, 2042))
-        ' Sections are numbered across the years: their copies take new codes.
-        DatabaseFixture.Scalar("delete from tb_iptu_secao where exercicio in (2040, 2041); insert into tb_iptu_secao (codigo, exercicio, logradouro, secao, face) values (4001, 2040, 1, 'S1', 'F1'), (4002, 2040, 1, 'S1', 'F2')")
+        ' Sections are numbered across the years: their copies take new codes. Their values are text with a decimal comma, as the screen stores them.
+        DatabaseFixture.Scalar("delete from tb_iptu_secao where exercicio in (2040, 2041); insert into tb_iptu_secao (codigo, exercicio, logradouro, secao, face, valor_territorial) values (4001, 2040, 1, 'S1', 'F1', '10,00'), (4002, 2040, 1, 'S1', 'F2', '15,50')")
         Assert.Equal("", db.GerarSecaoFace(2041, 10D, True, 2040))
         Assert.Equal(2, CInt(DatabaseFixture.Scalar("select count(distinct codigo) from tb_iptu_secao where exercicio = 2041 and codigo > 4002")))
+        Assert.Equal("17,05", DatabaseFixture.Scalar("select valor_territorial from tb_iptu_secao where exercicio = 2041 and face = 'F2'"))
     End Sub
 
     ' The new year's local plan and tributes point at the new year's accounts, not the old ones.
