@@ -28,7 +28,7 @@ Public Class FrmImpressaoIptu
     ''' </summary>
     Private Sub TxtCadastro_LostFocus(sender As Object, e As System.EventArgs) Handles TxtCadastro.LostFocus
         If TxtCadastro.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtCadastro.Text
+            CmbContribuinte.SelectedValue = If(ChOrdem.Checked, CObj(TxtCadastro.Text), CLng(Val(TxtCadastro.Text)))
         Else
             CmbContribuinte.SelectedValue = -1
         End If
@@ -69,7 +69,7 @@ Public Class FrmImpressaoIptu
 
     Private Sub TxtCadastroFinal_LostFocus(sender As Object, e As System.EventArgs) Handles TxtCadastroFinal.LostFocus
         If TxtCadastroFinal.Text <> "" Then
-            CmbContribuinteFinal.SelectedValue = TxtCadastroFinal.Text
+            CmbContribuinteFinal.SelectedValue = If(ChOrdem.Checked, CObj(TxtCadastroFinal.Text), CLng(Val(TxtCadastroFinal.Text)))
         Else
             CmbContribuinteFinal.SelectedValue = -1
         End If

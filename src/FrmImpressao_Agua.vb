@@ -175,7 +175,7 @@ Public Class FrmImpressao_Agua
             Busca = objImpressao_Agua.BuscaCadastro(TxtCadastro.Text)
             ' An empty return from BuscaCadastro is treated as found.
             If Busca = "" Then
-                CmbContribuinte.SelectedValue = TxtCadastro.Text
+                CmbContribuinte.SelectedValue = CLng(Val(TxtCadastro.Text))
             Else
                 MsgBox("Cadastro não Encontrado!")
                 TxtCadastro.Text = ""
@@ -214,7 +214,7 @@ Public Class FrmImpressao_Agua
     End Sub
     Private Sub TxtCod_Logradouro_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtCod_Logradouro.LostFocus
         If TxtCod_Logradouro.Text <> "" Then
-            CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+            CmbLogradouro.SelectedValue = CInt(Val(TxtCod_Logradouro.Text))
         End If
     End Sub
     Private Sub TxtCod_Logradouro_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtCod_Logradouro.TextChanged
@@ -294,7 +294,7 @@ Public Class FrmImpressao_Agua
 
         ' Setting the combo also fires CmbContribuinte_SelectedIndexChanged, which writes
         ' TxtCadastro too.
-        CmbContribuinte.SelectedValue = cod
+        CmbContribuinte.SelectedValue = CLng(Val(cod))
         TxtCadastro.Text = cod
     End Sub
 End Class

@@ -28,7 +28,7 @@ Public Class FrmIptuDuplicarCadastro
             If x = "" Then
                 ' Selecting by value fires CmbContribuinte_SelectedIndexChanged, which loads the
                 ' address.
-                CmbContribuinte.SelectedValue = TxtCadastro.Text
+                CmbContribuinte.SelectedValue = CLng(Val(TxtCadastro.Text))
             Else
                 MsgBox("Cadastro não encontrado!")
                 TxtCadastro.Text = ""

@@ -375,7 +375,7 @@ Public Class FrmIptuOS
 
                 ' Setting SelectedValue raises SelectedIndexChanged, which writes the code back
                 ' into the text box. The two controls stay in step both ways.
-                cmbContribuinteReq.SelectedValue = txtContribuinteReq.Text
+                cmbContribuinteReq.SelectedValue = CInt(Val(txtContribuinteReq.Text))
 
             Else
                 MsgBox("Contribuinte não Cadastrado!")
@@ -419,7 +419,7 @@ Public Class FrmIptuOS
         If txtCadastroLigacao.Text <> "" Then
             Dim resp As String = objIptuOS.BuscaContribuinteLig(txtCadastroLigacao.Text)
             If resp = "" Then
-                cmbContribuinteLig.SelectedValue = txtCadastroLigacao.Text
+                cmbContribuinteLig.SelectedValue = CLng(Val(txtCadastroLigacao.Text))
                 objIptuOS.CarregaCadLigacao(txtCadastroLigacao.Text)
             Else
                 MsgBox("Contribuinte não Cadastrado para a ligação selecionada!")
@@ -617,7 +617,7 @@ Public Class FrmIptuOS
             Me.txtContribuinteReq.Focus()
         Else
             Me.txtContribuinteReq.Text = retornoCodContribuinte
-            Me.cmbContribuinteReq.SelectedValue = retornoCodContribuinte
+            Me.cmbContribuinteReq.SelectedValue = CInt(Val(retornoCodContribuinte))
         End If
     End Sub
 
@@ -635,7 +635,7 @@ Public Class FrmIptuOS
                 ' An empty reply means the property has a contributor, so the combo and address
                 ' are loaded. Otherwise the code stays without them.
                 If resp = "" Then
-                    cmbContribuinteLig.SelectedValue = txtCadastroLigacao.Text
+                    cmbContribuinteLig.SelectedValue = CLng(Val(txtCadastroLigacao.Text))
                     objIptuOS.CarregaCadLigacao(txtCadastroLigacao.Text)
                 End If
             End If

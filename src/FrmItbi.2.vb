@@ -70,7 +70,7 @@ Partial Public Class FrmItbi
         If TxtContribuinte_Comprador.Text <> "" Then
             ' An empty return from BuscaContribuinteComprador means the code was found.
             If objItbi.BuscaContribuinteComprador(CInt(TxtContribuinte_Comprador.Text)) = "" Then
-                CmbContribuinte_Comprador.SelectedValue = TxtContribuinte_Comprador.Text
+                CmbContribuinte_Comprador.SelectedValue = CInt(Val(TxtContribuinte_Comprador.Text))
             Else
                 MsgBox("Contribuinte Inválido!")
                 CmbContribuinte_Comprador.SelectedValue = -1

@@ -211,7 +211,7 @@ Public Class FrmQuadra_Iptu
     Private Sub TxtLogradouro_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLogradouro.LostFocus
         If TxtLogradouro.Text <> "" Then
             ' Typing a code and leaving the box selects the combo item whose value matches it.
-            CmbLogradouro.SelectedValue = TxtLogradouro.Text
+            CmbLogradouro.SelectedValue = CInt(Val(TxtLogradouro.Text))
         End If
     End Sub
 

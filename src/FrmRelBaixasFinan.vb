@@ -238,7 +238,7 @@ Public Class FrmRelBaixasFinan
         Else
             retorno = BuscaContribuinte(TxtContribuinte.Text)
             If retorno = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

@@ -210,7 +210,7 @@ Public Class FrmRelCadFinanceiro
         If TxtContribuinte.Text <> "" Then
             Dim wreturn As String = BuscaContribuinte(TxtContribuinte.Text)
             If wreturn = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

@@ -202,12 +202,12 @@ Public Class FrmRelImobiliarioIsentos
     End Sub
 
     Private Sub TxtContribuinte_TextChanged(sender As System.Object, e As System.EventArgs) Handles TxtContribuinte.TextChanged
-        ' An empty box sends -1 to the combo, and any other text is passed as the SelectedValue to
+        ' An empty box sends -1 to the combo, and any other code is passed as the SelectedValue to
         ' match, so the combo follows what is typed.
         If TxtContribuinte.Text = "" Then
             CmbContribuinte.SelectedValue = -1
         Else
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
         End If
     
     End Sub

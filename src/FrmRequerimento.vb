@@ -37,7 +37,7 @@ Public Class FrmRequerimento
         If TxtContribuinte.Text = "" Then Exit Sub
         nome = objRequerimento.BuscaContribuinte(CDbl(TxtContribuinte.Text))
         If nome = "" Then
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
         Else
             ' Msg de contribuinte não existe e limpar o text
             MsgBox("Contribuinte não Cadastrado!")

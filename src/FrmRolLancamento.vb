@@ -30,7 +30,7 @@ Public Class FrmRolLancamento
     ''' </summary>
     Private Sub TxtCadastro_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCadastro.LostFocus
         If TxtCadastro.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtCadastro.Text
+            CmbContribuinte.SelectedValue = CLng(Val(TxtCadastro.Text))
 
         Else
             CmbContribuinte.SelectedValue = -1
@@ -72,7 +72,7 @@ Public Class FrmRolLancamento
 
     Private Sub TxtCadastroFinal_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCadastroFinal.LostFocus
         If TxtCadastroFinal.Text <> "" Then
-            CmbContribuinteFinal.SelectedValue = TxtCadastroFinal.Text
+            CmbContribuinteFinal.SelectedValue = CLng(Val(TxtCadastroFinal.Text))
 
         Else
             CmbContribuinteFinal.SelectedValue = -1

@@ -35,7 +35,7 @@ Public Class FrmRolLancamentoIsstx
         ' Pushes the typed registration into the combo box on leaving the field; an empty box sets
         ' SelectedValue to -1 so the combo shows no taxpayer.
         If TxtCadastro.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtCadastro.Text
+            CmbContribuinte.SelectedValue = CLng(Val(TxtCadastro.Text))
         Else
             CmbContribuinte.SelectedValue = -1
         End If
@@ -75,7 +75,7 @@ Public Class FrmRolLancamentoIsstx
 
     Private Sub TxtCadastroFinal_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCadastroFinal.LostFocus
         If TxtCadastroFinal.Text <> "" Then
-            CmbContribuinteFinal.SelectedValue = TxtCadastroFinal.Text
+            CmbContribuinteFinal.SelectedValue = CLng(Val(TxtCadastroFinal.Text))
         Else
             CmbContribuinteFinal.SelectedValue = -1
         End If

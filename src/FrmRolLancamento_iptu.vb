@@ -26,7 +26,7 @@ Public Class FrmRolLancamento_iptu
     ''' </summary>
     Private Sub TxtCadastro_LostFocus(sender As Object, e As EventArgs) Handles TxtCadastro.LostFocus
         If Me.TxtCadastro.Text <> "" Then
-            Me.CmbContribuinte.SelectedValue = CStr(Me.TxtCadastro.Text)
+            Me.CmbContribuinte.SelectedValue = CLng(Val(Me.TxtCadastro.Text))
         Else
             Me.CmbContribuinte.SelectedValue = -1
         End If
@@ -72,7 +72,7 @@ Public Class FrmRolLancamento_iptu
     ''' </summary>
     Private Sub TxtCadastroFinal_LostFocus(sender As Object, e As EventArgs) Handles TxtCadastroFinal.LostFocus
         If Me.TxtCadastroFinal.Text <> "" Then
-            Me.CmbContribuinteFinal.SelectedValue = CStr(Me.TxtCadastroFinal.Text)
+            Me.CmbContribuinteFinal.SelectedValue = CLng(Val(Me.TxtCadastroFinal.Text))
         Else
             Me.CmbContribuinteFinal.SelectedValue = -1
         End If

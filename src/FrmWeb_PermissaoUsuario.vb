@@ -223,7 +223,7 @@ Public Class FrmWeb_PermissaoUsuario
     ''' </summary>
     Private Sub TxtContribuinte_Leave(sender As Object, e As EventArgs) Handles TxtContribuinte.Leave
         Try
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
         Catch ex As Exception
             Call LimparCampos()
         End Try

@@ -65,7 +65,7 @@ Public Class Frmiptu_secao
     ''' </summary>
     Private Sub txtLogradouro_LostFocus(sender As Object, e As EventArgs) Handles txtLogradouro.LostFocus
         If txtLogradouro.Text <> "" Then
-            cmbLogradouro.SelectedValue = txtLogradouro.Text
+            cmbLogradouro.SelectedValue = CInt(Val(txtLogradouro.Text))
         End If
     End Sub
 
@@ -179,14 +179,14 @@ Public Class Frmiptu_secao
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objIptu_secao.MovePrimeiro()
-        cmbLogradouro.SelectedValue = txtLogradouro.Text
+        cmbLogradouro.SelectedValue = CInt(Val(txtLogradouro.Text))
     End Sub
 
     Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If txtExercicio.Text <> "" Then
             codigo = CInt(objIptu_secao.VerificaCodigo(CInt(txtExercicio.Text), CInt(txtLogradouro.Text), cmbFace.Text, txtSecao.Text))
             objIptu_secao.MoveAnterior(codigo)
-            cmbLogradouro.SelectedValue = txtLogradouro.Text
+            cmbLogradouro.SelectedValue = CInt(Val(txtLogradouro.Text))
         End If
     End Sub
 
@@ -194,13 +194,13 @@ Public Class Frmiptu_secao
         If txtExercicio.Text <> "" Then
             codigo = CInt(objIptu_secao.VerificaCodigo(CInt(txtExercicio.Text), CInt(txtLogradouro.Text), cmbFace.Text, txtSecao.Text))
             objIptu_secao.MoveProximo(codigo)
-            cmbLogradouro.SelectedValue = txtLogradouro.Text
+            cmbLogradouro.SelectedValue = CInt(Val(txtLogradouro.Text))
         End If
     End Sub
 
     Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objIptu_secao.MoveUltimo()
-        cmbLogradouro.SelectedValue = txtLogradouro.Text
+        cmbLogradouro.SelectedValue = CInt(Val(txtLogradouro.Text))
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -217,7 +217,7 @@ Public Class Frmiptu_secao
     Private Sub DtGrid_DoubleClick(sender As Object, e As EventArgs) Handles DtGrid.DoubleClick
         Call Carregar()
         If txtLogradouro.Text <> "" Then
-            cmbLogradouro.SelectedValue = txtLogradouro.Text
+            cmbLogradouro.SelectedValue = CInt(Val(txtLogradouro.Text))
         End If
         CadSis.BotaoInicio(ToolBotoes, Frame)
         PainelConsulta.Visible = False
@@ -254,7 +254,7 @@ Public Class Frmiptu_secao
 
     Private Sub TxtCodLogr_LostFocus(sender As Object, e As EventArgs) Handles TxtCodLogr.LostFocus
         If TxtCodLogr.Text <> "" Then
-            cmbLograPesquisa.SelectedValue = TxtCodLogr.Text
+            cmbLograPesquisa.SelectedValue = CInt(Val(TxtCodLogr.Text))
         End If
     End Sub
 

@@ -175,7 +175,7 @@ Partial Public Class FrmItbi
         If TxtContribuinte.Text <> "" Then
             ' Selecting by code raises SelectedIndexChanged, which writes the list's value back
             ' into this box.
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
         End If
     End Sub
 
@@ -262,7 +262,7 @@ Partial Public Class FrmItbi
         If contribuinte = Nothing Or contribuinte = "" Then
             CmbContribuinteCons.Focus()
         Else
-            CmbContribuinteCons.SelectedValue = contribuinte
+            CmbContribuinteCons.SelectedValue = CInt(Val(contribuinte))
         End If
     End Sub
 End Class

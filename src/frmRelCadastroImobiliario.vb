@@ -437,7 +437,7 @@ Public Class FrmRelCadastroImobiliario
     ''' </summary>
     Private Sub TxtCod_Logradouro_LostFocus(sender As Object, e As EventArgs) Handles TxtCod_Logradouro.LostFocus
         If TxtCod_Logradouro.Text <> "" Then
-            CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+            CmbLogradouro.SelectedValue = CInt(Val(TxtCod_Logradouro.Text))
         End If
     End Sub
 
@@ -507,7 +507,7 @@ Public Class FrmRelCadastroImobiliario
             Dim achou As String
             achou = BuscaContribuinte(CDbl(TxtContribuinte.Text))
             If achou = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

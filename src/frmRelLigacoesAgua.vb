@@ -593,7 +593,7 @@ Public Class frmRelLigacoesAgua
         If TxtContribuinte.Text <> "" Then
             Result = BuscaContribuinte(TxtContribuinte.Text)
             If Result = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""
@@ -664,7 +664,7 @@ Public Class frmRelLigacoesAgua
         End If
 
         TxtContribuinte.Text = codigo
-        CmbContribuinte.SelectedValue = codigo
+        CmbContribuinte.SelectedValue = CInt(Val(codigo))
 
 
     End Sub

@@ -119,6 +119,26 @@ Public Class Iptu1Tests
         f.Close()
     End Sub
 
+    ' Cadastro de Quadras: a street code typed in its box and left picks the street, and Salvar
+    ' stores the block with it.
+    <Fact>
+    Public Sub TypedStreetCodeIsSavedWithTheBlock()
+        Scalar("delete from tb_quadra_iptu where exercicio = 2091; delete from tb_logradouro where codigo = 910006; " &
+               "insert into tb_logradouro (codigo, tipo, nome) values (910006, 'RUA', 'RUA DAS QUADRAS')")
+        Dim f = Forms.FrmQuadra_Iptu
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtExercicio.Text = "2091"
+        f.TxtQuadra.Text = "Z"
+        f.TxtLogradouro.Focus()
+        f.TxtLogradouro.Text = "910006"
+        f.TxtDescricao.Focus()
+        f.TxtDescricao.Text = "Quadra Z"
+        Assert.Empty(Mensagens(Sub() f.BtSalvar.PerformClick()))
+        f.Close()
+        Assert.Equal(910006, N("select codigo_logradouro from tb_quadra_iptu where exercicio = 2091 and quadra = 'Z'"))
+    End Sub
+
     ' Points: an empty calculation option is stored as NULL (the calculation skips such points);
     ' deleting a sub-point removes it for every construction type.
     <Fact>
