@@ -657,8 +657,8 @@ Public Class dbCadLeitura_Agua
         FrmCadLeitura_Agua.TxtDataLeitura.Text = dsRow.Item("dataleitura").ToString
         FrmCadLeitura_Agua.TxtLeitura.Text = dsRow.Item("leitura").ToString
         FrmCadLeitura_Agua.TxtConsumo.Text = dsRow.Item("consumo").ToString
-        FrmCadLeitura_Agua.CmbCodigo_Anormalidade.SelectedValue = dsRow.Item("codigo_anormalidade").ToString
-        FrmCadLeitura_Agua.CmbCodigo_Leiturista.SelectedValue = dsRow.Item("codigo_leiturista").ToString
+        FrmCadLeitura_Agua.CmbCodigo_Anormalidade.SelectedValue = CInt(Val(dsRow.Item("codigo_anormalidade").ToString))
+        FrmCadLeitura_Agua.CmbCodigo_Leiturista.SelectedValue = CInt(Val(dsRow.Item("codigo_leiturista").ToString))
 
     End Sub
 

@@ -680,8 +680,8 @@ Public Class dbCadastro_Fiscal
         FrmCadastro_Fiscal.TxtBairro.Text = ""
         FrmCadastro_Fiscal.TxtComplemento.Text = ""
         If WkCep_Unico = "Sim" And novo = "S" Then
-            FrmCadastro_Fiscal.CmbUf.SelectedValue = WkUF_Empresa
-            FrmCadastro_Fiscal.CmbCidade.SelectedValue = WkCidade_Empresa
+            FrmCadastro_Fiscal.CmbUf.SelectedValue = CInt(Val(WkUF_Empresa))
+            FrmCadastro_Fiscal.CmbCidade.SelectedValue = CInt(Val(WkCidade_Empresa))
             FrmCadastro_Fiscal.TxtCep.Text = WkCep_Empresa
         Else
             FrmCadastro_Fiscal.CmbUf.SelectedValue = -1
@@ -1645,8 +1645,8 @@ Public Class dbCadastro_Fiscal
         da.SelectCommand.Parameters.Add("@cod_tributo", SqlDbType.Int).Value = receita
         da.Fill(ds)
         For Each myrow As DataRow In ds.Tables(0).Rows
-            FrmCadastro_Fiscal.CmbSistema.SelectedValue = myrow("sistema").ToString
-            FrmCadastro_Fiscal.CmbTributo.SelectedValue = myrow("cod_tributo").ToString
+            FrmCadastro_Fiscal.CmbSistema.SelectedValue = CInt(Val(myrow("sistema").ToString))
+            FrmCadastro_Fiscal.CmbTributo.SelectedValue = CInt(Val(myrow("cod_tributo").ToString))
             FrmCadastro_Fiscal.TxtValorBase.Text = myrow("valor_base").ToString
 
         Next
@@ -1680,17 +1680,17 @@ Public Class dbCadastro_Fiscal
             bairro = BuscaLogradouro(logradouro)
             If Not bairro = "" Then
                 FrmCadastro_Fiscal.TxtLogradouro.Text = bairro
-                FrmCadastro_Fiscal.CmbLogradouro.SelectedValue = bairro
+                FrmCadastro_Fiscal.CmbLogradouro.SelectedValue = CInt(Val(bairro))
             End If
         End If
         FrmCadastro_Fiscal.TxtNumero.Text = objdata("numero").ToString
         FrmCadastro_Fiscal.TxtBairro.Text = objdata("bairro").ToString
         FrmCadastro_Fiscal.TxtComplemento.Text = objdata("complemento").ToString
         If Not IsDBNull(objdata("uf")) Then
-            FrmCadastro_Fiscal.CmbUf.SelectedValue = objdata("uf").ToString
+            FrmCadastro_Fiscal.CmbUf.SelectedValue = CInt(Val(objdata("uf").ToString))
         End If
         If Not IsDBNull(objdata("cidade")) Then
-            FrmCadastro_Fiscal.CmbCidade.SelectedValue = objdata("cidade").ToString
+            FrmCadastro_Fiscal.CmbCidade.SelectedValue = CInt(Val(objdata("cidade").ToString))
         End If
         FrmCadastro_Fiscal.TxtCep.Text = objdata("cep").ToString
         FrmCadastro_Fiscal.TxtTel_Residencial.Text = objdata("tel_residencial").ToString

@@ -652,8 +652,8 @@ Public Class dbCadastro_Iptu
             .ChInativo.Checked = False
             .TxtCepEntrega.Text = ""
             If WkCep_Unico = "Sim" And novo = "S" Then
-                .CmbUf.SelectedValue = WkUF_Empresa
-                .CmbCidade.SelectedValue = WkCidade_Empresa
+                .CmbUf.SelectedValue = CInt(Val(WkUF_Empresa))
+                .CmbCidade.SelectedValue = CInt(Val(WkCidade_Empresa))
                 .TxtCep.Text = WkCep_Empresa
             Else
                 .CmbUf.SelectedIndex = -1

@@ -357,8 +357,8 @@ Public Class dbCartorio
         FrmCartorio.TxtComplemento.Text = dr("complemento").ToString
         ' These select by bound value, so they only take effect once AlimentaUF and AlimentaCidade
         ' have filled the combos with lists containing these ids.
-        FrmCartorio.CmbUf.SelectedValue = dr("uf").ToString
-        FrmCartorio.CmbCidade.SelectedValue = dr("cidade").ToString
+        FrmCartorio.CmbUf.SelectedValue = CInt(Val(dr("uf").ToString))
+        FrmCartorio.CmbCidade.SelectedValue = CInt(Val(dr("cidade").ToString))
         FrmCartorio.TxtCep.Text = dr("cep").ToString
         FrmCartorio.TxtTelefone.Text = dr("telefone").ToString
         FrmCartorio.TxtContato.Text = dr("contato").ToString

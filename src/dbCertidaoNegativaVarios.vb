@@ -1146,12 +1146,12 @@ Public Class dbCertidaoNegativaVarios
         FrmCertidaoNegativaVarios.TxtCod_Contrib_Requerente.Text = dr("contribuinte_req").ToString
         ' The requerente is shown both as a code in the text box and as a selection in the combo,
         ' so either control reflects the loaded batch.
-        FrmCertidaoNegativaVarios.CmbContribuinte.SelectedValue = dr("contribuinte_req").ToString
+        FrmCertidaoNegativaVarios.CmbContribuinte.SelectedValue = CInt(Val(dr("contribuinte_req").ToString))
         FrmCertidaoNegativaVarios.TxtFinalidade.Text = dr("finalidade").ToString
         FrmCertidaoNegativaVarios.TxtNumero_Protocolo.Text = dr("protocolo").ToString
         FrmCertidaoNegativaVarios.TxtDataEmissao.Value = dr("data_emissao").ToString
         FrmCertidaoNegativaVarios.TxtValidade.Value = dr("validade").ToString
-        FrmCertidaoNegativaVarios.CmbSistema.SelectedValue = dr("sistema").ToString
+        FrmCertidaoNegativaVarios.CmbSistema.SelectedValue = CInt(Val(dr("sistema").ToString))
         FrmCertidaoNegativaVarios.TxtCadastro.Text = dr("cadastro_ini").ToString
 
         FrmCertidaoNegativaVarios.TxtCadastroFinal.Text = dr("cadastro_fin").ToString

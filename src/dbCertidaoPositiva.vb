@@ -1193,13 +1193,13 @@ Public Class dbCertidaoPositiva
         FrmCertidaoPositiva.TxtExercicio.Text = row("exercicio").ToString
         FrmCertidaoPositiva.TxtNr_Certidao.Text = row("nr_certidao").ToString
         FrmCertidaoPositiva.TxtCod_Contrib_Requerente.Text = row("cod_contrib_requerente").ToString
-        FrmCertidaoPositiva.CmbContribuinte.SelectedValue = row("cod_contrib_requerente").ToString
+        FrmCertidaoPositiva.CmbContribuinte.SelectedValue = CInt(Val(row("cod_contrib_requerente").ToString))
         FrmCertidaoPositiva.TxtFinalidade.Text = row("finalidade").ToString
         FrmCertidaoPositiva.TxtDataEmissao.Value = row("dataemissao").ToString
         FrmCertidaoPositiva.TxtValidade.Value = row("validade").ToString
         FrmCertidaoPositiva.TxtContribuinte.Text = row("contribuinte").ToString
         FrmCertidaoPositiva.TxtNomeContribuinte.Text = BuscaNomeContribuinte(CInt(row("contribuinte")))
-        FrmCertidaoPositiva.CmbSistema.SelectedValue = row("sistema").ToString
+        FrmCertidaoPositiva.CmbSistema.SelectedValue = CInt(Val(row("sistema").ToString))
         FrmCertidaoPositiva.TxtCadastro.Text = row("cadastro").ToString
         FrmCertidaoPositiva.TxtEnderecoImovel.Text = row("endereco_imovel").ToString
         FrmCertidaoPositiva.TxtNumero.Text = row("numero").ToString

@@ -549,7 +549,7 @@ Public Class dbCertidaoValorVenalVarios
         FrmCertidaoValorVenalVarios.TxtExercicio.Text = dr("exercicio").ToString
         FrmCertidaoValorVenalVarios.TxtNr_Certidao.Text = dr("nr_certidao").ToString
         FrmCertidaoValorVenalVarios.TxtCod_Contrib_Requerente.Text = dr("contribuinte_requerente").ToString
-        FrmCertidaoValorVenalVarios.CmbContribuinte.SelectedValue = dr("contribuinte_requerente").ToString
+        FrmCertidaoValorVenalVarios.CmbContribuinte.SelectedValue = CInt(Val(dr("contribuinte_requerente").ToString))
         FrmCertidaoValorVenalVarios.TxtDataEmissao.Value = dr("data_emissao").ToString
         FrmCertidaoValorVenalVarios.TxtValidade.Value = dr("data_validade").ToString
         FrmCertidaoValorVenalVarios.TxtCadastro.Text = dr("cadastro").ToString

@@ -241,9 +241,9 @@ Public Class dbCobranca_Agua
 
         linha = myset.Tables(0).Rows(0)
         FrmCobranca_Agua.TxtExercicio.Text = linha("exercicio").ToString
-        ' The code is assigned as text. The combo matches it against the codigo values bound in
-        ' AlimentaCategoria.
-        FrmCobranca_Agua.CmbCategoria.SelectedValue = linha("codigo").ToString
+        ' The code is assigned as an Integer, the type of the codigo values bound in
+        ' AlimentaCategoria, which the combo matches it against.
+        FrmCobranca_Agua.CmbCategoria.SelectedValue = CInt(Val(linha("codigo").ToString))
         FrmCobranca_Agua.TxtValor_agua.Text = linha("valor_agua").ToString
         FrmCobranca_Agua.TxtValor_Esgoto.Text = linha("valor_esgoto").ToString
         FrmCobranca_Agua.TxtValor_Expediente.Text = linha("valor_expediente").ToString

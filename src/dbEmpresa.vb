@@ -363,10 +363,10 @@ Public Class dbEmpresa
         FrmEmpresa.TxtBairro.Text = dr("bairro").ToString()
         ' A NULL state or city leaves the combo box with no selection, as limpar set it.
         If Not IsDBNull(dr("uf")) Then
-            FrmEmpresa.CmbUf.SelectedValue = dr("uf").ToString()
+            FrmEmpresa.CmbUf.SelectedValue = CInt(Val(dr("uf").ToString()))
         End If
         If Not IsDBNull(dr("cidade")) Then
-            FrmEmpresa.CmbCidade.SelectedValue = dr("cidade").ToString()
+            FrmEmpresa.CmbCidade.SelectedValue = CInt(Val(dr("cidade").ToString()))
         End If
         FrmEmpresa.TxtCep.Text = dr("cep").ToString()
         FrmEmpresa.TxtTelefones.Text = dr("telefones").ToString()

@@ -51,7 +51,7 @@ Public Class dbEstorno_Receitas
             If Not IsDBNull(RegTemp.Item("parcela")) Then FrmEstorno_Receitas.TxtParcela.Text = RegTemp.Item("parcela").ToString
             If Not IsDBNull(RegTemp.Item("cddivida")) Then FrmEstorno_Receitas.TxtCodDivida.Text = RegTemp.Item("cddivida").ToString
             If Not IsDBNull(RegTemp.Item("cdsubdivida")) Then FrmEstorno_Receitas.TxtCodSubDivida.Text = RegTemp.Item("cdsubdivida").ToString
-            If Not IsDBNull(RegTemp.Item("contribuinte")) Then FrmEstorno_Receitas.CmbContribuinte.SelectedValue = RegTemp.Item("contribuinte")
+            If Not IsDBNull(RegTemp.Item("contribuinte")) Then FrmEstorno_Receitas.CmbContribuinte.SelectedValue = CInt(RegTemp.Item("contribuinte"))
             Return ""
         Catch ex As Exception
             Return "Erro"

@@ -32,8 +32,8 @@ Public Class dbExclusao_Baixa
             Da.SelectCommand.Parameters.Add("@nossonumero", SqlDbType.Int).Value = nossonumero
             Da.Fill(Ds)
             Dim row As DataRow = Ds.Tables(0).Rows(0)
-            ' sistema and contribuinte are assigned as the raw values, of the type of their combos'
-            ' ValueMember columns, so the selection takes.
+            ' sistema is assigned as the raw value and contribuinte (bigint here) as an Integer, the
+            ' types of their combos' ValueMember columns, so the selection takes.
             If IsDBNull(row.Item("sistema")) = False Then Arrecadacao.FrmExclusao_Baixa.CmbSistema.SelectedValue = row.Item("sistema")
             If IsDBNull(row.Item("seqsistema")) = False Then Arrecadacao.FrmExclusao_Baixa.TxtCadastro.Text = row.Item("seqsistema").ToString()
             If IsDBNull(row.Item("ano")) = False Then Arrecadacao.FrmExclusao_Baixa.TxtAno.Text = row.Item("ano").ToString()
@@ -41,7 +41,7 @@ Public Class dbExclusao_Baixa
             If IsDBNull(row.Item("parcela")) = False Then Arrecadacao.FrmExclusao_Baixa.TxtParcela.Text = row.Item("parcela").ToString()
             If IsDBNull(row.Item("cddivida")) = False Then Arrecadacao.FrmExclusao_Baixa.TxtCodDivida.Text = row.Item("cddivida").ToString()
             If IsDBNull(row.Item("cdsubdivida")) = False Then Arrecadacao.FrmExclusao_Baixa.TxtCodSubDivida.Text = row.Item("cdsubdivida").ToString()
-            If IsDBNull(row.Item("contribuinte")) = False Then Arrecadacao.FrmExclusao_Baixa.CmbContribuinte.SelectedValue = row.Item("contribuinte")
+            If IsDBNull(row.Item("contribuinte")) = False Then Arrecadacao.FrmExclusao_Baixa.CmbContribuinte.SelectedValue = CInt(row.Item("contribuinte"))
             Return ""
         Catch ex As Exception
             Return "Erro"

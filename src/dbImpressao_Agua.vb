@@ -96,7 +96,7 @@ Public Class dbImpressao_Agua
             ' list has the value -1.
             FrmImpressao_Agua.CmbContribuinte.SelectedValue = -1
         Else
-            FrmImpressao_Agua.CmbContribuinte.SelectedValue = FrmImpressao_Agua.TxtCadastroConsulta.Text
+            FrmImpressao_Agua.CmbContribuinte.SelectedValue = CLng(Val(FrmImpressao_Agua.TxtCadastroConsulta.Text))
         End If
         FrmImpressao_Agua.CmbLogradouro.SelectedValue = -1
         FrmImpressao_Agua.CmbCodigo_Leiturista.SelectedValue = -1

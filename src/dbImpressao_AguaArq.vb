@@ -48,7 +48,7 @@ Public Class dbImpressao_AguaArq
             FrmImpressao_AguaArq.TxtMes.Text = .Item("mes_referente").ToString
             ' SelectedValue only finds an item once AlimentaTipoArrecadacao has bound the combo
             ' with ValueMember id, so that method must have run for the collection type to appear.
-            FrmImpressao_AguaArq.CmbArrecadacao.SelectedValue = .Item("tipo_arrecadacao").ToString
+            FrmImpressao_AguaArq.CmbArrecadacao.SelectedValue = CInt(Val(.Item("tipo_arrecadacao").ToString))
             FrmImpressao_AguaArq.TxtMensagem1.Text = .Item("mensagem1").ToString
             FrmImpressao_AguaArq.TxtMensagem2.Text = .Item("mensagem2").ToString
             FrmImpressao_AguaArq.TxtMensagem3.Text = .Item("mensagem3").ToString

@@ -75,15 +75,15 @@ Public Class dbIptuOS
             With FrmIptuOS
                 .txtID.Text = dr("id").ToString
                 .dtDataAbertura.Value = CDate(dr("data_hora_abertura").ToString)
-                .cmbOcorrencia.SelectedValue = dr("codigo_ocorrencia").ToString
-                .cmbServico.SelectedValue = dr("codigo_servico").ToString
+                .cmbOcorrencia.SelectedValue = CInt(Val(dr("codigo_ocorrencia").ToString))
+                .cmbServico.SelectedValue = CInt(Val(dr("codigo_servico").ToString))
                 .txtContribuinteReq.Text = dr("contribuinte_requerente").ToString
                 If .txtContribuinteReq.Text <> "" Then
-                    .cmbContribuinteReq.SelectedValue = .txtContribuinteReq.Text
+                    .cmbContribuinteReq.SelectedValue = CInt(Val(.txtContribuinteReq.Text))
                 End If
                 .txtCadastroLigacao.Text = dr("cadastro_iptu").ToString
                 If .txtCadastroLigacao.Text <> "" Then
-                    .cmbContribuinteLig.SelectedValue = .txtCadastroLigacao.Text
+                    .cmbContribuinteLig.SelectedValue = CLng(Val(.txtCadastroLigacao.Text))
                     ' Called after the requester was read from the row. CarregaCadLigacao fills
                     ' the requester only when it is empty, so the stored requester is kept.
                     CarregaCadLigacao(CInt(.txtCadastroLigacao.Text))

@@ -164,7 +164,7 @@ Public Class dbItbi
             FrmItbi.TxtValorVenal.Text = valorVenal
             ' Round-trips the register code through the contributor combo, so the text box ends up
             ' holding whatever the combo actually selected.
-            FrmItbi.CmbContribuinte.SelectedValue = FrmItbi.TxtContribuinte.Text
+            FrmItbi.CmbContribuinte.SelectedValue = CInt(Val(FrmItbi.TxtContribuinte.Text))
             FrmItbi.TxtContribuinte.Text = FrmItbi.CmbContribuinte.SelectedValue
             ' Until this line TxtEndereco holds codigo_logradouro from the register. Here it is
             ' replaced by the street name.
@@ -202,7 +202,7 @@ Public Class dbItbi
             If Not IsDBNull(dr("alqueires")) Then FrmItbi.TxtAlqueires.Text = FormatNumber(dr("alqueires").ToString, 6)
             If Not IsDBNull(dr("incra")) Then FrmItbi.TxtIncra.Text = dr("incra").ToString
             If Not IsDBNull(dr("cep")) Then FrmItbi.TxtCep.Text = dr("cep").ToString
-            FrmItbi.CmbContribuinte.SelectedValue = FrmItbi.TxtContribuinte.Text
+            FrmItbi.CmbContribuinte.SelectedValue = CInt(Val(FrmItbi.TxtContribuinte.Text))
             FrmItbi.TxtContribuinte.Text = FrmItbi.CmbContribuinte.SelectedValue
         Catch ex As Exception
             LimparCadastro()
@@ -476,7 +476,7 @@ Public Class dbItbi
         ' to tipo_financiamento below.
         FrmItbi.CmbTipo_Itbi.SelectedIndex = dr("tipo_itbi").ToString
         FrmItbi.TxtCadastro.Text = dr("cadastro").ToString
-        FrmItbi.CmbNatureza_Transacao.SelectedValue = dr("natureza_transacao").ToString
+        FrmItbi.CmbNatureza_Transacao.SelectedValue = CInt(Val(dr("natureza_transacao").ToString))
         FrmItbi.TxtEndereco.Text = dr("logradouro").ToString
         FrmItbi.TxtNumero.Text = dr("numero").ToString
         FrmItbi.TxtComplemento.Text = dr("complemento").ToString
@@ -484,7 +484,7 @@ Public Class dbItbi
         FrmItbi.TxtUF.Text = dr("uf").ToString
         FrmItbi.TxtCep.Text = dr("cep").ToString
         FrmItbi.TxtContribuinte.Text = dr("contribuinte_vendedor").ToString
-        FrmItbi.CmbContribuinte.SelectedValue = dr("contribuinte_vendedor").ToString
+        FrmItbi.CmbContribuinte.SelectedValue = CInt(Val(dr("contribuinte_vendedor").ToString))
         FrmItbi.TxtValor_Transacao.Text = dr("valor_transacao").ToString
         FrmItbi.TxtValor_Financiado.Text = dr("valor_financiado").ToString
         FrmItbi.TxtValor_Proporcional.Text = dr("valor_proporcional").ToString
@@ -510,7 +510,7 @@ Public Class dbItbi
         End If
         ' Cartório and broker are nullable. When they are null, the combos keep the -1 set by
         ' Limpar.
-        If Not IsDBNull(dr("codigo_cartorio")) Then FrmItbi.CmbCartorio.SelectedValue = dr("codigo_cartorio").ToString
+        If Not IsDBNull(dr("codigo_cartorio")) Then FrmItbi.CmbCartorio.SelectedValue = CInt(Val(dr("codigo_cartorio").ToString))
         FrmItbi.TxtMatricula.Text = dr("matricula").ToString
         FrmItbi.TxtAlqueires.Text = dr("alqueires").ToString
         FrmItbi.TxtHectares.Text = dr("hectares").ToString
@@ -518,8 +518,8 @@ Public Class dbItbi
         FrmItbi.TxtValorVenal_Instrumento.Text = dr("valor_venal_instrumento").ToString
         FrmItbi.TxtIncra.Text = dr("incra").ToString
         FrmItbi.TxtContribuinte_Comprador.Text = dr("contribuinte_comprador").ToString
-        FrmItbi.CmbContribuinte_Comprador.SelectedValue = dr("contribuinte_comprador").ToString
-        If Not IsDBNull(dr("vendedor")) Then FrmItbi.CmbContribuinte_Corretor.SelectedValue = dr("vendedor").ToString
+        FrmItbi.CmbContribuinte_Comprador.SelectedValue = CInt(Val(dr("contribuinte_comprador").ToString))
+        If Not IsDBNull(dr("vendedor")) Then FrmItbi.CmbContribuinte_Corretor.SelectedValue = CInt(Val(dr("vendedor").ToString))
         FrmItbi.TxtDados_Imovel.Text = dr("dados_imovel").ToString
         FrmItbi.TxtValor_Corretagem.Text = dr("valor_corretagem").ToString
         FrmItbi.TxtBairro.Text = dr("bairro_imovel").ToString

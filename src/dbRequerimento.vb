@@ -38,7 +38,7 @@ Public Class dbRequerimento
             FrmRequerimento.TxtContribuinte.Text = dtr("contribuinte").ToString()
             ' The combo is bound with codigo as its ValueMember (see AlimentaContribuinte), so
             ' this selects the owner whose code equals the contribuinte column.
-            FrmRequerimento.CmbContribuinte.SelectedValue = dtr("contribuinte").ToString()
+            FrmRequerimento.CmbContribuinte.SelectedValue = CInt(Val(dtr("contribuinte").ToString()))
             ' A null codigo_logradouro becomes an empty string, CInt then throws, and the whole
             ' lookup falls to the catch. A street code that exists but is excluded instead shows
             ' the text "Erro" returned by BuscaLogradouro.

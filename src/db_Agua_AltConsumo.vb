@@ -129,7 +129,7 @@ Public Class db_Agua_AltConsumo
             .txtAno.Text = row("ano").ToString
             .cmbMes.SelectedIndex = CInt(row("mes")) - 1
             .txtCadastroLigacao.Text = row("cadastro").ToString
-            .cmbContribuinteLig.SelectedValue = row("cadastro")
+            .cmbContribuinteLig.SelectedValue = CLng(Val(row("cadastro").ToString))
             .txtConsumoAnterior.Text = row("consumo_ant").ToString
             .txtConsumo.Text = row("consumo").ToString
             .txtObservacao.Text = row("observacao").ToString
