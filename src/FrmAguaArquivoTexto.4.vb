@@ -166,9 +166,9 @@ Partial Public Class FrmAguaArquivoTexto
         ' The combo must be filled before SelectedValue is set from the saved setting.
         objArquivoTexto.AlimentaTipoArrecadacao(CmbArrecadacao)
         If strNomeArq <> "agua" Then
-            Me.CmbArrecadacao.SelectedValue = GetSetting("BeldaTia", "Padrao", "idbanco", "")
+            Me.CmbArrecadacao.SelectedValue = CInt(Val(GetSetting("BeldaTia", "Padrao", "idbanco", "")))
         Else
-            Me.CmbArrecadacao.SelectedValue = GetSetting("BeldaTiaagua", "Padrao", "idbanco", "")
+            Me.CmbArrecadacao.SelectedValue = CInt(Val(GetSetting("BeldaTiaagua", "Padrao", "idbanco", "")))
         End If
     End Sub
 #End Region

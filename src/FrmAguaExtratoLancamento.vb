@@ -28,7 +28,7 @@ Public Class FrmAguaExtratoLancamento
             If wcontribuinte = "" Then
                 ' Setting SelectedValue raises SelectedIndexChanged, which writes the code back
                 ' into TxtCadastro.
-                Me.CmbContribuinte.SelectedValue = TxtCadastro.Text
+                Me.CmbContribuinte.SelectedValue = CLng(Val(TxtCadastro.Text))
             Else
                 MsgBox("Cadastro não Encontrado!")
                 TxtCadastro.Text = ""
@@ -92,7 +92,7 @@ Public Class FrmAguaExtratoLancamento
         If TxtCadastro1.Text <> "" Then
             wcontribuinte = objAguaExtratoLancamento.BuscaCadastro(CDbl(TxtCadastro1.Text))
             If wcontribuinte = "" Then
-                Me.CmbContribuinte1.SelectedValue = TxtCadastro1.Text
+                Me.CmbContribuinte1.SelectedValue = CLng(Val(TxtCadastro1.Text))
             Else
                 MsgBox("Cadastro não Encontrado!")
                 TxtCadastro1.Text = ""

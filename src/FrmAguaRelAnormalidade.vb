@@ -92,7 +92,7 @@ Public Class FrmAguaRelAnormalidade
             ' An empty result means the code was found. Any other text means no such taxpayer, so
             ' the field is cleared and refocused.
             If wkContribuinte = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

@@ -70,7 +70,7 @@ Public Class FrmAguaRelLancamentos
     Private Sub TxtContribuinte_LostFocus(sender As Object, e As EventArgs) Handles TxtContribuinte.LostFocus
         If TxtContribuinte.Text <> "" Then
             If BuscaContribuinte(TxtContribuinte.Text) = "" Then
-                CmbContribuinte.SelectedValue = TxtContribuinte.Text
+                CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
             Else
                 MsgBox("Contribuinte não Cadastrado!")
                 TxtContribuinte.Text = ""

@@ -49,7 +49,7 @@ Public Class FrmAlteracaoRuas
                 End If
 
                 TxtCod_Logradouro.Text = codLogradouro
-                CmbLogradouro.SelectedValue = codLogradouro
+                CmbLogradouro.SelectedValue = CInt(Val(codLogradouro))
 
         End Select
     End Sub
@@ -90,7 +90,7 @@ Public Class FrmAlteracaoRuas
                 End If
 
                 TxtCod_Logradouro1.Text = codLogradouro
-                CmbLogradouro1.SelectedValue = codLogradouro
+                CmbLogradouro1.SelectedValue = CInt(Val(codLogradouro))
 
         End Select
     End Sub

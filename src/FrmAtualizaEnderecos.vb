@@ -28,7 +28,7 @@ Public Class FrmAtualizaEnderecos
         ' dialog is in the combo's list.
         If FrmPesqLogr.WNOVO = "S" Then objAtualizaEnderecos.AlimentaLogradouro() 'REALIMENTA O COMBOBOX CASO TENHA CADASTRADO UM NOVO LOGRADOURO
         TxtCod_Logradouro.Text = wCodLogr
-        CmbLogradouro.SelectedValue = wCodLogr
+        CmbLogradouro.SelectedValue = CInt(Val(wCodLogr))
         ' Bairro and CEP are set last, after the selection-change handlers triggered above have
         ' run.
         TxtBairro.Text = wBairroLogr

@@ -39,7 +39,7 @@ Partial Public Class FrmCadastro_Fiscal
     ''' </summary>
     Private Sub TxtCodigo_Mensagem_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtCodigo_Mensagem.LostFocus
         If TxtCodigo_Mensagem.Text <> "" Then
-            CmbCodigo_Mensagem.SelectedValue = TxtCodigo_Mensagem.Text
+            CmbCodigo_Mensagem.SelectedValue = CInt(Val(TxtCodigo_Mensagem.Text))
         End If
     End Sub
 
@@ -259,11 +259,16 @@ Partial Public Class FrmCadastro_Fiscal
 
     ''' <summary>
     ''' Leaving the item code box selects the item with that code in the description combo, which
-    ''' keeps the code and the description in step.
+    ''' keeps the code and the description in step. The activity details (AlimentaDetalhes) are
+    ''' valued by their int codigo, the other item lists by text.
     ''' </summary>
     Private Sub TxtItem_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtItem.LostFocus
         If TxtItem.Text <> "" Then
-            CmbDescricaoItem.SelectedValue = TxtItem.Text
+            If CmbDescricaoItem.ValueMember = "codigo" Then
+                CmbDescricaoItem.SelectedValue = CInt(Val(TxtItem.Text))
+            Else
+                CmbDescricaoItem.SelectedValue = TxtItem.Text
+            End If
         End If
     End Sub
 
@@ -827,7 +832,7 @@ Partial Public Class FrmCadastro_Fiscal
     ''' </summary>
     Private Sub TxtAtividades_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAtividades.LostFocus
         If TxtAtividades.Text <> "" Then
-            CmbAtividades.SelectedValue = TxtAtividades.Text
+            CmbAtividades.SelectedValue = CInt(Val(TxtAtividades.Text))
         End If
     End Sub
 
@@ -872,7 +877,7 @@ Partial Public Class FrmCadastro_Fiscal
         Else
             If f.WNOVO = "S" Then objCadastro_Fiscal.AlimentaContribuinte()
             TxtContribuinte.Text = f.codContrib
-            CmbContribuinte.SelectedValue = f.codContrib
+            CmbContribuinte.SelectedValue = CInt(Val(f.codContrib))
         End If
     End Sub
 
@@ -887,7 +892,7 @@ Partial Public Class FrmCadastro_Fiscal
         Else
             If f.WNOVO = "S" Then objCadastro_Fiscal.AlimentaLogradouro()
             TxtLogradouro.Text = f.codContrib
-            CmbLogradouro.SelectedValue = f.codContrib
+            CmbLogradouro.SelectedValue = CInt(Val(f.codContrib))
             TxtNumero.Focus()
         End If
     End Sub

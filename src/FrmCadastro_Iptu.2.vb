@@ -234,7 +234,7 @@ Partial Public Class FrmCadastro_Iptu
         If TxtCod_Logradouro.Text <> "" Then
             ' Leaving the box with a code selects the matching street. The street's neighbourhood
             ' is looked up again here directly.
-            CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+            CmbLogradouro.SelectedValue = CInt(Val(TxtCod_Logradouro.Text))
             If TxtCod_Logradouro.Text <> "" Then
                 objCadastro_Iptu.BuscaLogradouroBairro(TxtCod_Logradouro.Text)
             End If
@@ -251,7 +251,7 @@ Partial Public Class FrmCadastro_Iptu
     Private Sub TxtContribuinte_LostFocus(sender As Object, e As EventArgs) Handles TxtContribuinte.LostFocus
         If TxtContribuinte.Text <> "" Then
             ' Leaving the box with a taxpayer code selects the matching taxpayer in the combo.
-            CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
         End If
     End Sub
     Private Sub TxtContribuinte_TextChanged(sender As Object, e As EventArgs) Handles TxtContribuinte.TextChanged

@@ -247,7 +247,7 @@ Partial Public Class FrmCadastro_Iptu
     Private Sub TxtSocio_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSocio.LostFocus
 
         If TxtSocio.Text <> "" Then
-            CmbSocio.SelectedValue = TxtSocio.Text
+            CmbSocio.SelectedValue = CInt(Val(TxtSocio.Text))
         End If
 
     End Sub
@@ -496,7 +496,7 @@ Partial Public Class FrmCadastro_Iptu
             End If
 
             Me.TxtContribuinte.Text = codContrib
-            Me.CmbContribuinte.SelectedValue = codContrib
+            Me.CmbContribuinte.SelectedValue = CInt(Val(codContrib))
         End If
     End Sub
 
@@ -638,7 +638,7 @@ Partial Public Class FrmCadastro_Iptu
             End If
 
             Me.TxtCod_Logradouro.Text = codLogrador
-            Me.CmbLogradouro.SelectedValue = codLogrador
+            Me.CmbLogradouro.SelectedValue = CInt(Val(codLogrador))
             TxtNumero.Focus()
         End If
     End Sub

@@ -138,7 +138,7 @@ Public Class FrmCadastros
             FrmConsulta_Valores.TxtContribuinte.Text = TxtContribuinte.Text
             ' The taxpayer goes into both the text box and the combo's selected value, so both
             ' show the same person.
-            FrmConsulta_Valores.CmbContribuinte.SelectedValue = TxtContribuinte.Text
+            FrmConsulta_Valores.CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
 
             FrmConsulta_Valores.ShowDialog()
 

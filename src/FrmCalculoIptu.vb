@@ -26,7 +26,7 @@ Public Class FrmCalculoIptu
     End Sub
     Private Sub TxtCadastro_LostFocus(sender As Object, e As EventArgs) Handles TxtCadastro.LostFocus
         If TxtCadastro.Text <> "" Then
-            Me.CmbContribuinte.SelectedValue = TxtCadastro.Text
+            Me.CmbContribuinte.SelectedValue = CLng(Val(TxtCadastro.Text))
         Else
             Me.CmbContribuinte.SelectedValue = -1
         End If
@@ -232,7 +232,7 @@ Public Class FrmCalculoIptu
     End Sub
     Private Sub TxtCadastro1_LostFocus(sender As Object, e As EventArgs) Handles TxtCadastro1.LostFocus
         If Me.TxtCadastro1.Text <> "" Then
-            Me.CmbContribuinte1.SelectedValue = Me.TxtCadastro1.Text
+            Me.CmbContribuinte1.SelectedValue = CLng(Val(Me.TxtCadastro1.Text))
         Else
             Me.CmbContribuinte1.SelectedValue = -1
         End If

@@ -16,7 +16,7 @@ Public Class FrmCalculoIssTx
 
     Private Sub TxtCadastro_LostFocus(sender As Object, e As EventArgs) Handles TxtCadastro.LostFocus
         If TxtCadastro.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtCadastro.Text
+            CmbContribuinte.SelectedValue = CLng(Val(TxtCadastro.Text))
         Else
             CmbContribuinte.SelectedValue = -1
         End If

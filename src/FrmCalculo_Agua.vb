@@ -75,7 +75,7 @@ Public Class FrmCalculo_Agua
 
         '-- Quando o cursor estiver no campo contribuinte, e for digitado o cadastro, deverá ser exibido o mesmo
         If TxtCadastro.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtCadastro.Text
+            CmbContribuinte.SelectedValue = CLng(Val(TxtCadastro.Text))
         Else
             CmbContribuinte.SelectedValue = -1
         End If
@@ -360,7 +360,7 @@ Public Class FrmCalculo_Agua
 
 
         If TxtCod_Logradouro.Text <> "" Then
-            CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+            CmbLogradouro.SelectedValue = CInt(Val(TxtCod_Logradouro.Text))
         End If
 
     End Sub
@@ -709,7 +709,7 @@ Public Class FrmCalculo_Agua
             TxtCadastro.Focus()
         Else
             TxtCadastro.Text = CodAgua
-            CmbContribuinte.SelectedValue = CodAgua
+            CmbContribuinte.SelectedValue = CLng(Val(CodAgua))
         End If
 
     End Sub

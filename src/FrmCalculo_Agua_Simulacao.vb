@@ -55,7 +55,7 @@ Public Class FrmCalculo_Agua_Simulacao
 
     Private Sub TxtCadastro_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtCadastro.LostFocus
         If TxtCadastro.Text <> "" Then
-            CmbContribuinte.SelectedValue = TxtCadastro.Text
+            CmbContribuinte.SelectedValue = CLng(Val(TxtCadastro.Text))
         Else
             CmbContribuinte.SelectedValue = -1
         End If
@@ -194,7 +194,7 @@ Public Class FrmCalculo_Agua_Simulacao
 
     Private Sub TxtCod_Logradouro_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtCod_Logradouro.LostFocus
         If TxtCod_Logradouro.Text <> "" Then
-            CmbLogradouro.SelectedValue = TxtCod_Logradouro.Text
+            CmbLogradouro.SelectedValue = CInt(Val(TxtCod_Logradouro.Text))
         End If
     End Sub
 
@@ -347,7 +347,7 @@ Public Class FrmCalculo_Agua_Simulacao
                 TxtCadastro.Focus()
             Case Else
                 TxtCadastro.Text = Cadastro
-                CmbContribuinte.SelectedValue = Cadastro
+                CmbContribuinte.SelectedValue = CLng(Val(Cadastro))
         End Select
     End Sub
 

@@ -48,7 +48,7 @@ Public Class FrmCertidaoValorVenalVarios
             If objCertidaoValorVenalVarios.BuscaContribuinte(CInt(TxtCod_Contrib_Requerente.Text)) = "" Then
                 ' Setting SelectedValue raises the combo's change events, and those write the
                 ' selected value back into this code box.
-                CmbContribuinte.SelectedValue = TxtCod_Contrib_Requerente.Text
+                CmbContribuinte.SelectedValue = CInt(Val(TxtCod_Contrib_Requerente.Text))
             Else
                 MsgBox("Contribuinte Inválido!")
                 CmbContribuinte.SelectedValue = -1

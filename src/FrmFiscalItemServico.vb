@@ -17,7 +17,7 @@ Public Class FrmFiscalItemServico
             ' numeric.
             Dim WkDescricao As String = CStr(objFiscalItemServico.BuscaGrupo(CDbl(TxtGrupo.Text)))
             If WkDescricao = "" Then
-                CmbGrupoDescricao.SelectedValue = TxtGrupo.Text
+                CmbGrupoDescricao.SelectedValue = CInt(Val(TxtGrupo.Text))
                 objFiscalItemServico.AlimentaGrid(GridConsulta, GridView1, TxtGrupo.Text)
             Else
                 MsgBox("Grupo não Cadastrado!")

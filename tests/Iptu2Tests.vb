@@ -118,6 +118,25 @@ Public Class Iptu2Tests
         Assert.Equal(3, Valor("select count(*) from tb_calculo_iptu where exercicio = 2081 and cadastro = 810001 and data_exclusao is not null and usuario_exclusao = 81"))
     End Sub
 
+    ' A record number typed and left selects its property in the combo valued by the bigint cadastro,
+    ' and the combo's change handler keeps the number in the box.
+    <Fact>
+    Public Sub TypedRecordNumberSelectsItsProperty()
+        Dim f = Forms.FrmCalculoIptu
+        f.Show()
+        f.TxtExercicio.Text = "2081"
+        Sai(f.TxtExercicio)
+        f.TxtCadastro.Text = "810002"
+        Sai(f.TxtCadastro)
+        Assert.Equal("BRUNO COSTA", f.CmbContribuinte.Text)
+        Assert.Equal("810002", f.TxtCadastro.Text)
+    End Sub
+
+    ''' <summary>Leaving a box, as the user does with Tab: its LostFocus handler runs.</summary>
+    Private Shared Sub Sai(caixa As Control)
+        GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caixa, {EventArgs.Empty})
+    End Sub
+
     ' A property with no land area and no frontage is still calculated, and the inconsistencies are
     ' logged for the calculation's report.
     <Fact>
