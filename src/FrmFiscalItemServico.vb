@@ -136,7 +136,7 @@ Public Class FrmFiscalItemServico
             ' Val keeps only the leading number, so a cell holding "0012" loads as "12".
             TxtExercicio.Text = CStr(Val(GridView1.GetFocusedRowCellValue("Exercicio").ToString))
             TxtGrupo.Text = CStr(Val(GridView1.GetFocusedRowCellValue("Grupo").ToString))
-            CmbGrupoDescricao.SelectedValue = Val(GridView1.GetFocusedRowCellValue("Grupo").ToString)
+            CmbGrupoDescricao.SelectedValue = CInt(Val(GridView1.GetFocusedRowCellValue("Grupo").ToString))
             TxtSubItemLista.Text = CStr(Val(GridView1.GetFocusedRowCellValue("SubItemLista").ToString))
             TxtDescItemLista.Text = GridView1.GetFocusedRowCellValue("DescItemLista").ToString
             TxtAliquota.Text = GridView1.GetFocusedRowCellValue("Aliquota").ToString
