@@ -264,11 +264,7 @@ Partial Public Class FrmCadastro_Fiscal
     ''' </summary>
     Private Sub TxtItem_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtItem.LostFocus
         If TxtItem.Text <> "" Then
-            If CmbDescricaoItem.ValueMember = "codigo" Then
-                CmbDescricaoItem.SelectedValue = CInt(Val(TxtItem.Text))
-            Else
-                CmbDescricaoItem.SelectedValue = TxtItem.Text
-            End If
+            CmbDescricaoItem.SelectedValue = If(CmbDescricaoItem.ValueMember = "codigo", CObj(CInt(Val(TxtItem.Text))), TxtItem.Text)
         End If
     End Sub
 
