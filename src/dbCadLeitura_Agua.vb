@@ -654,7 +654,7 @@ Public Class dbCadLeitura_Agua
         FrmCadLeitura_Agua.TxtExercicio.Text = dsRow.Item("exercicio").ToString
         FrmCadLeitura_Agua.TxtMes.Text = dsRow.Item("mes").ToString
         FrmCadLeitura_Agua.TxtCadastro.Text = dsRow.Item("cadastro").ToString
-        FrmCadLeitura_Agua.TxtDataLeitura.Text = dsRow.Item("dataleitura").ToString
+        FrmCadLeitura_Agua.TxtDataLeitura.Text = Left(dsRow.Item("dataleitura").ToString, 10)
         FrmCadLeitura_Agua.TxtLeitura.Text = dsRow.Item("leitura").ToString
         FrmCadLeitura_Agua.TxtConsumo.Text = dsRow.Item("consumo").ToString
         FrmCadLeitura_Agua.CmbCodigo_Anormalidade.SelectedValue = CInt(Val(dsRow.Item("codigo_anormalidade").ToString))
@@ -684,7 +684,7 @@ Public Class dbCadLeitura_Agua
         FrmCadLeitura_Agua.TxtExercicio.Text = dsRow.Item("exercicio").ToString
         FrmCadLeitura_Agua.TxtMes.Text = dsRow.Item("mes").ToString
         FrmCadLeitura_Agua.TxtCadastro.Text = dsRow.Item("cadastro").ToString
-        FrmCadLeitura_Agua.TxtDataLeitura.Text = dsRow.Item("dataleitura").ToString
+        FrmCadLeitura_Agua.TxtDataLeitura.Text = Left(dsRow.Item("dataleitura").ToString, 10)
         FrmCadLeitura_Agua.TxtLeitura.Text = dsRow.Item("leitura").ToString
         FrmCadLeitura_Agua.TxtConsumo.Text = dsRow.Item("consumo").ToString
 

@@ -490,7 +490,7 @@ Public Class dbItbi
         FrmItbi.TxtValor_Proporcional.Text = dr("valor_proporcional").ToString
         FrmItbi.TxtValor_Recolher.Text = dr("valor_recolher").ToString
         FrmItbi.CmbTipo_Financiamento.SelectedIndex = dr("tipo_financiamento").ToString
-        FrmItbi.TxtData_Transacao.Text = dr("data_transacao").ToString
+        FrmItbi.TxtData_Transacao.Value = dr("data_transacao")
         ' A stored 1 selects the first option, and any other value, including 0, selects the
         ' second. The same holds for totalidade_imovel and intermediacao.
         If dr("tipo_instrumento").ToString = 1 Then

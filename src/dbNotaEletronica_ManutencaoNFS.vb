@@ -54,9 +54,7 @@ Public Class dbNotaEletronica_ManutencaoNFS
             ' lists that state's cities, and an id of 0 matches no item.
             .CmbUf.SelectedValue = estadoId
             .CmbCidade.SelectedValue = cidadeId
-            ' The date reaches the picker as text, so it depends on the current culture's date
-            ' format.
-            .dtDataEmissao.Text = dRow("dataemissao").ToString
+            .dtDataEmissao.Value = dRow("dataemissao")
             .txtRazaoSocial.Text = dRow("razaosocial").ToString
             .txtCPFCNPJ.Text = dRow("cpfcnpjdest").ToString
             .txtInscMun.Text = dRow("inscrmunicipal").ToString

@@ -205,9 +205,7 @@ Public Class dbParcelamento_Parametros
             FrmParcelamentoParametros.TxtID.Text = row.Item("id").ToString
             FrmParcelamentoParametros.TxtExercicio.Text = row.Item("exercicio").ToString
             FrmParcelamentoParametros.TxtLei.Text = row.Item("lei").ToString
-            ' Set through Text rather than Value, so the control parses the row value's ToString
-            ' form.
-            FrmParcelamentoParametros.TxtDataLimite.Text = row.Item("data_limite").ToString
+            FrmParcelamentoParametros.TxtDataLimite.Value = row.Item("data_limite")
             FrmParcelamentoParametros.TxtMax_Parcela.Text = row.Item("max_parcela").ToString
             ' When parcela_final is NULL the box keeps the empty text left by limpar.
             If Not IsDBNull(row.Item("parcela_final")) Then

@@ -365,7 +365,7 @@ Public Class dbReceitas_Diretas
         FrmReceitas_Diretas.TxtGuia.Text = row("numero_guia").ToString
         ' CarregaItens takes the year from this field to name the items, so the date must be
         ' filled before the items are loaded.
-        FrmReceitas_Diretas.TxtDataEmissao.Text = row("data_emissao").ToString
+        FrmReceitas_Diretas.TxtDataEmissao.Value = row("data_emissao")
         FrmReceitas_Diretas.TxtContribuinte.Text = row("contribuinte").ToString
         FrmReceitas_Diretas.CmbContribuinte.SelectedValue = CInt(Val(row("contribuinte").ToString))
         FrmReceitas_Diretas.TxtValorTotal.Text = row("valor_total").ToString

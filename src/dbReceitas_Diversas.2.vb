@@ -383,12 +383,12 @@ Public Class dbReceitas_Diversas
         da.Fill(ds)
         Dim row As DataRow = ds.Tables(0).Rows(0)
         FrmReceitas_Diversas.TxtGuia.Text = row("numero_guia").ToString
-        FrmReceitas_Diversas.TxtDataEmissao.Text = row("data_emissao").ToString
+        FrmReceitas_Diversas.TxtDataEmissao.Value = row("data_emissao")
         FrmReceitas_Diversas.TxtContribuinte.Text = row("contribuinte").ToString
         FrmReceitas_Diversas.CmbContribuinte.SelectedValue = CInt(Val(row("contribuinte").ToString))
         FrmReceitas_Diversas.TxtValorTotal.Text = row("valor_total").ToString
         FrmReceitas_Diversas.TxtDescricao.Text = row("descricao").ToString
-        FrmReceitas_Diversas.TxtVencimento.Text = row("data_vencimento").ToString
+        FrmReceitas_Diversas.TxtVencimento.Value = row("data_vencimento")
         FrmReceitas_Diversas.TxtQtdParcela.Text = row("quantidade_parcela").ToString
         If Not IsDBNull(row("imovel")) Then FrmReceitas_Diversas.TxtImovel.Text = row("imovel").ToString Else FrmReceitas_Diversas.TxtImovel.Text = ""
         CarregaItens(numero_guia)

@@ -850,13 +850,11 @@ Public Class db_NotaEletronica_Escrituracao
         Frm_NotaEletronica_Escrituracao.txtNumeroNota.Text = rows("numero_nota").ToString
         Frm_NotaEletronica_Escrituracao.txtSerieNota.Text = rows("serie_nf").ToString
         Frm_NotaEletronica_Escrituracao.txtValorTotalNota.Text = rows("valor_total_nota").ToString
-        ' The dates are assigned through Text and parsed by the date pickers in the current
-        ' culture.
-        Frm_NotaEletronica_Escrituracao.dtpDataEmissao.Text = rows("data_emissao").ToString
-        Frm_NotaEletronica_Escrituracao.dtpDataRecolhimentoGuia.Text = rows("data_recolhimento").ToString
+        Frm_NotaEletronica_Escrituracao.dtpDataEmissao.Value = rows("data_emissao")
+        Frm_NotaEletronica_Escrituracao.dtpDataRecolhimentoGuia.Value = rows("data_recolhimento")
         Frm_NotaEletronica_Escrituracao.TxtCpfCnpj1.Text = rows("cpfcnpj1").ToString
         Frm_NotaEletronica_Escrituracao.TxtNome.Text = rows("nome").ToString
-        Frm_NotaEletronica_Escrituracao.TxtVencimento.Text = rows("vencimento").ToString
+        Frm_NotaEletronica_Escrituracao.TxtVencimento.Value = rows("vencimento")
         Frm_NotaEletronica_Escrituracao.TxtObservacao.Text = rows("observacoes").ToString
         Frm_NotaEletronica_Escrituracao.txtValorTotalISS.Text = rows("valor_total_iss").ToString
         Frm_NotaEletronica_Escrituracao.txtCorrecaoISS.Text = rows("correcao_iss").ToString
