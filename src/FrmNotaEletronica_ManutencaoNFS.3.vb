@@ -160,7 +160,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
         If tecla = 0 Then e.Handled = True
     End Sub
 
-    Private Sub FrmNotaEletronica_ManutencaoNFS_Load(sender As Object, e As EventArgs)
+    Private Sub FrmNotaEletronica_ManutencaoNFS_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         '--CARREGA O COMBO DE UF---------------------------------------------------------------
         objNotaEletronica_ManutencaoNFS.AlimentaUF()
 
