@@ -100,7 +100,7 @@ Public Class CertTests
         Dim f = Forms.FrmCertidaoPagamento
         f.Show()
         f.TxtContribuinte.Text = "9501"
-        Sai(f.TxtContribuinte)
+        Sair(f.TxtContribuinte)
         Assert.Equal("Eva Certa", f.CmbContribuinte.Text)
         f.CmbSistema.SelectedValue = 2
         f.Button1.PerformClick()
@@ -138,11 +138,6 @@ Public Class CertTests
         Return textos
     End Function
 
-    ''' <summary>The user leaves the box, as after typing a register's number.</summary>
-    Private Shared Sub Sai(c As Control)
-        GetType(Control).GetMethod("OnLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
-
     Private Shared Function Impresso(job As Action, ParamArray respostas() As DialogResult) As String
         Stimulsoft.Report.StiReport.LastRenderedText = ""
         Caixas(job, respostas)
@@ -155,7 +150,7 @@ Public Class CertTests
         f.BtNovo.PerformClick()
         f.CmbSistema.SelectedValue = 2
         f.TxtCadastro.Text = cadastro.ToString
-        Sai(f.TxtCadastro)
+        Sair(f.TxtCadastro)
         Return f
     End Function
 
@@ -220,7 +215,7 @@ Public Class CertTests
         f.CmbContribuinte.SelectedValue = 9501
         f.CmbSistema.SelectedValue = 2
         f.TxtCadastro.Text = "950001"
-        Sai(f.TxtCadastro)
+        Sair(f.TxtCadastro)
         Assert.Equal("Eva Certa", f.TxtNomeContribuinte.Text)
         Assert.Equal({"Débitos não encontrado para geração da certidão, Emissão Cancelada!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
         Debito(2095, "2020-03-10")
@@ -262,7 +257,7 @@ Public Class CertTests
         f.BtNovo.PerformClick()
         Assert.Equal(2, CInt(f.CmbSistema.SelectedValue))
         f.TxtCadastro.Text = "950002"
-        Sai(f.TxtCadastro)
+        Sair(f.TxtCadastro)
         f.TxtCodigo_Mensagem.Text = "95"
         Assert.Equal("Certificamos a mudança de endereço do imóvel.", f.txtCorpoTexto.Text)
         Assert.Equal({"Número do Protocolo Inválido!"}, Caixas(Sub() f.BtSalvar.PerformClick()))

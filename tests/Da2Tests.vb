@@ -94,11 +94,6 @@ Public Class Da2Tests
         Return textos
     End Function
 
-    ''' <summary>Leaving a box, as the user does with Tab: its LostFocus handler runs.</summary>
-    Private Shared Sub Sair(caixa As Control)
-        GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caixa, {EventArgs.Empty})
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             f.Close()

@@ -125,16 +125,11 @@ Public Class Iptu2Tests
         Dim f = Forms.FrmCalculoIptu
         f.Show()
         f.TxtExercicio.Text = "2081"
-        Sai(f.TxtExercicio)
+        Sair(f.TxtExercicio)
         f.TxtCadastro.Text = "810002"
-        Sai(f.TxtCadastro)
+        Sair(f.TxtCadastro)
         Assert.Equal("BRUNO COSTA", f.CmbContribuinte.Text)
         Assert.Equal("810002", f.TxtCadastro.Text)
-    End Sub
-
-    ''' <summary>Leaving a box, as the user does with Tab: its LostFocus handler runs.</summary>
-    Private Shared Sub Sai(caixa As Control)
-        GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caixa, {EventArgs.Empty})
     End Sub
 
     ' A property with no land area and no frontage is still calculated, and the inconsistencies are

@@ -5,6 +5,11 @@
 ''' </summary>
 Friend Module StandIns
 
+    ''' <summary>Leaving a box, as the user does with Tab: its LostFocus handler runs.</summary>
+    Friend Sub Sair(caixa As Control)
+        GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caixa, {EventArgs.Empty})
+    End Sub
+
     Friend Function NoAr(projeto As String, ByRef porta As Integer, Optional argumentos As String = "") As Process
         If porta = 0 Then
             Dim livre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
