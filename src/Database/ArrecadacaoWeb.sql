@@ -168,7 +168,7 @@ CREATE TABLE itens_nota (
     issservico decimal(15,2) NULL,
     cidadeservico varchar(255) NULL,
     iss_tomador int NULL,
-    IDENTRADA varchar(255) NULL
+    IDENTRADA int NOT NULL AUTO_INCREMENT PRIMARY KEY
 );
 
 CREATE TABLE notas_emitidas (
@@ -294,5 +294,5 @@ CREATE TABLE vencto_nota (
     numeroparcela int NULL,
     datavencto varchar(255) NULL,
     valorfatura decimal(15,2) NULL,
-    IDENTRADA varchar(255) NULL
+    IDENTRADA int NOT NULL AUTO_INCREMENT PRIMARY KEY
 );
