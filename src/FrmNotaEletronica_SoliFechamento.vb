@@ -3,9 +3,9 @@ Public Class FrmNotaEletronica_SoliFechamento
 
 
     Private Sub FrmNotaEletronica_SoliFechamento_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        objNotaEletronica_SoliFechamento.AlimentaTipoArrecadacao()
         ' Restores the collection type saved under this same key when slips were last generated.
         CmbArrecadacao.SelectedValue = CInt(Val(GetSetting("BeldaTia", "Padrao", "fechamentoweb", "")))
-        objNotaEletronica_SoliFechamento.AlimentaTipoArrecadacao()
         ' Loading is left to the timer so the form paints before the first query runs on the UI
         ' thread.
         TimerInicial.Enabled = True

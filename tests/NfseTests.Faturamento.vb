@@ -92,7 +92,8 @@ Partial Public Class NfseTests
     End Sub
 
     ' Solicitações de Fechamento ISS WEB: the provider's request for March gets its slip, the request
-    ' is answered and leaves the list; its notes are billed. Reversing that slip opens them again.
+    ' is answered and leaves the list; its notes are billed, and the screen opens again on the collection
+    ' type used. Reversing that slip opens them again.
     <Fact>
     Public Sub SolicitacaoDeFechamentoAtendida()
         Try
@@ -111,6 +112,11 @@ Partial Public Class NfseTests
             Assert.Equal(2L, CLng(ValorWeb("SELECT count(*) FROM notas_emitidas WHERE statusnf = 3")))
             Dim nosso = CLng(Valor("select nossonumero from tb_cadastro_financeiro where sistema = 8 and seqsistema = 9101 and valor = 29"))
             Assert.Equal(29D, CDec(ValorWeb("SELECT valortotal FROM boletos WHERE nossonumero = " & nosso)))
+            ' The collection type used is the one the screen offers when it opens again.
+            Sql("insert into tb_cadbanc (banco, descricao) values ('913', 'Banco A NFSE'); insert into tb_tipo_arrecadacao (banco, tipo, convenio_cedente, inativo) select max(id), 'Outra', '9130', 'N' from tb_cadbanc where banco = '913'")
+            f.Close()
+            Forms.FrmNotaEletronica_SoliFechamento.Show()
+            Assert.Equal(tipo, CInt(Forms.FrmNotaEletronica_SoliFechamento.CmbArrecadacao.SelectedValue))
 
             Dim x = Forms.FrmNotaEletronica_ExclusaoFaturamento
             x.Show()
