@@ -263,7 +263,6 @@ Public Class dbEstorno_Receitas
                     .Columns(3).HeaderText = "Data do Crédito"
                     .Columns(4).Width = 150
                     .Columns(4).HeaderText = "Valor Pago"
-                    .Rows.Clear()
                 End With
                 ' Each result row is copied as text into a new grid row, with its cells in the
                 ' same order as the columns configured above.

@@ -23,6 +23,8 @@ Public Class CxTests
 
     Private Shared ReadOnly Limpeza As String() = {
         "DELETE FROM tb_movimento",
+        "DELETE FROM tb_estorno_receitas WHERE tipo = 'DAM' AND seqsistema IN (SELECT id FROM tb_dam WHERE contribuinte IN (8801, 8802))",
+        "DELETE FROM tb_estorno_receitas_seq WHERE sistema = 81",
         "DELETE FROM tb_dam_baixa WHERE id_dam IN (SELECT id FROM tb_dam WHERE contribuinte IN (8801, 8802))",
         "DELETE FROM tb_dam_detalhes WHERE contribuinte IN (8801, 8802)",
         "DELETE FROM tb_dam WHERE contribuinte IN (8801, 8802)",
@@ -346,6 +348,29 @@ Public Class CxTests
         Assert.Equal(Today, CDate(N("SELECT data_exclusao FROM tb_dam_baixa WHERE id_dam = " & id)))
         Assert.Equal(0, exclusao.GridItens.Rows.Count)
         exclusao.Close()
+    End Sub
+
+    ' Estorno Receitas Contabilidade by DAM: a DAM settled at the treasury is listed by its number,
+    ' and its reversal returns its debt to unpaid and marks the DAM's payment excluded.
+    <Fact>
+    Public Sub EstornoDeReceitaDeDam()
+        AbrirMovimento()
+        Divida(88031, 1, 60D, Today.AddDays(5), 88000031)
+        Dim id As Integer = Dam(Today.AddDays(5), 88031)
+        Dim baixaDam As New dbBaixaDam
+        Assert.Equal("", baixaDam.BaixaDam(0, 0, id, Banco("CAIXA CX"), Today, Today, 2))
+        baixaDam.DamBaixa(id, Today, Today, 60D)
+        Dim estorno = Forms.FrmEstorno_Receitas
+        estorno.Show()
+        estorno.rbDAM.Checked = True
+        estorno.TxtDam.Text = id.ToString
+        estorno.Button1.PerformClick()
+        Assert.Equal(1, estorno.GridItens.Rows.Count)
+        estorno.GridItens.CurrentCell = estorno.GridItens.Rows(0).Cells(0)
+        Assert.Equal("Extorno da baixa concluído com sucesso!", Caixas(Sub() estorno.btExcluir.PerformClick(), DialogResult.Yes).Last)
+        Assert.Equal(0, CInt(N("SELECT count(*) FROM tb_cadastro_financeiro WHERE sistema = 81 AND seqsistema = 88031 AND pagamento IS NOT NULL")))
+        Assert.Equal(Today, CDate(N("SELECT data_exclusao FROM tb_dam_baixa WHERE id_dam = " & id)))
+        estorno.Close()
     End Sub
 
     ' A late debt settled by hand from its nosso número: charges for the payment date, and 1,00
