@@ -656,7 +656,7 @@ Public Class FrmCalculoIssTx
             If MsgBox("Confirma Geração do Financeiro?", MsgBoxStyle.YesNo) = DialogResult.Yes Then
                 PictureCarregando.Visible = True
                 PictureCarregando.Refresh()
-
+                ObjCalculoIssTx.DeletaFinan()
                 ResultStr = ObjCalculoIssTx.GerarFinanceiroOpcional(TxtExercicio.Text, Mid(CmbModulo.Text, 1, 1), TxtCadastro.Text)
                 PictureCarregando.Visible = False
                 PictureCarregando.Refresh()

@@ -12,7 +12,7 @@ Partial Public Class FiscTests
         End Get
     End Property
 
-    ''' <summary>Runs a job, closing each message box as it opens with the next answer (No when none is left); returns their texts.</summary>
+    ''' <summary>Runs a job, closing each message box as it opens with the next answer (No when none is left) and giving an InputBox the day's release code; returns their texts.</summary>
     Private Shared Function Caixas(job As Action, ParamArray respostas() As DialogResult) As List(Of String)
         Dim textos As New List(Of String)
         Dim fila As New Queue(Of DialogResult)(respostas)
@@ -25,6 +25,9 @@ Partial Public Class FiscTests
                         textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
                         f.DialogResult = If(fila.Count > 0, fila.Dequeue(), DialogResult.No)
                         f.Close()
+                    ElseIf f.GetType Is GetType(Form) AndAlso f.AcceptButton IsNot Nothing Then
+                        f.Controls.OfType(Of TextBox).First().Text = CStr(Now.Day * 9512)
+                        f.AcceptButton.PerformClick()
                     End If
                 Next
             End Sub

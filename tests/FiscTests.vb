@@ -164,6 +164,33 @@ Partial Public Class FiscTests
         Assert.Contains("Total do cadastro: 157,00", texto)
     End Sub
 
+    ' Vencto Opcional on a business whose instalments were generated: confirmed with the day's
+    ' release code, the screen generates them again on the dates typed (May and June).
+    <Fact>
+    Public Sub OptionalDueDatesReplaceTheGeneratedInstalments()
+        Tabelas()
+        Empresa(930008, "AUTONOMO", "2090-01-10", "4/10/1")
+        DatabaseFixture.Scalar("INSERT INTO tb_vencimento (exercicio, cod_sistema, qtd_parcela, vencto1, vencto2, vencto_unica, desconto_unica, vlr_expediente, vlr_expediente_finan) " &
+                               "VALUES (2093, 4, 2, '2093-03-10', '2093-04-10', '2093-03-10', 10, 5, 0)")
+        Dim calc As New dbCalculoIssTx
+        calc.Calcular(2093, "930008", 4, 5D)
+        calc.GerarFinanceiro(2093, 4, "930008")
+        CadSis.WkEncerrado = Nothing
+        Dim f = Forms.FrmCalculoIssTx
+        f.Show()
+        f.TxtExercicio.Text = "2093"
+        f.TxtCadastro.Text = "930008"
+        f.CmbModulo.SelectedIndex = 1
+        f.Button1.PerformClick()
+        f.TxtQtdParcela.Value = 2
+        f.TxtVencimento1.Text = "10/05/2093"
+        f.TxtVencimento2.Text = "10/06/2093"
+        Dim avisos = Caixas(Sub() f.Button2.PerformClick(), DialogResult.Yes, DialogResult.Yes, DialogResult.OK)
+        Assert.Equal("Geração do Financeiro com Sucesso!", avisos.Last())
+        Assert.Equal(#5/10/2093#, CDate(DatabaseFixture.Scalar("SELECT vencimento FROM tb_cadastro_financeiro WHERE sistema = 4 AND seqsistema = 930008 AND ano = 2093 AND parcela = 1")))
+        f.Close()
+    End Sub
+
     ' Licences are numbered per year; one of each type may share a holder's code, and one taken out
     ' of force no longer counts but keeps its number.
     <Fact>
