@@ -1549,7 +1549,7 @@ Public Class dbCadastro_Fiscal
     End Sub
     ''' <summary>
     ''' Returns "Erro" when the same sistema, tributo and item are already in GridItensCalc, ""
-    ''' otherwise.
+    ''' otherwise. The line found becomes the grid's current line, the one Incluir replaces.
     ''' </summary>
     Function VerificaReceita(ByVal sistema As Integer, ByVal tributo As Integer, ByVal item As String)
         Dim wkok As String
@@ -1557,6 +1557,7 @@ Public Class dbCadastro_Fiscal
         For Each row As DataGridViewRow In FrmCadastro_Fiscal.GridItensCalc.Rows
             If row.Cells("sistema").Value = sistema And row.Cells("tributo").Value = tributo And row.Cells("item").Value = item Then
                 wkok = "Erro"
+                FrmCadastro_Fiscal.GridItensCalc.CurrentCell = row.Cells(0)
             End If
         Next
         If wkok = "Erro" Then

@@ -141,6 +141,31 @@ Partial Public Class FiscTests
         f.Close()
     End Sub
 
+    ' Alterar, then an item the business already has (ISS 0701) chosen again and Incluir: its own
+    ' line is replaced and the business's other item (fee 10, the grid's current line) stays.
+    <Fact>
+    Public Sub ItemIncludedAgainReplacesItsOwnLine()
+        Cadastros()
+        Tabelas()
+        DatabaseFixture.Scalar("INSERT INTO tb_tributos (exercicio, sistema, tributo, descricao) VALUES (2093, 3, 5, 'ISS FISC'); " &
+                               "INSERT INTO tb_sistemas (codigo, descricao) SELECT 3, 'ISS' WHERE NOT EXISTS (SELECT 1 FROM tb_sistemas WHERE codigo = 3)")
+        DatabaseFixture.Scalar("INSERT INTO tb_cadastro_fiscal (cadastro, contribuinte, razaosocial, pessoa, cpfcnpj, logradouro, regime, notaeletronica, area_predio) " &
+                               "VALUES (930004, 9301, 'ITENS FISC LTDA', 'J - Jurídica', '11444777000161', 93001, 'FIXO ANUAL', 'Sim', 0); " &
+                               "INSERT INTO tb_cadastro_fiscal_receitas (cadastro, sistema, cod_tributo, item_atividade, calculo_piso) VALUES (930004, 4, 10, '1', 0), (930004, 3, 5, '0701', 0)")
+        Dim f = Forms.FrmCadastro_Fiscal
+        f.Show()
+        Call (New dbCadastro_Fiscal).Carregar(930004)
+        f.BtAlterar.PerformClick()
+        f.CmbSistema.SelectedValue = 3
+        f.CmbTributo.SelectedValue = 5
+        f.CmbItem.SelectedValue = "0701"
+        f.BtIncluirRec.PerformClick()
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("SELECT count(*) FROM tb_cadastro_fiscal_receitas WHERE cadastro = 930004 AND cod_tributo = 10")))
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("SELECT count(*) FROM tb_cadastro_fiscal_receitas WHERE cadastro = 930004 AND cod_tributo = 5")))
+        f.Close()
+    End Sub
+
     ' Próximo after the next business was edited (PostgreSQL writes the row anew at the end of the
     ' table) lands on it, as SQL Server reads the register in the order of its key.
     <Fact>

@@ -27,6 +27,7 @@ Partial Public Class FiscTests
         "DELETE FROM tb_itens_fiscal WHERE exercicio = 2093",
         "DELETE FROM tb_basetab_fiscal WHERE exercicio = 2093",
         "DELETE FROM tb_vencimento WHERE exercicio = 2093",
+        "DELETE FROM tb_tributos WHERE exercicio = 2093",
         "DELETE FROM tb_parametros WHERE exercicio = 2093",
         "DELETE FROM tb_escritorio_fiscal WHERE codigo >= 9300",
         "DELETE FROM tb_logradouro WHERE codigo = 93001",
