@@ -488,14 +488,15 @@ Public Class Iptu2Tests
         Assert.Contains("1 - Imóvel com lançamento de IPTU  Cadastro: 810002", texto)
     End Sub
 
-    ' ITBI: a stored guide loads into Emissão de Guia, its transaction date and the fields after it.
+    ' ITBI: a stored guide loads into Emissão de Guia, its transaction date and the fields after it, the
+    ' rural area with the six decimals its boxes show.
     <Fact>
     Public Sub ItbiStoredGuideLoads()
         Exec("delete from tb_itbi where cadastro = 810003; insert into tb_itbi (tipo_itbi, cadastro, natureza_transacao, contribuinte_vendedor, contribuinte_comprador, " &
-             "tipo_financiamento, data_transacao, tipo_instrumento, totalidade_imovel, intermediacao, matricula) values (0, 810003, 1, 8102, 8103, 0, '2081-06-15', 1, 1, 1, 'M-81')")
+             "tipo_financiamento, data_transacao, tipo_instrumento, totalidade_imovel, intermediacao, matricula, hectares) values (0, 810003, 1, 8102, 8103, 0, '2081-06-15', 1, 1, 1, 'M-81', 1250.5)")
         Forms.FrmItbi.Show()
         Call New dbItbi().Carregar(Valor("select max(numero_guia) from tb_itbi where cadastro = 810003"))
-        Assert.Equal({#2081-06-15#, "M-81"}, {Forms.FrmItbi.TxtData_Transacao.Value, Forms.FrmItbi.TxtMatricula.Text})
+        Assert.Equal({#2081-06-15#, "M-81", "1.250,500000"}, {Forms.FrmItbi.TxtData_Transacao.Value, Forms.FrmItbi.TxtMatricula.Text, Forms.FrmItbi.TxtHectares.Text})
         Forms.FrmItbi.Close()
     End Sub
 
