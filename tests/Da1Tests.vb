@@ -193,6 +193,24 @@ Public Class Da1Tests
         Assert.Equal(1, CInt(Scalar("select count(*) from tb_exclusao_divida where seqsistema = 919031")))
     End Sub
 
+    ' A debt cancelled in bulk records what was cancelled, and its reversal brings it back to nothing
+    ' cancelled (not a negative amount that the slips would add to the debt).
+    <Fact>
+    Public Sub BulkCancelledDebtRecordsItsValueAndIsReversedToNothing()
+        Incluir(91901, 919032, 2077, 5, 1, 80D)
+        Exec("delete from tb_consulta_debito where usuario = 7")
+        Dim db As New dbCancelamentoParametros
+        Forms.FrmCancelamentoParametros.Show()
+        db.ConsultaDivida("", "2", "919032", "919032", "", "", "", "", "", False, False, False, New Date(2077, 12, 9), False, False, False, False, "", 1)
+        db.GerarCancelamentoCadastro(91901, 2, 919032, New Date(2077, 12, 9), 1)
+        Assert.Equal(80D, CDec(Financeiro(919032, "valor_cancelado")))
+        Dim ex As New dbExtorno_Cancelamento
+        ex.ConsultaDivida(2, "919032", "2077", "2077", "", "", "", "")
+        ex.GravaCancelamentoFinan(2, "919032", "2077", "2077", "", "", "", "", 80D, "10/12/2077")
+        ex.GravaCancelamentoFinanSeq(2, "919032", "2077", "2077", "", "", "", "", "10/12/2077")
+        Assert.Equal(0D, CDec(Financeiro(919032, "valor_cancelado")))
+    End Sub
+
     ' The book of an exercise takes its open installments, eleven registrations a page, copies book
     ' and page onto them, prints, and is reversed; the next book takes the freed number.
     <Fact>

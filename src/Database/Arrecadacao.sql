@@ -918,7 +918,7 @@ CREATE TABLE dbo.tb_cadastro_financeiro (
     data_parcelamento date NULL,
     id_banco_baixa int NULL,
     id_usuario_baixa int NULL,
-    valor_cancelado numeric(15,2) NULL,
+    valor_cancelado numeric(15,2) NULL DEFAULT 0,
     nossonumero bigint NULL,
     ano_certidao int NULL,
     numero_certidao bigint NULL,
