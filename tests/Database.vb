@@ -28,6 +28,9 @@ Public Class DatabaseFixture
             SaveSetting("BWarrecadacao", "Padrao", kv.Key, kv.Value)
         Next
         Assert.Equal("", CadSis.busca_parametros_inicial())
+        ' The catalog as Atualização Banco de Dados leaves it: with the nosso número control table the
+        ' program creates there, so no class's numbers depend on which class created it first.
+        Call New dbAtualizacao().CriarControleNossoNumero()
     End Sub
 
     ''' <summary>Runs SQL on the program's connection and returns the first value.</summary>
