@@ -14,6 +14,8 @@ Partial Public Class FiscTests
 
     Private Shared ReadOnly Limpeza As String() = {
         "DELETE FROM tb_calculo_isstx WHERE exercicio = 2093",
+        "DELETE FROM tb_tipo_arrecadacao WHERE nome = 'FISC TESTE'",
+        "DELETE FROM tb_cadbanc WHERE descricao = 'BANCO FISC'",
         "DELETE FROM tb_cadastro_financeiro_seq WHERE ano = 2093 AND seqsistema BETWEEN 930001 AND 930009",
         "DELETE FROM tb_cadastro_financeiro WHERE ano = 2093 AND seqsistema BETWEEN 930001 AND 930009",
         "DELETE FROM tb_cadastro_fiscal_receitas WHERE cadastro BETWEEN 930001 AND 930009",
@@ -131,7 +133,7 @@ Partial Public Class FiscTests
     End Sub
 
     ' The year's due dates split each tributo of the calculation into equal instalments; instalment
-    ' 0 is the single payment of the whole.
+    ' 0 is the single payment of the whole. The carnê's cover then prints for the business.
     <Fact>
     Public Sub FinancialInstalmentsSplitTheCalculation()
         Tabelas()
@@ -145,6 +147,31 @@ Partial Public Class FiscTests
         Assert.Equal(77.5D, CDec(DatabaseFixture.Scalar("SELECT valor FROM tb_cadastro_financeiro WHERE sistema = 4 AND seqsistema = 930005 AND ano = 2093 AND parcela = 2")))
         Assert.Equal(2.5D, CDec(DatabaseFixture.Scalar("SELECT valor FROM tb_cadastro_financeiro_seq WHERE sistema = 4 AND seqsistema = 930005 AND ano = 2093 AND parcela = 1 AND tributo = 99")))
         Assert.Equal(10D, New dbImpressaoIssTx().VerificaDesconto(2093, 4))
+        ' Emissão de Carnê, Recibo / Capa, by a collection type of the arrecadação standard: the business's cover.
+        DatabaseFixture.Scalar("INSERT INTO tb_cadbanc (banco, agencia, conta, descricao) VALUES ('001', '1234', '5678', 'BANCO FISC');" &
+                               "INSERT INTO tb_tipo_arrecadacao (codigo, banco, tipo, convenio_cedente, carteira, agencia, conta, segmento, recebe_aposvencto, inativo, nome) " &
+                               "SELECT 93, max(id), 'Arrecadação', '1234', '', '1234', '5678', '1', 'N', 'N', 'FISC TESTE' FROM tb_cadbanc WHERE descricao = 'BANCO FISC'")
+        Dim tipo = CInt(DatabaseFixture.Scalar("SELECT id FROM tb_tipo_arrecadacao WHERE nome = 'FISC TESTE'"))
+        Dim f = Forms.FrmImpressaoIssTx
+        f.Show()
+        f.TxtExercicio.Text = "2093"
+        f.TxtCadastro.Text = "930005"
+        f.TxtCadastroFinal.Text = "930005"
+        f.CmbModulo.SelectedIndex = 1
+        f.CmbModo.SelectedIndex = 0
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler relogio.Tick, Sub()
+                                     relogio.Stop()
+                                     Dim b = Forms.FrmEmissaoBoleto
+                                     b.CmbArrecadacao.SelectedIndex = b.CmbArrecadacao.Items.Cast(Of DataRowView).ToList().FindIndex(Function(x) CInt(x("id")) = tipo)
+                                     b.BtCarne.PerformClick()
+                                     b.Close()
+                                 End Sub
+        relogio.Start()
+        StiReport.LastRenderedText = ""
+        f.Button1.PerformClick()
+        Assert.Contains("CARNÊ DO ISS / TAXAS 2093", StiReport.LastRenderedText)
+        Assert.Contains("Cadastro: 930005 - EMPRESA 930005", StiReport.LastRenderedText)
     End Sub
 
     ' The conferência report lists each business's calculated lines with its total.
