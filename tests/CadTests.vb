@@ -374,6 +374,34 @@ Public Class CadTests
         f.Close()
     End Sub
 
+    ' Search panels of taxes and of the chart of accounts: a row found and double-clicked loads
+    ' its record (the key read from the grid's cells after the id column).
+    <Fact>
+    Public Sub PesquisaDeTributosEPlanoDeContas()
+        DatabaseFixture.Scalar("delete from tb_tributos where exercicio = 2026 and sistema = 2 and tributo = 7; insert into tb_tributos (exercicio, sistema, tributo, descricao) values (2026, 2, 7, 'TAXA DE LIXO'); " &
+                               "delete from tb_planodecontas where exercicio = 2026 and codigo = '9.9.9'; insert into tb_planodecontas (exercicio, codigo, descricao) values (2026, '9.9.9', 'CONTA DE TESTE')")
+        Dim f = Forms.FrmTributos
+        f.Show()
+        f.BtPesquisar.PerformClick()
+        f.TxtConsExerc.Text = "2026"
+        f.Button1.PerformClick()
+        f.DtGrid.ClearSelection()
+        f.DtGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("descricao").Value) = "TAXA DE LIXO").Selected = True
+        Assert.Empty(Caixas(Sub() f.Carregar()))
+        Assert.Equal("TAXA DE LIXO", f.TxtDescricao.Text)
+        f.Close()
+        Dim c = Forms.FrmPlanodeContas
+        c.Show()
+        c.BtPesquisar.PerformClick()
+        c.TxtConsExerc.Text = "2026"
+        c.Button1.PerformClick()
+        c.DtGrid.ClearSelection()
+        c.DtGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("codigo").Value) = "9.9.9").Selected = True
+        Assert.Empty(Caixas(Sub() c.Carregar()))
+        Assert.Equal("CONTA DE TESTE", c.TxtDescricao.Text)
+        c.Close()
+    End Sub
+
     ' Text bodies: a type and a text are required; the text is kept as marked-up HTML, one body
     ' a type, so saving a type again rewrites its body.
     <Fact>

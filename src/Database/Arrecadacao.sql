@@ -3706,19 +3706,19 @@ CREATE TABLE dbo.tb_pix_controle (
 GO
 
 CREATE TABLE dbo.tb_planodecontas (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     exercicio int NULL,
     codigo varchar(20) NULL,
-    descricao varchar(200) NULL,
-    id int IDENTITY(1,1) NOT NULL PRIMARY KEY
+    descricao varchar(200) NULL
 )
 GO
 
 CREATE TABLE dbo.tb_planolocal (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     exercicio int NULL,
     id_planodecontas int NULL,
     ficha int NULL,
-    descricao varchar(200) NULL,
-    id int IDENTITY(1,1) NOT NULL PRIMARY KEY
+    descricao varchar(200) NULL
 )
 GO
 
@@ -4492,6 +4492,7 @@ CREATE TABLE dbo.tb_transferencias_contribuinte (
 GO
 
 CREATE TABLE dbo.tb_tributos (
+    id int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     exercicio int NULL,
     sistema int NULL,
     tributo int NULL,

@@ -357,7 +357,7 @@ Public Class Session
             Case "BACKUP"
                 If w(1) = "DATABASE" Then Return BackupDatabase(stmt, params, tok, doneFlag)
         End Select
-        Return RunPg(Rewrite(stmt, AddressOf KeyOf), params, tok, doneFlag)
+        Return RunPg(Rewrite(stmt, AddressOf KeyOf, AddressOf ColumnsOf), params, tok, doneFlag)
     End Function
 
     ''' <summary>Primary key columns of the tables, by catalog and name as written ("" for none), read once from PostgreSQL's catalog.</summary>
@@ -374,6 +374,22 @@ Public Class Session
                 End Using
             End Function)
         Return If(key = "", Nothing, key)
+    End Function
+
+    ''' <summary>The columns but the identity of the tables that have one, by catalog and name as written ("" for none), read once.</summary>
+    Private Shared ReadOnly Columns As New ConcurrentDictionary(Of String, String)
+
+    ''' <summary>A table's columns but its identity column (quoted, in order, joined by commas), or Nothing when it has none.</summary>
+    Private Function ColumnsOf(table As String) As String
+        Dim cols = Columns.GetOrAdd(db & "|" & table,
+            Function(k)
+                Using cmd As New NpgsqlCommand("SELECT CASE WHEN bool_or(attidentity <> '') THEN string_agg(quote_ident(attname), ',' ORDER BY attnum) FILTER (WHERE attidentity = '') END " &
+                                               "FROM pg_attribute WHERE attrelid = to_regclass($1) AND attnum > 0 AND NOT attisdropped", pg)
+                    cmd.Parameters.Add(New NpgsqlParameter With {.Value = table})
+                    Return If(TryCast(cmd.ExecuteScalar(), String), "")
+                End Using
+            End Function)
+        Return If(cols = "", Nothing, cols)
     End Function
 
     ''' <summary>

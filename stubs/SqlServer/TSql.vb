@@ -1,9 +1,10 @@
 ' SQL Server stand-in: reads the T-SQL that the program sends, splits a batch into statements and
 ' rewrites each one into PostgreSQL, changing only what PostgreSQL does not take (TOP, [brackets],
 ' #temp tables, CONVERT and CAST to T-SQL types, date parts, @@IDENTITY, OUTPUT INSERTED, UPDATE and
-' DELETE with a FROM join, also after a WITH list, T-SQL types in CREATE TABLE), and gives a one-table
-' SELECT without ORDER BY the order of the table's key, as SQL Server reads it. The functions and
-' operators that PostgreSQL can be given (ISNULL, LEN, string +, ...) live in compat.sql instead.
+' DELETE with a FROM join, also after a WITH list, T-SQL types in CREATE TABLE, the identity column left
+' out of an INSERT with no column list), and gives a one-table SELECT without ORDER BY the order of
+' the table's key, as SQL Server reads it. The functions and operators that PostgreSQL can be given
+' (ISNULL, LEN, string +, ...) live in compat.sql instead.
 
 Public Enum TK
     Word
@@ -363,7 +364,7 @@ Public Module TSql
     ' The rewrite
     '-------------------------------------------------------------------------------------------------
     ''' <summary>The T-SQL statement as PostgreSQL takes it; keyOf names a table's primary key columns (Nothing for none).</summary>
-    Public Function Rewrite(stmt As List(Of Tok), Optional keyOf As Func(Of String, String) = Nothing) As PgStatement
+    Public Function Rewrite(stmt As List(Of Tok), Optional keyOf As Func(Of String, String) = Nothing, Optional columnsOf As Func(Of String, String) = Nothing) As PgStatement
         Dim t As New List(Of Tok)(stmt)
         Dim r As New PgStatement With {.Kind = If(t.Count > 0 AndAlso t(0).Kind = TK.Word, t(0).Text.ToUpperInvariant, "")}
         If r.Kind = "CREATE" AndAlso t.Count > 2 AndAlso t(1).IsWord("TABLE") Then
@@ -383,7 +384,7 @@ Public Module TSql
             r.Kind = t(0).Text.ToUpperInvariant
         End If
         If r.Kind = "UPDATE" OrElse r.Kind = "DELETE" Then UpdateDelete(t, r.Kind)
-        If r.Kind = "INSERT" Then InsertColumns(t)
+        If r.Kind = "INSERT" Then InsertColumns(t, columnsOf)
         If r.Kind = "INSERT" OrElse r.Kind = "UPDATE" OrElse r.Kind = "DELETE" Then Output(t)
         If r.Kind = "SELECT" Then SelectList(t, r)
         If r.Kind = "SELECT" Then
@@ -722,8 +723,17 @@ Public Module TSql
         End If
     End Sub
 
-    ''' <summary>INSERT INTO t (t.col, ...): PostgreSQL takes the bare columns.</summary>
-    Private Sub InsertColumns(t As List(Of Tok))
+    ''' <summary>
+    ''' INSERT INTO t (t.col, ...): PostgreSQL takes the bare columns. With no column list, columnsOf
+    ''' names the columns of a table that has an identity column but that one, as SQL Server leaves it out.
+    ''' </summary>
+    Private Sub InsertColumns(t As List(Of Tok), columnsOf As Func(Of String, String))
+        Dim first = If(t.Count > 1 AndAlso t(1).IsWord("INTO"), 2, 1), at = first
+        While at + 2 < t.Count AndAlso t(at + 1).IsOp(".") : at += 2 : End While
+        If columnsOf IsNot Nothing AndAlso at + 1 < t.Count AndAlso t(at).Kind = TK.Word AndAlso t(at + 1).IsWord("VALUES", "SELECT", "OUTPUT") Then
+            Dim cols = columnsOf(Render(t.GetRange(first, at - first + 1)))
+            If cols IsNot Nothing Then t.Insert(at + 1, Raw("(" & cols & ")"))
+        End If
         Dim open = t.FindIndex(Function(x) x.IsOp("("))
         If open < 0 OrElse (open > 0 AndAlso t(open - 1).IsWord("VALUES", "SELECT")) Then Return
         Dim close = CloseOf(t, open)
