@@ -317,9 +317,8 @@ Public Class dbTributos
             ' set.
             grid.DataSource = ds
             grid.DataMember = ds.Tables(0).ToString()
-            ' SELECT * returns the table's own column order, which the positional INSERT in Gravar
-            ' shows begins exercicio, sistema, tributo, so these narrow widths fit the three key
-            ' columns.
+            ' SELECT * returns the table's own column order: its identity id, then exercicio, sistema,
+            ' tributo as the positional INSERT in Gravar shows; these narrow widths fit the first three.
             grid.Columns(0).Width = 50
             grid.Columns(1).Width = 55
             grid.Columns(2).Width = 55
