@@ -288,6 +288,40 @@ Public Class Iptu2Tests
         Assert.Matches("810001 / 2081 / 1\s+1 - IPTU\s+100,00", texto)
     End Sub
 
+    ' Emissão de carnê, parcels, by a Caixa (104) collection type without registration: each parcel
+    ' prints as the bank's slip, with the carteira and espécie the slip printer sets.
+    <Fact>
+    Public Sub CarneParcelsOfACaixaCollectionTypePrintTheBanksSlip()
+        Calcula()
+        Call New dbCalculoIptu().GerarFinanceiro(2081, 2, "810001", "810001")
+        Exec("delete from tb_tipo_arrecadacao where nome = 'IPTU2 CAIXA'; delete from tb_cadbanc where descricao = 'CAIXA IPTU2'; " &
+             "insert into tb_cadbanc (banco, agencia, conta, descricao) values ('104', '1234', '5678', 'CAIXA IPTU2')")
+        Exec("insert into tb_tipo_arrecadacao (codigo, banco, tipo, convenio_cedente, carteira, agencia, conta, segmento, recebe_aposvencto, inativo, nome) " &
+             "select 82, max(id), 'Cobrança Sem Registro', '1234567', 'SR', '1234', '5678', '1', 'N', 'N', 'IPTU2 CAIXA' from tb_cadbanc where descricao = 'CAIXA IPTU2'")
+        Dim tipo = CInt(Valor("select id from tb_tipo_arrecadacao where nome = 'IPTU2 CAIXA'"))
+        Dim f = Forms.FrmImpressaoIptu
+        f.Show()
+        f.TxtExercicio.Text = "2081"
+        f.TxtCadastro.Text = "810001"
+        f.TxtCadastroFinal.Text = "810001"
+        f.CmbModo.SelectedIndex = 2
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler relogio.Tick, Sub()
+                                     relogio.Stop()
+                                     Dim b = Forms.FrmEmissaoBoleto
+                                     b.CmbArrecadacao.SelectedIndex = b.CmbArrecadacao.Items.Cast(Of DataRowView).ToList().FindIndex(Function(x) CInt(x("id")) = tipo)
+                                     b.BtCarne.PerformClick()
+                                     b.Close()
+                                 End Sub
+        relogio.Start()
+        Dim texto = Imprime(Sub() f.Button1.PerformClick())
+        Assert.Contains("IPTU 2081 - PARCELA 1", texto)
+        Assert.Contains("Contribuinte: 8101 - ANA LIMA", texto)
+        Assert.Matches("CAIXA \| 104-0 \|\s+\d{5}\.\d{5}", texto)
+        Assert.Contains("Carteira: SR   Espécie: RC-CI", texto)
+        Assert.Matches("Código de barras: 104\d{41}", texto)
+    End Sub
+
     ' The parameter tables of the year: sectors, construction types, blocks and conservation states.
     <Fact>
     Public Sub ParameterTablesPrintTheYearsValues()
