@@ -260,6 +260,27 @@ Public Class BankTests
         Assert.Equal(1, CInt(Valor("select count(*) from tb_retorno_remessa where nossonumero_bw in ('2301001', '2301002')")))
     End Sub
 
+    ' Caixa slip without registration (bank 104, carteira SR): the slip screen prints the debt on the
+    ' Caixa's slip, with its typed line, bar code, carteira and espécie.
+    <Fact>
+    Public Sub CaixaSlipWithoutRegistrationPrints()
+        Sql("insert into tb_cadbanc (banco, agencia, conta, descricao) values ('104', '1234', '99999', 'CAIXA SR BANK');" &
+            "insert into tb_tipo_arrecadacao (banco, tipo, convenio_cedente, carteira, agencia, conta, recebe_aposvencto, inativo) " &
+            "select id, 'Cobrança Sem Registro', '234706', 'SR', '1234', '99999', 'S', 'N' from tb_cadbanc where descricao = 'CAIXA SR BANK'")
+        Try
+            Assert.Equal(New String() {}, Guia(CInt(Valor("select id from tb_tipo_arrecadacao where convenio_cedente = '234706'")), 2301, 1))
+            Dim linha = CStr(Valor("select linha_digitavel from tb_codigo_de_barras where id_usuario = 47 and seqsistema = 2301"))
+            Assert.StartsWith("1049", linha.Replace(".", ""))
+            Assert.Contains("Contribuinte: 2301 - PEDRO PIX", Impresso())
+            Assert.Contains("Valor: 150,00", Impresso())
+            Assert.Contains("CAIXA ECONÔMICA | 104-0 |", Impresso())
+            Assert.Contains(linha, Impresso())
+            Assert.Contains("Carteira: SR   Espécie doc.: RC-CI", Impresso())
+        Finally
+            Sql("delete from tb_tipo_arrecadacao where convenio_cedente = '234706'; delete from tb_cadbanc where descricao = 'CAIXA SR BANK'")
+        End Try
+    End Sub
+
 End Class
 
 ''' <summary>The banks' stand-in (stubs/Bancos, built first if need be) on a free port while BankTests run.</summary>
