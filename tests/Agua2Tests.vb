@@ -37,7 +37,6 @@ Public Class Agua2Tests
             " insert into tb_cadminimo_agua (exercicio, quantidade, valor_agua_resid, valor_esgoto_resid, valor_expediente) values (2095, 10, 20, 10, 2.5);" &
             " insert into tb_cadexcesso_agua (exercicio, qtd_minima, qtd_maxima, valor_agua_resid, valor_esgoto_resid) values (2095, 1, 10, 3, 1.5), (2095, 11, 50, 4, 2);" &
             " insert into tb_movimento (data_abertura, usuario_abertura) select getdate(), 1 where not exists (select 1 from tb_movimento where data_fechamento is null)")
-        Call New dbAtualizacao().CriarControleNossoNumero()
         Ligacao(980001, 9801, 9801, 1)
         Ligacao(980002, 9802, 9801, 2)
         Ligacao(980003, 9801, 9802, 3)

@@ -86,7 +86,6 @@ Partial Public Class FinTests
         Dim tipo = TipoArrecadacao()
         Sql("delete from tb_tributos where exercicio = 2041 and sistema = 6; insert into tb_tributos (exercicio, sistema, tributo, descricao, valor) values (2041, 6, 10, 'TAXA DE EXPEDIENTE', 15), (2041, 6, 11, 'CERTIDAO', 25.5);" &
             "delete from tb_movimento; insert into tb_movimento (data_abertura) values ('2041-01-02')")
-        Call New dbAtualizacao().CriarControleNossoNumero()
         Dim f = Forms.FrmReceitas_Diversas
         f.Show()
         f.BtNovo.PerformClick()

@@ -159,15 +159,7 @@ Partial Public Class FiscTests
         f.TxtCadastroFinal.Text = "930005"
         f.CmbModulo.SelectedIndex = 1
         f.CmbModo.SelectedIndex = 0
-        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler relogio.Tick, Sub()
-                                     relogio.Stop()
-                                     Dim b = Forms.FrmEmissaoBoleto
-                                     b.CmbArrecadacao.SelectedIndex = b.CmbArrecadacao.Items.Cast(Of DataRowView).ToList().FindIndex(Function(x) CInt(x("id")) = tipo)
-                                     b.BtCarne.PerformClick()
-                                     b.Close()
-                                 End Sub
-        relogio.Start()
+        NoImpressorDeBoletos(tipo)
         StiReport.LastRenderedText = ""
         f.Button1.PerformClick()
         Assert.Contains("CARNÊ DO ISS / TAXAS 2093", StiReport.LastRenderedText)

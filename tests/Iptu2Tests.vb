@@ -251,35 +251,32 @@ Public Class Iptu2Tests
         Assert.Equal({"1 - CENTRO|CENTRO|4|0", "1 - CENTRO|JARDIM|0|1"}, linhas)
     End Sub
 
-    ' Emissão de carnê: the carnê screen hands the year, range and mode to the slip printer, which
-    ' gives each parcel its typed line and bar code; the single payment carries the year's discount.
-    <Fact>
-    Public Sub CarnePrintsEachParcelWithItsBarCode()
+    ''' <summary>
+    ''' Emissão de Carnê of property 810001, calculated and posted for 2081, in the given mode, printed by the slip
+    ''' printer with a new collection type of the bank, kind, agreement and carteira given; the rendered text.
+    ''' </summary>
+    Private Shared Function CarneImpresso(banco As String, tipoCobranca As String, convenio As String, carteira As String, modo As Integer, Optional mensagem As String = Nothing) As String
         Calcula()
         Call New dbCalculoIptu().GerarFinanceiro(2081, 2, "810001", "810001")
         Exec("delete from tb_tipo_arrecadacao where nome = 'IPTU2 TESTE'; delete from tb_cadbanc where descricao = 'BANCO IPTU2'; " &
-             "insert into tb_cadbanc (banco, agencia, conta, descricao) values ('001', '1234', '5678', 'BANCO IPTU2')")
+             "insert into tb_cadbanc (banco, agencia, conta, descricao) values ('" & banco & "', '1234', '5678', 'BANCO IPTU2')")
         Exec("insert into tb_tipo_arrecadacao (codigo, banco, tipo, convenio_cedente, carteira, agencia, conta, segmento, recebe_aposvencto, inativo, nome) " &
-             "select 81, max(id), 'Arrecadação', '1234', '', '1234', '5678', '1', 'N', 'N', 'IPTU2 TESTE' from tb_cadbanc where descricao = 'BANCO IPTU2'")
-        Dim tipo = CInt(Valor("select id from tb_tipo_arrecadacao where nome = 'IPTU2 TESTE'"))
+             "select 81, max(id), '" & tipoCobranca & "', '" & convenio & "', '" & carteira & "', '1234', '5678', '1', 'N', 'N', 'IPTU2 TESTE' from tb_cadbanc where descricao = 'BANCO IPTU2'")
         Dim f = Forms.FrmImpressaoIptu
         f.Show()
         f.TxtExercicio.Text = "2081"
         f.TxtCadastro.Text = "810001"
         f.TxtCadastroFinal.Text = "810001"
-        f.CmbModo.SelectedIndex = 3
-        ' The slip printer opens as a dialog: its print button is pressed from inside it.
-        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler relogio.Tick, Sub()
-                                     relogio.Stop()
-                                     Dim b = Forms.FrmEmissaoBoleto
-                                     b.CmbArrecadacao.SelectedIndex = b.CmbArrecadacao.Items.Cast(Of DataRowView).ToList().FindIndex(Function(x) CInt(x("id")) = tipo)
-                                     b.TxtMensagem.Text = "PAGAVEL EM QUALQUER AGENCIA"
-                                     b.BtCarne.PerformClick()
-                                     b.Close()
-                                 End Sub
-        relogio.Start()
-        Dim texto = Imprime(Sub() f.Button1.PerformClick())
+        f.CmbModo.SelectedIndex = modo
+        NoImpressorDeBoletos(CInt(Valor("select id from tb_tipo_arrecadacao where nome = 'IPTU2 TESTE'")), mensagem)
+        Return Imprime(Sub() f.Button1.PerformClick())
+    End Function
+
+    ' Emissão de carnê: the carnê screen hands the year, range and mode to the slip printer, which
+    ' gives each parcel its typed line and bar code; the single payment carries the year's discount.
+    <Fact>
+    Public Sub CarnePrintsEachParcelWithItsBarCode()
+        Dim texto = CarneImpresso("001", "Arrecadação", "1234", "", 3, "PAGAVEL EM QUALQUER AGENCIA")
         Assert.Contains("IPTU 2081 - PARCELA 0", texto)
         Assert.Matches("Valor: 301,50", texto)
         Assert.Matches("Valor: 111,66", texto)
@@ -292,29 +289,7 @@ Public Class Iptu2Tests
     ' prints as the bank's slip, with the carteira and espécie the slip printer sets.
     <Fact>
     Public Sub CarneParcelsOfACaixaCollectionTypePrintTheBanksSlip()
-        Calcula()
-        Call New dbCalculoIptu().GerarFinanceiro(2081, 2, "810001", "810001")
-        Exec("delete from tb_tipo_arrecadacao where nome = 'IPTU2 CAIXA'; delete from tb_cadbanc where descricao = 'CAIXA IPTU2'; " &
-             "insert into tb_cadbanc (banco, agencia, conta, descricao) values ('104', '1234', '5678', 'CAIXA IPTU2')")
-        Exec("insert into tb_tipo_arrecadacao (codigo, banco, tipo, convenio_cedente, carteira, agencia, conta, segmento, recebe_aposvencto, inativo, nome) " &
-             "select 82, max(id), 'Cobrança Sem Registro', '1234567', 'SR', '1234', '5678', '1', 'N', 'N', 'IPTU2 CAIXA' from tb_cadbanc where descricao = 'CAIXA IPTU2'")
-        Dim tipo = CInt(Valor("select id from tb_tipo_arrecadacao where nome = 'IPTU2 CAIXA'"))
-        Dim f = Forms.FrmImpressaoIptu
-        f.Show()
-        f.TxtExercicio.Text = "2081"
-        f.TxtCadastro.Text = "810001"
-        f.TxtCadastroFinal.Text = "810001"
-        f.CmbModo.SelectedIndex = 2
-        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler relogio.Tick, Sub()
-                                     relogio.Stop()
-                                     Dim b = Forms.FrmEmissaoBoleto
-                                     b.CmbArrecadacao.SelectedIndex = b.CmbArrecadacao.Items.Cast(Of DataRowView).ToList().FindIndex(Function(x) CInt(x("id")) = tipo)
-                                     b.BtCarne.PerformClick()
-                                     b.Close()
-                                 End Sub
-        relogio.Start()
-        Dim texto = Imprime(Sub() f.Button1.PerformClick())
+        Dim texto = CarneImpresso("104", "Cobrança Sem Registro", "1234567", "SR", 2)
         Assert.Contains("IPTU 2081 - PARCELA 1", texto)
         Assert.Contains("Contribuinte: 8101 - ANA LIMA", texto)
         Assert.Matches("CAIXA \| 104-0 \|\s+\d{5}\.\d{5}", texto)

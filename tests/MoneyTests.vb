@@ -151,8 +151,7 @@ Public Class MoneyDataTests
     Public Sub FinancialRecordIsWrittenReadBackAndSettledByTax()
         Conectar()
         Dim geral As New dbGeral
-        ' The control table comes from the update job (FrmAtualizacao), as in the program.
-        Call New dbAtualizacao().CriarControleNossoNumero()
+        ' The control table comes from the update job (FrmAtualizacao), as in the program: the shared fixture runs it.
         Dim nosso As Integer = geral.BuscaNossoNumero()
         Assert.True(nosso > 0)
         Assert.Equal(nosso + 1, geral.BuscaNossoNumero())

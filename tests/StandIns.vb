@@ -5,6 +5,23 @@
 ''' </summary>
 Friend Module StandIns
 
+    ''' <summary>
+    ''' For the job about to open the slip printer (FrmEmissaoBoleto, a dialog): once it is open, the collection
+    ''' type of id tipo is chosen, the message typed when one is given, the carnê printed and the dialog closed.
+    ''' </summary>
+    Friend Sub NoImpressorDeBoletos(tipo As Integer, Optional mensagem As String = Nothing)
+        Dim relogio As New Timer With {.Interval = 300}
+        AddHandler relogio.Tick, Sub()
+                                     relogio.Stop()
+                                     Dim b = Global.Arrecadacao.My.MyProject.Forms.FrmEmissaoBoleto
+                                     b.CmbArrecadacao.SelectedIndex = b.CmbArrecadacao.Items.Cast(Of DataRowView).ToList().FindIndex(Function(x) CInt(x("id")) = tipo)
+                                     If mensagem IsNot Nothing Then b.TxtMensagem.Text = mensagem
+                                     b.BtCarne.PerformClick()
+                                     b.Close()
+                                 End Sub
+        relogio.Start()
+    End Sub
+
     ''' <summary>Leaving a box, as the user does with Tab: its LostFocus handler runs.</summary>
     Friend Sub Sair(caixa As Control)
         GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caixa, {EventArgs.Empty})
