@@ -125,6 +125,9 @@ Module BackupAutomatico
         Dim pasta_compartilhada As String = CAMINHO_COMPARTILHADO()
         Dim caminho_compartilhado_semana As String = pasta_compartilhada & "\" & DiaSemana & "\"
         Dim arquivo_local As String = caminho_compartilhado_semana & Replace(nome_arquivo, ".bak", ".gz")
+        If SplashScreenManager.Default Is Nothing Then
+            SplashScreenManager.ShowForm(GetType(BackupWaitForm), True, True)
+        End If
         SplashScreenManager.Default.SetWaitFormCaption("Por favor, aguarde...")
         System.Windows.Forms.Application.DoEvents()
         SplashScreenManager.Default.SetWaitFormDescription("Verificando caminho do servidor")
@@ -249,11 +252,13 @@ Module BackupAutomatico
             ' The name must appear after position 0. With full paths the folder part always comes
             ' first.
             If inicioNome > 0 Then
-                Dim fimNome As Integer = arquivo.IndexOf("_2")
-                Dim contador As Integer = fimNome - inicioNome
-                Dim nomeDB_arquivo As String = arquivos(index).Substring(inicioNome, contador)
-                If nomeDB_arquivo.ToUpper = nome_db.ToUpper Then
-                    System.IO.File.Delete(arquivos(index))
+                Dim fimNome As Integer = arquivo.IndexOf("_2", inicioNome + nome_db.Length)
+                If fimNome >= 0 Then
+                    Dim contador As Integer = fimNome - inicioNome
+                    Dim nomeDB_arquivo As String = arquivos(index).Substring(inicioNome, contador)
+                    If nomeDB_arquivo.ToUpper = nome_db.ToUpper Then
+                        System.IO.File.Delete(arquivos(index))
+                    End If
                 End If
             End If
         Next
@@ -397,6 +402,7 @@ Module BackupAutomatico
             conn.Close()
             Return total
         Catch ex As Exception
+            conn.Close()
             Return 0
         End Try
     End Function
