@@ -190,6 +190,7 @@ Module CadSis
             ' "" means success and "Erro" means the update threw.
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
@@ -293,14 +294,17 @@ Module CadSis
             If conn.State = ConnectionState.Closed Then conn.Open()
 
             ' With no row for the year, ExecuteScalar gives Nothing, which is not DBNull, so
-            ' Nothing is returned rather than "". conn stays open after this call.
-            If IsDBNull(sqlcomm.ExecuteScalar()) = False Then
-                Return sqlcomm.ExecuteScalar()
+            ' Nothing is returned rather than "". conn is closed before returning.
+            Dim valor As Object = sqlcomm.ExecuteScalar()
+            conn.Close()
+            If IsDBNull(valor) = False Then
+                Return valor
             Else
                 Return ""
             End If
 
         Catch ex As Exception
+            conn.Close()
             Return ""
         End Try
     End Function
@@ -1051,7 +1055,7 @@ Module CadSis
         ' With automatic columns off, only columns defined on the grid itself show data from dt.
         DataGrid.AutoGenerateColumns = False  ' NAO GERAR COLUNAS AUTOMATICAS
         DataGrid.DataSource = dt ' fonte de dados
-        DataGrid.DataMember = dt.ToString
+        DataGrid.DataMember = String.Empty
     End Sub
     '------------------------------------------------------------------------------------------------------------------
     ' *************** retorno de tabelas para o sistema de EMISSAO DE CERTIDAO *********************
