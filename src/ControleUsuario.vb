@@ -284,8 +284,11 @@ Public Class dbControleUsuario
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
                 End If
-                CMD.ExecuteNonQuery()
-                conn.Close()
+                Try
+                    CMD.ExecuteNonQuery()
+                Finally
+                    conn.Close()
+                End Try
                 CMD = Nothing
             End If
         Next
