@@ -18,7 +18,7 @@ Public Class dbLivroDividaParametro
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
 
