@@ -16,7 +16,7 @@ Public Class DbAguaRotaLeitura
             ' The display text is "code - name", cast to varchar, sorted by name. ValueMember is
             ' codigo, so SelectedValue gives the reader's code. Any error is swallowed silently
             ' and leaves the combo unbound.
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar)) as coluna12 FROM tb_leiturista_agua order by nome", conn)
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmAguaRotaLeitura.CmbCodigo_Leiturista.DataSource = ds.Tables(0).DefaultView
