@@ -16,6 +16,7 @@ Public Class DbAlteraContriFinan
     ''' BuscarCores.
     ''' </summary>
     Protected objCor As dbConfigCores
+    Private fonteCancelado As Font
 
     Public Sub New()
         objGeral = New dbGeral
@@ -473,6 +474,9 @@ Public Class DbAlteraContriFinan
             ' cancelled is shown and updated as 80.00.
             valororiginal = valororiginal - valorcancelado
             valorcorrigido = New Decimal
+            correcao = 0
+            multa = 0
+            juros = 0
             ' The update runs only when the Receber filter is on, or when the entry is unpaid with
             ' parcela above zero. For other rows valorcorrigido stays at zero.
             If Receber Or (IsDBNull(Wrow("pagamento")) And Wrow("parcela") > 0) Then
@@ -769,8 +773,9 @@ Public Class DbAlteraContriFinan
             If Not IsDBNull(Wrow("data_cancelamento")) Then
                 Dim fgA As Font
                 fgA = FrmAlteraContriFinan.GridItens.DefaultCellStyle.Font
+                If fonteCancelado Is Nothing Then fonteCancelado = New Font(FontFamily.GenericSansSerif, 8, FontStyle.Strikeout)
                 FrmAlteraContriFinan.GridItens.Rows(n).DefaultCellStyle.Font = _
-                New Font(FontFamily.GenericSansSerif, 8, FontStyle.Strikeout)
+                fonteCancelado
             End If
 
             If Not IsDBNull(Wrow("numero_certidao")) Then
@@ -812,6 +817,7 @@ Public Class DbAlteraContriFinan
     Public Function GravarTransferencia(ByVal novocontribuinte As Integer)
         Try
             Dim retorno As String = ""
+            Dim erro As String = ""
             Dim contribuinte_antigo As Integer = 0
             Dim sistema As Integer = 0
             Dim cadastro As Double = 0
@@ -835,18 +841,20 @@ Public Class DbAlteraContriFinan
                     cddivida = row.Cells("cddivida").Value
                     cdsubdivida = row.Cells("cdsubdivida").Value
 
-                    ' retorno is reassigned for each checked row, so the returned value is the
-                    ' result of the last one; with no checked rows it stays empty.
+                    ' retorno is reassigned for each checked row, and any failure is kept in erro,
+                    ' which is returned instead; with no checked rows it stays empty.
                     retorno = AlteraContribuinteFinan(novocontribuinte, contribuinte_antigo, sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida)
 
                     If retorno = "" Then
                         retorno = GravarFinanceiroAlteracao(novocontribuinte, contribuinte_antigo, sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida)
                     End If
+                    If retorno <> "" Then erro = retorno
 
                 End If
 
             Next
 
+            If erro <> "" Then Return erro
             Return retorno
         Catch ex As Exception
             Return "Erro"
