@@ -103,7 +103,6 @@ Public Class DbFiscalConsultaPrestador
         ' String). The argument is dropped, and the path comes from caminhoArquivoPDF.
         Dim asyncExec As New Action(Of String)(AddressOf AbrirArquivoPDF)
         asyncExec.BeginInvoke(caminho, Nothing, Nothing)
-        AbrirArquivoPDF()
     End Sub
 
     Public Sub AbrirArquivoPDF()
