@@ -146,7 +146,6 @@ Public Class DbFiscalConsultaPrestador
         Dim del As Action(Of String) = AddressOf AbrirArquivoPDF
 
         del.BeginInvoke(caminhoArquivoPDF, Nothing, Nothing)
-        AbrirArquivoPDF()
     End Sub
 
     ''' <summary>
