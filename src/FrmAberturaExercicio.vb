@@ -371,6 +371,8 @@ Public Class FrmAberturaExercicio
         msg = objAberturaExercicio.AtualizaItensFiscal(CInt(lblexercicio.Text), CDec(TxtIndiceItensFiscal.Text), ChDecimais.Checked)
         If msg = "" Then
             MsgBox("Operação Concluída com Sucesso!")
+        Else
+            MsgBox(msg)
         End If
     End Sub
 
