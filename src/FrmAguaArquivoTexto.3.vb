@@ -85,6 +85,7 @@ Partial Public Class FrmAguaArquivoTexto
             ' synchronous steps that follow.
             SplashScreenManager.ShowForm(Me.ParentForm, GetType(FrmCarregando), False, False, False)
             Application.DoEvents()
+            Try
 
             If resultado.Rows.Count > 0 Then
 
@@ -113,9 +114,9 @@ Partial Public Class FrmAguaArquivoTexto
                     ' example reader 7 gives "...07.REM". Codes of 100 or more make the name one
                     ' character longer.
                     arquivoNome = Date.Now.Year.ToString.Substring(2, 2) & Date.Now.Month.ToString.PadLeft(2, "0") & Date.Now.Day.ToString.PadLeft(2, "0") & CmbLeiturista.SelectedValue.ToString.PadLeft(2, "0") & ".REM"
-                    ' In this layout the name is appended directly to the text of txtCaminho, with
-                    ' no separator added.
-                    Dim arquivoNomeCompleto As String = caminho & arquivoNome
+                    ' In this layout the name is joined to the text of txtCaminho, with a separator
+                    ' added only when the path does not already end with one.
+                    Dim arquivoNomeCompleto As String = System.IO.Path.Combine(caminho, arquivoNome)
                     Dim arquivo As System.IO.FileStream
 
                     Dim wkTpCalc As String = objArquivoTexto.BuscarTipoCalculo()
@@ -385,6 +386,8 @@ Partial Public Class FrmAguaArquivoTexto
                         Threading.Thread.Sleep(1000)
                         Application.DoEvents()
                         SplashScreenManager.CloseForm()
+                        Me.Enabled = True
+                        Exit Sub
                     End Try
 
                 Else
@@ -492,6 +495,8 @@ Partial Public Class FrmAguaArquivoTexto
                         Threading.Thread.Sleep(1000)
                         Application.DoEvents()
                         SplashScreenManager.CloseForm()
+                        Me.Enabled = True
+                        Exit Sub
                     End Try
                 End If
                 Application.DoEvents()
@@ -521,6 +526,7 @@ Partial Public Class FrmAguaArquivoTexto
                     Threading.Thread.Sleep(1000)
                     Application.DoEvents()
                     SplashScreenManager.CloseForm()
+                    Me.Enabled = True
                     Exit Sub
                 End Try
                 Application.DoEvents()
@@ -538,6 +544,13 @@ Partial Public Class FrmAguaArquivoTexto
                 Application.DoEvents()
                 SplashScreenManager.CloseForm()
             End If
+
+            Catch ex As Exception
+                SplashScreenManager.CloseForm(False)
+                MsgBox(ex.Message)
+                Me.Enabled = True
+                Exit Sub
+            End Try
 
             MsgBox("Final Da Operação!")
 
