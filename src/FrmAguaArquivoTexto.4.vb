@@ -32,9 +32,9 @@ Partial Public Class FrmAguaArquivoTexto
             Return MsgBox("Digite um ano com 4 dígitos, por favor")
         End If
 
-        ' Convert.ToInt32 throws on a non-numeric or blank month. Or does not short-circuit, so
-        ' both conversions always run.
-        If Convert.ToInt32(txtMes.Text) < 1 Or Convert.ToInt32(txtMes.Text) > 12 Then
+        ' A non-numeric or blank month counts as invalid.
+        Dim mes As Integer
+        If Not Integer.TryParse(txtMes.Text, mes) OrElse mes < 1 OrElse mes > 12 Then
             Return MsgBox("Digite mês válido, por favor.")
         End If
 
@@ -158,7 +158,7 @@ Partial Public Class FrmAguaArquivoTexto
         ' Takes the four characters just before ".EXE". For example, "...\agua.EXE" gives "agua".
         ' If ".EXE" is not found, the whole path is kept and the comparison below picks the
         ' "BeldaTia" key.
-        intCont = InStr(strNomeArq, ".EXE")
+        intCont = InStr(1, strNomeArq, ".EXE", CompareMethod.Text)
         If intCont > 0 Then
             strNomeArq = Mid(strNomeArq, intCont - 4, 4)
         End If
@@ -328,7 +328,7 @@ Partial Public Class FrmAguaArquivoTexto
                 If temp2(0) <> "" Or temp2(1) <> "" Then
                     A02linha2 &= identific & "02"
                     If InStr(Mid(texto, posicao, 42), vbNewLine) > 0 Then
-                        temp2 = Split(Mid(texto, posicao + 2), vbNewLine)
+                        temp2 = Split(Mid(texto, posicao, 42), vbNewLine)
                         numeroLinha = temp2.Length - 1
                         If temp2(0) = "" Or temp2(0) = " " Then
                             temp2 = Split(Mid(texto, posicao + 2, 42), vbNewLine)
@@ -341,14 +341,14 @@ Partial Public Class FrmAguaArquivoTexto
                         End If
                     Else
                         If posicao + 42 < texto.Length Then
-                            Dim car As String = texto.Substring(posicao + 42, 1)
+                            Dim car As String = texto.Substring(posicao + 40, 1)
                             If car <> " " Then
                                 numeroLinha = temp2.Length - 1
                                 tamanho = (Mid(texto, posicao, 42 - temp2(numeroLinha).Length)).Length
                                 A02linha2 &= Mid(texto, posicao, 42 - temp2(numeroLinha).Length)
                             Else
                                 tamanho = 42
-                                A02linha2 &= Mid(texto, posicao - 1, 42)
+                                A02linha2 &= Mid(texto, posicao, 42)
                             End If
                         Else
                             Dim pos As Integer = (texto.Length - posicao) + 1
@@ -368,7 +368,7 @@ Partial Public Class FrmAguaArquivoTexto
                 ' A short remainder becomes this line as is and is not split further.
                 If temp2(0) <> "" Then
                     posicao += temp2(0).Length
-                    linhas(1) = identific & "02" & RemoveUnicode(RemoveAcentos(temp2(0)))
+                    linhas(1) = (identific & "02" & RemoveUnicode(RemoveAcentos(temp2(0)))).ToUpper()
                 End If
             End If
 
@@ -396,7 +396,7 @@ Partial Public Class FrmAguaArquivoTexto
                                 tamanho = (Mid(texto, posicao, 42 - temp2(numeroLinha).Length)).Length - 3
                                 A02linha3 &= Mid(texto, posicao, 42 - temp2(numeroLinha).Length)
                             Else
-                                tamanho = 43
+                                tamanho = 42
                                 A02linha3 &= Mid(texto, posicao, tamanho)
                             End If
                         Else
@@ -415,7 +415,7 @@ Partial Public Class FrmAguaArquivoTexto
             Else
                 If temp2(0) <> "" Then
                     posicao += temp2(0).Length
-                    linhas(2) = identific & "03" & RemoveUnicode(RemoveAcentos(temp2(0)))
+                    linhas(2) = (identific & "03" & RemoveUnicode(RemoveAcentos(temp2(0)))).ToUpper()
                 End If
             End If
 
@@ -433,7 +433,7 @@ Partial Public Class FrmAguaArquivoTexto
                             A02linha4 &= temp2(0)
                         End If
                     Else
-                        If posicao + 42 < texto.Length Then
+                        If posicao + 43 < texto.Length Then
                             Dim car As String = texto.Substring(posicao + 43, 1)
                             If car <> " " Then
                                 numeroLinha = temp2.Length - 1
@@ -453,7 +453,7 @@ Partial Public Class FrmAguaArquivoTexto
                 End If
             Else
                 If temp2(0) <> "" Then
-                    linhas(3) = identific & "04" & RemoveUnicode(RemoveAcentos(temp2(0)))
+                    linhas(3) = (identific & "04" & RemoveUnicode(RemoveAcentos(temp2(0)))).ToUpper()
                 End If
             End If
         Catch ex As Exception
@@ -463,6 +463,7 @@ Partial Public Class FrmAguaArquivoTexto
             Threading.Thread.Sleep(1000)
             SplashScreenManager.Default.SetWaitFormDescription(ex.Message)
             Threading.Thread.Sleep(1000)
+            Throw
         End Try
 
         ' Callers get all four slots and must skip the ones that are Nothing.
