@@ -124,7 +124,7 @@ Partial Public Class FrmAguaArquivoTexto
 
                             ' A sewer line is written only when valor_esgoto is non-zero. aux then
                             ' moves the next line into the following slot.
-                            If Not IsDBNull(dr("valor_esgoto")) And dr("valor_esgoto") <> 0 Then
+                            If Not IsDBNull(dr("valor_esgoto")) AndAlso dr("valor_esgoto") <> 0 Then
                                 'Linha Esgoto adicionada (Caso o valor seja diferente de 0)
                                 WkArrayA04(WkIndArray + aux) = MontarLinhaA04Cobranca(wkCategoria, dr("codigo"), "02", dr("consumo_maximo"), Math.Round(((dr("valor_esgoto") * WkUfmCompetencia) / 100), 5))
                                 aux += 1
@@ -136,7 +136,7 @@ Partial Public Class FrmAguaArquivoTexto
                             ' line can follow for valor_expediente.
                             WkArrayA04(WkIndArray) = MontarLinhaA04Cobranca(wkCategoria, dr("codigo"), "01", dr("consumo_maximo"), dr("valor_agua"))
 
-                            If Not IsDBNull(dr("valor_esgoto")) And dr("valor_esgoto") <> 0 Then
+                            If Not IsDBNull(dr("valor_esgoto")) AndAlso dr("valor_esgoto") <> 0 Then
                                 'Linha Esgoto adicionada (Caso o valor seja diferente de 0)
                                 WkArrayA04(WkIndArray + aux) = MontarLinhaA04Cobranca(wkCategoria, dr("codigo"), "02", dr("consumo_maximo"), dr("valor_esgoto"))
                                 aux += 1
@@ -144,7 +144,7 @@ Partial Public Class FrmAguaArquivoTexto
                                 'Linha Esgoto não adicionada (Caso o valor seja 0)
                             End If
 
-                            If Not IsDBNull(dr("valor_expediente")) And dr("valor_expediente") <> 0 Then
+                            If Not IsDBNull(dr("valor_expediente")) AndAlso dr("valor_expediente") <> 0 Then
                                 ' The processing-fee line reuses service code "02", the same code
                                 ' as the sewer line.
                                 WkArrayA04(WkIndArray + aux) = MontarLinhaA04Cobranca(wkCategoria, dr("codigo"), "02", dr("consumo_maximo"), dr("valor_expediente"))
@@ -251,18 +251,18 @@ Partial Public Class FrmAguaArquivoTexto
             If contador < 8 And Not IsDBNull(parametro(WkNomeTabEco)) Then
                 ' For this firm a null column skips the division and falls through to the plain
                 ' format below.
-                linha &= String.Format("{0:N5}", (parametro(WkNomeTabEco) / 10)).PadLeft(15, "0").Replace(",", ".")
+                linha &= String.Format("{0:F5}", (parametro(WkNomeTabEco) / 10)).PadLeft(15, "0").Replace(",", ".")
             Else
-                linha &= String.Format("{0:N5}", parametro(WkNomeTabEco)).PadLeft(15, "0").Replace(",", ".")
+                linha &= String.Format("{0:F5}", parametro(WkNomeTabEco)).PadLeft(15, "0").Replace(",", ".")
             End If
         Else
             ' Only the first eight lines get their value divided by 10, meaning the eight lines of
             ' the first minimum row (contador 0 to 7). For example, 125 is written as 12.50000.
             ' Every later minimum row and every excess row is written as stored.
             If contador < 8 Then
-                linha &= String.Format("{0:N5}", (parametro(WkNomeTabEco) / 10)).PadLeft(15, "0").Replace(",", ".")
+                linha &= String.Format("{0:F5}", (parametro(WkNomeTabEco) / 10)).PadLeft(15, "0").Replace(",", ".")
             Else
-                linha &= String.Format("{0:N5}", parametro(WkNomeTabEco)).PadLeft(15, "0").Replace(",", ".")
+                linha &= String.Format("{0:F5}", parametro(WkNomeTabEco)).PadLeft(15, "0").Replace(",", ".")
             End If
         End If
 
@@ -289,9 +289,9 @@ Partial Public Class FrmAguaArquivoTexto
         linha &= subcategoria.PadLeft(3, "0")
         linha &= tipoServico.PadLeft(2, "0")
         linha &= limiteSuperior.ToString.PadLeft(5, "0")
-        ' N5 follows the current culture, and the comma is then swapped for a point. For example,
+        ' F5 follows the current culture, and the comma is then swapped for a point. For example,
         ' 12.5 formats as "12,50000" and pads to "000000012.50000".
-        linha &= String.Format("{0:N5}", valor).PadLeft(15, "0").Replace(",", ".")
+        linha &= String.Format("{0:F5}", valor).PadLeft(15, "0").Replace(",", ".")
 
         ' For firm 145 the two trailing zero fields are left out, so the line is 30 characters
         ' long instead of 53.
