@@ -160,6 +160,8 @@ Partial Public Class FrmAguaArquivoTexto
                                     If dtLeituras(cont - 2)("exercicio") <> dtLeituras.Rows(cont - 2)("dataleitura").Year And dtLeituras.Rows(cont - 2)("dataleitura").Year <> dtLeituras(cont - 2)("exercicio") + 1 Then
                                         If dtLeituras(cont - 2)("mes") = 2 Then
                                             diasSum = 28
+                                        Else
+                                            diasSum = 30
                                         End If
                                         dataAnterior = New Date(dtLeituras(cont - 2)("exercicio"), dtLeituras(cont - 2)("mes"), diasSum)
                                         If dataAnterior.DayOfWeek = DayOfWeek.Saturday Then
@@ -211,10 +213,9 @@ Partial Public Class FrmAguaArquivoTexto
                     linhaA14 += CInt(drLeitura.Item("consumo")).ToString("#0000").PadLeft(5, "0")
                     linhaA14 += dias.ToString.PadLeft(4, "0")
 
-                    ' CInt rounds the average with banker's rounding: 10.5 gives 10 and 11.5 gives
-                    ' 12. In this custom pattern the comma inserts the culture's group separator;
-                    ' it adds no decimal places.
-                    linhaA14 += CInt(consumoMedia).ToString("#0000,00").PadLeft(8, "0")
+                    ' The average is written with two decimals and "." as the decimal separator,
+                    ' padded to eight chars, following the N2 rule used in MontarLinhaA.
+                    linhaA14 += String.Format("{0:N2}", consumoMedia).Replace(".", "").PadLeft(8, "0").Replace(",", ".")
                     linhaA14 += drLeitura.Item("codigo_anormalidade").ToString.PadLeft(4, "0")
                     linhaA14 += "LIDO".PadRight(15, " ")
                     linhaA14 += drLeitura.Item("leitura_anterior").ToString.PadLeft(8, "0")
@@ -230,13 +231,14 @@ Partial Public Class FrmAguaArquivoTexto
             Next
 
         Catch ex As Exception
-            ' Any failure ends the whole A14 pass. The lines built so far are returned, and the
-            ' message stays on the wait screen for about 11 seconds while the UI thread sleeps.
+            ' Any failure ends the whole A14 pass. The message stays on the wait screen for about
+            ' 11 seconds while the UI thread sleeps, then the error is passed to the caller.
             Application.DoEvents()
             SplashScreenManager.Default.SetWaitFormDescription("Erro ao gerar a linha A14. ")
             Threading.Thread.Sleep(1000)
             SplashScreenManager.Default.SetWaitFormDescription(ex.Message)
             Threading.Thread.Sleep(10000)
+            Throw
         End Try
 
 
@@ -331,21 +333,21 @@ Partial Public Class FrmAguaArquivoTexto
                     Application.DoEvents()
                     ' Example: quantidade 10 gives a band from 0 to 10. Each pass emits one line
                     ' for each of padrao 1, 2 and 3.
-                    limiteFinal = dtMinimo.Rows(0).Item("quantidade")
+                    limiteFinal = drMinimo.Item("quantidade")
 
-                    lista.Add(MontarLinhaA(dtMinimo.Rows(0), 1, faixa, limiteInicial, limiteFinal, tipoValor, tipoFuncao))
-                    lista.Add(MontarLinhaA(dtMinimo.Rows(0), 2, faixa, limiteInicial, limiteFinal, tipoValor, tipoFuncao))
-                    lista.Add(MontarLinhaA(dtMinimo.Rows(0), 3, faixa, limiteInicial, limiteFinal, tipoValor, tipoFuncao))
+                    lista.Add(MontarLinhaA(drMinimo, 1, faixa, limiteInicial, limiteFinal, tipoValor, tipoFuncao))
+                    lista.Add(MontarLinhaA(drMinimo, 2, faixa, limiteInicial, limiteFinal, tipoValor, tipoFuncao))
+                    lista.Add(MontarLinhaA(drMinimo, 3, faixa, limiteInicial, limiteFinal, tipoValor, tipoFuncao))
 
                     faixa += 1 'nova faixa
-                    limiteInicial = dtMinimo.Rows(0).Item("quantidade") + 1 'limite inferior da faixa
+                    limiteInicial = drMinimo.Item("quantidade") + 1 'limite inferior da faixa
                 Next
             End If
 
             ' Firm 16 adds one social minimum line, padrao 6 and band 1, running from 0 up to the
-            ' limiteFinal left by the minimum rows. An empty social minimum table raises here, and
-            ' the Catch keeps the lines already built.
-            If CadSis.WkCodFirma = 16 Then
+            ' limiteFinal left by the minimum rows. With an empty social minimum table the line is
+            ' left out and the remaining bands still follow.
+            If CadSis.WkCodFirma = 16 And dtSocialMinimo.Rows.Count > 0 Then
                 limiteInicial = 0.0
                 lista.Add(MontarLinhaASoc(dtSocialMinimo.Rows(0), 6, 1, limiteInicial, limiteFinal, tipoValor, tipoFuncao))
             End If
@@ -654,6 +656,7 @@ Partial Public Class FrmAguaArquivoTexto
             Threading.Thread.Sleep(1000)
             SplashScreenManager.Default.SetWaitFormDescription(ex.Message)
             Threading.Thread.Sleep(10000)
+            Throw
         End Try
 
         Return lista
