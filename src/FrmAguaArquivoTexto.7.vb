@@ -29,8 +29,10 @@ Partial Public Class FrmAguaArquivoTexto
                 ' The date comes from the text boxes, not the exercicio and mes arguments, and is
                 ' parsed with the current culture.
                 data = "01/" + txtMes.Text + "/" + txtExercicio.Text
-                ' Adding two days turns a Saturday into Monday but a Sunday into Tuesday.
-                If data.DayOfWeek = DayOfWeek.Sunday Or data.DayOfWeek = DayOfWeek.Saturday Then
+                ' A Saturday or Sunday is moved to the following Monday.
+                If data.DayOfWeek = DayOfWeek.Sunday Then
+                    data = data.AddDays(1)
+                ElseIf data.DayOfWeek = DayOfWeek.Saturday Then
                     data = data.AddDays(2)
                 End If
 
