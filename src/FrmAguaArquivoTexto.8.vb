@@ -25,8 +25,8 @@ Partial Public Class FrmAguaArquivoTexto
         ' so the written width can shrink.
         Dim wvalorExpediente As String = dbParam.Rows(0).Item("valor_expediente").ToString.PadLeft(12, "0")
 
-        ' These four sit outside the row loop and are only assigned when the column is not null,
-        ' so a DBNull in a later row keeps the value from the previous connection.
+        ' These four sit outside the row loop. They are cleared for each row and only assigned
+        ' when the column is not null.
         Dim wrota = 0
         Dim wsetor = 0
         Dim wsequencia = 0
@@ -40,9 +40,9 @@ Partial Public Class FrmAguaArquivoTexto
                 Application.DoEvents()
 
                 Dim wconsumom12 As Integer = 0
-                ' These are high sentinels for minimum tracking. They are reset to 0 only when
-                ' there are no past readings; if every past consumption is negative, 99999999 is
-                ' written as the lowest consumption.
+                ' These are high sentinels for minimum tracking. They are reset to 0 when there
+                ' are no past readings, and the lowest consumption is also reset to 0 when every
+                ' past consumption is negative.
                 Dim wconsumom11 As Integer = 99999999
                 Dim west__m5 As Integer = 0
                 Dim west_m11 As Integer = 999999
@@ -59,6 +59,11 @@ Partial Public Class FrmAguaArquivoTexto
 
 
                 Dim WAtrasada As Integer = dbAgua.ContarAtrasada(dr("cadastro"), Date.Now.Date)
+
+                wrota = 0
+                wsetor = 0
+                wsequencia = 0
+                wdescrdocto = ""
 
                 If Not IsDBNull(dr.Item("rota")) Then
                     wrota = dr.Item("rota")
@@ -111,6 +116,7 @@ Partial Public Class FrmAguaArquivoTexto
                         wconsumo_m7_m1 = wconsumo_m7_m1 + 1
 
                     Next
+                    If wconsumom11 = 99999999 Then wconsumom11 = 0
                     Try
                         ' Assigning the Double quotient to an Integer rounds half to even, so 25/2
                         ' gives 12 and 27/2 gives 14. The count is at least 1 inside this branch.
@@ -251,10 +257,10 @@ Partial Public Class FrmAguaArquivoTexto
                     If dr.Item("numero_entrega") <> "" Then
                         wnumeroe = RemoveUnicode(RemoveAcentos(dr.Item("numero_entrega")))
                     Else
-                        wnumeroe = dr.Item("numero")
+                        wnumeroe = dr.Item("numero").ToString
                     End If
                 Else
-                    wnumeroe = dr.Item("numero")
+                    wnumeroe = dr.Item("numero").ToString
                 End If
 
 
@@ -328,7 +334,7 @@ Partial Public Class FrmAguaArquivoTexto
                     str += "00" ' cp_categoriaCod
                 End If
                 str += RemoveAcentos(Mid(dr.Item("categoria_desc").ToString.PadRight(30, " ").ToUpper, 1, 30)).ToUpper
-                str += Mid(dr.Item("categoria_desc"), 1, 3).ToString.PadRight(10, " ").ToUpper
+                str += Mid(dr.Item("categoria_desc").ToString, 1, 3).ToString.PadRight(10, " ").ToUpper
                 str += "001" 'cp_qtdeEconomia
                 str += "Consumo Medido".PadRight(30, " ").ToUpper
                 ' These are exact text matches. Any other TipoServico value writes "N" for both
@@ -428,7 +434,7 @@ Partial Public Class FrmAguaArquivoTexto
                 If Not IsDBNull(dr.Item("agencia_debito")) Then
                     ' Agency and account are written only when banco is non-empty. Like the bank
                     ' code, they keep their last 8 or 14 characters.
-                    If dr.Item("banco") <> "" Then
+                    If dr.Item("banco").ToString <> "" Then
                         str += Mid(dr.Item("agencia_debito").PadRight(8, " "), dr.Item("agencia_debito").PadRight(8, " ").ToString.Length - 7, 8)
                     Else
                         str += "".PadRight(8, " ")
@@ -439,7 +445,7 @@ Partial Public Class FrmAguaArquivoTexto
 
                 'Número da Conta Bancária para debito automatico
                 If Not IsDBNull(dr.Item("numero_conta")) Then
-                    If dr.Item("banco") <> "" Then
+                    If dr.Item("banco").ToString <> "" Then
                         str += Mid(dr.Item("numero_conta").PadRight(14, " "), dr.Item("numero_conta").PadRight(14, " ").ToString.Length - 13, 14)
                     Else
                         str += "".PadRight(14, " ")
