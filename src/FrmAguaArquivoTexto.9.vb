@@ -531,7 +531,7 @@ Partial Public Class FrmAguaArquivoTexto
             End If
 
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar as rotas de leitura: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
