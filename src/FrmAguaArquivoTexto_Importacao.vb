@@ -31,7 +31,7 @@ Public Class FrmAguaArquivoTexto_Importacao
         ' repainting while the form is disabled.
         Application.DoEvents()
 
-        Dim sr As IO.StreamReader
+        Dim sr As IO.StreamReader = Nothing
         Dim linha As String
         Dim path As String()
         Dim nome As String
@@ -47,6 +47,7 @@ Public Class FrmAguaArquivoTexto_Importacao
 
         Application.DoEvents()
 
+        Try
         If System.IO.File.Exists(Me.txtLocalArquivo.Text) = True Then
 
             Application.DoEvents()
@@ -83,6 +84,8 @@ Public Class FrmAguaArquivoTexto_Importacao
                         ' lines.
                         If Me.ChPagos.Checked = False Then
                             pagamentoCancelamento = objArquivoTexto.BuscarPagamentoCancelamento(1, cadastro, exercicioAnterior, mesAnterior, 1, 0, 0)
+                        Else
+                            pagamentoCancelamento = False
                         End If
 
                         If pagamentoCancelamento = False Then
@@ -130,19 +133,20 @@ Public Class FrmAguaArquivoTexto_Importacao
                                 End If
 
                                 If valorDebitoCredito > 0 Then
-                                    ' This moves exercicioAnterior and mesAnterior back one month,
-                                    ' e.g. 2020/1 becomes 2019/12. The moved values stay in effect
-                                    ' for the rest of this D02 line and for later D02 lines until
-                                    ' the next D01 line sets them again.
-                                    If mesAnterior = 1 Then
-                                        exercicioAnterior = exercicioAnterior - 1
-                                        mesAnterior = 12
+                                    ' A copy of exercicioAnterior and mesAnterior is moved back one
+                                    ' month, e.g. 2020/1 becomes 2019/12. Only the carried credit
+                                    ' uses the moved period.
+                                    Dim exercicioCredito As Integer = exercicioAnterior
+                                    Dim mesCredito As Integer = mesAnterior
+                                    If mesCredito = 1 Then
+                                        exercicioCredito = exercicioCredito - 1
+                                        mesCredito = 12
                                     Else
-                                        mesAnterior = mesAnterior - 1
+                                        mesCredito = mesCredito - 1
                                     End If
 
                                     Dim id_contribuinte_financeiro As Integer = objArquivoTexto.BuscaContribuinteAgua(cadastro)
-                                    objCalculoAgua.GravarDebitoCreditoDif(0, 0, "C", id_contribuinte_financeiro, 1, cadastro, exercicioAnterior, mesAnterior, 1, 0, 0, 0, data_leitura, data_leitura, data_leitura, valorDebitoCredito, 0, valorDebitoCredito, "SALDO DE CRÉDITO GERADO AUTOMÁTICO - CONTA REF.: " & exercicioAnterior & "\" & mesAnterior)
+                                    objCalculoAgua.GravarDebitoCreditoDif(0, 0, "C", id_contribuinte_financeiro, 1, cadastro, exercicioCredito, mesCredito, 1, 0, 0, 0, data_leitura, data_leitura, data_leitura, valorDebitoCredito, 0, valorDebitoCredito, "SALDO DE CRÉDITO GERADO AUTOMÁTICO - CONTA REF.: " & exercicioCredito & "\" & mesCredito)
 
 
                                 End If
@@ -241,7 +245,7 @@ Public Class FrmAguaArquivoTexto_Importacao
                                             End If
 
 
-                                        Else
+                                        ElseIf resultado <> "" Then
                                             'Grava erro caso exista no Log
                                             objArquivoTexto.GravarLog(nome, mesAnterior, exercicioAnterior, data_leitura, cadastro, "CREDITO: " & resultado, Date.Now, CadSis.WkCodUsuario, "S", "N", "N", "IMPORTAÇÃO")
                                         End If
@@ -256,7 +260,7 @@ Public Class FrmAguaArquivoTexto_Importacao
                                         objArquivoTexto.GravarLog(nome, mesAnterior, exercicioAnterior, data_leitura, cadastro, "O.S.: " & resultado, Date.Now, CadSis.WkCodUsuario, "S", "N", "N", "IMPORTAÇÃO")
                                     End If
                                 End If
-                                If resultado <> "sucesso" Then
+                                If resultado <> "sucesso" And resultado <> "" Then
                                     objArquivoTexto.GravarLog(nome, mesAnterior, exercicioAnterior, data_leitura, cadastro, "O.S.: " & resultado, Date.Now, CadSis.WkCodUsuario, "S", "S", "N", "IMPORTAÇÃO")
                                 End If
                             End If
@@ -279,9 +283,9 @@ Public Class FrmAguaArquivoTexto_Importacao
                 While linha <> Nothing
 
                     Try
-                        ' Any exception on an R line skips that line without a log entry, and the
-                        ' loop goes on. Lines whose nosso número is not found are also skipped
-                        ' without a log entry.
+                        ' Any exception on an R line is logged and skips that line, and the loop
+                        ' goes on. Lines whose nosso número is not found are skipped without a
+                        ' log entry.
                         Dim nossonumero As Integer = Convert.ToInt32(Mid(linha, 154, 17))
                         Dim cadastro As Integer = Convert.ToInt32(Mid(linha, 2, 25))
                         Dim tb_nossonumero As DataTable = objArquivoTexto.BuscarDadosNossoNumero(nossonumero)
@@ -300,6 +304,10 @@ Public Class FrmAguaArquivoTexto_Importacao
 
 
                     Catch ex As Exception
+                        resultado = ("Erro na leitura da linha R (" & Trim(Mid(linha, 2, 25)) & "): " & ex.Message).Replace(vbCrLf, " ").Replace("'", " ")
+                        objArquivoTexto.GravarLog(nome, 0, 0, Date.Now, 0, resultado, Date.Now, CadSis.WkCodUsuario, "N", "N", "N", "IMPORTACAO")
+                        DevExpress.XtraSplashScreen.SplashScreenManager.Default.SetWaitFormDescription(resultado)
+                        Threading.Thread.Sleep(100)
                         Application.DoEvents()
 
                     End Try
@@ -316,14 +324,19 @@ Public Class FrmAguaArquivoTexto_Importacao
             Threading.Thread.Sleep(100)
             Application.DoEvents()
         End If
+        Finally
+            If sr IsNot Nothing Then
+                sr.Close()
+            End If
 
-        'Finalizando a Leitura
-        txtLocalArquivo.Enabled = True
-        btnImportar.Enabled = True
-        Me.Enabled = True
-        DevExpress.XtraSplashScreen.SplashScreenManager.Default.SetWaitFormDescription("Fim da leitura")
-        Application.DoEvents()
-        DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm()
+            'Finalizando a Leitura
+            txtLocalArquivo.Enabled = True
+            btnImportar.Enabled = True
+            Me.Enabled = True
+            DevExpress.XtraSplashScreen.SplashScreenManager.Default.SetWaitFormDescription("Fim da leitura")
+            Application.DoEvents()
+            DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm()
+        End Try
         MsgBox("Final da Importação!")
     End Sub
 
@@ -564,7 +577,11 @@ Public Class FrmAguaArquivoTexto_Importacao
                 Dim tb_leituraAnterior As DataTable = objArquivoTexto.BuscarLeituraAnterior(cadastro, exercicio_novo, mes_novo)
                 If tb_leituraAnterior.Rows.Count > 0 Then
                     leituraAnterior = tb_leituraAnterior.Rows(0)("leitura")
-                    total_dias = DateDiff(DateInterval.Day, tb_leituraAnterior.Rows(0)("data_inclusao"), data_leitura)
+                    If Not IsDBNull(tb_leituraAnterior.Rows(0)("data_inclusao")) Then
+                        total_dias = DateDiff(DateInterval.Day, tb_leituraAnterior.Rows(0)("data_inclusao"), data_leitura)
+                    Else
+                        total_dias = 0
+                    End If
                 Else
                     leituraAnterior = 0
                     total_dias = 30
@@ -578,7 +595,7 @@ Public Class FrmAguaArquivoTexto_Importacao
                     mensagem = GravarLeituraCalculoeFinanceiro(exercicio_novo, mes_novo, cadastro, data_leitura, codigo_anormalidade, consumo, codigo_leiturista, codAnormalidade, leituraAnterior, total_dias, data_inclusao, usuario, valor_agua, valor_esgoto, valor_expediente, valor_servicos, vencimento, codigo_debito_pago_responsavel, nossonumero, nome_arquivo, valor_credito)
 
                     'Verifica se há algum serviço somado ao valor final, para poder verificar os itens que foram pagos e subtrair para poder descobrir se há algum serviço a mais na Arrecadação
-                    If valor_servicos > 0 Then
+                    If valor_servicos > 0 And (mensagem = "sucesso" Or mensagem = "") Then
                         valor_diferencao = objArquivoTexto.SomaDebitosJurosMulta(cadastro, exercicio_novo, mes_novo)
                         If valor_diferencao > 0 Then
                             mensagem = GerarFinanceiroSeq(exercicio_novo, mes_novo, cadastro, valor_diferencao, vencimento, 999)
@@ -974,9 +991,9 @@ Public Class FrmAguaArquivoTexto_Importacao
             Dim valor_multa_calculado As Decimal = 0.0
             Dim valor_juros As Decimal = 0.0
             Dim contribuinte_financeiro As Integer = objArquivoTexto.BuscarContribuinteFinanceiro(1, seqsistema, exercicio, mes, 1, 0, 0)
-            ' valor_calculo_total is summed here, before valor_expediente and valor_multa are
-            ' loaded, so it holds only water plus sewer.
-            Dim valor_calculo_total As Decimal = valor_agua + valor_esgoto + valor_expediente + valor_multa
+            ' valor_calculo_total is summed once valor_expediente is loaded and before valor_multa
+            ' is set, so it holds water, sewer and expediente.
+            Dim valor_calculo_total As Decimal = 0.0
 
             'Correção de erro cadastral. Banco de 09/02/2016 apresentou valor zerado de servicos
             If Not IsDBNull(tbCalculoAgua.Rows(0)("valor_servicos")) Then
@@ -985,6 +1002,7 @@ Public Class FrmAguaArquivoTexto_Importacao
             If Not IsDBNull(tbCalculoAgua.Rows(0)("valor_expediente")) Then
                 valor_expediente = tbCalculoAgua.Rows(0)("valor_expediente")
             End If
+            valor_calculo_total = valor_agua + valor_esgoto + valor_expediente + valor_multa
             ' valor_multa is always 0 at this point, so it becomes whatever the financial total
             ' exceeds the calculation by: a total of 110.00 against 60.00 water and 40.00 sewer
             ' gives 10.00.
@@ -1002,7 +1020,7 @@ Public Class FrmAguaArquivoTexto_Importacao
                 ' 60.00, sewer 40.00 and no expediente or multa, the factor is 20: water loses
                 ' 12.00 and becomes 48.00, sewer loses 8.00 and becomes 32.00. Sewer and
                 ' expediente are only reduced while the running total is still below the credit.
-                valor_totalAgua = (valor_credito * 100) / (valor_agua + valor_esgoto + valor_expediente - valor_multa)
+                valor_totalAgua = (valor_credito * 100) / (valor_agua + valor_esgoto + valor_expediente + valor_multa)
 
                 If valor_agua > 0 Then
                     valor_juros = Math.Round(((valor_agua / 100) * valor_totalAgua), 2)
