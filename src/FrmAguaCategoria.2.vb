@@ -24,11 +24,11 @@ Public Class FrmAguaCategoria
 
     Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         ' The current code is the reference point, so a record must be loaded first.
-        dbAguaCategoria.MoveAnterior(CInt(TxtCodigo.Text))
+        If TxtCodigo.Text <> "" Then dbAguaCategoria.MoveAnterior(CInt(TxtCodigo.Text))
     End Sub
 
     Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
-        dbAguaCategoria.MoveProximo(CInt(TxtCodigo.Text))
+        If TxtCodigo.Text <> "" Then dbAguaCategoria.MoveProximo(CInt(TxtCodigo.Text))
 
     End Sub
 
