@@ -89,6 +89,7 @@ Public Class FrmAguaCategoria
                     ' so the user can try again.
                     If IntResposta > 0 Then
                         MsgBox("Gravado com sucesso!", MsgBoxStyle.Information)
+                        Status = ""
                         BotaoInicio(ToolBotoes, Frame)
                         Limpar()
                     Else
@@ -143,8 +144,8 @@ Public Class FrmAguaCategoria
                 ' allows deletion, while "3" is refused as a default category.
                 If TxtCodigo.Text > 5 Then
                     Dim IntResposta As Integer = dbAguaCategoria.DeletarRegistro(TxtCodigo.Text)
-                    ' Zero rows deleted is also reported as success.
-                    If IntResposta >= 0 Then
+                    ' Only a positive count of deleted rows is reported as success.
+                    If IntResposta > 0 Then
                         MsgBox("Registro excluído com sucesso")
                         BotaoInicio(ToolBotoes, Frame)
                         Limpar()

@@ -232,7 +232,8 @@ Public Class dbAguaCategoria
             cmd.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
             cmd.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
-            liRetorno = cmd.ExecuteScalar
+            ' Rows deleted are returned, 0 when no record had this code.
+            liRetorno = cmd.ExecuteNonQuery
             conn.Close()
 
 
