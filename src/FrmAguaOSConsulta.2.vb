@@ -173,9 +173,9 @@ Public Class FrmAguaOSConsulta
         If contribuinte <> "" Then strSql = strSql & " AND [dbo].[tb_agua_os].[contribuinte_requerente] = " & Convert.ToInt32(contribuinte)
         If cadastro <> "" Then strSql = strSql & " AND [dbo].[tb_agua_os].[cadastro_ligacao] = " & Convert.ToInt32(cadastro)
 
-        ' chkOS is not part of this test, so the ORDER BY clause is added only when at least one
+        ' The ORDER BY clause is added only when at least one
         ' of these boxes is checked.
-        If chkStatus.Checked Or chkAbertura.Checked Or chkConclusao.Checked Or chkExclusao.Checked Or chkContribuinte.Checked Or chkLigacao.Checked Or chkOcorrencia.Checked Or chkServico.Checked Then
+        If chkStatus.Checked Or chkOS.Checked Or chkAbertura.Checked Or chkConclusao.Checked Or chkExclusao.Checked Or chkContribuinte.Checked Or chkLigacao.Checked Or chkOcorrencia.Checked Or chkServico.Checked Then
 
             ' dr is empty until the first column is written, so the first column gets no leading
             ' comma. With Status and Abertura checked this gives "ORDER BY status,
