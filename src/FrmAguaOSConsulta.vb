@@ -345,6 +345,11 @@ Public Class FrmAguaOSConsulta
         End Select
 
         If Not dataAbertura = "" Then
+            Dim dtAbertura As Date
+            If Not Date.TryParseExact(dataAbertura, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAbertura) Then
+                MsgBox("Data de abertura inválida!")
+                Exit Sub
+            End If
             ' Rearranges dd/mm/yyyy into yyyy-mm-dd by position, taking characters 7 to 10 as the
             ' year, 4 to 5 as the month and 1 to 2 as the day; quotes are doubled before wrapping,
             ' and casting the timestamp to DATE lets any time of that day match.
