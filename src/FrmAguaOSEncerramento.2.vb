@@ -48,9 +48,10 @@ Public Class FrmAguaOSEncerramento
         ' A zero returned by SoNumeros marks the key as rejected.
         If tecla = 0 Then e.Handled = True
 
-        ' Adds the slash when 2 or 5 characters are already typed and the key is not backspace
-        ' (8). For example, "12" plus "0" becomes "12/0", building dd/mm/yyyy within MaxLength 10.
-        If (Len(txtDataAbertura.Text) = 2 Or Len(txtDataAbertura.Text) = 5) And tecla <> 8 Then
+        ' Adds the slash when 2 or 5 characters are already typed and the key is neither backspace
+        ' (8) nor rejected (0). For example, "12" plus "0" becomes "12/0", building dd/mm/yyyy
+        ' within MaxLength 10.
+        If (Len(txtDataAbertura.Text) = 2 Or Len(txtDataAbertura.Text) = 5) And tecla <> 8 And tecla <> 0 Then
             txtDataAbertura.Text = txtDataAbertura.Text & "/"
             ' Moves the caret past the slash so the typed digit lands after it.
             txtDataAbertura.SelectionStart = Len(txtDataAbertura.Text) + 1
