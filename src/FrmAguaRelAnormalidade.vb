@@ -86,19 +86,23 @@ Public Class FrmAguaRelAnormalidade
         Dim retorno As Object
         Dim wkContribuinte As String
 
-        If TxtContribuinte.Text <> "" Then
-            retorno = BuscaContribuinte(CType(TxtContribuinte.Text, Double))
-            wkContribuinte = retorno
-            ' An empty result means the code was found. Any other text means no such taxpayer, so
-            ' the field is cleared and refocused.
-            If wkContribuinte = "" Then
-                CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
-            Else
-                MsgBox("Contribuinte não Cadastrado!")
-                TxtContribuinte.Text = ""
-                TxtContribuinte.Focus()
+        Try
+            If TxtContribuinte.Text <> "" Then
+                retorno = BuscaContribuinte(CType(TxtContribuinte.Text, Double))
+                wkContribuinte = retorno
+                ' An empty result means the code was found. Any other text means no such taxpayer, so
+                ' the field is cleared and refocused.
+                If wkContribuinte = "" Then
+                    CmbContribuinte.SelectedValue = CInt(Val(TxtContribuinte.Text))
+                Else
+                    MsgBox("Contribuinte não Cadastrado!")
+                    TxtContribuinte.Text = ""
+                    TxtContribuinte.Focus()
+                End If
             End If
-        End If
+        Catch ex As Exception
+            MsgBox("Erro ao buscar contribuinte!", MsgBoxStyle.Critical)
+        End Try
 
     End Sub
 
@@ -137,6 +141,7 @@ Public Class FrmAguaRelAnormalidade
             CmbContribuinte.DisplayMember = "nome"
             CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar contribuintes!", MsgBoxStyle.Critical)
 
         End Try
     End Sub
@@ -201,6 +206,7 @@ Public Class FrmAguaRelAnormalidade
             CmbCodigo_Anormalidade.DisplayMember = "coluna12"
             CmbCodigo_Anormalidade.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar anormalidades!", MsgBoxStyle.Critical)
 
         End Try
     End Sub
