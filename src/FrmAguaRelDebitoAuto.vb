@@ -14,8 +14,8 @@ Public Class FrmAguaRelDebitoAuto
         ' The base query ends in a WHERE clause, so later filters must start with AND and the
         ' ORDER BY must come last. An empty cnpj falls back to cpf, but a NULL cnpj does not equal
         ' '' and yields NULL. Rows whose exemption type lacks codigo_sistema = 1 are dropped by
-        ' that WHERE clause. The bank join sees only one tb_cadbanc row, so banco_desc and agencia
-        ' fill in only for connections matching that row's banco.
+        ' that WHERE clause. The bank lookup takes one tb_cadbanc row matching each connection's
+        ' banco, so banco_desc and agencia come from that row.
         Dim wsql As String = ""
 
         'variaveis
@@ -83,8 +83,8 @@ Public Class FrmAguaRelDebitoAuto
         "LEFT JOIN dbo.tb_estados AS estados_comp ON " &
         "dbo.tb_cadlig_agua.uf_entrega = estados_comp.EstadoID AND " &
         "cidades_comp.EstadoID = estados_comp.EstadoID " &
-        "LEFT JOIN (SELECT TOP 1 * from tb_cadbanc) as wbanco " &
-        "ON dbo.tb_cadlig_agua.banco = wbanco.banco " &
+        "OUTER APPLY (SELECT TOP 1 * from tb_cadbanc " &
+        "WHERE tb_cadbanc.banco = dbo.tb_cadlig_agua.banco) as wbanco " &
         "LEFT JOIN dbo.tb_cobranca_agua ON " &
         "isnull(dbo.tb_cadlig_agua.codigo_cobranca,0) = dbo.tb_cobranca_agua.codigo " &
         "LEFT JOIN dbo.tb_tipoisencao ON " &
