@@ -117,7 +117,9 @@ Public Class FrmAgua_ControleCorte
                 End If
             End If
         Catch ex As Exception
+            SplashScreenManager.CloseForm(False)
             BtnGerarNotificacao.Enabled = True
+            MsgBox("Erro ao gravar notificações! Parte das notificações pode ter sido gravada." & vbCrLf & ex.Message)
         End Try
 
     End Sub
