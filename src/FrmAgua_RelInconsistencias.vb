@@ -31,12 +31,12 @@ Public Class FrmAgua_RelInconsistencias
         Adapter.SelectCommand.Parameters.Add("@id_boletim", SqlDbType.BigInt).Value = id_boletim
         Adapter.Fill(DataSet)
         For Each DataRow As DataRow In DataSet.Tables(0).Rows
-            ' Each field goes through ToString before the Integer assignment. A null from the LEFT
-            ' JOINs becomes an empty string, the conversion throws and the report is never shown.
+            ' Each field goes through ToString before the Integer assignment. A contributor left
+            ' null by the LEFT JOIN is taken as 0, so the account is still checked.
             wan0 = DataRow.Item("exercicio").ToString
             wmes = DataRow.Item("mes").ToString
             wcadastro = DataRow.Item("cadastro").ToString
-            wcontribuinte = DataRow.Item("contribuinte").ToString
+            wcontribuinte = If(IsDBNull(DataRow.Item("contribuinte")), 0, CInt(DataRow.Item("contribuinte")))
 
             Dim oCmd As New SqlCommand("", conn)
             Dim dss As New DataSet
@@ -91,10 +91,10 @@ Public Class FrmAgua_RelInconsistencias
                 wconsumo_prox = wleitura + variacao
                 wconsumo_ant = wleitura - variacao
 
-                ' Both bounds are inclusive. With consumption 20 and variation 5, averages of 15
-                ' or 25 are flagged and only 16 to 24 pass. With variation 0 every account is
-                ' flagged, because an equal average meets both tests.
-                If wrecalculo <= wconsumo_ant Or wrecalculo >= wconsumo_prox Then
+                ' Both bounds are exclusive. With consumption 20 and variation 5, averages below
+                ' 15 or above 25 are flagged and 15 to 25 pass. With variation 0 only an average
+                ' different from the consumption is flagged.
+                If wrecalculo < wconsumo_ant Or wrecalculo > wconsumo_prox Then
                     oCmd.Parameters.Clear()
 
                     oCmd.CommandText = "Insert into tb_tmp_posicao (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, usuario, diferenca)" & _
@@ -175,7 +175,7 @@ Public Class FrmAgua_RelInconsistencias
             wan0 = DataRow.Item("exercicio").ToString
             wmes2 = DataRow.Item("mes").ToString
             wcadastro = DataRow.Item("cadastro").ToString
-            wcontribuinte = DataRow.Item("contribuinte").ToString
+            wcontribuinte = If(IsDBNull(DataRow.Item("contribuinte")), 0, CInt(DataRow.Item("contribuinte")))
 
             Dim oCmd As New SqlCommand("", conn)
             Dim dss As New DataSet
@@ -221,7 +221,7 @@ Public Class FrmAgua_RelInconsistencias
                 wconsumo_prox = wleitura + variacao
                 wconsumo_ant = wleitura - variacao
 
-                If wrecalculo <= wconsumo_ant Or wrecalculo >= wconsumo_prox Then
+                If wrecalculo < wconsumo_ant Or wrecalculo > wconsumo_prox Then
                     oCmd.Parameters.Clear()
 
                     oCmd.CommandText = "Insert into tb_tmp_posicao (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, usuario, diferenca)" & _
@@ -289,7 +289,12 @@ Public Class FrmAgua_RelInconsistencias
                 PictureCarregando.Refresh()
 
                 ' The text values are converted implicitly to Integer at the call.
-                VerificaRegistro(txtIDBoletim.Text, TxtVariacao.Text)
+                btnGerar.Enabled = False
+                Try
+                    VerificaRegistro(txtIDBoletim.Text, TxtVariacao.Text)
+                Finally
+                    btnGerar.Enabled = True
+                End Try
 
                 PictureCarregando.Visible = False
                 PictureCarregando.Refresh()
@@ -306,7 +311,12 @@ Public Class FrmAgua_RelInconsistencias
                 PictureCarregando.Visible = True
                 PictureCarregando.Refresh()
 
-                VerificaRegistroAnoMes(TxtAno.Text, TxtMes.Text, TxtVariacao.Text)
+                btnGerar.Enabled = False
+                Try
+                    VerificaRegistroAnoMes(TxtAno.Text, TxtMes.Text, TxtVariacao.Text)
+                Finally
+                    btnGerar.Enabled = True
+                End Try
 
                 PictureCarregando.Visible = False
                 PictureCarregando.Refresh()
@@ -337,9 +347,9 @@ Public Class FrmAgua_RelInconsistencias
 
             'busca os últimos 3 do contribuinte
             Dim DataSet As New DataSet
-            ' Only readings strictly before the reference month count, so the month being checked
-            ' never averages itself. "Last" follows id order, not year and month order.
-            Dim Adapter As New SqlClient.SqlDataAdapter("Select TOP 3 * from tb_cadleitura_agua where (cadastro = @cadastro AND exercicio = @ano and mes < @mes) or (cadastro=@cadastro and exercicio < @ano) ORDER BY tb_cadleitura_agua.id DESC", conn)
+            ' Only readings with a consumption strictly before the reference month count, so the
+            ' month being checked never averages itself. "Last" follows year and month order.
+            Dim Adapter As New SqlClient.SqlDataAdapter("Select TOP 3 * from tb_cadleitura_agua where ((cadastro = @cadastro AND exercicio = @ano and mes < @mes) or (cadastro=@cadastro and exercicio < @ano)) and consumo IS NOT NULL ORDER BY tb_cadleitura_agua.exercicio DESC, tb_cadleitura_agua.mes DESC", conn)
             Adapter.SelectCommand.Parameters.Add("@cadastro", SqlDbType.Int).Value = cadastro
             Adapter.SelectCommand.Parameters.Add("@ano", SqlDbType.Int).Value = ano
             Adapter.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
@@ -361,9 +371,8 @@ Public Class FrmAgua_RelInconsistencias
             Return itot
 
         Catch ex As Exception
-            ' Any query or conversion error yields an average of 0, which the caller handles like
-            ' a real average.
-            Return 0
+            ' Any query or conversion error is passed on to the caller.
+            Throw
         End Try
 
     End Function
