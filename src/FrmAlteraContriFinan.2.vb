@@ -83,6 +83,7 @@ Public Class FrmAlteraContriFinan
         Dim pesquisa As FrmPesquisaContribuinte = New FrmPesquisaContribuinte
         Dim resp1 As DialogResult = pesquisa.ShowDialog()
         Dim codContribuinte As String = pesquisa.codContrib
+        pesquisa.Dispose()
 
         ' An empty code means the search dialog returned no taxpayer. The current fields are left
         ' as they are.
@@ -257,6 +258,7 @@ Public Class FrmAlteraContriFinan
         Dim pesquisa As FrmPesquisaContribuinte = New FrmPesquisaContribuinte
         Dim resp1 As DialogResult = pesquisa.ShowDialog()
         Dim codContribuinte As String = pesquisa.codContrib
+        pesquisa.Dispose()
 
         If codContribuinte = vbNullString Or codContribuinte = "" Then
             Me.TxtContribuinteNovo.Focus()
