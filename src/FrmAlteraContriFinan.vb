@@ -158,7 +158,7 @@ Public Class FrmAlteraContriFinan
         End If
     End Sub
 
-    Private Sub TxtMes_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TxtMes_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtMes.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then
