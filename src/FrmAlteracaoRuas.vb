@@ -103,18 +103,14 @@ Public Class FrmAlteracaoRuas
             ' thread until they return.
             PictureCarregando.Visible = True
             PictureCarregando.Refresh()
+            Button2.Enabled = False
+            Try
 
             ' The change is logged first, before any deletion or record update runs.
             objAlteracaoRuas.GravarLogradouroManut(CInt(Me.TxtCod_Logradouro.Text), CInt(Me.TxtCod_Logradouro1.Text), Me.CmbExcluir.Text)
 
             ' Lets the form handle pending messages between the long calls.
             My.Application.DoEvents()
-
-            ' Only the exact item text "1 - Sim" deletes the old street. The deletion runs before
-            ' the water, property-tax and inspection records are moved to the new code.
-            If Me.CmbExcluir.Text = "1 - Sim" Then
-                objAlteracaoRuas.DeletaLogradouro(CInt(Me.TxtCod_Logradouro.Text))
-            End If
 
             objAlteracaoRuas.AtualizaAgua(CInt(Me.TxtCod_Logradouro.Text), CInt(Me.TxtCod_Logradouro1.Text))
             My.Application.DoEvents()
@@ -123,6 +119,16 @@ Public Class FrmAlteracaoRuas
             objAlteracaoRuas.AtualizaFiscal(CInt(Me.TxtCod_Logradouro.Text), CInt(Me.TxtCod_Logradouro1.Text))
             My.Application.DoEvents()
 
+            ' Only the exact item text "1 - Sim" deletes the old street, and only when it differs
+            ' from the new code. The deletion runs after the water, property-tax and inspection
+            ' records are moved to the new code.
+            If Me.CmbExcluir.Text = "1 - Sim" And CInt(Me.TxtCod_Logradouro.Text) <> CInt(Me.TxtCod_Logradouro1.Text) Then
+                objAlteracaoRuas.DeletaLogradouro(CInt(Me.TxtCod_Logradouro.Text))
+            End If
+
+            Finally
+                Button2.Enabled = True
+            End Try
             PictureCarregando.Visible = False
             PictureCarregando.Refresh()
 
