@@ -248,7 +248,7 @@ Public Class FrmAlteracaoValores
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox("Erro ao gravar as alterações: " & ex.Message)
         End Try
 
     End Sub
