@@ -345,6 +345,7 @@ Public Class FrmAprovaContribuinte
                                 Dim codigoCadastroContribuinte As Integer
                                 Dim objCadastroContribuinte As New dbContribuinte
 
+                                If acao <> "" Then
                                 For Each CNAE As DataRow In dtCnae.Rows
                                     Application.DoEvents()
                                     objAprovaContribuinte.InserirCnae(pesquisa, CNAE("codigo").ToString.PadLeft(7, "0"))
@@ -380,10 +381,13 @@ Public Class FrmAprovaContribuinte
                                     End If
                                     Call objAprovaContribuinte.InserirSocio(3, pesquisa, pesquisaSocio, Date.Now.Year)
                                 Next
+                                End If
 
                             End If
                         End If
-                        Call objContribuinteLog.InserirLog(Date.Now, WkCodUsuario, pesquisa, codigo, tipoLog, acao, descricao)
+                        If Not dtContribuinteWeb.Rows(0).Item("tipo_contribuinte") = "Escritorio" Then
+                            Call objContribuinteLog.InserirLog(Date.Now, WkCodUsuario, pesquisa, codigo, tipoLog, acao, descricao)
+                        End If
                         Application.DoEvents()
                         MsgBox("Contribuinte aprovado/atualizado com sucesso!", MsgBoxStyle.Information)
                         Call ContribuinteEmail(email, aprovado, nome, contarcpfcnpj)
@@ -415,8 +419,10 @@ Public Class FrmAprovaContribuinte
                 End If 'IF verificar se linha foi selecionada
             End If
         Catch ex As Exception
+            SplashScreenManager.CloseForm(False)
             descricao = Mid("ERRO: " & ex.Message, 1, 255)
             objContribuinteLog.InserirLog(Date.Now, WkCodUsuario, pesquisa, codigo, tipoLog, acao, descricao)
+            MsgBox("Não foi possível concluir a operação: " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
