@@ -85,7 +85,7 @@ Public Class FrmAtualizacao
         Timer1.Enabled = False
         LblStatus.Text = "Verificando Script..."
         LblStatus.Refresh()
-        Dim sr As StreamReader
+        Dim sr As StreamReader = Nothing
         Dim TextLine As String
         ' cont counts only imported lines, so for a file "*x", "a", "b", line "a" gets sequencia 1
         ' and "b" gets 2.
@@ -150,12 +150,13 @@ Public Class FrmAtualizacao
             Me.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+            If sr IsNot Nothing Then sr.Close()
             conn_temporaria.Close()
             LblStatus.Text = "Erro na atualização!"
             LblStatus.Refresh()
             Me.Close()
         End Try
-        Timer1.Enabled = True
+        Timer1.Enabled = False
         Me.Close()
     End Sub
 
