@@ -1,5 +1,8 @@
 Public Class FrmAvisos
 
+    Private Shared ReadOnly fonteNegrito As New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
+    Private Shared ReadOnly fonteNormal As New Font("Microsoft Sans Serif", 8, FontStyle.Regular)
+
 Private Sub FrmAvisos_Activated(sender As Object, e As EventArgs) Handles MyBase.Activated
     carregadados()
 
@@ -26,9 +29,9 @@ End Sub
             rCell.Value = rows("lembrete").ToString
             ' A null link also gives "", so only rows with a link are bold.
             If rows("link").ToString <> "" Then
-                rCell.Style.Font = New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
+                rCell.Style.Font = fonteNegrito
             Else
-                rCell.Style.Font = New Font("Microsoft Sans Serif", 8, FontStyle.Regular)
+                rCell.Style.Font = fonteNormal
             End If
 
             row.Cells.Add(rCell)
