@@ -46,7 +46,7 @@ Public Class FrmBaixaCertidao
         Dim vencimento As Date = TxtPagamento.Text
 
         ' Only a credit date earlier than the payment date is rejected; the same day is accepted.
-        If TxtDataCredito.Value < TxtPagamento.Value Then
+        If TxtDataCredito.Value.Date < TxtPagamento.Value.Date Then
             MsgBox("Erro - Data do Crédito Menor que data de pagamento!")
             Exit Sub
         End If
