@@ -67,11 +67,11 @@ Public Class FrmCadExcesso_Agua
                     End If
                 End If
 
-                MsgBox("Cadastro salvo com sucesso!", MsgBoxStyle.Information)
-
-
                 'salvando registro
+
+
                 .Gravar(CInt(TxtExercicio.Text), CInt(TxtQtdMinima.Text), CInt(TxtQtdMaxima.Text), CDec(TxtValor_agua_resid.Text), CDec(TxtValor_agua_comercial.Text), CDec(TxtValor_agua_industrial.Text), CDec(TxtValor_agua_outros.Text), CDec(TxtValor_esgoto_resid.Text), CDec(TxtValor_esgoto_comercial.Text), CDec(TxtValor_esgoto_industrial.Text), CDec(TxtValor_esgoto_outros.Text))
+                MsgBox("Cadastro salvo com sucesso!", MsgBoxStyle.Information)
                 ' The eight rates go through CDec, which parses with the current culture; under a
                 ' comma-decimal culture "1.234,56" becomes 1234.56.
                 BotaoInicio(Me.ToolBotoes, Me.Frame)
@@ -127,8 +127,12 @@ Public Class FrmCadExcesso_Agua
     Private Sub BtExcluir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtExcluir.Click
         If TxtExercicio.Text <> "" And TxtQtdMinima.Text <> "" And TxtQtdMaxima.Text <> "" Then
             If MsgBox("Confirma Exclusão do Registro Atual?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                objCadExcesso_Agua.DeletaRegistro(CInt(TxtExercicio.Text), CInt(TxtQtdMinima.Text), CInt(TxtQtdMaxima.Text))
-                objCadExcesso_Agua.limpar()
+                Try
+                    objCadExcesso_Agua.DeletaRegistro(CInt(TxtExercicio.Text), CInt(TxtQtdMinima.Text), CInt(TxtQtdMaxima.Text))
+                    objCadExcesso_Agua.limpar()
+                Catch ex As Exception
+                    MsgBox("Erro na Exclusão!" + vbCrLf + ex.Message)
+                End Try
             End If
             ' Runs whether the user answered Yes or No, so the toolbar goes back to its idle state
             ' either way.
