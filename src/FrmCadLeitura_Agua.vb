@@ -133,7 +133,8 @@ Public Class FrmCadLeitura_Agua
     Private Sub TxtLeitura_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLeitura.LostFocus
 
         ' Consumption is the current reading minus the previous one, for example 1250 - 1200 = 50.
-        ' When any key field is empty, the reading itself is copied as consumption.
+        ' When any key field or the previous reading is empty, the reading itself is copied as
+        ' consumption.
         If TxtExercicio.Text <> "" And TxtMes.Text <> "" And TxtCadastro.Text <> "" And TxtLeitura.Text <> "" Then
             If TxtLeitutaAnterior.Text <> "" And TxtLeitura.Text <> "" Then
                 ' A lower current reading is kept only if the clerk confirms, and its consumption
@@ -149,6 +150,8 @@ Public Class FrmCadLeitura_Agua
                 Else
                     TxtConsumo.Text = CInt(TxtLeitura.Text) - CInt(TxtLeitutaAnterior.Text)
                 End If
+            Else
+                TxtConsumo.Text = TxtLeitura.Text
             End If
         Else
             TxtConsumo.Text = TxtLeitura.Text
@@ -321,14 +324,18 @@ Public Class FrmCadLeitura_Agua
 
     Private Sub TxtMes_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMes.LostFocus
 
-        ' CDbl throws on text it cannot convert, and the empty Catch lets the grid refresh below
-        ' still run.
+        ' CDbl throws on text it cannot convert (an empty month too), and the Catch then clears any
+        ' text typed so the grid refresh below is skipped.
         Try
             If (CDbl(TxtMes.Text) < 1 OrElse CDbl(TxtMes.Text) > 12) OrElse (CDbl(TxtMes.Text) = 0) Then
                 TxtMes.Clear()
                 MsgBox("Mês inválido, valores de meses válidos de 1 à 12", MsgBoxStyle.Information)
             End If
         Catch
+            If TxtMes.Text <> "" Then
+                TxtMes.Clear()
+                MsgBox("Mês inválido, valores de meses válidos de 1 à 12", MsgBoxStyle.Information)
+            End If
         End Try
 
         If TxtExercicio.Text <> "" And TxtMes.Text <> "" Then
