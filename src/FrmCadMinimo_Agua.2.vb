@@ -43,10 +43,10 @@ Public Class FrmCadMinimo_Agua
                     End If
                 End If
 
-                MsgBox("Consumo mínimo salvo com sucesso!")
-
                 .Gravar(Me.TxtExercicio.Text, Me.TxtQuantidade.Text, Me.TxtValor_agua_resid.Text, _
                         Me.TxtValor_agua_comercial.Text, Me.TxtValor_agua_industrial.Text, Me.TxtValor_agua_outros.Text, Me.TxtValor_esgoto_resid.Text, Me.TxtValor_esgoto_comercial.Text, Me.TxtValor_esgoto_industrial.Text, Me.TxtValor_esgoto_outros.Text, Me.TxtValor_hidrometro.Text, Me.TxtValor_expediente.Text)
+
+                MsgBox("Consumo mínimo salvo com sucesso!")
 
                 ' After a save the form returns to its initial button state and clears the fields.
                 CadSis.BotaoInicio(ToolBotoes, Frame)
