@@ -53,11 +53,11 @@ Public Class FrmCadMinimo_Agua
                         Exit Sub
                     End If
                 End If
-                MsgBox("Consumo mínimo salvo com sucesso!")
                 .Gravar(TxtExercicio.Text, TxtQuantidade.Text, CDec(TxtValor_agua_resid.Text),
                     CDec(TxtValor_agua_comercial.Text), CDec(TxtValor_agua_industrial.Text), CDec(TxtValor_agua_outros.Text),
                     CDec(TxtValor_esgoto_resid.Text), CDec(TxtValor_esgoto_comercial.Text), CDec(TxtValor_esgoto_industrial.Text),
                     CDec(TxtValor_esgoto_outros.Text), CDec(TxtValor_hidrometro.Text), CDec(TxtValor_expediente.Text))
+                MsgBox("Consumo mínimo salvo com sucesso!")
                 ' Returns to the idle layout and clears the form; Status keeps its value and is
                 ' reset only by BtNovo, BtAlterar or BtCancela.
                 CadSis.BotaoInicio(ToolBotoes, Frame)
