@@ -304,7 +304,12 @@ Partial Public Class FrmCadastro_Fiscal
                     ' The password form reports its result as text converted to Boolean. "True"
                     ' continues; "False" is rejected; text that can't convert throws into the
                     ' save-error handler.
-                    Dim VlRetorno As Boolean = f.TxtResultado.Text
+                    Dim VlRetorno As Boolean
+                    Try
+                        VlRetorno = f.TxtResultado.Text
+                    Finally
+                        f.Dispose()
+                    End Try
 
                     If Not VlRetorno Then
                         MsgBox("Senha Inválida!")
@@ -431,8 +436,9 @@ Partial Public Class FrmCadastro_Fiscal
         If PainelConsulta.Visible = False Then
 
             ' DoEvents lets the splash screen paint before the grid load blocks the UI thread.
-            ' CloseForm is skipped if AlimentaGrid throws, because nothing here catches the error.
+            ' CloseForm runs in the Finally block, so the splash closes even if AlimentaGrid throws.
             SplashScreenManager.ShowForm(GetType(FrmCarregando), True, True)
+            Try
             Application.DoEvents()
 
             PainelConsulta.Top = 25
@@ -452,7 +458,9 @@ Partial Public Class FrmCadastro_Fiscal
             objCadastro_Fiscal.AlimentaGrid(GridConsulta, GridView1, ChAtivas.Checked, ChViaRapida.Checked)
             Application.DoEvents()
 
-            SplashScreenManager.CloseForm()
+            Finally
+                SplashScreenManager.CloseForm()
+            End Try
 
         Else
 
@@ -510,11 +518,13 @@ Partial Public Class FrmCadastro_Fiscal
 
 
                 ' The alteration table is written before the record is deleted, so it runs while
-                ' the record still exists. Service items are deleted by CPF/CNPJ, not by record
-                ' number, so any other record with the same document loses them too.
+                ' the record still exists. Service items are kept by CPF/CNPJ, not by record
+                ' number, so they are deleted only when no other record holds the same document.
                 objCadastro_Fiscal.GravarTabelaAlteracao(TxtCadastro.Text)
                 objCadastro_Fiscal.DeletaRegistro(TxtCadastro.Text)
-                objCadastro_Fiscal.DeletaItensPrestador(TxtCpfCnpj.Text)
+                If objCadastro_Fiscal.VerificaDuplicidadeCpfCnpj(TxtCpfCnpj.Text, TxtCadastro.Text) = 0 Then
+                    objCadastro_Fiscal.DeletaItensPrestador(TxtCpfCnpj.Text)
+                End If
                 objCadastro_Fiscal.DeletaCnae(TxtCadastro.Text)
                 objCadastro_Fiscal.limpar("")
                 objCadastro_Fiscal.LimparReceitas()
