@@ -23,12 +23,12 @@ Partial Public Class FrmCadastro_Iptu
         Try
 
             ' Any failure, from reading the focused grid row or from loading, ends in the generic
-            ' message, and the exception detail is dropped.
+            ' message followed by the exception detail.
             objCadastro_Iptu.carregar(TxtExercicio.Text, Val(GridView1.GetFocusedRowCellValue("cadastro").ToString))
 
         Catch ex As Exception
 
-            MsgBox("Erro na Consulta, Informar Norlevo Software")
+            MsgBox("Erro na Consulta, Informar Norlevo Software" & vbCrLf & ex.Message)
 
         End Try
 
@@ -402,6 +402,7 @@ Partial Public Class FrmCadastro_Iptu
             ' shown.
             SplashScreenManager.ShowForm(GetType(FrmCarregando), True, True)
             Application.DoEvents()
+            Try
 
             PainelConsulta.Top = 52
             PainelConsulta.Left = 0
@@ -420,7 +421,9 @@ Partial Public Class FrmCadastro_Iptu
 
             PainelConsulta.Visible = True
             Application.DoEvents()
+            Finally
             SplashScreenManager.CloseForm()
+            End Try
 
         Else
 
