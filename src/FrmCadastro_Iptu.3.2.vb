@@ -253,6 +253,7 @@ Partial Public Class FrmCadastro_Iptu
             TxtContribuinte.Text = Codigo
             CmbContribuinte.SelectedValue = Codigo
         End If
+        f.Dispose()
     End Sub
 
 
@@ -269,6 +270,7 @@ Partial Public Class FrmCadastro_Iptu
 
         Dim R = f.ShowDialog
         Dim Codigo = f.codContrib
+        f.Dispose()
         ' An empty code means no property was chosen in the search.
         If Codigo = Nothing Or Codigo = "" Then
             TxtCadastroImobiliario.Focus()
@@ -352,6 +354,7 @@ Partial Public Class FrmCadastro_Iptu
             ' Focus moves to the house number, which comes next after the street.
             TxtNumero.Focus()
         End If
+        f.Dispose()
     End Sub
 
     Private Sub TxtCodigoCompromissario_TextChanged(sender As Object, e As System.EventArgs) Handles TxtCodigoCompromissario.TextChanged
