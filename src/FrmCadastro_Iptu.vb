@@ -414,6 +414,7 @@ Partial Public Class FrmCadastro_Iptu
             ' DoEvents lets the splash form paint before the grid load below, which blocks the UI
             ' thread.
             SplashScreenManager.ShowForm(GetType(FrmCarregando), True, True)
+            Try
             Application.DoEvents()
             ' The panel is placed at the form's left edge, 52 pixels from the top.
             Me.PainelConsulta.Top = 52
@@ -435,7 +436,9 @@ Partial Public Class FrmCadastro_Iptu
             Me.PainelConsulta.Visible = True
             Application.DoEvents()
             ' DoEvents runs before the splash closes so the shown panel is painted first.
+            Finally
             SplashScreenManager.CloseForm()
+            End Try
         Else
             CadSis.BotaoInicio(Me.ToolBotoes, Me.Frame)
 
