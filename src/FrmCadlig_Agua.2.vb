@@ -16,7 +16,7 @@ Partial Public Class FrmCadlig_Agua
     ''' </summary>
     Private Sub BtSalvar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtSalvar.Click
         Try
-            ' Holds the result of the direct charge transfer below; only the value "Erro" is acted
+            ' Holds the result of the charge transfer below; only the value "Erro" is acted
             ' on.
             Dim Ajuste As String = ""
             If TxtCadastro.Text = "" Then
@@ -174,7 +174,10 @@ Partial Public Class FrmCadlig_Agua
                             Application.DoEvents()
                             If CadSis.WIContribAnterior = CadSis.WIContribAtual Then
                             Else
-                                CadSis.AtualizaContribuinteFinanceiro(1, CDbl(TxtCadastro.Text), CadSis.WIContribAnterior, CadSis.WIContribAtual)
+                                Ajuste = CadSis.AtualizaContribuinteFinanceiro(1, CDbl(TxtCadastro.Text), CadSis.WIContribAnterior, CadSis.WIContribAtual)
+                                If Ajuste = "Erro" Then
+                                    MsgBox("Erro na transferência de Débitos, Favor entrar em contato com o suporte técnico informando erro: 1445")
+                                End If
                             End If
                         End If
                     End If
