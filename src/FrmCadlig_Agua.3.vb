@@ -19,8 +19,7 @@ Partial Public Class FrmCadlig_Agua
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef m As Message, ByVal keyData As Keys) As Boolean
         ' Only exact key combinations match here. Any combination not listed, including Shift+Tab
-        ' or Ctrl+Shift+N, drops out of the Select and the function returns False without calling
-        ' the base class.
+        ' or Ctrl+Shift+N, falls to Case Else and is passed to the base class.
         Select Case keyData
             Case Keys.Control Or Keys.N
                 BtNovo.PerformClick()
@@ -99,6 +98,8 @@ Partial Public Class FrmCadlig_Agua
                     Case Else
                         Return MyBase.ProcessCmdKey(m, keyData)
                 End Select
+            Case Else
+                Return MyBase.ProcessCmdKey(m, keyData)
         End Select
     End Function
 #Region "Botoes da tela"
