@@ -201,7 +201,6 @@ Public Class FrmCaixa
 
     Private Sub Button4_Click(sender As System.Object, e As EventArgs) Handles Button4.Click
         Dim wMsgErro As String = ""
-        Dim wErro As Object
         Dim wCount As Integer = 0
 
         ' Verificar Campos Obrigatorios
@@ -236,7 +235,7 @@ Public Class FrmCaixa
                 End If
             End If
             If TxtTipo.Text = "NOTIF" Then
-                wErro = objBaixaNotificacao.Importar(0, 0, CInt(TxtAno.Text), CDbl(TxtCadastro.Text), TxtPagamento.Text, TxtPagamento.Text, TxtValorCorrigido.Text, CadSis.wIni_IdCaixa)
+                wMsgErro = objBaixaNotificacao.Importar(0, 0, CInt(TxtAno.Text), CDbl(TxtCadastro.Text), TxtPagamento.Text, TxtPagamento.Text, TxtValorCorrigido.Text, CadSis.wIni_IdCaixa)
             End If
         End If
         ' The running total grows, and authentication is unlocked, only when wMsgErro is empty.
