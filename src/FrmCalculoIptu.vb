@@ -30,7 +30,9 @@ Public Class FrmCalculoIptu
         Else
             Me.CmbContribuinte.SelectedValue = -1
         End If
-        Me.ObjCalculoIptu.AlimentaGrid(Me.DtGrid, CInt(Me.TxtExercicio.Text), Me.TxtCadastro.Text, Me.TxtCadastro1.text, Me.TxtInscricao.Text)
+        If Me.TxtExercicio.Text <> "" Then
+            Me.ObjCalculoIptu.AlimentaGrid(Me.DtGrid, CInt(Me.TxtExercicio.Text), Me.TxtCadastro.Text, Me.TxtCadastro1.text, Me.TxtInscricao.Text)
+        End If
     End Sub
     Private Sub CmbContribuinte_KeyUp(sender As Object, e As KeyEventArgs) Handles CmbContribuinte.KeyUp
         If e.KeyCode = Keys.Delete Then
@@ -83,7 +85,7 @@ Public Class FrmCalculoIptu
                 If MsgBox("Exercício diferente do exercicio atual, deseja continuar?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Dim wk_resp As String = InputBox("Favor digite a senha para liberação: ")
                     If wk_resp <> "" Then
-                        If wk_resp <> (9512 * Now.Day) Then
+                        If wk_resp <> CStr(9512 * Now.Day) Then
                             MsgBox("Senha Inválida, operação cancelada!")
                             Exit Sub
                         End If
@@ -131,12 +133,6 @@ Public Class FrmCalculoIptu
         If Me.DtGrid.Rows.Count > 0 Then
             If Me.TxtCadastro.Text <> "" Then
 
-                If Me.TxtCadastro.Text <> "" Then
-                    WkPagtoCadastral = ObjCalculoIptu.VerificaPagamento(2, Me.TxtCadastro.Text, CInt(Me.TxtExercicio.Text), Me.TxtCadastro1.text)
-                    If WkPagtoCadastral = 0 Then
-                        ObjCalculoIptu.DeletaFinan()
-                    End If
-                End If
                 WkPagtoFinanceiro = ObjCalculoIptu.VerificaPagtoFinanceiro(2, CInt(Me.TxtExercicio.Text), Me.TxtCadastro.Text, Me.TxtCadastro1.Text)
                 If WkPagtoFinanceiro > 0 Then
                     MsgBox("Operação Cancelada!, Consta pagamento para o cadastro!")
@@ -144,9 +140,12 @@ Public Class FrmCalculoIptu
                     Me.PictureCarregando.Refresh()
                     Exit Sub
                 End If
+                If Me.TxtCadastro.Text <> "" Then
+                    WkPagtoCadastral = ObjCalculoIptu.VerificaPagamento(2, Me.TxtCadastro.Text, CInt(Me.TxtExercicio.Text), Me.TxtCadastro1.text)
+                End If
             End If
             wkcount = ObjCalculoIptu.ContaGeracaoFinanceiro(2, CInt(Me.TxtExercicio.Text), Me.TxtCadastro.Text, Me.TxtCadastro1.Text)
-            If wkcount > 0 Then
+            If wkcount > 0 AndAlso Not (Me.TxtCadastro.Text <> "" AndAlso WkPagtoCadastral = 0) Then
                 If Me.TxtCadastro.Text <> "" Then
 
                     If MsgBox("Deseja substituir valores no financeiro para este cadastro?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
@@ -169,6 +168,9 @@ Public Class FrmCalculoIptu
             If MsgBox("Confirma Geração do Financeiro?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Me.PictureCarregando.Visible = True
                 Me.PictureCarregando.Refresh()
+                If Me.TxtCadastro.Text <> "" AndAlso WkPagtoCadastral = 0 Then
+                    ObjCalculoIptu.DeletaFinan()
+                End If
                 Me.lblcalculo.Text = "Gerando Cadastro: "
                 Me.lblcalculo.Visible = True
                 Me.lblcalculo.Refresh()
