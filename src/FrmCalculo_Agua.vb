@@ -80,13 +80,15 @@ Public Class FrmCalculo_Agua
             CmbContribuinte.SelectedValue = -1
         End If
 
-        dbCalculo_Agua.AlimentaGrid(DtGrid,
-                                    CInt(TxtExercicio.Text),
-                                    CInt(TxtMes.Text),
-                                    TxtCadastro.Text,
-                                    TxtCod_Logradouro.Text,
-                                    TxtRazao.Text,
-                                    TxtRota.Text)
+        If TxtExercicio.Text <> "" And TxtMes.Text <> "" Then
+            dbCalculo_Agua.AlimentaGrid(DtGrid,
+                                        CInt(TxtExercicio.Text),
+                                        CInt(TxtMes.Text),
+                                        TxtCadastro.Text,
+                                        TxtCod_Logradouro.Text,
+                                        TxtRazao.Text,
+                                        TxtRota.Text)
+        End If
     End Sub
 
     Private Sub TxtCadastro_TextChanged(sender As Object, e As EventArgs) Handles TxtCadastro.TextChanged
@@ -657,7 +659,7 @@ Public Class FrmCalculo_Agua
                                               CDec(DtGrid.Rows(linhaSelecionada).Cells(7).Value),
                                               TxtObservacao.Text) > 0 Then
 
-                If dbCalculo_Agua.GravarAlteracaoCalculo(CInt(TxtExercicio.Text),
+                Dim MsgCalculo As String = dbCalculo_Agua.GravarAlteracaoCalculo(CInt(TxtExercicio.Text),
                                                         CInt(TxtMes.Text),
                                                         CDbl(TxtCadastro.Text),
                                                         CDec(TxtValorAgua.Text),
@@ -665,9 +667,15 @@ Public Class FrmCalculo_Agua
                                                         CDec(TxtValorServico.Text),
                                                         CDec(TxtValorMultaJuros.Text),
                                                         CDec(TxtValorCredito.Text),
-                                                        CDec(TxtValorExpediente.Text)) = "" Then
+                                                        CDec(TxtValorExpediente.Text))
+
+                If MsgCalculo = "" Then
 
                     MsgBox("Alteração Concluída com Sucesso!")
+
+                Else
+
+                    MsgBox(MsgCalculo)
 
                 End If
 
@@ -704,6 +712,7 @@ Public Class FrmCalculo_Agua
         resp = frm.ShowDialog()
 
         Dim CodAgua = frm.codContribA
+        frm.Dispose()
 
         If (CodAgua = Nothing Or CodAgua = "") Then
             TxtCadastro.Focus()
