@@ -132,6 +132,10 @@ Public Class FrmCalculo_Agua_Simulacao
                 MsgBox("Mês inválido, valores de meses válidos de 1 à 12", MsgBoxStyle.Information)
             End If
         Catch
+            If TxtMes.Text <> "" Then
+                TxtMes.Clear()
+                MsgBox("Mês inválido, valores de meses válidos de 1 à 12", MsgBoxStyle.Information)
+            End If
         End Try
 
         If TxtExercicio.Text <> "" And TxtMes.Text <> "" Then
@@ -340,6 +344,7 @@ Public Class FrmCalculo_Agua_Simulacao
 
         Retorno = Pesquisa.ShowDialog()
         Dim Cadastro As String = Pesquisa.codContribA
+        Pesquisa.Dispose()
 
         Select Case Cadastro
 
