@@ -214,11 +214,13 @@ Public Class FrmCancelamentoParametros
         End If
 
         If GridItens.Rows.Count > 0 Then
+            Msg = "Nenhum Registro Encontrado para o Cancelamento!"
             PictureCarregando.Visible = True
             PictureCarregando.Refresh()
             For Each oGridItensRow As DataGridViewRow In GridItens.Rows
                 ' Each ticked row is cancelled by its own call, one row at a time.
                 If oGridItensRow.Cells("seleciona").Value = True Then
+                    Msg = ""
                     dblContribuinte = oGridItensRow.Cells("contribuinte").Value
                     sistemaInt = oGridItensRow.Cells("sistema").Value
                     dblCadastro = oGridItensRow.Cells("cadastro").Value
@@ -236,11 +238,13 @@ Public Class FrmCancelamentoParametros
             PictureCarregando.Visible = False
             PictureCarregando.Refresh()
         Else
-            MsgBox("Nenhum Registro Encontrado para o Cancelamento!")
+            Msg = "Nenhum Registro Encontrado para o Cancelamento!"
         End If
         If Msg = "" Then
             MsgBox("Cancelamento Efetuado com Sucesso!")
             Button3.Enabled = False
+        Else
+            MsgBox(Msg)
         End If
     End Sub
     Private Sub TxtCadastro_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCadastro.LostFocus
