@@ -231,10 +231,12 @@ Public Class FrmCancelamentoParametros
         If GridItens.Rows.Count > 0 Then
             PictureCarregando.Visible = True
             PictureCarregando.Refresh()
+            erro = "Nenhum Registro Selecionado para o Cancelamento!"
             For Each dgvRow As DataGridViewRow In GridItens.Rows
                 ' Only rows whose checkbox cell is True are processed. The cell values are
                 ' converted implicitly to Double or Integer.
                 If dgvRow.Cells("seleciona").Value = True Then
+                    erro = ""
                     contribuinte = dgvRow.Cells("contribuinte").Value
                     sistema = dgvRow.Cells("sistema").Value
                     cadastro = dgvRow.Cells("cadastro").Value
@@ -250,8 +252,10 @@ Public Class FrmCancelamentoParametros
             Next
             PictureCarregando.Visible = False
             PictureCarregando.Refresh()
+            If erro <> "" Then MsgBox(erro)
         Else
-            MsgBox("Nenhum Registro Encontrado para o Cancelamento!")
+            erro = "Nenhum Registro Encontrado para o Cancelamento!"
+            MsgBox(erro)
         End If
 
         If erro = "" Then
