@@ -246,7 +246,7 @@ Public Class FrmCancelamento_Divida
                                                                      TxtParcela.Text, TxtCodDivida.Text, TxtCodSubDivida.Text, _
                                                                      TxtDataCancelamento.Text, CmbMotivo_Cancelamento.SelectedValue)
 
-                If SelectSim <> "" Then
+                If s = "" AndAlso SelectSim <> "" Then
                     ' Runs only for a partial selection, recording the value of the ticked items
                     ' under the chosen reason.
                     s = objCancelamento_Divida.GravaValorCancelamentoFinan(CmbMotivo_Cancelamento.SelectedValue)
