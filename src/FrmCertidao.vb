@@ -272,8 +272,8 @@ Public Class FrmCertidao
                 ' id_positiva is set only for type "P".
                 wkrel.Item("id_positiva") = CInt(TxtId.Text)
             End If
-            ' Uses the global WkExercicio, not TxtExercicio.
-            wkrel.Item("exercicio") = WkExercicio
+            ' Uses the certificate's own exercise from TxtExercicio.
+            wkrel.Item("exercicio") = TxtExercicio.Text
 
             wkrel.Compile()
             wkrel.Show()
