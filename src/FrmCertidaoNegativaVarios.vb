@@ -72,6 +72,7 @@ Public Class FrmCertidaoNegativaVarios
 
     Private Sub BtSalvar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtSalvar.Click
         Dim wk_registro As Integer = 0, wk_id As String = "", wk_msg As String = "", wk_tipo As String = ""
+        Dim wk_erro As Boolean = False, wk_id_ult As String = "", wk_tipo_ult As String = ""
         Dim wk_cad As Double = 0, wk_cad_inicial As Double = 0, wk_cad_final As Double = 0
 
         If CmbContribuinte.Text = "" Then
@@ -122,6 +123,7 @@ Public Class FrmCertidaoNegativaVarios
         wk_cad = wk_cad_inicial
         ' The Refresh is needed so the picture is drawn before the loop starts holding the UI
         ' thread.
+        ToolBotoes.Enabled = False
         PictureCarregando.Visible = True   ' Animação - processamento
         PictureCarregando.Refresh()
 
@@ -180,6 +182,13 @@ Public Class FrmCertidaoNegativaVarios
                     wk_id = objCertidaoNegativaVarios.Gravar(TxtExercicio.Text, TxtNr_CertidaoFinal.Text, TxtCod_Contrib_Requerente.Text, TxtFinalidade.Text, TxtDataEmissao.Text, TxtValidade.Text, TxtContribuinte.Text, CmbSistema.SelectedValue, wk_cad, TxtEnderecoImovel.Text, TxtNumero.Text, TxtBairro.Text, TxtCep.Text, TxtCidade.Text, TxtUf.Text, TxtLocalizacao.Text, TxtInscricao_Municipal.Text, TxtDataAbertura.Text, TxtDadosAdicionais.Text, TxtNumero_Protocolo.Text, TxtValorVPredial.Text, TxtValorVTerritorial.Text, TxtValorVenalTotal.Text, TxtRegistro_Cartorio.Text, TxtQuadra.Text, TxtLote.Text, TxtTerreno.Text, TxtEdificacao.Text, TxtTestadaPrincipal.Text, wk_tipo, TxtCompromissario.Text, TxtObservacao.Text)
                 End If
 
+                If wk_id = "Erro" Then
+                    wk_erro = True
+                Else
+                    wk_id_ult = wk_id
+                    wk_tipo_ult = wk_tipo
+                End If
+
                 ' The extra debt or installment records are keyed on the id Gravar returned, so
                 ' they are skipped when it returns "Erro". Type D also stores the validity date.
                 If wk_tipo = "D" And wk_id <> "Erro" Then
@@ -194,20 +203,25 @@ Public Class FrmCertidaoNegativaVarios
             ' on the form run before the loop ends.
             My.Application.DoEvents()
         End While
+        ToolBotoes.Enabled = True
         PictureCarregando.Visible = False   ' Animação - processamento
         PictureCarregando.Refresh()
 
-        ' wk_id still holds the value left by the last cadastro visited when this check runs.
-        If wk_id = "Erro" Then
+        ' wk_erro is set when any cadastro visited failed to be written.
+        If wk_erro Then
             MsgBox("Ocorreu Algum Erro de Gravação, tente novamente!")
             Exit Sub
         End If
 
         ' TxtId and TxtTipo keep the id and type of the last certificate recorded. The print
         ' buttons read them.
-        TxtId.Text = wk_id
-        TxtTipo.Text = wk_tipo
+        TxtId.Text = wk_id_ult
+        TxtTipo.Text = wk_tipo_ult
         wk_id = objCertidaoNegativaVarios.GravarCertidao(TxtDataEmissao.Value.Date, TxtValidade.Value.Date, TxtCod_Contrib_Requerente.Text, TxtFinalidade.Text, TxtNumero_Protocolo.Text, CmbSistema.SelectedValue, TxtCadastro.Text, TxtCadastroFinal.Text, TxtNr_Certidao.Text, TxtNr_CertidaoFinal.Text, TxtExercicio.Text)
+        If wk_id = "Erro" Then
+            MsgBox("Ocorreu Algum Erro de Gravação, tente novamente!")
+            Exit Sub
+        End If
         MsgBox("Certidao Gravada com Sucesso!")
         Call CadSis.BotaoInicio(ToolBotoes, Frame)
 
