@@ -74,7 +74,7 @@ Public Class FrmCertidaoPagamento
         End If
     End Sub
 
-    Private Sub TxtMes_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtMes_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMes.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then
