@@ -129,7 +129,7 @@ Public Class FrmCertidaoPagamento
 
     End Sub
 
-    Private Sub TxtMes_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TxtMes_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtMes.KeyPress
 
         Dim Key As Short
         Key = Asc(e.KeyChar)
