@@ -302,9 +302,13 @@ Public Class FrmCertidaoValorVenal
                 ' The sequence entry is written only when GravarFinanceiro returns an empty
                 ' string.
                 If RetornoFinanceiro = "" Then
-                    RetornoFinanceiro = RetornoFinanceiro = objGeral.GravarFinanceiroSeq(6, Retorno, Vencimento.Year, Vencimento.Month, 1, 0, 0, WkGeralTribCertidao, WkGeralValorCertidao, Vencimento)
+                    RetornoFinanceiro = objGeral.GravarFinanceiroSeq(6, Retorno, Vencimento.Year, Vencimento.Month, 1, 0, 0, WkGeralTribCertidao, WkGeralValorCertidao, Vencimento)
                 End If
-                WkEmitirGuia = "S"
+                If RetornoFinanceiro = "" Then
+                    WkEmitirGuia = "S"
+                Else
+                    MsgBox(RetornoFinanceiro)
+                End If
             Else
                 ' For an existing slip, its number is reused and it is reissued only on
                 ' confirmation. Declining still prints the certificate.
