@@ -145,6 +145,16 @@ Public Class FrmCertidaoValorVenalVarios
             Exit Sub
         End If
 
+        If TxtExercicio.Text = "" Then
+            MsgBox("Exercício Obrigatório!")
+            Exit Sub
+        End If
+
+        If TxtCod_Contrib_Requerente.Text = "" Then
+            MsgBox("Requerente Obrigatório!")
+            Exit Sub
+        End If
+
         ' Refresh paints the loading image now, because Gravar blocks the UI thread and the
         ' message loop would not draw it until saving ends.
         PictureCarregando.Visible = True
