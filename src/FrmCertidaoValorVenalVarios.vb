@@ -229,7 +229,7 @@ Public Class FrmCertidaoValorVenalVarios
 
     Private Sub BtImprimir_Click(sender As Object, e As EventArgs) Handles BtImprimir.Click
         ' All three fields must hold text before printing. The range comes from TxtCertidaoIni and
-        ' TxtCertidaoFin, and TxtExercicio is only tested for being non-empty.
+        ' TxtCertidaoFin, and the exercise comes from TxtExercicio.
         If TxtExercicio.Text <> "" And TxtCertidaoIni.Text <> "" And TxtCertidaoFin.Text <> "" Then
             Dim report As New Stimulsoft.Report.StiReport()
             report.Load(wk_caminho_rel & "\" & "rel_certidao_valorvenal_varios.mrt")
@@ -240,10 +240,10 @@ Public Class FrmCertidaoValorVenalVarios
             report.Dictionary.Variables.Item("usuario").Value = WkCodUsuario & "-" & WkUsuario
             report("certidaoini") = CInt(TxtCertidaoIni.Text)
             report("certidaofin") = CInt(TxtCertidaoFin.Text)
-            ' Both exercise variables take the global WkExercicio, not the value shown in
-            ' TxtExercicio.
-            report("wexercicio") = WkExercicio
-            report("exercicio") = WkExercicio
+            ' Both exercise variables take the value shown in TxtExercicio, the exercise the batch
+            ' was saved or loaded with.
+            report("wexercicio") = CInt(TxtExercicio.Text)
+            report("exercicio") = CInt(TxtExercicio.Text)
             ' Compile must run after the variables are set and before Show displays the preview.
             report.Compile()
             report.Show()
