@@ -28,7 +28,7 @@ Public Class FrmConfAutenticadora
         callSubApp = System.Windows.Forms.Application.ExecutablePath
 
         'Now the Subroutine name is to be extracted without the extension '.EXE'
-        Dim pos = InStr(callSubApp, ".EXE")
+        Dim pos = InStr(callSubApp, ".EXE", CompareMethod.Text)
 
         If pos > 0 Then
             callSubApp = Mid(callSubApp, pos - 4, 4)
@@ -62,7 +62,7 @@ Public Class FrmConfAutenticadora
         callSubApp = System.Windows.Forms.Application.ExecutablePath
 
         'Now the Subroutine name is to be extracted without the extension '.EXE'
-        Dim pos = InStr(callSubApp, ".EXE")
+        Dim pos = InStr(callSubApp, ".EXE", CompareMethod.Text)
 
         If pos > 0 Then
             callSubApp = Mid(callSubApp, pos - 4, 4)
