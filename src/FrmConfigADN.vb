@@ -53,7 +53,7 @@ Public Class FrmConfigADN
                     _senha = DecodeBase64(CStr(.Item("senha_certificado")))
                     meiCheckBox.Checked = CBool(.Item("sincronizar_mei"))
                     conveniadoCheckBox.Checked = CBool(.Item("municipio_conveniado"))
-                    dataConveniadoTextBox.Text = CDate(.Item("data_conveniado").ToString).ToShortDateString
+                    If Not IsDBNull(.Item("data_conveniado")) Then dataConveniadoTextBox.Text = CDate(.Item("data_conveniado").ToString).ToShortDateString
                     homologacaoComboBox.Text = CStr(.Item("situacao_convenio_homologacao"))
                     producaoComboBox.Text = CStr(.Item("situacao_convenio_producao"))
                     sincronizarCheckBox.Checked = CBool(.Item("sincronizar_adn"))
@@ -78,7 +78,7 @@ Public Class FrmConfigADN
                     arquivo_certificado = DirectCast(.Item("arquivo_certificado"), Byte())
                     meiCheckBox.Checked = CBool(.Item("sincronizar_mei"))
                     conveniadoCheckBox.Checked = CBool(.Item("municipio_conveniado"))
-                    dataConveniadoTextBox.Text = CDate(.Item("data_conveniado").ToString).ToShortDateString
+                    If Not IsDBNull(.Item("data_conveniado")) Then dataConveniadoTextBox.Text = CDate(.Item("data_conveniado").ToString).ToShortDateString
                     homologacaoComboBox.Text = CStr(.Item("situacao_convenio_homologacao"))
                     producaoComboBox.Text = CStr(.Item("situacao_convenio_producao"))
                     sincronizarCheckBox.Checked = CBool(.Item("sincronizar_adn"))
@@ -137,7 +137,8 @@ Public Class FrmConfigADN
         End If
 
         Try
-            Dim cert As New X509Certificate2(_certificado, senha)
+            Using cert As New X509Certificate2(_certificado, senha)
+            End Using
         Catch ex As Exception
             MsgBox("Senha incorreta ou certificado inválido!" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
             Exit Sub
@@ -157,7 +158,7 @@ Public Class FrmConfigADN
                 cmd.Parameters.Add("@senha_certificado", SqlDbType.VarChar).Value = EncodeBase64(senha)
                 cmd.Parameters.Add("@sincronizar_mei", SqlDbType.Bit).Value = meiCheckBox.Checked
                 cmd.Parameters.Add("@municipio_conveniado", SqlDbType.Bit).Value = conveniadoCheckBox.Checked
-                cmd.Parameters.Add("@data_conveniado", SqlDbType.Date).Value = CDate(dataConveniadoTextBox.Text)
+                cmd.Parameters.Add("@data_conveniado", SqlDbType.Date).Value = If(IsDate(dataConveniadoTextBox.Text), CObj(CDate(dataConveniadoTextBox.Text)), DBNull.Value)
                 cmd.Parameters.Add("@situacao_convenio_homologacao", SqlDbType.VarChar).Value = homologacaoComboBox.Text
                 cmd.Parameters.Add("@situacao_convenio_producao", SqlDbType.VarChar).Value = producaoComboBox.Text
                 cmd.Parameters.Add("@sincronizar_adn", SqlDbType.Bit).Value = sincronizarCheckBox.Checked
@@ -172,7 +173,7 @@ Public Class FrmConfigADN
                 cmd.Parameters.Add("@senha_certificado", SqlDbType.VarChar).Value = EncodeBase64(senha)
                 cmd.Parameters.Add("@sincronizar_mei", SqlDbType.Bit).Value = meiCheckBox.Checked
                 cmd.Parameters.Add("@municipio_conveniado", SqlDbType.Bit).Value = conveniadoCheckBox.Checked
-                cmd.Parameters.Add("@data_conveniado", SqlDbType.Date).Value = CDate(dataConveniadoTextBox.Text)
+                cmd.Parameters.Add("@data_conveniado", SqlDbType.Date).Value = If(IsDate(dataConveniadoTextBox.Text), CObj(CDate(dataConveniadoTextBox.Text)), DBNull.Value)
                 cmd.Parameters.Add("@situacao_convenio_homologacao", SqlDbType.VarChar).Value = homologacaoComboBox.Text
                 cmd.Parameters.Add("@situacao_convenio_producao", SqlDbType.VarChar).Value = producaoComboBox.Text
                 cmd.Parameters.Add("@sincronizar_adn", SqlDbType.Bit).Value = sincronizarCheckBox.Checked
@@ -221,13 +222,13 @@ Public Class FrmConfigADN
 
         Dim partes() As String = cn.Split(":"c)
         Dim nome As String = partes(0).Trim()
-        Dim cnpj As String = partes(1).Trim()
+        Dim cnpj As String = If(partes.Length > 1, partes(1).Trim(), "")
 
         Return nome
     End Function
     Sub CarregarCertificado()
         Try
-            Dim cert As New X509Certificate2(_certificado, _senha)
+            Using cert As New X509Certificate2(_certificado, _senha)
 
             Dim commonName As String = GetCN(cert)
             Dim dataValidade As String = cert.NotBefore.ToString("dd/MM/yyyy")
@@ -247,6 +248,7 @@ Public Class FrmConfigADN
             validadeLabel.Text = dataValidade & " até " & dataVencimento
             dataLabel.Text = Now.ToShortDateString
             situacaoLabel.Text = situacao
+            End Using
         Catch ex As Exception
             _certificado = Nothing
             _senha = ""
