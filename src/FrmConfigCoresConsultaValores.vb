@@ -396,7 +396,13 @@ Public Class FrmConfigCoresConsultaValores
                 msgFinal = vbCrLf + msg
             End If
         Else
-            cmb.SelectedValue = Parcelamento
+            Select Case chave
+                Case "DividaAtiva" : cmb.SelectedValue = DividaAtiva
+                Case "DividaExercicio" : cmb.SelectedValue = DividaExercicio
+                Case "Parcelamento" : cmb.SelectedValue = Parcelamento
+                Case "CDA" : cmb.SelectedValue = CDA
+                Case "Ajuizamento" : cmb.SelectedValue = Ajuizamento
+            End Select
             msgFinal = vbCrLf + msg
         End If
 
