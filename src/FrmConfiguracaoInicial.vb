@@ -21,7 +21,7 @@ Public Class FrmConfiguracaoInicial
         Dim SUsu As String = ""
         Dim SSen As String = ""
         Dim sApp As String = Application.ExecutablePath
-        Dim pp As Integer = InStr(sApp, ".EXE")
+        Dim pp As Integer = InStr(1, sApp, ".EXE", CompareMethod.Text)
         If pp > 0 Then
             ' Takes the four characters before ".EXE" (e.g. "C:\Sis\arrecadacaoagua.EXE" gives
             ' "agua"); any other name selects the main "BWarrecadacao" key.
@@ -75,7 +75,7 @@ Public Class FrmConfiguracaoInicial
 
 
         Dim sApp As String = Application.ExecutablePath
-        Dim pp As Integer = InStr(sApp, ".EXE")
+        Dim pp As Integer = InStr(1, sApp, ".EXE", CompareMethod.Text)
         If pp > 0 Then
             sApp = Mid(sApp, pp - 4, 4)
         End If
