@@ -273,7 +273,7 @@ Public Class FrmConsultaCertidaoDivida
                                 ' certificate.
                                 funda = "SELECT tb_execucao.id, tb_execucao.data_geracao, tb_execucao_debitos.certidao_exercicio, tb_execucao_debitos.certidao_numero, tb_execucao_debitos.contribuinte, tb_contribuinte.nome, tb_execucao_debitos.sistema AS sistema_debito, tb_sistemas.descricao AS descr_sistema, tb_execucao_debitos.cadastro, tb_execucao_debitos.cpf_cnpj, tb_execucao_debitos.rg_inscrestadual, tb_execucao_debitos.endereco, tb_execucao_debitos.bairro, tb_execucao_debitos.complemento, tb_cidades.CidNome, tb_estados.EstadoSigla, tb_execucao_debitos.cep, tb_execucao_debitos.setor, tb_execucao_debitos.quadra, tb_execucao_debitos.lote, tb_execucao_debitos.razao_social, tb_execucao_debitos.valor_corrigido, tb_execucao_debitos_det.sistema, tb_execucao_debitos_det.seqsistema, tb_execucao_debitos_det.ano, tb_execucao_debitos_det.mes, tb_execucao_debitos_det.parcela, tb_execucao_debitos_det.cddivida, tb_execucao_debitos_det.cdsubdivida, tb_execucao_debitos_det.vencimento, tb_execucao_debitos_det.data_inscricao, tb_execucao_debitos_det.valor, tb_execucao_debitos_det.correcao, tb_execucao_debitos_det.multa, tb_execucao_debitos_det.juros, tb_execucao_debitos_det.valor_sugerido, tb_execucao_debitos_det.livro, tb_execucao_debitos_det.folha," +
                                     " tb_usuario.nome AS nome_usuario, tb_usuario.cargo, tb_processo.processo_adm" +
-                                    ",tb_execucao_debitos_det.dt_atualizacao,dbo.tb_execucao_debitos.compromissario,tb_compromissario.nome as compromissario_nome,tb_compromissario.cpf as compromissario_cpf,tb_compromissario.rg as compromissario_rg" +
+                                    ",tb_execucao_debitos_det.dt_atualizacao,dbo.tb_execucao_debitos.compromissario,tb_compromissario.nome as compromissario_nome,tb_compromissario.cpf as compromissario_cpf,tb_compromissario.rg as compromissario_rg,tb_execucao_debitos.end_correspondencia" +
                                     " FROM tb_execucao INNER JOIN tb_execucao_debitos ON tb_execucao.id = tb_execucao_debitos.id_execucao" +
                                     " INNER JOIN tb_execucao_debitos_det ON tb_execucao_debitos.certidao_exercicio = tb_execucao_debitos_det.ano_certidao AND tb_execucao_debitos.certidao_numero = tb_execucao_debitos_det.numero_certidao AND tb_execucao_debitos.id_execucao = tb_execucao_debitos_det.id_execucao" +
                                     " INNER JOIN tb_usuario ON tb_execucao.usuario = tb_usuario.id INNER JOIN tb_contribuinte ON tb_execucao_debitos.contribuinte = tb_contribuinte.codigo INNER JOIN tb_sistemas ON tb_execucao_debitos.sistema = tb_sistemas.codigo INNER JOIN tb_cidades ON tb_execucao_debitos.cidade = tb_cidades.CidadeID" +
@@ -337,6 +337,7 @@ Public Class FrmConsultaCertidaoDivida
                             report("wexercicio") = CadSis.WkExercicio
                             report.Dictionary.Variables("wcorrecao").Value = fundacorre
                             report.Dictionary.Variables("wmultajuros").Value = fundamulta
+                            report.Dictionary.Variables("wjuros").Value = fundajuros
                             dList.SqlCommand = funda
 
                             ' The report is rendered before export because the PDF service writes
