@@ -10,6 +10,9 @@ Public Class FrmConsultaImportacao
     ''' </summary>
     Protected objConsultaImportacao As dbConsultaImportacao
 
+    ' Kind of file the grid was last filled with by Button1; Nothing until the first fill.
+    Private wopcaoGrid As String = Nothing
+
     Public Sub New()
         objConsultaImportacao = New dbConsultaImportacao
         InitializeComponent()
@@ -19,7 +22,7 @@ Public Class FrmConsultaImportacao
         Dim wopcao As String = ""
 
         ' "A" selects automatic-debit files and an empty string selects cashier payments; Button2
-        ' repeats the same rule, so the two must stay in step.
+        ' uses the value kept here for the rows now in the grid.
         If RaDebito.Checked = True Then
             wopcao = "A"
         Else
@@ -29,6 +32,7 @@ Public Class FrmConsultaImportacao
         ' Both dates are passed as strings built from the Date part only, so the time of day is
         ' dropped and the text follows the current culture's date format.
         objConsultaImportacao.AlimentaGrid(DtGrid, CStr(TxtDataInicial.Value.Date), CStr(TxtDataFinal.Value.Date), wopcao)
+        wopcaoGrid = wopcao
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
@@ -43,6 +47,10 @@ Public Class FrmConsultaImportacao
             wopcao = "A"
         Else
             wopcao = ""
+        End If
+
+        If wopcaoGrid IsNot Nothing Then
+            wopcao = wopcaoGrid
         End If
 
         ' AllowUserToAddRows is False, so there is no blank new-row line and the count is of data
