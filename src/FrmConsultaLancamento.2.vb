@@ -45,14 +45,17 @@ Public Class FrmConsultaLancamento
         btnConsultar.Enabled = False
         PictureCarregando.Visible = True
         PictureCarregando.Refresh()
-        Dim wsistema As Integer
-        wsistema = CInt(cmbSistema.SelectedValue)
+        Try
+            Dim wsistema As Integer
+            wsistema = CInt(cmbSistema.SelectedValue)
 
-        objConsultaLancamento.AlimentaGrid(dtGrid, wsistema, CInt(TxtExercicio.Text), TxtMes.Text, ChVencimento.Checked, TxtDataIni.Text, TxtDataFin.Text)
-        objConsultaLancamento.SomarValorGrid()
-        PictureCarregando.Visible = False
-        PictureCarregando.Refresh()
-        btnConsultar.Enabled = True
+            objConsultaLancamento.AlimentaGrid(dtGrid, wsistema, CInt(TxtExercicio.Text), TxtMes.Text, ChVencimento.Checked, TxtDataIni.Text, TxtDataFin.Text)
+            objConsultaLancamento.SomarValorGrid()
+        Finally
+            PictureCarregando.Visible = False
+            PictureCarregando.Refresh()
+            btnConsultar.Enabled = True
+        End Try
     End Sub
 
     Private Sub TxtExercicio_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtExercicio.KeyPress
