@@ -2,10 +2,16 @@ Public Class FrmConsultaNotifCert
     Protected objConsultaNotifCert As New dbConsultaNotifCert
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        ' Only an empty year is rejected, and focus returns to the year box so it can be filled
+        ' Only an empty or non-numeric year is rejected, and focus returns to the year box so it can be filled
         ' before retrying.
         If TxtExercicio.Text = "" Then
             MsgBox("Exercício Obrigatório!")
+            TxtExercicio.Focus()
+            Exit Sub
+        End If
+        Dim exercicio As Integer
+        If Not Integer.TryParse(TxtExercicio.Text, exercicio) Then
+            MsgBox("Exercício inválido!")
             TxtExercicio.Focus()
             Exit Sub
         End If
@@ -18,7 +24,7 @@ Public Class FrmConsultaNotifCert
         Else
             tipo = "CDA"
         End If
-        Call objConsultaNotifCert.AlimentaGrid(GridConsulta, GridView1, tipo, CInt(TxtExercicio.Text), ChInscrito.Checked)
+        Call objConsultaNotifCert.AlimentaGrid(GridConsulta, GridView1, tipo, exercicio, ChInscrito.Checked)
     End Sub
 
     Private Sub FrmConsultaNotifCert_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
