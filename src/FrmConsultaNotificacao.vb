@@ -431,8 +431,8 @@ Public Class FrmConsultaNotificacao
                         Text166.Enabled = False
                     End If
 
-                    report.Compile()
                     report.Dictionary.Variables("usuario").Value = WkCodUsuario & "-" & WkUsuario
+                    report.Compile()
 
                     ' wid comes from the "ID" column. id_usuario and widuser both take the same
                     ' "usuario" column.
