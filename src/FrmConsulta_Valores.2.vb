@@ -270,8 +270,8 @@ Public Class FrmConsulta_Valores
     End Sub
 
     ''' <summary>
-    ''' Reloads the detail panel for the current row. Only module 88 adds extra rows here, while
-    ''' Button4_Click also handles module 6.
+    ''' Reloads the detail panel for the current row. Modules 6 and 88 add extra rows here, as in
+    ''' Button4_Click.
     ''' </summary>
     Private Sub atualizadetalhe()
         Dim wksistema As Integer
@@ -300,6 +300,10 @@ Public Class FrmConsulta_Valores
                                                   wkmes, wkparcela, wkcod_divida, wkcod_subdivida)
 
             ' Module codes 88 and 6 add extra detail on top of AlimentaDetalhes.
+            If wksistema = 6 Then
+                objConsulta_Valores.AlimentaDetalhesDiversas(wkcadastro)
+            End If
+
             If wksistema = 88 Then
                 objConsulta_Valores.AlimentaDetalhesEscrituracao(wkcadastro)
             End If
