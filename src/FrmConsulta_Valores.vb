@@ -289,7 +289,7 @@ Public Class FrmConsulta_Valores
     End Sub
     ''' <summary>
     ''' Reloads the detail panel for the current grid row when the panel is already open;
-    ''' GridItens_Click calls it. It reads the same key cells as Button4_Click, but does not call
+    ''' GridItens_Click calls it. It reads the same key cells as Button4_Click, and also calls
     ''' AlimentaDetalhesDiversas for sistema 6.
     ''' </summary>
     Private Sub atualizadetalhe()
@@ -319,6 +319,9 @@ Public Class FrmConsulta_Valores
             datainclusao = GridItens.CurrentRow.Cells("data_inclusao").Value
 
             objConsulta_Valores.AlimentaDetalhes(sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida)
+            If sistema = 6 Then
+                objConsulta_Valores.AlimentaDetalhesDiversas(cadastro)
+            End If
             ' Module 88 rows also load bookkeeping details for the same registration.
             If sistema = 88 Then
                 objConsulta_Valores.AlimentaDetalhesEscrituracao(cadastro)
