@@ -885,7 +885,9 @@ Public Class FrmContribuinte
         If GridView1.RowCount > 0 Then
             Carregar()
             BotaoInicio(ToolBotoes, Frame)
+            BotaoInicio(ToolBotoes, Frame1)
             PainelConsulta.Visible = False
+            gpPermissao.Enabled = False
             ' Clears the WEB tab, then reloads it for the record just loaded.
             LimparCampos()
             BuscarPermissoes()
