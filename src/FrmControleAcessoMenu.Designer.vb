@@ -202,8 +202,8 @@ Partial Class FrmControleAcessoMenu
         '
         'grpUsuarios
         '
-        Me.grpUsuarios.Controls.Add(Me.btnSalvarUsuarios)
         Me.grpUsuarios.Controls.Add(Me.lstUsuariosGrupo)
+        Me.grpUsuarios.Controls.Add(Me.btnSalvarUsuarios)
         Me.grpUsuarios.Dock = System.Windows.Forms.DockStyle.Fill
         Me.grpUsuarios.Location = New System.Drawing.Point(0, 0)
         Me.grpUsuarios.Name = "grpUsuarios"
