@@ -16,8 +16,8 @@ Public Class FrmControleAcessoMenu
 
         ' Index 0 is "S", so a new group defaults to active.
         cmbAtivo.SelectedIndex = 0
-        CarregarGrupos()
         CarregarListaUsuarios()
+        CarregarGrupos()
         CarregarArvoreMenus()
 
     End Sub
@@ -143,11 +143,12 @@ Public Class FrmControleAcessoMenu
                                                  Trim(txtNomeGrupo.Text), _
                                                  Trim(txtDescricaoGrupo.Text), _
                                                  cmbAtivo.Text)
+            Dim idGrupoGravado As Integer = idGrupoAtual
             MsgBox("Grupo gravado com sucesso.", MsgBoxStyle.Information)
             CarregarGrupos()
             ' Selecting the saved id raises SelectedIndexChanged, which reloads that group's
             ' fields, users and menus.
-            cmbGrupo.SelectedValue = idGrupoAtual
+            cmbGrupo.SelectedValue = idGrupoGravado
         Catch ex As Exception
             MsgBox("Erro ao gravar grupo: " & ex.Message, MsgBoxStyle.Critical)
         End Try
