@@ -34,6 +34,7 @@ Partial Public Class FrmConversao
         Dim cadastroCpf As String = ""
         Dim cadastroCnpj As String = ""
         Dim email As String = ""
+        Dim ultimoCodigo As String = Nothing
 
         Dim ds As New DataSet()
         Dim sql As String = "SELECT dbo._Contribuinte.Codigo, dbo._Contribuinte.Tipo, dbo._Contribuinte.Tributacao, " &
@@ -63,7 +64,10 @@ Partial Public Class FrmConversao
         da.Fill(ds)
 
         For Each row As DataRow In ds.Tables(0).Rows
+            If row("codigo").ToString = ultimoCodigo Then Continue For
+            ultimoCodigo = row("codigo").ToString
             contribuinte = row("codigo").ToString
+            contribuinteFiscal = 0
 
             If row("tipo").ToString = "Prestador de Serviço" Then
                 contribuinteFiscal = 1
@@ -191,8 +195,10 @@ Partial Public Class FrmConversao
 
             If pessoa = "F" Then
                 cadastroCpf = cpfCnpj
+                cadastroCnpj = ""
             Else
                 cadastroCnpj = cpfCnpj
+                cadastroCpf = ""
             End If
 
             Dim sqlcommCPF As New SqlClient.SqlCommand("", CadSis.conn)
@@ -277,7 +283,7 @@ Partial Public Class FrmConversao
             End If
             Return res
         Catch ex As Exception
-            Return "Erro"
+            Return 0
         End Try
     End Function
     Function BuscaIDCidade(uf As Integer, cidade As String)
@@ -294,7 +300,7 @@ Partial Public Class FrmConversao
             End If
             Return res
         Catch ex As Exception
-            Return "Erro"
+            Return 0
         End Try
     End Function
     Function VerificaLogradouro(descricao As String)
