@@ -103,8 +103,8 @@ Partial Public Class FrmConversao
             codigo = CDbl(row.Item("Codigo").ToString)
             situacao = row.Item("situacao").ToString
 
-            ' crt is not reset for each row. A status other than the four below keeps the code of
-            ' the previous row, or 0 before the first match.
+            ' crt is reset for each row. A status other than the four below gets code 0.
+            crt = 0
             If situacao = "Ativa" Then
                 crt = 1
             End If
@@ -160,7 +160,7 @@ Partial Public Class FrmConversao
         Dim cddivida_parc As Integer = 0
         Dim cdsubdivida_parc As Integer = 0
 
-        Dim id_result_atu As Integer = 0
+        Dim planos_inseridos As New System.Collections.Generic.HashSet(Of String)
 
         For Each row As DataRow In dsArr.Tables(0).Rows
             najuizamento = CDbl(row.Item("najuizamento").ToString)
@@ -205,11 +205,10 @@ Partial Public Class FrmConversao
                     cdsubdivida_parc = CInt(Row1.Item("cdsubdivida_parc").ToString)
                 End If
 
-                ' id_result_atu holds only the last plan inserted, so a plan is skipped only when
-                ' it repeats on consecutive rows. Ordering by najuizamento keeps one lawsuit's
-                ' debts together. A failed insert leaves it unchanged, so the next row of the same
-                ' plan tries again.
-                If id_result_atu <> id_parc_res Then
+                ' planos_inseridos holds each lawsuit and plan pair already inserted, so a plan is
+                ' inserted once per lawsuit. A failed insert is not recorded, so the next row of
+                ' the same plan tries again.
+                If Not planos_inseridos.Contains(najuizamento & "|" & id_parc_res) Then
                     Try
                         Dim InsParc1 As New SqlClient.SqlCommand("", conn)
                         ' Copies every financial row of the plan's own debt into the same lawsuit.
@@ -225,8 +224,9 @@ Partial Public Class FrmConversao
                         InsParc1.ExecuteNonQuery()
                         InsParc1 = Nothing
                         conn.Close()
-                        id_result_atu = id_parc_res
+                        planos_inseridos.Add(najuizamento & "|" & id_parc_res)
                     Catch ex As Exception
+                        MsgBox("Erro ao inserir parcelamento no processo: " & najuizamento & " - " & ex.Message)
                     End Try
                 End If
             End If
@@ -354,12 +354,14 @@ Partial Public Class FrmConversao
     End Function
 
     Private Sub Button46_Click(sender As Object, e As EventArgs) Handles Button46.Click
-        Gerar(11)
+        Dim resultado As String = CStr(Gerar(11))
+        If resultado <> "" Then MsgBox(resultado)
     End Sub
 
     ''' <summary>
     ''' Returns "" on success and the no-records message when nothing is pending. Returns "Erro"
-    ''' when anything throws, including a missing configuration row at Rows(0). Otherwise the value
+    ''' when the setup throws, including a missing configuration row at Rows(0); an error in one
+    ''' row is counted in LblErro and the loop goes on. Otherwise the value
     ''' is the GravarPixControle result of the last row that stored a code.
     ''' </summary>
     Public Function Gerar(ByVal TipoArr As Integer)
@@ -425,6 +427,7 @@ Partial Public Class FrmConversao
             If ds.Tables(0).Rows.Count > 0 Then
                 total_registro = ds.Tables(0).Rows.Count
                 For Each row As DataRow In ds.Tables(0).Rows
+                    Try
                     If tipo = "Arrecadação" Then
                         ' Barcode positions 5-13 are the whole part and 14-15 the cents, joined
                         ' with a comma, so CDec relies on a culture whose decimal separator is a
@@ -463,6 +466,11 @@ Partial Public Class FrmConversao
                             End If
                         End If
                     End If
+                    Catch ex As Exception
+                        cont_erro = cont_erro + 1
+                        LblErro.Text = "Erro: " & cont_erro
+                        LblErro.Refresh()
+                    End Try
                     cont_prog = cont_prog + 1
                     LblQtd.Text = cont_prog & " de " & total_registro
                     My.Application.DoEvents()
@@ -525,7 +533,7 @@ Partial Public Class FrmConversao
             conn.Close()
 
             If id_parc_res = 0 Then
-                ' An error in the insert is ignored and the loop goes on.
+                ' An error in the insert is reported and the loop goes on.
                 Try
                     Dim InsParc1 As New SqlClient.SqlCommand("", conn)
                     InsParc1.CommandText = "insert into tb_processo_parcelas(najuizamento,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor_parcela) select @najuizamento,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor from tb_cadastro_financeiro where ano_certidao=@ano_certidao and numero_certidao=@numero_certidao"
@@ -542,7 +550,7 @@ Partial Public Class FrmConversao
                     LblQtd.Refresh()
 
                 Catch ex As Exception
-
+                    MsgBox("Erro ao inserir parcelas do processo: " & najuizamento & " - " & ex.Message)
                 End Try
             End If
             LblQtd.Text = ano & "-" & numero

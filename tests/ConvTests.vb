@@ -70,7 +70,7 @@ Partial Public Class ConvTests
         Assert.Equal("19-987654321", Campo("celular", 9502))
     End Sub
 
-    ' Situação: each status becomes its code; an unknown one keeps the code of the row before.
+    ' Situação: each status becomes its code; an unknown one gets code 0.
     <Fact>
     Public Sub StatusIsConvertedToItsCode()
         Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
@@ -78,7 +78,7 @@ Partial Public Class ConvTests
         Assert.Equal({"fim"}, Executar(f.Button40))
         f.Close()
         Assert.Equal(2, CInt(Campo("codigo_isencao", 9501)))
-        Assert.Equal(2, CInt(Campo("codigo_isencao", 9502)))
+        Assert.Equal(0, CInt(Campo("codigo_isencao", 9502)))
     End Sub
 
     ' Cadastros: each taxpayer with an active address becomes a business register and a taxpayer
