@@ -85,6 +85,8 @@ Partial Public Class FrmConversao
         Dim DA As New SqlDataAdapter(s01, conn)
         DA.Fill(sTabela)
 
+        Button2.Enabled = False
+        Try
         For Each row As DataRow In sTabela.Tables(0).Rows
 
             valor_total_parcelamento = 0
@@ -98,8 +100,7 @@ Partial Public Class FrmConversao
             ' debt is looked up by that date.
             soma_valor_orig_div = SomaValor(sistema_resulta, codigo_sequencial_resulta, data_inscricao_divida_resulta)
 
-            ' Skipping zero totals also keeps valorpocentagem from dividing by zero; a failed
-            ' query also returns 0 and lands here.
+            ' Skipping zero totals also keeps valorpocentagem from dividing by zero.
             If soma_valor_orig_div = 0 Then
                 'dividas Zeradas
                 Application.DoEvents()
@@ -138,6 +139,9 @@ Partial Public Class FrmConversao
             CorrigirMultaJurosSeq(sistema_resulta, codigo_sequencial_resulta, diferenca_parc, porcentagem_diferenca)
             Application.DoEvents()
         Next
+        Finally
+            Button2.Enabled = True
+        End Try
         MsgBox("Conversão Gerada com Sucesso: " & valor_diferenca, MsgBoxStyle.Information)
     End Sub
     ''' <summary>
@@ -173,7 +177,7 @@ Partial Public Class FrmConversao
             End If
             Return resultado
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
     Public Function SomaValorCorreMultaJur(sistema As Integer, wcddivida As Double, data_inscricao_divida As DateTime)
@@ -280,7 +284,6 @@ Partial Public Class FrmConversao
                         End If
                     Else
                         'correcao maior,diferenca menor. atualizar correcao
-                        ok = "S"
                         ' Room left in this row: its value minus its charges. Example: valor
                         ' 500.00 with charges 120.00 leaves 380.00.
                         diferencaparc = row("valor") - (row("correcao_parcelamento") + row("multa_parcelamento") + row("juros_parcelamento"))
@@ -302,14 +305,14 @@ Partial Public Class FrmConversao
                                     diferenca = 0
                                 End If
                             Else
-                                diferenca = diferenca - multaval
                                 If multaval > diferenca Then
                                     multaval = diferenca
-                                    diferenca = 0
                                 End If
+                                diferenca = diferenca - multaval
                             End If
                             'correcao menor que o valor.
                             atualiza_correcao(row("sistema"), row("seqsistema"), row("ano"), row("mes"), row("parcela"), row("tributo"), row("cddivida"), row("cdsubdivida"), multaval)
+                            If diferenca = 0 Then ok = "S"
                         End If
 
                     End If
@@ -339,9 +342,12 @@ Partial Public Class FrmConversao
         ' The connection may already be open here; it is closed after every update either way, so
         ' the next adapter Fill finds it closed.
         If conn.State = ConnectionState.Closed Then conn.Open()
-        cmd.ExecuteNonQuery()
-        cmd = Nothing
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            cmd = Nothing
+            conn.Close()
+        End Try
     End Sub
     Public Sub atualiza_juros(sistema As Integer, seqsistema As Double, ano As Integer, mes As Integer, parcela As Integer, tributo As Integer, cddivida As Integer, cdsubdivida As Integer, diferenca As Decimal)
         Dim cmd As New SqlCommand("", conn)
