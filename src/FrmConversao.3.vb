@@ -77,9 +77,12 @@ Partial Public Class FrmConversao
                     cmdSQL.Parameters.Add("@cdsubdivida_parc", SqlDbType.Int).Value = cdsubdivida
                     cmdSQL.Parameters.Add("@pagamento", SqlDbType.Date).Value = data_parcelamento
                     CadSis.conn.Open()
-                    cmdSQL.ExecuteNonQuery()
-                    cmdSQL = Nothing
-                    CadSis.conn.Close()
+                    Try
+                        cmdSQL.ExecuteNonQuery()
+                    Finally
+                        cmdSQL = Nothing
+                        CadSis.conn.Close()
+                    End Try
                     AtualizaDataDivida(contribuinte, sistema, seqsistema, cddivida, cdsubdivida, data_parcelamento, data_correta)
 
                 End If
@@ -130,9 +133,8 @@ Partial Public Class FrmConversao
             da.Fill(dsPesquisa)
 
 
-            If dsPesquisa.Tables.Count > 0 Then
-                ' On an empty result, Rows(0) throws. The Catch turns that into the same ""
-                ' returned for a NULL date.
+            If dsPesquisa.Tables.Count > 0 AndAlso dsPesquisa.Tables(0).Rows.Count > 0 Then
+                ' An empty result skips this block and returns the same "" as a NULL date.
                 dt = dsPesquisa.Tables(0).Rows(0)
                 If Not IsDBNull(dt("pagamento")) Then
                     maxpagamento = dt("pagamento")
@@ -140,7 +142,7 @@ Partial Public Class FrmConversao
                 Return (maxpagamento)
             End If
         Catch ex As Exception
-
+            Throw
         End Try
         Return (maxpagamento)
     End Function
@@ -281,7 +283,9 @@ Partial Public Class FrmConversao
             strSQL.ExecuteNonQuery()
             CadSis.conn.Close()
         Catch ex As Exception
-
+            Throw
+        Finally
+            CadSis.conn.Close()
         End Try
 
     End Sub
@@ -302,7 +306,9 @@ Partial Public Class FrmConversao
             strSQL.ExecuteNonQuery()
             CadSis.conn.Close()
         Catch ex As Exception
-
+            Throw
+        Finally
+            CadSis.conn.Close()
         End Try
 
     End Sub
@@ -323,7 +329,9 @@ Partial Public Class FrmConversao
             strSQL.ExecuteNonQuery()
             CadSis.conn.Close()
         Catch ex As Exception
-
+            Throw
+        Finally
+            CadSis.conn.Close()
         End Try
 
     End Sub
@@ -359,8 +367,8 @@ Partial Public Class FrmConversao
             End If
             Return (valor)
         Catch ex As Exception
-            ' A query failure also returns 0, which cannot be told apart from having no records.
-            Return (0)
+            ' A query failure is passed on to the caller rather than read as having no records.
+            Throw
         End Try
     End Function
 
@@ -371,7 +379,7 @@ Partial Public Class FrmConversao
             Dim dsPesquisa As New DataSet
             Dim dt As DataRow
             ' ISNULL makes a missing correction, interest or penalty count as zero here.
-            ' SomaCorreJurMul_Parcto has no ISNULL, so it can drop such rows.
+            ' SomaCorreJurMul_Parcto treats them the same way.
             strsql = "select sum(valor - (isnull(correcao_parcelamento,0) + isnull(juros_parcelamento,0) + isnull(multa_parcelamento,0))) from tb_cadastro_financeiro where contribuinte=@contribuinte and sistema= @sistema and seqsistema=@seqsistema and cddivida_parc=@cddivida_parc and cdsubdivida_parc=@cdsubdivida_parc and data_parcelamento=@data_parcelamento"
             Dim da As New SqlDataAdapter(strsql, CadSis.conn)
             da.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.BigInt).Value = contribuinte
@@ -406,7 +414,7 @@ Partial Public Class FrmConversao
             Dim strsql As String
             Dim dsPesquisa As New DataSet
             Dim dt As DataRow
-            ' The same NULL rule as SomaCorreJurMul_Parcto applies: a row with any NULL component
+            ' A row with any NULL component
             ' is left out of the sum.
             strsql = "select sum(correcao_parcelamento + juros_parcelamento + multa_parcelamento) from tb_cadastro_financeiro where sistema=@sistema and wcoddivlan= @wcoddivlan"
             Dim da As New SqlDataAdapter(strsql, CadSis.conn)
@@ -437,11 +445,11 @@ Partial Public Class FrmConversao
             Dim strsql As String
             Dim dsPesquisa As New DataSet
             Dim dt As DataRow
-            ' If any of the three columns is NULL, that row's sum is NULL and SUM skips the whole
-            ' row. For example, correction 10, interest NULL and penalty 5 adds nothing rather
-            ' than 15. Unlike SomaValorParcelado, this has no data_parcelamento filter, so it
+            ' ISNULL makes a NULL column count as zero, so the other columns of that row still
+            ' count. For example, correction 10, interest NULL and penalty 5 adds 15. Unlike
+            ' SomaValorParcelado, this has no data_parcelamento filter, so it
             ' covers every plan date with the same keys.
-            strsql = "select sum(correcao_parcelamento + juros_parcelamento + multa_parcelamento) from tb_cadastro_financeiro where contribuinte=@contribuinte and sistema= @sistema and seqsistema=@seqsistema and cddivida_parc=@cddivida_parc and cdsubdivida_parc=@cdsubdivida_parc"
+            strsql = "select sum(isnull(correcao_parcelamento,0) + isnull(juros_parcelamento,0) + isnull(multa_parcelamento,0)) from tb_cadastro_financeiro where contribuinte=@contribuinte and sistema= @sistema and seqsistema=@seqsistema and cddivida_parc=@cddivida_parc and cdsubdivida_parc=@cdsubdivida_parc"
             Dim da As New SqlDataAdapter(strsql, CadSis.conn)
             da.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.BigInt).Value = contribuinte
             da.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
