@@ -115,7 +115,7 @@ PulaRegistro:
         Dim Dados As New DataSet
         Dim wsql As String = ""
 
-        wsql = "select contribuinte,wcoddivlan,sistema,pagamento,sum(valor) as total_parcelado from tb_cadastro_financeiro where pagamento='2014-03-28' and not data_parcelamento is null and not wcoddivlan is null group by wcoddivlan,sistema,pagamento order by pagamento"
+        wsql = "select contribuinte,wcoddivlan,sistema,seqsistema,cddivida_parc,cdsubdivida_parc,pagamento,sum(valor) as total_parcelado from tb_cadastro_financeiro where pagamento='2014-03-28' and not data_parcelamento is null and not wcoddivlan is null group by contribuinte,wcoddivlan,sistema,seqsistema,cddivida_parc,cdsubdivida_parc,pagamento order by pagamento"
 
         Dim wContrib As Double = 0
         Dim wsistema As Integer = 0
@@ -140,6 +140,7 @@ PulaRegistro:
             Dim registro As DataRow
             registro = Dados.Tables(0).Rows(w)
 
+            wContrib = registro("contribuinte")
             wsistema = registro("sistema")
             wseqsistema = registro("seqsistema")
             wcddivida_parc = registro("cddivida_parc")
@@ -338,6 +339,8 @@ PulaRegistro:
             MsgBox("Exercicio Inválido!")
             Exit Sub
         End If
+
+        DeletaDados(WkCodUsuario)
 
         Dim wcodsuddivida As Integer = 0
         Dim wexiste As Integer = 0
