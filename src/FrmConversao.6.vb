@@ -17,9 +17,9 @@ Partial Public Class FrmConversao
         Dim somavalor As Decimal = 0
         Dim somavalorFinan As Decimal = 0
 
-        ' InputBox returns a string, so Cancel or a non-numeric entry throws on conversion to
-        ' Integer before any query runs.
-        exercicio_comparacao = InputBox("Digite o exercicio para comparação: ")
+        ' InputBox returns a string, so Cancel or a non-numeric entry ends the routine before
+        ' any query runs.
+        If Not Integer.TryParse(InputBox("Digite o exercicio para comparação: "), exercicio_comparacao) Then Exit Sub
         ' Sums only parcels above 0, per seqsistema of sistema 2.
         sql = "select seqsistema,sum(valor) as valor from tb_cadastro_financeiro where sistema=2 and ano=" & exercicio_comparacao & " and parcela > 0 group by seqsistema order by seqsistema"
 
@@ -43,7 +43,9 @@ Partial Public Class FrmConversao
                 Dim data_exclusao As String = VerificaDataExclusao(exercicio_comparacao, cadastro, somavalor)
                 ' Reactivates the whole group that shares this data_exclusao by clearing its date
                 ' and user.
-                update_retirar_Data_exclusao(exercicio_comparacao, cadastro, data_exclusao)
+                If data_exclusao <> "" Then
+                    update_retirar_Data_exclusao(exercicio_comparacao, cadastro, data_exclusao)
+                End If
             End If
             ' DoEvents keeps the form repainting during the loop. The form also accepts clicks, so
             ' another routine can start on the same connection before this one ends.
@@ -87,7 +89,7 @@ Partial Public Class FrmConversao
     ''' </summary>
     Public Sub update_Data_exclusao(ByVal exercicio As Integer, ByVal seqsistema As Double)
         ' conn must be closed on entry because Open is called without checking its state. It is
-        ' closed again only when ExecuteNonQuery succeeds.
+        ' closed again even when ExecuteNonQuery fails.
         Dim cmd As New SqlCommand("", conn)
 
         ' Definindo o comando a ser executado
@@ -99,11 +101,14 @@ Partial Public Class FrmConversao
         cmd.Parameters.Add("@cadastro", SqlDbType.Int).Value = seqsistema
         ' Abrindo a conexao
         conn.Open()
-        ' Executando o comando
-        cmd.ExecuteNonQuery()
-        ' Limpando o o SqlCommand
-        cmd = Nothing
-        conn.Close()
+        Try
+            ' Executando o comando
+            cmd.ExecuteNonQuery()
+            ' Limpando o o SqlCommand
+            cmd = Nothing
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     Public Sub update_retirar_Data_exclusao(ByVal exercicio As Integer, ByVal seqsistema As Double, ByVal data_exclusao As String)
