@@ -104,9 +104,8 @@ Partial Public Class FrmConversao
 
         Catch ex As Exception
 
-            ' Any error returns whatever entries were added so far, possibly none. The caller then
-            ' updates no tax but still runs the three Finan calls.
-            Return (lista)
+            ' Any error is passed on to the caller.
+            Throw
 
         End Try
     End Function
@@ -140,9 +139,8 @@ Partial Public Class FrmConversao
 
             Return (valor)
         Catch ex As Exception
-            ' Any error is reported as a total of 0, which the caller cannot tell apart from an
-            ' empty sum.
-            Return (0)
+            ' Any error is passed on to the caller.
+            Throw
         End Try
 
 
@@ -166,7 +164,8 @@ Partial Public Class FrmConversao
             conn.Close()
 
         Catch ex As Exception
-
+            conn.Close()
+            Throw
         End Try
     End Sub
 
@@ -186,7 +185,8 @@ Partial Public Class FrmConversao
             conn.Close()
 
         Catch ex As Exception
-
+            conn.Close()
+            Throw
         End Try
     End Sub
 
@@ -208,7 +208,8 @@ Partial Public Class FrmConversao
             conn.Close()
 
         Catch ex As Exception
-
+            conn.Close()
+            Throw
         End Try
     End Sub
 
