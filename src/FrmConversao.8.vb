@@ -113,8 +113,9 @@ Partial Public Class FrmConversao
         Dim wcdsubdivida As Integer = 0
 
         ' InputBox returns text. An empty entry (which is what Cancel returns) or a non-numeric
-        ' one throws on conversion to Integer before the zero check.
-        Dim wexercicio As Integer = InputBox("Digite o exercicio a verificar: ")
+        ' one is read as 0 and stopped by the zero check.
+        Dim wexercicio As Integer = 0
+        Integer.TryParse(InputBox("Digite o exercicio a verificar: "), wexercicio)
 
         If wexercicio = 0 Then
             MsgBox("Exercicio Inválido!")
@@ -257,8 +258,8 @@ Partial Public Class FrmConversao
 
             ' busca o saldo atualizado
             woldvalor = SomaValorSeq(row1("sistema"), row1("seqsistema"), row1("ano"), row1("mes"), row1("parcela"), row1("cddivida"), row1("cdsubdivida"))
-            ' SomaValorSeq returns 0 both when no seq rows match and when its query fails, so in
-            ' either case the instalment's valor is brought down to 0.
+            ' SomaValorSeq returns 0 when no seq rows match, so the instalment's valor is then
+            ' brought down to 0; a failed query stops the loop instead.
             If woldvalor <> row1("valor") Then
                 ' The difference is passed to atualizavalorFinan, which subtracts it, so valor
                 ' ends up equal to the sum of the seq rows. Example: valor 150.00 and a seq sum of
@@ -318,7 +319,7 @@ Partial Public Class FrmConversao
     End Sub
     ''' <summary>
     ''' Without an As clause the result is an Object holding a Decimal. SUM over no matching rows
-    ''' still returns one row with NULL, which becomes 0; any exception also returns 0.
+    ''' still returns one row with NULL, which becomes 0; any exception is passed to the caller.
     ''' </summary>
     Public Function SomaValorSeq(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer)
         Dim wsaldo As Decimal = 0
@@ -347,7 +348,7 @@ Partial Public Class FrmConversao
 
             Return (wsaldo)
         Catch ex As Exception
-            Return (0)
+            Throw
         End Try
     End Function
 
