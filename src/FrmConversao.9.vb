@@ -401,6 +401,7 @@ Partial Public Class FrmConversao
 
                     If dia_semana = 7 Then 'sabado
                         qtd_dias = qtd_dias - 2
+                        If qtd_dias < 0 Then qtd_dias = 0
                     End If
                 End If
 
