@@ -179,6 +179,7 @@ Public Class FrmConversaoNota
 
         Dim cmd As MySqlCommand = New MySqlCommand(sql, conn_internet)
         conn_internet.Open()
+        Try
 
         cmd.CommandTimeout = 240
         Dim da As New MySqlDataAdapter(cmd)
@@ -201,6 +202,8 @@ Public Class FrmConversaoNota
             nota = CInt(row("codigonf").ToString)
             If Not IsDBNull(row("dataemissao")) Then
                 data_emissao = CDate(row("dataemissao").ToString)
+            Else
+                data_emissao = Nothing
             End If
             If Not IsDBNull(row("valordocumento")) Then
                 valor = CDec(row("valordocumento").ToString)
@@ -222,8 +225,10 @@ Public Class FrmConversaoNota
             My.Application.DoEvents()
         Next
         MsgBox("final da operação", MsgBoxStyle.OkOnly)
+        Finally
         conn_internet.Close()
         cmd.Dispose()
+        End Try
     End Sub
     Sub Consulta1()
         Dim data As New DataSet
@@ -256,6 +261,8 @@ Public Class FrmConversaoNota
             nota = CInt(row("codigonf").ToString)
             If Not IsDBNull(row("dataemissao")) Then
                 data_emissao = CDate(row("dataemissao").ToString)
+            Else
+                data_emissao = Nothing
             End If
             If Not IsDBNull(row("valordocumento")) Then
                 valor = CDec(row("valordocumento").ToString)
@@ -286,7 +293,7 @@ Public Class FrmConversaoNota
         Dim cmdIns As New SqlClient.SqlCommand("", conn)
         cmdIns.CommandText = "insert into nfs_nota(NumeroNfs,DataEmissaoNfs,PrestadorCpfCnpj,ValorServicos,TomadorCpfCnpj,TomadorRazaoSocial,TomadorInscricaoMunicipal,TomadorInscricaoEstadual,TomadorEndereco,TomadorEnderecoNumero,tomadorEnderecoCEP,tomadorEnderecoCidadeCod,tomadorEnderecoUF) values (@NumeroNfs,@DataEmissaoNfs,@PrestadorCpfCnpj,@ValorServicos,@TomadorCpfCnpj,@TomadorRazaoSocial,@TomadorInscricaoMunicipal,@TomadorInscricaoEstadual,@TomadorEndereco,@TomadorEnderecoNumero,@tomadorEnderecoCEP,@tomadorEnderecoCidadeCod,@tomadorEnderecoUF)"
         cmdIns.Parameters.Add("@NumeroNfs", SqlDbType.Int).Value = NumeroNfs
-        cmdIns.Parameters.Add("@DataEmissaoNfs", SqlDbType.DateTime).Value = DataEmissaoNfs
+        cmdIns.Parameters.Add("@DataEmissaoNfs", SqlDbType.DateTime).Value = If(DataEmissaoNfs = Date.MinValue, CObj(DBNull.Value), DataEmissaoNfs)
         cmdIns.Parameters.Add("@PrestadorCpfCnpj", SqlDbType.VarChar, 14).Value = PrestadorCpfCnpj
         cmdIns.Parameters.Add("@ValorServicos", SqlDbType.Decimal).Value = ValorServicos
         cmdIns.Parameters.Add("@TomadorCpfCnpj", SqlDbType.VarChar, 14).Value = TomadorCpfCnpj
@@ -324,7 +331,7 @@ Public Class FrmConversaoNota
         Dim cmdIns As New SqlClient.SqlCommand("", conn)
         cmdIns.CommandText = "insert into nfs_nota(NumeroNfs,DataEmissaoNfs,PrestadorCpfCnpj,ValorServicos,TomadorCpfCnpj,TomadorRazaoSocial,TomadorInscricaoMunicipal,TomadorInscricaoEstadual,TomadorEndereco,TomadorEnderecoNumero) values (@NumeroNfs,@DataEmissaoNfs,@PrestadorCpfCnpj,@ValorServicos,@TomadorCpfCnpj,@TomadorRazaoSocial,@TomadorInscricaoMunicipal,@TomadorInscricaoEstadual,@TomadorEndereco,@TomadorEnderecoNumero)"
         cmdIns.Parameters.Add("@NumeroNfs", SqlDbType.Int).Value = NumeroNfs
-        cmdIns.Parameters.Add("@DataEmissaoNfs", SqlDbType.DateTime).Value = DataEmissaoNfs
+        cmdIns.Parameters.Add("@DataEmissaoNfs", SqlDbType.DateTime).Value = If(DataEmissaoNfs = Date.MinValue, CObj(DBNull.Value), DataEmissaoNfs)
         cmdIns.Parameters.Add("@PrestadorCpfCnpj", SqlDbType.VarChar, 14).Value = PrestadorCpfCnpj
         cmdIns.Parameters.Add("@ValorServicos", SqlDbType.Decimal).Value = ValorServicos
         cmdIns.Parameters.Add("@TomadorCpfCnpj", SqlDbType.VarChar, 14).Value = TomadorCpfCnpj
@@ -398,13 +405,12 @@ Public Class FrmConversaoNota
             Dim data As New DataSet
             Dim Wcidade As String = ""
             Dim Exc As Double = 0
-            Dim sql As String = "SELECT DISTINCT notas_emitidas.CPFCNPJ, notas_emitidas.CPFCNPJDEST, cliente.INSCRMUNICIPAL, cliente.INSCRESTADUAL, cliente.ENDERECO, cliente.NUMERO, cliente.COMPLEMENTO, cliente.BAIRRO, cliente.TELEFONE, cliente.CIDADE, cliente.UF, cliente.CEP, cliente.EMAIL, tb_ibge.ibge, cliente.RAZAOSOCIAL FROM cliente INNER JOIN notas_emitidas ON notas_emitidas.CPFCNPJDEST = cliente.CPFCNPJ INNER JOIN tb_ibge ON cliente.CIDADE = tb_ibge.cidade ORDER BY CPFCNPJ"
+            Dim sql As String = "SELECT DISTINCT notas_emitidas.CPFCNPJ, notas_emitidas.CPFCNPJDEST, notas_emitidas.CODIGONF, notas_emitidas.DATAEMISSAO, notas_emitidas.VALORDOCUMENTO, notas_emitidas.DATACANCELAMENTO, cliente.INSCRMUNICIPAL, cliente.INSCRESTADUAL, cliente.ENDERECO, cliente.NUMERO, cliente.COMPLEMENTO, cliente.BAIRRO, cliente.TELEFONE, cliente.CIDADE, cliente.UF, cliente.CEP, cliente.EMAIL, tb_ibge.ibge, cliente.RAZAOSOCIAL FROM cliente INNER JOIN notas_emitidas ON notas_emitidas.CPFCNPJDEST = cliente.CPFCNPJ INNER JOIN tb_ibge ON cliente.CIDADE = tb_ibge.cidade ORDER BY CPFCNPJ"
             Dim cmd As MySqlCommand = New MySqlCommand(sql, conn_internet)
             Try
                 conn_internet.Open()
                 Dim da As New MySqlDataAdapter(cmd)
                 data.EnforceConstraints = False
-                da.Fill(data)
                 da.Fill(data)
                 'variáveis que receberão os campos do banco de dados de origem
                 Dim tom_cpfcnpj As Object
@@ -428,7 +434,7 @@ Public Class FrmConversaoNota
                     tom_valor_servico = row("valordocumento").ToString
                     tom_razao = row("razaosocial").ToString
                     tom_inscricao_municipal = row("INSCRMUNICIPAL").ToString
-                    tom_inscricao_estadual = row("INSCREST").ToString
+                    tom_inscricao_estadual = row("INSCRESTADUAL").ToString
                     tom_logradouro = row("ENDERECO").ToString
                     tom_numero = row("NUMERO").ToString
                     cpfcnpj = row("cpfcnpj").ToString
@@ -557,8 +563,10 @@ Public Class FrmConversaoNota
             numero = row("numero").ToString
             If Not IsDBNull(row("dtaServico")) Then
                 dataservico = CDate(row("dtaServico").ToString)
+            Else
+                dataservico = Nothing
             End If
-            If Not IsDBNull(row("valor")) And row("valor") <> "" Then
+            If Not IsDBNull(row("valor")) AndAlso row("valor") <> "" Then
                 qualida = InStr(row("valor"), ",")
                 If qualida = 0 Then
                     valor = CDec(row("valor").ToString)
@@ -577,10 +585,10 @@ Public Class FrmConversaoNota
             cpfcnpj = row("cpfcnpj").ToString
             tomador_uf = row("estadotomador").ToString
             tomador_uf = row("estadotomador").ToString
-            tomador_cidade_cod = CInt(BuscaIDEstado(tomador_uf))
+            tomador_cidade_cod = CInt(Val(BuscaIDEstado(tomador_uf)))
             tomador_cidade = row("cidadeTomador").ToString
             tomador_cidade = RemoveAcentos(tomador_cidade)
-            tomador_cidade_cod = CInt(BuscaIDCidade(tomador_cidade_cod, tomador_cidade))
+            tomador_cidade_cod = CInt(Val(BuscaIDCidade(tomador_cidade_cod, tomador_cidade)))
             GravarNota1(numero, dataservico, cpfcnpj, valor, tomador_cpfcnpj, tomador, tomador_im, tomador_inscricao, tomador_rua, tomador_numero, tomador_cep, tomador_cidade_cod, tomador_uf)
             lblconversao.Text = numero
             lblconversao.Refresh()
@@ -609,7 +617,7 @@ Public Class FrmConversaoNota
         For Each row As DataRow In data.Tables(0).Rows
             numero = row("numero").ToString
 
-            If Not IsDBNull(row("valor")) And row("valor") <> "" Then
+            If Not IsDBNull(row("valor")) AndAlso row("valor") <> "" Then
                 qualida = InStr(row("valor"), ",")
                 If qualida = 0 Then
                     valor = CDec(row("valor").ToString)
