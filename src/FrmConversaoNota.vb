@@ -222,7 +222,7 @@ Public Class FrmConversaoNota
         For Each row As DataRow In dsMasterCursosAv2.Tables(0).Rows
             pCPFCNPJ = row("cpfcnpjdest").ToString
             pnfNota = CInt(row("codigonf").ToString)
-            If Not IsDBNull(row("dataemissao")) Then pdtaEmissaoNota = CDate(row("dataemissao").ToString())
+            If Not IsDBNull(row("dataemissao")) Then pdtaEmissaoNota = CDate(row("dataemissao").ToString()) Else pdtaEmissaoNota = Nothing
             If Not IsDBNull(row("valordocumento")) Then
                 pvlrNota = CDec(row("valordocumento").ToString)
             Else
@@ -277,7 +277,7 @@ Public Class FrmConversaoNota
         For Each row As DataRow In dsMasterCursosAv2.Tables(0).Rows
             pCPFCNPJ = row("cpfcnpjdest").ToString
             pnfNota = CInt(row("codigonf").ToString)
-            If Not IsDBNull(row("dataemissao")) Then pdtaEmissaoNota = CDate(row("dataemissao").ToString())
+            If Not IsDBNull(row("dataemissao")) Then pdtaEmissaoNota = CDate(row("dataemissao").ToString()) Else pdtaEmissaoNota = Nothing
             If Not IsDBNull(row("valordocumento")) Then
                 pvlrNota = CDec(row("valordocumento").ToString)
             Else
@@ -383,7 +383,7 @@ Public Class FrmConversaoNota
 
         reg.CommandText = "insert into nfs_nota(NumeroNfs,DataEmissaoNfs,PrestadorCpfCnpj,ValorServicos,TomadorCpfCnpj,TomadorRazaoSocial,TomadorInscricaoMunicipal,TomadorInscricaoEstadual,TomadorEndereco,TomadorEnderecoNumero) values (@NumeroNfs,@DataEmissaoNfs,@PrestadorCpfCnpj,@ValorServicos,@TomadorCpfCnpj,@TomadorRazaoSocial,@TomadorInscricaoMunicipal,@TomadorInscricaoEstadual,@TomadorEndereco,@TomadorEnderecoNumero)"
         reg.Parameters.Add("@NumeroNfs", SqlDbType.Int).Value = NumeroNfs
-        reg.Parameters.Add("@DataEmissaoNfs", SqlDbType.DateTime).Value = DataEmissaoNfs
+        reg.Parameters.Add("@DataEmissaoNfs", SqlDbType.DateTime).Value = IIf(DataEmissaoNfs = Date.MinValue, DBNull.Value, DataEmissaoNfs)
         reg.Parameters.Add("@PrestadorCpfCnpj", SqlDbType.VarChar, 14).Value = PrestadorCpfCnpj
         reg.Parameters.Add("@ValorServicos", SqlDbType.Decimal).Value = ValorServicos
         reg.Parameters.Add("@TomadorCpfCnpj", SqlDbType.VarChar, 14).Value = TomadorCpfCnpj
@@ -454,7 +454,8 @@ Public Class FrmConversaoNota
             ConTomador = erro
 
         Catch ex As Exception
-            ConTomador = MsgBox(ex.Message & "Erro!", MsgBoxStyle.Critical)
+            MsgBox(ex.Message & "Erro!", MsgBoxStyle.Critical)
+            ConTomador = ex.Message
         End Try
     End Function
 
@@ -474,8 +475,9 @@ Public Class FrmConversaoNota
             Dim pprestadorcpfcnpj As Object
             Dim local As String = ""
             Dim alunoRA As Double = 0
-            Dim sql As String = "SELECT DISTINCT notas_emitidas.CPFCNPJ, notas_emitidas.CPFCNPJDEST, cliente.INSCRMUNICIPAL, " & _
-                  "cliente.INSCRESTADUAL, cliente.ENDERECO, cliente.NUMERO, " & _
+            Dim sql As String = "SELECT DISTINCT notas_emitidas.CPFCNPJ, notas_emitidas.CPFCNPJDEST, notas_emitidas.codigonf, notas_emitidas.dataemissao, " & _
+                  "notas_emitidas.valordocumento, notas_emitidas.datacancelamento, cliente.INSCRMUNICIPAL, " & _
+                  "cliente.INSCRESTADUAL AS INSCREST, cliente.ENDERECO, cliente.NUMERO, " & _
                   "cliente.COMPLEMENTO, cliente.BAIRRO, cliente.TELEFONE, cliente.CIDADE, " & _
                   "cliente.UF, cliente.CEP, cliente.EMAIL, tb_ibge.ibge, " & _
                   "cliente.RAZAOSOCIAL FROM cliente INNER JOIN " & _
@@ -491,7 +493,6 @@ Public Class FrmConversaoNota
 
                 Dim vpnow As String = ""
                 Dim myear As String = ""
-                da.Fill(dstomadores_notas)
                 For Each row As DataRow In dstomadores_notas.Tables(0).Rows
                     pCPFCNPJ = row("cpfcnpjdest").ToString
                     pnota = row("codigonf").ToString
@@ -653,7 +654,11 @@ Public Class FrmConversaoNota
             If Not IsDBNull(row("dtaServico")) Then dtaServico = CDate(row("dtaServico").ToString())
             If Not IsDBNull(row("valor")) AndAlso row("valor").ToString <> "" Then
                 ptamanhoValor = InStr(row("valor"), ",")
-                valor = CDec((Mid(row("valor").ToString, 1, ptamanhoValor) + Mid(row("valor").ToString, ptamanhoValor + 1, 2)))
+                If ptamanhoValor = 0 Then
+                    valor = CDec(row("valor").ToString)
+                Else
+                    valor = CDec((Mid(row("valor").ToString, 1, ptamanhoValor) + Mid(row("valor").ToString, ptamanhoValor + 1, 2)))
+                End If
             Else
                 valor = 0
             End If
@@ -724,7 +729,11 @@ Public Class FrmConversaoNota
             nota = CInt(row("numero").ToString)
             If Not IsDBNull(row("valor")) AndAlso row("valor").ToString <> "" Then
                 ptamanhoValor = InStr(row("valor"), ",")
-                valor = CDec((Mid(row("valor").ToString, 1, ptamanhoValor) + Mid(row("valor").ToString, ptamanhoValor + 1, 2)))
+                If ptamanhoValor = 0 Then
+                    valor = CDec(row("valor").ToString)
+                Else
+                    valor = CDec((Mid(row("valor").ToString, 1, ptamanhoValor) + Mid(row("valor").ToString, ptamanhoValor + 1, 2)))
+                End If
             Else
                 valor = 0
             End If
@@ -803,7 +812,7 @@ Public Class FrmConversaoNota
             BuscaIDEstado = valor
 
         Catch ex As Exception
-            BuscaIDEstado = "Erro"
+            BuscaIDEstado = 0
         End Try
     End Function
 
@@ -826,7 +835,7 @@ Public Class FrmConversaoNota
             BuscaIDCidade = valor
 
         Catch ex As Exception
-            BuscaIDCidade = "Erro"
+            BuscaIDCidade = 0
         End Try
     End Function
 
