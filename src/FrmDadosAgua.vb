@@ -13,7 +13,8 @@ Public Class FrmDadosAgua
         End If
     End Sub
     Private Sub certificadoButton_Click(sender As Object, e As EventArgs) Handles certificadoButton.Click
-        If anoTextBox.Text.Trim = "" Then
+        Dim anoValor As Integer
+        If Not Integer.TryParse(anoTextBox.Text.Trim, anoValor) Then
             MsgBox("Informe o Ano.", MsgBoxStyle.Exclamation)
             anoTextBox.Focus()
             Exit Sub
@@ -32,7 +33,7 @@ Public Class FrmDadosAgua
 
         For Each pesquisas As DataRow In dtsPesquisa.Tables(0).Rows
             Dim dados As New DadosAgua()
-            dados.ano = CInt(anoTextBox.Text.Trim)
+            dados.ano = anoValor
             ' The month list is in calendar order, so index 0 to 11 gives month 1 to 12;
             ' "03-MARÇO" is index 2, giving 3.
             dados.mes = mesComboBox.SelectedIndex + 1
@@ -43,7 +44,7 @@ Public Class FrmDadosAgua
             dados.medida = pesquisas("medida").ToString
 
             ' A failing query comes back as "ERROR" and the loop goes on with the next item.
-            dados.resultado = Resultado(CInt(anoTextBox.Text), mesComboBox.SelectedIndex + 1, dados.consulta)
+            dados.resultado = Resultado(anoValor, mesComboBox.SelectedIndex + 1, dados.consulta)
 
             listaDados.Add(dados)
         Next
@@ -111,16 +112,19 @@ Public Class FrmDadosAgua
             sql = Replace(sql, "@mes", CStr(mes))
             sql = Replace(sql, "@Mes", CStr(mes))
 
-            Dim Comando As SqlCommand = New SqlCommand(sql, CadSis.conn)
-            ' A query returning no rows gives Nothing, whose ToString throws and ends as "ERROR";
-            ' a DBNull value gives an empty result.
-            valor = Comando.ExecuteScalar.ToString
+            Using Comando As SqlCommand = New SqlCommand(sql, CadSis.conn)
+                ' A query returning no rows gives Nothing, whose ToString throws and ends as "ERROR";
+                ' a DBNull value gives an empty result.
+                valor = Comando.ExecuteScalar.ToString
+            End Using
             CadSis.conn.Close()
 
             Return valor
 
         Catch ex As Exception
             Return "ERROR"
+        Finally
+            CadSis.conn.Close()
         End Try
     End Function
 
