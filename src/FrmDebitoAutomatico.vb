@@ -151,6 +151,11 @@ Public Class FrmDebitoAutomatico
             Exit Sub
         End If
 
+        If TxtMes.Text = "" Then
+            MsgBox("Mês Inválido!")
+            Exit Sub
+        End If
+
         ' Nothing is written when the count for this sequence and bank is zero.
         If objDebitoAutomatico.ContarDebitoAutomatico(CInt(TxtSequencia.Text), CStr(CmbNome_Banco.SelectedValue)) = 0 Then
             MsgBox("Não Existe Registros para Geração do Arquivo!")
