@@ -71,6 +71,7 @@ Public Class FrmDebitoCredito
         Dim objPesquisaContribuinte As FrmPesquisaContribuinte = New FrmPesquisaContribuinte()
         Dim resultado As DialogResult = objPesquisaContribuinte.ShowDialog()
         Dim codContribuinte As String = objPesquisaContribuinte.codContrib
+        objPesquisaContribuinte.Dispose()
         ' The code is Nothing or empty when the search dialog closes without a pick, so the fields
         ' are left as they were.
         If codContribuinte = Nothing Or codContribuinte = "" Then
