@@ -121,78 +121,81 @@ Public Class FrmDebitoCredito_Parametros
         Dim ok, execute As Boolean
         Dim identificador, consultaSistema, consulta As Integer
 
-        ' The form is disabled during the save so a second click cannot start another save; every
-        ' validation branch falls through to re-enable it.
+        ' The form is disabled during the save so a second click cannot start another save; Finally
+        ' re-enables it after every branch, a database error included.
         Me.Enabled = False
+        Try
 
-        If pnSistema.SelectedIndex = -1 Then
-            MsgBox("Selecione o sistema", MsgBoxStyle.Critical)
-            pnSistema.Select()
-        ElseIf txtVencimentoInicial.Value.Date > txtVencimentoFinal.Value.Date Then
-            MsgBox("O período final não pode ser menor que o inicial", MsgBoxStyle.Critical)
-            txtVencimentoFinal.Select()
-        ElseIf pnDebito.SelectedIndex = -1 Then
-            MsgBox("Selecione uma opção para débito", MsgBoxStyle.Critical)
-            pnDebito.Select()
-        ElseIf pnCredito.SelectedIndex = -1 Then
-            MsgBox("Selecione uma opção para crédito", MsgBoxStyle.Critical)
-            pnCredito.Select()
-        Else
-            ok = False
-            execute = False
+            If pnSistema.SelectedIndex = -1 Then
+                MsgBox("Selecione o sistema", MsgBoxStyle.Critical)
+                pnSistema.Select()
+            ElseIf txtVencimentoInicial.Value.Date > txtVencimentoFinal.Value.Date Then
+                MsgBox("O período final não pode ser menor que o inicial", MsgBoxStyle.Critical)
+                txtVencimentoFinal.Select()
+            ElseIf pnDebito.SelectedIndex = -1 Then
+                MsgBox("Selecione uma opção para débito", MsgBoxStyle.Critical)
+                pnDebito.Select()
+            ElseIf pnCredito.SelectedIndex = -1 Then
+                MsgBox("Selecione uma opção para crédito", MsgBoxStyle.Critical)
+                pnCredito.Select()
+            Else
+                ok = False
+                execute = False
 
-            identificador = 0
-            consultaSistema = 0
-            consulta = 0
-
-
-            ' If a record with exactly these values already exists, nothing is written; the user
-            ' only sees the completion message and the form is cleared.
-            identificador = objDebitoCredito.BuscarID(CInt(pnSistema.SelectedValue), txtVencimentoInicial.Value.Date, txtVencimentoFinal.Value.Date, pnDebito.SelectedItem.ToString.Substring(0, 1), pnCredito.SelectedItem.ToString.Substring(0, 1), txtObservacoes.Text)
+                identificador = 0
+                consultaSistema = 0
+                consulta = 0
 
 
-            ' Save is delete-then-insert, so only one record per system is kept.
-            If identificador = 0 Then
+                ' If a record with exactly these values already exists, nothing is written; the user
+                ' only sees the completion message and the form is cleared.
+                identificador = objDebitoCredito.BuscarID(CInt(pnSistema.SelectedValue), txtVencimentoInicial.Value.Date, txtVencimentoFinal.Value.Date, pnDebito.SelectedItem.ToString.Substring(0, 1), pnCredito.SelectedItem.ToString.Substring(0, 1), txtObservacoes.Text)
 
-                If txtID.Text <> "" Then
 
-                    consultaSistema = objDebitoCredito.BuscarSistema(CInt(txtID.Text))
+                ' Save is delete-then-insert, so only one record per system is kept.
+                If identificador = 0 Then
 
-                    ' The loaded record is replaced only while its system is still selected;
-                    ' otherwise any record of the newly chosen system is replaced.
-                    If consultaSistema = pnSistema.SelectedValue Then
-                        objDebitoCredito.Deletar(CInt(txtID.Text))
+                    If txtID.Text <> "" Then
+
+                        consultaSistema = objDebitoCredito.BuscarSistema(CInt(txtID.Text))
+
+                        ' The loaded record is replaced only while its system is still selected;
+                        ' otherwise any record of the newly chosen system is replaced.
+                        If consultaSistema = pnSistema.SelectedValue Then
+                            objDebitoCredito.Deletar(CInt(txtID.Text))
+                        Else
+                            consulta = objDebitoCredito.BuscarPorSistema(CInt(pnSistema.SelectedValue))
+
+                            If consulta > 0 Then
+                                objDebitoCredito.Deletar(consulta)
+                            End If
+                        End If
+
                     Else
+
                         consulta = objDebitoCredito.BuscarPorSistema(CInt(pnSistema.SelectedValue))
 
                         If consulta > 0 Then
                             objDebitoCredito.Deletar(consulta)
                         End If
+
                     End If
+
+                    ' The first letter of "SIM"/"NÃO" is stored as "S" or "N", the codes read back in
+                    ' AlimentarCampos.
+                    identificador = objDebitoCredito.Gravar(CInt(pnSistema.SelectedValue), txtVencimentoInicial.Value.Date, txtVencimentoFinal.Value.Date, pnDebito.SelectedItem.ToString.Substring(0, 1), pnCredito.SelectedItem.ToString.Substring(0, 1), txtObservacoes.Text, Date.Now)
+
+                    Limpar()
 
                 Else
-
-                    consulta = objDebitoCredito.BuscarPorSistema(CInt(pnSistema.SelectedValue))
-
-                    If consulta > 0 Then
-                        objDebitoCredito.Deletar(consulta)
-                    End If
-
+                    MsgBox("Operação concluída")
+                    Limpar()
                 End If
-
-                ' The first letter of "SIM"/"NÃO" is stored as "S" or "N", the codes read back in
-                ' AlimentarCampos.
-                identificador = objDebitoCredito.Gravar(CInt(pnSistema.SelectedValue), txtVencimentoInicial.Value.Date, txtVencimentoFinal.Value.Date, pnDebito.SelectedItem.ToString.Substring(0, 1), pnCredito.SelectedItem.ToString.Substring(0, 1), txtObservacoes.Text, Date.Now)
-
-                Limpar()
-
-            Else
-                MsgBox("Operação concluída")
-                Limpar()
             End If
-        End If
 
-        Me.Enabled = True
+        Finally
+            Me.Enabled = True
+        End Try
     End Sub
     Private Sub btnDeletar_Click(sender As Object, e As EventArgs) Handles btnDeletar.Click
         If txtID.Text = "" Then
