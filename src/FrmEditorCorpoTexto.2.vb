@@ -23,12 +23,12 @@ Public Class FrmEditorCorpoTexto
 
         If HTML2.Substring(0, 1) <> ("<") Then
             If InStr(1, HTML2, "<") = 0 Then
-                textoRTxt.SelectedText = HTML2
+                textoRTxt.SelectedText = DecodificarEntidades(HTML2)
             Else
                 ' InStr counts from 1 and Substring from 0, so InStr - 1 is the number of
                 ' characters before the first "<". For "ab<b>" InStr gives 3, and Substring(0, 2)
                 ' gives "ab".
-                textoRTxt.SelectedText = HTML2.Substring(0, InStr(1, HTML2, "<") - 1)
+                textoRTxt.SelectedText = DecodificarEntidades(HTML2.Substring(0, InStr(1, HTML2, "<") - 1))
             End If
         End If
 
@@ -59,9 +59,15 @@ Public Class FrmEditorCorpoTexto
         Loop
     End Sub
 
+    ' Troca &lt;, &gt; e &amp; pelos caracteres originais
+    Private Function DecodificarEntidades(ByVal Texto As String) As String
+        Return Replace(Replace(Replace(Texto, "&lt;", "<"), "&gt;", ">"), "&amp;", "&")
+    End Function
+
     ' Acrescentando Tag RTF to Text
     Public Sub Tags(ByVal Tag As String, ByVal Data As String)
         Dim PosIniTag As Integer
+        Data = DecodificarEntidades(Data)
 
         ' If the span read as a tag holds another "<", the first "<" was plain text. It is written
         ' back literally with the characters before the inner "<", for example "x<b" gives "<x".
@@ -70,7 +76,7 @@ Public Class FrmEditorCorpoTexto
             textoRTxt.SelectedText = "<" & Tag.Substring(0, PosIniTag)
         Else
             ' Tag names are compared in lower case. Only b, i, u, their closing tags and "br /"
-            ' are rendered. The content after any other tag, such as text-align, is not inserted.
+            ' are rendered. The content after any other tag, such as text-align, is inserted unformatted.
             Select Case LCase(Tag)
                 Case "b"
                     ' New Font(..., style) sets one style only, so text is never bold and italic
@@ -103,6 +109,7 @@ Public Class FrmEditorCorpoTexto
                     textoRTxt.SelectedText = vbCr & Data
 
                 Case Else
+                    textoRTxt.SelectedText = Data
             End Select
         End If
     End Sub
@@ -199,19 +206,20 @@ Public Class FrmEditorCorpoTexto
 
 
         'Fecha as formatações abertas.
-        Select Case True
-            Case Negrito = True
-                Sub1 = Sub1 & "</b>"
-                Negrito = False
+        If Negrito = True Then
+            Sub1 = Sub1 & "</b>"
+            Negrito = False
+        End If
 
-            Case Italico = True
-                Sub1 = Sub1 & "</i>"
-                Italico = False
+        If Italico = True Then
+            Sub1 = Sub1 & "</i>"
+            Italico = False
+        End If
 
-            Case Sublinhar = True
-                Sub1 = Sub1 & "</u>"
-                Sublinhar = False
-        End Select
+        If Sublinhar = True Then
+            Sub1 = Sub1 & "</u>"
+            Sublinhar = False
+        End If
 
         ' Open alignment is closed after the inline tags.
         If Centralizar = True Then
@@ -549,6 +557,7 @@ Public Class FrmEditorCorpoTexto
             If Index > -1 Then
 
                 CmbTipo.SelectedItem = DtGrid.Rows(Index).Cells("tipo").Value
+                TxtObservacao.Text = ""
                 If Not IsDBNull(DtGrid.Rows(Index).Cells("observacao").Value) Then _
                  TxtObservacao.Text = DtGrid.Rows(Index).Cells("observacao").Value
                 TxtId.Text = DtGrid.Rows(Index).Cells("id").Value
