@@ -43,9 +43,9 @@ Public Class FrmEditorCorpoTexto
         ' inserts "Ola ". Markup with no tag at all is inserted whole.
         If Not marcaTagMeio.Substring(0, 1) = "<" Then
             If InStr(1, marcaTagMeio, "<") = 0 Then
-                textoRTxt.SelectedText = marcaTagMeio
+                textoRTxt.SelectedText = marcaTagMeio.Replace("&lt;", "<").Replace("&gt;", ">").Replace("&amp;", "&")
             Else
-                textoRTxt.SelectedText = marcaTagMeio.Substring(0, InStr(1, marcaTagMeio, "<") - 1)
+                textoRTxt.SelectedText = marcaTagMeio.Substring(0, InStr(1, marcaTagMeio, "<") - 1).Replace("&lt;", "<").Replace("&gt;", ">").Replace("&amp;", "&")
             End If
 
         End If
@@ -66,6 +66,7 @@ Public Class FrmEditorCorpoTexto
                 texto = Mid(marcaTagMeio, maisInforTag + 1, Len(marcaTagMeio) - maisInforTag)
 
                 If InStr(1, texto, "<") <> 0 Then texto = texto.Substring(0, InStr(1, texto, "<") - 1)
+                texto = texto.Replace("&lt;", "<").Replace("&gt;", ">").Replace("&amp;", "&")
                 Tags(Mid(marcaTagMeio, intStart + 1, (maisInforTag - 1) - intStart), texto)
 
             End If
@@ -97,7 +98,7 @@ Public Class FrmEditorCorpoTexto
             ' is not inserted here.
             textoRTxt.SelectedText = "<" & Tag.Substring(0, achouTag)
         Else
-            ' LCase makes "<B>" and "<b>" match alike. Each case sets the caret font before
+            ' LCase makes "<B>" and "<b>" match alike. Each case sets the caret font or alignment before
             ' inserting, so Data takes that style. Every font is built from the control's Font
             ' with a single style, so styles do not stack: "<b><i>x" yields italic only, and
             ' closing tags return to Regular.
@@ -125,6 +126,20 @@ Public Class FrmEditorCorpoTexto
 
                 Case "/u"
                     textoRTxt.SelectionFont = New Font(textoRTxt.Font, FontStyle.Regular)
+                    textoRTxt.SelectedText = Data
+
+                Case "text-align='center'"
+                    textoRTxt.SelectionAlignment = HorizontalAlignment.Center
+                    textoRTxt.SelectedText = Data
+
+                Case "text-align='right'"
+                    textoRTxt.SelectionAlignment = HorizontalAlignment.Right
+                    textoRTxt.SelectedText = Data
+
+                Case "/text-align"
+                    If textoRTxt.GetFirstCharIndexOfCurrentLine() = textoRTxt.SelectionStart Then
+                        textoRTxt.SelectionAlignment = HorizontalAlignment.Left
+                    End If
                     textoRTxt.SelectedText = Data
 
                 ' "br /" is the exact spelling ConverterHtml writes, so "<br>" or "<br/>" would
@@ -181,6 +196,15 @@ Public Class FrmEditorCorpoTexto
 
             'HTML para texto Negrito, itálico e/ou sublinhado
             Dim userCellPartString As String = textoRTxt.SelectedText
+
+            If i AndAlso Not textoRTxt.SelectionFont.Italic Then
+                texto += "</i>"
+                i = False
+            End If
+            If u AndAlso Not textoRTxt.SelectionFont.Underline Then
+                texto += "</u>"
+                u = False
+            End If
 
             ' Worked example: for "ab" with only "b" bold, pass 0 adds "a" and pass 1 sees Bold
             ' with b False and adds "<b>b". The step after the loop adds "</b>", giving
@@ -597,9 +621,11 @@ Public Class FrmEditorCorpoTexto
     End Sub
     Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         ' CInt(TxtId.Text) needs a numeric id in TxtId, which only a grid load sets.
+        If Not IsNumeric(TxtId.Text) Then Exit Sub
         dbCorpoTexto.MoveAnterior(CInt(TxtId.Text))
     End Sub
     Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+        If Not IsNumeric(TxtId.Text) Then Exit Sub
         dbCorpoTexto.MoveProximo(CInt(TxtId.Text))
     End Sub
     Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
@@ -645,9 +671,11 @@ Public Class FrmEditorCorpoTexto
                 ' This selects an item only when the stored type equals one of CmbTipo's fixed
                 ' items.
                 CmbTipo.SelectedItem = DtGrid.Rows(registro).Cells("tipo").Value
-                ' When observacao is DBNull, the box keeps whatever it held before.
+                ' When observacao is DBNull, the box is emptied.
                 If IsDBNull(DtGrid.Rows(registro).Cells("observacao").Value) = False Then
                     TxtObservacao.Text = DtGrid.Rows(registro).Cells("observacao").Value
+                Else
+                    TxtObservacao.Text = ""
                 End If
 
                 TxtId.Text = DtGrid.Rows(registro).Cells("id").Value
