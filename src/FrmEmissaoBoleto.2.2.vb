@@ -36,10 +36,10 @@ Partial Public Class FrmEmissaoBoleto
         strCodigo = Application.ExecutablePath
         Dim strExe As Integer
 
-        ' Binary comparison is case-sensitive, so only an upper-case ".EXE" extension matches.
-        ' With any other casing strExe is 0, the full path is kept, and the default settings below
+        ' Text comparison ignores case, so ".EXE" and ".exe" both match.
+        ' Without a match strExe is 0, the full path is kept, and the default settings below
         ' are used.
-        strExe = InStr(strCodigo, ".EXE", CompareMethod.Binary)
+        strExe = InStr(strCodigo, ".EXE", CompareMethod.Text)
         If strExe > 0 Then
             ' Keeps the four characters before the extension, e.g. "...\BeldaTiaagua.EXE" gives
             ' "agua".
