@@ -586,13 +586,15 @@ Partial Public Class FrmEmissaoBoleto
                     If MsgBox("Esta operação pode demorar alguns minutos, deseja continuar?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                         Exit Sub
                     End If
-                    ' The dialog's return value is not checked; only FileName shows whether a path
-                    ' was chosen. When no name is chosen, woutput and wretorn stay empty.
+                    ' Cancelling the dialog exits before any template is loaded. When no name is
+                    ' chosen, woutput and wretorn stay empty.
                     Dim dlg As New SaveFileDialog
 
                     dlg.Filter = "PDF File|*.pdf"
                     dlg.Title = "Salvar Aquivo PDF"
-                    dlg.ShowDialog()
+                    If dlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                        Exit Sub
+                    End If
                     If dlg.FileName <> "" Then
                         woutput = dlg.FileName
                         ' Removes the extension from the chosen name. Example: in
@@ -677,7 +679,9 @@ Partial Public Class FrmEmissaoBoleto
 
                     dlg.Filter = "PDF File|*.pdf"
                     dlg.Title = "Salvar Aquivo PDF"
-                    dlg.ShowDialog()
+                    If dlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                        Exit Sub
+                    End If
                     If dlg.FileName <> "" Then
                         woutput = dlg.FileName
                         Dim arquivotext As Integer = InStrRev(woutput, ".")
