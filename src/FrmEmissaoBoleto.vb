@@ -52,9 +52,9 @@ Partial Public Class FrmEmissaoBoleto
 
         Dim strSistema As String = System.Windows.Forms.Application.ExecutablePath
         ' Takes the four characters just before ".EXE". For "C:\x\agua.EXE", InStr returns 10, so
-        ' Mid starts at 6 and reads "agua". The match is case-sensitive, and without it strSistema
+        ' Mid starts at 6 and reads "agua". The match ignores case, and without it strSistema
         ' stays the full path, which selects the first branch.
-        Dim Posicao As Integer = InStr(strSistema, ".EXE")
+        Dim Posicao As Integer = InStr(UCase(strSistema), ".EXE")
         If Posicao > 0 Then
             strSistema = Mid(strSistema, Posicao - 4, 4)
         End If
