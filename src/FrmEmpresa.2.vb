@@ -220,7 +220,9 @@ Public Class FrmEmpresa
         OpenFileDialog1.Filter = "All Jpg files|*.jpg"
         OpenFileDialog1.Title = "Abrir Arq. Jpg"
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-            PBrasao.Image = Image.FromFile(OpenFileDialog1.FileName)
+            Dim vAntiga As Image = PBrasao.Image
+            PBrasao.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(OpenFileDialog1.FileName)))
+            If vAntiga IsNot Nothing Then vAntiga.Dispose()
             ' Zoom keeps the crest's aspect ratio, unlike the StretchImage mode set in the
             ' designer.
             PBrasao.SizeMode = PictureBoxSizeMode.Zoom
