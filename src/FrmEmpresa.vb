@@ -229,17 +229,22 @@ Public Class FrmEmpresa
     End Sub
 
     Private Sub BtLocalizar_Click(sender As Object, e As EventArgs) Handles BtLocalizar.Click
-        Dim open As OpenFileDialog = New OpenFileDialog
+        Using open As OpenFileDialog = New OpenFileDialog
 
-        ' Only .jpg files are offered. The picked image replaces the crest, and SizeMode changes
-        ' from the designer's StretchImage to Zoom, which keeps the aspect ratio.
-        open.Filter = "All Jpg files|*.jpg"
-        open.Title = "Abrir Arq. Jpg"
-        If open.ShowDialog = Windows.Forms.DialogResult.OK Then
-            PBrasao.Image = Image.FromFile(open.FileName)
-            PBrasao.SizeMode = PictureBoxSizeMode.Zoom
+            ' Only .jpg files are offered. The picked image replaces the crest, and SizeMode changes
+            ' from the designer's StretchImage to Zoom, which keeps the aspect ratio.
+            open.Filter = "All Jpg files|*.jpg"
+            open.Title = "Abrir Arq. Jpg"
+            If open.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Dim anterior As Image = PBrasao.Image
+                PBrasao.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(open.FileName)))
+                If anterior IsNot Nothing Then
+                    anterior.Dispose()
+                End If
+                PBrasao.SizeMode = PictureBoxSizeMode.Zoom
 
-        End If
+            End If
+        End Using
     End Sub
 
     Private Sub TxtExercicio_Corrente_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtExercicio_Corrente.KeyPress
