@@ -89,6 +89,11 @@ Public Class FrmEncerramentoMovimento
                 End If
             End If
 
+            If nfsDay < 1 Then
+                dataTextBox.Text = ""
+                Exit Sub
+            End If
+
             Dim primeiroDia
             ' The configured day is capped at the month's length, then moved one month on, and
             ' AddMonths caps it again. Example: day 31 for January 2023 gives 31/01, then
@@ -263,6 +268,7 @@ Public Class FrmEncerramentoMovimento
                                     err = 0
                                 End If
 
+                                If err > 0 Then
                                 Dim recuperarParcela As Integer
                                 ' This uses the same system code 8 as debit.Sistema below, so keep
                                 ' them equal.
@@ -327,6 +333,7 @@ Public Class FrmEncerramentoMovimento
                                                 End If
 
                                                 erro = "Não foi possível gravar o livro fiscal no banco de dados"
+                                                err = 0
                                             Else
                                                 If boleto > 0 Then
 
@@ -354,6 +361,7 @@ Public Class FrmEncerramentoMovimento
                                                         obj.DeletarLivro(retLivro)
                                                         erro = "Não foi possível gravar o boleto no banco de dados"
                                                     End If
+                                                    err = 0
                                                 End If
                                             End If
                                         End If
@@ -363,6 +371,7 @@ Public Class FrmEncerramentoMovimento
                                     End If
                                 Else
                                     erro = "Não foi possível gravar o financeiro no banco de dados"
+                                End If
                                 End If
                             Else
 
@@ -417,10 +426,13 @@ Public Class FrmEncerramentoMovimento
                                 End If
                             End If
 
-                            ' Only a run that ended with err above zero is queued for printing.
-                            If err > 0 Then
+                            ' Only a run that ended with err above zero and generated a slip is
+                            ' queued for printing. A failed run shows its error.
+                            If err > 0 AndAlso gerarBoleto Then
                                 Dim retornoBanco = obj.BuscarBanco(False)
                                 obj.GravarControleImpressao(debit.Nossonumero, debit.Valor, retornoBanco("id_tipo_arrecadacao"), 9999)
+                            ElseIf err <= 0 Then
+                                MsgBox(erro, vbCritical)
                             End If
 
                         End If
@@ -472,6 +484,11 @@ Public Class FrmEncerramentoMovimento
                 Else
                     'Sem aviso de erro para carnê, para o caso do cliente não quiser configurar o dia do imposto.
                 End If
+            End If
+
+            If nfsDay < 1 Then
+                dataTextBox.Text = ""
+                Exit Sub
             End If
 
             Dim primeiroDia
