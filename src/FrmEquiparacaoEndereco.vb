@@ -211,6 +211,7 @@ Public Class FrmEquiparacaoEndereco
         Catch ex As Exception
             Button3.Enabled = False
             PictureCarregando.Visible = False
+            MsgBox("Erro ao alimentar GRID!" & vbCrLf & ex.Message)
         End Try
     End Sub
 
@@ -226,7 +227,10 @@ Public Class FrmEquiparacaoEndereco
 
         ' CellContentClick fires for every cell, but only the button column acts.
         If TypeOf GridItens.Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then
-            wlinha = GridItens.CurrentRow.Index
+            If e.RowIndex < 0 Then
+                Exit Sub
+            End If
+            wlinha = e.RowIndex
 
             If GridItens.Columns(e.ColumnIndex).Name = "vincular" And GridItens.Rows(wlinha).Cells("vinculado").Value = "" Then
 
@@ -283,6 +287,7 @@ Public Class FrmEquiparacaoEndereco
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
 
         Dim wRetorno = ""
+        Dim wBotao3 As Boolean = Button3.Enabled
         ' With an empty grid nothing happens and the buttons are left as they are.
         If GridItens.Rows.Count > 0 Then
 
@@ -299,7 +304,7 @@ Public Class FrmEquiparacaoEndereco
                 PictureCarregando.Visible = False
                 Button1.Enabled = True
                 Button2.Enabled = True
-                Button3.Enabled = True
+                Button3.Enabled = wBotao3
                 Exit Sub
             End If
 
@@ -316,7 +321,7 @@ Public Class FrmEquiparacaoEndereco
 
             Button1.Enabled = True
             Button2.Enabled = True
-            Button3.Enabled = True
+            Button3.Enabled = wBotao3
 
         End If
     End Sub
