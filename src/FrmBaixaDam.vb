@@ -54,7 +54,7 @@ Public Class FrmBaixaDam
             End If
         End If
 
-        If TxtDataCredito.Value < TxtPagamento.Value Then
+        If TxtDataCredito.Value.Date < TxtPagamento.Value.Date Then
             MsgBox("Erro - Data do Crédito Menor que data de pagamento!")
             Return
         End If

@@ -50,7 +50,7 @@ Public Class FrmBaixaNotificacao
             MsgBox("Erro - Data do Pagamento não pode ser maior que data do vencimento!")
             Exit Sub
         End If
-        If TxtDataCredito.Value < TxtPagamento.Value Then
+        If TxtDataCredito.Value.Date < TxtPagamento.Value.Date Then
             MsgBox("Erro - Data do Crédito Menor que data de pagamento!")
             Exit Sub
         End If
