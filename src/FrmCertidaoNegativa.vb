@@ -473,13 +473,17 @@ Public Class FrmCertidaoNegativa
                                                               1, 0, 0, WkGeralValorCertidao, wkdatavalidade,
                                                               wkNossoNumero)
                     If wkRetorno1 = "" Then
-                        wkRetorno1 = (wkRetorno1 = objGeral.GravarFinanceiroSeq(6, wkGuia_Numero, Year(wkdatavalidade),
+                        wkRetorno1 = objGeral.GravarFinanceiroSeq(6, wkGuia_Numero, Year(wkdatavalidade),
                                                                Month(wkdatavalidade), 1, 0, 0, WkGeralTribCertidao,
-                                                               WkGeralValorCertidao, wkdatavalidade))
+                                                               WkGeralValorCertidao, wkdatavalidade)
 
                     End If
 
-                    wkcertidaoEmitida = "S"
+                    If wkRetorno1 = "" Then
+                        wkcertidaoEmitida = "S"
+                    Else
+                        MsgBox(wkRetorno1)
+                    End If
                 Else
                     ' A slip already exists, so it is shown again only if the user asks for it.
                     wkGuia_Numero = objCertidaoNegativa.VerificaNumeroGuiaDiversa(wkcertidaonumero)
