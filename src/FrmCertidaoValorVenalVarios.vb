@@ -103,7 +103,7 @@ Public Class FrmCertidaoValorVenalVarios
             MsgBox("Favor Digitar Intervalo de Cadastro para geração!")
             Exit Sub
         End If
-        If CmbContribuinte.Text = "" Then
+        If CmbContribuinte.Text = "" Or TxtCod_Contrib_Requerente.Text = "" Then
             MsgBox("Requerente Obrigatório!")
             Exit Sub
         End If
