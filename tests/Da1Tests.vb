@@ -59,6 +59,30 @@ Public Class Da1Tests
         Return Scalar("select " & coluna & " from tb_cadastro_financeiro where sistema = 2 and seqsistema = " & cadastro)
     End Function
 
+    ''' <summary>Runs a job, answering its message boxes in turn (then No), and returns their texts.</summary>
+    Private Shared Function Caixas(job As Action, ParamArray respostas() As DialogResult) As List(Of String)
+        Dim textos As New List(Of String)
+        Dim fila As New Queue(Of DialogResult)(respostas)
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler relogio.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                    If f.GetType.Name.Contains("MessageBox") Then
+                        textos.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                        f.DialogResult = If(fila.Count > 0, fila.Dequeue(), DialogResult.No)
+                        f.Close()
+                    End If
+                Next
+            End Sub
+        relogio.Start()
+        Try
+            job()
+        Finally
+            relogio.Stop()
+        End Try
+        Return textos
+    End Function
+
     ''' <summary>Clicks a print button on the shown screen and returns the text of what it printed.</summary>
     Private Shared Function Imprimir(f As Form, botao As Control) As String
         StiReport.LastRenderedText = ""
@@ -191,6 +215,23 @@ Public Class Da1Tests
         ex.ExcluiDividas("2", "919031", "2077", "5", "1", "0", "0")
         Assert.Equal(0, CInt(Scalar("select count(*) from tb_cadastro_financeiro where seqsistema = 919031")))
         Assert.Equal(1, CInt(Scalar("select count(*) from tb_exclusao_divida where seqsistema = 919031")))
+    End Sub
+
+    ' Confirming a bulk cancellation with no row ticked cancels nothing and says so; the confirm
+    ' button stays on.
+    <Fact>
+    Public Sub BulkCancellationWithNoRowTickedCancelsNothing()
+        Incluir(91901, 919033, 2077, 5, 1, 80D)
+        Exec("delete from tb_consulta_debito where usuario = 7")
+        Dim f = Forms.FrmCancelamentoParametros
+        f.Show()
+        Dim db As New dbCancelamentoParametros
+        db.ConsultaDivida("", "2", "919033", "919033", "", "", "", "", "", False, False, False, New Date(2077, 12, 9), False, False, False, False, "", 1)
+        db.DeletaDivida("valor", 0, 1, False)
+        f.GridItens.Rows(0).Cells("seleciona").Value = False
+        Assert.Equal("Nenhum Registro Selecionado para o Cancelamento!", Caixas(Sub() f.Button3.PerformClick(), DialogResult.Yes).Last())
+        Assert.True(f.Button3.Enabled)
+        Assert.True(IsDBNull(Financeiro(919033, "data_cancelamento")))
     End Sub
 
     ' A debt cancelled in bulk records what was cancelled, and its reversal brings it back to nothing
