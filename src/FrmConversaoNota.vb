@@ -322,7 +322,7 @@ Public Class FrmConversaoNota
 
         reg.CommandText = "insert into nfs_nota(NumeroNfs,DataEmissaoNfs,PrestadorCpfCnpj,ValorServicos,TomadorCpfCnpj,TomadorRazaoSocial,TomadorInscricaoMunicipal,TomadorInscricaoEstadual,TomadorEndereco,TomadorEnderecoNumero,tomadorEnderecoCEP,tomadorEnderecoCidadeCod,tomadorEnderecoUF) values (@NumeroNfs,@DataEmissaoNfs,@PrestadorCpfCnpj,@ValorServicos,@TomadorCpfCnpj,@TomadorRazaoSocial,@TomadorInscricaoMunicipal,@TomadorInscricaoEstadual,@TomadorEndereco,@TomadorEnderecoNumero,@tomadorEnderecoCEP,@tomadorEnderecoCidadeCod,@tomadorEnderecoUF)"
         reg.Parameters.Add("@NumeroNfs", SqlDbType.Int).Value = NumeroNfs
-        reg.Parameters.Add("@DataEmissaoNfs", SqlDbType.DateTime).Value = DataEmissaoNfs
+        reg.Parameters.Add("@DataEmissaoNfs", SqlDbType.DateTime).Value = IIf(DataEmissaoNfs = Date.MinValue, DBNull.Value, DataEmissaoNfs)
         reg.Parameters.Add("@PrestadorCpfCnpj", SqlDbType.VarChar, 14).Value = PrestadorCpfCnpj
         reg.Parameters.Add("@ValorServicos", SqlDbType.Decimal).Value = ValorServicos
         reg.Parameters.Add("@TomadorCpfCnpj", SqlDbType.VarChar, 14).Value = TomadorCpfCnpj
@@ -651,7 +651,7 @@ Public Class FrmConversaoNota
         For Each row As DataRow In tabela.Tables(0).Rows
             tomadorcpfcnpj = row("tomadorcpfcnpj").ToString
             nota = CInt(row("numero").ToString)
-            If Not IsDBNull(row("dtaServico")) Then dtaServico = CDate(row("dtaServico").ToString())
+            If Not IsDBNull(row("dtaServico")) Then dtaServico = CDate(row("dtaServico").ToString()) Else dtaServico = Nothing
             If Not IsDBNull(row("valor")) AndAlso row("valor").ToString <> "" Then
                 ptamanhoValor = InStr(row("valor"), ",")
                 If ptamanhoValor = 0 Then
