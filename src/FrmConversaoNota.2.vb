@@ -396,7 +396,8 @@ Public Class FrmConversaoNota
             End If
             Return parametrizacao
         Catch ex As Exception
-            Return MsgBox(ex.Message & "Erro!", MsgBoxStyle.Critical)
+            MsgBox(ex.Message & "Erro!", MsgBoxStyle.Critical)
+            Return ex.Message
         End Try
 
     End Function
