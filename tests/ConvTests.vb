@@ -137,6 +137,19 @@ Partial Public Class ConvTests
         Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from nfs_servicos s inner join nfs_nota n on n.ID = s.IdNfs where n.PrestadorCpfCnpj = '99888777000166'")))
     End Sub
 
+    ' Notas: an invoice without a service date whose taker's city is not among the cities is
+    ' converted without either, and the conversion goes on to its end.
+    <Fact>
+    Public Sub InvoiceWithoutDateOrKnownCityIsConverted()
+        DatabaseFixture.Scalar("insert into _notas (ativo, CodigoContribuinte, numero, dtaServico, valor, cpfcnpj, tomador, estadotomador, cidadeTomador) values" &
+            " ('1', 9521, 953, null, 99, '99888777000166', 'TOMADOR TRES', 'SP', 'Cidade Sem Cadastro')")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversaoNota
+        f.Show()
+        Assert.Equal({"final da operação"}, Executar(f.Button4))
+        f.Close()
+        Assert.Equal("953 - 0", DatabaseFixture.Scalar("select cast(NumeroNfs as varchar(10)) + ' ' + coalesce(convert(varchar(10), DataEmissaoNfs, 103), '-') + ' ' + cast(TomadorEnderecoCidadeCod as varchar(10)) from nfs_nota where PrestadorCpfCnpj = '99888777000166'"))
+    End Sub
+
     ' Recadastramento: a surveyed built area replaces the property's; a property that had none becomes
     ' built (construction type and state 2, four fixed points in place of its own); the record and its
     ' points are kept in the history first; a survey without a built area changes nothing.

@@ -83,7 +83,8 @@ Partial Public Class NfseTests
     End Sub
 
     ' Configuração ADN: the certificate (a PFX of the municipality, CN "name:CNPJ") and the agreement
-    ' are saved once its password is typed, and come back when the screen opens again.
+    ' are saved once its password is typed, and come back when the screen opens again; with the
+    ' agreement unchecked they are saved without its date and come back too.
     <Fact>
     Public Sub ConfiguracaoAdnGravadaECarregada()
         Sql("delete from tb_configuracoes_adn")
@@ -127,6 +128,19 @@ Partial Public Class NfseTests
         Assert.Equal("EMISSOR_NACIONAL", f.CmbEmissorNota.Text)
         Assert.Equal("Prefeitura de Teste", f.certificadoLabel.Text)
         Assert.Equal(1, Valor("select count(*) from tb_configuracoes_adn where usuario_criacao = 13"))
+        f.conveniadoCheckBox.Checked = False
+        senha.Start()
+        Try
+            Assert.Equal({"Configurações aplicadas com sucesso."}, Caixas(Sub() f.salvarButton.PerformClick()))
+        Finally
+            senha.Stop()
+        End Try
+        f.Close()
+        f = Forms.FrmConfigADN
+        f.Show()
+        Assert.False(f.conveniadoCheckBox.Checked)
+        Assert.Equal("Prefeitura de Teste", f.certificadoLabel.Text)
+        f.Close()
     End Sub
 
 End Class
