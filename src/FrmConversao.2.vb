@@ -185,9 +185,8 @@ Partial Public Class FrmConversao
         Try
             'selecionar divida
             Dim sTabela2 As New DataSet
-            ' A row where any of the three charges is NULL adds NULL, which SUM skips, so that row
-            ' counts as zero.
-            Dim DA2 As New SqlDataAdapter("select sum(correcao_parcelamento + juros_parcelamento + multa_parcelamento) from tb_cadastro_financeiro where sistema= @sistema and wcddivida=@wcddivida and data_inscricao_divida=@data_inscricao_divida", conn)
+            ' ISNULL makes a NULL charge count as zero, so the other charges of that row still count.
+            Dim DA2 As New SqlDataAdapter("select sum(isnull(correcao_parcelamento,0) + isnull(juros_parcelamento,0) + isnull(multa_parcelamento,0)) from tb_cadastro_financeiro where sistema= @sistema and wcddivida=@wcddivida and data_inscricao_divida=@data_inscricao_divida", conn)
             DA2.SelectCommand.Parameters.Add("@sistema", SqlDbType.BigInt).Value = sistema
             DA2.SelectCommand.Parameters.Add("@wcddivida", SqlDbType.BigInt).Value = wcddivida
             DA2.SelectCommand.Parameters.Add("@data_inscricao_divida", SqlDbType.Date).Value = data_inscricao_divida
@@ -204,7 +203,7 @@ Partial Public Class FrmConversao
             End If
             Return resultado
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
     Public Function CorrigirMultaJurosSeq(sistema As Integer, wcddivida As Double, diferenca As Decimal, porcentagem As Decimal)
@@ -363,8 +362,11 @@ Partial Public Class FrmConversao
         cmd.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
         cmd.Parameters.Add("@diferenca", SqlDbType.Decimal).Value = diferenca
         If conn.State = ConnectionState.Closed Then conn.Open()
-        cmd.ExecuteNonQuery()
-        cmd = Nothing
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            cmd = Nothing
+            conn.Close()
+        End Try
     End Sub
 End Class
