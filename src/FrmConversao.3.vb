@@ -23,9 +23,12 @@ Partial Public Class FrmConversao
         strSQL.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
         strSQL.Parameters.Add("@diferenca", SqlDbType.Decimal).Value = diferenca
         CadSis.conn.Open()
-        strSQL.ExecuteNonQuery()
-        strSQL = Nothing
-        CadSis.conn.Close()
+        Try
+            strSQL.ExecuteNonQuery()
+        Finally
+            strSQL = Nothing
+            CadSis.conn.Close()
+        End Try
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
@@ -109,9 +112,12 @@ Partial Public Class FrmConversao
         strSQL.Parameters.Add("@data_inscricao_divida", SqlDbType.Date).Value = data_inscricao_divida
         strSQL.Parameters.Add("@data_correta", SqlDbType.Date).Value = data_correta
         CadSis.conn.Open()
-        strSQL.ExecuteNonQuery()
-        strSQL = Nothing
-        CadSis.conn.Close()
+        Try
+            strSQL.ExecuteNonQuery()
+        Finally
+            strSQL = Nothing
+            CadSis.conn.Close()
+        End Try
     End Sub
     Public Function verificaDataParc(ByVal contribuinte As Double, ByVal sistema As Integer, ByVal seqsistema As Double, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal data_inscricao_divida As Date)
         Dim maxpagamento As String = ""
@@ -404,7 +410,7 @@ Partial Public Class FrmConversao
             End If
             Return (valor)
         Catch ex As Exception
-            Return (0)
+            Throw
         End Try
     End Function
 
@@ -414,9 +420,8 @@ Partial Public Class FrmConversao
             Dim strsql As String
             Dim dsPesquisa As New DataSet
             Dim dt As DataRow
-            ' A row with any NULL component
-            ' is left out of the sum.
-            strsql = "select sum(correcao_parcelamento + juros_parcelamento + multa_parcelamento) from tb_cadastro_financeiro where sistema=@sistema and wcoddivlan= @wcoddivlan"
+            ' ISNULL makes a NULL component count as zero, as in SomaCorreJurMul_Parcto.
+            strsql = "select sum(isnull(correcao_parcelamento,0) + isnull(juros_parcelamento,0) + isnull(multa_parcelamento,0)) from tb_cadastro_financeiro where sistema=@sistema and wcoddivlan= @wcoddivlan"
             Dim da As New SqlDataAdapter(strsql, CadSis.conn)
             da.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
             da.SelectCommand.Parameters.Add("@wcoddivlan", SqlDbType.BigInt).Value = wcoddivlan
@@ -435,7 +440,7 @@ Partial Public Class FrmConversao
             End If
             Return (valor)
         Catch ex As Exception
-            Return (0)
+            Throw
         End Try
     End Function
 
