@@ -124,11 +124,14 @@ Partial Public Class FrmConversao
         cmd.Parameters.Add("@cadastro", SqlDbType.Int).Value = seqsistema
         ' Abrindo a conexao
         conn.Open()
-        ' Executando o comando
-        cmd.ExecuteNonQuery()
-        ' Limpando o o SqlCommand
-        cmd = Nothing
-        conn.Close()
+        Try
+            ' Executando o comando
+            cmd.ExecuteNonQuery()
+            ' Limpando o o SqlCommand
+            cmd = Nothing
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
@@ -141,7 +144,7 @@ Partial Public Class FrmConversao
         Dim somavalor As Decimal = 0
         Dim somavalorFinan As Decimal = 0
 
-        exercicio_comparacao = InputBox("Digite o exercicio para comparação: ")
+        If Not Integer.TryParse(InputBox("Digite o exercicio para comparação: "), exercicio_comparacao) Then Exit Sub
         ' Sums only active calculation rows, those with data_exclusao null.
         sql = "select cadastro,sum(valor) as valor from tb_calculo_iptu where exercicio= " & exercicio_comparacao & " and data_exclusao is null group by cadastro order by cadastro"
 
