@@ -90,6 +90,21 @@ Partial Public Class ConvTests
         End Try
     End Sub
 
+    ' A gap the other way (installments below the debt) is added as correction; a tax row too
+    ' small for the whole gap takes its share and the next row takes the rest (Button2).
+    <Fact>
+    Public Sub InstallmentShortfallIsAddedAsCorrection()
+        Try
+            Rodar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, wcddivida, wcoddivlan, data_inscricao_divida, pagamento, data_parcelamento, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values" &
+                " (9652, 2, 9652, 2043, 1, 1, 0, 0, 1000, 9652, null, '2044-03-01', null, null, 0, 0, 0), (9652, 2, 9652, 2044, 1, 1, 96, 1, 900, null, 9652, null, '2044-03-01', '2044-02-01', 0, 0, 0);" &
+                " insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, valor, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values (2, 9652, 2043, 1, 1, 0, 0, 1, 50, 0, 0, 0), (2, 9652, 2043, 1, 1, 0, 0, 2, 950, 0, 0, 0)",
+                Function(t) t.Button2, {"Conversão Gerada com Sucesso: 100,00"})
+            Assert.Equal(100D, CDec(DatabaseFixture.Scalar("select sum(correcao_parcelamento) from tb_cadastro_financeiro_seq where seqsistema = 9652")))
+        Finally
+            LimparCorrecoes()
+        End Try
+    End Sub
+
     ' Correção por tributo: the plans from the picked date on whose installments pass the debts they
     ' took in spread each tax's excess as correction over the first and the other installments, and
     ' sum it into the installments (Button4).
@@ -118,6 +133,35 @@ Partial Public Class ConvTests
                 " insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, valor, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values (2, 9660, 2044, 1, 1, 96, 1, 1, 1050, 0, 0, 0)",
                 Function(t) t.Button6, {"Conversão Gerada com Sucesso: 50,00 parcelamento menor: 0"})
             Assert.Equal(50D, CDec(DatabaseFixture.Scalar("select correcao_parcelamento from tb_cadastro_financeiro_seq where seqsistema = 9660")))
+        Finally
+            LimparCorrecoes()
+        End Try
+    End Sub
+
+    ' Correção pela data de pagamento: the plans whose debts were paid on 2014-03-28 put the excess
+    ' of their new installments into the per-tax correction, as Button6 does (Button7).
+    <Fact>
+    Public Sub PaymentDatePlanExcessBecomesPerTaxCorrection()
+        Try
+            Rodar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, cddivida_parc, cdsubdivida_parc, data_parcelamento, pagamento, wcoddivlan, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values" &
+                " (9661, 2, 9661, 2013, 1, 1, 0, 0, 1000, 96, 1, '2014-03-28', '2014-03-28', 9661, 0, 0, 0), (9661, 2, 9661, 2014, 1, 1, 96, 1, 1050, null, null, null, null, null, 0, 0, 0);" &
+                " insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, valor, correcao_parcelamento, juros_parcelamento, multa_parcelamento) values (2, 9661, 2014, 1, 1, 96, 1, 1, 1050, 0, 0, 0)",
+                Function(t) t.Button7, {"Conversão Gerada com Sucesso: 50,00 parcelamento menor: 0"})
+            Assert.Equal(50D, CDec(DatabaseFixture.Scalar("select correcao_parcelamento from tb_cadastro_financeiro_seq where seqsistema = 9661")))
+        Finally
+            LimparCorrecoes()
+        End Try
+    End Sub
+
+    ' A mismatched calculation with no earlier excluded one matching the installments is only
+    ' excluded (Button12).
+    <Fact>
+    Public Sub UnmatchedIptuCalculationIsOnlyExcluded()
+        Try
+            Rodar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor) values (9623, 2, 9623, 2042, 1, 1, 0, 0, 300);" &
+                " insert into tb_calculo_iptu (exercicio, cadastro, tributo, valor, data_exclusao) values (2042, 9623, 1, 250, null)",
+                Function(t) t.Button12, {"Conversão Gerada com Sucesso: "}, "2042")
+            Assert.Equal("250X", Lista("select cast(cast(valor as int) as varchar(10)) + case when data_exclusao is null then '-' else 'X' end from tb_calculo_iptu where cadastro = 9623"))
         Finally
             LimparCorrecoes()
         End Try

@@ -106,6 +106,25 @@ Partial Public Class ConvTests
         Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from web_tb_DireitosAcesso where cpfcnpj = '12345678909' and NotaFiscal = 1")))
     End Sub
 
+    ' A taxpayer with two active addresses becomes one register, with the first; a city that
+    ' isn't known becomes code 0; a person after a company keeps no CNPJ.
+    <Fact>
+    Public Sub TaxpayerWithTwoAddressesOrAnUnknownCityIsConverted()
+        DatabaseFixture.Scalar("insert into tb_logradouro (codigo, tipo, nome) values (9511, 'RUA', 'RUA CONVERSAO UM');" &
+            " insert into _Contribuinte (codigo, Tipo, Regime, Nome, NomeFantasia, Email, CpfCnpj, InscricaoMunicipal, InscricaoEstadual, Simples, Mei, Ativo, DtaCad) values" &
+            " (9503, 'Comércio', 'Simples Nacional', 'LOJA DOIS ENDERECOS LTDA', '', '', '12345678000276', '503', '', 0, 0, 1, '2019-05-02')," &
+            " (9504, 'Prestador de Serviço', 'Autônomo', 'BETO SEM CIDADE', '', '', '98765432100', '504', '', 0, 0, 1, '2020-01-15');" &
+            " insert into [_Contribuinte-Endereco] (CodigoContribuinte, Tipo, Cep, cidade, uf, Logradouro, Numero, Bairro, Ativo) values" &
+            " (9503, 1, '11000-000', 'Santos', 'SP', 'RUA CONVERSAO UM', '10', 'CENTRO', 1), (9503, 2, '13000-000', 'Campinas', 'SP', 'RUA CONVERSAO UM', '11', 'VILA', 1)," &
+            " (9504, 1, '13000-000', 'Cidade Nenhuma', 'SP', 'RUA CONVERSAO UM', '20', 'VILA', 1)")
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmConversao
+        f.Show()
+        Assert.Equal({"fim"}, Executar(f.Button32))
+        f.Close()
+        Assert.Equal("10 3548500|20 0", Lista("select numero + ' ' + cast(cidade as varchar(10)) + '|' from tb_cadastro_fiscal where cadastro in (9503, 9504) order by cadastro").TrimEnd("|"c).Replace("| ", "|"))
+        Assert.Equal("98765432100-", DatabaseFixture.Scalar("select cpf + '-' + cnpj from tb_contribuinte where codigo = 10504"))
+    End Sub
+
     ''' <summary>The first column of each row, joined with spaces.</summary>
     Private Shared Function Lista(sql As String) As String
         Dim t As New DataTable
@@ -226,8 +245,8 @@ Partial Public Class ConvTests
 
     ''' <summary>The test rows go, so that other parts' tests don't meet them.</summary>
     Private Shared Sub Limpar()
-        DatabaseFixture.Scalar("delete from tb_cadastro_fiscal where cadastro between 9501 and 9513; delete from tb_contribuinte where codigo between 10511 and 10513;" &
-            " delete from web_tb_contribuinte_log where contribuinte between 10511 and 10513; delete from web_tb_DireitosAcesso where cpfcnpj in ('12345678000195', '12345678909');" &
+        DatabaseFixture.Scalar("delete from tb_cadastro_fiscal where cadastro between 9501 and 9513; delete from tb_contribuinte where codigo between 10501 and 10513;" &
+            " delete from web_tb_contribuinte_log where contribuinte between 10501 and 10513; delete from web_tb_DireitosAcesso where cpfcnpj in ('12345678000195', '12345678909', '12345678000276', '98765432100');" &
             " delete from tb_logradouro where nome like 'RUA CONVERSAO%'; delete from nfs_servicos where IdNfs in (select ID from nfs_nota where PrestadorCpfCnpj = '99888777000166');" &
             " delete from nfs_nota where PrestadorCpfCnpj = '99888777000166'; delete from tb_cadastro_iptu where cadastro between 9541 and 9543; delete from tb_cadastro_iptu_pontos where cadastro between 9541 and 9543;" &
             " delete from tb_cadastro_iptu_alteracoes where cadastro between 9541 and 9543; delete from tb_cadastro_iptu_pontos_alteracoes where cadastro between 9541 and 9543;" &
