@@ -106,6 +106,22 @@ Partial Public Class ConvTests
             End Sub)
     End Sub
 
+    ' Two lawsuits with debts in one active plan both take the plan's own debt.
+    <Fact>
+    Public Sub LawsuitsSharingAPlanBothTakeItsDebt()
+        ComDados("insert into tb_processo_parcelas (najuizamento, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor_parcela) values (9803, 2, 9803, 2044, 1, 1, 0, 0, 100), (9804, 2, 9804, 2044, 1, 1, 0, 0, 70);" &
+            " set identity_insert tb_parcelamento on; insert into tb_parcelamento (id, sistema, cadastro, cddivida_parc, cdsubdivida_parc) values (9801, 2, 9803, 98, 1); set identity_insert tb_parcelamento off;" &
+            " insert into tb_parcelamento_det (id, sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida) values (9801, 2, 9803, 2044, 1, 1, 0, 0), (9801, 2, 9804, 2044, 1, 1, 0, 0);" &
+            " insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor) values (9801, 2, 9803, 2044, 1, 1, 98, 1, 50)",
+            Sub()
+                Dim f = Conversao()
+                Assert.Equal({"fim"}, Executar(f.Button42))
+                f.Close()
+                Assert.Equal("0-0-1-100,00 98-1-1-50,00", Processo(9803))
+                Assert.Equal("0-0-1-70,00 98-1-1-50,00", Processo(9804))
+            End Sub)
+    End Sub
+
     Private Shared Function Processo(najuizamento As Integer) As String
         Return Lista("select cast(cddivida as varchar(5)) + '-' + cast(cdsubdivida as varchar(5)) + '-' + cast(parcela as varchar(5)) + '-' + replace(cast(valor_parcela as varchar(20)), '.', ',') from tb_processo_parcelas where najuizamento = " & najuizamento & " order by cddivida, parcela")
     End Function
