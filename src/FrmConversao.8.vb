@@ -121,6 +121,7 @@ Partial Public Class FrmConversao
             MsgBox("Exercicio Inválido!")
             Exit Sub
         End If
+        DeletaDados(WkCodUsuario)
         wmes = 0
         wparcela = 0
         wcddivida = 0
