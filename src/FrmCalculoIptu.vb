@@ -238,7 +238,9 @@ Public Class FrmCalculoIptu
         Else
             Me.CmbContribuinte1.SelectedValue = -1
         End If
-        Me.ObjCalculoIptu.AlimentaGrid(Me.DtGrid, Me.TxtExercicio.Text, Me.TxtCadastro.Text, Me.TxtCadastro1.Text, Me.TxtInscricao.Text)
+        If Me.TxtExercicio.Text <> "" Then
+            Me.ObjCalculoIptu.AlimentaGrid(Me.DtGrid, Me.TxtExercicio.Text, Me.TxtCadastro.Text, Me.TxtCadastro1.Text, Me.TxtInscricao.Text)
+        End If
     End Sub
     Private Sub TxtCadastro1_TextChanged(sender As Object, e As EventArgs) Handles TxtCadastro1.TextChanged
         If Me.TxtCadastro1.Text = "" Then
@@ -275,6 +277,8 @@ Public Class FrmCalculoIptu
     End Sub
 
     Private Sub TxtInscricao_LostFocus(sender As Object, e As EventArgs) Handles TxtInscricao.LostFocus
-        Me.ObjCalculoIptu.AlimentaGrid(Me.DtGrid, Me.TxtExercicio.Text, Me.TxtCadastro.Text, Me.TxtCadastro1.Text, Me.TxtInscricao.Text)
+        If Me.TxtExercicio.Text <> "" Then
+            Me.ObjCalculoIptu.AlimentaGrid(Me.DtGrid, Me.TxtExercicio.Text, Me.TxtCadastro.Text, Me.TxtCadastro1.Text, Me.TxtInscricao.Text)
+        End If
     End Sub
 End Class
