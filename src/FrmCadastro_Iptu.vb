@@ -13,8 +13,8 @@ Partial Public Class FrmCadastro_Iptu
     ''' <summary>
     ''' Reloads the record for the exercise typed in TxtExercicio and the "cadastro" cell of the
     ''' grid's focused row. Any failure, such as no focused row (a Nothing cell value fails on
-    ''' ToString) or a non-numeric exercise, is caught and shown as one generic query message, and
-    ''' the exception detail is dropped.
+    ''' ToString) or a non-numeric exercise, is caught and shown as one generic query message
+    ''' followed by the exception detail.
     ''' </summary>
     Public Sub Carregar()
         Try
@@ -22,7 +22,7 @@ Partial Public Class FrmCadastro_Iptu
 
 
         Catch ex As Exception
-            MsgBox("Erro na Consulta, Informar Norlevo Software")
+            MsgBox("Erro na Consulta, Informar Norlevo Software" & vbCrLf & ex.Message)
         End Try
 
     End Sub
