@@ -498,6 +498,7 @@ Partial Public Class FrmCadastro_Iptu
             Me.TxtContribuinte.Text = codContrib
             Me.CmbContribuinte.SelectedValue = CInt(Val(codContrib))
         End If
+        f.Dispose()
     End Sub
 
     Private Sub Button6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button6.Click
@@ -518,6 +519,7 @@ Partial Public Class FrmCadastro_Iptu
         drf = f.ShowDialog()
 
         Dim codContrib As String = f.codContrib
+        f.Dispose()
 
         ' A returned code becomes the property-registration code and is loaded at once. Without a
         ' code, focus simply returns to that box.
@@ -641,6 +643,7 @@ Partial Public Class FrmCadastro_Iptu
             Me.CmbLogradouro.SelectedValue = CInt(Val(codLogrador))
             TxtNumero.Focus()
         End If
+        f.Dispose()
     End Sub
 
     Private Sub TxtCodigoCompromissario_TextChanged(sender As Object, e As EventArgs) Handles TxtCodigoCompromissario.TextChanged
