@@ -165,6 +165,28 @@ Public Class Iptu2Tests
         Assert.Equal(0, Valor("select count(*) from tb_cadastro_financeiro where sistema = 2 and seqsistema = 810003"))
     End Sub
 
+    ' Posting again from the screen and declining at the confirmation keeps the unpaid debts
+    ' posted before.
+    <Fact>
+    Public Sub DecliningAPostingAgainKeepsTheDebtsPostedBefore()
+        Calcula()
+        Call New dbCalculoIptu().GerarFinanceiro(2081, 2, "810001", "810002")
+        Dim textos As New List(Of String)
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler relogio.Tick, Sub()
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList()
+                                         textos.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                         f.DialogResult = DialogResult.No
+                                         f.Close()
+                                     Next
+                                 End Sub
+        relogio.Start()
+        Forms.FrmCalculoIptu.Button1.PerformClick()
+        relogio.Stop()
+        Assert.Equal({"Confirma Geração do Financeiro?"}, textos)
+        Assert.Equal(335D, CDec(Valor("select valor from tb_cadastro_financeiro where sistema = 2 and seqsistema = 810001 and ano = 2081 and parcela = 0")))
+    End Sub
+
     ' A minimum parcel value lowers the number of parcels; due dates that don't match the number of
     ' parcels stop the posting with a message.
     <Fact>
