@@ -141,6 +141,25 @@ Partial Public Class FiscTests
         f.Close()
     End Sub
 
+    ' Deleting one of two businesses under the same CNPJ keeps the service items, which are kept
+    ' by CNPJ, for the other.
+    <Fact>
+    Public Sub DeletingOneOfTwoBusinessesOfACnpjKeepsItsServiceItems()
+        Cadastros()
+        DatabaseFixture.Scalar("DELETE FROM tb_itens_prestador WHERE cpfcnpj = '11444777000161'; " &
+                               "INSERT INTO tb_cadastro_fiscal (cadastro, contribuinte, razaosocial, pessoa, cpfcnpj, logradouro, regime, notaeletronica, area_predio) VALUES " &
+                               "(930003, 9301, 'PRIMEIRA FISC LTDA', 'J - Jurídica', '11444777000161', 93001, 'FIXO ANUAL', 'Sim', 0), (930004, 9301, 'SEGUNDA FISC LTDA', 'J - Jurídica', '11444777000161', 93001, 'FIXO ANUAL', 'Sim', 0); " &
+                               "INSERT INTO tb_itens_prestador (cpfcnpj, item) VALUES ('11444777000161', '0701')")
+        Dim f = Forms.FrmCadastro_Fiscal
+        f.Show()
+        Call (New dbCadastro_Fiscal).Carregar(930003)
+        Caixas(Sub() f.BtExcluir.PerformClick(), DialogResult.Yes)
+        Assert.Equal(0, CInt(DatabaseFixture.Scalar("SELECT count(*) FROM tb_cadastro_fiscal WHERE cadastro = 930003")))
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("SELECT count(*) FROM tb_itens_prestador WHERE cpfcnpj = '11444777000161'")))
+        DatabaseFixture.Scalar("DELETE FROM tb_itens_prestador WHERE cpfcnpj = '11444777000161'")
+        f.Close()
+    End Sub
+
     ' Alterar, then an item the business already has (ISS 0701) chosen again and Incluir: its own
     ' line is replaced and the business's other item (fee 10, the grid's current line) stays.
     <Fact>
