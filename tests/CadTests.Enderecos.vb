@@ -104,6 +104,10 @@ Partial Public Class CadTests
         Assert.Equal({"Operação Concluída!"}, Caixas(Sub() f.Button2.PerformClick()))
         Assert.Equal(2, N("select count(*) from tb_cadlig_agua where cadastro in (7101, 7102) and cod_logradouro = 7002"))
         Assert.Equal(0, N("select count(*) from tb_logradouro where codigo = 7001 and dt_exclusao is null"))
+        ' The same street on both sides keeps it, with the registers now on it.
+        f.CmbLogradouro.SelectedValue = 7002
+        Assert.Equal({"Operação Concluída!"}, Caixas(Sub() f.Button2.PerformClick()))
+        Assert.Equal(1, N("select count(*) from tb_logradouro where codigo = 7002 and dt_exclusao is null"))
         f.Close()
         DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro in (7101, 7102)")
     End Sub
