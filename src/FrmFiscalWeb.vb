@@ -173,7 +173,6 @@ Public Class FrmFiscalWeb
 
         Dim t As New Action(Of String)(AddressOf AbrirArquivoPDF)
         t.BeginInvoke(caminhoArquivoPDF, Nothing, Nothing)
-        AbrirArquivoPDF()
 
         CadSis.conn.Close()
 

@@ -375,8 +375,6 @@ Public Class dbFiscalDocumentosAlvara
         ' is dropped, and the field set above decides which file opens.
         asyncExec.BeginInvoke(caminhoArquivoPDF, Nothing, Nothing)
 
-        AbrirArquivoPDF()
-
     End Sub
 
     Public Sub AbrirArquivoPDF()

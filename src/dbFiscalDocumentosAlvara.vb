@@ -364,7 +364,6 @@ Public Class dbFiscalDocumentosAlvara
         Dim del As Action(Of String) = AddressOf AbrirArquivoPDF
 
         del.BeginInvoke(caminhoArquivoPDF, Nothing, Nothing)
-        AbrirArquivoPDF()
     End Sub
 
     ''' <summary>

@@ -115,7 +115,6 @@ Public Class dbImportaPDF
         File.WriteAllBytes(caminhoArquivoPDF, arquivoPDF)
         Dim a1 As New Action(Of String)(AddressOf AbrirArquivoPDF)
         a1.BeginInvoke(caminhoArquivoPDF, Nothing, Nothing)
-        AbrirArquivoPDF()
     End Sub
 
 

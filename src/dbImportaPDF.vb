@@ -113,7 +113,6 @@ Public Class dbImportaPDF
         System.IO.File.WriteAllBytes(caminhoArquivoPDF, arquivoPDF)
         Dim _del As New System.Action(Of String)(AddressOf AbrirArquivoPDF)
         _del.BeginInvoke(caminhoArquivoPDF, Nothing, Nothing)
-        AbrirArquivoPDF()
     End Sub
     Sub AbrirArquivoPDF()
         ' Process.Start with a file path opens the file in the program Windows associates with
