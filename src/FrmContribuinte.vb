@@ -191,6 +191,7 @@ Public Class FrmContribuinte
                                 ' save error. The DialogResult is ignored; only this text decides
                                 ' the override.
                                 resultADmin = fSenhaLogin.TxtResultado.Text
+                                fSenhaLogin.Dispose()
 
                                 If resultADmin = False Then
 
@@ -224,6 +225,7 @@ Public Class FrmContribuinte
                             Dim resultDialogo As DialogResult = fSenhaLogin.ShowDialog()
 
                             resultADmin = fSenhaLogin.TxtResultado.Text
+                            fSenhaLogin.Dispose()
 
                             If resultADmin = False Then
 
@@ -273,6 +275,7 @@ Public Class FrmContribuinte
                             Dim resultDialogo As DialogResult = fSenhaLogin.ShowDialog()
 
                             resultADmin = fSenhaLogin.TxtResultado.Text
+                            fSenhaLogin.Dispose()
 
                             If resultADmin = False Then
 
@@ -303,6 +306,7 @@ Public Class FrmContribuinte
                             Dim resultDialogo As DialogResult = fSenhaLogin.ShowDialog()
 
                             resultADmin = fSenhaLogin.TxtResultado.Text
+                            fSenhaLogin.Dispose()
 
                             If resultADmin = False Then
 
