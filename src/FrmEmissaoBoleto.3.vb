@@ -46,10 +46,9 @@ Partial Public Class FrmEmissaoBoleto
         PathAPP = Application.ExecutablePath
         ' Takes the four characters just before ".EXE" as the program's short name. Example:
         ' "C:\Sistema\agua.EXE" has ".EXE" at position 16, so Mid starts at 12 and returns "agua".
-        ' Under the default binary Option Compare, both this search and the "agua" test below are
-        ' case-sensitive. A path ending in ".exe" leaves Pos at 0, so PathAPP keeps the whole path
-        ' and the run is treated as not "agua".
-        Pos = InStr(PathAPP, ".EXE")
+        ' The search ignores case, as FrmEmissaoBoleto_Load's does, so ".exe" matches too. Without
+        ' a match Pos is 0, PathAPP keeps the whole path and the run is treated as not "agua".
+        Pos = InStr(UCase(PathAPP), ".EXE")
         If Pos > 0 Then PathAPP = Mid(PathAPP, Pos - 4, 4)
 
         ' The "agua" executable keeps its defaults under its own application name. As a result,
