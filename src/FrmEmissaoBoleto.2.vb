@@ -65,10 +65,10 @@ Partial Public Class FrmEmissaoBoleto
 
         ' Extracts the four characters just before ".EXE" in the running program's path. Example:
         ' "C:\MILELOR\agua.EXE" has ".EXE" at position 11, and Mid from position 7 for 4
-        ' characters gives "agua". InStr compares case-sensitively here, so a lowercase ".exe"
-        ' returns 0, wapp keeps the whole path, and the program is treated as the non-water one.
+        ' characters gives "agua". The search ignores case, so ".exe" matches too; without a
+        ' match wapp keeps the whole path, and the program is treated as the non-water one.
         Dim wapp As String = System.Windows.Forms.Application.ExecutablePath
-        Dim wlendas As Integer = InStr(wapp, ".EXE")
+        Dim wlendas As Integer = InStr(wapp, ".EXE", CompareMethod.Text)
         If wlendas > 0 Then
             wapp = Mid(wapp, wlendas - 4, 4)
         End If
