@@ -267,15 +267,17 @@ Public Class FrmEditorCorpoTexto
 
         Next
 
-        ' After the last character, a style tag still open is closed here, and an open alignment
-        ' tag is closed below.
+        ' After the last character, every style tag still open is closed here, and an open
+        ' alignment tag is closed below.
         If b Then
             texto += "</b>"
             b = False
-        ElseIf i Then
+        End If
+        If i Then
             texto += "</i>"
             i = False
-        ElseIf u Then
+        End If
+        If u Then
             texto += "</u>"
             u = False
         End If
