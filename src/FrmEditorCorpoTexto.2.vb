@@ -160,6 +160,17 @@ Public Class FrmEditorCorpoTexto
             ' pega o caracter selecionado e o atribui a uma variavel de nome Substring
             Dim Substring As String = textoRTxt.SelectedText
 
+            ' Italic and underline that end here are closed before a bold tag opens, since on
+            ' loading each closing tag goes back to Regular.
+            If textoRTxt.SelectionFont.Italic = False And Italico = True Then
+                Sub1 = Sub1 & "</i>"
+                Italico = False
+            End If
+            If textoRTxt.SelectionFont.Underline = False And Sublinhar = True Then
+                Sub1 = Sub1 & "</u>"
+                Sublinhar = False
+            End If
+
             If textoRTxt.SelectionFont.Bold = True And Negrito = False Then ' Verifica se a letra está em negrito
                 Sub1 = Sub1 & "<b>" 'se estiver em bold e a opção negrito for false, será adicionada a tag de abertura do html <b> para o negrito
                 Negrito = True 'Após adicionar a tag a variável é setada para que possa ser fechada a tag na ida da proxima letra
@@ -502,10 +513,12 @@ Public Class FrmEditorCorpoTexto
     End Sub
 
     Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+        If Not IsNumeric(TxtId.Text) Then Exit Sub
         dbCorpoTexto.MoveAnterior(TxtId.Text)
     End Sub
 
     Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+        If Not IsNumeric(TxtId.Text) Then Exit Sub
         dbCorpoTexto.MoveProximo(TxtId.Text)
 
     End Sub
