@@ -426,6 +426,28 @@ Public Class CadTests
         f.Close()
     End Sub
 
+    ' A saved body loads back whole: a centred line and an "&" come back as typed, and saving the
+    ' body again after Alterar keeps the "&" escaped once.
+    <Fact>
+    Public Sub CorpoDoTextoRecarregado()
+        DatabaseFixture.Scalar("delete from tb_corpotexto")
+        Dim f = Forms.FrmEditorCorpoTexto
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.CmbTipo.SelectedItem = "NOTIFICACAO_DIVERSA"
+        f.textoRTxt.Text = "Aviso" & vbLf & "Agua & Esgoto"
+        f.textoRTxt.Select(0, 5)
+        f.textoRTxt.SelectionAlignment = HorizontalAlignment.Center
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        f.BtPrimeiro.PerformClick()
+        Assert.StartsWith("Aviso", f.textoRTxt.Text)
+        Assert.EndsWith("Agua & Esgoto", f.textoRTxt.Text)
+        f.BtAlterar.PerformClick()
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        Assert.Contains("Agua &amp; Esgoto", CStr(DatabaseFixture.Scalar("select texto from tb_corpotexto")))
+        f.Close()
+    End Sub
+
     ' Address matching: a water connection and a property of the year at the same street and
     ' number are paired in the grid and in the printed list.
     <Fact>
