@@ -27,12 +27,12 @@ Public Class FrmAguaCategoria
 
     Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         ' The code shown is passed so the move is relative to the current record; with nothing
-        ' loaded it receives an empty string.
-        dbAguaCategoria.MoveAnterior(TxtCodigo.Text)
+        ' loaded there is nothing to move from.
+        If TxtCodigo.Text <> "" Then dbAguaCategoria.MoveAnterior(TxtCodigo.Text)
     End Sub
 
     Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
-        dbAguaCategoria.MoveProximo(TxtCodigo.Text)
+        If TxtCodigo.Text <> "" Then dbAguaCategoria.MoveProximo(TxtCodigo.Text)
     End Sub
 
     Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
