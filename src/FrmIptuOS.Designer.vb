@@ -406,7 +406,7 @@ Partial Class FrmIptuOS
         '
         'dtDataAbertura
         '
-        Me.dtDataAbertura.CustomFormat = "d/MM/yyyy hh:mm:ss"
+        Me.dtDataAbertura.CustomFormat = "d/MM/yyyy HH:mm:ss"
         Me.dtDataAbertura.Enabled = False
         Me.dtDataAbertura.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.dtDataAbertura.Format = System.Windows.Forms.DateTimePickerFormat.Custom
