@@ -188,7 +188,10 @@ Partial Public Class FrmCadlig_Agua
                                 ' transfer call blocks the UI thread.
                                 Application.DoEvents()
                                 If CadSis.WIContribAnterior <> CadSis.WIContribAtual Then
-                                    CadSis.AtualizaContribuinteFinanceiro(1, TxtCadastro.Text, CadSis.WIContribAnterior, CadSis.WIContribAtual)
+                                    resposta = CadSis.AtualizaContribuinteFinanceiro(1, TxtCadastro.Text, CadSis.WIContribAnterior, CadSis.WIContribAtual)
+                                    If resposta = "Erro" Then
+                                        MsgBox("Erro na transferência de Débitos, Favor entrar em contato com o suporte técnico informando erro: 1445")
+                                    End If
                                 End If
                             End If
                         End If
