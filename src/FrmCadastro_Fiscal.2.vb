@@ -703,9 +703,8 @@ Partial Public Class FrmCadastro_Fiscal
                 Return MyBase.ProcessCmdKey(m, keyData)
 
         End Select
-        ' Any key not listed returns False without calling the base method, so it goes on to the
-        ' focused control without the form's default command-key processing.
-        Return False
+        ' Any key not listed is passed to the base method.
+        Return MyBase.ProcessCmdKey(m, keyData)
     End Function
 
     ''' <summary>

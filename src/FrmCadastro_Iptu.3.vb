@@ -149,10 +149,9 @@ Partial Public Class FrmCadastro_Iptu
                         Return MyBase.ProcessCmdKey(m, keyData)
                 End Select
 
-            ' Any other key combination returns False without calling the base implementation. The
-            ' key is not treated as a command and continues through normal key-message handling.
+            ' Any other key combination is passed to the base implementation.
             Case Else
-                Return False
+                Return MyBase.ProcessCmdKey(m, keyData)
         End Select
     End Function
 
