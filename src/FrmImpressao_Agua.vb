@@ -284,6 +284,7 @@ Public Class FrmImpressao_Agua
         Dim Fpesq As New FrmPesquisaAgua
         Dim res As DialogResult = Fpesq.ShowDialog()
         Dim cod As String = Fpesq.codContribA
+        Fpesq.Dispose()
 
         ' A VB String compared with Nothing is also true for "", and the dialog result is ignored,
         ' so only codContribA decides the outcome.
