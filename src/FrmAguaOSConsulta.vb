@@ -170,8 +170,8 @@ Public Class FrmAguaOSConsulta
         ' Mid.
         If Len(txtDataAbertura.Text) = 2 Or Len(txtDataAbertura.Text) = 5 Then
             ' 8 is the backspace code, so deleting back to length 2 or 5 does not add a slash
-            ' again.
-            If Not iKey = 8 Then
+            ' again; a key rejected above (0) adds none either.
+            If Not iKey = 8 And Not iKey = 0 Then
                 txtDataAbertura.Text = txtDataAbertura.Text + "/"
                 ' Replacing Text moves the caret, so it is sent to the end and the pending
                 ' character lands after the slash.

@@ -69,8 +69,9 @@ Public Class FrmAguaOSEncerramento
 
         ' Once the text holds two or five characters, a slash is appended before the pending key
         ' is inserted. For example, text 12 plus key 0 gives 12/0, and text 12/05 plus key 2 gives
-        ' 12/05/2. 8 is backspace, which is excluded so that deleting does not add a slash back.
-        If (Len(txtDataAbertura.Text) = 2 Or Len(txtDataAbertura.Text) = 5) And ch <> 8 Then
+        ' 12/05/2. 8 is backspace, which is excluded so that deleting does not add a slash back;
+        ' a key rejected above (0) adds none either.
+        If (Len(txtDataAbertura.Text) = 2 Or Len(txtDataAbertura.Text) = 5) And ch <> 8 And ch <> 0 Then
             txtDataAbertura.Text = txtDataAbertura.Text & "/"
             ' Assigning Text puts the caret back at the start, so it is moved to the end.
             ' Otherwise the pending digit would land in front of the existing text.
