@@ -100,6 +100,43 @@ Public Class Agua1Tests
         f.Close()
     End Sub
 
+    ' A connection's first reading has none before it: the whole reading is its consumption.
+    <Fact>
+    Public Sub FirstReadingIsSavedWithTheWholeReadingAsConsumption()
+        Dim f = Forms.FrmCadLeitura_Agua
+        f.Show()
+        f.Button2.PerformClick()
+        f.TxtExercicio.Text = "2093"
+        f.TxtMes.Text = "2"
+        f.TxtCadastro.Text = "970002"
+        f.CmbLogradouro.SelectedValue = 9701
+        f.TxtLeitura.Text = "35"
+        Evento(f, "TxtLeitura_LostFocus")
+        Caixas(Sub() f.BtIncluir.PerformClick())
+        Assert.Equal(35, N("select consumo from tb_cadleitura_agua where exercicio = 2093 and mes = 2 and cadastro = 970002"))
+        f.Close()
+    End Sub
+
+    ' Inconsistências: a month's reading equal to the average of the three before passes with no
+    ' variation, and a reading whose connection is gone is still checked.
+    <Fact>
+    Public Sub InconsistencyReportListsOnlyReadingsOffTheirAverage()
+        For mes = 1 To 4
+            Leitura(970001, 2093, mes, 100 * mes, 10)
+        Next
+        Leitura(970009, 2093, 4, 50, 50)
+        Dim f = Forms.FrmAgua_RelInconsistencias
+        f.Show()
+        f.TxtAno.Text = "2093"
+        f.TxtMes.Text = "4"
+        f.TxtVariacao.Text = "0"
+        Stimulsoft.Report.StiReport.LastRenderedText = ""
+        Caixas(Sub() f.btnGerar.PerformClick())
+        Assert.Contains("970009", Stimulsoft.Report.StiReport.LastRenderedText)
+        Assert.DoesNotContain("970001", Stimulsoft.Report.StiReport.LastRenderedText)
+        f.Close()
+    End Sub
+
     ' Alteração de consumo: the reading's consumption comes up as the one before, a reason is
     ' required, and saving records the change and corrects the reading.
     <Fact>
