@@ -100,6 +100,31 @@ Public Class Agua1Tests
         f.Close()
     End Sub
 
+    ' Categorias: a category saved and opened again from the search is not added a second time
+    ' when saved again, and deleting it reports success.
+    <Fact>
+    Public Sub CategoryOpenedAfterItsSaveIsNotAddedAgain()
+        DatabaseFixture.Scalar("delete from tb_agua_categoria where descricao like 'Chafariz%' or codigo = 96;" &
+            " insert into tb_agua_categoria (codigo, descricao) values (96, 'Chafariz antigo')")
+        Dim f = Forms.FrmAguaCategoria
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.TxtDescricao.Text = "Chafariz"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        f.BtPesquisar.PerformClick()
+        f.OptDescricao.Checked = True
+        f.TxtParam.Text = "Chafariz"
+        f.BtnConsultar.PerformClick()
+        f.DtGrid.Rows(0).Selected = True
+        Evento(f, "DtGrid_DoubleClick")
+        f.TxtDescricao.Text = "Chafariz público"
+        Caixas(Sub() f.BtSalvar.PerformClick())
+        Assert.Equal(2, N("select count(*) from tb_agua_categoria where descricao like 'Chafariz%'"))
+        Assert.Contains("Registro excluído com sucesso", Caixas(Sub() f.BtExcluir.PerformClick()))
+        Assert.Equal(1, N("select count(*) from tb_agua_categoria where descricao like 'Chafariz%'"))
+        f.Close()
+    End Sub
+
     ' A connection's first reading has none before it: the whole reading is its consumption.
     <Fact>
     Public Sub FirstReadingIsSavedWithTheWholeReadingAsConsumption()
