@@ -523,7 +523,8 @@ Partial Public Class FrmCadlig_Agua
 
     ''' <summary>
     ''' Builds a dd/mm/yyyy mask by appending "/" after the 2nd and 5th character, unless the key is
-    ''' backspace (8). For example "01" plus "0" gives "01/0", and "01/02" plus "2" gives "01/02/2".
+    ''' backspace (8) or rejected (0). For example "01" plus "0" gives "01/0", and "01/02" plus "2"
+    ''' gives "01/02/2".
     ''' </summary>
     Private Sub TxtData_Instalacao_Hidrometro_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtData_Instalacao_Hidrometro.KeyPress
         Dim ascii As Int16 = Asc(e.KeyChar)
@@ -531,7 +532,7 @@ Partial Public Class FrmCadlig_Agua
         ascii = ValidaTextBox.SoNumeros(ascii)
         If ascii = 0 Then e.Handled = True
 
-        If (Len(TxtData_Instalacao_Hidrometro.Text) = 2 Or Len(TxtData_Instalacao_Hidrometro.Text) = 5) And ascii <> 8 Then
+        If (Len(TxtData_Instalacao_Hidrometro.Text) = 2 Or Len(TxtData_Instalacao_Hidrometro.Text) = 5) And ascii <> 8 And ascii <> 0 Then
             TxtData_Instalacao_Hidrometro.Text = TxtData_Instalacao_Hidrometro.Text & "/"
             TxtData_Instalacao_Hidrometro.SelectionStart = Len(TxtData_Instalacao_Hidrometro.Text) + 1
         End If

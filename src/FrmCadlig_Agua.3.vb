@@ -461,9 +461,9 @@ Partial Public Class FrmCadlig_Agua
             e.Handled = True
         End If
 
-        ' Backspace (code 8) is excluded so that deleting past a slash does not add it back. A
-        ' rejected key arrives here with code 0, so it still appends the slash at those lengths.
-        If (Len(TxtData_Beneficio.Text) = 2 Or Len(TxtData_Beneficio.Text) = 5) And XCODIGO <> 8 Then
+        ' Backspace (code 8) is excluded so that deleting past a slash does not add it back, and a
+        ' rejected key (code 0) adds none either.
+        If (Len(TxtData_Beneficio.Text) = 2 Or Len(TxtData_Beneficio.Text) = 5) And XCODIGO <> 8 And XCODIGO <> 0 Then
             TxtData_Beneficio.Text = TxtData_Beneficio.Text & "/"
             ' Setting Text moves the caret, so it is put back at the end; the pending character
             ' then lands after the slash.
@@ -482,7 +482,7 @@ Partial Public Class FrmCadlig_Agua
             e.Handled = True
         End If
 
-        If (Len(TxtData_Termino.Text) = 2 Or Len(TxtData_Termino.Text) = 5) And XCODIGO <> 8 Then
+        If (Len(TxtData_Termino.Text) = 2 Or Len(TxtData_Termino.Text) = 5) And XCODIGO <> 8 And XCODIGO <> 0 Then
             TxtData_Termino.Text = TxtData_Termino.Text & "/"
             TxtData_Termino.SelectionStart = Len(TxtData_Termino.Text) + 1
         End If
