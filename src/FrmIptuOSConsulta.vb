@@ -193,7 +193,7 @@ Public Class FrmIptuOSConsulta
     ''' characters, a slash is appended before the new key is inserted. Typing 1, 5 gives "15"; the
     ''' next digit first adds "/", giving "15/" plus that digit. MaxLength 10 then stops at the full
     ''' two/two/four-digit form that ImprimirRelatorio slices with Mid. Code 8 is the ASCII
-    ''' backspace, so deleting never adds a slash.
+    ''' backspace, so deleting never adds a slash; a dropped key adds none either.
     ''' </summary>
     Private Sub txtDataAbertura_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtDataAbertura.KeyPress
 
@@ -207,7 +207,7 @@ Public Class FrmIptuOSConsulta
         End If
 
         If Len(txtDataAbertura.Text) = 2 Or Len(txtDataAbertura.Text) = 5 Then
-            If bKcode <> 8 Then
+            If bKcode <> 8 And bKcode <> 0 Then
                 txtDataAbertura.Text = txtDataAbertura.Text + "/"
                 ' A caret position past the end is clamped to the end of the text, so the typed
                 ' character lands after the new slash.

@@ -34,7 +34,7 @@ Public Class FrmIptuOSEncerramento
     Private Sub txtDataAbertura_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtDataAbertura.KeyPress
         Dim ch As Short = ValidaTextBox.SoNumeros(Asc(e.KeyChar))
         If ch = 0 Then e.Handled = True
-        If (Len(txtDataAbertura.Text) = 2 Or Len(txtDataAbertura.Text) = 5) And ch <> 8 Then
+        If (Len(txtDataAbertura.Text) = 2 Or Len(txtDataAbertura.Text) = 5) And ch <> 8 And ch <> 0 Then
             txtDataAbertura.Text = txtDataAbertura.Text & "/"
             txtDataAbertura.SelectionStart = Len(txtDataAbertura.Text) + 1
         End If
