@@ -442,6 +442,11 @@ Public Class FrmIptuOSConsulta
 
         'Data de Abertura
         If dataAbertura <> "" Then
+            Dim dtAbertura As Date
+            If Not Date.TryParseExact(dataAbertura, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAbertura) Then
+                MsgBox("Data de abertura inválida!")
+                Exit Sub
+            End If
             ' Rearranges the typed date from positions 1-2 (day), 4-5 (month) and 7-10 (year) into
             ' year-month-day text, and doubles any quote. Casting to DATE compares the day only,
             ' so every time on that day matches.
