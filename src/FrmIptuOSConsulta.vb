@@ -473,7 +473,7 @@ Public Class FrmIptuOSConsulta
         'ORDER BY
 
         'Verifica qual campo está marcado para poder assim definir o campo para a ordenação
-        If chkStatus.Checked = True Or chkAbertura.Checked = True Or chkConclusao.Checked = True Or chkExclusao.Checked = True Or chkContribuinte.Checked = True Or chkLigacao.Checked = True Or chkOcorrencia.Checked = True Or chkServico.Checked = True Then
+        If chkStatus.Checked = True Or chkOS.Checked = True Or chkAbertura.Checked = True Or chkConclusao.Checked = True Or chkExclusao.Checked = True Or chkContribuinte.Checked = True Or chkLigacao.Checked = True Or chkOcorrencia.Checked = True Or chkServico.Checked = True Then
 
             'Variável para controlar o uso da vírgula no sql
             Dim v As String = ""
