@@ -120,7 +120,7 @@ Public Class frmRelLigacoesAgua
                 & "LEFT JOIN dbo.tb_cidades AS cidades_comp ON dbo.tb_cadlig_agua.cidade_entrega = cidades_comp.CidadeID " _
                 & "LEFT JOIN dbo.tb_estados AS estados_comp ON dbo.tb_cadlig_agua.uf_entrega = estados_comp.EstadoID " _
                 & "AND cidades_comp.EstadoID = estados_comp.EstadoID " _
-                & "LEFT JOIN (SELECT TOP 1 * from tb_cadbanc) as wbanco ON dbo.tb_cadlig_agua.banco = wbanco.banco " _
+                & "OUTER APPLY (SELECT TOP 1 * from tb_cadbanc WHERE tb_cadbanc.banco = dbo.tb_cadlig_agua.banco) as wbanco " _
                 & "LEFT JOIN dbo.tb_cobranca_agua ON dbo.tb_cadlig_agua.codigo_cobranca = dbo.tb_cobranca_agua.codigo " _
                 & "and tb_cobranca_agua.exercicio = " & WkExercicio _
                 & " LEFT JOIN dbo.tb_tipoisencao ON ISNULL(dbo.tb_cadlig_agua.codigo_isencao, 0) = dbo.tb_tipoisencao.codigo " _
@@ -183,7 +183,7 @@ Public Class frmRelLigacoesAgua
                 & "LEFT JOIN dbo.tb_cidades AS cidades_comp ON dbo.tb_cadlig_agua.cidade_entrega = cidades_comp.CidadeID " _
                 & "LEFT JOIN dbo.tb_estados AS estados_comp ON dbo.tb_cadlig_agua.uf_entrega = estados_comp.EstadoID " _
                 & "AND cidades_comp.EstadoID = estados_comp.EstadoID " _
-                & "LEFT JOIN (SELECT TOP 1 * from tb_cadbanc) as wbanco ON dbo.tb_cadlig_agua.banco = wbanco.banco " _
+                & "OUTER APPLY (SELECT TOP 1 * from tb_cadbanc WHERE tb_cadbanc.banco = dbo.tb_cadlig_agua.banco) as wbanco " _
                 & "LEFT JOIN dbo.tb_cobranca_agua ON isnull(dbo.tb_cadlig_agua.codigo_cobranca,0) = dbo.tb_cobranca_agua.codigo " _
                 & "LEFT JOIN dbo.tb_tipoisencao ON isnull(dbo.tb_cadlig_agua.codigo_isencao,0) = dbo.tb_tipoisencao.codigo " _
                 & "LEFT JOIN dbo.tb_setor_agua ON dbo.tb_cadlig_agua.cod_setor = dbo.tb_setor_agua.codigo " _
