@@ -613,6 +613,34 @@ Public Class Agua2Tests
         Assert.Equal(3, linhas.Count(Function(l) l.StartsWith("E") AndAlso l.Contains("98000")))
     End Sub
 
+    ' The bills' message goes out as A02 lines broken between words, none of its text lost or
+    ' repeated, in the file written inside the folder typed (no closing separator).
+    <Fact>
+    Public Sub HandheldFileCarriesTheMessageInTheFolderTyped()
+        DatabaseFixture.Scalar("delete from tb_leiturista_agua where codigo = 98; insert into tb_leiturista_agua (codigo, nome) values (98, 'Leitor Dois');" &
+            " delete from tb_agua_categoria where codigo = 0; insert into tb_agua_categoria (codigo, descricao) values (0, 'Residencial')")
+        Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_mensagem")
+        If IO.Directory.Exists(pasta) Then IO.Directory.Delete(pasta, True)
+        Dim f = Forms.FrmAguaArquivoTexto
+        f.Show()
+        f.cmbTipo.SelectedIndex = 0
+        f.txtCaminho.Text = pasta
+        f.txtExercicio.Text = "2095"
+        f.txtMes.Text = "6"
+        f.txtVencimento.Value = New Date(2095, 7, 10)
+        f.CmbLeiturista.SelectedValue = 98
+        f.TxtRazao.Text = "95"
+        f.TxtRota.Text = "95"
+        f.Button4.PerformClick()
+        f.txtMensagem1.Text = "Economize agua. Conserte os vazamentos e feche a torneira ao escovar os dentes. Sua conta agradece."
+        Dim avisos = Caixas(Sub() f.btnGerar.PerformClick())
+        f.Close()
+        SaveSetting("BeldaTia", "Padrao", "instrucoes_carga_agua", "")
+        Assert.Contains("Final Da Operação!", avisos)
+        Dim a02 = IO.File.ReadAllLines(IO.Directory.GetFiles(pasta, "*.REM").Single()).Where(Function(l) l.StartsWith("A02"))
+        Assert.Equal("ECONOMIZE AGUA. CONSERTE OS VAZAMENTOS E FECHE A TORNEIRA AO ESCOVAR OS DENTES. SUA CONTA AGRADECE.", String.Join(" ", a02.Select(Function(l) l.Substring(7).Trim())))
+    End Sub
+
     ''' <summary>Calculates and posts month 3 of 2095 for the three connections (4, 16 and 35 m³).</summary>
     Private Shared Sub MesCalculado()
         Leitura(980001, 3, 104, 4)
