@@ -11,7 +11,11 @@ Public Class dbIptu_subponto
             sql.Fill(dt)
             Return (dt)
         Catch ex As Exception
-            Return (MsgBox("Erro ao carregar os pontos. Por favor entre em contato com a Norlevo Software!"))
+            MsgBox("Erro ao carregar os pontos. Por favor entre em contato com a Norlevo Software!")
+            Dim vazio As New DataTable
+            vazio.Columns.Add("codigo")
+            vazio.Columns.Add("descricao")
+            Return (vazio)
         End Try
     End Function
 End Class
