@@ -14,7 +14,7 @@ Public Class dbLivroDividaParametro
             FrmLivroDividaParametro.CmbSistema.DisplayMember = "coluna12"
             FrmLivroDividaParametro.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
