@@ -76,6 +76,7 @@ Public Class FrmAlteraContriFinan
         Dim dr As DialogResult = frmPesqContribuinte.ShowDialog()
 
         Dim key As String = frmPesqContribuinte.codContrib
+        frmPesqContribuinte.Dispose()
 
         ' In VB, a Nothing string compares equal to "", so both tests catch an empty result, which
         ' sends focus back to the code box.
@@ -246,6 +247,7 @@ Public Class FrmAlteraContriFinan
         Dim dr As DialogResult = frmPesqContribuinte.ShowDialog()
 
         Dim key As String = frmPesqContribuinte.codContrib
+        frmPesqContribuinte.Dispose()
 
         If key = Nothing Or key = "" Then
             TxtContribuinteNovo.Focus()
