@@ -598,7 +598,7 @@ Partial Class FrmConfiguracaoWeb_Adm
         Me.txtUsuarioFTP.Location = New System.Drawing.Point(6, 79)
         Me.txtUsuarioFTP.MaxLength = 100
         Me.txtUsuarioFTP.Name = "txtUsuarioFTP"
-        Me.txtUsuarioFTP.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
+        Me.txtUsuarioFTP.PasswordChar = Global.Microsoft.VisualBasic.ChrW(0)
         Me.txtUsuarioFTP.Size = New System.Drawing.Size(169, 24)
         Me.txtUsuarioFTP.TabIndex = 58
         '
