@@ -337,7 +337,7 @@ Module CadSis
         ' The four characters before ".EXE" choose the settings key. For example,
         ' "C:\Sis\agua.EXE" gives "agua" and reads BWarrecadacaoagua; any other name reads
         ' BWarrecadacao.
-        wkEscolha = InStr(caminhoEXE, ".EXE")
+        wkEscolha = InStr(1, caminhoEXE, ".EXE", CompareMethod.Text)
         If wkEscolha > 0 Then
             caminhoEXE = Mid(caminhoEXE, wkEscolha - 4, 4)
         End If
@@ -394,7 +394,7 @@ Module CadSis
         wkEscolha = 0
         ' Same executable-name rule as in parametros_inicial_PDF: only an "agua" executable reads
         ' the BWarrecadacaoagua key.
-        wkEscolha = InStr(caminhoEXE, ".EXE")
+        wkEscolha = InStr(1, caminhoEXE, ".EXE", CompareMethod.Text)
         If wkEscolha > 0 Then
             caminhoEXE = Mid(caminhoEXE, wkEscolha - 4, 4)
         End If

@@ -37,10 +37,9 @@ Public Class FrmImpressao_Agua
         End If
 
         Dim NomeAplic As String = System.Windows.Forms.Application.ExecutablePath
-        ' ".EXE" is matched case-sensitively, so a lowercase ".exe" path leaves NomeAplic as the
-        ' full path and the "BeldaTia" key is used. For "...\agua.EXE", Mid takes the four
-        ' characters before the dot and gives "agua".
-        Dim intLocp As Integer = InStr(NomeAplic, ".EXE", vbBinaryCompare)
+        ' ".EXE" is matched in any case. For "...\agua.exe", Mid takes the four characters
+        ' before the dot and gives "agua"; any other name uses the "BeldaTia" key.
+        Dim intLocp As Integer = InStr(NomeAplic, ".EXE", vbTextCompare)
         If intLocp > 0 Then
             NomeAplic = Mid(NomeAplic, intLocp - 4, 4)
         End If
@@ -153,7 +152,7 @@ Public Class FrmImpressao_Agua
         objImpressao_Agua.Limpar()
 
         Dim NomeAplic As String = System.Windows.Forms.Application.ExecutablePath
-        Dim intLocp As Integer = InStr(NomeAplic, ".EXE", vbBinaryCompare)
+        Dim intLocp As Integer = InStr(NomeAplic, ".EXE", vbTextCompare)
         If intLocp > 0 Then
             NomeAplic = Mid(NomeAplic, intLocp - 4, 4)
         End If
