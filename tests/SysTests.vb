@@ -110,6 +110,11 @@ Public Class SysTests
         Dim db As New dbControleAcessoMenu
         Dim grupo = db.GravarGrupo(0, "Caixa", "", "S")
         db.GravarUsuariosDoGrupo(grupo, New List(Of Integer) From {id})
+        ' The screen opens on the group with its user ticked, so saving the users keeps him.
+        Using f As New FrmControleAcessoMenu
+            f.Show()
+            Assert.Equal({"Nome lia (lia)"}, f.lstUsuariosGrupo.CheckedItems.Cast(Of Object).Select(Function(u) u.ToString))
+        End Using
         Using m As New MdiPrincipal
             Dim itens = {m.UsuáriosToolStripMenuItem, m.ParâmetrosDoSistemaToolStripMenuItem, m.BackupCópiaDeSegurançaToolStripMenuItem}
             db.GravarMenusDoGrupo(grupo, itens.Select(Function(i) New MenuPermissaoItem With {.MenuName = i.Name, .Liberado = True}).ToList)
