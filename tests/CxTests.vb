@@ -309,6 +309,28 @@ Public Class CxTests
         caixa.Close()
     End Sub
 
+    ' An overdue notice read at the cashier costs more than the notice charges, so its settlement is
+    ' refused; the refused payment neither enters the total nor is released for authentication.
+    <Fact>
+    Public Sub NotificacaoRecusadaNaoEntraNoCaixa()
+        AbrirMovimento()
+        Dim vencimento As Date = Today.AddMonths(-2)
+        Dim id As Integer = CInt(N("INSERT INTO tb_notificacao (vencimento) VALUES ('" & Format(vencimento, "yyyy-MM-dd") & "'); SELECT SCOPE_IDENTITY()"))
+        N("INSERT INTO tb_notificacao_debitos (id_notificacao, notificacao_exercicio, notificacao_numero, contribuinte, valor_corrigido) VALUES (" & id & ", " & Today.Year & ", " & id & ", 8801, 200)")
+        Dim caixa = Forms.FrmCaixa
+        caixa.Show()
+        caixa.TxtPagamento.Text = Format(Today, "dd/MM/yyyy")
+        Assert.Empty(Ler(caixa, LinhaDigitavel(200D, "8" & id.ToString.PadLeft(14, "0"c) & Format(Today, "yy"), vencimento)))
+        Assert.Equal("NOTIF", caixa.TxtTipo.Text)
+        caixa.TxtDinheiro.Text = "300,00"
+        Evento(caixa, "TxtDinheiro_LostFocus")
+        Dim acumulado As String = caixa.TxtAcumulado.Text
+        Assert.NotEmpty(Caixas(Sub() caixa.Button4.PerformClick()))
+        Assert.Equal(acumulado, caixa.TxtAcumulado.Text)
+        Assert.False(caixa.Button6.Enabled)
+        caixa.Close()
+    End Sub
+
     ' A DAM of two debts paid at the cashier settles both at the value it charged and records the
     ' DAM's payment; read again it is refused; excluding its settlement returns both debts to unpaid.
     <Fact>
