@@ -49,9 +49,9 @@ Public Class FrmEscritorio_Fiscal
                     End If
                 End If
 
-                MsgBox("Escritório Salvo com sucesso!", MsgBoxStyle.Information)
                 ' With no state or city chosen, SelectedValue is Nothing and CInt turns it into 0.
                 .Gravar(CInt(Me.TxtCodigo.Text), Me.TxtNome.Text, Me.TxtCpf.Text, Me.TxtRg.Text, Me.TxtCnpj.Text, Me.TxtRua.Text, Me.TxtNumero.Text, Me.TxtBairro.Text, Me.TxtComplemento.Text, CInt(Me.CmbCidade.SelectedValue), CInt(Me.CmbUf.SelectedValue), Me.TxtCep.Text, Me.TxtTel_Residencial.Text, Me.TxtTel_Comercial.Text, Me.TxtCelular.Text, Me.TxtNacionalidade.Text, Me.TxtEmail.Text, Me.txtSenha.Text)
+                MsgBox("Escritório Salvo com sucesso!", MsgBoxStyle.Information)
                 Call CadSis.BotaoInicio(Me.ToolBotoes, Me.Frame)
                 Call .limpar()
             End With
