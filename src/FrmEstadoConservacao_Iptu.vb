@@ -41,8 +41,8 @@ Public Class FrmEstadoConservacao_Iptu
 
     Private Sub BtIncluir_Click(sender As Object, e As EventArgs) Handles BtIncluir.Click
 
-        ' Only year and code are required here; description and value are not checked.
-        If (TxtExercicio.Text <> "") And (TxtCodigo.Text <> "") Then
+        ' Year, code and value are required here; description is not checked.
+        If (TxtExercicio.Text <> "") And (TxtCodigo.Text <> "") And (TxtValor.Text <> "") Then
 
             ' A result above 0 means this year/code pair already exists, so saving would replace
             ' it.
