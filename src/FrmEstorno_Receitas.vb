@@ -66,6 +66,7 @@ Public Class FrmEstorno_Receitas
         ' rbDAM switches how the selected grid row is read. Normal mode reads twelve cells, DAM
         ' mode reads cells 0, 1, 2 and 4.
         If rbDAM.Checked = False Then
+            Dim wLido As Boolean = False
             Try
                 ' CurrentRow is Nothing when no row is selected. The resulting exception is caught
                 ' below.
@@ -85,6 +86,7 @@ Public Class FrmEstorno_Receitas
                 wValor = Me.GridItens.Rows.Item(i).Cells(10).Value.ToString
                 wCodigoBarras = Me.GridItens.Rows.Item(i).Cells(9).Value.ToString
                 wCodReceita = Me.GridItens.Rows.Item(i).Cells(8).Value.ToString
+                wLido = True
 
                 ' WkMovimento and WkEncerrado are tested right after VerificaMovimento, so the
                 ' checks see the state it leaves.
@@ -97,7 +99,7 @@ Public Class FrmEstorno_Receitas
                 End If
 
                 ' A reversal dated on or before the closing date of the cash period is refused.
-                If Me.TxtDataExclusao.Value <= WkEncerrado Then
+                If Me.TxtDataExclusao.Value.Date <= WkEncerrado Then
 
                     MsgBox("Data da exclusão inválida!, movimento encerrado!")
 
@@ -135,7 +137,13 @@ Public Class FrmEstorno_Receitas
                     End If
                 End If
             Catch ex As Exception
-                MsgBox("Nenhum registro selecionado para exclusão!")
+                If Not wLido Then
+                    MsgBox("Nenhum registro selecionado para exclusão!")
+                Else
+                    MsgBox("Erro no extorno da baixa, contate o suporte técnico! " & ex.Message)
+                    Me.objEstorno_Receitas.ConsultaDivida(CmbContribuinte.SelectedValue, CmbSistema.SelectedValue, TxtCadastro.Text, TxtAno.Text, TxtMes.Text, _
+                                                          TxtParcela.Text, TxtCodDivida.Text, TxtCodSubDivida.Text, rbDAM.Checked, TxtDam.Text)
+                End If
             End Try
         Else
             Dim vBaixas As String
