@@ -72,7 +72,11 @@ Public Class FrmExclusaoBaixaDam
                 End If
             End If
         Catch ex As Exception
-            MsgBox("Nenhum registro selecionado para exclusão!")
+            If GridItens.CurrentRow Is Nothing Then
+                MsgBox("Nenhum registro selecionado para exclusão!")
+            Else
+                MsgBox(ex.Message)
+            End If
         End Try
     End Sub
 End Class
