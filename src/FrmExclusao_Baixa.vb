@@ -105,9 +105,13 @@ Public Class FrmExclusao_Baixa
             End If
 
         Catch ex As Exception
-            ' Any exception in the Try block ends here, so every failure shows this same
-            ' no-selection message.
-            MsgBox("Nenhum registro selecionado para exclusão!")
+            ' Any exception in the Try block ends here; with no row selected the no-selection
+            ' message is shown, otherwise the actual error is shown.
+            If GridItens.CurrentRow Is Nothing Then
+                MsgBox("Nenhum registro selecionado para exclusão!")
+            Else
+                MsgBox("Erro no extorno da baixa: " & ex.Message)
+            End If
         End Try
 
     End Sub
