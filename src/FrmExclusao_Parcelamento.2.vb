@@ -149,7 +149,7 @@ Public Class FrmExclusao_Parcelamento
                     Resposta = objExclusao_Parcelamento.atualizafinan(WkSist, WkCodi, WkNume, WkSubD, WkEmis, WkNumes)
                     If Resposta = "" Then
                         Resposta = objExclusao_Parcelamento.atualizaParcelamento(WkNumes, TxtDataExclusao.Value)
-                        Resposta = objExclusao_Parcelamento.AtualizaVinculoAgua(WkNumes, TxtDataExclusao.Value)
+                        If Resposta = "" Then Resposta = objExclusao_Parcelamento.AtualizaVinculoAgua(WkNumes, TxtDataExclusao.Value)
                         If Resposta = "" Then
                             MsgBox("Exclusão Efetuada com Sucesso!")
                             objExclusao_Parcelamento.ConsultaDivida(CInt(CmbContribuinte.SelectedValue), CStr(CmbSistema.SelectedValue), TxtCadastro.Text)
