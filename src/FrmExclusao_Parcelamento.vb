@@ -174,7 +174,7 @@ Public Class FrmExclusao_Parcelamento
                 mensagem = objExclusao_Parcelamento.atualizafinan(sistema, cadastro, divida, subdivida, dataparcelamento, numero)
                 If mensagem = "" Then
                     mensagem = objExclusao_Parcelamento.atualizaParcelamento(numero, TxtDataExclusao.Value)
-                    mensagem = objExclusao_Parcelamento.AtualizaVinculoAgua(numero, TxtDataExclusao.Value)
+                    If mensagem = "" Then mensagem = objExclusao_Parcelamento.AtualizaVinculoAgua(numero, TxtDataExclusao.Value)
                     If mensagem = "" Then
                         MsgBox("Exclusão Efetuada com Sucesso!")
                         ' The grid is queried again with the same arguments so the deleted
