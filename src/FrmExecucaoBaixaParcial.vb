@@ -157,6 +157,11 @@ Public Class FrmExecucaoBaixaParcial
             TxtCredito.Focus()
             Exit Sub
         End If
+        If TxtPagamento.Text = "" Then
+            MsgBox("Data de Pagamento Obrigatória!")
+            TxtPagamento.Focus()
+            Exit Sub
+        End If
         ' The credit date may equal the payment date but never be earlier.
         If CDate(TxtCredito.Text) < CDate(TxtPagamento.Text) Then
             MsgBox("Data do crédito inferior a data do pagamento!")
