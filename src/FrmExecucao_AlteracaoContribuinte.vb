@@ -70,10 +70,14 @@ Public Class FrmExecucao_AlteracaoContribuinte
     Private Sub CmbContribuinte_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbContribuinte.SelectedIndexChanged
         Try
             ' Copying the selected value into TxtContribuinte raises its TextChanged, which clears
-            ' the combo when the value is empty. Any exception in this handler is swallowed.
+            ' the combo when the value is empty. A failed lookup of the new taxpayer is reported and
+            ' clears the code; any other exception in this handler is swallowed.
             TxtContribuinte.Text = CmbContribuinte.SelectedValue
             If TxtContribuinte.Text <> "" Then
-                objExecucao_AlteracaoContribuinte.BuscaContribuinteNovo(TxtContribuinte.Text)
+                If objExecucao_AlteracaoContribuinte.BuscaContribuinteNovo(TxtContribuinte.Text) = "Erro" Then
+                    MsgBox("Erro ao buscar dados do Contribuinte!")
+                    TxtContribuinte.Text = ""
+                End If
             End If
         Catch ex As Exception
 
@@ -100,6 +104,10 @@ Public Class FrmExecucao_AlteracaoContribuinte
         ' An empty taxpayer name means no certificate has been loaded by the search.
         If TxtExercicio.Text = "" Or TxtCda.Text = "" Or LblNomeContribuinte.Text = "" Then
             MsgBox("CDA Inválida para Alteração!")
+            Exit Sub
+        End If
+        If TxtContribuinte.Text = "" Then
+            MsgBox("Novo Contribuinte Obrigatório!")
             Exit Sub
         End If
         If MsgBox("Confirma Atualização da CDA " & TxtExercicio.Text & "/" & TxtCda.Text, MsgBoxStyle.YesNo) = MsgBoxResult.No Then
