@@ -216,15 +216,18 @@ Public Class FrmExecucao_Exclusao
     End Sub
 
     ''' <summary>
-    ''' The lookup result goes into the disabled code field, which in turn fills the name. CInt
-    ''' throws for certificate numbers above 2147483647, which the 10-character field allows.
+    ''' The lookup result goes into the disabled code field, which in turn fills the name. A
+    ''' certificate number above 2147483647, which the 10-character field allows, is not found.
     ''' </summary>
     Private Sub TxtCertidao_Inicial_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCertidao_Inicial.LostFocus
 
         If TxtExercicio.Text <> "" And TxtCertidao_Inicial.Text <> "" Then
             Dim Retorno As String = ""
 
-            Retorno = objExecucao_Exclusao.BuscaContribuinteExecucao(CInt(TxtExercicio.Text), CInt(TxtCertidao_Inicial.Text))
+            Dim Certidao As Integer
+            If Integer.TryParse(TxtCertidao_Inicial.Text, Certidao) Then
+                Retorno = objExecucao_Exclusao.BuscaContribuinteExecucao(CInt(TxtExercicio.Text), Certidao)
+            End If
             If Retorno <> "" Then
                 TxtContribuinte_Inicial.Text = Retorno
             Else
@@ -261,7 +264,10 @@ Public Class FrmExecucao_Exclusao
         If TxtExercicio.Text <> "" And TxtCertidao_Final.Text <> "" Then
             Dim Retorno As String = ""
 
-            Retorno = objExecucao_Exclusao.BuscaContribuinteExecucao(CInt(TxtExercicio.Text), CInt(TxtCertidao_Final.Text))
+            Dim Certidao As Integer
+            If Integer.TryParse(TxtCertidao_Final.Text, Certidao) Then
+                Retorno = objExecucao_Exclusao.BuscaContribuinteExecucao(CInt(TxtExercicio.Text), Certidao)
+            End If
             If Retorno <> "" Then
                 TxtContribuinte_Final.Text = Retorno
             Else
