@@ -194,6 +194,19 @@ Public Class FrmExecucao_Exclusao
 
     End Sub
 
+    ''' <summary>
+    ''' Editing the year empties the taxpayer boxes, so Save cannot pass with a taxpayer looked up
+    ''' for another year.
+    ''' </summary>
+    Private Sub TxtExercicio_TextChanged(sender As System.Object, e As System.EventArgs) Handles TxtExercicio.TextChanged
+        If TxtExercicio.Focused Then
+            TxtContribuinte_Inicial.Text = ""
+            TxtContribuinteIni.Text = ""
+            TxtContribuinte_Final.Text = ""
+            TxtContribuinteFinal.Text = ""
+        End If
+    End Sub
+
     Private Sub TxtConsExerc_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConsExerc.KeyPress
         Dim Codigo As Int16
         Codigo = Asc(e.KeyChar)
