@@ -2,6 +2,10 @@ Public Class FrmExecucao_LivroFolha
 
     Protected objExecucao_LivroFolha As New dbExecucao_LivroFolha
 
+    ' Exercise and certificate used for the last listing, reused when the grid is reloaded.
+    Private intExercicioConsultado As Integer
+    Private intCertidaoConsultada As Integer
+
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         If TxtExercicio.Text = "" Then
             MsgBox("Exercício Obrigatório!")
@@ -20,7 +24,10 @@ Public Class FrmExecucao_LivroFolha
         Me.TxtLivro.Text = ""
         Me.TxtFolha.Text = ""
 
-        Call objExecucao_LivroFolha.ConsultaDivida(CInt(Me.TxtExercicio.Text), CInt(Me.TxtCertidao.Text))
+        intExercicioConsultado = CInt(Me.TxtExercicio.Text)
+        intCertidaoConsultada = CInt(Me.TxtCertidao.Text)
+
+        Call objExecucao_LivroFolha.ConsultaDivida(intExercicioConsultado, intCertidaoConsultada)
 
     End Sub
 
@@ -117,7 +124,7 @@ Public Class FrmExecucao_LivroFolha
 
             ' The list is reloaded after success or error, so the grid shows the stored book and
             ' page.
-            Call objExecucao_LivroFolha.ConsultaDivida(CInt(Me.TxtExercicio.Text), CInt(Me.TxtCertidao.Text))
+            Call objExecucao_LivroFolha.ConsultaDivida(intExercicioConsultado, intCertidaoConsultada)
 
         Else
             MsgBox("Operação Cancelada!")
