@@ -5,7 +5,7 @@ Public Class FrmExportaLeituraAndroid
     Private Sub BtLocalizar_Click(sender As Object, e As EventArgs) Handles BtLocalizar.Click
         OpenFileDialog1.Multiselect = False
         OpenFileDialog1.Title = "Selecionar Banco de Dados"
-        OpenFileDialog1.InitialDirectory = "Desktop"
+        OpenFileDialog1.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
         OpenFileDialog1.Filter = "(*.sql)|*.sql|(*.db)|*.db"
         OpenFileDialog1.CheckFileExists = True
         OpenFileDialog1.CheckPathExists = True
