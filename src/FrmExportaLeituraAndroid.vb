@@ -51,10 +51,14 @@ Public Class FrmExportaLeituraAndroid
             PictureCarregando.Visible = True
             PictureCarregando.Refresh()
 
-            Retorno = CStr(objExportaLeituraAndroid.exportar(CDbl(TxtIdBoletim.Text), TxtCaminho.Text))
-
-            PictureCarregando.Visible = False
-            PictureCarregando.Refresh()
+            Try
+                Retorno = CStr(objExportaLeituraAndroid.exportar(CDbl(TxtIdBoletim.Text), TxtCaminho.Text))
+            Catch ex As Exception
+                Retorno = "Erro: " & ex.Message
+            Finally
+                PictureCarregando.Visible = False
+                PictureCarregando.Refresh()
+            End Try
 
             If Retorno = "" Then
                 MsgBox("Banco Carregado com Sucesso!. Inserir no dispositivo móvel!.")
