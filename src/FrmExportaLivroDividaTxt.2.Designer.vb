@@ -132,7 +132,7 @@ Partial Class FrmExportaLivroDividaTxt
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(379, 173)
+        Me.ClientSize = New System.Drawing.Size(379, 301)
         Me.Controls.Add(Me.LblStatus)
         Me.Controls.Add(Me.LblTotalLivro)
         Me.Controls.Add(Me.BtnSaIr)
