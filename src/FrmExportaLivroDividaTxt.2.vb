@@ -11,7 +11,6 @@ Public Class FrmExportaLivroDividaTxt
     ''' and only an empty return string counts as success.
     ''' </summary>
     Private Sub BtnGerar_Click(sender As Object, e As EventArgs) Handles BtnGerar.Click
-        Cursor = Cursors.WaitCursor
         If TxtExercicio.Text = "" Then
             MsgBox("Favor Informar o Exercício !!!")
             TxtExercicio.Focus()
@@ -23,9 +22,13 @@ Public Class FrmExportaLivroDividaTxt
             Exit Sub
         End If
 
+        Cursor = Cursors.WaitCursor
         Dim db As New dbExportaLivroDividaTxt
-        If db.Gerar(TxtExercicio.Text, TxtNumeroLivro.Text) = "" Then
+        Dim sRetorno As String = db.Gerar(TxtExercicio.Text, TxtNumeroLivro.Text)
+        If sRetorno = "" Then
             LblTotalLivro.Text = "Arquivo Txt Gerado C:\NorlevoSoftware\LivroDivida.txt"
+        Else
+            MsgBox(sRetorno)
         End If
         Cursor = Cursors.Arrow
     End Sub
