@@ -250,6 +250,7 @@ Public Class FrmExtrato_Dam
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Frame.Enabled = True
         Button7.Enabled = True
+        WValor_orig = 0
         WGeraDam = ""
         objExtrato_Dam.Limpar()
         TxtVencimento.Focus()
@@ -285,7 +286,7 @@ Public Class FrmExtrato_Dam
                     ' The comparison converts the text under the current culture; "S" is sent
                     ' whenever the total differs from the value captured when the adjust panel was
                     ' last opened.
-                    If Convert.ToDouble(WValor_orig) <> TxtValorCorrigido.Text Then
+                    If WValor_orig <> 0 And Convert.ToDouble(WValor_orig) <> TxtValorCorrigido.Text Then
                         waltera_val = "S"
                     Else
                         waltera_val = ""
@@ -362,6 +363,10 @@ Public Class FrmExtrato_Dam
         Else
             ' With no rows in the grid, the "nada consta" template is printed instead.
             WRet = objExtrato_Dam.GravaExtrato(CmbContribuinte.SelectedValue, TxtVencimento.Text)
+            If WRet = "Erro" Then
+                MsgBox("Erro na geração do relatório!")
+                Exit Sub
+            End If
             Dim relatorio As Stimulsoft.Report.StiReport
             relatorio = New Stimulsoft.Report.StiReport
 
@@ -466,6 +471,9 @@ Public Class FrmExtrato_Dam
                                  TxtAno.Text, TxtAnoFinal.Text, TxtMes.Text, TxtParcela.Text, TxtCodDivida.Text, TxtCodSubDivida.Text,
                                                   TxtVencimento.Value, ChCorrecao.Checked, ChMulta.Checked, ChJuros.Checked,
                                          ChVencidos.Checked, ChUnica.Checked, ChParcelamento.Checked, WValorHonorarios)
+                    If ChUnica.Checked Then
+                        objExtrato_Dam.GerarDescontoUnica(TxtVencimento.Value.Date)
+                    End If
                 Else
                     ' Each opening recaptures the current totals as the originals used by Gravar.
                     FrameAlteraValor.Top = 250
