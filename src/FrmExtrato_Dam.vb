@@ -27,7 +27,8 @@ Public Class FrmExtrato_Dam
     ''' </summary>
     Dim WValorHonorarios As Decimal = 0
     ''' <summary>
-    ''' Snapshot of the totals taken when the override panel opens; Button3 sends these to Gravar
+    ''' Snapshot of the totals taken when the override panel opens, or by Button3 when no override
+    ''' was applied; Button3 sends these to Gravar
     ''' and compares WValor_orig with the final total to set the altered flag.
     ''' </summary>
     Dim WCorrecao_orig, Wmulta_orig, Wjuros_orig, WValor_orig As Decimal
@@ -298,6 +299,12 @@ Public Class FrmExtrato_Dam
                     End If
                 End If
                 If MsgBox("Confirma Geração Guia de Pagamento - DAM?", vbYesNo) = vbYes Then
+                    If Button2.Text <> "Desfazer" Then
+                        WValor_orig = CDec(TxtValorCorrigido.Text)
+                        WCorrecao_orig = CDec(TxtCorrecao.Text)
+                        Wmulta_orig = CDec(TxtMulta.Text)
+                        Wjuros_orig = CDec(TxtJuros.Text)
+                    End If
                     ' Converts WValor_orig and compares it with the displayed total. Any
                     ' difference marks the DAM as altered ("S"), so Gravar is told the value was
                     ' overridden, alongside the original correction, fine and interest.
@@ -380,6 +387,10 @@ Public Class FrmExtrato_Dam
             ' An empty grid prints the alternative "nada consta" template, keyed by a fresh
             ' generation code in the same way.
             WRetorno = objExtrato_Dam.GravaExtrato(CmbContribuinte.SelectedValue, TxtVencimento.Text)
+            If WRetorno = "Erro" Then
+                MsgBox("Erro na geração do relatório!")
+                Exit Sub
+            End If
             Dim report = New Stimulsoft.Report.StiReport()
             report.Load(CadSis.wk_caminho_rel & "\" & "rel_extrato_divida_nadaconsta.mrt")
             report.Dictionary.Databases.Clear()
