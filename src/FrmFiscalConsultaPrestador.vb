@@ -16,15 +16,17 @@ Public Class FrmFiscalConsultaPrestador
     Private Sub ConsultaGridControl_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConsultaGridControl.DoubleClick
         Try
             ' An empty or fully filtered grid ignores the double-click.
-            If ConsultaGridView.RowCount > 0 Then
-                ret_cadastro = ConsultaGridView.GetFocusedRowCellValue("cadastro")
-                ret_cpfcnpj = ConsultaGridView.GetFocusedRowCellValue("cpfcnpj")
-                ret_razaosocial = ConsultaGridView.GetFocusedRowCellValue("razaosocial")
+            If ConsultaGridView.RowCount > 0 AndAlso ConsultaGridView.FocusedRowHandle <> DevExpress.XtraGrid.GridControl.AutoFilterRowHandle Then
+                Dim cadastro As Double = ConsultaGridView.GetFocusedRowCellValue("cadastro")
+                Dim cpfcnpj As String = ConsultaGridView.GetFocusedRowCellValue("cpfcnpj")
+                Dim razaosocial As String = ConsultaGridView.GetFocusedRowCellValue("razaosocial")
+                ret_cadastro = cadastro
+                ret_cpfcnpj = cpfcnpj
+                ret_razaosocial = razaosocial
                 Close()
             End If
         Catch ex As Exception
-            ' The window stays open here, and fields assigned before the failing cell keep their
-            ' new values.
+            ' The window stays open here, and the fields keep their previous values.
             MsgBox("Erro ao selecionar Contribuinte!", MsgBoxStyle.Critical)
         End Try
     End Sub
