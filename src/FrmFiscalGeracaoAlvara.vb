@@ -22,7 +22,10 @@ Public Class FrmFiscalGeracaoAlvara
 
         If TxtCodigo_Mensagem.Text <> "" Then
             ' An empty code skips the lookup and leaves the current remark as it is.
-            TxtObservacoes.Text = objFiscalGeracaoAlvara.BuscaMensagem(CInt(TxtCodigo_Mensagem.Text))
+            Dim codigoMensagem As Integer
+            If Integer.TryParse(TxtCodigo_Mensagem.Text, codigoMensagem) Then
+                TxtObservacoes.Text = objFiscalGeracaoAlvara.BuscaMensagem(codigoMensagem)
+            End If
         End If
     End Sub
 
