@@ -13,7 +13,14 @@ Public Class FrmFiscalGrupoItem
             Exit Sub
         End If
         ' Gravar takes the code as an Integer and returns an empty string on success.
-        resposta = objFiscalGrupoItem.Gravar(CInt(TxtGrupo.Text), TxtDescricaoGrupo.Text)
+        Dim codigo As Integer
+        Try
+            codigo = CInt(TxtGrupo.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox("Erro - Código do grupo inválido!")
+            Exit Sub
+        End Try
+        resposta = objFiscalGrupoItem.Gravar(codigo, TxtDescricaoGrupo.Text)
         If resposta <> "" Then
             MsgBox("Erro na gravação do item!")
         Else
@@ -28,7 +35,14 @@ Public Class FrmFiscalGrupoItem
             MsgBox("Registro não encontrado para exclusão!")
             Exit Sub
         End If
-        objFiscalGrupoItem.DeletaRegistro(CInt(TxtGrupo.Text))
+        Dim codigo As Integer
+        Try
+            codigo = CInt(TxtGrupo.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox("Erro - Código do grupo inválido!")
+            Exit Sub
+        End Try
+        objFiscalGrupoItem.DeletaRegistro(codigo)
         objFiscalGrupoItem.AlimentaGrid(GridConsulta, GridView1)
         objFiscalGrupoItem.Limpar()
     End Sub
