@@ -126,6 +126,7 @@ Public Class FrmFiscalNotasEmitidas
                     TxtCpfCnpjPrestador.Text = cpfcnpj
                     TxtRazaoSocial.Text = FrmBuscarPrestador.ret_razaosocial
                 End If
+                FrmBuscarPrestador.Dispose()
             End If
         End If
 
@@ -177,6 +178,8 @@ Public Class FrmFiscalNotasEmitidas
             TxtRazaoSocial.Text = FrmBuscarPrestador.ret_razaosocial
 
         End If
+
+        FrmBuscarPrestador.Dispose()
 
     End Sub
 
