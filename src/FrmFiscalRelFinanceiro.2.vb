@@ -28,6 +28,7 @@ Public Class FrmFiscalRelFinanceiro
             CmbCadFiscal.DisplayMember = "razaosocial"
             CmbCadFiscal.ValueMember = "cpfcnpj"
         Catch ex As Exception
+            MsgBox("Erro ao carregar o cadastro fiscal: " & ex.Message)
         End Try
     End Sub
 
@@ -121,7 +122,7 @@ Public Class FrmFiscalRelFinanceiro
                 dtDataFinal.Focus()
                 Return
             End If
-            If dtDataInicial.Value.Date > dtDataFinal.Value.Date Then
+            If CDate(txtDataInicial.Text) > CDate(txtDataFinal.Text) Then
                 MsgBox("Data inicial não pode ser menor que a data final!")
                 dtDataInicial.Focus()
                 Return
