@@ -36,8 +36,8 @@ Public Class FrmFiscalTipoCadastro
                         Exit Sub
                     End If
                 End If
-                MsgBox("Tipo de cadastro gravado com sucesso!", MsgBoxStyle.Information)
                 .Gravar(CInt(TxtCodigo.Text), TxtDescricao.Text, TxtObservacao.Text)
+                MsgBox("Tipo de cadastro gravado com sucesso!", MsgBoxStyle.Information)
                 BotaoInicio(ToolBotoes, Frame)
                 objFiscalTipoCadastro.limpar()
             End With
