@@ -50,8 +50,8 @@ Public Class FrmFiscalTipoCadastro
                         Exit Sub
                     End If
                 End If
-                MsgBox("Tipo de cadastro gravado com sucesso!", vbInformation)
                 .Gravar(CInt(TxtCodigo.Text), TxtDescricao.Text, TxtObservacao.Text)
+                MsgBox("Tipo de cadastro gravado com sucesso!", vbInformation)
                 BotaoInicio(ToolBotoes, Frame)
                 objFiscalTipoCadastro.limpar()
             End With
