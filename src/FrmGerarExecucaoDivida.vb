@@ -2,8 +2,8 @@ Public Class FrmGerarExecucaoDivida
 
     Protected objGerarExecucaoDivida As New dbGerarExecucaoDivida
     ''' <summary>
-    ''' Set to "S" when the user declines the warning in RaTodos_CheckedChanged. RaTodos_MouseClick
-    ''' reads it to move the selection back to RaAbertoDA.
+    ''' Set to "S" when the user declines the warning in RaTodos_CheckedChanged, which moves the
+    ''' selection back to RaAbertoDA. RaTodos_MouseClick reads it as well.
     ''' </summary>
     Dim wchek As String = ""
     ''' <summary>
@@ -77,11 +77,6 @@ Public Class FrmGerarExecucaoDivida
 
         End If
 
-        ' Generation is enabled before validation, so it stays enabled even if a check below exits
-        ' early.
-        Button2.Enabled = True
-
-
         ' A register range needs both ends. Leaving both empty means no register filter.
         If TxtCadastroIni.Text <> "" Or TxtCadastroFin.Text <> "" Then
 
@@ -153,6 +148,9 @@ Public Class FrmGerarExecucaoDivida
 
         End If
 
+
+        ' Generation is enabled only after validation passes and the query runs.
+        Button2.Enabled = True
 
         PictureCarregando.Visible = False
         PictureCarregando.Refresh()
@@ -286,6 +284,8 @@ Public Class FrmGerarExecucaoDivida
             ' debts and partners are all keyed by that code, so they run only after it exists.
             If codes = "Erro" Then
                 MsgBox("Erro na geração, entre em contato com o suporte técnico!")
+                PictureCarregando.Visible = False
+                PictureCarregando.Refresh()
 
 
             Else
@@ -296,13 +296,16 @@ Public Class FrmGerarExecucaoDivida
 
                 'GERAR DEBITOS DA EXECUÇÃO
                 wdebitos = objGerarExecucaoDivida.GerarTributos(CDbl(codes), TxtVencimento.Value.Date, ChCorrecao.Checked, ChMulta.Checked, ChJuros.Checked)
+                If wdebitos <> "" Then
+                    MsgBox(wdebitos)
+                End If
 
                 'GERAR SOCIOS DA EXECUÇÃO - GRAVAR TABELA INSCRIÇÃO
                 wdebitos = objGerarExecucaoDivida.GravarSocios(CDbl(codes))
 
 
-                ' Only the message from GravarSocios reaches this check, because the GerarTributos
-                ' result is overwritten before it.
+                ' Only the message from GravarSocios reaches this check. The GerarTributos message
+                ' is shown above, before it is overwritten.
                 If wdebitos <> "" Then
                     MsgBox(wdebitos)
                 End If
@@ -421,6 +424,7 @@ Public Class FrmGerarExecucaoDivida
             ' warning.
             If MsgBox("ATENÇÃO!!!! A seleção desta opção poderá substituir CDA(s) emitidas anteriormente, confirma a seleção desta opção mesmo assim?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.No Then
                 wchek = "S"
+                RaAbertoDA.Checked = True
             Else
                 wchek = ""
             End If
@@ -432,7 +436,7 @@ Public Class FrmGerarExecucaoDivida
 
     Private Sub RaTodos_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RaTodos.MouseClick
 
-        If wchek = "S" Then
+        If wchek = "S" And RaTodos.Checked Then
             RaTodos.Checked = Not RaTodos.Checked
             RaAbertoDA.Checked = True
 
