@@ -305,7 +305,7 @@ Public Class FrmGerarNotificacaoDebito
 
         ' KeyPress runs before the key is inserted, so at length 2 or 5 the slash goes in ahead of
         ' the typed digit ("12" + "3" gives "12/3"). Backspace (8) adds no slash.
-        If (Len(TxtLimiteVencto.Text) = 2 Or Len(TxtLimiteVencto.Text) = 5) And ascii <> 8 Then
+        If (Len(TxtLimiteVencto.Text) = 2 Or Len(TxtLimiteVencto.Text) = 5) And ascii <> 8 And ascii <> 0 Then
             TxtLimiteVencto.Text = TxtLimiteVencto.Text & "/"
             ' A SelectionStart past the end puts the caret at the end, so the pending digit lands
             ' after the slash.
