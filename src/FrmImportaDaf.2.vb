@@ -63,7 +63,7 @@ Public Class FrmImportaDaf
             ' is shown to the user.
             If retorno = "" Or IsNumeric(retorno) Then
 
-                ID_RETORNO = retorno
+                ID_RETORNO = If(retorno = "", 0.0, CDbl(retorno))
                 MsgBox("Importação com sucesso, favor validar o arquivo para geração do créditos!")
             Else
                 ID_RETORNO = 0.0
@@ -156,6 +156,7 @@ Public Class FrmImportaDaf
             End If
         Else
 
+            Me.Button1.Enabled = True
             MsgBox("Erro ao Gerar Créditos")
         End If
 
