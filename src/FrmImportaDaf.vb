@@ -82,7 +82,7 @@ Public Class FrmImportaDaf
 
         ' A numeric result is taken as the new return id, for example "15" gives ID_RETORNO 15;
         ' any other text is shown to the user as the error.
-        If importacao = "" Or IsNumeric(importacao) Then
+        If IsNumeric(importacao) Then
             ID_RETORNO = CDbl(importacao)
             MsgBox("Importação com sucesso, favor validar o arquivo para geração do créditos!")
             Exit Sub
