@@ -58,6 +58,13 @@ Public Class FrmImportaLeitura
             Exit Sub
         End If
 
+        Dim nExercicio As Integer
+        Dim nMes As Integer
+        If Not Integer.TryParse(TxtExercicio.Text, nExercicio) OrElse Not Integer.TryParse(TxtMes.Text, nMes) Then
+            MsgBox("Favor Informar Exercicio e Mês válidos!")
+            Exit Sub
+        End If
+
         ' DefaultButton2 makes No the default, so pressing Enter cancels. TxtMes must hold one of
         ' 01–12 for the CInt calls below to parse.
         If MsgBox("Confirma Importação de Leitura referente ao Exercicio: " + TxtExercicio.Text + " Mês: " + TxtMes.Text + "", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = vbYes Then
