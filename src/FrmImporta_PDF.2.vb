@@ -121,10 +121,10 @@ Public Class FrmImporta_PDF
     End Sub
 
     Private Sub BtExcluir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtExcluir.Click
-        ' In edit mode, the entry is deleted by the name currently in txtNome. Otherwise the grid
+        ' In edit mode, the entry is deleted by the stored original name in txtNomeAnterior. Otherwise the grid
         ' selection is used.
         If Not (txtNomeAnterior.Text = "") Then
-            objImportaPDF.deletaRegistro(txtCadastro.Text, txtNome.Text, txtSistema.Text)
+            objImportaPDF.deletaRegistro(txtCadastro.Text, txtNomeAnterior.Text, txtSistema.Text)
             LimparCampos()
             txtCaminho.Enabled = True
             BtLocalizar.Enabled = True
