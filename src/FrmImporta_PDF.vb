@@ -95,6 +95,7 @@ Public Class FrmImporta_PDF
             Case 47, 92, 58, 42, 63, 60, 62, 124
                 MsgBox("O nome do arquivo não pode conter nenhum desses caractres: \ / : * ? < > |", MsgBoxStyle.Critical)
                 txtNome.Clear()
+                e.Handled = True
         End Select
     End Sub
 
@@ -167,9 +168,6 @@ Public Class FrmImporta_PDF
     End Sub
 
     Private Sub BtAlterar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAlterar.Click
-        BtAlterar.Enabled = False
-        BtSalvar.Enabled = True
-
         LimparCampos()
 
         ' Exactly one selected row is required; its "nome" value goes into both name boxes, which
@@ -185,6 +183,8 @@ Public Class FrmImporta_PDF
                 txtNomeAnterior.Text = AlterarVariasLinhas(0).Cells("nome").Value
 
                 PainelConsulta.Visible = False
+                BtAlterar.Enabled = False
+                BtSalvar.Enabled = True
 
                 txtCaminho.Enabled = False
                 BtLocalizar.Enabled = False
@@ -204,6 +204,8 @@ Public Class FrmImporta_PDF
         LimparCampos()
         PainelConsulta.Visible = False
         BtAlterar.Enabled = False
+        BtSalvar.Enabled = True
+        BtExcluir.Enabled = False
         txtCaminho.Enabled = True
         BtLocalizar.Enabled = True
     End Sub
