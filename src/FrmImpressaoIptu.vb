@@ -138,10 +138,15 @@ Public Class FrmImpressaoIptu
             If ChOrdem.Checked = True And CmbContribuinte.Text <> "" And CmbContribuinteFinal.Text <> "" Then
                 FrmEmissaoBoleto.TxtLogradouroInicial.Text = CmbContribuinte.Text
                 FrmEmissaoBoleto.TxtLogradouroFinal.Text = CmbContribuinteFinal.Text
+            Else
+                FrmEmissaoBoleto.TxtLogradouroInicial.Text = ""
+                FrmEmissaoBoleto.TxtLogradouroFinal.Text = ""
             End If
 
             If CmbCodigo_Isencao.Text <> "" Then
                 FrmEmissaoBoleto.TxtCodIsento.Text = CmbCodigo_Isencao.SelectedValue
+            Else
+                FrmEmissaoBoleto.TxtCodIsento.Text = ""
             End If
 
             ' The mode is read from the first character of the item text, so renaming or
