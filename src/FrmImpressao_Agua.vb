@@ -68,9 +68,9 @@ Public Class FrmImpressao_Agua
         ' GerarImpressao runs even with Rota de Leiturista checked.
         If Ordem = "RotaLeitura" Then
             Arquivo = objImpressao_Agua.GerarImpressaoRota(aleatorio, TxtExercicio.Text, TxtMes.Text, Ordem, TxtCadastro.Text, TxtRazao.Text, TxtRota.Text, TxtSequencia.Text, TxtCod_Logradouro.Text, CmbCodigo_Leiturista.SelectedValue, CmbParamAnorma.Text, TxtAnormalidade.Text)
-            ' This overwrites the result of GerarImpressaoRota, so only the return of
-            ' OrdernarImpressaoRotaDupla decides success.
-            Arquivo = objImpressao_Agua.OrdernarImpressaoRotaDupla(aleatorio)
+            ' The sort runs only when GerarImpressaoRota returned empty, so an error text from
+            ' either step decides failure.
+            If Arquivo = "" Then Arquivo = objImpressao_Agua.OrdernarImpressaoRotaDupla(aleatorio)
         Else
             Arquivo = objImpressao_Agua.GerarImpressao(aleatorio, TxtExercicio.Text, TxtMes.Text, Ordem, TxtCadastro.Text, TxtRazao.Text, TxtRota.Text, TxtSequencia.Text, TxtCod_Logradouro.Text, TxtRazao1.Text, TxtRota1.Text, TxtSequencia1.Text, CmbParamAnorma.Text, TxtAnormalidade.Text)
         End If
