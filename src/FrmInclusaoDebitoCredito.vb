@@ -143,7 +143,7 @@ Public Class FrmInclusaoDebitoCredito
 
     Private Sub BtSalvar_Click(sender As Object, e As EventArgs) Handles BtSalvar.Click
 
-        ' Any exception in validation or persistence is dropped without a message, and BotaoInicio
+        ' Any exception in validation or persistence is reported with a message, and BotaoInicio
         ' is not reached.
         Try
 
@@ -263,9 +263,10 @@ Public Class FrmInclusaoDebitoCredito
                 Else
                     MsgBox("Registro salvo com sucesso!")
                 End If
-                ' Runs after both insert and update, so txtID always ends up holding
-                ' ObterUltimoID's result.
-                txtID.Text = objInclusaoDebitoCredito.ObterUltimoID()
+                ' Runs after an insert only, so an update keeps the edited record's id in txtID.
+                If Status <> "A" Then
+                    txtID.Text = objInclusaoDebitoCredito.ObterUltimoID()
+                End If
                 BotaoInicio(ToolBotoes, Frame)
             Else
                 If Status = "A" Then
@@ -278,7 +279,7 @@ Public Class FrmInclusaoDebitoCredito
                 txtID.Clear()
             End If
         Catch ex As Exception
-
+            MsgBox("Erro ao salvar registro!" & vbCrLf & ex.Message)
         End Try
 
     End Sub
