@@ -28,9 +28,9 @@ Public Class FrmInclusao_Divida
 
     Private Sub FrmInclusao_Divida_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.Delete Then
-            ' KeyPreview is on, so pressing Delete in any field of the form removes the current
-            ' item row and re-sums the total.
-            If GridItens.Rows.Count > 0 Then
+            ' KeyPreview is on, so pressing Delete while the item grid has focus removes the
+            ' current item row and re-sums the total.
+            If GridItens.Focused AndAlso GridItens.CurrentRow IsNot Nothing Then
                 GridItens.Rows.Remove(GridItens.CurrentRow)
                 objInclusao_Divida.SomarValorGrid()
             End If
@@ -313,10 +313,10 @@ Public Class FrmInclusao_Divida
 
             wkerro = objGeral.GravarFinanceiroSeq(CmbSistema.SelectedValue, TxtCadastro.Text, TxtAno.Text, TxtMes.Text, TxtParcela.Text,
                                                        TxtCodDivida.Text, TxtCodSubDivida.Text, row.Cells.Item("tributo").Value, row.Cells.Item("valor").Value, TxtVencimento.Text)
-            ' A failing item shows a message, but the loop goes on with the next rows and the
-            ' success message still appears.
+            ' A failing item shows a message and stops the save before the success message.
             If wkerro <> "" Then
                 MsgBox("Erro na gravação do FinanceiroSeq, entre em contato com o suporte técnico!")
+                Exit Sub
             End If
 
         Next
