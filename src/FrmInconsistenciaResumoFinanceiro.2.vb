@@ -75,8 +75,8 @@ Public Class FrmInconsistenciaResumoFinanceiro
                 conn.Close()
                 cmd.Dispose()
             End Try
-            ' When Fill fails, Dt has no tables, so this throws and the outer Catch ends the
-            ' search silently.
+            ' When Fill fails, Dt has no tables, so this throws and the outer Catch reports the
+            ' error.
             Grid.DataSource = Dt
             Grid.DataMember = Dt.Tables(0).ToString
             Grid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
@@ -84,7 +84,7 @@ Public Class FrmInconsistenciaResumoFinanceiro
             SomarValorGrid()
             MsgBox("Final da Operação!")
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -141,7 +141,7 @@ Public Class FrmInconsistenciaResumoFinanceiro
             Me.CmbBanco.DisplayMember = "nomeadd"
             Me.CmbBanco.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
