@@ -101,7 +101,7 @@ Public Class FrmInconsistenciaResumoFinanceiro
             MsgBox("Final da Operação!")
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -176,7 +176,7 @@ Public Class FrmInconsistenciaResumoFinanceiro
             Me.CmbBanco.ValueMember = "id"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
