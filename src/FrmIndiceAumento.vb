@@ -34,14 +34,14 @@ Public Class FrmIndiceAumento
         ' We want the full page printing...this will turn off the hardware margins
         PrintDocument1.OriginAtMargins = True
         ' With OriginAtMargins and zero margins, drawing coordinates start at the page corner. The
-        ' 20 and 50 offsets below are the only margins.
+        ' 20 offsets below are the only margins.
         PrintDocument1.DefaultPageSettings.Margins = New Margins(0, 0, 0, 0)
 
         pages = New Dictionary(Of Integer, pageDetails)
         ' For example, a printable width of 827 gives 787. This leaves 20 on each side, matching
         ' the 20 offset of printArea.
         Dim width As Integer = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Width) - 40 ' Allows space for margins 
-        Dim height As Integer = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Height) - 40 + Label5.Height ' margins and title for EVERY page
+        Dim height As Integer = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Height) - 40 - Label5.Height ' margins and title for EVERY page
 
         Dim currentPage As Integer = 0
         pages.Add(currentPage, New pageDetails())
@@ -138,7 +138,7 @@ Public Class FrmIndiceAumento
         stringFormat.Alignment = StringAlignment.Near
 
 
-        Dim X As Integer = 50
+        Dim X As Integer = 20
         Dim Y As Integer = printArea.Bottom
 
         ' Index of the next page to print. Static, so it survives between PrintPage calls; it is
@@ -151,7 +151,7 @@ Public Class FrmIndiceAumento
             Dim bounds As New Rectangle(X, Y, GridItens.RowHeadersWidth, GridItens.ColumnHeadersHeight)
 
             ' Fill the Row Header of the column that we are starting on...
-            e.Graphics.FillRectangle(New SolidBrush(SystemColors.ControlLight), bounds)
+            e.Graphics.FillRectangle(SystemBrushes.ControlLight, bounds)
             e.Graphics.DrawRectangle(Pens.Black, bounds)
             ' Move over and get ready to print the ColumnHeaders...
             Y += GridItens.ColumnHeadersHeight
@@ -159,7 +159,7 @@ Public Class FrmIndiceAumento
             For row As Integer = pages(i).startRow To pages(i).startRow + pages(i).rows - 1
                 bounds = New Rectangle(X, Y, GridItens.RowHeadersWidth, GridItens.Rows(row).Height)
                 ' Fill the RowHeader and drop down to the ItemRow
-                e.Graphics.FillRectangle(New SolidBrush(SystemColors.ControlLight), bounds)
+                e.Graphics.FillRectangle(SystemBrushes.ControlLight, bounds)
                 e.Graphics.DrawRectangle(Pens.Black, bounds)
 
                 ' With Option Strict Off, the Integer 0 is converted to the string "0".
@@ -176,7 +176,7 @@ Public Class FrmIndiceAumento
             For col As Integer = pages(i).StartCol To pages(i).StartCol + pages(i).Columns - 1
                 bounds = New Rectangle(X, Y, GridItens.Columns(col).Width, GridItens.ColumnHeadersHeight)
 
-                e.Graphics.FillRectangle(New SolidBrush(SystemColors.ControlLight), bounds)
+                e.Graphics.FillRectangle(SystemBrushes.ControlLight, bounds)
                 e.Graphics.DrawRectangle(Pens.Black, bounds)
                 e.Graphics.DrawString(GridItens.Columns(col).HeaderCell.Value.ToString, GridItens.Font, Brushes.Black, bounds, stringFormat)
 
@@ -185,7 +185,7 @@ Public Class FrmIndiceAumento
             Y = printArea.Bottom + GridItens.ColumnHeadersHeight
 
             For row As Integer = pages(i).startRow To pages(i).startRow + pages(i).rows - 1
-                X = 50 + GridItens.RowHeadersWidth
+                X = 20 + GridItens.RowHeadersWidth
                 For col As Integer = pages(i).StartCol To pages(i).StartCol + pages(i).Columns - 1
                     bounds = New Rectangle(X, Y, GridItens.Columns(col).Width, GridItens.Rows(row).Height)
 
