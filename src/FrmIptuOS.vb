@@ -170,9 +170,9 @@ Public Class FrmIptuOS
                             resposta = objGeral.GravarFinanceiroSeq(sistema, seqcod, Year(CDate(TxtVencimento.Text)), Month(TxtVencimento.Value), TxtParcela.Text, 0, 1, cmbServico.SelectedValue, TxtValorTotal.Text, TxtVencimento.Value)
                         End If
 
-                        ' This flag is set even when resposta holds an error. From then on, saving
+                        ' This flag is set only when resposta is empty. From then on, saving
                         ' this record skips the confirmation prompt and slip generation.
-                        If TxtGuiaLancada.Text = "" Then
+                        If resposta = "" And TxtGuiaLancada.Text = "" Then
                             TxtGuiaLancada.Text = "S"
                         End If
 
