@@ -106,7 +106,7 @@ Public Class FrmIptuRelQuitesDebitos
                 "dbo.tb_cadastro_iptu.bairro, dbo.tb_contribuinte.codigo AS contribuinte, dbo.tb_contribuinte.nome, dbo.tb_contribuinte.cpf, " & _
                 "dbo.tb_contribuinte.rg, " & _
                 "( SELECT COUNT (*) FROM tb_cadastro_financeiro AS finan " & _
-                "WHERE ( finan.sistema = 2 AND finan.seqsistema = dbo.tb_cadastro_iptu.cadastro ) AND finan.parcela > 0 AND pagamento IS NULL AND vencimento <= '2022-12-20' " & _
+                "WHERE ( finan.sistema = 2 AND finan.seqsistema = dbo.tb_cadastro_iptu.cadastro ) AND finan.parcela > 0 AND pagamento IS NULL AND vencimento <= '" & Replace(Mid(TxtDataIni.Text, 7, 4) & "-" & Mid(TxtDataIni.Text, 4, 2) & "-" & Mid(TxtDataIni.Text, 1, 2), "'", "''") & "' " & _
                 ") AS atrasadas " & _
                 "FROM dbo.tb_cadastro_iptu " & _
                 "INNER JOIN dbo.tb_contribuinte ON dbo.tb_cadastro_iptu.contribuinte = dbo.tb_contribuinte.codigo " & _
