@@ -41,7 +41,7 @@ Public Class FrmItens_Iptu
 
                 End If
 
-                If CmbTributo.SelectedValue = 2 And Convert.ToDecimal(txtPercentualUfm.Text) = 0 Then
+                If CmbTributo.SelectedValue = 2 And (txtPercentualUfm.Text = "" OrElse Convert.ToDecimal(txtPercentualUfm.Text) = 0) Then
 
                     MsgBox("Para o funcionamento correto do calculo, digite um valor para Percentual UFM", vbCritical)
                     Me.txtPercentualUfm.Select()
