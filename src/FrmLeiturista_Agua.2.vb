@@ -36,10 +36,10 @@ Public Class FrmLeiturista_Agua
                             Exit Sub
                         End If
                     End If
-                    MsgBox("Leiturista gravado com sucesso!", MsgBoxStyle.Critical)
                     .Gravar(TxtCodigo.Text, TxtNome.Text, TxtCpf.Text, TxtRg.Text, TxtCnpj.Text, CmbRua.Text, TxtNumero.Text, TxtBairro.Text,
                             TxtComplemento.Text, CmbCidade.SelectedValue, CmbUf.SelectedValue, TxtCep.Text, TxtTel_Residencial.Text, TxtTel_Comercial.Text,
                             TxtCelular.Text, TxtNacionalidade.Text, TxtEmail.Text)
+                    MsgBox("Leiturista gravado com sucesso!", MsgBoxStyle.Critical)
                     BotaoInicio(ToolBotoes, Frame)
                     objLeiturista_Agua.limpar()
                 End With
