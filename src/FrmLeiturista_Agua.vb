@@ -45,10 +45,10 @@ Public Class FrmLeiturista_Agua
                         Exit Sub
                     End If
                 End If
-                MsgBox("Leiturista gravado com sucesso!", MsgBoxStyle.Critical)
                 ' City and state are passed by SelectedValue, not by their shown text. The street
                 ' goes as typed text, since CmbRua is an editable combo.
                 .Gravar(Me.TxtCodigo.Text, Me.TxtNome.Text, Me.TxtCpf.Text, Me.TxtRg.Text, Me.TxtCnpj.Text, Me.CmbRua.Text, Me.TxtNumero.Text, Me.TxtBairro.Text, Me.TxtComplemento.Text, Me.CmbCidade.SelectedValue, Me.CmbUf.SelectedValue, Me.TxtCep.Text, Me.TxtTel_Residencial.Text, Me.TxtTel_Comercial.Text, Me.TxtCelular.Text, Me.TxtNacionalidade.Text, Me.TxtEmail.Text)
+                MsgBox("Leiturista gravado com sucesso!", MsgBoxStyle.Critical)
                 ' The form returns to browse mode only when Gravar returns without throwing. An
                 ' exception jumps to the catch and leaves edit mode on.
                 BotaoInicio(ToolBotoes, Frame)
