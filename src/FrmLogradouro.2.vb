@@ -138,16 +138,18 @@ Public Class FrmLogradouro
         objLogradouro.MoveUltimo()
     End Sub
     ''' <summary>
-    ''' CInt expects digits only, which TxtCodigo_KeyPress enforces for typed keys.
+    ''' The code must parse as an integer; TxtCodigo_KeyPress enforces digits for typed keys.
     ''' </summary>
     Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
-        If Not TxtCodigo.Text = "" Then
-            objLogradouro.MoveAnterior(CInt(TxtCodigo.Text))
+        Dim codigo As Integer
+        If Integer.TryParse(TxtCodigo.Text, codigo) Then
+            objLogradouro.MoveAnterior(codigo)
         End If
     End Sub
     Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
-        If Not TxtCodigo.Text = "" Then
-            objLogradouro.MoveProximo(CInt(TxtCodigo.Text))
+        Dim codigo As Integer
+        If Integer.TryParse(TxtCodigo.Text, codigo) Then
+            objLogradouro.MoveProximo(codigo)
         End If
     End Sub
 
