@@ -264,13 +264,13 @@ Public Class FrmMaioresDevedores
                     juros = "N"
                 End If
                 ' The period text joins "Período: 01/01/" plus Ano Ini. with "até 31/12/" plus Ano
-                ' Fin., with no separator between them. If only Ano Fin. is filled, the text
+                ' Fin., with a space between them. If only Ano Fin. is filled, the text
                 ' starts at "até".
                 If TxtAno.Text <> "" Then
                     divida = "Período: 01/01/" & TxtAno.Text
                 End If
                 If TxtAnoFin.Text <> "" Then
-                    divida = divida & "até 31/12/" & TxtAnoFin.Text
+                    divida = Trim(divida & " até 31/12/" & TxtAnoFin.Text)
                 End If
                 If chdivida.Checked = False Then
                     rnomes.Dictionary.Variables("tipo_consulta").Value = "à Receber " & divida
