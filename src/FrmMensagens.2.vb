@@ -27,8 +27,8 @@ Public Class FrmMensagens
                     MsgBox("Informe a descrição da Mensagem!", MsgBoxStyle.Critical)
                     Exit Sub
                 End If
-                MsgBox("Mensagem Padrão salva com sucesso!", MsgBoxStyle.Information)
                 .Gravar(TxtCodigo.Text, TxtDescricao.Text)
+                MsgBox("Mensagem Padrão salva com sucesso!", MsgBoxStyle.Information)
                 BotaoInicio(ToolBotoes, Frame)
                 objMensagens.limpar()
                 TxtCodigo.Focus()
