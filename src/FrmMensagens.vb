@@ -42,8 +42,8 @@ Public Class FrmMensagens
                     MsgBox("Informe a descrição da Mensagem!", vbCritical)
                     Exit Sub
                 End If
-                MsgBox("Mensagem Padrão salva com sucesso!", MsgBoxStyle.Information)
                 .Gravar(CInt(TxtCodigo.Text), TxtDescricao.Text)
+                MsgBox("Mensagem Padrão salva com sucesso!", MsgBoxStyle.Information)
                 'Prepara Inicio
                 CadSis.BotaoInicio(ToolBotoes, Frame)
                 objMensagens.limpar()
