@@ -201,6 +201,8 @@ Partial Public Class FrmNfseAlteracao
             Application.DoEvents()
             SplashScreenManager.CloseForm()
         Catch ex As Exception
+            SplashScreenManager.CloseForm(False)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
