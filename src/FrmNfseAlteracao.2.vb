@@ -304,7 +304,8 @@ Partial Public Class FrmNfseAlteracao
             SplashScreenManager.CloseForm()
 
         Catch ex As Exception
-
+            SplashScreenManager.CloseForm(False)
+            MessageBox.Show("Erro ao carregar os serviços da NFS-e: " & ex.Message, "NFS-e", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
