@@ -166,9 +166,9 @@ Partial Public Class FrmNfseAlteracao
             If cidadeSelecionada <> 0 Then
                 cboCidades.SelectedValue = cidadeSelecionada
             Else
-                ' With a state but no city, the second row (index 1) is selected, not the first. A
-                ' list with fewer than two cities raises ArgumentOutOfRangeException here.
-                cboCidades.SelectedIndex = 1
+                ' With a state but no city, the first row (index 0) is selected. An empty list
+                ' raises ArgumentOutOfRangeException here.
+                cboCidades.SelectedIndex = 0
             End If
         Else
             ' With no state, the city combo is left as it was.
@@ -298,6 +298,8 @@ Partial Public Class FrmNfseAlteracao
 
             SplashScreenManager.CloseForm()
         Catch ex As Exception
+            SplashScreenManager.CloseForm(False)
+            MessageBox.Show(ex.Message, "Serviços", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
