@@ -40,9 +40,9 @@ Partial Public Class FrmNfseAlteracao
                         txtAliquota.ReadOnly = False
                         txtAliquota.BackColor = Color.White
 
-                        ' Text is not empty if an earlier branch left "0,00" in it, so no Simples
-                        ' rate is computed then.
-                        If txtAliquota.Text = "" Then
+                        ' Text is empty or holds the "0,00" an earlier branch left in it, so the
+                        ' Simples rate is computed then.
+                        If txtAliquota.Text = "" OrElse txtAliquota.Text = "0,00" Then
                             CalcularAliquotaSimplesNacional(txtAliquota, prestadorCpfCnpj)
                         End If
                     End If
@@ -160,10 +160,14 @@ Partial Public Class FrmNfseAlteracao
             descontoCondicionado = "0"
         End If
 
-        ' There is no Try here, so a non-numeric field raises out of the TextChanged handler.
+        ' A non-numeric field is caught and the net value keeps its old value.
         ' Example: 1000 − 6,50 PIS − 30 COFINS − 50 ISS retido = 913,50.
-        Dim calculoValorLiquido = valorServicos - Decimal.Parse(valorPIS) - Decimal.Parse(valorCofins) - Decimal.Parse(valorInss) - Decimal.Parse(valorIr) - Decimal.Parse(valorCsll) - Decimal.Parse(outrasRetencoes) - Decimal.Parse(valorIssRetido) - Decimal.Parse(descontoIncondicionado) - Decimal.Parse(descontoCondicionado)
-        txtValorLiquido.Text = Format(calculoValorLiquido, "C").Replace("R$", "")
+        Try
+            Dim calculoValorLiquido = valorServicos - Decimal.Parse(valorPIS) - Decimal.Parse(valorCofins) - Decimal.Parse(valorInss) - Decimal.Parse(valorIr) - Decimal.Parse(valorCsll) - Decimal.Parse(outrasRetencoes) - Decimal.Parse(valorIssRetido) - Decimal.Parse(descontoIncondicionado) - Decimal.Parse(descontoCondicionado)
+            txtValorLiquido.Text = Format(calculoValorLiquido, "C").Replace("R$", "")
+        Catch ex As Exception
+
+        End Try
     End Sub
 
     Private Sub CalcularBaseCalculo(txtBaseCalculo As TextBox, valorServicos As String, valorDeducoes As String, descontoIncondicionado As String)
