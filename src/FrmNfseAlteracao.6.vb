@@ -25,6 +25,7 @@ Partial Public Class FrmNfseAlteracao
 
             '----------Carrega form aguarde
             DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(GetType(FrmCarregando), True, True)
+            Try
             ' All work runs on the UI thread, so DoEvents lets the wait form paint and show each
             ' new description.
             System.Windows.Forms.Application.DoEvents()
@@ -237,8 +238,6 @@ Partial Public Class FrmNfseAlteracao
 
             dtNota = dbNfse.BuscarNotas(NfseID)
             dtNotaServico = dbNfse.BuscarNfseServicos(NfseID)
-
-            Try
 
                 'Atualizar nota
 
@@ -568,7 +567,8 @@ Partial Public Class FrmNfseAlteracao
 
             Catch ex As Exception
 
-                ' Catches errors from the save, the log and the service loop. It reports
+                ' Catches errors from reading the form, the lookups, the save, the log and the
+                ' service loop. It reports
                 ' ex.Message after closing the wait form.
                 Application.DoEvents()
                 DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm()
