@@ -22,8 +22,8 @@ Partial Public Class FrmNfseAlteracao
         If sender.Text = "" Then
             MsgBox("Selecione um tomador",
                    MsgBoxStyle.Critical)
-            txtTomadorCpfCnpj.Select()
             TcAlteracao.SelectedTab = TabPage1
+            txtTomadorCpfCnpj.Select()
             Exit Sub
         End If
 
@@ -34,8 +34,8 @@ Partial Public Class FrmNfseAlteracao
         If dtTomador.Rows.Count = 0 Then
             MsgBox("Tomador não encontrado no banco de dados",
                    MsgBoxStyle.Critical)
-            txtTomadorCpfCnpj.Select()
             TcAlteracao.SelectedTab = TabPage1
+            txtTomadorCpfCnpj.Select()
         Else
             ' Only the first returned row is used. A match with the stored tomador offers the
             ' update panel instead of overwriting the form.
@@ -274,6 +274,7 @@ Partial Public Class FrmNfseAlteracao
         ' The returned document is read whatever the dialog result was. Closing the dialog without
         ' a choice is expected to leave it empty.
         cpfCnpjPrestador = Frm.ret_cpfcnpj
+        Frm.Dispose()
         ' In VB a String compared with Nothing equals "", so both tests catch a missing selection.
         If cpfCnpjPrestador = Nothing Or cpfCnpjPrestador = "" Then
             TxtPrestadorCpfCnpj.Focus()
