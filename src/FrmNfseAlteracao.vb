@@ -65,9 +65,14 @@ Partial Public Class FrmNfseAlteracao
     Private Sub TxtPrestadorCpfCnpj_Leave(sender As Object, e As EventArgs) Handles TxtPrestadorCpfCnpj.Leave
         If TxtPrestadorCpfCnpj.Text <> "" Then
             Try
-                ' The typed document is matched against the combo's ValueMember, "cpfcnpj". The
-                ' not-found message only appears when this assignment throws.
+                ' The typed document is matched against the combo's ValueMember, "cpfcnpj". A
+                ' document that matches nothing leaves SelectedIndex at -1.
                 CboPrestadores.SelectedValue = TxtPrestadorCpfCnpj.Text
+                If CboPrestadores.SelectedIndex = -1 Then
+                    MsgBox("CPF/CNPJ não encontrado!", vbInformation)
+                    TxtPrestadorCpfCnpj.Clear()
+                    TxtPrestadorCpfCnpj.Select()
+                End If
             Catch ex As Exception
                 MsgBox("CPF/CNPJ não encontrado!", vbInformation)
                 TxtPrestadorCpfCnpj.Clear()
@@ -230,7 +235,8 @@ Partial Public Class FrmNfseAlteracao
             Application.DoEvents()
             SplashScreenManager.CloseForm()
         Catch ex As Exception
-
+            SplashScreenManager.CloseForm(False)
+            MsgBox(ex.Message, vbCritical)
         End Try
     End Sub
 
