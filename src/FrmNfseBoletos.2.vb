@@ -111,6 +111,7 @@ Public Class FrmNfseBoletos
         ' The query runs on the UI thread, so DoEvents lets the wait form paint before the work
         ' blocks.
         SplashScreenManager.ShowForm(GetType(FrmCarregando), True, True)
+        Try
         Application.DoEvents()
         SplashScreenManager.Default.SetWaitFormDescription("Aplicando filtros de exibição...")
         Application.DoEvents()
@@ -125,8 +126,10 @@ Public Class FrmNfseBoletos
         list = tblMetasFinanceiras
 
         PreencherGrid(grdFiscaliza, grdViewFiscaliza, tblMetasFinanceiras)
+        Finally
         Application.DoEvents()
         SplashScreenManager.CloseForm()
+        End Try
     End Sub
 
     Private Sub PreencherGrid(grid As DevExpress.XtraGrid.GridControl, gv As DevExpress.XtraGrid.Views.Grid.GridView, list As DataTable)
@@ -153,6 +156,7 @@ Public Class FrmNfseBoletos
 
     Private Sub RepositoryItemButtonEdit1_Click(sender As Object, e As EventArgs) Handles RepositoryItemButtonEdit1.Click
         SplashScreenManager.ShowForm(GetType(FrmCarregando), True, True)
+        Try
         Application.DoEvents()
         SplashScreenManager.Default.SetWaitFormDescription("Detalhando boletos...")
         Application.DoEvents()
@@ -170,8 +174,10 @@ Public Class FrmNfseBoletos
             End If
             objNfseBoletos.CarregaDetalheBoleto(DataGridView2, nossonumero, tipo)
         End If
+        Finally
         Application.DoEvents()
         SplashScreenManager.CloseForm()
+        End Try
 
     End Sub
 
