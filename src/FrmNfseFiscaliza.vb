@@ -265,6 +265,8 @@ Public Class FrmNfseFiscaliza
         rel.Dictionary.Variables("DataReferencia").Value = dtpDataReferencia.Value.ToString("dd/MM/yyyy")
         If txtPrestadorCpfCnpj.Text = "" Then
             rel.Dictionary.Variables("Prestador").Value = "Todos"
+        ElseIf cboPrestadorRazaoSocial.SelectedItem Is Nothing Then
+            rel.Dictionary.Variables("Prestador").Value = txtPrestadorCpfCnpj.Text
         Else
             ' SelectedItem is a DataRowView over DefaultView, and index 1 is RazaoSocial in
             ' SetDataTable's order.
