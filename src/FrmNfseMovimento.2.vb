@@ -123,7 +123,7 @@ Public Class FrmNfseMovimento
             ' Enter opens the provider search only when the field is empty.
             If TxtCpfCnpjPrestador.Text = "" Then
 
-                Dim frm_consulta As New FrmFiscalConsultaPrestador
+                Using frm_consulta As New FrmFiscalConsultaPrestador
                 Dim ret As DialogResult = frm_consulta.ShowDialog
                 Dim wld_cpfcnpj As String = frm_consulta.ret_cpfcnpj
 
@@ -136,6 +136,7 @@ Public Class FrmNfseMovimento
                     TxtCpfCnpjPrestador.Text = wld_cpfcnpj
                     TxtRazaoSocial.Text = frm_consulta.ret_razaosocial
                 End If
+                End Using
 
             End If
         End If
@@ -160,7 +161,7 @@ Public Class FrmNfseMovimento
 
     Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
 
-        Dim frm_consulta As New FrmFiscalConsultaPrestador
+        Using frm_consulta As New FrmFiscalConsultaPrestador
         Dim ret As DialogResult = frm_consulta.ShowDialog
         Dim wld_cpfcnpj As String = frm_consulta.ret_cpfcnpj
 
@@ -171,6 +172,7 @@ Public Class FrmNfseMovimento
             TxtCpfCnpjPrestador.Text = wld_cpfcnpj
             TxtRazaoSocial.Text = frm_consulta.ret_razaosocial
         End If
+        End Using
 
     End Sub
 
