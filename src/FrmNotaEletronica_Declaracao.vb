@@ -72,6 +72,7 @@ Public Class FrmNotaEletronica_Declaracao
 
     Private Sub BtConsulta_Click(sender As Object, e As EventArgs) Handles BtConsulta.Click
         PictureCarregando.Visible = True
+        PictureCarregando.Refresh()
 
         ' The month goes as a 1-based string ("Janeiro" at index 0 becomes "1", no month selected
         ' becomes "0"), and the status as the first character of its item text ("9 - Todas"
