@@ -80,10 +80,14 @@ Public Class FrmNotaEletronica_Incorporacao
             MsgBox("Cpf/Cnpj: " & retorno & " não consta senha para conexão web, Operação Cancelada!")
         Else
             PictureCarregando.Visible = True
+            PictureCarregando.Refresh()
             ' Incorporar returns an empty string on success, otherwise the error text shown to the
             ' clerk.
-            retorno = objNotaEletronica_Incorporacao.Incorporar()
-            PictureCarregando.Visible = False
+            Try
+                retorno = objNotaEletronica_Incorporacao.Incorporar()
+            Finally
+                PictureCarregando.Visible = False
+            End Try
             If retorno <> "" Then
                 MsgBox("Erro: " & retorno)
             Else
