@@ -93,6 +93,7 @@ Public Class FrmNotaEletronica_Incorporacao
             MsgBox("Cpf/Cnpj: " & strRetorno & " não consta senha para conexão web, Operação Cancelada!")
         Else
             PictureCarregando.Visible = True
+            PictureCarregando.Refresh()
             strRetorno = objNotaEletronica_Incorporacao.Incorporar()
             PictureCarregando.Visible = False
             If strRetorno <> "" Then
