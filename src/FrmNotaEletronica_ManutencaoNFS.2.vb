@@ -220,7 +220,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 ' COFINS + CSLL + INSS + IRFF + ISSQN). Example: 1000,00 − (50,00 + 0,00 + 6,50 +
                 ' 30,00 + 10,00 + 0,00 + 15,00 + 20,00) = 868,50. All nine fields must parse. If
                 ' any one is empty or is not a decimal in the current culture, Decimal.Parse
-                ' throws, the empty Catch swallows it, and the net amount keeps its last value.
+                ' throws and the Catch clears the net amount, so no outdated value is shown.
                 txtValorLiquidoNotaFiscal.Text = Decimal.Subtract(Decimal.Parse(txtValor_BaseCalculo.Text), Decimal.Parse(txtValorDescIncodicional.Text) + Decimal.Parse(txtValorOutrasRetencoes.Text) + Decimal.Parse(txtValorPIS.Text) + Decimal.Parse(txtValorCOFINS.Text) + Decimal.Parse(txtValorCSLL.Text) + Decimal.Parse(txtValorINSS.Text) + Decimal.Parse(txtValorIRFF.Text) + Decimal.Parse(txtValorISSQN.Text))
             Else
                 ' An empty gross value gives a net of zero without reading the other fields, so no
@@ -228,6 +228,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 txtValorLiquidoNotaFiscal.Text = "0,00"
             End If
         Catch ex As Exception
+            txtValorLiquidoNotaFiscal.Text = ""
         End Try
 
     End Sub
@@ -246,6 +247,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 txtValorLiquidoNotaFiscal.Text = "0,00"
             End If
         Catch ex As Exception
+            txtValorLiquidoNotaFiscal.Text = ""
         End Try
     End Sub
 
@@ -258,6 +260,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 txtValorLiquidoNotaFiscal.Text = "0,00"
             End If
         Catch ex As Exception
+            txtValorLiquidoNotaFiscal.Text = ""
         End Try
     End Sub
 
@@ -272,6 +275,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 txtValorLiquidoNotaFiscal.Text = "0,00"
             End If
         Catch ex As Exception
+            txtValorLiquidoNotaFiscal.Text = ""
         End Try
     End Sub
 
@@ -283,6 +287,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 txtValorLiquidoNotaFiscal.Text = "0,00"
             End If
         Catch ex As Exception
+            txtValorLiquidoNotaFiscal.Text = ""
         End Try
     End Sub
 
@@ -294,6 +299,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 txtValorLiquidoNotaFiscal.Text = "0,00"
             End If
         Catch ex As Exception
+            txtValorLiquidoNotaFiscal.Text = ""
         End Try
     End Sub
 
@@ -305,6 +311,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 txtValorLiquidoNotaFiscal.Text = "0,00"
             End If
         Catch ex As Exception
+            txtValorLiquidoNotaFiscal.Text = ""
         End Try
     End Sub
 
@@ -316,6 +323,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 txtValorLiquidoNotaFiscal.Text = "0,00"
             End If
         Catch ex As Exception
+            txtValorLiquidoNotaFiscal.Text = ""
         End Try
     End Sub
 
@@ -332,6 +340,7 @@ Partial Public Class FrmNotaEletronica_ManutencaoNFS
                 txtValorLiquidoNotaFiscal.Text = "0,00"
             End If
         Catch ex As Exception
+            txtValorLiquidoNotaFiscal.Text = ""
         End Try
     End Sub
 
