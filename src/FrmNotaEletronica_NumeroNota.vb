@@ -118,6 +118,7 @@ Public Class FrmNotaEletronica_NumeroNota
 
         'Chamada a Incorporação Efetuada
         PictureCarregando.Visible = True
+        PictureCarregando.Refresh()
         ' Gravar has already run, so a failed send leaves the saved value in place; the reply text
         ' is the error message.
         resp = objNotaEletronica_NumeroNota.Incorporar(TxtCpfCnpj.Text, txtnota.Text)
