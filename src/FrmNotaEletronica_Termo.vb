@@ -63,7 +63,7 @@ Public Class FrmNotaEletronica_Termo
         report.Show()
     End Sub
 
-    Private Sub txtCPF_CNPJ_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtCPF_CNPJ_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCpfCnpj.KeyPress
         Dim tam As Int16
         tam = Asc(e.KeyChar)
         tam = ValidaTextBox.SoNumeros(tam)
