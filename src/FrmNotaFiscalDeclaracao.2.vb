@@ -233,6 +233,7 @@ Public Class FrmNotaFiscalDeclaracao
                 End If
             End If
         Catch ex As Exception
+            MsgBox("Erro ao gerar relatório: " & ex.Message)
         End Try
 
     End Sub
@@ -264,6 +265,7 @@ Public Class FrmNotaFiscalDeclaracao
             relatorio.Compile()
             relatorio.Show()
         Catch ex As Exception
+            MsgBox("Erro ao gerar relatório: " & ex.Message)
         End Try
     End Sub
 End Class
