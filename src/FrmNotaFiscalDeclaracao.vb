@@ -146,11 +146,13 @@ Public Class FrmNotaFiscalDeclaracao
                 Dim ret As String = Formulario.ret_cpfcnpj
 
                 If ret = Nothing Or ret = "" Then
+                    Formulario.Dispose()
                     TxtCpfCnpjPrestador.Focus()
                     Exit Sub
                 Else
                     TxtCpfCnpjPrestador.Text = ret
                     TxtRazaoSocial.Text = Formulario.ret_razaosocial
+                    Formulario.Dispose()
                 End If
             End If
 
@@ -182,11 +184,13 @@ Public Class FrmNotaFiscalDeclaracao
         Dim ret As String = Formulario.ret_cpfcnpj
 
         If ret = Nothing Or ret = "" Then
+            Formulario.Dispose()
             TxtCpfCnpjPrestador.Focus()
             Exit Sub
         Else
             TxtCpfCnpjPrestador.Text = ret
             TxtRazaoSocial.Text = Formulario.ret_razaosocial
+            Formulario.Dispose()
         End If
     End Sub
 
@@ -292,6 +296,7 @@ Public Class FrmNotaFiscalDeclaracao
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
 
@@ -333,6 +338,7 @@ Public Class FrmNotaFiscalDeclaracao
             extratoReport.Show()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
 
