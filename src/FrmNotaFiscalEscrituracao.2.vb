@@ -258,8 +258,8 @@ Public Class FrmNotaFiscalEscrituracao
     End Sub
 
     Private Sub notasGridView_RowCellClick(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowCellClickEventArgs) Handles notasGridView.RowCellClick
-        ' Any failure while loading, querying or filling the report ends in the empty Catch, so
-        ' the user sees neither a report nor a message.
+        ' Any failure while loading, querying or filling the report ends in the Catch, which
+        ' shows the error message to the user.
         Try
             ' Only a click on the first visible column prints, and the values come from the
             ' focused row. ID must convert with CInt.
@@ -317,16 +317,19 @@ Public Class FrmNotaFiscalEscrituracao
                     End Try
 
 
-                    ' Only the first row of one item subset supplies the totals: credit items
-                    ' (Retido = 0) for Tipo "P", debit items (Retido = 1) for any other Tipo. If
-                    ' that subset is empty, Rows(0) throws and the outer Catch ends the handler,
-                    ' so no report opens.
+                    ' The totals are the sums over one item subset: credit items (Retido = 0)
+                    ' for Tipo "P", debit items (Retido = 1) for any other Tipo. If that subset
+                    ' is empty, the totals stay zero.
                     If dtEscrituracao.Rows(0).Item("Tipo").ToString = "P" Then
-                        vtotGeral = CDec(dtItemCredito.Rows(0).Item("Valor"))
-                        vtotGeralIss = CDec(dtItemCredito.Rows(0).Item("ValorIss"))
+                        For Each rItem As DataRow In dtItemCredito.Rows
+                            vtotGeral += CDec(rItem.Item("Valor"))
+                            vtotGeralIss += CDec(rItem.Item("ValorIss"))
+                        Next
                     Else
-                        vtotGeral = CDec(dtItemDebito.Rows(0).Item("Valor"))
-                        vtotGeralIss = CDec(dtItemDebito.Rows(0).Item("ValorIss"))
+                        For Each rItem As DataRow In dtItemDebito.Rows
+                            vtotGeral += CDec(rItem.Item("Valor"))
+                            vtotGeralIss += CDec(rItem.Item("ValorIss"))
+                        Next
                     End If
 
 
@@ -390,8 +393,8 @@ Public Class FrmNotaFiscalEscrituracao
                     report.Dictionary.Variables("EscrituracaoTotalIss").Value = vtotGeralIss.ToString
 
                     ' The registered name must match the data source name in rel_escrituracao.mrt.
-                    ' The report receives all items, while the totals above come from a single
-                    ' row.
+                    ' The report receives all items, and the totals above sum one subset of
+                    ' them.
                     report.RegBusinessObject("EscrituracaoItens", dtItens)
 
                     ' Variables and data are set before Compile, and Show needs the compiled
@@ -403,6 +406,7 @@ Public Class FrmNotaFiscalEscrituracao
             End If
 
         Catch es As Exception
+            MsgBox(es.Message)
         End Try
 
     End Sub
@@ -440,6 +444,7 @@ Public Class FrmNotaFiscalEscrituracao
             report.Show()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class
