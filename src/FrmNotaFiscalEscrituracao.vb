@@ -140,7 +140,7 @@ Public Class FrmNotaFiscalEscrituracao
         If e.KeyCode = Keys.Enter Then
             If TxtCpfCnpjPrestador.Text = "" Then
 
-                Dim fCon As New FrmFiscalConsultaPrestador
+                Using fCon As New FrmFiscalConsultaPrestador
 
                 Dim result As DialogResult
                 result = fCon.ShowDialog()
@@ -156,6 +156,7 @@ Public Class FrmNotaFiscalEscrituracao
                     TxtCpfCnpjPrestador.Text = x
                     TxtRazaoSocial.Text = fCon.ret_razaosocial
                 End If
+                End Using
             End If
         End If
     End Sub
@@ -184,7 +185,7 @@ Public Class FrmNotaFiscalEscrituracao
     ''' ID. A chosen ID replaces both the ID and the name.
     ''' </summary>
     Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
-        Dim fCon As New FrmFiscalConsultaPrestador
+        Using fCon As New FrmFiscalConsultaPrestador
 
         Dim result As DialogResult
         result = fCon.ShowDialog()
@@ -196,6 +197,7 @@ Public Class FrmNotaFiscalEscrituracao
             TxtCpfCnpjPrestador.Text = x
             TxtRazaoSocial.Text = fCon.ret_razaosocial
         End If
+        End Using
     End Sub
 
     ''' <summary>
@@ -259,8 +261,8 @@ Public Class FrmNotaFiscalEscrituracao
     End Sub
 
     ''' <summary>
-    ''' Any exception in this handler, including a lookup that returns no rows, ends it silently
-    ''' with no report shown.
+    ''' Any exception in this handler, including a lookup that returns no rows, ends it with a
+    ''' message and no report shown.
     ''' </summary>
     Private Sub notasGridView_RowCellClick(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowCellClickEventArgs) Handles notasGridView.RowCellClick
         Try
@@ -406,13 +408,13 @@ Public Class FrmNotaFiscalEscrituracao
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
     ''' <summary>
     ''' The statement uses the current filter controls directly, without running a search first. Any
-    ''' exception, such as CDate on an empty or invalid date box, ends the handler silently.
+    ''' exception, such as CDate on an empty or invalid date box, ends the handler with a message.
     ''' </summary>
     Private Sub imprimirExtratoButton_Click(sender As Object, e As EventArgs) Handles imprimirExtratoButton.Click
         Try
@@ -452,7 +454,7 @@ Public Class FrmNotaFiscalEscrituracao
             report.Show()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
