@@ -23,7 +23,7 @@ Public Class FrmNotificacaConsulta
     ''' rows.
     ''' </summary>
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
-        If GridView1.RowCount > 0 Then
+        If GridView1.RowCount > 0 AndAlso GridView1.GetFocusedRowCellValue("id") IsNot Nothing Then
             Dim rel_principal As New Stimulsoft.Report.StiReport
             rel_principal.Load(wk_caminho_rel + "\rel_notificacao_aviso.mrt")
             rel_principal.Dictionary.Databases.Clear()
