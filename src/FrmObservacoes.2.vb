@@ -31,6 +31,10 @@ Public Class FrmObservacoes
         MsgBox("Alterações Salva com Sucesso!")
     End Sub
 
+    Private Sub TxtObservacoes_TextChanged(sender As Object, e As EventArgs) Handles TxtObservacoes.TextChanged
+        wSalvar = ""
+    End Sub
+
     Private Sub FrmObservacoes_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         objObservacoes.Carregar(TxtSistema.Text, TxtCadastro.Text)
     End Sub
