@@ -1,16 +1,16 @@
 Public Class FrmObservacoes
     Protected objObservacoes As New dbObservacoes
     ''' <summary>
-    ''' Set to "S" once the save button has stored the note, and the close button reads it to decide
-    ''' whether to prompt.
+    ''' Set to "S" once the save button has stored the note and cleared again by any edit; the close
+    ''' button reads it to decide whether to prompt.
     ''' </summary>
     Protected wSalvar As String = ""
 
     Private Sub BtDeletar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtDeletar.Click
 
 
-        ' Prompts only when nothing has been saved yet and the box has text; in every other case
-        ' the form closes at once.
+        ' Prompts only when the text has not been saved since its last edit and the box has text;
+        ' in every other case the form closes at once.
         If wSalvar = "" And TxtObservacoes.Text <> "" Then
 
             If MsgBox("Deseja Salvar as Alterações registrada?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -44,6 +44,10 @@ Public Class FrmObservacoes
 
 
 
+    End Sub
+
+    Private Sub TxtObservacoes_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtObservacoes.TextChanged
+        wSalvar = ""
     End Sub
 
     ''' <summary>
