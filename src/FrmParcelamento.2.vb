@@ -411,8 +411,8 @@ Partial Public Class FrmParcelamento
     ''' </summary>
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         If Me.TxtVlrHonorario.Text <> "0,00" Then
+            Me.TxtValorCorrigido.Text = CDec(Me.TxtValorCorrigido.Text) - CDec(Me.TxtHonorario.Text) + CDec(Me.TxtVlrHonorario.Text)
             Me.TxtHonorario.Text = Me.TxtVlrHonorario.Text
-            Me.TxtValorCorrigido.Text = CDec(Me.TxtValorCorrigido.Text) + CDec(Me.TxtHonorario.Text)
 
             If Me.TxtHonorario.Text <> "0,00" Then
                 objParcelamento.gera_honorario_grid(CDec(Me.TxtHonorario.Text), CDec(Me.TxtValor.Text), WValorHonorarios)
