@@ -215,6 +215,7 @@ skip:
             objParcelamento.SomarHonorarioGrid()
             objParcelamento.SomarValorGrid()
         Catch ex As Exception
+            MsgBox("Erro ao somar os valores do parcelamento: " & ex.Message)
         End Try
     End Sub
 
