@@ -34,8 +34,12 @@ Public Class FrmParcelamentoEstatistica
 
         ' Rate of overdue over receivable, as a percentage rounded to 2 places: 1500,00 overdue of
         ' 6000,00 receivable gives 25%. The values are parsed back from the boxes Consultar just
-        ' filled, using the current culture. A zero TxtReceber makes the Decimal division throw.
-        lblInadimplencia.Text = Math.Round(CDec(TxtValorNaoPagas.Text) * 100 / CDec(TxtReceber.Text), 2) & "%"
+        ' filled, using the current culture. A zero TxtReceber shows 0%.
+        If CDec(TxtReceber.Text) = 0 Then
+            lblInadimplencia.Text = "0%"
+        Else
+            lblInadimplencia.Text = Math.Round(CDec(TxtValorNaoPagas.Text) * 100 / CDec(TxtReceber.Text), 2) & "%"
+        End If
 
         painelaguarde.Visible = False
         btnConsultar.Enabled = True
