@@ -110,6 +110,7 @@ Public Class FrmParcelamentoEstornoMassa
         result = FrmPesquisa.ShowDialog()
         codcontrib = FrmPesquisa.codContrib
         nomeContrib = FrmPesquisa.nomeContrib
+        FrmPesquisa.Dispose()
         If codcontrib = Nothing Or codcontrib = "" Then
             TxtContribuinte.Focus()
         Else
@@ -152,7 +153,7 @@ Public Class FrmParcelamentoEstornoMassa
         End If
     End Sub
     ''' <summary>
-    ''' CInt throws on digit strings larger than Integer allows. Nothing limits the length, since
+    ''' A digit string larger than Integer allows is treated as an unknown code. Nothing limits the length, since
     ''' MaxLength is 0. An empty name from the lookup clears the code, and that in turn clears the
     ''' name through TextChanged.
     ''' </summary>
@@ -161,8 +162,9 @@ Public Class FrmParcelamentoEstornoMassa
         Dim codcontrib As Integer
         If TxtContribuinte.Text <> "" Then
             varia = ""
-            codcontrib = CInt(TxtContribuinte.Text)
-            varia = CStr(objParcelamentoEstorno.BuscaNomeContribuinte(codcontrib))
+            If Integer.TryParse(TxtContribuinte.Text, codcontrib) Then
+                varia = CStr(objParcelamentoEstorno.BuscaNomeContribuinte(codcontrib))
+            End If
             TxtDescricaoContribuinte.Text = varia
             If TxtDescricaoContribuinte.Text = "" Then
                 MsgBox("Contribuinte não cadastrado!")
