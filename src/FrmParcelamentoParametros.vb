@@ -85,9 +85,9 @@ Public Class FrmParcelamentoParametros
         ' refreshed with the exercise still in the box, and only then is the screen cleared.
         If TxtExercicio.Text <> "" And TxtMax_Parcela.Text <> "" And TxtParcFinal.Text <> "" Then
 
-            ' The person type is saved as F, J or T. If the combo has no selection, the text
-            ' "Todas" is kept as it is.
-            Dim pessoatxt As String = "Todas"
+            ' The person type is saved as F, J or T. If the combo has no selection, T (all)
+            ' is saved.
+            Dim pessoatxt As String = "T"
             If CmbPessoa.Text = "Física" Then
                 pessoatxt = "F"
             End If
