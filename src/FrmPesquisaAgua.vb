@@ -14,7 +14,7 @@ Public Class FrmPesquisaAgua
         AlimentaGrid(GridContribuinte, GridView1)
     End Sub
     ''' <summary>
-    ''' Binds a fresh DataSet on each call, then sets up columns 0 to 6 by position, so their
+    ''' Binds a fresh DataSet on each call, then sets up columns 0 to 7 by position, so their
     ''' captions follow the SELECT column order; reordering the query shifts every caption.
     ''' </summary>
     Sub AlimentaGrid(ByVal grid As DevExpress.XtraGrid.GridControl, ByVal grid1 As DevExpress.XtraGrid.Views.Grid.GridView)
@@ -81,10 +81,14 @@ Public Class FrmPesquisaAgua
             grid1.Columns(5).Width = 90
             grid1.Columns(5).Visible = True
             grid1.Columns(5).OptionsColumn.AllowEdit = False
-            grid1.Columns(6).Caption = "Cidade"
+            grid1.Columns(6).Caption = "Complemento"
             grid1.Columns(6).Width = 80
             grid1.Columns(6).Visible = True
             grid1.Columns(6).OptionsColumn.AllowEdit = False
+            grid1.Columns(7).Caption = "Cidade"
+            grid1.Columns(7).Width = 80
+            grid1.Columns(7).Visible = True
+            grid1.Columns(7).OptionsColumn.AllowEdit = False
 
         Catch ex As Exception
         End Try
