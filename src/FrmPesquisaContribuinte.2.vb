@@ -77,10 +77,10 @@ Public Class FrmPesquisaContribuinte
             grid1.Columns(5).Width = 90
             grid1.Columns(5).Visible = True
             grid1.Columns(5).OptionsColumn.AllowEdit = False
-            grid1.Columns(6).Caption = "Cidade"
-            grid1.Columns(6).Width = 80
-            grid1.Columns(6).Visible = True
-            grid1.Columns(6).OptionsColumn.AllowEdit = False
+            grid1.Columns(7).Caption = "Cidade"
+            grid1.Columns(7).Width = 80
+            grid1.Columns(7).Visible = True
+            grid1.Columns(7).OptionsColumn.AllowEdit = False
 
         Catch ex As Exception
 
