@@ -14,7 +14,7 @@ Public Class FrmPesquisaContribuinte
         AlimentaGrid(GridContribuinte, GridView1)
     End Sub
     ''' <summary>
-    ''' Columns 0 to 6 are configured by position, so captions follow the SELECT order; each reload
+    ''' Columns 0 to 5 and 7 are configured by position, so captions follow the SELECT order; each reload
     ''' repeats the whole setup on the newly bound table.
     ''' </summary>
     Sub AlimentaGrid(ByVal grid As DevExpress.XtraGrid.GridControl, ByVal grid1 As DevExpress.XtraGrid.Views.Grid.GridView)
@@ -77,10 +77,10 @@ Public Class FrmPesquisaContribuinte
             grid1.Columns(5).Width = 90
             grid1.Columns(5).Visible = True
             grid1.Columns(5).OptionsColumn.AllowEdit = False
-            grid1.Columns(6).Caption = "Cidade"
-            grid1.Columns(6).Width = 80
-            grid1.Columns(6).Visible = True
-            grid1.Columns(6).OptionsColumn.AllowEdit = False
+            grid1.Columns(7).Caption = "Cidade"
+            grid1.Columns(7).Width = 80
+            grid1.Columns(7).Visible = True
+            grid1.Columns(7).OptionsColumn.AllowEdit = False
 
         Catch ex As Exception
         End Try
