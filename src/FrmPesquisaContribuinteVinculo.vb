@@ -48,10 +48,10 @@ Public Class FrmPesquisaContribuinteVinculo
                 ds.EnforceConstraints = False
                 da.Fill(ds)
 
-            Catch ex As OleDbException
+            Catch ex As SqlException
                 ' When the general catch below handles an error, it shows the message and
                 ' execution goes on with a DataSet that has no table. Item(0) then throws, the
-                ' empty outer catch swallows it, and the grid is left unbound.
+                ' outer catch shows that message, and the grid is left unbound.
                 Throw New Exception("Erro BD : " & ex.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -121,7 +121,7 @@ Public Class FrmPesquisaContribuinteVinculo
             grid1.Columns(7).OptionsColumn.AllowEdit = False
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
