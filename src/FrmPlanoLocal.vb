@@ -53,8 +53,8 @@ Public Class FrmPlanoLocal
 
 
                 End If
-                MsgBox("Plano local salvo com sucesso!", MsgBoxStyle.Information)
                 .Gravar(TxtExercicio.Text, CmbPlanodeContas.SelectedValue, TxtFicha.Text, TxtDescricao.Text)
+                MsgBox("Plano local salvo com sucesso!", MsgBoxStyle.Information)
                 CadSis.BotaoInicio(ToolBotoes, Frame)
                 objPlanoLocal.limpar()
             End With
