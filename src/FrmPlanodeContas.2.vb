@@ -39,8 +39,8 @@ Public Class FrmPlanodeContas
                     MsgBox("Informe a Descrição!", MsgBoxStyle.Critical)
                     Exit Sub
                 End If
-                MsgBox("Registro salvo com sucesso!", MsgBoxStyle.Information)
                 .Gravar(TxtExercicio.Text, TxtCodigo.Text, TxtDescricao.Text, TxtId.Text)
+                MsgBox("Registro salvo com sucesso!", MsgBoxStyle.Information)
                 BotaoInicio(ToolBotoes, Frame)
                 objPlanodeContas.limpar()
                 TxtCodigo.Focus()
