@@ -50,9 +50,9 @@ Public Class FrmPlanodeContas
                     Exit Sub
                 End If
 
-                MsgBox("Registro salvo com sucesso!", MsgBoxStyle.Information)
                 ' TxtId goes to Gravar along with the visible fields.
                 .Gravar(TxtExercicio.Text, TxtCodigo.Text, TxtDescricao.Text, TxtId.Text)
+                MsgBox("Registro salvo com sucesso!", MsgBoxStyle.Information)
                 Call CadSis.BotaoInicio(ToolBotoes, Frame)
                 objPlanodeContas.limpar()
                 TxtCodigo.Focus()
