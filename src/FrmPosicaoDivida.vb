@@ -52,7 +52,7 @@ Public Class FrmPosicaoDivida
 
                 wkerro = objPosicaoDivida.GerarDivida(TxtDataInicial.Value.Date, TxtDataFinal.Value.Date, CmbSistema.SelectedValue, CmbTipo.Text, wkpar, ChCertidao.Checked, ChPrescrito.Checked, TxtExercicio.Text, ChAjuizados.Checked)
 
-                If ChAgrupado.Checked Or ChExercicio.Checked Then
+                If wkerro = "" AndAlso (ChAgrupado.Checked Or ChExercicio.Checked) Then
 
                     If ChExercicio.Checked Then
 
