@@ -517,7 +517,7 @@ Partial Class FrmProcesso
         '
         Me.txtConsNProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtConsNProcesso.Location = New System.Drawing.Point(215, 32)
-        Me.txtConsNProcesso.MaxLength = 9
+        Me.txtConsNProcesso.MaxLength = 30
         Me.txtConsNProcesso.Name = "txtConsNProcesso"
         Me.txtConsNProcesso.Size = New System.Drawing.Size(181, 24)
         Me.txtConsNProcesso.TabIndex = 21
