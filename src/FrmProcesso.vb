@@ -203,11 +203,11 @@ Public Class FrmProcesso
     End Sub
 
     ''' <summary>
-    ''' Because of And, the not-found message appears only when both certificate boxes are empty.
+    ''' Because of Or, the not-found message appears when either certificate box is empty.
     ''' Entering alter mode locks the year and number so the loaded record's key stays fixed.
     ''' </summary>
     Private Sub BtAlterar_Click(sender As Object, e As EventArgs) Handles BtAlterar.Click
-        If txtAnoCertidao.Text = "" And txtNCertidao.Text = "" Then
+        If txtAnoCertidao.Text = "" Or txtNCertidao.Text = "" Then
             MsgBox("Registro Não Encontrado para Alteração!")
         Else
             Status = "A"
