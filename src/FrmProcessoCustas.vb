@@ -91,7 +91,7 @@ Public Class FrmProcessoCustas
         Digitos = ValidaTextBox.SoNumeros(Digitos)
         If Digitos = 0 Then e.Handled = True
         'Coloca as barras
-        If (Len(TxtData.Text) = 2 Or Len(TxtData.Text) = 5) And Digitos <> 8 Then
+        If (Len(TxtData.Text) = 2 Or Len(TxtData.Text) = 5) And Digitos <> 8 And Digitos <> 0 Then
             TxtData.Text = TxtData.Text + "/"
             TxtData.SelectionStart = Len(TxtData.Text) + 1
         End If
