@@ -35,6 +35,7 @@ Public Class FrmProtesto
         objProtesto.alimentaGrid(TxtExercicio.Text)
         ch_sel.Checked = False
         GridItens.Enabled = True
+        ch_sel.Enabled = True
         btGerar.Enabled = False
         Button1.Enabled = True
     End Sub
@@ -137,9 +138,11 @@ Public Class FrmProtesto
             btGerar.Enabled = True
             Button1.Enabled = False
             GridItens.Enabled = False
+            ch_sel.Enabled = False
 
         Else
             GridItens.Enabled = True
+            ch_sel.Enabled = True
         End If
 
     End Sub
