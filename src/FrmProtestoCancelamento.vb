@@ -64,8 +64,9 @@ Public Class FrmProtestoCancelamento
     Private Sub ch_sel_Click(sender As Object, e As EventArgs) Handles ch_sel.Click
         ' Checked already holds the new state when Click fires. Each cell assignment raises
         ' CellValueChanged and recounts.
+        Dim marcar As Boolean = ch_sel.Checked
         DesmarcaTodos()
-        MarcarTodos(ch_sel.Checked)
+        MarcarTodos(marcar)
     End Sub
 
     Private Sub btLimpar_Click(sender As Object, e As EventArgs) Handles btLimpar.Click
@@ -619,7 +620,7 @@ Public Class FrmProtestoCancelamento
             If Not IsDBNull(dtRemessaDetalheCartorio.Rows(0)("codigo_cartorio")) Then
                 cel04.Value = dtRemessaDetalheCartorio.Rows(0)("codigo_cartorio").ToString
             Else
-                cel04.Value = 0
+                cel04.Value = ""
             End If
             itemGrid.Cells.Add(CType(cel04, DataGridViewCell))
 
