@@ -63,31 +63,34 @@ Public Class FrmProtestoConfirmacaoRemessa
 
         ' Disabled to block a second click while importing; every exit path re-enables it.
         Button2.Enabled = False
+        Try
 
-        'SE NÃO HOUVER LINHAS
-        If GridItens.Rows.Count = 0 Then
-            MsgBox("Nenhum Registro encontrado para importação!", MsgBoxStyle.Critical)
-            Button2.Enabled = True
-            Exit Sub
-        End If
-
-        'CONFIRMAR IMPORTAÇÃO
-        If MsgBox("Deseja Iniciar a Importação dos Registros?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-
-            MsgRetorno = objProtestoConfirmacao.importar(CDate(TxtDataMovimento.Text))
-
-            ' An empty reply means success; any other text is the error to show.
-            If MsgRetorno = "" Then
-                MsgBox("Importação Realizada com Sucesso!")
-            Else
-                MsgBox(MsgRetorno)
+            'SE NÃO HOUVER LINHAS
+            If GridItens.Rows.Count = 0 Then
+                MsgBox("Nenhum Registro encontrado para importação!", MsgBoxStyle.Critical)
+                Button2.Enabled = True
+                Exit Sub
             End If
 
-        Else
-            MsgBox("Operação Cancelada!")
-        End If
+            'CONFIRMAR IMPORTAÇÃO
+            If MsgBox("Deseja Iniciar a Importação dos Registros?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
-        Button2.Enabled = True
+                MsgRetorno = objProtestoConfirmacao.importar(CDate(TxtDataMovimento.Text))
+
+                ' An empty reply means success; any other text is the error to show.
+                If MsgRetorno = "" Then
+                    MsgBox("Importação Realizada com Sucesso!")
+                Else
+                    MsgBox(MsgRetorno)
+                End If
+
+            Else
+                MsgBox("Operação Cancelada!")
+            End If
+
+        Finally
+            Button2.Enabled = True
+        End Try
 
     End Sub
 End Class
