@@ -17,9 +17,13 @@ Public Class FrmProtestoLog
         ' Disabled during the query and fill, since DoEvents in AlimentaGrid would otherwise let a
         ' second click start another fill on top of the first.
         btConsultar.Enabled = False
-        Dim dt As DataTable = objProtesto.BuscarLog(CStr(CmbTipo.SelectedValue))
-        AlimentaGrid(dt, GridItens)
-        btConsultar.Enabled = True
+        Try
+            Dim dt As DataTable = objProtesto.BuscarLog(CStr(CmbTipo.SelectedValue))
+            AlimentaGrid(dt, GridItens)
+            ContaSelecionado()
+        Finally
+            btConsultar.Enabled = True
+        End Try
     End Sub
 
     ''' <summary>
@@ -48,8 +52,9 @@ Public Class FrmProtestoLog
     Private Sub ch_sel_Click(sender As Object, e As EventArgs) Handles ch_sel.Click
         ' Click fires after Checked has toggled, so the new state decides whether all rows are
         ' checked.
+        Dim marcar As Boolean = ch_sel.Checked
         DesmarcaTodos()
-        MarcarTodos(ch_sel.Checked)
+        MarcarTodos(marcar)
     End Sub
 
     Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
@@ -142,6 +147,10 @@ Public Class FrmProtestoLog
                 End If
             End If
         Next
+
+        If cont = 0 Then
+            ch_sel.Checked = False
+        End If
 
         Me.txtQtdeSelecionada.Text = cont
     End Sub
