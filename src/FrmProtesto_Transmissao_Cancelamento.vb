@@ -1,6 +1,7 @@
 Public Class FrmProtesto_Transmissao_Cancelamento
 
     Protected objProtesto_Transmissao_Cancelamento As New dbProtesto_Transmissao_Cancelamento
+    Private tipo_carregado As String = ""
 
     Private Sub btConsultar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btConsultar.Click
         If TxtExercicio.Text = "" Then
@@ -17,6 +18,7 @@ Public Class FrmProtesto_Transmissao_Cancelamento
                 tipo_p = "A"
             End If
             objProtesto_Transmissao_Cancelamento.alimentaGrid(TxtExercicio.Text, tipo_p)
+            tipo_carregado = tipo_p
             ch_sel.Checked = False
         End If
     End Sub
@@ -80,6 +82,10 @@ Public Class FrmProtesto_Transmissao_Cancelamento
             remessa_tipo = "D"
         Else
             remessa_tipo = "A"
+        End If
+        ' The rows in the list belong to the type they were loaded with.
+        If tipo_carregado <> "" Then
+            remessa_tipo = tipo_carregado
         End If
 
         'validações:
