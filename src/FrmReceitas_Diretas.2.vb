@@ -221,7 +221,7 @@ Public Class FrmReceitas_Diretas
 
         ' The receipt date must be strictly after the closing date. A date equal to
         ' CadSis.WkEncerrado is rejected as closed.
-        If TxtDataEmissao.Value <= CadSis.WkEncerrado Then
+        If TxtDataEmissao.Value.Date <= CadSis.WkEncerrado Then
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Exit Sub
         End If
@@ -251,7 +251,7 @@ Public Class FrmReceitas_Diretas
         End If
 
 
-        If wk_guia = "Erro" Then
+        If wk_guia = "Erro" OrElse wk_erro <> "" Then
 
             MsgBox("Ocorreu Algum Erro de Gravação!, Contate o Suporte Urgente!")
 
