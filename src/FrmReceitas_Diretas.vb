@@ -212,7 +212,7 @@ Public Class FrmReceitas_Diretas
 
         ' GridItens does not allow user-added rows, so Rows.Count is exactly the number of items
         ' entered.
-        If CmbContribuinte.Text = "" Then
+        If CmbContribuinte.Text = "" Or CmbContribuinte.SelectedIndex = -1 Or TxtContribuinte.Text = "" Then
             MsgBox("Contribuinte Obrigatório!", MsgBoxStyle.Critical)
             Exit Sub
         End If
@@ -242,7 +242,7 @@ Public Class FrmReceitas_Diretas
         End If
 
         'VALIDAÇÃO MOVIMENTO ENCERRADO
-        If TxtDataEmissao.Value <= WkEncerrado Then
+        If TxtDataEmissao.Value.Date <= WkEncerrado Then
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Exit Sub
         End If
@@ -277,7 +277,7 @@ Public Class FrmReceitas_Diretas
 
         End If
 
-        If Guia = "Erro" Then
+        If Guia = "Erro" Or financeiro <> "" Then
             MsgBox("Ocorreu Algum Erro de Gravação!, Contate o Suporte Urgente!")
         Else
 
