@@ -281,7 +281,7 @@ Public Class FrmReceitas_Diversas
 
         End If
 
-        If retorno = "Erro" Then
+        If retorno = "Erro" Or retorno1 <> "" Then
             MsgBox("Ocorreu Algum Erro de Gravação!, Contate o Suporte Urgente!")
             Exit Sub
         Else
@@ -311,6 +311,7 @@ Public Class FrmReceitas_Diversas
         FrmEmissaoBoleto.TxtCdSubDivida.Text = ""
         FrmEmissaoBoleto.TxtDescricao_Debito.Text = TxtDescricao.Text
         FrmEmissaoBoleto.TxtTipo.Text = "diversos"
+        FrmEmissaoBoleto.TxtDataDocumento.Text = TxtDataEmissao.Value
 
         FrmEmissaoBoleto.ShowDialog()
 
@@ -397,7 +398,7 @@ Public Class FrmReceitas_Diversas
                 If IsNothing(WkMovimento) Then
                     MsgBox("Favor Abrir Movimento!")
                     Exit Sub
-                ElseIf Year(TxtVencimento.Value) < Year(WkEncerrado.Value) Then
+                ElseIf IsDate(WkEncerrado) AndAlso Year(TxtVencimento.Value) < Year(WkEncerrado.Value) Then
                     MsgBox("Erro na Exclusão, movimento encerrado!")
                     Exit Sub
                 End If
