@@ -115,8 +115,7 @@ Public Class FrmReemissaoCDA
                             End If
                         Else 'Contribuinte
                             ' Any non-empty type other than "por cadastro" lands here. This query
-                            ' filters only by @wid, not by the typed year and number, so the
-                            ' report takes every certificate of that execution. Addresses come
+                            ' filters by @wid and by the typed year and number. Addresses come
                             ' from tb_execucao_debitos_det (the det_* columns). The taxpayer's own
                             ' city and state are joined a second time, as tb_cidade1 and
                             ' tb_estado1. All joins are INNER, so a detail row with no matching
@@ -128,7 +127,7 @@ Public Class FrmReemissaoCDA
                                  "INNER JOIN tb_usuario ON tb_execucao.usuario = tb_usuario.id INNER JOIN tb_contribuinte ON tb_execucao_debitos.contribuinte = tb_contribuinte.codigo " &
                                  "INNER JOIN tb_estados ON tb_execucao_debitos_det.estado = tb_estados.EstadoID INNER JOIN tb_cidades ON tb_execucao_debitos_det.cidade = tb_cidades.CidadeID " &
                                     "INNER JOIN tb_sistemas ON tb_execucao_debitos_det.sistema = tb_sistemas.codigo " &
-                                                "INNER JOIN tb_cidades tb_cidade1 ON tb_execucao_debitos.cidade = tb_cidade1.CidadeID INNER JOIN tb_estados tb_estado1 ON tb_execucao_debitos.estado = tb_estado1.EstadoID WHERE  tb_execucao.id = @wid"
+                                                "INNER JOIN tb_cidades tb_cidade1 ON tb_execucao_debitos.cidade = tb_cidade1.CidadeID INNER JOIN tb_estados tb_estado1 ON tb_execucao_debitos.estado = tb_estado1.EstadoID WHERE  tb_execucao.id = @wid and tb_execucao_debitos.certidao_exercicio = " & CInt(Me.TxtExercicio.Text) & " and tb_execucao_debitos.certidao_numero = " & CDec(Me.TxtCDA.Text)
                             If Me.RaDetalhada.Checked Then
                                 report.Load(CadSis.wk_caminho_rel & "\rel_certidao_divida_contrib_detalhado.mrt")
                             Else  ' Resumida
@@ -272,11 +271,13 @@ Public Class FrmReemissaoCDA
 
                                 nreport.Dictionary.Databases.Add(New Stimulsoft.Report.Dictionary.StiSqlDatabase("fonte_dados", "fonte_dados", CadSis.rel_caminho, False))
 
-                                ' Only wid and wexercicio are set here. wcorrecao, wmultajuros and
-                                ' wjuros keep the values loaded from the template, because the
-                                ' legal bases read above are passed only in the preview.
+                                ' wid and wexercicio are set here, and the legal bases read above
+                                ' fill wcorrecao, wmultajuros and wjuros, as in the preview.
                                 nreport("wid") = wid
                                 nreport("wexercicio") = CadSis.WkExercicio
+                                nreport.Dictionary.Variables.Item("wcorrecao").Value = crVl
+                                nreport.Dictionary.Variables.Item("wmultajuros").Value = msVl
+                                nreport.Dictionary.Variables.Item("wjuros").Value = jrVl
 
                                 nsqldatasource1.SqlCommand = wwhere
 
@@ -437,14 +438,14 @@ Public Class FrmReemissaoCDA
                                                         "FROM   tb_execucao INNER JOIN tb_execucao_debitos ON tb_execucao.id = tb_execucao_debitos.id_execucao INNER JOIN tb_execucao_debitos_det ON tb_execucao_debitos.certidao_exercicio = tb_execucao_debitos_det.ano_certidao AND tb_execucao_debitos.certidao_numero = tb_execucao_debitos_det.numero_certidao AND tb_execucao_debitos.id_execucao = tb_execucao_debitos_det.id_execucao INNER JOIN" &
                                                            " tb_usuario ON tb_execucao.usuario = tb_usuario.id INNER JOIN  " &
                                                             "tb_contribuinte ON tb_execucao_debitos.contribuinte = tb_contribuinte.codigo INNER JOIN  " &
-                                                            "tb_sistemas ON tb_execucao_debitos.sistema = tb_sistemas.codigo INNER JOIN  " &
+                                                            "tb_sistemas ON " & If(retorno = "por cadastro", "tb_execucao_debitos.sistema", "tb_execucao_debitos_det.sistema") & " = tb_sistemas.codigo INNER JOIN  " &
                                                             "tb_cidades ON tb_execucao_debitos.cidade = tb_cidades.CidadeID INNER JOIN " &
                                                             "tb_estados ON tb_execucao_debitos.estado = tb_estados.EstadoID WHERE  tb_execucao.id = @wid and tb_execucao_debitos.certidao_numero = " & row("certidao_numero").ToString
 
 
-                                ' The query built just above is the per-cadastro form, with
-                                ' tb_sistemas joined on the header's system. It is used for both
-                                ' templates in this loop, including rel_peticao_divida_contrib.
+                                ' The query built just above joins tb_sistemas on the header's
+                                ' system for per-cadastro and on the detail row's system
+                                ' otherwise, as the preview queries do.
                                 Dim nreport As New StiReport
                                 If retorno = "por cadastro" Then
                                     nreport.Load(CadSis.wk_caminho_rel & "\rel_peticao_divida.mrt")
@@ -506,7 +507,7 @@ Public Class FrmReemissaoCDA
             End If
             Return tod
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return ""
         End Try
     End Function
@@ -532,7 +533,7 @@ Public Class FrmReemissaoCDA
             End If
             Return tod
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return ""
         End Try
     End Function
