@@ -58,9 +58,8 @@ Public Class FrmRelAlteracaoValores
         Exit Sub
       End If
 
-      ' This compares the picker values, not the typed text, so a typed date only counts here once
-      ' it matches its picker.
-      If dtDataInicial.Value.Date > dtDataFinal.Value.Date Then
+      ' This compares the typed text, which is what the query uses.
+      If CDate(txtDataInicial.Text) > CDate(txtDataFinal.Text) Then
         MsgBox("Data inicial não pode ser menor que a data final!")
         dtDataInicial.Focus()
         Exit Sub
