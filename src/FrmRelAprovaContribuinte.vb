@@ -118,7 +118,10 @@ Public Class FrmRelAprovaContribuinte
 
         ' An empty code leaves 0, which the query treats as all taxpayers.
         If TxtContribuinte.Text <> "" Then
-            codContribuinte = CInt(TxtContribuinte.Text)
+            If Not Integer.TryParse(TxtContribuinte.Text, codContribuinte) Then
+                MessageBox.Show("Código de contribuinte inválido.")
+                Exit Sub
+            End If
         End If
 
         ' With no user selected, codUsuario stays 0, meaning all users.
