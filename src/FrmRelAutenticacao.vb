@@ -33,7 +33,7 @@ Public Class FrmRelAutenticacao
                 dtDataFinal.Focus()
                 Exit Sub
             End If
-            If dtDataInicial.Value.Date > dtDataFinal.Value.Date Then
+            If CDate(txtDataInicial.Text).Date > CDate(txtDataFinal.Text).Date Then
                 MsgBox("Data inicial não pode ser menor que a data final!")
                 dtDataInicial.Focus()
                 Exit Sub
