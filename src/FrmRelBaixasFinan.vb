@@ -108,14 +108,14 @@ Public Class FrmRelBaixasFinan
         ' "Filtro: Data do Pagamento, Banco e Contribuinte". Bank alone gives "Filtro: Data do
         ' Pagamento e Banco". The system filter is never named in the caption.
         If Not CmbBanco.SelectedIndex = -1 Then
-            If TxtContribuinte.Text <> "" And CmbContribuinte.SelectedValue <> -1 Then
+            If CmbContribuinte.Text <> "" Then
                 dadosfiltro = dadosfiltro & ", Banco"
             Else
                 dadosfiltro = dadosfiltro & " e Banco"
             End If
         End If
 
-        If TxtContribuinte.Text <> "" And CmbContribuinte.SelectedValue <> -1 Then
+        If CmbContribuinte.Text <> "" Then
             dadosfiltro = dadosfiltro & " e Contribuinte"
         End If
 
@@ -141,6 +141,7 @@ Public Class FrmRelBaixasFinan
             CmbContribuinte.ValueMember = "codigo"
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -169,6 +170,7 @@ Public Class FrmRelBaixasFinan
             pnParcelamento.DisplayMember = "coluna12"
             pnParcelamento.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -186,6 +188,7 @@ Public Class FrmRelBaixasFinan
             CmbBanco.DisplayMember = "nomeadd"
             CmbBanco.ValueMember = "id"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
