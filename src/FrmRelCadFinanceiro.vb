@@ -189,6 +189,7 @@ Public Class FrmRelCadFinanceiro
             CmbSistema.DisplayMember = "coluna12"
             CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os Sistemas: " & ex.Message)
         End Try
     End Sub
 
@@ -247,6 +248,7 @@ Public Class FrmRelCadFinanceiro
             CmbContribuinte.DisplayMember = "nome"
             CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os Contribuintes: " & ex.Message)
         End Try
     End Sub
 
@@ -278,6 +280,8 @@ Public Class FrmRelCadFinanceiro
             CmbTributo.DisplayMember = "coluna12"
             CmbTributo.ValueMember = "tributo"
         Catch ex As Exception
+            CmbTributo.DataSource = Nothing
+            MsgBox("Erro ao carregar os Tributos: " & ex.Message)
         End Try
     End Sub
 
