@@ -68,8 +68,8 @@ Public Class FrmRelCadastroImobiliarioQuadra
     Private Sub TxtExercicio_LostFocus(sender As Object, e As EventArgs) Handles TxtExercicio.LostFocus
         If TxtExercicio.Text <> "" Then
 
-            ' Any query or binding error is swallowed, which leaves the previous block list in
-            ' place.
+            ' Any query or binding error is reported and empties the block list, so no block from
+            ' another year remains.
             Try
 
                 Dim MsAdpt_comboquadra As New SqlDataAdapter("select distinct quadra from tb_cadastro_iptu where exercicio= @exercicio order by quadra", CadSis.conn)
@@ -81,7 +81,8 @@ Public Class FrmRelCadastroImobiliarioQuadra
                 CmbQuadra.DisplayMember = "quadra"
                 CmbQuadra.ValueMember = "quadra"
             Catch ex As Exception
-
+                CmbQuadra.DataSource = Nothing
+                MsgBox("Erro ao carregar as quadras: " & ex.Message)
             End Try
 
         End If
