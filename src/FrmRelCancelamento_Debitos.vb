@@ -89,13 +89,14 @@ Public Class FrmRelCancelamento_Debitos
 
     Sub AlimentaMotivo()
         Try
-            Dim adp As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_motivo_cancelamento order by codigo", CadSis.conn)
+            Dim adp As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_motivo_cancelamento order by codigo", CadSis.conn)
             Dim ds As DataSet = New DataSet()
             adp.Fill(ds)
             CmbMotivo_Cancelamento.DataSource = ds.Tables(0).DefaultView
             CmbMotivo_Cancelamento.DisplayMember = "coluna12"
             CmbMotivo_Cancelamento.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os motivos de cancelamento: " & ex.Message, MsgBoxStyle.Critical)
 
         End Try
 
@@ -110,6 +111,7 @@ Public Class FrmRelCancelamento_Debitos
             CmbModulo.DisplayMember = "coluna12"
             CmbModulo.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os sistemas: " & ex.Message, MsgBoxStyle.Critical)
 
         End Try
 
