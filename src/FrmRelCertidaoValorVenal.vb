@@ -35,6 +35,11 @@ Public Class FrmRelCertidaoValorVenal
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' Only emptiness is checked here; every field must be filled before the report is built.
         If TxtExercicio.Text <> "" And TxtCetidaoIni.Text <> "" And TxtCertidaoFin.Text <> "" Then
+            Dim certIni As Integer, certFin As Integer
+            If Not Integer.TryParse(TxtCetidaoIni.Text, certIni) OrElse Not Integer.TryParse(TxtCertidaoFin.Text, certFin) Then
+                MsgBox("Erro na Impressão, número de certidão inválido!")
+                Exit Sub
+            End If
             Dim report As New Stimulsoft.Report.StiReport
 
             report.Load(CadSis.wk_caminho_rel + "\rel_certidao_valorvenal_varios.mrt")
@@ -43,8 +48,8 @@ Public Class FrmRelCertidaoValorVenal
             report.Dictionary.Databases.Clear()
             report.Dictionary.Databases.Add(New Stimulsoft.Report.Dictionary.StiSqlDatabase("fonte_dados", "fonte_dados", rel_caminho, False))
             report.Dictionary.Variables("usuario").Value = WkCodUsuario & "-" & WkUsuario
-            report("certidaoini") = CInt(TxtCetidaoIni.Text)
-            report("certidaofin") = CInt(TxtCertidaoFin.Text)
+            report("certidaoini") = certIni
+            report("certidaofin") = certFin
             ' wexercicio is the year typed on the form, while exercicio is the session year; the
             ' two can differ.
             report("wexercicio") = CInt(TxtExercicio.Text)
