@@ -50,11 +50,10 @@ Public Class FrmRelCertidoesDivAt
 
         Dim dtb As Stimulsoft.Report.Components.StiDataBand = report.GetComponentByName("DataBand1")
         Dim sql As Stimulsoft.Report.Dictionary.StiSqlSource = dtb.DataSource
-        ' Rearranges dd/mm/yyyy by position into yyyy-mm-dd: characters 7–10 give the year, 4–5
-        ' the month and 1–2 the day, so the text must keep the layout the KeyPress handler
-        ' produces.
-        Dim wdata_ini = Mid(TxtDataIni.Text, 7, 4) & "-" & Mid(TxtDataIni.Text, 4, 2) & "-" & Mid(TxtDataIni.Text, 1, 2)
-        Dim wdata_fim = Mid(TxtDataFin.Text, 7, 4) & "-" & Mid(TxtDataFin.Text, 4, 2) & "-" & Mid(TxtDataFin.Text, 1, 2)
+        ' Converts the typed date, which the LostFocus handlers have already accepted as valid,
+        ' and writes it as yyyy-mm-dd, so a date typed without a year still yields a full date.
+        Dim wdata_ini = Format(CDate(TxtDataIni.Text), "yyyy-MM-dd")
+        Dim wdata_fim = Format(CDate(TxtDataFin.Text), "yyyy-MM-dd")
 
         Dim wsql As String = ""
 
