@@ -38,7 +38,7 @@ Public Class FrmRelCobrancaAgua
 
     End Sub
 
-    Private Sub txtExercicio_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtExercicio_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtExercicio.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         KeyAscii = CShort(ValidaTextBox.SoNumeros(KeyAscii))
         If KeyAscii = 0 Then
