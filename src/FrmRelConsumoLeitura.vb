@@ -35,7 +35,13 @@ Public Class FrmRelConsumoLeitura
 
         If Me.txtConsumoInicial.Text <> "" And Me.txtConsumoFinal.Text <> "" Then
             ' MaxLength 4 keeps each value at most 9999, well within Int32.
-            If Int32.Parse(Me.txtConsumoInicial.Text) > Int32.Parse(Me.txtConsumoFinal.Text) Then
+            Dim wConsumoIni As Integer, wConsumoFin As Integer
+            If Not Int32.TryParse(Me.txtConsumoInicial.Text, wConsumoIni) OrElse Not Int32.TryParse(Me.txtConsumoFinal.Text, wConsumoFin) Then
+                MsgBox("Consumo deve ser numérico!")
+                Me.txtConsumoInicial.Focus()
+                Exit Sub
+            End If
+            If wConsumoIni > wConsumoFin Then
                 MsgBox("Consumo Inicial não pode ser mario que o Consumo Final!")
                 Me.txtConsumoInicial.Focus()
                 Exit Sub
