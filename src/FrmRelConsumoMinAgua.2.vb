@@ -3,7 +3,7 @@
 ''' one typed in TxtExercicio.
 ''' </summary>
 Public Class FrmRelConsumoMinAgua
-    Private Sub txtExercicio_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtExercicio_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtExercicio.KeyPress
         Dim key As Short = Asc(e.KeyChar)
         key = ValidaTextBox.SoNumeros(key)
         If key = 0 Then
