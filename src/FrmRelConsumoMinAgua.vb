@@ -9,7 +9,7 @@ Imports Stimulsoft.Report.Components
 ''' compiled preview. When the form loads, the year box gets focus.
 ''' </summary>
 Public Class FrmRelConsumoMinAgua
-    Private Sub txtExercicio_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtExercicio_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtExercicio.KeyPress
         Dim Tecla As Short = Asc(e.KeyChar)
         Tecla = ValidaTextBox.SoNumeros(Tecla)
         If Tecla = 0 Then
