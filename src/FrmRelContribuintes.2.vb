@@ -49,6 +49,10 @@ Public Class FrmRelContribuintes
 
         End If
 
+        If CmbSistema.Text <> "" Then
+            wsistema = CmbSistema.SelectedValue
+        End If
+
         'FINAL DA VALIDAÇÃO
         Dim report As StiReport = New StiReport
         ' RaDet is checked by default, so anything other than Resumido loads the detailed layout.
@@ -76,7 +80,7 @@ Public Class FrmRelContribuintes
         Dim ds1 As StiSqlSource = CType(master.DataSource, StiSqlSource)
         Dim query As String = ""
 
-        If wsistema <> "" Then
+        If wsistema = "1" Or wsistema = "2" Then
 
             ' Code "2" keeps taxpayers with a tb_cadastro_iptu row in wkExercicio. DISTINCT is
             ' needed because the join repeats a taxpayer once per matching row.
@@ -97,7 +101,7 @@ Public Class FrmRelContribuintes
         'INSERIDO PARA VALIDAR CPF/CNPJ
         If ChCPF.Checked = True Then
             ' This reads the flag that TmpValidarCPFCNPJ has just reset and set.
-            query = query & " and tb_contribuinte.cpf is null and tb_contribuinte.cnpj is null or tb_contribuinte.cpfcnpj_invalido = 'S'"
+            query = query & " and ((tb_contribuinte.cpf is null and tb_contribuinte.cnpj is null) or tb_contribuinte.cpfcnpj_invalido = 'S')"
         End If
         'FINAL DA VALIDAÇÃO
         If Me.TxtCodigoIni.Text <> "" And Me.TxtCodigoFin.Text <> "" Then
@@ -128,7 +132,7 @@ Public Class FrmRelContribuintes
 
 
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar a lista de sistemas: " & ex.Message)
         End Try
 
     End Sub
