@@ -29,10 +29,15 @@ Public Class FrmRelDevedores
             ' Returns "Erro" on failure. Otherwise it returns the generation code that is later
             ' passed to the report as wcodigogeracao.
             retorno = objRelDevedores.GeraTemp(CStr(CmbSistema.SelectedValue), TxtVencimento.Value.Date, ChCorrecao.Checked, ChMulta.Checked, ChJuros.Checked, CmbBairro.Text, ChDivida.Checked, TxtCadIni.Text, TxtCadFin.Text, ChExecutados.Checked, TxtExercicioIni.Text, TxtExercicioFin.Text, TxtQtdParcelas.Text, ChParcelamento.Checked, ChSimples.Checked)
-            If TxtQtdParcelas.Text <> "" Then
+            If TxtQtdParcelas.Text <> "" AndAlso retorno <> "Erro" Then
 
                 ' This needs the code returned by GeraTemp, so it must run after it.
-                objRelDevedores.DeleteConsulta(CDbl(retorno), CInt(TxtQtdParcelas.Text))
+                Dim qtdParcelas As Integer
+                If Integer.TryParse(TxtQtdParcelas.Text, qtdParcelas) Then
+                    objRelDevedores.DeleteConsulta(CDbl(retorno), qtdParcelas)
+                Else
+                    retorno = "Erro"
+                End If
             End If
         End If
 
