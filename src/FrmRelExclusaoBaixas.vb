@@ -96,17 +96,17 @@ Public Class FrmRelExclusaoBaixas
 
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
 
-            ' Fixed positions assume the dd/MM/yyyy layout. For example, "05/03/2024" becomes
+            ' Each box is parsed as a date and split into day, month and year. For example, "05/03/2024" becomes
             ' "03-05-2024", the month-first text placed in the query.
-            Dim vDia As String = Mid(txtDataInicial.Text, 1, 2)
-            Dim vMes As String = Mid(txtDataInicial.Text, 4, 2)
-            Dim vAno As String = Mid(txtDataInicial.Text, 7, 4)
+            Dim vDia As String = Format(CDate(txtDataInicial.Text), "dd")
+            Dim vMes As String = Format(CDate(txtDataInicial.Text), "MM")
+            Dim vAno As String = Format(CDate(txtDataInicial.Text), "yyyy")
 
             Dim WKDataRef As String = vMes & "-" & vDia & "-" & vAno
 
-            Dim vDia1 As String = Mid(txtDataFinal.Text, 1, 2)
-            Dim vMes1 As String = Mid(txtDataFinal.Text, 4, 2)
-            Dim vAno1 As String = Mid(txtDataFinal.Text, 7, 4)
+            Dim vDia1 As String = Format(CDate(txtDataFinal.Text), "dd")
+            Dim vMes1 As String = Format(CDate(txtDataFinal.Text), "MM")
+            Dim vAno1 As String = Format(CDate(txtDataFinal.Text), "yyyy")
 
             Dim WKDataRef1 As String = vMes1 & "-" & vDia1 & "-" & vAno1
 
@@ -127,7 +127,7 @@ Public Class FrmRelExclusaoBaixas
         ' At two or five characters, just after the day or month, a slash is appended before the
         ' typed key is inserted, so typing 1, 2, 0 gives "12/0". Key code 8 (backspace) is
         ' excluded so that deleting does not add slashes.
-        If ((Len(txtDataInicial.Text) = 2) Or (Len(txtDataInicial.Text) = 5)) And Tecla <> 8 Then
+        If ((Len(txtDataInicial.Text) = 2) Or (Len(txtDataInicial.Text) = 5)) And Tecla <> 8 And Tecla <> 0 Then
             txtDataInicial.Text = txtDataInicial.Text & "/"
             ' Puts the caret after the appended slash so the pending key lands behind it.
             txtDataInicial.SelectionStart = Len(txtDataInicial.Text) + 1
@@ -137,15 +137,15 @@ Public Class FrmRelExclusaoBaixas
         Dim Tecla As Short = Asc(e.KeyChar)
         Tecla = ValidaTextBox.SoNumeros(Tecla)
         If Tecla = 0 Then e.Handled = True
-        If ((Len(txtDataFinal.Text) = 2) Or (Len(txtDataFinal.Text) = 5)) And Tecla <> 8 Then
+        If ((Len(txtDataFinal.Text) = 2) Or (Len(txtDataFinal.Text) = 5)) And Tecla <> 8 And Tecla <> 0 Then
             txtDataFinal.Text = txtDataFinal.Text & "/"
             txtDataFinal.SelectionStart = Len(txtDataFinal.Text) + 1
         End If
     End Sub
 
     Private Sub dtDataInicial_ValueChanged(sender As Object, e As EventArgs) Handles dtDataInicial.ValueChanged
-        ' The picker's Short-format text is copied as is, so the print handler's Mid split relies
-        ' on that format giving dd/MM/yyyy.
+        ' The picker's Short-format text is copied as is, and the print handler parses it with
+        ' the current culture.
         txtDataInicial.Text = dtDataInicial.Text
     End Sub
 
