@@ -188,6 +188,7 @@ Public Class FrmRelImobiliarioIsentos
             Me.CmbContribuinte.ValueMember = "codigo"
 
         Catch ex As Exception
+            MsgBox("Erro ao carregar os tipos de isenção: " & ex.Message)
 
 
         End Try
