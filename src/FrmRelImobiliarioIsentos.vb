@@ -155,7 +155,7 @@ Public Class FrmRelImobiliarioIsentos
         Try
             ' Each item is shown as its code, " - " and its description, and its value is the
             ' codigo column. SQL Server's cast to varchar without a length keeps at most 30
-            ' characters of the description. Any error is swallowed and leaves the combo empty.
+            ' characters of the description. Any error is shown in a message and leaves the combo empty.
             Dim adapter As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12 FROM tb_tipoisencao where codigo_sistema = 2 order by codigo", CadSis.conn)
 
             Dim origem As New DataSet()
@@ -165,6 +165,7 @@ Public Class FrmRelImobiliarioIsentos
             CmbContribuinte.DisplayMember = "coluna12"
             CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar tipos de isenção: " & ex.Message)
         End Try
     End Sub
     Private Sub CmbContribuinte_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles CmbContribuinte.KeyDown
