@@ -48,6 +48,15 @@ Public Class FrmRelLeituraConsumo
             TxtConsumo.Text = "0"
         End If
 
+        ' This runs before the SQL is built because every value below is concatenated unquoted
+        ' into the query.
+        If Not (SoDigitos(TxtExercicio.Text) AndAlso SoDigitos(TxtMes.Text) AndAlso SoDigitos(TxtConsumo.Text) AndAlso SoDigitos(TxtAnormalidade.Text) AndAlso _
+                SoDigitos(TxtRazaoIni.Text) AndAlso SoDigitos(TxtRazaoFin.Text) AndAlso SoDigitos(TxtRotaIni.Text) AndAlso SoDigitos(TxtRotaFin.Text) AndAlso _
+                SoDigitos(TxtSequenciaIni.Text) AndAlso SoDigitos(TxtSequenciaFin.Text)) Then
+            MsgBox("Informe apenas números nos filtros!")
+            Exit Sub
+        End If
+
         ' A range needs both ends or neither. Equal ends are accepted, for example 5 to 5 selects
         ' only razao 5.
         If TxtRazaoIni.Text <> "" Or TxtRazaoFin.Text <> "" Then
@@ -60,7 +69,7 @@ Public Class FrmRelLeituraConsumo
                 End If
                 Exit Sub
             Else
-                If Integer.Parse(TxtRazaoIni.Text) > Integer.Parse(TxtRazaoFin.Text) Then
+                If Long.Parse(TxtRazaoIni.Text) > Long.Parse(TxtRazaoFin.Text) Then
                     MsgBox("Razão Inicial deve ser menor que a Razão Final!")
                     TxtRazaoIni.Focus()
                     Exit Sub
@@ -78,7 +87,7 @@ Public Class FrmRelLeituraConsumo
                 End If
                 Exit Sub
             Else
-                If Integer.Parse(TxtRotaIni.Text) > Integer.Parse(TxtRotaFin.Text) Then
+                If Long.Parse(TxtRotaIni.Text) > Long.Parse(TxtRotaFin.Text) Then
                     MsgBox("Rota Inicial deve ser menor que a Rota Final!")
                     TxtRotaIni.Focus()
                     Exit Sub
@@ -96,21 +105,12 @@ Public Class FrmRelLeituraConsumo
                 End If
                 Exit Sub
             Else
-                If Integer.Parse(TxtSequenciaIni.Text) > Integer.Parse(TxtSequenciaFin.Text) Then
+                If Long.Parse(TxtSequenciaIni.Text) > Long.Parse(TxtSequenciaFin.Text) Then
                     MsgBox("Sequência Inicial deve ser menor que a Sequência Final!")
                     TxtSequenciaIni.Focus()
                     Exit Sub
                 End If
             End If
-        End If
-
-        ' This runs before the SQL is built because every value below is concatenated unquoted
-        ' into the query.
-        If Not (SoDigitos(TxtExercicio.Text) AndAlso SoDigitos(TxtMes.Text) AndAlso SoDigitos(TxtConsumo.Text) AndAlso SoDigitos(TxtAnormalidade.Text) AndAlso _
-                SoDigitos(TxtRazaoIni.Text) AndAlso SoDigitos(TxtRazaoFin.Text) AndAlso SoDigitos(TxtRotaIni.Text) AndAlso SoDigitos(TxtRotaFin.Text) AndAlso _
-                SoDigitos(TxtSequenciaIni.Text) AndAlso SoDigitos(TxtSequenciaFin.Text)) Then
-            MsgBox("Informe apenas números nos filtros!")
-            Exit Sub
         End If
 
         ' The LEFT JOIN keeps readings that have no matching connection. Any razao, rota or
