@@ -67,7 +67,7 @@ Public Class FrmRelRecebimentoAlvara
             consulta += " and fa.numero_alvara between " & codigoIni & " and " & codigoFin
         End If
 
-        If CmbLogradouro.SelectedIndex > -1 Or CmbLogradouro.Text <> "" Then
+        If CmbLogradouro.SelectedIndex > -1 AndAlso CmbLogradouro.SelectedValue IsNot Nothing Then
             consulta += " and l.codigo = " & CmbLogradouro.SelectedValue
         End If
 
