@@ -23,6 +23,11 @@ Public Class FrmRelRespEmissaoAlvara
             ' Stays "" whenever an id is typed, so a typed id always wins over the FrmFiscalAlvara
             ' lookup.
             Dim res As String = ""
+            ' The ids are the digit runs of TxtId, so a text without any digit names no licence.
+            If (TxtId.Text <> "" And Not System.Text.RegularExpressions.Regex.IsMatch(TxtId.Text, "\d")) Then
+                MsgBox("Id inválido!")
+                Exit Sub
+            End If
             If (TxtId.Text = "") Then
                 ' An empty result here leads to the support message at the end instead of a
                 ' report.
@@ -230,7 +235,7 @@ Public Class FrmRelRespEmissaoAlvara
                     pRep("responsavel") = 0
                     wktext.Enabled = True
                 Else
-                    pRep("resp") = 1
+                    pRep("responsavel") = 1
                     wktext.Enabled = False
                 End If
 
