@@ -109,6 +109,10 @@ Public Class FrmRequerimento
     Private Sub BtSalvar_Click(sender As Object, e As System.EventArgs) Handles BtSalvar.Click
 
         Dim wretorno As String = ""
+        If TxtContribuinte.Text = "" Or TxtCadastro.Text = "" Then
+            Call MsgBox("Informe o contribuinte e o cadastro!")
+            Exit Sub
+        End If
         ' Gravar returns the new request ID, or the literal "Erro" on failure. The ID is kept in
         ' TxtID, which printing requires.
         wretorno = objRequerimento.Gravar("REQISENTOIPTU", CDbl(TxtContribuinte.Text), CDbl(TxtCadastro.Text), TxtProtocolo.Text)
