@@ -53,9 +53,9 @@ Public Class FrmSetor_Agua
                         Exit Sub
                     End If
                 End If
-                MsgBox("Setor cadastrado com sucesso!", MsgBoxStyle.Information)
-
                 .Gravar(CInt(TxtCodigo.Text), TxtDescricao.Text, TxtObservacao.Text)
+
+                MsgBox("Setor cadastrado com sucesso!", MsgBoxStyle.Information)
 
                 Call BotaoInicio(ToolBotoes, Frame)
                 objSetor_Agua.limpar()
