@@ -48,8 +48,8 @@ Public Class FrmSetor_Agua
                     End If
                 End If
 
-                MsgBox("Setor cadastrado com sucesso!", vbInformation)
                 .Gravar(CInt(TxtCodigo.Text), TxtDescricao.Text, TxtObservacao.Text)
+                MsgBox("Setor cadastrado com sucesso!", vbInformation)
                 CadSis.BotaoInicio(ToolBotoes, Frame)
                 objSetor_Agua.limpar()
             End With
