@@ -347,8 +347,8 @@ Public Class FrmSimulacaoAtu
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         If Not TxtVlrHonorario.Text = "0,00" Then
+            TxtValorCorrigido.Text = CDec(TxtValorCorrigido.Text) - CDec(TxtHonorario.Text) + CDec(TxtVlrHonorario.Text)
             TxtHonorario.Text = TxtVlrHonorario.Text
-            TxtValorCorrigido.Text = CDec(TxtValorCorrigido.Text) + CDec(TxtHonorario.Text)
             If Not TxtHonorario.Text = "0,00" Then
                 objSimulacaoAtu.gera_honorario_grid(TxtHonorario.Text, TxtValor.Text)
             End If
@@ -428,6 +428,7 @@ Public Class FrmSimulacaoAtu
         Dim result As DialogResult = FrmConsulta.ShowDialog()
 
         Dim cod As String = FrmConsulta.codContrib
+        FrmConsulta.Dispose()
         If cod = Nothing Or cod = "" Then
             TxtContribuinte.Focus()
             Exit Sub
