@@ -490,6 +490,7 @@ Public Class FrmSimulacaoAtu
 
         If TxtVlrHonorario.Text <> "0,00" Then
 
+            TxtValorCorrigido.Text = CDec(TxtValorCorrigido.Text) - CDec(TxtHonorario.Text)
             TxtHonorario.Text = TxtVlrHonorario.Text
             TxtValorCorrigido.Text = CDec(TxtValorCorrigido.Text) + CDec(TxtHonorario.Text)
             If TxtHonorario.Text <> "0,00" Then
