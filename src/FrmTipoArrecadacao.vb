@@ -238,19 +238,23 @@ Public Class FrmTipoArrecadacao
     End Sub
 
     Private Sub btExclui_Click(sender As System.Object, e As System.EventArgs) Handles btExclui.Click
+        Dim anterior As Image = PBLogo.Image
         PBLogo.Image = Nothing
+        If anterior IsNot Nothing Then anterior.Dispose()
     End Sub
 
     Private Sub btPesquisa_Click(sender As System.Object, e As System.EventArgs) Handles btPesquisa.Click
-        ' The old image is cleared before the dialog opens, so cancelling leaves the logo empty.
-        If Not (IsNothing(PBLogo.Image)) Then
-            PBLogo.Image = Nothing
-        End If
+        ' The old image is cleared only after a file is chosen, so cancelling keeps the logo.
         Dim local As New OpenFileDialog
 
         local.Filter = "All Jpg files|*.jpg"
         local.Title = "Abrir Arq. Jpg"
         If local.ShowDialog = DialogResult.OK Then
+            If Not (IsNothing(PBLogo.Image)) Then
+                Dim anterior As Image = PBLogo.Image
+                PBLogo.Image = Nothing
+                anterior.Dispose()
+            End If
             PBLogo.Image = Image.FromFile(local.FileName)
             ' Stretching fits any picture into the 115x44 box.
             PBLogo.SizeMode = PictureBoxSizeMode.StretchImage
