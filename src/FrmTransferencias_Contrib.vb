@@ -20,7 +20,11 @@ Public Class FrmTransferencias_Contrib
             MsgBox("Cadastro Obrigatório para Consulta")
             Exit Sub
         End If
-        ' TxtCadastro must hold a number for CDbl; the checks above only reject empty input.
+        If Not IsNumeric(TxtCadastro.Text) Then
+            MsgBox("Cadastro deve ser numérico para Consulta")
+            Exit Sub
+        End If
+        ' TxtCadastro must hold a number for CDbl; the checks above reject empty and non-numeric input.
         objTransferenciaContrib.Consulta(DtGrid, CInt(CmbSistema.SelectedValue), CDbl(TxtCadastro.Text))
     End Sub
 
