@@ -60,7 +60,6 @@ Public Class FrmTributos
                     End If
                 End If
 
-                MsgBox("Tributos salvo com sucesso!", vbInformation)
                 .Gravar(CInt(TxtExercicio.Text),
                         CmbSistema.SelectedValue,
                         CInt(TxtTributo.Text),
@@ -78,6 +77,7 @@ Public Class FrmTributos
                         CmbHonorario.SelectedValue,
                         CmbArrecadacao.SelectedValue)
 
+                MsgBox("Tributos salvo com sucesso!", vbInformation)
                 BotaoInicio(ToolBotoes, Frame)
             End With
 
