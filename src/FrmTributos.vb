@@ -76,7 +76,6 @@ Public Class FrmTributos
                         Exit Sub
                     End If
                 End If
-            MsgBox("Tributos salvo com sucesso!", MsgBoxStyle.Information)
             ' Arguments are positional, so their order must match Gravar's parameters; the amount
             ' goes as the text of TxtValor.
             .Gravar(Me.TxtExercicio.Text, Me.CmbSistema.SelectedValue, Me.TxtTributo.Text, _
@@ -84,6 +83,7 @@ Public Class FrmTributos
             Me.CmbCorrecao_Div.SelectedValue, Me.CmbMulta_Div.SelectedValue, Me.CmbJuros_Div.SelectedValue, Me.CmbDividaAtiva.SelectedValue, Me.CmbHonorario.SelectedValue, Me.CmbArrecadacao.SelectedValue)
             ' Skipped if Gravar throws, because control jumps to the Catch.
             Call CadSis.BotaoInicio(Me.ToolBotoes, Me.Frame)
+            MsgBox("Tributos salvo com sucesso!", MsgBoxStyle.Information)
             End With
         Catch ex As Exception
             MsgBox("Erro na Gravação!" & vbCrLf & ex.Message)
