@@ -183,14 +183,14 @@ Public Class FrmVencimento
                     End If
                 End If
 
-                MsgBox("Vencimentos salvo com sucesso!", MsgBoxStyle.Information)
-
                 ' Gravar receives the year, system and instalment count as integers, and the
                 ' twelve due dates and the single-payment date as raw text. The discount, both
                 ' processing fees and the minimum amount go in as Decimal; CDec reads
                 ' comma-decimal text such as "0,00" according to the current culture.
                 .Gravar(CInt(TxtExercicio.Text), CInt(CmbSistema.SelectedValue _
                        ), CInt(CmbQtd_Parcela.Text), TxtVencto1.Text, TxtVencto2.Text, TxtVencto3.Text, TxtVencto4.Text, TxtVencto5.Text, TxtVencto6.Text, TxtVencto7.Text, TxtVencto8.Text, TxtVencto9.Text, TxtVencto10.Text, TxtVencto11.Text, TxtVencto12.Text, TxtVencto_Unica.Text, CDec(TxtDesconto_Unica.Text), CDec(TxtVlr_Expediente.Text), CDec(TxtVlr_Expediente_Finan.Text), CDec(TxtValor_Minimo.Text))
+
+                MsgBox("Vencimentos salvo com sucesso!", MsgBoxStyle.Information)
 
                 ' After the write, the toolbar goes back to idle and the fields are cleared, so
                 ' the saved record is no longer shown.
