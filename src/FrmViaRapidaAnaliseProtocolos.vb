@@ -77,7 +77,7 @@ Public Class FrmViaRapidaAnaliseProtocolos
 
                 Exit Sub
             End If
-            If txtDescricaoComplemento.Text = "" Then
+            If Trim(txtDescricaoComplemento.Text) = "" Then
                 MsgBox("Campo descrição complemento obrigatório em branco!", MsgBoxStyle.Exclamation)
                 Me.txtDescricaoComplemento.Focus()
 
