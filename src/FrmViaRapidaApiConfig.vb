@@ -127,11 +127,14 @@ Public Class FrmViaRapidaApiConfig
     End Sub
 
     Private Sub BtCancela_Click(sender As Object, e As EventArgs) Handles BtCancela.Click
-        ' Discards any edits by reloading the stored record.
+        ' Discards any edits by reloading the stored record, or by clearing the fields when none
+        ' is stored.
         Dim config As ViaRapidaConfig = objViaRapidaApi.CarregarConfiguracao()
 
         If Not IsNothing(config) Then
             Carregar(config)
+        Else
+            Limpar()
         End If
 
         Call BotaoInicio(ToolBotoes, Frame)
