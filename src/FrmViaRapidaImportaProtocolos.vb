@@ -198,8 +198,8 @@ Public Class FrmViaRapidaImportaProtocolos
             ' +++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
             ' Incorporando socios
             If retorno > 0 Then
-                ' retorno is overwritten by every partner step. The check after the loop only sees
-                ' the last value written.
+                ' retorno is overwritten by every partner step. The loop stops at the first step
+                ' that does not return a positive value, so the check after the loop sees it.
                 For Each socio In listContribuintesSocio
                     ' Partners are looked up in the contributor register by the CNPJ field.
                     If objContribuinte.ContaCPFCNPJ("CNPJ", socio.cnpj) > 0 Then
@@ -235,6 +235,7 @@ Public Class FrmViaRapidaImportaProtocolos
                             End If
                         End If
                     End If
+                    If retorno <= 0 Then Exit For
                 Next
             End If
 
