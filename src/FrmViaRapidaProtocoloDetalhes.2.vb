@@ -39,6 +39,7 @@ Partial Public Class FrmViaRapidaProtocoloDetalhes
             frmMotivoSituacao.DadosMotivoSituacao = listaMotivoSituacao
             ' Modal, so the grid waits until the dialog closes.
             frmMotivoSituacao.ShowDialog()
+            frmMotivoSituacao.Dispose()
 
 
         End If
