@@ -99,6 +99,10 @@ Public Class FrmWeb_PermissaoUsuario
             End With
 
         Else
+            ChkITBI.Checked = False
+            ChkEscrituracao.Checked = False
+            ChkEscrituracaoBancaria.Checked = False
+            ChkNotaFiscal.Checked = False
             NegacaoITBI()
             NegacaoEscrituracao()
             NegacaoEscrituracaoFinanceira()
@@ -270,6 +274,11 @@ Public Class FrmWeb_PermissaoUsuario
         Dim escrituracao_financeira As Boolean = False
         Dim nota As Boolean = False
         Dim usuario As Integer = WkCodUsuario
+        Dim codigoContribuinte As Integer
+        If Not Integer.TryParse(TxtContribuinte.Text, codigoContribuinte) Then
+            MsgBox("Selecione um contribuinte válido.", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         Dim documento As String = CStr(WebConfig.BuscarDocumentoContribuinte(TxtContribuinte.Text))
         Dim result As Integer
         Dim podeSalvar As Boolean = True
@@ -293,8 +302,8 @@ Public Class FrmWeb_PermissaoUsuario
 
         Dim dt_contribuinte As DataTable
 
-        ' A numeric taxpayer code must be in TxtContribuinte. CInt raises on empty or non-numeric
-        ' text, and this handler has no Try.
+        ' A numeric taxpayer code must be in TxtContribuinte. It is checked at the start of this
+        ' handler, which has no Try.
         dt_contribuinte = WebConfig.BuscarPermissoes(CInt(TxtContribuinte.Text))
 
         If dt_contribuinte.Rows.Count > 0 Then
