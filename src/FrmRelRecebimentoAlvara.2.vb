@@ -59,7 +59,7 @@ Public Class FrmRelRecebimentoAlvara
             sSQL = sSQL & " and fa.numero_alvara between " & codigoIni & " and " & codigoFin
         End If
 
-        If CmbLogradouro.SelectedIndex > -1 Or CmbLogradouro.Text <> "" Then
+        If CmbLogradouro.SelectedIndex > -1 AndAlso CmbLogradouro.SelectedValue IsNot Nothing Then
             sSQL += " and l.codigo = " & CmbLogradouro.SelectedValue
         End If
 
