@@ -97,6 +97,10 @@ Public Class FrmRequerimento
 
     Private Sub BtSalvar_Click(sender As Object, e As EventArgs) Handles BtSalvar.Click
         Dim wresult As String = ""
+        If TxtContribuinte.Text = "" Or TxtCadastro.Text = "" Then
+            MsgBox("Informe o contribuinte e o cadastro!")
+            Exit Sub
+        End If
         ' Gravar returns the new record id, or the literal "Erro" on failure.
         wresult = objRequerimento.Gravar("REQISENTOIPTU", CDbl(TxtContribuinte.Text), CDbl(TxtCadastro.Text), TxtProtocolo.Text)
         If wresult <> "Erro" Then
