@@ -109,8 +109,11 @@ Public Class FrmWeb_PermissaoUsuario
             Query = Tbl.Rows(0)
             AlimentarPermissoes(Query.Item("ITBI"), Query.Item("Escrituracao"), Query.Item("EscrituracaoFinanceira"), Query.Item("NotaFiscal"))
         Else
-            ' With no stored row, only the icons are set to denied. The check boxes keep whatever
-            ' state they had.
+            ' With no stored row, every box is cleared and its icon set to denied.
+            ChkITBI.Checked = False
+            ChkEscrituracao.Checked = False
+            ChkEscrituracaoBancaria.Checked = False
+            ChkNotaFiscal.Checked = False
             NegacaoITBI()
             NegacaoEscrituracao()
             NegacaoEscrituracaoFinanceira()
@@ -281,6 +284,11 @@ Public Class FrmWeb_PermissaoUsuario
         Dim documento As String = WebConfig.BuscarDocumentoContribuinte(TxtContribuinte.Text)
         Dim Execucao As Integer
         Dim STATUS As Boolean = True
+
+        If Not Integer.TryParse(TxtContribuinte.Text, Nothing) Then
+            MsgBox("Selecione um contribuinte válido.", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
 
         '   Definir permissões
         If ChkITBI.Checked Then permissao_itbi = True
