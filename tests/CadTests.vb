@@ -138,6 +138,14 @@ Public Class CadTests
         Assert.Equal(0, web.BuscarCadastroFiscal(802).Rows.Count)
         Dim nomes = web.BuscarContribuintesWeb.Rows.Cast(Of DataRow).Select(Function(r) r("nome").ToString).ToList
         Assert.True(nomes.IndexOf("Empresa X") < nomes.IndexOf("Pessoa Y"))
+        ' On the screen, a taxpayer without a stored row shows no permission, not the previous one's.
+        Dim f = Forms.FrmWeb_PermissaoUsuario
+        f.Show()
+        f.TxtContribuinte.Text = "801"
+        Assert.True(f.ChkNotaFiscal.Checked)
+        f.TxtContribuinte.Text = "802"
+        Assert.False(f.ChkNotaFiscal.Checked)
+        f.Close()
     End Sub
 
     ' The password asked before a repeated CPF/CNPJ is let through: the logged user is proposed,
@@ -362,6 +370,12 @@ Public Class CadTests
         f.CmbSistema.SelectedValue = 2
         f.TxtTributo.Text = "1"
         Assert.Equal({"Registro Duplicado!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        ' A save that fails (an amount too large for the column) reports no success.
+        f.BtNovo.PerformClick()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtTributo.Text = "2"
+        f.TxtValor.Text = "10000000000000000"
+        Assert.DoesNotContain("Tributos salvo com sucesso!", Caixas(Sub() f.BtSalvar.PerformClick()))
         Assert.Equal(12.5D, CDec(DatabaseFixture.Scalar("select valor from tb_tributos where exercicio = 2026 and sistema = 2 and tributo = 1")))
         ' A stored tax loads with its system chosen, so it can be changed and saved again.
         f.BtCancela.PerformClick()
