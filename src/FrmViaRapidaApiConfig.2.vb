@@ -103,9 +103,9 @@ Public Class FrmViaRapidaApiConfig
     End Sub
 
     Private Sub BtCancela_Click(sender As Object, e As EventArgs) Handles BtCancela.Click
-        ' If nothing is stored, the typed values are not cleared.
+        ' If nothing is stored, the typed values are cleared.
         Dim configRes = objViaRapidaApi.CarregarConfiguracao
-        If Not IsNothing(configRes) Then Carregar(configRes)
+        If Not IsNothing(configRes) Then Carregar(configRes) Else Limpar()
         CadSis.BotaoInicio(ToolBotoes, Frame)
     End Sub
 
