@@ -600,6 +600,7 @@ Public Class FrmSimulacaoAtu
         Dim result = frm.ShowDialog()
 
         Dim codContrib As String = frm.codContrib
+        frm.Dispose()
 
         If codContrib = Nothing Or codContrib = "" Then
 
