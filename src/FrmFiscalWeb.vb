@@ -5,6 +5,7 @@ Public Class FrmFiscalWeb
     Dim end_email As String = ""
     Protected objFiscalWeb As New dbFiscalWeb
     Private caminhoArquivoPDF As String
+    Private erroVerificacao As String = ""
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         
@@ -156,6 +157,7 @@ Public Class FrmFiscalWeb
     Private Sub CarregarANEXO(Param As String, Param2 As String)
 
         If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
+        Try
 
         Dim sql As String = ""
         Dim sqlcmd As New SqlClient.SqlCommand("", CadSis.conn)
@@ -171,10 +173,11 @@ Public Class FrmFiscalWeb
         caminhoArquivoPDF = Path.ChangeExtension(caminhoArquivoPDF, ".pdf")
         File.WriteAllBytes(caminhoArquivoPDF, arquivo)
 
-        Dim t As New Action(Of String)(AddressOf AbrirArquivoPDF)
-        t.BeginInvoke(caminhoArquivoPDF, Nothing, Nothing)
+        AbrirArquivoPDF()
 
-        CadSis.conn.Close()
+        Finally
+            CadSis.conn.Close()
+        End Try
 
     End Sub
 
@@ -194,6 +197,11 @@ Public Class FrmFiscalWeb
         PictureCarregando.Visible = False
 
         timer_verifica_dados.Enabled = False
+
+        ' Activated turns the timer on again after the message closes, so a failure is shown
+        ' once until the verification returns something else.
+        If result <> "" And result <> erroVerificacao Then MsgBox(result)
+        erroVerificacao = result
     End Sub
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
@@ -206,6 +214,11 @@ Public Class FrmFiscalWeb
         Dim cadastro As String = ""
 
         site = objFiscalWeb.BuscaSite
+
+        If GridAbertura.Rows.Count = 0 Then
+            MsgBox("Favor Selecionar uma Solicitação de Abertura!")
+            Exit Sub
+        End If
 
         cadastro = objFiscalWeb.verifica_cadastro(GridAbertura.CurrentRow.Cells("cpfcnpj").Value)
 
