@@ -138,9 +138,9 @@ Public Class FrmImporta_PDF
     End Sub
 
     Private Sub BtExcluir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtExcluir.Click
-        ' In rename mode the record is deleted by the name currently in txtNome.
+        ' In rename mode the record is deleted by its stored name in txtNomeAnterior.
         If txtNomeAnterior.Text <> "" Then
-            objImportaPDF.deletaRegistro(txtCadastro.Text, txtNome.Text, txtSistema.Text)
+            objImportaPDF.deletaRegistro(txtCadastro.Text, txtNomeAnterior.Text, txtSistema.Text)
             LimparCampos()
             txtCaminho.Enabled = True
             BtLocalizar.Enabled = True
