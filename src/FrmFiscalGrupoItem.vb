@@ -17,7 +17,7 @@ Public Class FrmFiscalGrupoItem
 
         ' Code and description are both required before saving; the code text is then converted
         ' with CInt.
-        If TxtGrupo.Text = "" Or TxtDescricaoGrupo.Text = "" Or Not IsNumeric(TxtGrupo.Text) Then
+        If TxtGrupo.Text = "" Or TxtDescricaoGrupo.Text = "" Or Not Integer.TryParse(TxtGrupo.Text, Nothing) Then
             MsgBox("Erro - Favor preencher campos obrigatórios!")
             Exit Sub
         End If
@@ -42,7 +42,7 @@ Public Class FrmFiscalGrupoItem
 
         ' Both fields are normally filled by double-clicking a row; only the code is passed to
         ' DeletaRegistro.
-        If TxtGrupo.Text = "" Or TxtDescricaoGrupo.Text = "" Or Not IsNumeric(TxtGrupo.Text) Then
+        If TxtGrupo.Text = "" Or TxtDescricaoGrupo.Text = "" Or Not Integer.TryParse(TxtGrupo.Text, Nothing) Then
             MsgBox("Registro não encontrado para exclusão!")
             Exit Sub
         End If
