@@ -138,6 +138,7 @@ Public Class FrmFiscalNotasEmitidas
                     TxtCpfCnpjPrestador.Text = CPFCNPJ
                     TxtRazaoSocial.Text = frmConsulta.ret_razaosocial
                 End If
+                frmConsulta.Dispose()
             End If
         End If
     End Sub
@@ -174,6 +175,7 @@ Public Class FrmFiscalNotasEmitidas
             TxtCpfCnpjPrestador.Text = CPFCNPJ
             TxtRazaoSocial.Text = frmConsulta.ret_razaosocial
         End If
+        frmConsulta.Dispose()
     End Sub
 
     Private Sub TxtDataIni_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtDataIni.KeyPress
