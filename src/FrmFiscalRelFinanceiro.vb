@@ -35,8 +35,8 @@ Public Class FrmFiscalRelFinanceiro
     End Sub
     Sub AlimentaCadastroFiscal()
         Try
-            ' Loads every register row ordered by razaosocial; any failure is swallowed, leaving
-            ' the combo empty while reports over all taxpayers still work.
+            ' Loads every register row ordered by razaosocial; a failure is reported and leaves
+            ' the combo empty, while reports over all taxpayers still work.
             Dim retorno As New SqlDataAdapter("select * from tb_cadastro_fiscal order by razaosocial", conn)
             Dim tabela As New DataSet
             retorno.Fill(tabela)
@@ -46,7 +46,7 @@ Public Class FrmFiscalRelFinanceiro
             ' print query compares with tb_cadastro_fiscal.cpfcnpj.
             CmbCadFiscal.ValueMember = "cpfcnpj"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar o cadastro fiscal: " & ex.Message)
         End Try
     End Sub
 
