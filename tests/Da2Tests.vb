@@ -134,6 +134,17 @@ Public Class Da2Tests
         Assert.False(f.Button2.Enabled)
     End Sub
 
+    ' Gerar Execuções: after a generation, Visualizar with half a register range is refused and
+    ' leaves generation off, so the same result can't be generated twice.
+    <Fact>
+    Public Sub ExecucaoNaoRegeradaComFaixaIncompleta()
+        GerarExecucao()
+        Dim f = Forms.FrmGerarExecucaoDivida
+        f.TxtCadastroFin.Text = ""
+        Assert.Equal({"Cadastro Final Obrigatório!"}, Caixas(Sub() f.Button1.PerformClick()))
+        Assert.False(f.Button2.Enabled)
+    End Sub
+
     ''' <summary>Double-clicks the row of a DevExpress grid whose column holds the value.</summary>
     Private Shared Sub Duplo(grid As DevExpress.XtraGrid.GridControl, vista As DevExpress.XtraGrid.Views.Grid.GridView, coluna As String, valorColuna As Object)
         Dim dgv = grid.Controls.Cast(Of Control)().SelectMany(Function(h) h.Controls.OfType(Of DataGridView)()).First()
