@@ -62,8 +62,8 @@ Public Class FrmEscritorio_Fiscal
                         Exit Sub
                     End If
                 End If
-                MsgBox("Escritório Salvo com sucesso!", MsgBoxStyle.Information)
                 .Gravar(Me.TxtCodigo.Text, Me.TxtNome.Text, Me.TxtCpf.Text, Me.TxtRg.Text, Me.TxtCnpj.Text, Me.TxtRua.Text, Me.TxtNumero.Text, Me.TxtBairro.Text, Me.TxtComplemento.Text, Me.CmbCidade.SelectedValue, Me.CmbUf.SelectedValue, Me.TxtCep.Text, Me.TxtTel_Residencial.Text, Me.TxtTel_Comercial.Text, Me.TxtCelular.Text, Me.TxtNacionalidade.Text, Me.TxtEmail.Text, Me.txtSenha.Text)
+                MsgBox("Escritório Salvo com sucesso!", MsgBoxStyle.Information)
                 CadSis.BotaoInicio(ToolBotoes, Frame)
                 objEscritorio_Fiscal.limpar()
             End With
