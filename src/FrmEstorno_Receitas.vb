@@ -194,7 +194,13 @@ Public Class FrmEstorno_Receitas
                     End If
                 End If
             Catch ex As Exception
-                MsgBox("Nenhum registro selecionado para exclusão!")
+                If Me.GridItens.CurrentRow Is Nothing Then
+                    MsgBox("Nenhum registro selecionado para exclusão!")
+                Else
+                    MsgBox("Erro no extorno da baixa, contate o suporte técnico! " & ex.Message)
+                    Me.objEstorno_Receitas.ConsultaDivida(CmbContribuinte.SelectedValue, CmbSistema.SelectedValue, TxtCadastro.Text, TxtAno.Text, TxtMes.Text,
+                                                          TxtParcela.Text, TxtCodDivida.Text, TxtCodSubDivida.Text, rbDAM.Checked, TxtDam.Text)
+                End If
             End Try
         End If
     End Sub
