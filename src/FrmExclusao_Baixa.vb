@@ -77,7 +77,7 @@ Public Class FrmExclusao_Baixa
             End If
 
             ' A date equal to the closing date is also rejected.
-            If TxtDataExclusao.Value <= CadSis.WkEncerrado Then
+            If TxtDataExclusao.Value.Date <= CadSis.WkEncerrado Then
 
                 MsgBox("Data da exclusão inválida!, movimento encerrado!")
                 Exit Sub
