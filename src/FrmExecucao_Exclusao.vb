@@ -240,7 +240,10 @@ Public Class FrmExecucao_Exclusao
     Private Sub TxtCertidao_Inicial_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCertidao_Inicial.LostFocus
         If TxtExercicio.Text <> "" And TxtCertidao_Inicial.Text <> "" Then
             Dim TextoCampo As String = ""
-            TextoCampo = objExecucao_Exclusao.BuscaContribuinteExecucao(TxtExercicio.Text, TxtCertidao_Inicial.Text)
+            Dim Certidao As Integer
+            If Integer.TryParse(TxtCertidao_Inicial.Text, Certidao) Then
+                TextoCampo = objExecucao_Exclusao.BuscaContribuinteExecucao(TxtExercicio.Text, Certidao)
+            End If
             If TextoCampo <> "" Then
                 TxtContribuinte_Inicial.Text = TextoCampo
             Else
@@ -280,7 +283,10 @@ Public Class FrmExecucao_Exclusao
     Private Sub TxtCertidao_Final_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCertidao_Final.LostFocus
         If TxtExercicio.Text <> "" And TxtCertidao_Final.Text <> "" Then
             Dim TextoCampo As String = ""
-            TextoCampo = objExecucao_Exclusao.BuscaContribuinteExecucao(TxtExercicio.Text, TxtCertidao_Final.Text)
+            Dim Certidao As Integer
+            If Integer.TryParse(TxtCertidao_Final.Text, Certidao) Then
+                TextoCampo = objExecucao_Exclusao.BuscaContribuinteExecucao(TxtExercicio.Text, Certidao)
+            End If
             If TextoCampo <> "" Then
                 TxtContribuinte_Final.Text = TextoCampo
             Else
