@@ -9,6 +9,10 @@ Public Class FrmExecucao_LivroFolha
 
     Protected objExecucao_LivroFolha As New dbExecucao_LivroFolha
 
+    ' Exercise and certificate of the last search, reused when the list is reloaded.
+    Private intExercicioConsultado As Integer
+    Private intCertidaoConsultada As Integer
+
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
         If TxtExercicio.Text = "" Then
@@ -28,7 +32,9 @@ Public Class FrmExecucao_LivroFolha
         TxtLivro.Text = ""
         TxtFolha.Text = ""
 
-        objExecucao_LivroFolha.ConsultaDivida(TxtExercicio.Text, TxtCertidao.Text)
+        intExercicioConsultado = TxtExercicio.Text
+        intCertidaoConsultada = TxtCertidao.Text
+        objExecucao_LivroFolha.ConsultaDivida(intExercicioConsultado, intCertidaoConsultada)
 
     End Sub
 
@@ -141,9 +147,9 @@ Public Class FrmExecucao_LivroFolha
                 MsgBox("Ocorreu um erro na atualização do(s) registro(s)!")
             End If
 
-            ' The search runs again with the current year and certificate whether the update
-            ' succeeded or failed.
-            objExecucao_LivroFolha.ConsultaDivida(TxtExercicio.Text, TxtCertidao.Text)
+            ' The search runs again with the year and certificate of the last search whether the
+            ' update succeeded or failed.
+            objExecucao_LivroFolha.ConsultaDivida(intExercicioConsultado, intCertidaoConsultada)
 
         Else
             MsgBox("Operação Cancelada!")
