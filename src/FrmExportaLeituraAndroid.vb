@@ -11,7 +11,7 @@ Public Class FrmExportaLeituraAndroid
 
         OpenFileDialog1.Multiselect = False
         OpenFileDialog1.Title = "Selecionar Banco de Dados"
-        OpenFileDialog1.InitialDirectory = "Desktop"
+        OpenFileDialog1.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
 
         OpenFileDialog1.Filter = "(*.sql)|*.sql|(*.db)|*.db"
         OpenFileDialog1.CheckFileExists = True

@@ -21,7 +21,7 @@ Public Class FrmImportaLeitura
     Private Sub BtLocalizar_Click(sender As System.Object, e As System.EventArgs) Handles BtLocalizar.Click
         OpenFileDialog1.Multiselect = False
         OpenFileDialog1.Title = "Selecionar Banco de Dados"
-        OpenFileDialog1.InitialDirectory = "Desktop"
+        OpenFileDialog1.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
         OpenFileDialog1.Filter = "(*.sql)|*.sql"
         OpenFileDialog1.CheckFileExists = True
         OpenFileDialog1.CheckPathExists = True
