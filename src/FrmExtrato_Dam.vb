@@ -269,6 +269,7 @@ Public Class FrmExtrato_Dam
         ' Re-enables the override, which Button1 may have disabled when discount parameters were
         ' applied.
         Button7.Enabled = True
+        Button2.Text = "Limpar"
         WGeraDam = ""
         objExtrato_Dam.Limpar()
         TxtVencimento.Focus()
@@ -494,6 +495,9 @@ Public Class FrmExtrato_Dam
                 If Button2.Text = "Desfazer" Then
                     Button2.Text = "Limpar"
                     objExtrato_Dam.ConsultaDivida(TxtContribuinte.Text, CmbSistema.SelectedValue, TxtCadastro.Text, TxtCadastroFinal.Text, TxtAno.Text, TxtAnoFinal.Text, TxtMes.Text, TxtParcela.Text, TxtCodDivida.Text, TxtCodSubDivida.Text, TxtVencimento.Value, ChCorrecao.Checked, ChMulta.Checked, ChJuros.Checked, ChVencidos.Checked, ChUnica.Checked, ChParcelamento.Checked, WValorHonorarios)
+                    If ChUnica.Checked Then
+                        objExtrato_Dam.GerarDescontoUnica(TxtVencimento.Value.Date)
+                    End If
                 Else
                     FrameAlteraValor.Top = 250
                     FrameAlteraValor.Left = 480
