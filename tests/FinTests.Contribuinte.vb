@@ -57,7 +57,7 @@ Partial Public Class FinTests
     End Sub
 
     ' Emissão DAM: Ana's open debts, updated, become one DAM with its debts and taxes, printed with
-    ' its bar code; a DAM without debts is refused.
+    ' its bar code, not marked as a changed value; a DAM without debts is refused.
     <Fact>
     Public Sub EmissaoDeDam()
         Dim tipo = TipoArrecadacao()
@@ -74,6 +74,7 @@ Partial Public Class FinTests
         ComBoleto(Sub() f.Button3.PerformClick(), tipo, DialogResult.Yes, DialogResult.OK)
         Dim id = CLng(Valor("select max(id) from tb_dam where contribuinte = 8101"))
         Assert.Equal(total, CDec(Valor("select valor_sugerido from tb_dam where id = " & id)))
+        Assert.Equal("", CStr(Valor("select alterado_valor from tb_dam where id = " & id)))
         Assert.Equal(2, CInt(Valor("select count(*) from tb_dam_detalhes where id = " & id)))
         Assert.Equal(4, CInt(Valor("select count(*) from tb_dam_tributos where nr_dam = " & id)))
         Assert.Contains(CStr(Valor("select linha_digitavel from tb_dam where id = " & id)), StiReport.LastRenderedText)
