@@ -209,7 +209,7 @@ Public Class Da2Tests
     End Sub
 
     ' Atualização de Contribuinte: the certificate passes to another taxpayer with his documents
-    ' and address; the former debtor is kept in the history.
+    ' and address; the former debtor is kept in the history. No new taxpayer, no update.
     <Fact>
     Public Sub ContribuinteDaCdaAtualizado()
         Dim primeira = GerarExecucao()
@@ -221,6 +221,7 @@ Public Class Da2Tests
         f.TxtCda.Text = CStr(primeira)
         f.Button1.PerformClick()
         Assert.Equal("CARLOS EXECUTADO", f.LblNomeContribuinte.Text)
+        Assert.Equal({"Novo Contribuinte Obrigatório!"}, Caixas(Sub() f.Button2.PerformClick(), DialogResult.Yes))
         f.TxtContribuinte.Text = "8202"
         Sair(f.TxtContribuinte)
         Assert.Equal("55566677788", f.LblCpfCnpj1.Text)
