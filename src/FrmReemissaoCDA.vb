@@ -256,6 +256,9 @@ Public Class FrmReemissaoCDA
                             R5.Dictionary.Databases.Add(New Stimulsoft.Report.Dictionary.StiSqlDatabase("fonte_dados", "fonte_dados", CadSis.rel_caminho, False))
                             R5("wid") = wid
                             R5("wexercicio") = CadSis.WkExercicio
+                            R5.Dictionary.Variables("wcorrecao").Value = wcorrecao
+                            R5.Dictionary.Variables("wmultajuros").Value = wmulta
+                            R5.Dictionary.Variables("wjuros").Value = wjuros
 
                             sqlSource8.SqlCommand = TXT
 
@@ -396,10 +399,11 @@ Public Class FrmReemissaoCDA
 
                         For Each r8 As DataRow In Ds8.Tables(0).Rows
 
-                            ' In the PDF loop a single query serves both types, joining the system
-                            ' on the header; only the template below changes with the type.
+                            ' In the PDF loop a single query serves both types. As in the preview,
+                            ' the system is joined on the header for "por cadastro" and on the
+                            ' detail row otherwise.
                             TXT = "SELECT tb_execucao.id, tb_execucao.data_geracao, tb_execucao_debitos.certidao_exercicio, tb_execucao_debitos.certidao_numero, tb_execucao_debitos.contribuinte, tb_contribuinte.nome, tb_execucao_debitos.sistema AS sistema_debito, tb_sistemas.descricao AS descr_sistema, tb_execucao_debitos.cadastro, tb_execucao_debitos.cpf_cnpj, tb_execucao_debitos.rg_inscrestadual, tb_execucao_debitos.endereco, tb_execucao_debitos.bairro, tb_execucao_debitos.complemento, tb_cidades.CidNome, tb_estados.EstadoSigla, tb_execucao_debitos.cep, tb_execucao_debitos.setor, tb_execucao_debitos.quadra, tb_execucao_debitos.lote, tb_execucao_debitos.razao_social, tb_execucao_debitos.valor_corrigido, tb_execucao_debitos_det.sistema, tb_execucao_debitos_det.seqsistema, tb_execucao_debitos_det.ano, tb_execucao_debitos_det.mes, tb_execucao_debitos_det.parcela, tb_execucao_debitos_det.cddivida, tb_execucao_debitos_det.cdsubdivida, tb_execucao_debitos_det.vencimento, tb_execucao_debitos_det.data_inscricao, tb_execucao_debitos_det.valor, tb_execucao_debitos_det.correcao, tb_execucao_debitos_det.multa, tb_execucao_debitos_det.juros, tb_execucao_debitos_det.valor_sugerido, tb_execucao_debitos_det.livro, tb_execucao_debitos_det.folha, tb_usuario.nome AS nome_usuario, tb_usuario.cargo " &
-                            "FROM tb_execucao INNER JOIN tb_execucao_debitos ON tb_execucao.id = tb_execucao_debitos.id_execucao INNER JOIN tb_execucao_debitos_det ON tb_execucao_debitos.certidao_exercicio = tb_execucao_debitos_det.ano_certidao AND tb_execucao_debitos.certidao_numero = tb_execucao_debitos_det.numero_certidao AND tb_execucao_debitos.id_execucao = tb_execucao_debitos_det.id_execucao INNER JOIN tb_usuario ON tb_execucao.usuario = tb_usuario.id INNER JOIN tb_contribuinte ON tb_execucao_debitos.contribuinte = tb_contribuinte.codigo INNER JOIN tb_sistemas ON tb_execucao_debitos.sistema = tb_sistemas.codigo INNER JOIN tb_cidades ON tb_execucao_debitos.cidade = tb_cidades.CidadeID INNER JOIN tb_estados ON tb_execucao_debitos.estado = tb_estados.EstadoID" &
+                            "FROM tb_execucao INNER JOIN tb_execucao_debitos ON tb_execucao.id = tb_execucao_debitos.id_execucao INNER JOIN tb_execucao_debitos_det ON tb_execucao_debitos.certidao_exercicio = tb_execucao_debitos_det.ano_certidao AND tb_execucao_debitos.certidao_numero = tb_execucao_debitos_det.numero_certidao AND tb_execucao_debitos.id_execucao = tb_execucao_debitos_det.id_execucao INNER JOIN tb_usuario ON tb_execucao.usuario = tb_usuario.id INNER JOIN tb_contribuinte ON tb_execucao_debitos.contribuinte = tb_contribuinte.codigo INNER JOIN tb_sistemas ON " & If(wtipoCdaDebito = "por cadastro", "tb_execucao_debitos.sistema", "tb_execucao_debitos_det.sistema") & " = tb_sistemas.codigo INNER JOIN tb_cidades ON tb_execucao_debitos.cidade = tb_cidades.CidadeID INNER JOIN tb_estados ON tb_execucao_debitos.estado = tb_estados.EstadoID" &
                                 " WHERE tb_execucao.id = @wid and tb_execucao_debitos.certidao_numero = " & r8("certidao_numero").ToString
 
                             Dim R5 As New Stimulsoft.Report.StiReport
@@ -475,7 +479,7 @@ Public Class FrmReemissaoCDA
         Catch ex As Exception
             ' On a failure the exception is shown in a message box and an empty string is
             ' returned, so the certificate still prints with blank fine grounds.
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return ""
         End Try
     End Function
@@ -499,7 +503,7 @@ Public Class FrmReemissaoCDA
             End If
             Return wfundamento
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return ""
         End Try
     End Function
