@@ -153,7 +153,7 @@ Public Class FrmCertidao
         End If
         ' The issue date must fall strictly after the closing date; the closing date itself is
         ' refused.
-        If TxtDataEmissao.Value <= WkEncerrado Then
+        If TxtDataEmissao.Value.Date <= WkEncerrado Then
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Exit Sub
         End If

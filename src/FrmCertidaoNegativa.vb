@@ -199,7 +199,7 @@ Public Class FrmCertidaoNegativa
         End If
 
         'Data de Emissao maior que menor data
-        If TxtDataEmissao.Value <= WkEncerrado Then
+        If TxtDataEmissao.Value.Date <= WkEncerrado Then
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Return
         End If

@@ -115,7 +115,7 @@ Public Class FrmCertidaoNegativaVarios
             Exit Sub
         End If
         ' The emission date must fall after the closing date in CadSis.WkEncerrado.
-        If TxtDataEmissao.Value <= CadSis.WkEncerrado Then
+        If TxtDataEmissao.Value.Date <= CadSis.WkEncerrado Then
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Exit Sub
         End If

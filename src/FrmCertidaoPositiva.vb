@@ -173,7 +173,7 @@ Public Class FrmCertidaoPositiva
             MsgBox("Favor Abrir Movimento!")
         Else
             ' An emission date equal to the closing date is rejected as well as an earlier one.
-            If TxtDataEmissao.Value <= WkEncerrado Then
+            If TxtDataEmissao.Value.Date <= WkEncerrado Then
                 ToolBotoes.Enabled = True
                 SplashScreenManager.CloseForm()
                 MsgBox("Data do Vencimento Inválida, movimento encerrado!")

@@ -138,7 +138,7 @@ Public Class FrmCertidaoValorVenal
             MsgBox("Favor Abrir Movimento!")
             Exit Sub
         End If
-        If TxtDataEmissao.Value <= WkEncerrado Then
+        If TxtDataEmissao.Value.Date <= WkEncerrado Then
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Exit Sub
         End If

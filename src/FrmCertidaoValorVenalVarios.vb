@@ -145,7 +145,7 @@ Public Class FrmCertidaoValorVenalVarios
         End If
 
         ' The emission date must be strictly after WkEncerrado, so a date equal to it is rejected.
-        If TxtDataEmissao.Value <= WkEncerrado Then
+        If TxtDataEmissao.Value.Date <= WkEncerrado Then
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Exit Sub
         End If
