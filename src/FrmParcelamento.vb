@@ -246,11 +246,11 @@ skip:
             Exit Sub
         End If
 
-        If TxtVencimento.Value <= CadSis.WkEncerrado Then
+        If TxtVencimento.Value.Date <= CadSis.WkEncerrado Then
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Exit Sub
         End If
-        If TxtDataParcelamento.Value <= CadSis.WkEncerrado Then
+        If TxtDataParcelamento.Value.Date <= CadSis.WkEncerrado Then
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Exit Sub
         End If
