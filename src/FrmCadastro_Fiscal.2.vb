@@ -80,7 +80,7 @@ Partial Public Class FrmCadastro_Fiscal
 
         ' The slash is added before the control inserts the key, and the caret is put at the end
         ' so the digit lands after the slash.
-        If (Len(TxtData_Cancelamento.Text) = 2 Or Len(TxtData_Cancelamento.Text) = 5) And (A <> 8) Then
+        If (Len(TxtData_Cancelamento.Text) = 2 Or Len(TxtData_Cancelamento.Text) = 5) And (A <> 8) And (A <> 0) Then
             TxtData_Cancelamento.Text = TxtData_Cancelamento.Text & "/"
             TxtData_Cancelamento.SelectionStart = Len(TxtData_Cancelamento.Text) + 1
         End If
@@ -766,7 +766,7 @@ Partial Public Class FrmCadastro_Fiscal
             e.Handled = True
         End If
 
-        If (Len(TxtData_Mei_Simples.Text) = 2 Or Len(TxtData_Mei_Simples.Text) = 5) And (A <> 8) Then
+        If (Len(TxtData_Mei_Simples.Text) = 2 Or Len(TxtData_Mei_Simples.Text) = 5) And (A <> 8) And (A <> 0) Then
             TxtData_Mei_Simples.Text = TxtData_Mei_Simples.Text & "/"
             TxtData_Mei_Simples.SelectionStart = Len(TxtData_Mei_Simples.Text) + 1
         End If

@@ -274,7 +274,7 @@ Partial Public Class FrmCadastro_Iptu
         ' appended first, and the caret moves to the end. For example, with "01" in the box,
         ' typing 0 gives "01/0", and at "01/05" the next digit gives "01/05/2". Backspace (8)
         ' skips this step.
-        If (Len(TxtData_Construcao.Text) = 2 Or Len(TxtData_Construcao.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtData_Construcao.Text) = 2 Or Len(TxtData_Construcao.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtData_Construcao.Text = TxtData_Construcao.Text & "/"
             TxtData_Construcao.SelectionStart = Len(TxtData_Construcao.Text) + 1
         End If

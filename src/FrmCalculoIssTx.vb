@@ -183,7 +183,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento1.Text) = 2 Or Len(TxtVencimento1.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento1.Text) = 2 Or Len(TxtVencimento1.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento1.Text = TxtVencimento1.Text & "/"
             TxtVencimento1.SelectionStart = Len(TxtVencimento1.Text) + 1
         End If
@@ -306,7 +306,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento2.Text) = 2 Or Len(TxtVencimento2.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento2.Text) = 2 Or Len(TxtVencimento2.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento2.Text = TxtVencimento2.Text & "/"
             TxtVencimento2.SelectionStart = Len(TxtVencimento2.Text) + 2
         End If
@@ -335,7 +335,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento3.Text) = 2 Or Len(TxtVencimento3.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento3.Text) = 2 Or Len(TxtVencimento3.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento3.Text = TxtVencimento3.Text & "/"
             TxtVencimento3.SelectionStart = Len(TxtVencimento3.Text) + 2
         End If
@@ -368,7 +368,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento4.Text) = 2 Or Len(TxtVencimento4.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento4.Text) = 2 Or Len(TxtVencimento4.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento4.Text = TxtVencimento4.Text & "/"
             TxtVencimento4.SelectionStart = Len(TxtVencimento4.Text) + 2
         End If
@@ -397,7 +397,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento5.Text) = 2 Or Len(TxtVencimento5.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento5.Text) = 2 Or Len(TxtVencimento5.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento5.Text = TxtVencimento5.Text & "/"
             TxtVencimento5.SelectionStart = Len(TxtVencimento5.Text) + 2
         End If
@@ -426,7 +426,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento6.Text) = 2 Or Len(TxtVencimento6.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento6.Text) = 2 Or Len(TxtVencimento6.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento6.Text = TxtVencimento6.Text & "/"
             TxtVencimento6.SelectionStart = Len(TxtVencimento6.Text) + 2
         End If
@@ -455,7 +455,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento7.Text) = 2 Or Len(TxtVencimento7.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento7.Text) = 2 Or Len(TxtVencimento7.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento7.Text = TxtVencimento7.Text & "/"
             TxtVencimento7.SelectionStart = Len(TxtVencimento7.Text) + 2
         End If
@@ -484,7 +484,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento8.Text) = 2 Or Len(TxtVencimento8.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento8.Text) = 2 Or Len(TxtVencimento8.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento8.Text = TxtVencimento8.Text & "/"
             TxtVencimento8.SelectionStart = Len(TxtVencimento8.Text) + 2
         End If
@@ -513,7 +513,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento9.Text) = 2 Or Len(TxtVencimento9.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento9.Text) = 2 Or Len(TxtVencimento9.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento9.Text = TxtVencimento9.Text & "/"
             TxtVencimento9.SelectionStart = Len(TxtVencimento9.Text) + 8
         End If
@@ -542,7 +542,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento10.Text) = 2 Or Len(TxtVencimento10.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento10.Text) = 2 Or Len(TxtVencimento10.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento10.Text = TxtVencimento10.Text & "/"
             TxtVencimento10.SelectionStart = Len(TxtVencimento10.Text) + 2
         End If
@@ -571,7 +571,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento11.Text) = 2 Or Len(TxtVencimento11.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento11.Text) = 2 Or Len(TxtVencimento11.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento11.Text = TxtVencimento11.Text & "/"
             TxtVencimento11.SelectionStart = Len(TxtVencimento11.Text) + 2
         End If
@@ -600,7 +600,7 @@ Public Class FrmCalculoIssTx
         If (KeyAscii = 0) Then
             e.Handled = True
         End If
-        If (Len(TxtVencimento12.Text) = 2 Or Len(TxtVencimento12.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtVencimento12.Text) = 2 Or Len(TxtVencimento12.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtVencimento12.Text = TxtVencimento12.Text & "/"
             TxtVencimento12.SelectionStart = Len(TxtVencimento12.Text) + 2
         End If

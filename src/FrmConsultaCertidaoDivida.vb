@@ -39,7 +39,7 @@ Public Class FrmConsultaCertidaoDivida
         ' 3 gives "12/3", and the second slash comes at length 5 ("12/03"). A result of 8, the
         ' backspace code, skips the slash so that deleting back past a separator does not add it
         ' again.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And I <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And I <> 8 And I <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             ' Puts the caret at the end so that the pending character lands after the slash just
             ' added.
@@ -71,7 +71,7 @@ Public Class FrmConsultaCertidaoDivida
         If I = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And I <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And I <> 8 And I <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -74,7 +74,7 @@ Public Class FrmConsultaDAM
         ' At lengths 2 and 5 the separator is added before the typed digit lands, so typing only
         ' digits yields dd/MM/yyyy within MaxLength 10. SelectionStart past the end puts the caret
         ' after the slash.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> Keys.Back Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> Keys.Back And KeyAscii <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -106,7 +106,7 @@ Public Class FrmConsultaDAM
         If KeyAscii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> Keys.Back Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> Keys.Back And KeyAscii <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If
@@ -382,7 +382,7 @@ Public Class FrmConsultaDAM
         If KeyAscii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtDivida.Text) = 2 Or Len(TxtDivida.Text) = 5) And KeyAscii <> Keys.Back Then
+        If (Len(TxtDivida.Text) = 2 Or Len(TxtDivida.Text) = 5) And KeyAscii <> Keys.Back And KeyAscii <> 0 Then
             TxtDivida.Text = TxtDivida.Text & "/"
             TxtDivida.SelectionStart = Len(TxtDivida.Text) + 1
         End If
@@ -420,7 +420,7 @@ Public Class FrmConsultaDAM
         If KeyAscii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtPagamentoIni.Text) = 2 Or Len(TxtPagamentoIni.Text) = 5) And KeyAscii <> Keys.Back Then
+        If (Len(TxtPagamentoIni.Text) = 2 Or Len(TxtPagamentoIni.Text) = 5) And KeyAscii <> Keys.Back And KeyAscii <> 0 Then
             TxtPagamentoIni.Text = TxtPagamentoIni.Text & "/"
             TxtPagamentoIni.SelectionStart = Len(TxtPagamentoIni.Text) + 1
         End If
@@ -436,7 +436,7 @@ Public Class FrmConsultaDAM
         If KeyAscii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtPagamentoFin.Text) = 2 Or Len(TxtPagamentoFin.Text) = 5) And KeyAscii <> Keys.Back Then
+        If (Len(TxtPagamentoFin.Text) = 2 Or Len(TxtPagamentoFin.Text) = 5) And KeyAscii <> Keys.Back And KeyAscii <> 0 Then
             TxtPagamentoFin.Text = TxtPagamentoFin.Text & "/"
             TxtPagamentoFin.SelectionStart = Len(TxtPagamentoFin.Text) + 1
         End If

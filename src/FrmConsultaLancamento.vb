@@ -155,7 +155,7 @@ Public Class FrmConsultaLancamento
 
         ' KeyPress fires before the character is inserted. With "12" in the box, typing 0 makes
         ' the text "12/", and then the 0 is added, giving "12/0". Backspace (8) adds no slash.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And (KeyAscii <> 8) Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And (KeyAscii <> 8) And (KeyAscii <> 0) Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -184,7 +184,7 @@ Public Class FrmConsultaLancamento
         End If
 
         ' Same slash insertion as the start date, at lengths 2 and 5.
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And (KeyAscii <> 8) Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And (KeyAscii <> 8) And (KeyAscii <> 0) Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -33,7 +33,7 @@ Public Class FrmConsultaNotificacao
         End If
         ' The slash is added before the typed character is appended. Digits therefore build
         ' dd/mm/yyyy within MaxLength 10.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeySacii <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeySacii <> 8 And KeySacii <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text + "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -68,7 +68,7 @@ Public Class FrmConsultaNotificacao
         If KeySacii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeySacii <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeySacii <> 8 And KeySacii <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text + "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

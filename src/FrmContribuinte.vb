@@ -856,9 +856,9 @@ Public Class FrmContribuinte
             e.Handled = True
         End If
 
-        ' 8 is Backspace, so deleting past a slash does not append a new one. The slash is added
-        ' even when the key itself was rejected above.
-        If (Len(TxtDataNascimento.Text) = 2 Or Len(TxtDataNascimento.Text) = 5) And Tecla <> 8 Then
+        ' 8 is Backspace, so deleting past a slash does not append a new one, and a key rejected
+        ' above (0) adds none either.
+        If (Len(TxtDataNascimento.Text) = 2 Or Len(TxtDataNascimento.Text) = 5) And Tecla <> 8 And Tecla <> 0 Then
             TxtDataNascimento.Text = TxtDataNascimento.Text & "/"
             TxtDataNascimento.SelectionStart = Len(TxtDataNascimento.Text) + 1
         End If

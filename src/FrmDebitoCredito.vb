@@ -89,7 +89,7 @@ Public Class FrmDebitoCredito
         ' After two or five characters a slash is appended before the pressed key lands, so typing
         ' 25122023 gives "25/12/2023" and fills MaxLength 10 exactly. Backspace (8) is left out so
         ' deleting never adds a slash.
-        If (Len(TxtPagamento.Text) = 2 Or Len(TxtPagamento.Text) = 5) And ascii <> 8 Then
+        If (Len(TxtPagamento.Text) = 2 Or Len(TxtPagamento.Text) = 5) And ascii <> 8 And ascii <> 0 Then
             TxtPagamento.Text = TxtPagamento.Text & "/"
             ' Moves the caret to the end so the pending digit goes after the new slash.
             TxtPagamento.SelectionStart = Len(TxtPagamento.Text) + 1

@@ -61,7 +61,7 @@ Public Class FrmExecucaoBaixaParcial
         End If
         ' Adds the slashes for a dd/mm/yyyy date as the third and sixth characters are typed, e.g.
         ' "12" then "0" gives "12/0"; key code 8 is backspace.
-        If (Len(TxtPagamento.Text) = 2 Or Len(TxtPagamento.Text) = 5) And TeclaPressionada <> 8 Then
+        If (Len(TxtPagamento.Text) = 2 Or Len(TxtPagamento.Text) = 5) And TeclaPressionada <> 8 And TeclaPressionada <> 0 Then
             TxtPagamento.Text = TxtPagamento.Text & "/"
             TxtPagamento.SelectionStart = Len(TxtPagamento.Text) + 1
         End If
@@ -130,7 +130,7 @@ Public Class FrmExecucaoBaixaParcial
         If TeclaPressionada = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtCredito.Text) = 2 Or Len(TxtCredito.Text) = 5) And TeclaPressionada <> 8 Then
+        If (Len(TxtCredito.Text) = 2 Or Len(TxtCredito.Text) = 5) And TeclaPressionada <> 8 And TeclaPressionada <> 0 Then
             TxtCredito.Text = TxtCredito.Text & "/"
             TxtCredito.SelectionStart = Len(TxtCredito.Text) + 1
         End If

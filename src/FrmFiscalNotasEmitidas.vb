@@ -187,7 +187,7 @@ Public Class FrmFiscalNotasEmitidas
 
         ' KeyPress runs before the typed digit is inserted. With typed length 2 or 5, the slash
         ' goes in first, so typing 01022024 gives 01/02/2024. Backspace (8) adds no slash.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -216,7 +216,7 @@ Public Class FrmFiscalNotasEmitidas
         End If
 
         ' Same slash rule as the start date, at lengths 2 and 5.
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -96,7 +96,7 @@ Public Class FrmFiscalRelFinanceiro
         If vkey = 0 Then e.Handled = True
 
         'coloca barra na data
-        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And vkey <> 8 Then
+        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And vkey <> 8 And vkey <> 0 Then
             txtDataInicial.Text = txtDataInicial.Text & "/"
             txtDataInicial.SelectionStart = Len(txtDataInicial.Text) + 1
         End If
@@ -110,7 +110,7 @@ Public Class FrmFiscalRelFinanceiro
         If vkey = 0 Then e.Handled = True
 
         'coloca barra na data
-        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And vkey <> 8 Then
+        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And vkey <> 8 And vkey <> 0 Then
             txtDataFinal.Text = txtDataFinal.Text & "/"
             txtDataFinal.SelectionStart = Len(txtDataFinal.Text) + 1
         End If

@@ -407,7 +407,7 @@ Public Class FrmInclusaoDebitoCredito
         ' KeyPress runs before the key is inserted, so the slash goes in first. Typing
         ' 0,1,0,3,2,0,2,4 builds "01/03/2024", ten characters, which fits MaxLength 10. Key code 8
         ' (backspace) never adds a slash.
-        If (Len(txtVencimento.Text) = 2 Or Len(txtVencimento.Text) = 5) And retorno <> 8 Then
+        If (Len(txtVencimento.Text) = 2 Or Len(txtVencimento.Text) = 5) And retorno <> 8 And retorno <> 0 Then
             txtVencimento.Text = txtVencimento.Text + "/"
             ' The caret is put past the end so the pending key lands after the slash.
             txtVencimento.SelectionStart = Len(txtVencimento.Text) + 1
@@ -430,7 +430,7 @@ Public Class FrmInclusaoDebitoCredito
         Dim retorno As Short = Asc(e.KeyChar)
         retorno = ValidaTextBox.SoNumeros(retorno)
         If retorno = 0 Then e.Handled = True
-        If (Len(txtPagamento.Text) = 2 Or Len(txtPagamento.Text) = 5) And retorno <> 8 Then
+        If (Len(txtPagamento.Text) = 2 Or Len(txtPagamento.Text) = 5) And retorno <> 8 And retorno <> 0 Then
             txtPagamento.Text = txtPagamento.Text + "/"
             txtPagamento.SelectionStart = Len(txtPagamento.Text) + 1
         End If
@@ -451,7 +451,7 @@ Public Class FrmInclusaoDebitoCredito
         Dim retorno As Short = Asc(e.KeyChar)
         retorno = ValidaTextBox.SoNumeros(retorno)
         If retorno = 0 Then e.Handled = True
-        If (Len(txtDtCredito.Text) = 2 Or Len(txtDtCredito.Text) = 5) And retorno <> 8 Then
+        If (Len(txtDtCredito.Text) = 2 Or Len(txtDtCredito.Text) = 5) And retorno <> 8 And retorno <> 0 Then
             txtDtCredito.Text = txtDtCredito.Text + "/"
             txtDtCredito.SelectionStart = Len(txtDtCredito.Text) + 1
         End If

@@ -23,7 +23,7 @@ Public Class FrmIptuRelQuitesDebitos
         ' The slash is appended before the typed character goes in, and the caret moves past it.
         ' So typing 1,5,0,3 gives "15/03", and the MaxLength of 10 fits dd/mm/yyyy.
         If Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5 Then
-            If Not KeyAscii = 8 Then
+            If Not KeyAscii = 8 And Not KeyAscii = 0 Then
                 TxtDataIni.Text = TxtDataIni.Text + "/"
                 TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
             End If

@@ -81,7 +81,7 @@ Public Class FrmNfseBoletos
         If Asc = 0 Then e.Handled = True
 
         'Formata Data
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Asc <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Asc <> 8 And Asc <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text + "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -93,7 +93,7 @@ Public Class FrmNfseBoletos
         If Asc = 0 Then e.Handled = True
 
         'Formata Data
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Asc <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Asc <> 8 And Asc <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text + "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -220,7 +220,7 @@ Handles notasGridView.CellValueChanging
         ' slash is appended before the key lands. For example, "15" followed by "0" becomes
         ' "15/0". Backspace (8) is exempt so that deleting does not add slashes back. With
         ' MaxLength 10, entry stops at a full dd/mm/yyyy.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And ascii <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And ascii <> 8 And ascii <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             ' A SelectionStart past the end is clamped to the end, which keeps the caret after the
             ' new slash.
@@ -256,7 +256,7 @@ Handles notasGridView.CellValueChanging
         If ascii = 0 Then e.Handled = True
 
         ' Same slash insertion as the start date, applied to the end date.
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And ascii <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And ascii <> 8 And ascii <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

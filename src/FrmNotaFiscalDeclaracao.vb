@@ -204,7 +204,7 @@ Public Class FrmNotaFiscalDeclaracao
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then e.Handled = True
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Not (KeyAscii = 8) Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Not (KeyAscii = 8) And Not (KeyAscii = 0) Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -233,7 +233,7 @@ Public Class FrmNotaFiscalDeclaracao
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then e.Handled = True
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Not (KeyAscii = 8) Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Not (KeyAscii = 8) And Not (KeyAscii = 0) Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -209,7 +209,7 @@ Public Class FrmNotaFiscalEscrituracao
         Dim KeyAscii As Short = Asc(e.KeyChar)
         KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then e.Handled = True
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> 8 Then  ' 8 = Tecla BackSpace
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then  ' 8 = Tecla BackSpace
             TxtDataIni.Text = TxtDataIni.Text & "/"
             ' A SelectionStart past the end is clamped to the end of the text, which puts the
             ' caret after the new slash.
@@ -240,7 +240,7 @@ Public Class FrmNotaFiscalEscrituracao
         Dim KeyAscii As Short = Asc(e.KeyChar)
         KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then e.Handled = True
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> 8 Then  ' 8 = Tecla BackSpace
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then  ' 8 = Tecla BackSpace
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -62,7 +62,7 @@ Public Class FrmParcelamentoEstatistica
         Tecla = Asc(e.KeyChar)
         Tecla = ValidaTextBox.SoNumeros(Tecla)
         If Tecla = 0 Then e.Handled = True
-        If (Len(TxtDataInicial.Text) = 2 Or Len(TxtDataInicial.Text) = 5) And Tecla <> 8 Then
+        If (Len(TxtDataInicial.Text) = 2 Or Len(TxtDataInicial.Text) = 5) And Tecla <> 8 And Tecla <> 0 Then
             TxtDataInicial.Text = TxtDataInicial.Text & "/"
             TxtDataInicial.SelectionStart = Len(TxtDataInicial.Text) + 1
         End If
@@ -93,7 +93,7 @@ Public Class FrmParcelamentoEstatistica
         Tecla = Asc(e.KeyChar)
         Tecla = ValidaTextBox.SoNumeros(Tecla)
         If Tecla = 0 Then e.Handled = True
-        If (Len(TxtDataFinal.Text) = 2 Or Len(TxtDataFinal.Text) = 5) And Tecla <> 8 Then
+        If (Len(TxtDataFinal.Text) = 2 Or Len(TxtDataFinal.Text) = 5) And Tecla <> 8 And Tecla <> 0 Then
             TxtDataFinal.Text = TxtDataFinal.Text & "/"
             TxtDataFinal.SelectionStart = Len(TxtDataFinal.Text) + 1
         End If

@@ -27,7 +27,7 @@ Public Class FrmParcelamentoEstornoMassa
         If tecla = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtDataInicial.Text) = 2 Or Len(TxtDataInicial.Text) = 5) And tecla <> Keys.Back Then
+        If (Len(TxtDataInicial.Text) = 2 Or Len(TxtDataInicial.Text) = 5) And tecla <> Keys.Back And tecla <> 0 Then
             TxtDataInicial.Text = TxtDataInicial.Text & "/"
             TxtDataInicial.SelectionStart = Len(TxtDataInicial.Text) + 1
         End If
@@ -55,7 +55,7 @@ Public Class FrmParcelamentoEstornoMassa
         If tecla = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtDataFinal.Text) = 2 Or Len(TxtDataFinal.Text) = 5) And tecla <> Keys.Back Then
+        If (Len(TxtDataFinal.Text) = 2 Or Len(TxtDataFinal.Text) = 5) And tecla <> Keys.Back And tecla <> 0 Then
             TxtDataFinal.Text = TxtDataFinal.Text & "/"
             TxtDataFinal.SelectionStart = Len(TxtDataFinal.Text) + 1
         End If

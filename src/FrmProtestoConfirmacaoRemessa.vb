@@ -24,7 +24,7 @@ Public Class FrmProtestoConfirmacaoRemessa
         End If
         ' Once two or five characters are typed, a slash is added so digits form dd/mm/yyyy within
         ' MaxLength 10; backspace (8) is excluded so deleting does not re-add it.
-        If (Len(TxtDataMovimento.Text) = 2 Or Len(TxtDataMovimento.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtDataMovimento.Text) = 2 Or Len(TxtDataMovimento.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtDataMovimento.Text = TxtDataMovimento.Text + "/"
             ' Moves the caret past the slash so the next digit lands after it.
             TxtDataMovimento.SelectionStart = Len(TxtDataMovimento.Text) + 1

@@ -89,7 +89,7 @@ Public Class FrmProtestoConsulta
         End If
 
         ' coloca a barra nas datas
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             ' The slash is added before the pending digit lands, at lengths 2 and 5. Eight digits
             ' give "dd/mm/yyyy", which exactly fills MaxLength 10.
             TxtDataIni.Text = TxtDataIni.Text + "/"
@@ -111,7 +111,7 @@ Public Class FrmProtestoConsulta
         End If
 
         ' coloca a barra nas datas
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text + "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -123,7 +123,7 @@ Public Class FrmRelAlteracaoValores
 
     ' A slash is appended after the 2nd and 5th characters to build dd/mm/yyyy within MaxLength
     ' 10; backspace (8) skips this.
-    If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And (Tecla <> 8) Then
+    If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And (Tecla <> 8) And (Tecla <> 0) Then
       txtDataInicial.Text = txtDataInicial.Text & "/"
       txtDataInicial.SelectionStart = Len(txtDataInicial.Text) + 1
     End If
@@ -137,7 +137,7 @@ Public Class FrmRelAlteracaoValores
       e.Handled = True
     End If
 
-    If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And (Tecla <> 8) Then
+    If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And (Tecla <> 8) And (Tecla <> 0) Then
       txtDataFinal.Text = txtDataFinal.Text & "/"
       txtDataFinal.SelectionStart = Len(txtDataFinal.Text) + 1
     End If

@@ -110,7 +110,7 @@ Public Class FrmRelAutenticacao
 
         ' After two or five characters a slash is appended, giving dd/MM/yyyy; key 8 (backspace)
         ' skips this.
-        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And key <> 8 Then
+        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And key <> 8 And key <> 0 Then
 
             txtDataInicial.Text = txtDataInicial.Text & "/"
             ' Replacing Text moves the caret, so it is placed back after the slash.
@@ -125,7 +125,7 @@ Public Class FrmRelAutenticacao
             e.Handled = True
         End If
 
-        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And key <> 8 Then
+        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And key <> 8 And key <> 0 Then
 
             txtDataFinal.Text = txtDataFinal.Text & "/"
             txtDataFinal.SelectionStart = (Len(txtDataFinal.Text)) + 1

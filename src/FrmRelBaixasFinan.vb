@@ -319,7 +319,7 @@ Public Class FrmRelBaixasFinan
         ' The length is checked before the typed key is added. A "/" is appended after the 2nd and
         ' 5th characters, so the digits fill dd/MM/yyyy and end at MaxLength 10. Backspace (8)
         ' does not add a slash.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Not wkaux = 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Not wkaux = 8 And Not wkaux = 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -332,7 +332,7 @@ Public Class FrmRelBaixasFinan
         If wkaux = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Not wkaux = 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Not wkaux = 8 And Not wkaux = 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -69,7 +69,7 @@ Public Class FrmRelBaixasFinanTributos
         End If
 
         If Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5 Then
-            If Not (key = 8) Then
+            If Not (key = 8) And Not (key = 0) Then
                 TxtDataIni.Text = TxtDataIni.Text & "/"
                 TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
             End If
@@ -90,7 +90,7 @@ Public Class FrmRelBaixasFinanTributos
         End If
 
         If Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5 Then
-            If Not (key = 8) Then
+            If Not (key = 8) And Not (key = 0) Then
                 TxtDataFin.Text = TxtDataFin.Text & "/"
                 TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
             End If

@@ -312,7 +312,7 @@ Public Class FrmRelCadFinanceiro
         TeclaCod = Asc(e.KeyChar)
         TeclaCod = SoNumeros(TeclaCod)
         If TeclaCod = 0 Then e.Handled = True
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And TeclaCod <> 8 Then 'inclui a Barra de data
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And TeclaCod <> 8 And TeclaCod <> 0 Then 'inclui a Barra de data
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -327,7 +327,7 @@ Public Class FrmRelCadFinanceiro
         TeclaCod = Asc(e.KeyChar)
         TeclaCod = SoNumeros(TeclaCod)
         If TeclaCod = 0 Then e.Handled = True
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And TeclaCod <> 8 Then 'inclui a Barra de data
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And TeclaCod <> 8 And TeclaCod <> 0 Then 'inclui a Barra de data
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -113,7 +113,7 @@ Public Class FrmRelCertidoesDivAt
             e.Handled = CBool(True)
         End If
 
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And ascii <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And ascii <> 8 And ascii <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             ' Moves the caret to the end so the typed character lands after the new slash.
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
@@ -146,7 +146,7 @@ Public Class FrmRelCertidoesDivAt
             e.Handled = CBool(True)
         End If
 
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And ascii <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And ascii <> 8 And ascii <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

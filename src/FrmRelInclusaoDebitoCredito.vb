@@ -139,7 +139,7 @@ Public Class FrmRelInclusaoDebitoCredito
         End If
         ' A slash is added once the box holds 2 or 5 characters and the key is not backspace (8).
         ' Typing 15062024 builds 15/06/2024, and MaxLength 10 stops further input.
-        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             txtDataInicial.Text = txtDataInicial.Text + "/"
             txtDataInicial.SelectionStart = Len(txtDataInicial.Text) + 1
         End If
@@ -151,7 +151,7 @@ Public Class FrmRelInclusaoDebitoCredito
         If KeyAscii = 0 Then
             e.Handled = True
         End If
-        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             txtDataFinal.Text = txtDataFinal.Text + "/"
             txtDataFinal.SelectionStart = Len(txtDataFinal.Text) + 1
         End If

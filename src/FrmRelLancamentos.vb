@@ -122,7 +122,7 @@ Public Class FrmRelLancamentos
         ' KeyPress runs before the character is added, so the length is the text before this key.
         ' With "12" in the box, pressing 0 appends "/" first and gives "12/0". Code 8 (backspace)
         ' skips the slash so deleting is not blocked.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Tecla <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Tecla <> 8 And Tecla <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -144,7 +144,7 @@ Public Class FrmRelLancamentos
         End If
 
         ' Same slash insertion as the start date, at lengths 2 and 5.
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Tecla <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Tecla <> 8 And Tecla <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

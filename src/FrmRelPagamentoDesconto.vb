@@ -75,7 +75,7 @@ Public Class FrmRelPagamentoDesconto
         If Tecla = 0 Then e.Handled = True
         ' When the text already holds "12", the next digit first gets "/" appended, giving "12/3".
         ' Backspace (8) skips this.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Tecla <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Tecla <> 8 And Tecla <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -89,7 +89,7 @@ Public Class FrmRelPagamentoDesconto
         Dim Tecla As Short = Asc(e.KeyChar)
         Tecla = ValidaTextBox.SoNumeros(Tecla)
         If Tecla = 0 Then e.Handled = True
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Tecla <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Tecla <> 8 And Tecla <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

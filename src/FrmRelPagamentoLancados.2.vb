@@ -89,7 +89,7 @@ Public Class FrmRelPagamentoLancados
         If Campo = 0 Then e.Handled = True
         ' A slash is added after the 2nd and 5th characters, building dd/mm/yyyy within MaxLength
         ' 10. Skipping code 8 (backspace) stops a slash from coming back while the user deletes.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And (Campo <> 8) Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And (Campo <> 8) And (Campo <> 0) Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -104,7 +104,7 @@ Public Class FrmRelPagamentoLancados
         Campo = Asc(e.KeyChar)
         Campo = ValidaTextBox.SoNumeros(Campo)
         If Campo = 0 Then e.Handled = True
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And (Campo <> 8) Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And (Campo <> 8) And (Campo <> 0) Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

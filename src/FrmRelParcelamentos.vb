@@ -42,7 +42,7 @@ Public Class FrmRelParcelamentos
         ' The length is checked before the typed character is added, so a slash goes in ahead of
         ' the third and sixth characters. Typing 25122024 gives 25/12/2024, which fills MaxLength
         ' 10. Key code 8 (backspace) does not add a slash.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text + "/"
             ' This moves the caret past the added slash, so the pending character lands after it.
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
@@ -69,7 +69,7 @@ Public Class FrmRelParcelamentos
         KeyAscii = CShort(Asc(e.KeyChar))
         KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then e.Handled = True
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text + "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If
@@ -158,7 +158,7 @@ Public Class FrmRelParcelamentos
         KeyAscii = CShort(Asc(e.KeyChar))
         KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then e.Handled = True
-        If (Len(TxtReferencia.Text) = 2 Or Len(TxtReferencia.Text) = 5) And KeyAscii <> 8 Then
+        If (Len(TxtReferencia.Text) = 2 Or Len(TxtReferencia.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtReferencia.Text = TxtReferencia.Text + "/"
             TxtReferencia.SelectionStart = Len(TxtReferencia.Text) + 1
         End If

@@ -186,7 +186,7 @@ Public Class FrmRelResumoDivida
         ' A slash is appended after 2 and 5 characters. For example, "12" becomes "12/" and
         ' "12/05" becomes "12/05/", which fits dd/mm/yyyy in MaxLength 10. Key code 8 (backspace)
         ' never adds one.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And tecla <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And tecla <> 8 And tecla <> 0 Then
 
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
@@ -211,7 +211,7 @@ Public Class FrmRelResumoDivida
 
         End If
 
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And tecla <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And tecla <> 8 And tecla <> 0 Then
 
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1

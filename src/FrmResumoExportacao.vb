@@ -73,7 +73,7 @@ Public Class FrmResumoExportacao
 
         ' Adds "/" after the day and month digits, so "12" becomes "12/" on the next key;
         ' backspace (8) is excluded.
-        If (Len(TxtDataCredito.Text) = 2 Or Len(TxtDataCredito.Text) = 5) And NCaracter <> 8 Then
+        If (Len(TxtDataCredito.Text) = 2 Or Len(TxtDataCredito.Text) = 5) And NCaracter <> 8 And NCaracter <> 0 Then
             TxtDataCredito.Text = TxtDataCredito.Text + "/"
             TxtDataCredito.SelectionStart = Len(TxtDataCredito.Text) + 1
         End If

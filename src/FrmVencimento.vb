@@ -337,9 +337,9 @@ Public Class FrmVencimento
         ' Slashes are inserted automatically for the dd/mm/yyyy shape of the "99/99/9999" field.
         ' When the box already holds 2 or 5 characters and the key is not backspace (code 8), a
         ' slash is appended before the key's own character goes in. Example: with "15" typed,
-        ' pressing 0 gives "15/0", and with "15/03" typed, pressing 2 gives "15/03/2". The slash
-        ' is added even for a key that SoNumeros rejected.
-        If (Len(TxtVencto_Unica.Text) = 2 Or Len(TxtVencto_Unica.Text) = 5) And Keyascii <> 8 Then
+        ' pressing 0 gives "15/0", and with "15/03" typed, pressing 2 gives "15/03/2". A key that
+        ' SoNumeros rejected adds no slash.
+        If (Len(TxtVencto_Unica.Text) = 2 Or Len(TxtVencto_Unica.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto_Unica.Text = TxtVencto_Unica.Text & "/"
             ' The caret is moved past the new slash so the pending character lands after it;
             ' setting Text would otherwise leave the caret at the start.
@@ -370,7 +370,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto1.Text) = 2 Or Len(TxtVencto1.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto1.Text) = 2 Or Len(TxtVencto1.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto1.Text = TxtVencto1.Text & "/"
             TxtVencto1.SelectionStart = Len(TxtVencto1.Text) + 1
         End If
@@ -400,7 +400,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto2.Text) = 2 Or Len(TxtVencto2.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto2.Text) = 2 Or Len(TxtVencto2.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto2.Text = TxtVencto2.Text & "/"
             TxtVencto2.SelectionStart = Len(TxtVencto2.Text) + 1
         End If
@@ -426,7 +426,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto3.Text) = 2 Or Len(TxtVencto3.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto3.Text) = 2 Or Len(TxtVencto3.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto3.Text = TxtVencto3.Text & "/"
             TxtVencto3.SelectionStart = Len(TxtVencto3.Text) + 1
         End If
@@ -452,7 +452,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto4.Text) = 2 Or Len(TxtVencto4.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto4.Text) = 2 Or Len(TxtVencto4.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto4.Text = TxtVencto4.Text & "/"
             TxtVencto4.SelectionStart = Len(TxtVencto4.Text) + 1
         End If
@@ -478,7 +478,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto5.Text) = 2 Or Len(TxtVencto5.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto5.Text) = 2 Or Len(TxtVencto5.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto5.Text = TxtVencto5.Text & "/"
             TxtVencto5.SelectionStart = Len(TxtVencto5.Text) + 1
         End If
@@ -504,7 +504,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto6.Text) = 2 Or Len(TxtVencto6.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto6.Text) = 2 Or Len(TxtVencto6.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto6.Text = TxtVencto6.Text & "/"
             TxtVencto6.SelectionStart = Len(TxtVencto6.Text) + 1
         End If
@@ -530,7 +530,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto7.Text) = 2 Or Len(TxtVencto7.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto7.Text) = 2 Or Len(TxtVencto7.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto7.Text = TxtVencto7.Text & "/"
             TxtVencto7.SelectionStart = Len(TxtVencto7.Text) + 1
         End If
@@ -556,7 +556,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto8.Text) = 2 Or Len(TxtVencto8.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto8.Text) = 2 Or Len(TxtVencto8.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto8.Text = TxtVencto8.Text & "/"
             TxtVencto8.SelectionStart = Len(TxtVencto8.Text) + 1
         End If
@@ -582,7 +582,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto9.Text) = 2 Or Len(TxtVencto9.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto9.Text) = 2 Or Len(TxtVencto9.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto9.Text = TxtVencto9.Text & "/"
             TxtVencto9.SelectionStart = Len(TxtVencto9.Text) + 1
         End If
@@ -608,7 +608,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto10.Text) = 2 Or Len(TxtVencto10.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto10.Text) = 2 Or Len(TxtVencto10.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto10.Text = TxtVencto10.Text & "/"
             TxtVencto10.SelectionStart = Len(TxtVencto10.Text) + 1
         End If
@@ -634,7 +634,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto11.Text) = 2 Or Len(TxtVencto11.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto11.Text) = 2 Or Len(TxtVencto11.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto11.Text = TxtVencto11.Text & "/"
             TxtVencto11.SelectionStart = Len(TxtVencto11.Text) + 1
         End If
@@ -650,7 +650,7 @@ Public Class FrmVencimento
         If Keyascii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtVencto12.Text) = 2 Or Len(TxtVencto12.Text) = 5) And Keyascii <> 8 Then
+        If (Len(TxtVencto12.Text) = 2 Or Len(TxtVencto12.Text) = 5) And Keyascii <> 8 And Keyascii <> 0 Then
             TxtVencto12.Text = TxtVencto12.Text & "/"
             TxtVencto12.SelectionStart = Len(TxtVencto12.Text) + 1
         End If

@@ -673,7 +673,7 @@ Public Class Frm_NotaEletronica_Escrituracao
         ' KeyPress fires before the typed character is inserted, so the slash goes in after the
         ' 2nd and 5th characters. Example: "01" becomes "01/" and then "01/02/". Key code 8
         ' (backspace) adds no slash.
-        If (Len(TxtDataInicial.Text) = 2 Or Len(TxtDataInicial.Text) = 5) And Kcode <> 8 Then
+        If (Len(TxtDataInicial.Text) = 2 Or Len(TxtDataInicial.Text) = 5) And Kcode <> 8 And Kcode <> 0 Then
             TxtDataInicial.Text = TxtDataInicial.Text & "/"
             TxtDataInicial.SelectionStart = Len(TxtDataInicial.Text) + 1
         End If
@@ -706,7 +706,7 @@ Public Class Frm_NotaEletronica_Escrituracao
             e.Handled = True
         End If
 
-        If (Len(TxtDataFinal.Text) = 2 Or Len(TxtDataFinal.Text) = 5) And Kcode <> 8 Then
+        If (Len(TxtDataFinal.Text) = 2 Or Len(TxtDataFinal.Text) = 5) And Kcode <> 8 And Kcode <> 0 Then
             TxtDataFinal.Text = TxtDataFinal.Text & "/"
             TxtDataFinal.SelectionStart = Len(TxtDataFinal.Text) + 1
         End If

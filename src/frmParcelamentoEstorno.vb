@@ -249,7 +249,7 @@ Public Class FrmParcelamentoEstorno
         ' MaxLength 10 fits dd/MM/yyyy.
         If Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5 Then
             ' 8 is backspace, so deleting back to length 2 or 5 adds no slash.
-            If KeyAscii <> 8 Then
+            If KeyAscii <> 8 And KeyAscii <> 0 Then
                 TxtDataIni.Text = TxtDataIni.Text & "/"
                 ' Setting Text moves the caret to the start; a position past the end puts it back
                 ' at the end.
@@ -283,7 +283,7 @@ Public Class FrmParcelamentoEstorno
 
         ' Same slash insertion as TxtDataIni_KeyPress.
         If Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5 Then
-            If KeyAscii <> 8 Then
+            If KeyAscii <> 8 And KeyAscii <> 0 Then
                 TxtDataFin.Text = TxtDataFin.Text & "/"
                 TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
             End If

@@ -521,7 +521,7 @@ Public Class frmRelLigacoesAgua
             e.Handled = True
         End If
 
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And NCaracter <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And NCaracter <> 8 And NCaracter <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -554,7 +554,7 @@ Public Class frmRelLigacoesAgua
             e.Handled = True
         End If
 
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And NCaracter <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And NCaracter <> 8 And NCaracter <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

@@ -194,7 +194,7 @@ Public Class FrmRelResumo
 
         ' A slash is added after the day and the month, so typing 01022024 gives 01/02/2024 within
         ' MaxLength 10.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And wkey <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And wkey <> 8 And wkey <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -209,7 +209,7 @@ Public Class FrmRelResumo
             e.Handled = True
         End If
 
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And wkey <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And wkey <> 8 And wkey <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If
