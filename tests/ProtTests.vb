@@ -252,6 +252,21 @@ Public Class ProtTests
         f.Close()
     End Sub
 
+    ' Cancelamento: with one title ticked, "Sel. Tudo" ticks every title listed.
+    <Fact>
+    Public Sub SelectAllTicksEveryTitleToCancel()
+        Remessa("701", "702")
+        Dim f = Forms.FrmProtestoCancelamento
+        f.Show()
+        f.cmbTipoProcedimento.SelectedItem = "CANCELAMENTO"
+        f.TxtExercicio.Text = CStr(Today.Year)
+        f.btConsultar.PerformClick()
+        Marcar(f.GridItens, "certidao", "702")
+        GetType(CheckBox).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.ch_sel, {EventArgs.Empty})
+        Assert.Equal(CStr(f.GridItens.Rows.Count), f.txtQtdeSelecionada.Text)
+        f.Close()
+    End Sub
+
     ' Importação de retorno and the log: the notaries' return file (the remittance's lines with office,
     ' protocol and occurrence filled in) is logged line by line; a certificate not sent is reported;
     ' the log screen lists the import and prints its lines.
@@ -276,6 +291,12 @@ Public Class ProtTests
         l.Show()
         l.CmbTipo.SelectedValue = "IMPORTAÇÃO - ARQUIVO RETORNO"
         l.btConsultar.PerformClick()
+        ' "Sel. Tudo" ticks every line; a new query lists them unticked and the count follows.
+        GetType(CheckBox).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l.ch_sel, {EventArgs.Empty})
+        Assert.Equal(CStr(l.GridItens.Rows.Count), l.txtQtdeSelecionada.Text)
+        l.btConsultar.PerformClick()
+        Assert.Equal("0", l.txtQtdeSelecionada.Text)
+        Assert.False(l.ch_sel.Checked)
         Dim ultimo = l.GridItens.Rows(l.GridItens.Rows.Count - 1)
         Assert.Equal(IO.Path.GetFileName(retorno), ultimo.Cells("nome_arquivo").Value)
         ultimo.Cells("seleciona").Value = True
