@@ -81,7 +81,7 @@ Partial Public Class FinTests
     End Sub
 
     ' Receitas diversas: a guide of two taxes for Ana (15,00 and 25,50) is saved with its receivable and tax rows and
-    ' its slip; a guide without description is refused.
+    ' its slip; a guide without description is refused; the guide is deleted while no movement was ever closed.
     <Fact>
     Public Sub GuiaDeReceitasDiversas()
         Dim tipo = TipoArrecadacao()
@@ -106,10 +106,11 @@ Partial Public Class FinTests
         Assert.Equal(2, CInt(Valor("select count(*) from tb_cadastro_financeiro_seq where sistema = 6 and seqsistema = " & guia)))
         Assert.Contains("Guia " & guia & " - EXPEDIENTE E CERTIDAO", StiReport.LastRenderedText)
         Assert.Contains("Valor: 40,50", StiReport.LastRenderedText)
+        Assert.Equal({"Confirma Exclusão da Guia: " & guia & "?", "Exclusão Efetuada com Sucesso!"}, Caixas(Sub() f.BtExcluir.PerformClick(), DialogResult.Yes, DialogResult.OK))
     End Sub
 
     ' Receitas diretas: a revenue paid at the counter is recorded as received, with its receipt;
-    ' one without the place of receipt is refused.
+    ' one without the place of receipt is refused, and so is one dated on the closing day.
     <Fact>
     Public Sub ReceitaDireta()
         Sql("delete from tb_tributos where exercicio = 2041 and sistema = 66; insert into tb_tributos (exercicio, sistema, tributo, descricao, valor) values (2041, 66, 20, 'CAPINA DE TERRENO', 80);" &
@@ -127,6 +128,11 @@ Partial Public Class FinTests
         f.CmbBanco.SelectedIndex = -1
         Assert.Equal({"Local do Recebimento Obrigatório!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
         f.CmbBanco.SelectedValue = banco
+        Sql("insert into tb_movimento (data_abertura, data_fechamento) values ('2041-01-01', '2041-01-01')")
+        f.TxtDataEmissao.Value = #1/1/2041 10:00:00 AM#
+        Assert.Equal({"Data do Vencimento Inválida, movimento encerrado!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        Sql("delete from tb_movimento where not data_fechamento is null")
+        f.TxtDataEmissao.Value = Now
         Caixas(Sub() f.BtSalvar.PerformClick(), DialogResult.OK, DialogResult.Yes)
         Dim guia = CLng(f.TxtGuia.Text)
         Assert.Equal(80D, CDec(Valor("select valor_pago from tb_cadastro_financeiro where sistema = 66 and seqsistema = " & guia)))
