@@ -248,7 +248,7 @@ Public Class FrmIptuOS
 
                     ' Only the years are compared, so any due date inside the closed year still
                     ' passes.
-                    If Year(TxtVencimento.Value) < Year(WkEncerrado.Value) Then
+                    If IsDate(WkEncerrado) AndAlso Year(TxtVencimento.Value) < Year(WkEncerrado.Value) Then
                         MsgBox("Erro na Exclusão, movimento encerrado!")
                         Exit Sub
                     End If

@@ -307,7 +307,7 @@ Public Class Frm_NotaEletronica_Escrituracao
             End If
 
             'Ano da guia é menor que o ano do movimento encerrado
-            If Year(dtpDataRecolhimentoGuia.Value) < Year(WkEncerrado.Value) Then
+            If IsDate(WkEncerrado) AndAlso Year(dtpDataRecolhimentoGuia.Value) < Year(WkEncerrado.Value) Then
                 MsgBox("Erro na Exclusão, movimento encerrado!")
                 Exit Sub
             End If
