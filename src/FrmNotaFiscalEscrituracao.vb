@@ -330,16 +330,18 @@ Public Class FrmNotaFiscalEscrituracao
                         retidos = New DataTable
                     End Try
 
-                    ' For type "P" the totals come from the first non-retained item, otherwise
-                    ' from the first retained one. Only that row's Valor and ValorIss are used,
-                    ' not a sum. If the chosen table is empty, Rows(0) throws and no report
-                    ' appears.
+                    ' For type "P" the totals are the sums of the non-retained items, otherwise
+                    ' of the retained ones. If the chosen table is empty, the totals stay zero.
                     If dt_findest.Rows(0)("Tipo").ToString = "P" Then
-                        valor = servicos.Rows(0)("Valor")
-                        valorIss = servicos.Rows(0)("ValorIss")
+                        For Each item As DataRow In servicos.Rows
+                            valor += CDec(item("Valor"))
+                            valorIss += CDec(item("ValorIss"))
+                        Next
                     Else
-                        valor = retidos.Rows(0)("Valor")
-                        valorIss = retidos.Rows(0)("ValorIss")
+                        For Each item As DataRow In retidos.Rows
+                            valor += CDec(item("Valor"))
+                            valorIss += CDec(item("ValorIss"))
+                        Next
                     End If
 
                     report.Dictionary.Variables("Tipo").Value = dt_findest.Rows(0)("Tipo").ToString
