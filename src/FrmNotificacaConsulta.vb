@@ -17,8 +17,8 @@ Public Class FrmNotificacaConsulta
     End Sub
 
     Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
-        ' With an empty grid there is no focused row, so printing does nothing.
-        If GridView1.RowCount > 0 Then
+        ' With an empty grid, or the auto-filter row focused, there is no row to print.
+        If GridView1.RowCount > 0 AndAlso GridView1.GetFocusedRowCellValue("id") IsNot Nothing Then
             Dim report As New Stimulsoft.Report.StiReport
             report.Load(wk_caminho_rel + "\rel_notificacao_aviso.mrt")
             report.Dictionary.Databases.Clear()
