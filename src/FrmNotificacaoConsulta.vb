@@ -35,8 +35,8 @@ Public Class FrmNotificacaoConsulta
         Dim wr_exercicio As Integer
 
 
-        ' An empty grid has no focused row, so nothing is printed.
-        If GridView1.RowCount > 0 Then
+        ' An empty grid, or the auto-filter row focused, has no row to print.
+        If GridView1.RowCount > 0 AndAlso GridView1.GetFocusedRowCellValue("id") IsNot Nothing Then
             ' Val yields 0 for a missing or non-numeric value, which sends the notice to the
             ' generic template and the Case Else query.
             wr_sistema = Val(GridView1.GetFocusedRowCellValue("sistema"))
