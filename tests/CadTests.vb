@@ -515,6 +515,10 @@ Public Class CadTests
         g.TxtCadastro.Text = "7201"
         g.Show()
         Assert.Equal("Imóvel de esquina, muro caído", g.TxtObservacoes.Text)
+        ' An edit made after saving is offered for saving on closing.
+        Caixas(Sub() g.BtIncluir.PerformClick())
+        g.TxtObservacoes.Text = "Imóvel de esquina, muro refeito"
+        Assert.Equal({"Deseja Salvar as Alterações registrada?", "Alterações Salva com Sucesso!"}, Caixas(Sub() g.BtDeletar.PerformClick(), DialogResult.Yes))
         g.Close()
         Assert.Equal(1, N("select count(*) from tb_observacoes where sistema = 2 and cadastro = 7201"))
     End Sub
