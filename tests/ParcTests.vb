@@ -368,6 +368,14 @@ Public Class ParcTests
         s.Close()
         Assert.Contains("Inadimplência: 50,00%", StiReport.LastRenderedText)
         Assert.Contains("2078/4                          134,57", StiReport.LastRenderedText)
+        ' A period without agreements has nothing to receive: 0%, and the screen stays usable.
+        s = Forms.FrmParcelamentoEstatistica
+        s.Show()
+        s.TxtDataInicial.Text = "01/01/2077"
+        s.TxtDataFinal.Text = "31/12/2077"
+        s.btnConsultar.PerformClick()
+        Assert.Equal("0% True", s.lblInadimplencia.Text & " " & s.btnConsultar.Enabled)
+        s.Close()
     End Sub
 
     ' Consulta Parcelamentos: the taxpayer's open instalments of the agreement, updated to a date.
