@@ -21,8 +21,8 @@ Public Class FrmRelAutenticacao
                 dtDataFinal.Focus()
                 Exit Sub
             End If
-            ' The filter below reads the text by fixed positions as day/month/year, so IsDate only
-            ' screens out unparsable text.
+            ' The filter below converts the same text with CDate, so IsDate screens out unparsable
+            ' text.
             If IsDate(txtDataInicial.Text) = False Then
                 MsgBox("Data Inicial inválida!")
                 dtDataInicial.Focus()
@@ -78,15 +78,15 @@ Public Class FrmRelAutenticacao
         End If
 
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
-            ' Characters 1-2 are the day, 4-5 the month and 7-10 the year, reassembled as
+            ' Each box is converted to a date and its day, month and year reassembled as
             ' month-day-year.
-            Dim dt_ini_dia As String = Mid(txtDataInicial.Text, 1, 2)
-            Dim dt_ini_mes As String = Mid(txtDataInicial.Text, 4, 2)
-            Dim dt_ini_ano As String = Mid(txtDataInicial.Text, 7, 4)
+            Dim dt_ini_dia As String = Format(CDate(txtDataInicial.Text), "dd")
+            Dim dt_ini_mes As String = Format(CDate(txtDataInicial.Text), "MM")
+            Dim dt_ini_ano As String = Format(CDate(txtDataInicial.Text), "yyyy")
             Dim dt_completa As String = dt_ini_mes & "-" & dt_ini_dia & "-" & dt_ini_ano & " 00:00:00"
-            Dim dt_fin_dia As String = Mid(txtDataFinal.Text, 1, 2)
-            Dim dt_fin_mes As String = Mid(txtDataFinal.Text, 4, 2)
-            Dim dt_fin_ano As String = Mid(txtDataFinal.Text, 7, 4)
+            Dim dt_fin_dia As String = Format(CDate(txtDataFinal.Text), "dd")
+            Dim dt_fin_mes As String = Format(CDate(txtDataFinal.Text), "MM")
+            Dim dt_fin_ano As String = Format(CDate(txtDataFinal.Text), "yyyy")
             ' 23:59:59 makes the final day count in full.
             Dim dt_completa_fin As String = dt_fin_mes & "-" & dt_fin_dia & "-" & dt_fin_ano & " 23:59:59"
             sql = sql & " AND tb_autenticacao.data_hora >= '" & dt_completa & "' and tb_autenticacao.data_hora <= '" & dt_completa_fin & "' order by tb_autenticacao.id"
@@ -109,7 +109,7 @@ Public Class FrmRelAutenticacao
         End If
 
         ' After two or five characters a slash is appended, giving dd/MM/yyyy; key 8 (backspace)
-        ' skips this.
+        ' and a rejected key skip this.
         If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And key <> 8 And key <> 0 Then
 
             txtDataInicial.Text = txtDataInicial.Text & "/"
