@@ -318,7 +318,7 @@ Public Class FrmRelBaixasFinan
         End If
         ' The length is checked before the typed key is added. A "/" is appended after the 2nd and
         ' 5th characters, so the digits fill dd/MM/yyyy and end at MaxLength 10. Backspace (8)
-        ' does not add a slash.
+        ' and a rejected key do not add a slash.
         If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Not wkaux = 8 And Not wkaux = 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1

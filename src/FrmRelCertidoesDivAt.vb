@@ -102,8 +102,8 @@ Public Class FrmRelCertidoesDivAt
 
     ''' <summary>
     ''' A zero from SoNumeros marks the key as rejected, and setting Handled drops it. When the text
-    ''' is 2 or 5 characters long and the key is not backspace (8), a slash is appended before the
-    ''' typed character, so eight digits become dd/mm/yyyy.
+    ''' is 2 or 5 characters long and the key is a digit, a slash is appended before the typed
+    ''' character, so eight digits become dd/mm/yyyy.
     ''' </summary>
     Private Sub TxtDataIni_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtDataIni.KeyPress
         Dim ascii As Short
