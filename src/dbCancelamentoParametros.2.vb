@@ -3,9 +3,7 @@ Public Class dbCancelamentoParametros
     Protected objGeral As New dbGeral
     Public Sub AlimentaMotivo()
         Try
-            ' CAST to varchar without a length keeps at most 30 characters, so longer descriptions
-            ' appear cut in the combo.
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_motivo_cancelamento order by codigo", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_motivo_cancelamento order by codigo", conn)
             Dim ds As New DataSet()
             da.Fill(ds)
             FrmCancelamentoParametros.CmbMotivo_Cancelamento.DataSource = ds.Tables(0).DefaultView

@@ -27,9 +27,7 @@ Public Class dbCancelamentoParametros
 
         Try
 
-            ' In SQL Server, cast to varchar without a length produces at most 30 characters, so
-            ' the shown text is cut at that width.
-            Dim DaMotivo_Cancelamento As New System.Data.SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_motivo_cancelamento order by codigo", conn)
+            Dim DaMotivo_Cancelamento As New System.Data.SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_motivo_cancelamento order by codigo", conn)
 
             Dim dsMotivo_Cancelamento As New DataSet
             ' SqlDataAdapter.Fill opens conn when it is closed and closes it again afterwards, so

@@ -23,7 +23,7 @@ Public Class dbCancelamento_Divida
 
     Public Sub AlimentaMotivo()
         Try
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_motivo_cancelamento order by codigo", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_motivo_cancelamento order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmCancelamento_Divida.CmbMotivo_Cancelamento.DataSource = ds.Tables(0).DefaultView
