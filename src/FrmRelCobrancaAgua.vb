@@ -48,7 +48,7 @@ Public Class FrmRelCobrancaAgua
 
     End Sub
 
-    Private Sub txtExercicio_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtExercicio_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtExercicio.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then
