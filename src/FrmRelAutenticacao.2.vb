@@ -74,17 +74,16 @@ Public Class FrmRelAutenticacao
         End If
 
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
-            ' Characters 1-2 and 4-5 swap places and the slashes become dashes, so "12/05/2024"
-            ' gives "05-12-2024 00:00:00". This relies on the fixed 10-character layout with
-            ' slashes at positions 3 and 6.
-            Dim Mes = Mid(txtDataInicial.Text, 1, 2)
-            Dim Dia = Mid(txtDataInicial.Text, 4, 2)
-            Dim Ano = Mid(txtDataInicial.Text, 7, 4)
+            ' Each box is converted to a date and written month first with dashes, so "12/05/2024"
+            ' gives "05-12-2024 00:00:00".
+            Dim Mes = Format(CDate(txtDataInicial.Text), "dd")
+            Dim Dia = Format(CDate(txtDataInicial.Text), "MM")
+            Dim Ano = Format(CDate(txtDataInicial.Text), "yyyy")
             Dim d_orig As String = Dia & "-" & Mes & "-" & Ano & " 00:00:00"
 
-            Dim mes_fin = Mid(txtDataFinal.Text, 1, 2)
-            Dim dia_fin = Mid(txtDataFinal.Text, 4, 2)
-            Dim ano_Fin = Mid(txtDataFinal.Text, 7, 4)
+            Dim mes_fin = Format(CDate(txtDataFinal.Text), "dd")
+            Dim dia_fin = Format(CDate(txtDataFinal.Text), "MM")
+            Dim ano_Fin = Format(CDate(txtDataFinal.Text), "yyyy")
             ' The 23:59:59 end keeps every entry on the last day of the range.
             Dim df_orig As String = dia_fin & "-" & mes_fin & "-" & ano_Fin & " 23:59:59"
 
@@ -107,8 +106,8 @@ Public Class FrmRelAutenticacao
         End If
 
         ' A slash is added after 2 and 5 characters to build the 10-character layout. Key code 8
-        ' is Backspace.
-        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And keyAscii <> 8 Then
+        ' is Backspace; a rejected key adds none.
+        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And keyAscii <> 8 And keyAscii <> 0 Then
             txtDataInicial.Text = txtDataInicial.Text & "/"
             txtDataInicial.SelectionStart = Len(txtDataInicial.Text) + 1
         End If
@@ -120,7 +119,7 @@ Public Class FrmRelAutenticacao
             e.Handled = True
         End If
 
-        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And keyAscii <> 8 Then
+        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And keyAscii <> 8 And keyAscii <> 0 Then
             txtDataFinal.Text = txtDataFinal.Text & "/"
             txtDataFinal.SelectionStart = Len(txtDataFinal.Text) + 1
         End If

@@ -49,10 +49,10 @@ Public Class FrmRelCertidoesDivAt
         band = rel.GetComponentByName("DataBand1")
         src = band.DataSource
 
-        ' Rebuilds the dd/mm/yyyy text as yyyy-mm-dd by fixed positions, e.g. "05/03/2024" becomes
-        ' "2024-03-05", so the box must hold exactly that layout.
-        Dim wperiodoini As String = Mid(TxtDataIni.Text, 7, 4) & "-" & Mid(TxtDataIni.Text, 4, 2) & "-" & Mid(TxtDataIni.Text, 1, 2)
-        Dim wperiodofin As String = Mid(TxtDataFin.Text, 7, 4) & "-" & Mid(TxtDataFin.Text, 4, 2) & "-" & Mid(TxtDataFin.Text, 1, 2)
+        ' Converts the typed date and writes it as yyyy-mm-dd, e.g. "05/03/2024" becomes
+        ' "2024-03-05", so a date typed without a year still yields a full date.
+        Dim wperiodoini As String = Format(CDate(TxtDataIni.Text), "yyyy-MM-dd")
+        Dim wperiodofin As String = Format(CDate(TxtDataFin.Text), "yyyy-MM-dd")
         Dim Wp1 As String = ""
 
         Wp1 = "SELECT dbo.tb_execucao.data_geracao, dbo.tb_execucao.usuario, dbo.tb_execucao.exercicio_inicial, dbo.tb_execucao.exercicio_final, dbo.tb_execucao_debitos.certidao_exercicio, " _
@@ -110,7 +110,7 @@ Public Class FrmRelCertidoesDivAt
 
         ' After the day (2 characters) or month (5 characters), a slash is appended unless the key
         ' is backspace (code 8), building dd/mm/yyyy as the user types.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Wk <> 8 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And Wk <> 8 And Wk <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text & "/"
             ' Puts the caret after the inserted slash so typing continues at the end.
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
@@ -140,7 +140,7 @@ Public Class FrmRelCertidoesDivAt
             e.Handled = True
         End If
 
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Wk <> 8 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And Wk <> 8 And Wk <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text & "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If

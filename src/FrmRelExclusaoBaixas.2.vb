@@ -88,16 +88,16 @@ Public Class FrmRelExclusaoBaixas
         ' The checks above ensure both dates are filled or both are empty, so sorting by deletion
         ' date only happens when a period is given.
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
-            ' Assumes dd/mm/yyyy text, with characters 1-2 as day, 4-5 as month and 7-10 as year,
-            ' rebuilt as mm-dd-yyyy for the query.
-            Dim di_d_Ini As String = Mid(txtDataInicial.Text, 1, 2)
-            Dim di_m_Ini As String = Mid(txtDataInicial.Text, 4, 2)
-            Dim di_a_Ini As String = Mid(txtDataInicial.Text, 7, 4)
+            ' Each box is converted to a date and its day, month and year rebuilt as mm-dd-yyyy
+            ' for the query.
+            Dim di_d_Ini As String = Format(CDate(txtDataInicial.Text), "dd")
+            Dim di_m_Ini As String = Format(CDate(txtDataInicial.Text), "MM")
+            Dim di_a_Ini As String = Format(CDate(txtDataInicial.Text), "yyyy")
             Dim di_dt_Ini As String = di_m_Ini & "-" & di_d_Ini & "-" & di_a_Ini
 
-            Dim di_d_fin As String = Mid(txtDataFinal.Text, 1, 2)
-            Dim di_m_fin As String = Mid(txtDataFinal.Text, 4, 2)
-            Dim di_a_fin As String = Mid(txtDataFinal.Text, 7, 4)
+            Dim di_d_fin As String = Format(CDate(txtDataFinal.Text), "dd")
+            Dim di_m_fin As String = Format(CDate(txtDataFinal.Text), "MM")
+            Dim di_a_fin As String = Format(CDate(txtDataFinal.Text), "yyyy")
             Dim di_dt_fin As String = di_m_fin & "-" & di_d_fin & "-" & di_a_fin
 
             sql = sql & " AND tb_extorno_baixa.dt_exclusao >= '" & di_dt_Ini & "' and tb_extorno_baixa.dt_exclusao <= '" & di_dt_fin & "' order by tb_extorno_baixa.dt_exclusao"
@@ -118,8 +118,8 @@ Public Class FrmRelExclusaoBaixas
             e.Handled = True
         End If
         ' Inserts the slash after the day (length 2) and after the month (length 5). Key 8 is
-        ' backspace, so deleting does not add one.
-        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And key <> 8 Then
+        ' backspace, so deleting does not add one, nor does a rejected key.
+        If (Len(txtDataInicial.Text) = 2 Or Len(txtDataInicial.Text) = 5) And key <> 8 And key <> 0 Then
             ' Assigning Text moves the caret to the start, so it is put back at the end.
             txtDataInicial.Text = txtDataInicial.Text + "/"
             txtDataInicial.SelectionStart = Len(txtDataInicial.Text) + 1
@@ -132,7 +132,7 @@ Public Class FrmRelExclusaoBaixas
         If key = 0 Then
             e.Handled = True
         End If
-        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And key <> 8 Then
+        If (Len(txtDataFinal.Text) = 2 Or Len(txtDataFinal.Text) = 5) And key <> 8 And key <> 0 Then
             txtDataFinal.Text = txtDataFinal.Text + "/"
             txtDataFinal.SelectionStart = Len(txtDataFinal.Text) + 1
         End If
