@@ -47,6 +47,10 @@ Public Class FrmRelContribuintes
             PictureCarregando.Refresh()
         End If
 
+        If CmbSistema.Text <> "" Then
+            wsistema = CmbSistema.SelectedValue
+        End If
+
         Dim LocalRel As New StiReport
 
         If Not RaResumido.Checked Then
@@ -81,7 +85,7 @@ Public Class FrmRelContribuintes
         Dim sqlSource As Dictionary.StiSqlSource = DataBand.DataSource
 
         Dim vsql As String = ""
-        If wsistema <> "" Then
+        If wsistema = "1" Or wsistema = "2" Then
             ' System "2" keeps taxpayers that have a tb_cadastro_iptu row for the current
             ' exercise, and "1" keeps those that have a tb_cadlig_agua row; DISTINCT collapses
             ' taxpayers who have several such rows.
@@ -98,7 +102,7 @@ Public Class FrmRelContribuintes
         ' Appended to the WHERE clause, so it narrows the list to the results of the check that
         ' just ran.
         If ChCPF.Checked Then
-            vsql &= " and tb_contribuinte.cpf is null and tb_contribuinte.cnpj is null or tb_contribuinte.cpfcnpj_invalido = 'S'"
+            vsql &= " and ((tb_contribuinte.cpf is null and tb_contribuinte.cnpj is null) or tb_contribuinte.cpfcnpj_invalido = 'S')"
         End If
 
         ' The range is passed to the report's variables; without a range the band's filter is
@@ -116,8 +120,8 @@ Public Class FrmRelContribuintes
     End Sub
     ''' <summary>
     ''' Fills the combo with "codigo - descricao" labels and uses codigo as the value that
-    ''' Button1_Click compares with "1" and "2"; any failure is swallowed and leaves the combo
-    ''' empty.
+    ''' Button1_Click compares with "1" and "2"; any failure is shown in a message and leaves the
+    ''' combo empty.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
@@ -129,6 +133,7 @@ Public Class FrmRelContribuintes
             CmbSistema.DisplayMember = "coluna12"
             CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar a lista de sistemas: " & ex.Message)
         End Try
     End Sub
 
