@@ -186,7 +186,8 @@ Partial Public Class FinTests
     ' updated to 20/04/2041. Correction 100 x (104 / 101 - 1) = 2,97; 69 days late take the 30-day
     ' fine of 10% on 102,97 = 10,30; interest 1% for 3 months (February to April, the 20th past the
     ' 10th): on 102,97 + 10,30 = 113,27 it is 3,40, or on 102,97 alone 3,09 where the fine does not
-    ' accumulate (WkAcumulaMulta "1").
+    ' accumulate (WkAcumulaMulta "1"). An instalment count that is not a number ends in the error
+    ' message.
     <Fact>
     Public Sub RelacaoDeDevedoresAtualizada()
         Dim f = Forms.FrmRelDevedores
@@ -206,6 +207,9 @@ Partial Public Class FinTests
             CadSis.WkAcumulaMulta = "1"
             Caixas(Sub() f.Button1.PerformClick())
             Assert.Matches("Total do contribuinte\s+100,00\s+2,97\s+10,30\s+3,09\s+116,36", Linha(StiReport.LastRenderedText, "Total do contribuinte"))
+            f.Button2.PerformClick()
+            f.TxtQtdParcelas.Text = "x"
+            Assert.Equal({"Erro na geração do relatório!"}, Caixas(Sub() f.Button1.PerformClick()))
         Finally
             CadSis.WkAcumulaMulta = ""
         End Try
