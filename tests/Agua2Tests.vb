@@ -306,7 +306,8 @@ Public Class Agua2Tests
         f.Close()
     End Sub
 
-    ' Leitura e consumo: the month's readings in detail, by category, and the year's by connection.
+    ' Leitura e consumo: the month's readings in detail, by category, and the year's by connection;
+    ' a range end of ten digits, as the box takes, is a number like any other.
     <Fact>
     Public Sub ReadingReportsListTheMonthByCategoryAndTheYear()
         Leitura(980001, 2, 100, 9)
@@ -326,6 +327,9 @@ Public Class Agua2Tests
         Assert.Contains("Categoria: 0 - Residencial", Impresso(Sub() f.Button1.PerformClick()))
         f.TxtMes.Text = ""
         f.RaDet.Checked = True
+        Assert.Contains("Consumo do ano: 13 m³", Impresso(Sub() f.Button1.PerformClick()))
+        f.TxtRazaoIni.Text = "95"
+        f.TxtRazaoFin.Text = "9999999999"
         Assert.Contains("Consumo do ano: 13 m³", Impresso(Sub() f.Button1.PerformClick()))
         f.Close()
     End Sub
