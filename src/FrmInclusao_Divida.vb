@@ -39,12 +39,12 @@ Public Class FrmInclusao_Divida
     End Sub
 
     ''' <summary>
-    ''' KeyPreview is on, so Delete removes the current grid row whichever control has focus, and
+    ''' KeyPreview is on, so Delete removes the current grid row while the item grid has focus, and
     ''' the total is then recomputed from the rows that remain.
     ''' </summary>
     Private Sub FrmInclusao_Divida_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.Delete Then
-            If GridItens.Rows.Count > 0 Then
+            If GridItens.Focused AndAlso GridItens.CurrentRow IsNot Nothing Then
                 GridItens.Rows.Remove(GridItens.CurrentRow)
                 objInclusao_Divida.SomarValorGrid()
             End If
@@ -359,11 +359,12 @@ Public Class FrmInclusao_Divida
         ' inclusao no financeiro seq
         For Each row As DataGridViewRow In GridItens.Rows
             ' Each grid row becomes one sequence record with its tax code and amount under the
-            ' debt key; a failed row shows a message and the loop moves on to the next row.
+            ' debt key; a failed row shows a message and stops the save before the success message.
             WkResult = objGeral.GravarFinanceiroSeq(CInt(CmbSistema.SelectedValue), CDbl(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text),
                                                          CInt(row.Cells("tributo").Value), CDec(row.Cells("valor").Value), CDate(TxtVencimento.Text))
             If Not WkResult = "" Then
                 MsgBox("Erro na gravação do FinanceiroSeq, entre em contato com o suporte técnico!")
+                Exit Sub
             End If
         Next
 
