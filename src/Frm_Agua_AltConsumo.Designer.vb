@@ -138,7 +138,7 @@ Partial Class Frm_Agua_AltConsumo
         '
         'dtDataAlteracao
         '
-        Me.dtDataAlteracao.CustomFormat = "d/MM/yyyy hh:mm:ss"
+        Me.dtDataAlteracao.CustomFormat = "d/MM/yyyy HH:mm:ss"
         Me.dtDataAlteracao.Enabled = False
         Me.dtDataAlteracao.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.dtDataAlteracao.Format = System.Windows.Forms.DateTimePickerFormat.Custom
