@@ -402,9 +402,9 @@ Public Class FrmIptuOSConsulta
 
         ' Status is derived in the query. concluido is tested first, so an order that has both a
         ' conclusion and a deletion date is labeled Concluídas. Such an order still matches the
-        ' EXCLUÍDOS filter, which only checks dtexclusao. The WHERE conditions on tb_tributos drop
-        ' any order with no service row for its sistema and the year of its opening date, even
-        ' though that table is joined with LEFT JOIN.
+        ' EXCLUÍDOS filter, which only checks dtexclusao. The conditions on tb_tributos sit in the
+        ' LEFT JOIN, so an order with no service row for its sistema and the year of its opening
+        ' date is still listed, with an empty service text.
         Dim sql As String = "SELECT " _
                           & "CASE " _
                           & "WHEN [dbo].[tb_iptu_os].[concluido] IS NOT NULL THEN 'Concluídas' " _
@@ -428,8 +428,9 @@ Public Class FrmIptuOSConsulta
                           & "tb_iptu_os.valor_total " _
                           & "FROM [dbo].[tb_iptu_os] " _
                           & "LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_iptu_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] " _
+                          & "AND [dbo].[tb_tributos].[sistema] = tb_iptu_os.sistema AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_iptu_os].[data_hora_abertura] ) " _
                           & "LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_iptu_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] " _
-                          & "WHERE [dbo].[tb_tributos].[sistema] = tb_iptu_os.sistema AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_iptu_os].[data_hora_abertura] )"
+                          & "WHERE 1 = 1"
 
         'Status
         If status = "ABERTOS" Then
