@@ -559,8 +559,8 @@ Public Class dbIptuOS
             Dim ds As New DataSet
 
             ' The column order here fixes the Columns(n) indexes set below, so adding or moving a
-            ' field shifts every caption. The WHERE condition on tb_tributos keeps only orders
-            ' whose service has a row for their sistema and opening year.
+            ' field shifts every caption. The tb_tributos conditions sit in the LEFT JOIN, so an
+            ' order whose service has no row for its sistema and opening year is still listed.
             Dim sqlquery As String = "SELECT dbo.tb_iptu_os.id, " _
                    & "dbo.tb_iptu_os.data_hora_abertura, " _
                    & "dbo.tb_iptu_os.codigo_servico, " _
@@ -579,9 +579,9 @@ Public Class dbIptuOS
                    & "dbo.tb_iptu_os.conclusao, " _
                    & "dbo.tb_iptu_os.observacoes " _
                    & "FROM dbo.tb_iptu_os " _
-                   & "LEFT JOIN dbo.tb_tributos ON dbo.tb_iptu_os.codigo_servico = dbo.tb_tributos.tributo " _
-                   & "LEFT JOIN dbo.tb_contribuinte ON dbo.tb_iptu_os.contribuinte_requerente = dbo.tb_contribuinte.codigo WHERE tb_tributos.sistema = tb_iptu_os.sistema AND tb_tributos.exercicio = YEAR ( tb_iptu_os.data_hora_abertura )" _
-                   & " and dbo.tb_iptu_os.dtexclusao is null"
+                   & "LEFT JOIN dbo.tb_tributos ON dbo.tb_iptu_os.codigo_servico = dbo.tb_tributos.tributo AND tb_tributos.sistema = tb_iptu_os.sistema AND tb_tributos.exercicio = YEAR ( tb_iptu_os.data_hora_abertura ) " _
+                   & "LEFT JOIN dbo.tb_contribuinte ON dbo.tb_iptu_os.contribuinte_requerente = dbo.tb_contribuinte.codigo WHERE" _
+                   & " dbo.tb_iptu_os.dtexclusao is null"
 
             Dim cmd As New SqlCommand(sqlquery, conn)
 
@@ -734,9 +734,9 @@ Public Class dbIptuOS
 
             Dim dados As New DataTable
             ' Every row starts with Seleção set to true. Only orders that are neither deleted nor
-            ' concluded are returned. As in the report, the service must have a tb_tributos row
-            ' for the order's sistema and opening year.
-            Dim consulta As String = "SELECT CONVERT (BIT,'1') AS Seleção, [dbo].[tb_iptu_os].[id], [dbo].[tb_iptu_os].[data_hora_abertura], [dbo].[tb_iptu_os].[codigo_servico], [dbo].[tb_tributos].[descricao] AS servico, [dbo].[tb_iptu_os].[contribuinte_requerente], [dbo].[tb_contribuinte].[nome], [dbo].[tb_iptu_os].[cadastro_iptu], [dbo].[tb_iptu_os].[valor_servico], [dbo].[tb_iptu_os].[qtd_parcela], [dbo].[tb_iptu_os].[ano_inicio_cobranca], [dbo].[tb_iptu_os].[mes_inicio_cobranca], [dbo].[tb_iptu_os].[prioridade], [dbo].[tb_iptu_os].[previsao_conclusao], [dbo].[tb_iptu_os].[data_liberacao], [dbo].[tb_iptu_os].[concluido], [dbo].[tb_iptu_os].[conclusao], [dbo].[tb_iptu_os].[observacoes],[dbo].[tb_iptu_os].[guia_lancada] FROM [dbo].[tb_iptu_os] LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_iptu_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_iptu_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] WHERE [dbo].[tb_tributos].[sistema] = tb_iptu_os.sistema AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_iptu_os].[data_hora_abertura] ) AND [dbo].[tb_iptu_os].[dtexclusao] IS NULL AND [dbo].[tb_iptu_os].[concluido] IS NULL"
+            ' concluded are returned. As in the report, an order whose service has no tb_tributos
+            ' row for its sistema and opening year is still listed, with an empty service name.
+            Dim consulta As String = "SELECT CONVERT (BIT,'1') AS Seleção, [dbo].[tb_iptu_os].[id], [dbo].[tb_iptu_os].[data_hora_abertura], [dbo].[tb_iptu_os].[codigo_servico], [dbo].[tb_tributos].[descricao] AS servico, [dbo].[tb_iptu_os].[contribuinte_requerente], [dbo].[tb_contribuinte].[nome], [dbo].[tb_iptu_os].[cadastro_iptu], [dbo].[tb_iptu_os].[valor_servico], [dbo].[tb_iptu_os].[qtd_parcela], [dbo].[tb_iptu_os].[ano_inicio_cobranca], [dbo].[tb_iptu_os].[mes_inicio_cobranca], [dbo].[tb_iptu_os].[prioridade], [dbo].[tb_iptu_os].[previsao_conclusao], [dbo].[tb_iptu_os].[data_liberacao], [dbo].[tb_iptu_os].[concluido], [dbo].[tb_iptu_os].[conclusao], [dbo].[tb_iptu_os].[observacoes],[dbo].[tb_iptu_os].[guia_lancada] FROM [dbo].[tb_iptu_os] LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_iptu_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] AND [dbo].[tb_tributos].[sistema] = tb_iptu_os.sistema AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_iptu_os].[data_hora_abertura] ) LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_iptu_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] WHERE [dbo].[tb_iptu_os].[dtexclusao] IS NULL AND [dbo].[tb_iptu_os].[concluido] IS NULL"
 
             ' An empty argument means no filter. Each condition added here must have its parameter
             ' added below under the same test.
@@ -811,10 +811,9 @@ Public Class dbIptuOS
         Try
             Dim dados As New DataTable
             ' A concluded order shows as 'Concluído' even if it also has dtexclusao, because the
-            ' CASE tests concluido first. The LEFT JOINs act as inner joins through the WHERE
-            ' filter: an order is listed only if its service has a tb_tributos row for its sistema
-            ' and the year it was opened.
-            Dim consulta As String = "SELECT CASE WHEN [dbo].[tb_iptu_os].[concluido] IS NOT NULL THEN 'Concluído' WHEN [dbo].[tb_iptu_os].[dtexclusao] IS NOT NULL THEN 'Excluído' ELSE 'Aberto' END AS status, [dbo].[tb_iptu_os].[id], [dbo].[tb_iptu_os].[data_hora_abertura], CAST ( [dbo].[tb_iptu_os].[codigo_servico] AS VARCHAR ) + ' - ' + [dbo].[tb_tributos].[descricao] AS servico, CAST ( [dbo].[tb_iptu_os].[contribuinte_requerente] AS VARCHAR ) + ' - ' + [dbo].[tb_contribuinte].[nome] AS contribuinte_requerente, [dbo].[tb_iptu_os].[cadastro_iptu], [dbo].[tb_iptu_os].[valor_total], [dbo].[tb_iptu_os].[qtd_parcela], CAST ( [dbo].[tb_iptu_os].[ano_inicio_cobranca] AS VARCHAR ) + '/' + CAST ( [dbo].[tb_iptu_os].[mes_inicio_cobranca] AS VARCHAR ) AS inicioCobranca, [dbo].[tb_iptu_os].[prioridade], [dbo].[tb_iptu_os].[previsao_conclusao], [dbo].[tb_iptu_os].[concluido], [dbo].[tb_iptu_os].[dtexclusao],[dbo].[tb_iptu_os].[guia_lancada] FROM [dbo].[tb_iptu_os] LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_iptu_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_iptu_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] WHERE [dbo].[tb_tributos].[sistema] = tb_iptu_os.sistema AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_iptu_os].[data_hora_abertura] )"
+            ' CASE tests concluido first. The tb_tributos conditions sit in the LEFT JOIN, so an
+            ' order whose service has no row for its sistema and opening year is still listed.
+            Dim consulta As String = "SELECT CASE WHEN [dbo].[tb_iptu_os].[concluido] IS NOT NULL THEN 'Concluído' WHEN [dbo].[tb_iptu_os].[dtexclusao] IS NOT NULL THEN 'Excluído' ELSE 'Aberto' END AS status, [dbo].[tb_iptu_os].[id], [dbo].[tb_iptu_os].[data_hora_abertura], CAST ( [dbo].[tb_iptu_os].[codigo_servico] AS VARCHAR ) + ' - ' + [dbo].[tb_tributos].[descricao] AS servico, CAST ( [dbo].[tb_iptu_os].[contribuinte_requerente] AS VARCHAR ) + ' - ' + [dbo].[tb_contribuinte].[nome] AS contribuinte_requerente, [dbo].[tb_iptu_os].[cadastro_iptu], [dbo].[tb_iptu_os].[valor_total], [dbo].[tb_iptu_os].[qtd_parcela], CAST ( [dbo].[tb_iptu_os].[ano_inicio_cobranca] AS VARCHAR ) + '/' + CAST ( [dbo].[tb_iptu_os].[mes_inicio_cobranca] AS VARCHAR ) AS inicioCobranca, [dbo].[tb_iptu_os].[prioridade], [dbo].[tb_iptu_os].[previsao_conclusao], [dbo].[tb_iptu_os].[concluido], [dbo].[tb_iptu_os].[dtexclusao],[dbo].[tb_iptu_os].[guia_lancada] FROM [dbo].[tb_iptu_os] LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_iptu_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] AND [dbo].[tb_tributos].[sistema] = tb_iptu_os.sistema AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_iptu_os].[data_hora_abertura] ) LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_iptu_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] WHERE 1 = 1"
 
             ' Only these three exact status texts add a filter. Any other value lists open,
             ' concluded and deleted orders together.
