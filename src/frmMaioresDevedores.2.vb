@@ -224,7 +224,7 @@ Public Class FrmMaioresDevedores
                     wperiodo = "Período: 01/01/" & Me.TxtAno.Text
                 End If
                 If Me.TxtAnoFin.Text <> "" Then
-                    wperiodo = wperiodo & "até 31/12/" & Me.TxtAnoFin.Text
+                    wperiodo = Trim(wperiodo & " até 31/12/" & Me.TxtAnoFin.Text)
                 End If
 
                 If chdivida.Checked = False Then
