@@ -255,7 +255,7 @@ Public Class FrmIptuOSConsulta
         ' tested before dtexclusao, so a row with both set shows as 'Concluídas'.
         Dim source As Stimulsoft.Report.Dictionary.StiSqlSource = band.DataSource
         'variáveis para receber a caixa de pesquisa
-        Dim where As String = "SELECT CASE WHEN [dbo].[tb_iptu_os].[concluido] IS NOT NULL THEN 'Concluídas' WHEN [dbo].[tb_iptu_os].[dtexclusao] IS NOT NULL THEN 'Excluídas' ELSE 'Abertas' END AS status, [dbo].[tb_iptu_os].[id], [dbo].[tb_iptu_os].[data_hora_abertura], CAST ( [dbo].[tb_iptu_os].[codigo_servico] AS VARCHAR ) + ' - ' + [dbo].[tb_tributos].[descricao] AS servico, CAST ( [dbo].[tb_iptu_os].[contribuinte_requerente] AS VARCHAR ) + ' - ' + [dbo].[tb_contribuinte].[nome] AS contribuinte_requerente, [dbo].[tb_iptu_os].[cadastro_iptu], [dbo].[tb_iptu_os].[valor_servico], [dbo].[tb_iptu_os].[qtd_parcela], CAST ( [dbo].[tb_iptu_os].[ano_inicio_cobranca] AS VARCHAR ) + '/' + CAST ( [dbo].[tb_iptu_os].[mes_inicio_cobranca] AS VARCHAR ) AS inicioCobranca, [dbo].[tb_iptu_os].[prioridade], [dbo].[tb_iptu_os].[previsao_conclusao], [dbo].[tb_iptu_os].[concluido], [dbo].[tb_iptu_os].[dtexclusao],  [dbo].[tb_iptu_os].[conclusao] AS obsConclusao, [dbo].[tb_iptu_os].[observacoes],tb_iptu_os.valor_total FROM [dbo].[tb_iptu_os] LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_iptu_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_iptu_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] WHERE [dbo].[tb_tributos].[sistema] = tb_iptu_os.sistema AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_iptu_os].[data_hora_abertura] )"
+        Dim where As String = "SELECT CASE WHEN [dbo].[tb_iptu_os].[concluido] IS NOT NULL THEN 'Concluídas' WHEN [dbo].[tb_iptu_os].[dtexclusao] IS NOT NULL THEN 'Excluídas' ELSE 'Abertas' END AS status, [dbo].[tb_iptu_os].[id], [dbo].[tb_iptu_os].[data_hora_abertura], CAST ( [dbo].[tb_iptu_os].[codigo_servico] AS VARCHAR ) + ' - ' + [dbo].[tb_tributos].[descricao] AS servico, CAST ( [dbo].[tb_iptu_os].[contribuinte_requerente] AS VARCHAR ) + ' - ' + [dbo].[tb_contribuinte].[nome] AS contribuinte_requerente, [dbo].[tb_iptu_os].[cadastro_iptu], [dbo].[tb_iptu_os].[valor_servico], [dbo].[tb_iptu_os].[qtd_parcela], CAST ( [dbo].[tb_iptu_os].[ano_inicio_cobranca] AS VARCHAR ) + '/' + CAST ( [dbo].[tb_iptu_os].[mes_inicio_cobranca] AS VARCHAR ) AS inicioCobranca, [dbo].[tb_iptu_os].[prioridade], [dbo].[tb_iptu_os].[previsao_conclusao], [dbo].[tb_iptu_os].[concluido], [dbo].[tb_iptu_os].[dtexclusao],  [dbo].[tb_iptu_os].[conclusao] AS obsConclusao, [dbo].[tb_iptu_os].[observacoes],tb_iptu_os.valor_total FROM [dbo].[tb_iptu_os] LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_iptu_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] AND [dbo].[tb_tributos].[sistema] = tb_iptu_os.sistema AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_iptu_os].[data_hora_abertura] ) LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_iptu_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] WHERE 1 = 1"
 
 
         If status = "ABERTOS" Then
@@ -268,6 +268,11 @@ Public Class FrmIptuOSConsulta
         ' The date is typed as dd/mm/aaaa and rebuilt with Mid into aaaa-mm-dd for the comparison.
         ' Quotes are doubled so the value stays inside the SQL literal.
         If dataAbertura <> "" Then
+            Dim dtAbertura As Date
+            If Not Date.TryParseExact(dataAbertura, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAbertura) Then
+                MsgBox("Data de abertura inválida!")
+                Exit Sub
+            End If
             where &= " AND CAST([dbo].[tb_iptu_os].[data_hora_abertura] AS DATE) = '" & Replace(Mid(dataAbertura, 7, 4) & "-" & Mid(dataAbertura, 4, 2) & "-" & Mid(dataAbertura, 1, 2), "'", "''") & "'"
         End If
         ' Only digits should reach here; text that is not a number makes Convert.ToInt32 raise
@@ -286,7 +291,7 @@ Public Class FrmIptuOSConsulta
         ' ", " after it. With Status and Data Abertura checked this gives " ORDER BY status,
         ' [dbo].[tb_iptu_os].[data_hora_abertura]". Keys always follow the order of the blocks
         ' below, not the order in which the user checked the boxes.
-        If chkStatus.Checked = True Or chkAbertura.Checked = True Or chkConclusao.Checked = True Or chkExclusao.Checked = True Or chkContribuinte.Checked = True Or chkLigacao.Checked = True Or chkOcorrencia.Checked = True Or chkServico.Checked = True Then
+        If chkStatus.Checked = True Or chkOS.Checked = True Or chkAbertura.Checked = True Or chkConclusao.Checked = True Or chkExclusao.Checked = True Or chkContribuinte.Checked = True Or chkLigacao.Checked = True Or chkOcorrencia.Checked = True Or chkServico.Checked = True Then
             Dim condicao As String = ""
             where &= " ORDER BY "
             If chkStatus.Checked = True Then
