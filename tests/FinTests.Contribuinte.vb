@@ -183,6 +183,13 @@ Partial Public Class FinTests
         f.txtObservacao.Text = "PAGO EM DOBRO A TAXA"
         Assert.Contains("Registro salvo com sucesso!", Caixas(Sub() f.BtSalvar.PerformClick()))
         Assert.Equal("C", CStr(Valor("select credito_debito from tb_controle_debito_credito where contribuinte = 8102")))
+        ' An edit keeps the edited entry's id, even when a later entry exists.
+        Dim id = f.txtID.Text
+        Sql("insert into tb_controle_debito_credito (credito_debito, contribuinte) values ('D', 8101)")
+        f.BtAlterar.PerformClick()
+        Assert.Contains("Registro atualizado com sucesso!", Caixas(Sub() f.BtSalvar.PerformClick()))
+        Assert.Equal(id, f.txtID.Text)
+        Sql("delete from tb_controle_debito_credito where contribuinte = 8101")
         Dim c = Forms.FrmDebitoCredito
         c.Show()
         c.TxtContribuinte.Text = "8102"
