@@ -454,6 +454,24 @@ Public Class Iptu2Tests
         Assert.DoesNotContain("810003", quites)
     End Sub
 
+    ' Service orders: an order opened in a year whose service has no tributo row (2082) is listed and
+    ' printed beside one of 2081, with no service name.
+    <Fact>
+    Public Sub ServiceOrderWithoutServiceRowOfItsYearIsListed()
+        Exec("delete from tb_iptu_os where cadastro_iptu = 810001; insert into tb_iptu_os (data_hora_abertura, codigo_servico, codigo_ocorrencia, cadastro_iptu, valor_servico, sistema, contribuinte_requerente) " &
+             "values ('2081-02-01 10:00', 1, 0, 810001, 20, 2, 8101), ('2082-02-01 10:00', 1, 0, 810001, 30, 2, 8101)")
+        Dim relacao = Imprime(Sub()
+                                  Using f As New FrmIptuOSConsulta
+                                      f.Show()
+                                      f.txtCadastro.Text = "810001"
+                                      f.btnImprimir.PerformClick()
+                                      Assert.Equal(2, f.GridView1.RowCount)
+                                  End Using
+                              End Sub)
+        Assert.Contains("1 - IPTU", relacao)
+        Assert.Contains("30,00", relacao)
+    End Sub
+
     ' TCEM: a rural property saved through the register screen, found again, and listed.
     <Fact>
     Public Sub RuralPropertyIsSavedReloadedAndListed()
