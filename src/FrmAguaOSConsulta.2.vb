@@ -140,8 +140,8 @@ Public Class FrmAguaOSConsulta
         Dim fonte_dados As Stimulsoft.Report.Dictionary.StiSqlSource = CType(datab1.DataSource, Stimulsoft.Report.Dictionary.StiSqlSource)
 
         ' An order with both a conclusion and a deletion date is labelled 'Concluídas', because
-        ' the CASE tests concluido first. The WHERE on tb_tributos keeps only rows that have a
-        ' tributos match for sistema 1 in the year the order was opened.
+        ' the CASE tests concluido first. The tb_tributos conditions sit in the LEFT JOIN, so an
+        ' order with no tributos match for sistema 1 in its opening year is still listed.
         Dim strSql As String = "SELECT CASE WHEN [dbo].[tb_agua_os].[concluido] IS NOT NULL THEN 'Concluídas' WHEN [dbo].[tb_agua_os].[dtexclusao] IS NOT NULL THEN 'Excluídas' ELSE 'Abertas' END AS status, " &
                                 "[dbo].[tb_agua_os].[id], [dbo].[tb_agua_os].[data_hora_abertura], CAST ( [dbo].[tb_agua_os].[codigo_ocorrencia] AS VARCHAR ) + ' - ' + dbo.tb_anormalidade_agua.descricao AS ocorrencia, " &
                                 "CAST ( [dbo].[tb_agua_os].[codigo_servico] AS VARCHAR ) + ' - ' + [dbo].[tb_tributos].[descricao] AS servico, CAST ( [dbo].[tb_agua_os].[contribuinte_requerente] AS VARCHAR )" &
@@ -150,9 +150,9 @@ Public Class FrmAguaOSConsulta
                                 "[dbo].[tb_agua_os].[previsao_conclusao], [dbo].[tb_agua_os].[concluido], [dbo].[tb_agua_os].[dtexclusao],  [dbo].[tb_agua_os].[conclusao] AS obsConclusao, [dbo].[tb_agua_os].[observacoes] " &
                                 "FROM [dbo].[tb_agua_os] LEFT JOIN [dbo].[tb_anormalidade_agua] " &
                                 "ON [dbo].[tb_agua_os].[codigo_ocorrencia] = [dbo].[tb_anormalidade_agua].[codigo] LEFT JOIN [dbo].[tb_tributos] " &
-                                "ON [dbo].[tb_agua_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] LEFT JOIN [dbo].[tb_contribuinte] " &
+                                "ON [dbo].[tb_agua_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] AND [dbo].[tb_tributos].[sistema] = 1 AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_agua_os].[data_hora_abertura] ) LEFT JOIN [dbo].[tb_contribuinte] " &
                                 "ON [dbo].[tb_agua_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] " &
-                                "WHERE [dbo].[tb_tributos].[sistema] = 1 AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_agua_os].[data_hora_abertura] )"
+                                "WHERE 1 = 1"
 
         'status
         If status = "ABERTOS" Then

@@ -310,8 +310,8 @@ Public Class FrmAguaOSConsulta
 
         ' The CASE tests concluido before dtexclusao, so an order with both dates is labelled
         ' Concluídas, yet it still matches the EXCLUÍDOS filter, which tests dtexclusao alone. The
-        ' WHERE on tb_tributos columns drops orders with no matching tb_tributos row, because the
-        ' unmatched LEFT JOIN leaves those columns null.
+        ' tb_tributos conditions sit in the LEFT JOIN, so an order with no matching tb_tributos row
+        ' is still listed, with an empty service text.
         Dim sql As String = "SELECT CASE WHEN [dbo].[tb_agua_os].[concluido] IS NOT NULL THEN 'Concluídas' " & _
                             "WHEN [dbo].[tb_agua_os].[dtexclusao] IS NOT NULL THEN 'Excluídas' ELSE 'Abertas' END AS status, " & _
                             "[dbo].[tb_agua_os].[id], " & _
@@ -331,9 +331,9 @@ Public Class FrmAguaOSConsulta
                             "[dbo].[tb_agua_os].[observacoes] " & _
                             "FROM [dbo].[tb_agua_os] " & _
                             "LEFT JOIN [dbo].[tb_anormalidade_agua] ON [dbo].[tb_agua_os].[codigo_ocorrencia] = [dbo].[tb_anormalidade_agua].[codigo] " & _
-                            "LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_agua_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] " & _
+                            "LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_agua_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] AND [dbo].[tb_tributos].[sistema] = 1 AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_agua_os].[data_hora_abertura] ) " & _
                             "LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_agua_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] " & _
-                            "WHERE [dbo].[tb_tributos].[sistema] = 1 AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_agua_os].[data_hora_abertura] )"
+                            "WHERE 1 = 1"
 
         Select Case status
             Case "ABERTOS"

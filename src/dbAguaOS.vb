@@ -531,9 +531,8 @@ Public Class dbAguaOS
         Try
             Dim dsTodosReg As New DataSet
 
-            ' The WHERE conditions on tb_tributos drop orders whose service has no tb_tributos row
-            ' with sistema 1 for the year the order was opened. The LEFT JOIN to tb_tributos
-            ' therefore keeps only matching rows.
+            ' The tb_tributos conditions sit in the LEFT JOIN, so an order whose service has no
+            ' tb_tributos row with sistema 1 for the year the order was opened is still listed.
             Dim strSeleciona As String = "SELECT dbo.tb_agua_os.id, " &
                                              "dbo.tb_agua_os.data_hora_abertura, " &
                                              "dbo.tb_agua_os.codigo_ocorrencia, " &
@@ -556,9 +555,9 @@ Public Class dbAguaOS
                                          "FROM dbo.tb_agua_os " &
                                          "LEFT JOIN dbo.tb_anormalidade_agua ON dbo.tb_agua_os.codigo_ocorrencia = dbo.tb_anormalidade_agua.codigo " &
                                          "LEFT JOIN dbo.tb_tributos ON dbo.tb_agua_os.codigo_servico = dbo.tb_tributos.tributo " &
+                                         "AND tb_tributos.sistema = 1 AND tb_tributos.exercicio = YEAR ( tb_agua_os.data_hora_abertura ) " &
                                          "LEFT JOIN dbo.tb_contribuinte ON dbo.tb_agua_os.contribuinte_requerente = dbo.tb_contribuinte.codigo " &
-                                         "WHERE tb_tributos.sistema = 1 " &
-                                         "AND tb_tributos.exercicio = YEAR ( tb_agua_os.data_hora_abertura ) and dbo.tb_agua_os.dtexclusao is null"
+                                         "WHERE dbo.tb_agua_os.dtexclusao is null"
 
             Dim myCommand As New SqlClient.SqlCommand(strSeleciona, conn)
 
@@ -770,10 +769,9 @@ Public Class dbAguaOS
                   "FROM [dbo].[tb_agua_os] " &
                   "LEFT JOIN [dbo].[tb_anormalidade_agua] ON [dbo].[tb_agua_os].[codigo_ocorrencia] = [dbo].[tb_anormalidade_agua].[codigo] " &
                   "LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_agua_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] " &
+                  "AND [dbo].[tb_tributos].[sistema] = 1 AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_agua_os].[data_hora_abertura] ) " &
                   "LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_agua_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] " &
-                  "WHERE [dbo].[tb_tributos].[sistema] = 1 " &
-                  "AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_agua_os].[data_hora_abertura] ) " &
-                  "AND [dbo].[tb_agua_os].[dtexclusao] IS NULL " &
+                  "WHERE [dbo].[tb_agua_os].[dtexclusao] IS NULL " &
                   "AND [dbo].[tb_agua_os].[concluido] IS NULL"
 
             ' Each optional filter is appended to the SQL here, and its parameter is added further
@@ -896,9 +894,9 @@ Public Class dbAguaOS
                   "FROM [dbo].[tb_agua_os] " &
                   "LEFT JOIN [dbo].[tb_anormalidade_agua] ON [dbo].[tb_agua_os].[codigo_ocorrencia] = [dbo].[tb_anormalidade_agua].[codigo] " &
                   "LEFT JOIN [dbo].[tb_tributos] ON [dbo].[tb_agua_os].[codigo_servico] = [dbo].[tb_tributos].[tributo] " &
+                  "AND [dbo].[tb_tributos].[sistema] = 1 AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_agua_os].[data_hora_abertura] ) " &
                   "LEFT JOIN [dbo].[tb_contribuinte] ON [dbo].[tb_agua_os].[contribuinte_requerente] = [dbo].[tb_contribuinte].[codigo] " &
-                  "WHERE [dbo].[tb_tributos].[sistema] = 1 " &
-                  "AND [dbo].[tb_tributos].[exercicio] = YEAR ( [dbo].[tb_agua_os].[data_hora_abertura] )"
+                  "WHERE 1 = 1"
 
             ' Only the exact upper-case texts with accents select a status filter. Any other
             ' value, including an empty string, adds none and lists every status.
