@@ -46,9 +46,14 @@ Partial Public Class FrmNfseAlteracao
     Private Sub TxtPrestadorCpfCnpj_Leave(sender As Object, e As EventArgs) Handles TxtPrestadorCpfCnpj.Leave
         If TxtPrestadorCpfCnpj.Text <> "" Then
             Try
-                ' A CPF/CNPJ with no matching provider leaves SelectedIndex at -1, which
-                ' ValidarFormulario then rejects.
+                ' A CPF/CNPJ with no matching provider leaves SelectedIndex at -1 and does not
+                ' throw, so it is reported here.
                 CboPrestadores.SelectedValue = TxtPrestadorCpfCnpj.Text
+                If CboPrestadores.SelectedIndex = -1 Then
+                    MsgBox("CPF/CNPJ não encontrado!", MsgBoxStyle.Information)
+                    TxtPrestadorCpfCnpj.Clear()
+                    TxtPrestadorCpfCnpj.Select()
+                End If
             Catch ex As Exception
                 MsgBox("CPF/CNPJ não encontrado!", MsgBoxStyle.Information)
                 TxtPrestadorCpfCnpj.Clear()
