@@ -218,6 +218,11 @@ Public Class FrmNfseFiscaliza
         If txtPrestadorCpfCnpj.Text <> "" Then
             Try
                 cboPrestadorRazaoSocial.SelectedValue = txtPrestadorCpfCnpj.Text
+                If cboPrestadorRazaoSocial.SelectedIndex = -1 Then
+                    MsgBox("CPF/CNPJ não encontrado!", MsgBoxStyle.Information)
+                    txtPrestadorCpfCnpj.Clear()
+                    txtPrestadorCpfCnpj.Select()
+                End If
             Catch ex As Exception
                 MsgBox("CPF/CNPJ não encontrado!", MsgBoxStyle.Information)
                 txtPrestadorCpfCnpj.Clear()
