@@ -194,9 +194,9 @@ Partial Public Class FrmNfseAlteracao
             If cidadeSelecionada <> 0 Then
                 cboCidades.SelectedValue = cidadeSelecionada
             Else
-                ' With city 0, the second row of the list is chosen, so the state must have at
-                ' least two cities.
-                cboCidades.SelectedIndex = 1
+                ' With city 0, the first row of the list is chosen; a state with no cities
+                ' throws here.
+                cboCidades.SelectedIndex = 0
             End If
         Else
             cboEstados.SelectedValue = -1
