@@ -120,6 +120,7 @@ Public Class FrmNfseBoletos
         ' The splash form must be shown before SetWaitFormDescription is called here and in
         ' PreencherGrid, and it is closed only after the grid is filled.
         DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(GetType(FrmCarregando), True, True)
+        Try
         Application.DoEvents()
         DevExpress.XtraSplashScreen.SplashScreenManager.Default.SetWaitFormDescription("Aplicando filtros de exibição...")
         Application.DoEvents()
@@ -133,8 +134,10 @@ Public Class FrmNfseBoletos
         ind = Tabela
 
         PreencherGrid(grdFiscaliza, grdViewFiscaliza, Tabela)
+        Finally
         Application.DoEvents()
         DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm()
+        End Try
 
     End Sub
     ''' <summary>
@@ -163,6 +166,7 @@ Public Class FrmNfseBoletos
 
     Private Sub RepositoryItemButtonEdit1_Click(sender As Object, e As EventArgs) Handles RepositoryItemButtonEdit1.Click
         DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(GetType(FrmCarregando), True, True)
+        Try
         Application.DoEvents()
         DevExpress.XtraSplashScreen.SplashScreenManager.Default.SetWaitFormDescription("Detalhando boletos...")
         Application.DoEvents()
@@ -181,8 +185,10 @@ Public Class FrmNfseBoletos
             objNfseBoletos.CarregaDetalheBoleto(DataGridView2, Nmr, tip)
         End If
 
+        Finally
         Application.DoEvents()
         DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm()
+        End Try
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
