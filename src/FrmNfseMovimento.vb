@@ -152,7 +152,7 @@ Handles notasGridView.CellValueChanging
         ' nothing here, and that ID is checked on LostFocus instead.
         If e.KeyCode = Keys.Enter Then
             If TxtCpfCnpjPrestador.Text = "" Then
-                Dim frm As New FrmFiscalConsultaPrestador()
+                Using frm As New FrmFiscalConsultaPrestador()
                 Dim resultado As DialogResult = frm.ShowDialog()
                 Dim wkCpfCnpj As String = frm.ret_cpfcnpj
                 ' In VB, comparing a Nothing string with "" yields True, so a dialog closed
@@ -163,6 +163,7 @@ Handles notasGridView.CellValueChanging
                     TxtCpfCnpjPrestador.Text = wkCpfCnpj
                     TxtRazaoSocial.Text = frm.ret_razaosocial
                 End If
+                End Using
             End If
         End If
 
@@ -194,7 +195,7 @@ Handles notasGridView.CellValueChanging
     Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         btnImprimir.Click
 
-        Dim frm As New FrmFiscalConsultaPrestador()
+        Using frm As New FrmFiscalConsultaPrestador()
         Dim resultado As DialogResult = frm.ShowDialog()
         Dim wkCpfCnpj As String = frm.ret_cpfcnpj
         If wkCpfCnpj = vbNullString Or wkCpfCnpj = "" Then
@@ -203,6 +204,7 @@ Handles notasGridView.CellValueChanging
             TxtCpfCnpjPrestador.Text = wkCpfCnpj
             TxtRazaoSocial.Text = frm.ret_razaosocial
         End If
+        End Using
 
     End Sub
     Private Sub TxtDataIni_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDataIni.KeyPress
