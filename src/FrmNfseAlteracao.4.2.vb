@@ -27,6 +27,7 @@ Partial Public Class FrmNfseAlteracao
             ' Every branch of the Try below closes this splash, so any new exit path inside it
             ' must close it too.
             SplashScreenManager.ShowForm(GetType(FrmCarregando), True, True)
+            Try
             Application.DoEvents()
 
             SplashScreenManager.Default.SetWaitFormDescription("Lendo os valores do formulário")
@@ -167,7 +168,6 @@ Partial Public Class FrmNfseAlteracao
             Dim notas As DataTable = dbNfse.BuscarNotas(nota)
             Dim notasServicos As DataTable = dbNfse.BuscarNfseServicos(nota)
 
-            Try
                 Application.DoEvents()
                 SplashScreenManager.Default.SetWaitFormDescription("Atualizando nota")
 
