@@ -55,7 +55,8 @@ Partial Public Class NfseTests
     End Sub
 
     ' Alteração de Notas Emitidas: no filter is refused; the provider's notes are found, one is
-    ' opened, its taker's name changed and saved, and the old values go to the note's log.
+    ' opened, its taker's name changed and saved, and the old values go to the note's log; an
+    ' unknown provider document is reported and cleared.
     <Fact>
     Public Sub NotaEmitidaAlterada()
         NovaNota(11, 1000, 20)
@@ -76,6 +77,9 @@ Partial Public Class NfseTests
             Assert.Equal({"Nota atualizada com sucesso"}, Caixas(Sub() f.BtSalvar.PerformClick()))
             Assert.Equal("Gama Comércio e Serviços S.A.", Valor("select TomadorRazaoSocial from nfs_nota where NumeroNfs = 12"))
             Assert.Equal("Gama Comércio S.A.", Valor("select TomadorRazaoSocial from nfs_nota_log"))
+            f.TxtPrestadorCpfCnpj.Text = "12345678000100"
+            Assert.Equal({"CPF/CNPJ não encontrado!"}, Caixas(Sub() Evento(f, "TxtPrestadorCpfCnpj_Leave")))
+            Assert.Equal("", f.TxtPrestadorCpfCnpj.Text)
         Finally
             ' Mono validates every field of a form that closes: their warnings are answered.
             Caixas(Sub() f.Close())
