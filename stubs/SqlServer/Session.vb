@@ -112,7 +112,9 @@ Public Class Session
     ''' <summary>Opens the PostgreSQL database of a catalog and, once per run, gives it the compat script.</summary>
     Public Sub Open(catalog As String)
         db = catalog.ToLowerInvariant
-        pg = New NpgsqlConnection(PgServer & ";Database=" & db & ";Pooling=false;Command Timeout=0;Include Error Detail=true;Options=-c search_path=dbo,compat,pg_catalog,public -c DateStyle=ISO,MDY")
+        ' No hash aggregation: a GROUP BY without ORDER BY comes back in the order of its keys, as SQL
+        ' Server's stream aggregate gives it (FrmGerarExecucaoDivida numbers certificates in that order).
+        pg = New NpgsqlConnection(PgServer & ";Database=" & db & ";Pooling=false;Command Timeout=0;Include Error Detail=true;Options=-c search_path=dbo,compat,pg_catalog,public -c DateStyle=ISO,MDY -c enable_hashagg=off")
         pg.Open()
         If Not Written.ContainsKey(db) Then
             SyncLock Written
