@@ -523,7 +523,8 @@ Public Class CadTests
         Assert.Equal(1, N("select count(*) from tb_observacoes where sistema = 2 and cadastro = 7201"))
     End Sub
 
-    ' PDF documents of a register go to the PDF store; a name is used once a register.
+    ' PDF documents of a register go to the PDF store; a name is used once a register; a PDF
+    ' being renamed is deleted by its stored name.
     <Fact>
     Public Sub ImportaPdf()
         Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "cad-escritura.pdf")
@@ -546,31 +547,11 @@ Public Class CadTests
         Assert.Equal({"Já existe um arquivo salvo com esse nome!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
         f.BtPesquisarPDF.PerformClick()
         Assert.Equal(1, f.DtGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
-        f.Close()
-    End Sub
-
-    ' A PDF picked for renaming and then deleted goes by its stored name, even when the new name
-    ' was already typed.
-    <Fact>
-    Public Sub ImportaPdfExcluidoAoRenomear()
-        Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "cad-contrato.pdf")
-        IO.File.WriteAllBytes(arquivo, Text.Encoding.ASCII.GetBytes("%PDF-1.4 contrato"))
-        Dim f = Forms.FrmImporta_PDF
-        f.txtSistema.Text = "2"
-        f.txtCadastro.Text = "7202"
-        f.Show()
-        Caixas(Sub() CadSis.connPDF.Open())
-        Using cmd As New SqlClient.SqlCommand("delete from pdf where sistema = 2 and cadastro = 7202", CadSis.connPDF)
-            cmd.ExecuteNonQuery()
-        End Using
-        CadSis.connPDF.Close()
-        f.txtNome.Text = "contrato"
-        f.txtCaminho.Text = arquivo
-        Assert.Equal({"Importado com sucesso!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
-        f.BtPesquisarPDF.PerformClick()
+        ' Picked for renaming and then deleted, the PDF goes by its stored name, even with the new
+        ' name already typed.
         f.DtGrid.Rows(0).Selected = True
         f.BtAlterar.PerformClick()
-        f.txtNome.Text = "contrato assinado"
+        f.txtNome.Text = "escritura assinada"
         Assert.Equal({"Deletado com sucesso!"}, Caixas(Sub() f.BtExcluir.PerformClick()))
         f.BtPesquisarPDF.PerformClick()
         Assert.Equal(0, f.DtGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
