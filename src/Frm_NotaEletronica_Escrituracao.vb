@@ -240,9 +240,12 @@ Public Class Frm_NotaEletronica_Escrituracao
                     WkRetorno = obj_NotaEletronica_Escrituracao.GravaItensSeq(WkRetornoFin, dtpDataRecolhimentoGuia.Text, dtpDataRecolhimentoGuia.Text)
                 Else
                     MsgBox("Erro na Gravação do Financeiro - Contate o Suporte Técnico e informe o erro bw12!")
-
+                    Exit Sub
 
                 End If
+                If WkRetorno <> "" Then MsgBox("Ocorreu Algum Erro de Gravação!, Contate o Suporte Urgente!") : Exit Sub
+            Else
+                MsgBox("Ocorreu Algum Erro de Gravação!, Contate o Suporte Urgente!") : Exit Sub
             End If
 
             TxtGuia.Text = WkRetornoFin
