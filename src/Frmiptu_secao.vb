@@ -15,7 +15,7 @@ Public Class Frmiptu_secao
 
     ''' <summary>
     ''' "N" after Novo, "A" after Alterar, "" after Cancela; BtSalvar only tests for "A", which
-    ''' skips the duplicate check.
+    ''' lets the record being edited keep its own identifying fields.
     ''' </summary>
     Dim Status As String = ""
     ''' <summary>
@@ -143,8 +143,8 @@ Public Class Frmiptu_secao
         End If
 
         ' A True result lets a new record be written; otherwise the same exercise, street, face
-        ' and section already exist and only an edit ("A") may write.
-        If objIptu_secao.VerificaRegistro(CInt(txtExercicio.Text), CInt(txtLogradouro.Text), cmbFace.Text, txtSecao.Text) = True Or Status = "A" Then
+        ' and section already exist and only an edit ("A") of that same record may write.
+        If objIptu_secao.VerificaRegistro(CInt(txtExercicio.Text), CInt(txtLogradouro.Text), cmbFace.Text, txtSecao.Text) = True OrElse (Status = "A" AndAlso CInt(objIptu_secao.VerificaCodigo(CInt(txtExercicio.Text), CInt(txtLogradouro.Text), cmbFace.Text, txtSecao.Text)) = codigo) Then
             objIptu_secao.Gravar(codigo, CInt(txtExercicio.Text), CInt(txtLogradouro.Text), cmbFace.Text, txtSecao.Text, txtVrTerritorial.Text, txtVrPredial.Text)
 
             MsgBox("Gravado com sucesso!", MsgBoxStyle.Information)
