@@ -10,9 +10,9 @@ Partial Public Class FrmItbi
         Resultado = 0
         ValorTransacao = 0
         'Sobre Instrumento Publico ou Valor de Transação
-        ValorTransacao = TxtValor_Transacao.Text
-        Aliquota = TxtAliquotaInstrumento.Text
-        ValorVenal = TxtValorVenal.Text
+        ValorTransacao = If(TxtValor_Transacao.Text = "", 0D, CDec(TxtValor_Transacao.Text))
+        Aliquota = If(TxtAliquotaInstrumento.Text = "", 0D, CDec(TxtAliquotaInstrumento.Text))
+        ValorVenal = If(TxtValorVenal.Text = "", 0D, CDec(TxtValorVenal.Text))
         ' The tax base is the greater of market value and transaction value. On a tie the market
         ' value is used, which gives the same amount. Example: market 100000, transaction 120000,
         ' rate 2 gives 120000 * 2 / 100 = 2400.00.
@@ -24,14 +24,14 @@ Partial Public Class FrmItbi
             Resultado += Math.Round((ValorVenal * Aliquota) / 100, 2)
         End If
         'Sobre Instrumento Particular ou Valor Financiado
-        Aliquota = TxtAliquotaFinanciado.Text
-        ValorVenal = TxtValor_Financiado.Text
+        Aliquota = If(TxtAliquotaFinanciado.Text = "", 0D, CDec(TxtAliquotaFinanciado.Text))
+        ValorVenal = If(TxtValor_Financiado.Text = "", 0D, CDec(TxtValor_Financiado.Text))
         ' The financed amount is taxed on its own at its own rate, with no comparison to market
         ' value. Example: 50000 at 0.5 adds 250.00.
         Resultado += Math.Round((ValorVenal * Aliquota) / 100, 2)
         'Sobre a Parte Não Financiadqa
-        Aliquota = TxtAliquotaNaoFinanciado.Text
-        ValorVenal = TxtValor_Proporcional.Text
+        Aliquota = If(TxtAliquotaNaoFinanciado.Text = "", 0D, CDec(TxtAliquotaNaoFinanciado.Text))
+        ValorVenal = If(TxtValor_Proporcional.Text = "", 0D, CDec(TxtValor_Proporcional.Text))
         ' Example: an unfinanced part of 30000 at 2 adds 600.00, so the three examples together
         ' come to 3250.00.
         Resultado += Math.Round((ValorVenal * Aliquota) / 100, 2)
@@ -45,7 +45,7 @@ Partial Public Class FrmItbi
 
     Private Sub TxtAliquotaFinanciado_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAliquotaFinanciado.LostFocus
         ' Recalculation runs when this box loses focus, after typing has ended. Valores reads
-        ' every amount and rate field, so all of them must hold numbers by then.
+        ' every amount and rate field, and an empty field counts as zero.
         Call Valores()
     End Sub
 
@@ -375,7 +375,7 @@ Public Class dbNatureza_Itbi
             Dim reccount As Integer = cm.ExecuteScalar
             conn.Close()
             If reccount > 0 Then
-                cm.CommandText = "Select codigo from tb_natureza_itbi where codigo > " & codigo
+                cm.CommandText = "Select codigo from tb_natureza_itbi where codigo > " & codigo & " order by codigo"
                 cm.Connection = conn
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
