@@ -303,7 +303,7 @@ Partial Public Class MdiPrincipal
                 ' The reply string is converted to Double using the current culture. The IsNumeric
                 ' check above keeps this assignment from running on text that cannot convert.
                 VersaoNew = CadSis.WkVersaoSite
-                CadSis.WkVersaoSistema = CDbl(My.Application.Info.Version.ToString)
+                CadSis.WkVersaoSistema = CDbl(My.Application.Info.Version.ToString.Replace(".", ""))
                 ' The comparison is strictly greater-than, so equal versions set versaoUp to
                 ' False. For example, a reply of 12 against a local 11 sets it True, while 12
                 ' against 12 sets it False.
