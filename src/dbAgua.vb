@@ -102,9 +102,9 @@ Public Class dbAguaIsencao
             If conn.State = ConnectionState.Closed Then conn.Open()
             Resp = Cmd.ExecuteNonQuery()
 
-            ' When a row was written, the new identity is read while conn is still open.
+            ' When a row was inserted, the new identity is read while conn is still open.
             ' @@IDENTITY is scoped to the session, so it must run before the Close below.
-            If Resp > 0 Then
+            If Resp > 0 AndAlso Cmd.CommandText.StartsWith("INSERT") Then
                 FrmAguaIsencao.TxtCodigo.Text = fIdentity()
             End If
 
@@ -154,9 +154,9 @@ Public Class dbAguaIsencao
 
             If conn.State = ConnectionState.Closed Then conn.Open()
 
-            ' An UPDATE returns no result set, so ExecuteScalar yields no value and resp converts
-            ' to 0 even when the row was stamped.
-            resp = Cmd2.ExecuteScalar
+            ' An UPDATE returns no result set, so the count of stamped rows is taken from
+            ' ExecuteNonQuery.
+            resp = Cmd2.ExecuteNonQuery()
 
             conn.Close()
 
@@ -486,9 +486,9 @@ Public Class dbAguaRelConsumo
                         array.Add(descricao)
                         array.Add(consumo)
                     Else
-                        ' The gap label uses the client's current culture month name in lower
-                        ' case, not the server's language setting.
-                        array.Add(System.Globalization.DateTimeFormatInfo.CurrentInfo.GetMonthName(ws_mes).ToLower & "/" & ws_ano)
+                        ' The gap label uses the Portuguese month name in lower case, matching
+                        ' the server's language setting.
+                        array.Add(New System.Globalization.CultureInfo("pt-PT").DateTimeFormat.GetMonthName(ws_mes).ToLower & "/" & ws_ano)
                         array.Add(0)
                         wconsumo_encontrado = "S"
                     End If
