@@ -24,8 +24,8 @@ Public Class dbAguaConsConsumo
 
     ''' <summary>
     ''' Binds every taxpayer without a deletion date, sorted by name, to the combo, showing nome and
-    ''' returning codigo as the value. Any failure is swallowed, so the combo keeps whatever it held
-    ''' before.
+    ''' returning codigo as the value. Any failure shows a message, and the combo keeps whatever it
+    ''' held before.
     ''' </summary>
     Public Sub AlimentaContribuinte()
         Try
@@ -42,6 +42,7 @@ Public Class dbAguaConsConsumo
             End With
 
         Catch ex As Exception
+            MsgBox("Erro na Consulta!")
         End Try
     End Sub
 
