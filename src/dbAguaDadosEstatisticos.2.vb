@@ -28,7 +28,7 @@ Public Class dbAguaDadosEstatisticos
                 ds.EnforceConstraints = False
 
                 da.Fill(ds)
-            Catch sqlex As OleDbException
+            Catch sqlex As SqlException
                 Throw New Exception("Erro BD : " & sqlex.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -54,6 +54,7 @@ Public Class dbAguaDadosEstatisticos
             ' so TxtQtd only matches when that control is the grid.
             SomarValorGrid()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
