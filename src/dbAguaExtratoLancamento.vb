@@ -38,7 +38,7 @@ Public Class dbAguaExtratoLancamento
             FrmAguaExtratoLancamento.CmbContribuinte.DisplayMember = "nome"
             FrmAguaExtratoLancamento.CmbContribuinte.ValueMember = "cadastro"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os contribuintes")
         End Try
     End Sub
 
@@ -57,7 +57,7 @@ Public Class dbAguaExtratoLancamento
             FrmAguaExtratoLancamento.CmbContribuinte1.DisplayMember = "nome"
             FrmAguaExtratoLancamento.CmbContribuinte1.ValueMember = "cadastro"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os contribuintes")
         End Try
     End Sub
 
@@ -86,11 +86,13 @@ Public Class dbAguaExtratoLancamento
         cmd.Parameters.AddWithValue("@cadastro", cadastro)
         cmd.Connection = conn
 
-        If conn.State = ConnectionState.Closed Then conn.Open()
-
         Dim i As Integer
-        i = cmd.ExecuteScalar
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            i = cmd.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
 
         ' A count of 2 or more is treated the same as 1, so any match counts as existing.
         If i = 0 Then
