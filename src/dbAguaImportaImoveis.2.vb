@@ -23,6 +23,8 @@ Public Class dbAguaImportaImoveis
 
         Catch ex As Exception
 
+            MsgBox("Erro ao carregar os setores")
+
         End Try
 
     End Sub
@@ -42,6 +44,8 @@ Public Class dbAguaImportaImoveis
             FrmAguaImportaImoveis.CmbCodigo_Isencao.ValueMember = "codigo"
 
         Catch ex As Exception
+
+            MsgBox("Erro ao carregar as isenções")
 
         End Try
 
@@ -64,6 +68,8 @@ Public Class dbAguaImportaImoveis
 
         Catch ex As Exception
 
+            MsgBox("Erro ao carregar os códigos de cobrança")
+
         End Try
 
     End Sub
@@ -72,7 +78,7 @@ Public Class dbAguaImportaImoveis
 
 
         Try
-            ' Unlike the other loaders, this fills the combo passed in and shows a message when
+            ' Unlike the other loaders, this fills the combo passed in. It shows a message when
             ' loading fails.
             Dim comando As New SqlClient.SqlDataAdapter("SELECT codigo, " & _
                                                         "CAST(codigo AS varchar) + ' - ' + descricao AS descricao " & _
