@@ -67,10 +67,13 @@ Public Class dbAguaIsencao
             Resultado = Contador.ExecuteNonQuery
             ' Runs before conn.Close so fIdentity reads @@IDENTITY on the same open session as the
             ' write.
-            If Resultado > 0 Then FrmAguaIsencao.TxtCodigo.Text = fIdentity()
+            If Resultado > 0 AndAlso Contador.CommandText.StartsWith("INSERT") Then FrmAguaIsencao.TxtCodigo.Text = fIdentity()
             conn.Close()
         Catch excecao As Exception
             Return MsgBox("Não foi possível gravar o registro: " & excecao.Message)
+        Finally
+            conn.Close()
+            Contador.Dispose()
         End Try
         Return Resultado
     End Function
@@ -100,9 +103,11 @@ Public Class dbAguaIsencao
             Contador.Parameters.Add("@data_exclusao", SqlDbType.DateTime).Value = Now
             Contador.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
-            resultado = Contador.ExecuteScalar
+            resultado = Contador.ExecuteNonQuery
             conn.Close()
+            Contador.Dispose()
         Catch excecao As Exception
+            conn.Close()
             Return MsgBox("Não foi possível deletar o registro: " & excecao.Message)
         End Try
         Return resultado
@@ -132,6 +137,7 @@ Public Class dbAguaIsencao
             grid.DataSource = tabela
             grid.DataMember = tabela.ToString
         Catch excecao As Exception
+            conn.Close()
             MsgBox("Erro ao buscar os dados no banco de dados : " & excecao.Message)
         End Try
     End Sub
