@@ -168,13 +168,15 @@ Public Class dbAguaOS
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
                 End If
-                ' Carregar runs while conn is open. Any error it raises is swallowed by the empty
-                ' Catch, which can leave the form cleared.
+                ' Carregar runs while conn is open. Any error it raises is shown by the Catch,
+                ' which closes conn; the form can still be left cleared.
                 Carregar(cmd.ExecuteScalar)
                 conn.Close()
 
             End If
         Catch ex As Exception
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -206,6 +208,8 @@ Public Class dbAguaOS
                 conn.Close()
             End If
         Catch ex As Exception
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -224,7 +228,7 @@ Public Class dbAguaOS
             Wkcont = cmd.ExecuteScalar
             conn.Close()
             If Wkcont > 0 Then
-                cmd.CommandText = "Select id from tb_agua_os where id > @id"
+                cmd.CommandText = "Select id from tb_agua_os where id > @id order by id"
                 cmd.Connection = conn
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
@@ -233,6 +237,8 @@ Public Class dbAguaOS
                 conn.Close()
             End If
         Catch ex As Exception
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -261,6 +267,8 @@ Public Class dbAguaOS
                 conn.Close()
             End If
         Catch ex As Exception
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
