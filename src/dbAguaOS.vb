@@ -236,13 +236,15 @@ Public Class dbAguaOS
             Dim nRegs As Integer = cmd.ExecuteScalar
             CadSis.conn.Close()
             If nRegs > 0 Then
-                cmd.CommandText = "Select id from tb_agua_os where id > @id"
+                cmd.CommandText = "Select id from tb_agua_os where id > @id order by id"
                 cmd.Connection = CadSis.conn
                 If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
                 Carregar(cmd.ExecuteScalar)
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -310,6 +312,10 @@ Public Class dbAguaOS
         ' updates only the observations of an existing order. Instalments are generated afterwards
         ' when the fee is positive and the status is not "A". Errors are rethrown to the caller.
         Try
+            If valor_servico > 0 And status <> "A" And (ano_inicio_cobranca = "" Or mes_inicio_cobranca = "" Or qtd_parcela = "") Then
+                Throw New Exception("Informe o ano e o mês de início da cobrança e a quantidade de parcelas.")
+            End If
+
             Dim maxId As Double = 0
             Dim cmd As New SqlClient.SqlCommand("", CadSis.conn)
 
@@ -377,7 +383,7 @@ Public Class dbAguaOS
             ' Instalments are written after the connection is closed. GravarItens needs a numeric
             ' year and month here, because blank text cannot be passed to its Integer parameters.
             If valor_servico > 0 And status <> "A" Then
-                GravarItens(maxId, ano_inicio_cobranca, mes_inicio_cobranca, valor_servico, qtd_parcela, codigo_servico, cadastro_ligacao)
+                If GravarItens(maxId, ano_inicio_cobranca, mes_inicio_cobranca, valor_servico, qtd_parcela, codigo_servico, cadastro_ligacao) = "Erro" Then Throw New Exception("As parcelas da Ordem de Serviço não foram gravadas.")
             End If
 
             If status = "N" Then
@@ -456,6 +462,7 @@ Public Class dbAguaOS
             Next
             Return ""
         Catch ex As Exception
+            CadSis.conn.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
@@ -926,9 +933,8 @@ Public Class dbAguaOS
                 sql = sql & " AND [dbo].[tb_agua_os].[cadastro_ligacao] = @cadastro"
             End If
             ' The ORDER BY clause is only opened when at least one of these boxes is checked.
-            ' chkOS is not in this test, so on its own it adds no sort; it only adds the id key
-            ' when another box is also checked.
-            If chkStatus.Checked Or chkAbertura.Checked Or chkConclusao.Checked Or chkExclusao.Checked Or chkContribuinte.Checked Or chkLigacao.Checked Or chkOcorrencia.Checked Or chkServico.Checked Then
+            ' chkOS is part of this test, so on its own it sorts by the order id.
+            If chkStatus.Checked Or chkOS.Checked Or chkAbertura.Checked Or chkConclusao.Checked Or chkExclusao.Checked Or chkContribuinte.Checked Or chkLigacao.Checked Or chkOcorrencia.Checked Or chkServico.Checked Then
                 Dim aux As String = ""
 
                 ' aux starts empty and becomes ", " after the first key, so only later keys get a
