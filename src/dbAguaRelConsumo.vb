@@ -145,7 +145,12 @@ NovaLeitura:
                 If cont = 13 Then Exit For
                 If modobi = "S" Then modobi = "" : GoTo NovaLeitura
             Next
-            ' Fewer than twelve entries come back when the rows run out; Gravar pads the rest.
+            ' When the rows run out, the remaining months are filled as months with no reading.
+            Do While consumos.Count < 24
+                consumos.Add(Globalization.DateTimeFormatInfo.CurrentInfo.GetMonthName(wmes).ToLower & "/" & wano)
+                consumos.Add(0)
+                If wmes = 1 Then wmes = 12 : wano = wano - 1 Else wmes = wmes - 1
+            Loop
             Return consumos
         Catch excecao As Exception
             Return Nothing
