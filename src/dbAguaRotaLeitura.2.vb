@@ -8,13 +8,14 @@ Public Class DbAguaRotaLeitura
         Try
             ' Each item shows "codigo - nome" but is ordered by nome, and the selected value is
             ' codigo.
-            Dim DaBase As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar)) as coluna12 FROM tb_leiturista_agua order by nome", conn)
+            Dim DaBase As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome", conn)
             Dim Ds As New DataSet
             DaBase.Fill(Ds)
             FrmAguaRotaLeitura.CmbCodigo_Leiturista.DataSource = Ds.Tables(0).DefaultView
             FrmAguaRotaLeitura.CmbCodigo_Leiturista.DisplayMember = "coluna12"
             FrmAguaRotaLeitura.CmbCodigo_Leiturista.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub AlimentaLogradouro()
@@ -28,6 +29,7 @@ Public Class DbAguaRotaLeitura
             FrmAguaRotaLeitura.CmbLogradouro.DisplayMember = "descr"
             FrmAguaRotaLeitura.CmbLogradouro.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub Limpar()
@@ -63,20 +65,22 @@ Public Class DbAguaRotaLeitura
     Public Function BuscaSequencia(ByVal leiturista As Integer, ByVal rota As Integer)
         Try
             Dim cmd As New SqlClient.SqlCommand("", conn)
-            ' This is the highest sequence over all of the reader's routes, not per route.
-            cmd.CommandText = "Select max(sequencia) from tb_agua_rotaleitura where leiturista = @leiturista"
+            ' This is the highest sequence within the given route of the reader.
+            cmd.CommandText = "Select max(sequencia) from tb_agua_rotaleitura where leiturista = @leiturista and rota = @rota"
             cmd.Parameters.Add("@leiturista", SqlDbType.Int).Value = leiturista
+            cmd.Parameters.Add("@rota", SqlDbType.Int).Value = rota
             cmd.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
 
-            ' A reader with no entries gives NULL. Converting it to Integer throws, so the catch
-            ' returns 0 in that case as well.
-            Dim y As Integer = cmd.ExecuteScalar
+            ' A route with no entries gives NULL, which is returned as 0.
+            Dim r As Object = cmd.ExecuteScalar
+            Dim y As Integer = 0
+            If r IsNot Nothing AndAlso Not IsDBNull(r) Then y = CInt(r)
             conn.Close()
             Return y
 
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -104,7 +108,7 @@ Public Class DbAguaRotaLeitura
             Return y
 
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
     ''' <summary>
