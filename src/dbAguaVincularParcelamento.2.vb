@@ -129,9 +129,10 @@ Public Class dbAguaVincularParcelamento
     End Function
     Public Function GravarDados(ByVal id_parcelamento As Integer, ByVal cadastro As Double, ByVal ano_vencimento As Integer, ByVal mes_vencimento As Integer, ByVal nossonumero As Double, ByVal total_parcela As Integer, ByVal parcela As Integer, ByVal vencimento_parcelamento As Date, ByVal valor As Decimal)
 
+        Dim cmd As New SqlClient.SqlCommand("", conn)
+
         Try
 
-            Dim cmd As New SqlClient.SqlCommand("", conn)
 
             cmd.CommandText = "INSERT INTO tb_agua_vinculo_parcelamento(id_parcelamento,cadastro,ano_vencimento,mes_vencimento,nossonumero,total_parcela,parcela,vencimento_parcelamento,valor,usuario) VALUES (@id_parcelamento,@cadastro,@ano_vencimento,@mes_vencimento,@nossonumero,@total_parcela,@parcela,@vencimento_parcelamento,@valor,@usuario)"
 
@@ -158,6 +159,9 @@ Public Class dbAguaVincularParcelamento
         Catch ex As Exception
             MsgBox(ex.Message)
             Return "Erro"
+        Finally
+            conn.Close()
+            cmd.Dispose()
         End Try
     End Function
 
