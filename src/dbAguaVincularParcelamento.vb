@@ -145,8 +145,8 @@ Public Class dbAguaVincularParcelamento
     ''' </summary>
     Public Function GravarDados(ByVal id_parcelamento As Integer, ByVal cadastro As Double, ByVal ano_vencimento As Integer, ByVal mes_vencimento As Integer, ByVal nossonumero As Double, ByVal total_parcela As Integer, ByVal parcela As Integer, ByVal vencimento_parcelamento As Date, ByVal valor As Decimal)
 
+        Dim command As SqlCommand = New SqlCommand("", conn)
         Try
-            Dim command As SqlCommand = New SqlCommand("", conn)
             command.CommandText = "INSERT INTO tb_agua_vinculo_parcelamento(id_parcelamento,cadastro,ano_vencimento,mes_vencimento,nossonumero,total_parcela,parcela,vencimento_parcelamento,valor,usuario) VALUES (@id_parcelamento,@cadastro,@ano_vencimento,@mes_vencimento,@nossonumero,@total_parcela,@parcela,@vencimento_parcelamento,@valor,@usuario)"
             command.Parameters.Add("@id_parcelamento", SqlDbType.Int).Value = id_parcelamento
             command.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
@@ -160,11 +160,13 @@ Public Class dbAguaVincularParcelamento
             command.Parameters.Add("@usuario", SqlDbType.Int).Value = WkCodUsuario
             If conn.State = ConnectionState.Closed Then conn.Open()
             command.ExecuteNonQuery()
-            conn.Close()
             Return ""
         Catch ex As Exception
             MsgBox(ex.Message)
             Return "Erro"
+        Finally
+            command.Dispose()
+            conn.Close()
         End Try
     End Function
 
