@@ -108,6 +108,15 @@ Partial Public Class dbAgua_ArquivoTexto
             ' stay attached.
             Dim da As New SqlDataAdapter(sql, CadSis.conn)
 
+            ' With ChLogradouro ticked, firm 13's grouping and street order are held apart and
+            ' placed after the filter text below.
+            Dim fimLogradouro As String = ""
+            If CadSis.WkCodFirma = 13 And frmAguaArquivoTexto.ChLogradouro.Checked Then
+                fimLogradouro = sql.Substring(sql.IndexOf(If(verificaLeitura, " order by ", " GROUP BY "), StringComparison.Ordinal))
+                sql = sql.Substring(0, sql.Length - fimLogradouro.Length)
+            End If
+            Dim tamBase As Integer = sql.Length
+
             ' The razao/rota pairs take precedence. The sequence range and the street grid are
             ' only applied when this box is unchecked. Example: pairs (1,4) and (2,7) append " AND
             ' ((razao = 1 AND rota = 4) OR (razao = 2 AND rota = 7))".
@@ -125,7 +134,8 @@ Partial Public Class dbAgua_ArquivoTexto
                     ' non-numeric cell throws and sends control to the fallback.
                     sql += "([dbo].[tb_cadlig_agua].[razao] = " & CLng(row.Cells("razao").Value) & " AND [dbo].[tb_cadlig_agua].[rota] = " & CLng(row.Cells("rota").Value) & ")"
                 Next
-                sql += ") ORDER BY [dbo].[tb_cadlig_agua].[razao], [dbo].[tb_cadlig_agua].[rota], [dbo].[tb_cadlig_agua].[sequencia], [dbo].[tb_cadlig_agua].[sequencia_entrega], [dbo].[tb_cadlig_agua].[cadastro]"
+                If ja_add_ <> "" Then sql += ")"
+                sql += " ORDER BY [dbo].[tb_cadlig_agua].[razao], [dbo].[tb_cadlig_agua].[rota], [dbo].[tb_cadlig_agua].[sequencia], [dbo].[tb_cadlig_agua].[sequencia_entrega], [dbo].[tb_cadlig_agua].[cadastro]"
             Else
                 ' Both bounds must be filled in; with only one, no range is applied. The range is
                 ' inclusive, so 10 and 20 keep sequencia_entrega 10 through 20. A non-numeric
@@ -168,10 +178,15 @@ Partial Public Class dbAgua_ArquivoTexto
                                 varName = "@codigoLogradouro" & i
                             End If
                         Next
+                        If i = 1 Then sql += " 1 = 0"
 
 
 
                         If CadSis.WkCodFirma = 13 Then
+
+                            ' The GROUP BY below folds repeated rows; DISTINCT cannot be combined
+                            ' with its ORDER BY on the route sequence.
+                            sql = sql.Replace("SELECT distinct[dbo]", "SELECT [dbo]")
 
                             ' For firm 13 with a street grid, this prompt appears on every call
                             ' before the query runs, even when the query later fails and the
@@ -223,6 +238,14 @@ Partial Public Class dbAgua_ArquivoTexto
             End If
 
 
+            If fimLogradouro <> "" Then
+                Dim filtro As String = sql.Substring(tamBase)
+                Dim corte As Integer = filtro.IndexOf(" GROUP BY ", StringComparison.Ordinal)
+                If corte < 0 Then corte = filtro.IndexOf(" ORDER BY ", StringComparison.Ordinal)
+                If corte >= 0 Then filtro = filtro.Substring(0, corte)
+                sql = sql.Substring(0, tamBase) & filtro & fimLogradouro
+            End If
+
             da.SelectCommand.CommandText = sql
 
             ' Fill opens CadSis.conn if it is closed and returns it to its earlier state
@@ -249,12 +272,14 @@ Partial Public Class dbAgua_ArquivoTexto
                 ' This is a new adapter. The parameters added during the failed attempt are not
                 ' carried over, so each one is added again below.
                 Dim da As New SqlDataAdapter(sql, CadSis.conn)
+                Dim ordem As String = ""
 
                 If frmAguaArquivoTexto.chkRazaoRota.Checked Then
+                    ja_add_ = ""
 
                     For Each row As DataGridViewRow In frmAguaArquivoTexto.GridRazaoRota.Rows
                         If ja_add_ = "" Then
-                            sql += " AND "
+                            sql += " AND ("
                             ja_add_ = "f"
                         Else
                             sql += " OR "
@@ -262,8 +287,9 @@ Partial Public Class dbAgua_ArquivoTexto
 
                         sql += "([dbo].[tb_cadlig_agua].[razao] = " & CLng(row.Cells("razao").Value) & " AND [dbo].[tb_cadlig_agua].[rota] = " & CLng(row.Cells("rota").Value) & ")"
                     Next
+                    If ja_add_ <> "" Then sql += ")"
 
-                    sql += " ORDER BY [dbo].[tb_cadlig_agua].[razao], [dbo].[tb_cadlig_agua].[rota], [dbo].[tb_cadlig_agua].[sequencia], [dbo].[tb_cadlig_agua].[sequencia_entrega], [dbo].[tb_cadlig_agua].[cadastro]"
+                    ordem = " ORDER BY [dbo].[tb_cadlig_agua].[razao], [dbo].[tb_cadlig_agua].[rota], [dbo].[tb_cadlig_agua].[sequencia], [dbo].[tb_cadlig_agua].[sequencia_entrega], [dbo].[tb_cadlig_agua].[cadastro]"
                 End If
 
                 ' Unlike the primary query, these fallback steps are not alternatives. The
@@ -272,7 +298,7 @@ Partial Public Class dbAgua_ArquivoTexto
                 If sequenciaIni <> "" And sequenciaFin <> "" Then
                     sql += " AND ([dbo].[tb_cadlig_agua].[sequencia_entrega] >= @sequenciaIni AND [dbo].[tb_cadlig_agua].[sequencia_entrega] <= @sequenciaFin)"
 
-                    sql += " ORDER BY [dbo].[tb_cadlig_agua].[sequencia_entrega], [dbo].[tb_cadlig_agua].[cadastro]"
+                    ordem = " ORDER BY [dbo].[tb_cadlig_agua].[sequencia_entrega], [dbo].[tb_cadlig_agua].[cadastro]"
 
                     da.SelectCommand.Parameters.Add("@sequenciaIni", SqlDbType.Int).Value = Convert.ToInt32(sequenciaIni)
                     da.SelectCommand.Parameters.Add("@sequenciaFin", SqlDbType.Int).Value = Convert.ToInt32(sequenciaFin)
@@ -299,24 +325,26 @@ Partial Public Class dbAgua_ArquivoTexto
 
                         End If
                     Next
+                    If i = 1 Then sql += " 1 = 0"
                     ' Ordering by tb_agua_rotaleitura.sequencia works because both fallback
                     ' queries join that table.
-                    sql += ") ORDER BY [dbo].[tb_agua_rotaleitura].[sequencia], CAST([dbo].[tb_cadlig_agua].[numero] AS INT) "
+                    sql += ")"
+                    ordem = " ORDER BY [dbo].[tb_agua_rotaleitura].[sequencia], CAST([dbo].[tb_cadlig_agua].[numero] AS INT) "
                 End If
 
+                sql += ordem
                 da.SelectCommand.CommandText = sql
 
                 da.Fill(dt)
             Catch ex2 As Exception
-
+                MsgBox(ex2.Message)
             End Try
 
 
         End Try
 
-        ' If the fallback also throws, its error is dropped and the table is returned as it
-        ' stands. An empty table can therefore mean either no matching connections or two failed
-        ' queries.
+        ' If the fallback also throws, its message is shown and the table is returned as it
+        ' stands. An empty table with no message therefore means no matching connections.
         Return dt
     End Function
 
