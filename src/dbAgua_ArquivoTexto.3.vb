@@ -7,14 +7,15 @@ Partial Public Class dbAgua_ArquivoTexto
         Try
             ' Only periods strictly before (ano, mes) qualify, so with mes = 1 every month of
             ' earlier exercicios counts but none of the current one. The newest period wins, and
-            ' dataleitura breaks ties within a month. An empty table means no earlier reading or a
-            ' swallowed error.
+            ' dataleitura breaks ties within a month. An empty table means no earlier reading;
+            ' errors reach the caller.
             Dim da As New SqlDataAdapter("SELECT TOP (1) [id], [exercicio], [mes], [cadastro], [dataleitura], [leitura], [consumo], [codigo_anormalidade], [leitura_anterior] FROM [dbo].[tb_cadleitura_agua] WHERE [cadastro] = @cadastro AND (exercicio < @exercicio or (exercicio = @exercicio and mes < @mes)) ORDER BY [exercicio] DESC, [mes] DESC, [dataleitura] DESC", conn)
             da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.Int).Value = cadastro
             da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = ano
             da.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             da.Fill(dt)
         Catch ex As Exception
+            Throw
         End Try
         Return dt
     End Function
@@ -59,9 +60,9 @@ Partial Public Class dbAgua_ArquivoTexto
             ' codigo_servico and descricao. Callers must read columns by name to suit either
             ' shape.
             If WkCodFirma = 16 Then
-                ' CAST to varchar with no length keeps at most 30 characters, so a longer tribute
-                ' descricao is cut in the observacoes text.
-                strSQL = "SELECT tb_agua_os_parcelas.id_os, tb_agua_os_parcelas.valor, tb_agua_os_parcelas.cadastro_ligacao, (cast(tb_tributos.descricao as varchar) + ' Parcela: ' +  cast(tb_agua_os_parcelas.parcela as varchar)+ '/' +  cast(tb_agua_os.qtd_parcela as varchar)) as observacoes " & _
+                ' The tribute descricao is cast to varchar(max), so it is kept whole in the
+                ' observacoes text.
+                strSQL = "SELECT tb_agua_os_parcelas.id_os, tb_agua_os_parcelas.valor, tb_agua_os_parcelas.cadastro_ligacao, (cast(tb_tributos.descricao as varchar(max)) + ' Parcela: ' +  cast(tb_agua_os_parcelas.parcela as varchar)+ '/' +  cast(tb_agua_os.qtd_parcela as varchar)) as observacoes " & _
                     "FROM tb_agua_os_parcelas INNER JOIN tb_agua_os ON tb_agua_os_parcelas.id_os = tb_agua_os.id inner join tb_tributos on tb_agua_os.codigo_servico=tb_tributos.tributo and year(tb_agua_os.data_hora_abertura)=tb_tributos.exercicio " &
                     "WHERE tb_tributos.sistema=1 and tb_agua_os_parcelas.dtexclusao IS NULL AND tb_agua_os_parcelas.ano_vencimento = @ano AND tb_agua_os_parcelas.mes_vencimento = @mes AND tb_agua_os_parcelas.cadastro_ligacao = @cadastro"
             Else
@@ -79,6 +80,7 @@ Partial Public Class dbAgua_ArquivoTexto
             da.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             da.Fill(dt)
         Catch ex As Exception
+            Throw
         End Try
         Return dt
     End Function
@@ -116,7 +118,7 @@ Partial Public Class dbAgua_ArquivoTexto
             da.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             da.Fill(ds)
             ' SUM without GROUP BY always returns one row. When no debit matches, its value is
-            ' DBNull and soma stays 0. Any error also yields 0.
+            ' DBNull and soma stays 0. Errors reach the caller.
             Dim r As DataRow = ds.Tables(0).Rows(0)
             If ds.Tables(0).Rows.Count > 0 Then
 
@@ -129,7 +131,7 @@ Partial Public Class dbAgua_ArquivoTexto
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
         Return soma
     End Function
@@ -174,11 +176,16 @@ Partial Public Class dbAgua_ArquivoTexto
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        Dim leitor As SqlDataReader = comando.ExecuteReader()
-        While leitor.Read
-            expediente = leitor("valor_expediente")
-        End While
-        conn.Close()
+        Dim leitor As SqlDataReader = Nothing
+        Try
+            leitor = comando.ExecuteReader()
+            While leitor.Read
+                expediente = leitor("valor_expediente")
+            End While
+        Finally
+            If leitor IsNot Nothing Then leitor.Close()
+            conn.Close()
+        End Try
         Return expediente
     End Function
 
@@ -193,11 +200,16 @@ Partial Public Class dbAgua_ArquivoTexto
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        Dim leitor As SqlDataReader = comando.ExecuteReader()
-        While leitor.Read
-            convenio = leitor("convenio_cedente")
-        End While
-        conn.Close()
+        Dim leitor As SqlDataReader = Nothing
+        Try
+            leitor = comando.ExecuteReader()
+            While leitor.Read
+                convenio = leitor("convenio_cedente")
+            End While
+        Finally
+            If leitor IsNot Nothing Then leitor.Close()
+            conn.Close()
+        End Try
         Return convenio
     End Function
 
@@ -426,8 +438,8 @@ Partial Public Class dbAgua_ArquivoTexto
 
 
         Try
-            ' There is no TOP, so several readings for the same period all come back. An error
-            ' returns an empty table silently.
+            ' There is no TOP, so several readings for the same period all come back. Errors
+            ' reach the caller.
             Dim strSQL As String = "SELECT [dbo].[tb_cadleitura_agua].[id], [dbo].[tb_cadleitura_agua].[consumo] FROM [dbo].[tb_cadleitura_agua] WHERE [dbo].[tb_cadleitura_agua].[exercicio] = @exercicio AND [dbo].[tb_cadleitura_agua].[mes] = @mes AND [dbo].[tb_cadleitura_agua].[cadastro] = @cadastro "
 
             Dim da As New SqlDataAdapter(strSQL, conn)
@@ -436,7 +448,7 @@ Partial Public Class dbAgua_ArquivoTexto
             da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.Int).Value = cadastro
             da.Fill(dt)
         Catch ex As Exception
-
+            Throw
         End Try
         Return dt
     End Function
