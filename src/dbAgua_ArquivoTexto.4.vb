@@ -1,8 +1,8 @@
 Partial Public Class dbAgua_ArquivoTexto
 
     ''' <summary>
-    ''' Errors go to a message box and are not returned. The result is always an empty DataTable, so
-    ''' callers cannot tell success from failure.
+    ''' Errors go to a message box. The result is an empty DataTable on success and Nothing on
+    ''' failure, so callers can tell success from failure.
     ''' </summary>
     Public Function AtualizarValorNossoNumero(nossonumero As Integer, valor As Decimal)
         Dim dt As New DataTable
@@ -25,14 +25,15 @@ Partial Public Class dbAgua_ArquivoTexto
 
         Catch ex As Exception
             MsgBox("Erro ao tentar atualizar o valor do nossonumero " & nossonumero & ". " & ex.Message)
+            Return Nothing
         End Try
 
         Return dt
     End Function
 
     ''' <summary>
-    ''' Same result convention as AtualizarValorNossoNumero: an empty DataTable always, with errors
-    ''' only in a message box naming the seqsistema.
+    ''' Same result convention as AtualizarValorNossoNumero: an empty DataTable on success and
+    ''' Nothing on failure, with errors shown in a message box naming the seqsistema.
     ''' </summary>
     Public Function AtualizarValorNossoNumeroOS(sistema As Integer, seqsistema As Double, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer, valor As Decimal)
         Dim dt As New DataTable
@@ -68,6 +69,7 @@ Partial Public Class dbAgua_ArquivoTexto
 
         Catch ex As Exception
             MsgBox("Erro ao tentar atualizar o valor do nossonumero do cadastro " & seqsistema & ". " & ex.Message)
+            Return Nothing
         End Try
 
         Return dt
@@ -379,10 +381,13 @@ Partial Public Class dbAgua_ArquivoTexto
             cmd.ExecuteNonQuery()
             CadSis.conn.Close()
             ' Runs only after the insert succeeded, so a failed insert never touches the slip. It
-            ' replaces the slip's value with this row's valor rather than adding to it. It also
-            ' reports its own errors by message box without throwing, so this method still returns
-            ' "" when the slip update fails, and the financial row stays in place.
-            AtualizarValorNossoNumero(nossonumero, valor)
+            ' replaces the slip's value with this row's valor rather than adding to it. It shows
+            ' its own errors by message box and returns Nothing; the financial row just written
+            ' is then deleted and this method returns "Erro", as when the insert fails.
+            If AtualizarValorNossoNumero(nossonumero, valor) Is Nothing Then
+                DeletarFinanceiro(seqsistema, sistema, ano, mes, parcela, cddivida, cdsubdivida)
+                Return "Erro"
+            End If
             Return ""
         Catch ex As Exception
             ' Closes the shared connection on failure as well, so the next call starts from a
@@ -426,8 +431,11 @@ Partial Public Class dbAgua_ArquivoTexto
             ' Adds the same amount to the slip matched by the same seven keys, so the financial
             ' row and the slip move together. With both at 80.00 and valor_servico 12.00, both end
             ' at 92.00. This runs only if the financial update did not throw. A slip failure is
-            ' shown by message box only, and this method still returns "sucesso".
-            AtualizarValorNossoNumeroOS(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor_servico)
+            ' shown by message box, and this method then returns "Erro".
+            If AtualizarValorNossoNumeroOS(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor_servico) Is Nothing Then
+                CadSis.conn.Close()
+                Return "Erro"
+            End If
             Return "sucesso"
         Catch ex As Exception
             CadSis.conn.Close()
