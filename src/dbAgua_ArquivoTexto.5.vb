@@ -226,7 +226,7 @@ Partial Public Class dbAgua_ArquivoTexto
                 deleteFinanceiroSeq.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
                 deleteFinanceiroSeq.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
                 deleteFinanceiroSeq.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
-                deleteFinanceiroSeq.Parameters.Add("@seqsistema", SqlDbType.Int).Value = seqsistema
+                deleteFinanceiroSeq.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
 
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 deleteFinanceiroSeq.ExecuteNonQuery()
@@ -493,12 +493,15 @@ Partial Public Class dbAgua_ArquivoTexto
         Dim descricao As String
 
         ' The lookup is limited to codigo_sistema = 1. When no code matches, descricao stays
-        ' Nothing. The method has no Try, so any database exception reaches the caller.
+        ' Nothing. The method catches nothing, so any database exception reaches the caller.
         sqlBuscarDescIsencao.CommandText = "Select descricao from tb_tipoisencao where codigo = " & codigo_isencao & " and codigo_sistema = 1"
         sqlBuscarDescIsencao.Connection = conexao
-        conexao.Open()
-        descricao = sqlBuscarDescIsencao.ExecuteScalar()
-        conexao.Close()
+        Try
+            conexao.Open()
+            descricao = sqlBuscarDescIsencao.ExecuteScalar()
+        Finally
+            conexao.Close()
+        End Try
 
         BuscaCodIsencao = descricao
 
@@ -644,7 +647,7 @@ Partial Public Class dbAgua_ArquivoTexto
             ' On any error the user sees a message box, and the function returns a String instead
             ' of a Double. The return type is Object, so callers must check the type before using
             ' the result as a number.
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return ""
         End Try
 
