@@ -91,6 +91,7 @@ Partial Public Class dbAgua_ArquivoTexto
             ' discarded.
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
@@ -196,14 +197,15 @@ Partial Public Class dbAgua_ArquivoTexto
         Try
             ' descricao reads like "O.S. nº 15 - Parcela 2 de 3", where 3 is the highest
             ' parcela number of that O.S. The subquery does not filter on dtexclusao, so
-            ' excluded installments still count toward that total. Errors are swallowed: a
-            ' failure returns an empty table, just like a month with no installments.
+            ' excluded installments still count toward that total. Errors reach the
+            ' caller.
             Dim da As New SqlDataAdapter("SELECT DISTINCT OP.id_os AS codigo_servico, OP.valor, 'O.S. nº' + CAST (OP.id_os AS VARCHAR) + ' - Parcela ' + CAST (OP.parcela AS VARCHAR) + ' de ' + CAST (( SELECT MAX (OP2.parcela) FROM tb_agua_os_parcelas OP2 WHERE OP2.id_os = OP.id_os ) AS VARCHAR ) AS descricao FROM tb_agua_os_parcelas OP INNER JOIN tb_agua_os OS ON OP.id_os = OS.id WHERE OP.ano_vencimento = @ano AND OP.mes_vencimento = @mes AND OP.cadastro_ligacao = @cadastro AND OP.dtexclusao IS NULL", conn)
             da.SelectCommand.Parameters.Add("@ano", SqlDbType.Int).Value = ano
             da.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
             da.Fill(dt)
         Catch ex As Exception
+            Throw
         End Try
         Return dt
     End Function
@@ -211,14 +213,14 @@ Partial Public Class dbAgua_ArquivoTexto
         Dim dt As New DataTable
         Try
             ' Same selection as BuscarOrdemServico, but the text is "O.S. 15 (Parcela 2/3): "
-            ' followed by OS.observacoes. Under SQL Server's default null concatenation, a
-            ' null observacoes makes the whole descricao null.
-            Dim da As New SqlDataAdapter("SELECT DISTINCT OP.id_os AS codigo_servico, OP.valor, 'O.S. ' + CAST (OP.id_os AS VARCHAR) + ' (Parcela ' + CAST (OP.parcela AS VARCHAR) + '/' + CAST (( SELECT MAX (OP2.parcela) FROM tb_agua_os_parcelas OP2 WHERE OP2.id_os = OP.id_os ) AS VARCHAR ) + '): ' + OS.observacoes AS descricao FROM tb_agua_os_parcelas OP INNER JOIN tb_agua_os OS ON OP.id_os = OS.id WHERE OP.ano_vencimento = @ano AND OP.mes_vencimento = @mes AND OP.cadastro_ligacao = @cadastro AND OP.dtexclusao IS NULL", conn)
+            ' followed by OS.observacoes. A null observacoes is treated as empty text.
+            Dim da As New SqlDataAdapter("SELECT DISTINCT OP.id_os AS codigo_servico, OP.valor, 'O.S. ' + CAST (OP.id_os AS VARCHAR) + ' (Parcela ' + CAST (OP.parcela AS VARCHAR) + '/' + CAST (( SELECT MAX (OP2.parcela) FROM tb_agua_os_parcelas OP2 WHERE OP2.id_os = OP.id_os ) AS VARCHAR ) + '): ' + ISNULL(OS.observacoes, '') AS descricao FROM tb_agua_os_parcelas OP INNER JOIN tb_agua_os OS ON OP.id_os = OS.id WHERE OP.ano_vencimento = @ano AND OP.mes_vencimento = @mes AND OP.cadastro_ligacao = @cadastro AND OP.dtexclusao IS NULL", conn)
             da.SelectCommand.Parameters.Add("@ano", SqlDbType.Int).Value = ano
             da.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
             da.Fill(dt)
         Catch ex As Exception
+            Throw
         End Try
         Return dt
     End Function
@@ -227,13 +229,14 @@ Partial Public Class dbAgua_ArquivoTexto
         Try
             ' Lists only entries not yet billed (ano_lancado IS NULL). valor_diferenca is
             ' exposed as valor and observacao as descricao so the columns line up with the
-            ' service-order lists. Errors leave an empty table.
+            ' service-order lists. Errors reach the caller.
             Dim da As New SqlDataAdapter("SELECT dc.id AS codigo_servico, dc.valor_diferenca AS valor, dc.observacao AS descricao FROM [dbo].[tb_controle_debito_credito] dc WHERE dc.credito_debito = @tipo AND dc.sistema = @sistema AND dc.seqsistema = @cadastro and dc.ano_lancado is null", conn)
             da.SelectCommand.Parameters.Add("@tipo", SqlDbType.Char).Value = tipo
             da.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
             da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
             da.Fill(dt)
         Catch ex As Exception
+            Throw
         End Try
         Return dt
     End Function
@@ -263,9 +266,8 @@ Partial Public Class dbAgua_ArquivoTexto
             End If
             Return xvalor
         Catch ex As Exception
-            ' A query failure returns the same zero string as "no row found", so the two cases
-            ' can't be told apart.
-            Return "00000.00"
+            ' A query failure is passed on to the caller.
+            Throw
         End Try
     End Function
     Function GravarLancamentoDebitoCredito(ByVal cadastro As Double, ByVal exercicio As Integer, ByVal mes As Integer, ByVal vencimento As Date, ByVal id As Integer)
@@ -286,6 +288,7 @@ Partial Public Class dbAgua_ArquivoTexto
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
@@ -308,6 +311,7 @@ Partial Public Class dbAgua_ArquivoTexto
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
