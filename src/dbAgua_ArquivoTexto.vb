@@ -71,12 +71,15 @@ Partial Public Class dbAgua_ArquivoTexto
         cmd.Parameters.Add("@exercicio", SqlDbType.VarChar).Value = CadSis.WkExercicio
         cmd.Connection = CadSis.conn
         If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
-        While dr.Read()
-            ' If several rows match, the last one read wins. If none match, the value stays 0.
-            vMinimo = Convert.ToDecimal(dr!valor_agua_resid + dr!valor_esgoto_resid)
-        End While
-        CadSis.conn.Close()
+        Try
+            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+            While dr.Read()
+                ' If several rows match, the last one read wins. If none match, the value stays 0.
+                vMinimo = Convert.ToDecimal(dr!valor_agua_resid + dr!valor_esgoto_resid)
+            End While
+        Finally
+            CadSis.conn.Close()
+        End Try
         ' Padding is applied before the comma is replaced, so the separator counts toward the 12
         ' characters. With a comma-decimal culture, 25,50 + 10,25 gives "35,75", then
         ' "000000035,75", then "000000035.75".
@@ -189,7 +192,7 @@ Partial Public Class dbAgua_ArquivoTexto
             Sql1.Fill(dt)
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return dt
@@ -218,7 +221,7 @@ Partial Public Class dbAgua_ArquivoTexto
             Sql1.Fill(dt)
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return dt
@@ -274,7 +277,7 @@ Partial Public Class dbAgua_ArquivoTexto
         Try
             ' The description drops its first four characters. For example, "ABCDxyz" becomes
             ' "XYZ". A description shorter than four characters gives SUBSTRING a negative length,
-            ' which SQL Server rejects, so the whole query fails and an empty table is returned.
+            ' which SQL Server rejects, so the whole query fails and the error reaches the caller.
             Dim Sql1 As New SqlClient.SqlDataAdapter("SELECT [dbo].[tb_cobranca_agua].[codigo], " & _
                                                 "UPPER ( SUBSTRING ( [dbo].[tb_cobranca_agua].[descricao], 5, LEN( [dbo].[tb_cobranca_agua].[descricao] ) - 4 )) AS descricao, " & _
                                                 "[dbo].[tb_cobranca_agua].[valor_agua], [dbo].[tb_cobranca_agua].[valor_esgoto], " & _
@@ -287,7 +290,7 @@ Partial Public Class dbAgua_ArquivoTexto
             Sql1.Fill(dt)
 
         Catch ex As Exception
-
+            Throw
         End Try
 
 
@@ -367,7 +370,7 @@ Partial Public Class dbAgua_ArquivoTexto
             Sql1.Fill(dt)
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return dt
@@ -385,11 +388,14 @@ Partial Public Class dbAgua_ArquivoTexto
         cmd.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
         cmd.Connection = CadSis.conn
         If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
-        While dr.Read()
-            contribuinte = dr!contribuinte
-        End While
-        CadSis.conn.Close()
+        Try
+            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+            While dr.Read()
+                contribuinte = dr!contribuinte
+            End While
+        Finally
+            CadSis.conn.Close()
+        End Try
         Return contribuinte
     End Function
 
@@ -401,11 +407,14 @@ Partial Public Class dbAgua_ArquivoTexto
         cmd.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
         cmd.Connection = CadSis.conn
         If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
-        While dr.Read()
-            debito_automatico = dr!debito_automatico
-        End While
-        CadSis.conn.Close()
+        Try
+            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+            While dr.Read()
+                debito_automatico = dr!debito_automatico
+            End While
+        Finally
+            CadSis.conn.Close()
+        End Try
         Return debito_automatico
     End Function
 
