@@ -417,8 +417,8 @@ Public Class dbAgua_ControleCorte
                                 Dim CmdDeletaNotificacao As New SqlClient.SqlCommand("", CadSis.conn)
 
                                 ' On a detail failure, the header and the detail rows already
-                                ' written under this id are deleted. The loop still goes on to the
-                                ' next bills, and the id is still returned.
+                                ' written under this id are deleted, and -1 is returned without
+                                ' writing the remaining bills.
                                 CmdDeletaNotificacao.CommandText = "DELETE FROM tb_agua_notificacao_corte WHERE id = @id_notificacao"
 
                                 CmdDeletaNotificacao.Parameters.Add("@id_notificacao", SqlDbType.Int).Value = retorno
@@ -445,6 +445,7 @@ Public Class dbAgua_ControleCorte
                                 CadSis.conn.Close()
 
                                 MsgBox("Não foi possível gravar a notificação no banco de dados: " & ex.Message)
+                                Return -1
                             End Try
                         Next
 
@@ -574,8 +575,9 @@ Public Class dbAgua_ControleCorte
 
             Return dt_notificacao
         Catch ex As Exception
-            ' On error the return value is the MsgBox result, not a DataTable.
-            Return MsgBox("Erro ao trazer os dados para o grid: " & ex.Message)
+            ' On error an empty DataTable is returned after the message.
+            MsgBox("Erro ao trazer os dados para o grid: " & ex.Message)
+            Return New DataTable
         End Try
 
     End Function
