@@ -199,6 +199,7 @@ Public Class dbAgua_ControleCorte
             codigo_geracao = rndnumero.Next(999)
 
             For Each dtlinha As DataGridViewRow In FrmAgua_ControleCorte.GridItens.Rows
+                If Not CBool(dtlinha.Cells(0).Value) Then Continue For
 
                 ' Reads the grid column named cadastro, which must be the column holding the
                 ' connection number that ConsultaDivida puts in the second cell.
@@ -402,7 +403,7 @@ Public Class dbAgua_ControleCorte
                             End If
 
                             ' Each detail insert has its own Try. After a failure has been cleaned
-                            ' up and reported, the loop moves on to the next bill.
+                            ' up and reported, the function returns -1.
                             Try
                                 Dim comando As SqlClient.SqlCommand = New SqlClient.SqlCommand("", conn)
                                 comando.CommandText = "INSERT INTO tb_agua_notificacao_corte_det (id_notificacao,ano,mes,parcela,cddivida,cdsubdivida,vencimento,valor,valor_correcao,valor_multa,valor_juros,valor_sugerido,nossonumero)" &
@@ -452,6 +453,7 @@ Public Class dbAgua_ControleCorte
                                 conn.Close()
 
                                 MsgBox("Não foi possível gravar a notificação no banco de dados: " & ex.Message)
+                                Return -1
                             End Try
                         Next
 
