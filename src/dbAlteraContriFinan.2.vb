@@ -374,6 +374,9 @@ Public Class DbAlteraContriFinan
             ' column shows. For example, valor 100 with valor_cancelado 30 gives 70.
             valor -= valor_cancelado
             total = 0
+            vcorrecao = 0
+            vmulta = 0
+            vjuros = 0
             ' Only these rows get correção, multa and juros: all of them when Receber is set,
             ' otherwise unpaid ones with parcela above 0. Every other row keeps total 0.
             If Receber = True Or (IsDBNull(dRow.Item("pagamento")) And dRow.Item("parcela") > 0) Then
@@ -676,10 +679,13 @@ Public Class DbAlteraContriFinan
                     parcela = row.Cells("parcela").Value
                     cddivida = row.Cells("cddivida").Value
                     cdsubdivida = row.Cells("cdsubdivida").Value
-                    erro = AlteraContribuinteFinan(novocontribuinte, contribuinte, sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida)
+                    Dim erroLinha As String = AlteraContribuinteFinan(novocontribuinte, contribuinte, sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida)
                     ' The log row is written only when the update returned "".
-                    If erro = "" Then
-                        erro = GravarFinanceiroAlteracao(novocontribuinte, contribuinte, sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida)
+                    If erroLinha = "" Then
+                        erroLinha = GravarFinanceiroAlteracao(novocontribuinte, contribuinte, sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida)
+                    End If
+                    If erroLinha <> "" Then
+                        erro = erroLinha
                     End If
                 End If
             Next
