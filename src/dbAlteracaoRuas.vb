@@ -28,6 +28,7 @@ Public Class dbAlteracaoRuas
             FrmAlteracaoRuas.CmbLogradouro.DisplayMember = "descr"
             FrmAlteracaoRuas.CmbLogradouro.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
@@ -44,6 +45,7 @@ Public Class dbAlteracaoRuas
             FrmAlteracaoRuas.CmbLogradouro1.DisplayMember = "descr"
             FrmAlteracaoRuas.CmbLogradouro1.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
