@@ -543,7 +543,7 @@ Public Class dbAlteracaoValores
             conn.Close()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -723,14 +723,14 @@ Public Class dbAlteracaoValores
             conn.Close()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Replaces one tax item of a debt instead of editing it. The matching row is marked paid and
-    ''' cancelled, and a copy with the new amount is inserted under a new sub-debt. Numbering here
-    ''' counts only rows of this tributo, so the new sub-debt can differ from the one
+    ''' Replaces one tax item of a debt instead of editing it. A copy with the new amount is
+    ''' inserted under a new sub-debt, then the matching row is marked paid and cancelled.
+    ''' Numbering here counts only rows of this tributo, so the new sub-debt can differ from the one
     ''' GravarFinanceiro gives the parent record.
     ''' </summary>
     Sub GravarFinanceiroSeq(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal tributo As Integer, ByVal valor As Decimal)
@@ -775,14 +775,16 @@ Public Class dbAlteracaoValores
                 ' sub-debts 0 and 1 present, the new row gets 2. If the lookup fails it returns 0,
                 ' and the new row gets 1.
                 cdsubdivida = ObterSubDividaFinanceiroSeqTributo(sistema, seqsistema, ano, mes, parcela, cddivida, tributo) + 1
-                ' Cancelling sets pagamento, and that is what drops the old row out of the
-                ' "pagamento is null" list in AlimentaTributos. The fields above were already
-                ' copied from the DataSet, so the new row does not inherit today's date.
-                AlterarFinanceiroSeqData(sistema, seqsistema, ano, mes, parcela, cddivida, subdivida_antiga, tributo)
                 ' The new row carries every field of the old row except the sub-debt and the
                 ' amount, which becomes the value passed in. data_cancelamento is not part of the
                 ' insert, so it is not copied.
                 NovoRegistroFinanceiroSeq(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, vencimento, pagamento, valor, valor_pago, valor_desconto, valor_correcao, valor_multa, valor_juros, valor_outros, correcao_parcelamento, multa_parcelamento, juros_parcelamento, desconto_parcelamento, honorario_parcelamento)
+                ' The old row is cancelled only once the new sub-debt is present in the table.
+                ' Cancelling sets pagamento, and that is what drops the old row out of the
+                ' "pagamento is null" list in AlimentaTributos.
+                If ObterSubDividaFinanceiroSeqTributo(sistema, seqsistema, ano, mes, parcela, cddivida, tributo) = cdsubdivida Then
+                    AlterarFinanceiroSeqData(sistema, seqsistema, ano, mes, parcela, cddivida, subdivida_antiga, tributo)
+                End If
             Next
         Catch ex As Exception
 
@@ -790,7 +792,7 @@ Public Class dbAlteracaoValores
     End Sub
 
     ''' <summary>
-    ''' Same cancel-and-reinsert step for the parent debt record. The new sub-debt is the highest
+    ''' Same reinsert-and-cancel step for the parent debt record. The new sub-debt is the highest
     ''' one over the whole debt plus one, for example sub-debts 0 to 2 present give 3.
     ''' </summary>
     Sub GravarFinanceiro(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal valor As Decimal)
@@ -842,8 +844,10 @@ Public Class dbAlteracaoValores
 
                 ' The row values are already held in strings, so the inserted copy keeps the
                 ' pagamento the record had before this cancellation, not today's date.
-                AlterarFinanceiroData(sistema, seqsistema, ano, mes, parcela, cddivida, subdivida_antiga)
                 NovoRegistroFinanceiro(contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, valor_pago, valor_desconto, valor_juros, valor_multa, valor_correcao, valor_outros, pagamento, data_inscricao_divida, livro_numero, livro_folha, data_parcelamento, id_banco_baixa, id_usuario_baixa, valor_cancelado, nossonumero, ano_certidao, numero_certidao, correcao_parcelamento, multa_parcelamento, juros_parcelamento, cddivida_parc, cdsubdivida_parc, desconto_parcelamento, honorario_parcelamento)
+                If ObterSubDividaFinanceiro(sistema, seqsistema, ano, mes, parcela, cddivida) = cdsubdivida Then
+                    AlterarFinanceiroData(sistema, seqsistema, ano, mes, parcela, cddivida, subdivida_antiga)
+                End If
             Next
         Catch ex As Exception
 
