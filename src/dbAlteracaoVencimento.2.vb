@@ -27,6 +27,7 @@ Public Class dbAlteracaoVencimento
                 .CmbSistema.ValueMember = "codigo"
             End With
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub AlimentaTributos(sistema As String, seqsistema As String, ano As String, mes As String, parcela As String, cddivida As String, cdsubdivida As String)
@@ -207,6 +208,8 @@ Public Class dbAlteracaoVencimento
             conn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            conn.Close()
         End Try
     End Sub
     ''' <summary>
