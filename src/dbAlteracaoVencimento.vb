@@ -29,7 +29,7 @@ Public Class dbAlteracaoVencimento
                 .CmbSistema.ValueMember = "codigo"
             End With
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Sub AlimentaTributos(ByVal sistema As String, ByVal seqsistema As String,
@@ -210,9 +210,10 @@ Public Class dbAlteracaoVencimento
             End If
 
             cmd.ExecuteNonQuery()
-            conn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            conn.Close()
         End Try
     End Sub
 
