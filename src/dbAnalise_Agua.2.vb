@@ -38,6 +38,8 @@ Public Class dbAnalise_Agua
             ' stays cleared by limpar.
             Dim linha As DataRow = ds.Tables(0).Rows(0)
             Carregar(linha.Item("exercicio").ToString, linha.Item("mes").ToString, linha.Item("setor").ToString)
+        Catch ex As SqlException
+            MsgBox(ex.Message)
         Catch ex As Exception
         End Try
     End Sub
@@ -56,6 +58,8 @@ Public Class dbAnalise_Agua
             ' If there is no earlier row, the failure is swallowed and the form is left blank.
             Dim linha As DataRow = ds.Tables(0).Rows(0)
             Carregar(linha.Item("exercicio").ToString, linha.Item("mes").ToString, linha.Item("setor").ToString)
+        Catch ex As SqlException
+            MsgBox(ex.Message)
         Catch ex As Exception
         End Try
     End Sub
@@ -306,6 +310,7 @@ Public Class dbAnalise_Agua
             FrmAnalise_Agua.CmbSetor.ValueMember = "codigo"
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class
