@@ -34,8 +34,8 @@ Public Class dbAnalise_Agua
 
     End Sub
     ''' <summary>
-    ''' Advances to the nearest key after the given one. If none exists, Rows(0) throws and the
-    ''' catch below ends the method. The form stays as limpar cleared it and the caller sees no
+    ''' Advances to the nearest key after the given one. If none exists, the method returns
+    ''' early. The form stays as limpar cleared it and the caller sees no
     ''' error.
     ''' </summary>
     Public Sub moveproximo(ByVal exercicio As Integer, ByVal mes As Integer, ByVal setor As Integer)
@@ -51,12 +51,13 @@ Public Class dbAnalise_Agua
             dataadapter1.SelectCommand.Parameters.Add("@setor", SqlDbType.Int).Value = setor
             dataadapter1.Fill(ds)
 
+            If ds.Tables(0).Rows.Count = 0 Then Exit Sub
             Dim row As DataRow = ds.Tables(0).Rows(0)
 
             Carregar(CInt(row.Item("exercicio").ToString), CInt(row.Item("mes").ToString), CInt(row.Item("setor").ToString))
 
         Catch exc As Exception
-
+            MsgBox(exc.Message)
         End Try
 
     End Sub
@@ -76,12 +77,13 @@ Public Class dbAnalise_Agua
             dataadapter1.SelectCommand.Parameters.Add("@setor", SqlDbType.Int).Value = setor
             dataadapter1.Fill(ds)
 
+            If ds.Tables(0).Rows.Count = 0 Then Exit Sub
             Dim row As DataRow = ds.Tables(0).Rows(0)
 
             Carregar(CInt(row.Item("exercicio").ToString), CInt(row.Item("mes").ToString), CInt(row.Item("setor").ToString))
 
         Catch exc As Exception
-
+            MsgBox(exc.Message)
         End Try
     End Sub
     ''' <summary>
@@ -368,7 +370,7 @@ Public Class dbAnalise_Agua
             FrmAnalise_Agua.CmbSetor.ValueMember = "codigo"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
