@@ -73,7 +73,8 @@ Public Class dbAnormalidade_Agua
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -107,7 +108,8 @@ Public Class dbAnormalidade_Agua
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -138,7 +140,8 @@ Public Class dbAnormalidade_Agua
 
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -168,7 +171,8 @@ Public Class dbAnormalidade_Agua
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -256,12 +260,15 @@ Public Class dbAnormalidade_Agua
         CmdDB2.Parameters.Add("@zerar_leitura_ant", SqlDbType.VarChar, 3).Value = zerar_leitura_ant
         CmdDB2.Parameters.Add("@media", SqlDbType.VarChar, 1).Value = media
 
-        If conn.State = ConnectionState.Closed Then
-            conn.Open()
-        End If
+        Try
+            If conn.State = ConnectionState.Closed Then
+                conn.Open()
+            End If
 
-        CmdDB2.ExecuteNonQuery()
-        conn.Close()
+            CmdDB2.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
     Sub Carregar(ByVal codigo As Integer)
@@ -287,7 +294,7 @@ Public Class dbAnormalidade_Agua
         If Not IsDBNull(r("m3_maximo").ToString) Then
             FrmAnormalidade_Agua.TxtMaximo.Text = r("m3_maximo").ToString
         End If
-        If Not IsDBNull(r("zerar_leitura_ant").ToString) Then
+        If Not IsDBNull(r("zerar_leitura_ant")) Then
             FrmAnormalidade_Agua.CmbZeraLeitura.Text = r("zerar_leitura_ant").ToString
         End If
         If Not IsDBNull(r("media").ToString) Then
