@@ -365,19 +365,19 @@ Public Class dbAnormalidade_Agua
             .TxtCodigo.Text = tabela("codigo").ToString
             .TxtDescricao.Text = tabela("descricao").ToString
             .TxtObservacao.Text = tabela("observacao").ToString
-            If Not IsDBNull(tabela("m3_inicial").ToString) Then
+            If Not IsDBNull(tabela("m3_inicial")) Then
                 .TxtInicial.Text = tabela("m3_inicial").ToString
             End If
 
-            If Not IsDBNull(tabela("m3_proximo").ToString) Then
+            If Not IsDBNull(tabela("m3_proximo")) Then
                 .TxtProximo.Text = tabela("m3_proximo").ToString
             End If
 
-            If Not IsDBNull(tabela("m3_maximo").ToString) Then
+            If Not IsDBNull(tabela("m3_maximo")) Then
                 .TxtMaximo.Text = tabela("m3_maximo").ToString
             End If
 
-            If Not IsDBNull(tabela("zerar_leitura_ant").ToString) Then
+            If Not IsDBNull(tabela("zerar_leitura_ant")) Then
                 .CmbZeraLeitura.Text = tabela("zerar_leitura_ant").ToString
             End If
             If Not IsDBNull(tabela("media").ToString) Then
