@@ -137,7 +137,7 @@ Public Class dbAprovaContribuinte
             cmd.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Public Function ObterCodigoContribuinte(ByVal cpf As String, ByVal cnpj As String) As Integer
@@ -235,26 +235,25 @@ Public Class dbAprovaContribuinte
                 Dim senha As String = dtRow("senha").ToString
                 Dim tipo_contribuinte As String = dtRow("tipo_contribuinte").ToString
 
-                objRetorno = AlterarWebContribuinteAprovado(codigoWeb)
-                If objRetorno = "" Then
-                    If existe = False Then
+                If existe = False Then
 
-                        Call NovoRegistroContribuinte(codigo, nome, cpf, rg, cnpj, logradouro, numero, bairro, complemento, cidade, uf, cep, tel_residencial, tel_comercial, celular, estadocivil, nacionalidade, pessoa, sexo, email, senha, tipo_contribuinte)
-                    Else
-
-                        Dim cod As Integer = ObterCodigoContribuinte(cpf, cnpj)
-                        Dim tipo_contribuinte_cod As String = ObterTipoContribuinte(cpf, cnpj)
-                        If tipo_contribuinte_cod = "" Then
-                            tipo_contribuinte_cod = tipo_contribuinte
-                        End If
-                        AtualizarSenhaContribuinte(cod, senha, tipo_contribuinte_cod)
-                    End If
+                    Call NovoRegistroContribuinte(codigo, nome, cpf, rg, cnpj, logradouro, numero, bairro, complemento, cidade, uf, cep, tel_residencial, tel_comercial, celular, estadocivil, nacionalidade, pessoa, sexo, email, senha, tipo_contribuinte)
                 Else
+
+                    Dim cod As Integer = ObterCodigoContribuinte(cpf, cnpj)
+                    Dim tipo_contribuinte_cod As String = ObterTipoContribuinte(cpf, cnpj)
+                    If tipo_contribuinte_cod = "" Then
+                        tipo_contribuinte_cod = tipo_contribuinte
+                    End If
+                    AtualizarSenhaContribuinte(cod, senha, tipo_contribuinte_cod)
+                End If
+                objRetorno = AlterarWebContribuinteAprovado(codigoWeb)
+                If objRetorno <> "" Then
                     MsgBox("Ocorreu um erro na operação, favor tente novamente!")
                 End If
             Next
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Public Sub NovoRegistroContribuinte(ByVal codigo As String, ByVal nome As String, ByVal cpf As String, ByVal rg As String, ByVal cnpj As String, ByVal logradouro As String, ByVal numero As String, ByVal bairro As String, ByVal complemento As String, ByVal cidade As String, ByVal uf As String, ByVal cep As String, ByVal tel_residencial As String, ByVal tel_comercial As String, ByVal celular As String, ByVal estadocivil As String, ByVal nacionalidade As String, ByVal pessoa As String, ByVal sexo As String, ByVal email As String, ByVal senha As String, ByVal tipo_contribuinte As String)
@@ -398,7 +397,7 @@ Public Class dbAprovaContribuinte
             cmd.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -931,7 +930,7 @@ Public Class dbAprovaContribuinte
             cmd.CommandText = sql
 
             cmd.Parameters.Add("@cpfcnpj", SqlDbType.VarChar).Value = cpfcnpj
-            cmd.Parameters.Add("@item", SqlDbType.VarChar).Value = (item / 100).ToString.Replace(",", ".").PadLeft(5, "0"c)
+            cmd.Parameters.Add("@item", SqlDbType.VarChar).Value = (item / 100).ToString("0.00").Replace(",", ".").PadLeft(5, "0"c)
 
             cmd.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
