@@ -129,7 +129,7 @@ Public Class dbAtualizaEnderecos
             FrmAtualizaEnderecos.CmbLogradouro.DisplayMember = "descr"
             FrmAtualizaEnderecos.CmbLogradouro.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub BuscaLogradouroBairro(ByVal codigo As Integer)
@@ -248,6 +248,7 @@ Public Class dbAtualizaEnderecos
             conn.Close()
         Catch ex As Exception
             MsgBox("Erro na Gravação do LOG!")
+            Throw
         End Try
     End Sub
     Public Sub GravarTabelaAlteracaoFiscal(ByVal cadastro As Double)
@@ -293,6 +294,7 @@ Public Class dbAtualizaEnderecos
         Try
             ' The history copy uses the same WkExercicio year as the UPDATE and the grid query, so
             ' all three touch one record-year.
+            If bairro = "" And cep = "" Then Return "Erro"
             GravarTabelaAlteracaoIPTU(WkExercicio, cadastro)
             Dim stringSql As String = ""
             ' An empty bairro leaves the stored neighbourhood as it is and updates only cep. An
@@ -331,6 +333,7 @@ Public Class dbAtualizaEnderecos
     End Function
     Function AtualizaFiscal(ByVal cadastro As Double, ByVal bairro As String, ByVal cep As String)
         Try
+            If bairro = "" And cep = "" Then Return "Erro"
             GravarTabelaAlteracaoFiscal(cadastro)
             Dim stringSql As String = ""
             ' Same rule as the property-tax update: an empty bairro updates only cep, and an empty
@@ -366,6 +369,7 @@ Public Class dbAtualizaEnderecos
     Function AtualizaAgua(ByVal cadastro As Double, ByVal bairro As String, ByVal cep As String)
         Try
             Dim stringSql As String = ""
+            If bairro = "" And cep = "" Then Return "Erro"
             GravarTabelaAlteracaoAgua(cadastro)
             ' Same rule as the property-tax update: an empty bairro updates only cep, and an empty
             ' cep updates only bairro.
