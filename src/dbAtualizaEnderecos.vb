@@ -349,6 +349,7 @@ Public Class dbAtualizaEnderecos
     End Sub
     Function AtualizaIptu(ByVal cadastro As Double, ByVal bairro As String, ByVal cep As String)
         Try
+            If bairro = "" AndAlso cep = "" Then Return ""
             GravarTabelaAlteracaoIPTU(WkExercicio, cadastro)
 
             Dim SQL As String = ""
@@ -395,6 +396,7 @@ Public Class dbAtualizaEnderecos
     ''' </summary>
     Function AtualizaFiscal(ByVal cadastro As Double, ByVal bairro As String, ByVal cep As String)
         Try
+            If bairro = "" AndAlso cep = "" Then Return ""
             GravarTabelaAlteracaoFiscal(cadastro)
             Dim SQL As String = ""
             If bairro <> "" Then
@@ -436,6 +438,7 @@ Public Class dbAtualizaEnderecos
             ' The history copy runs before the UPDATE, so the saved row holds the old
             ' neighbourhood and postal code. Reversing the order would store the new values
             ' instead.
+            If bairro = "" AndAlso cep = "" Then Return ""
             GravarTabelaAlteracaoAgua(cadastro)
 
             If bairro <> "" Then
