@@ -35,6 +35,7 @@ Public Class dbAtualizacao
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "erro"
         End Try
     End Function
@@ -108,6 +109,7 @@ Public Class dbAtualizacao
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "erro"
         End Try
     End Function
