@@ -143,6 +143,7 @@ Public Class dbAutenticar
         Catch ex As Exception
             ' Any failure, including an open error or a query running past 120 seconds, returns 0
             ' instead of raising an exception.
+            conn.Close()
             Return 0
         End Try
     End Function
