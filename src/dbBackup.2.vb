@@ -8,7 +8,7 @@ Public Class dbBackup
     ''' the table is empty.
     ''' </summary>
     Public Sub Gravar(ByVal caminho_servidor As String, ByVal caminho_compartilhado As String)
-        ' Any failure is swallowed silently, and the connection is closed in Finally either way.
+        ' Any failure is shown in a message box, and the connection is closed in Finally either way.
         Try
 
             '--------------------- Grava dados em Sql ------------------
@@ -35,7 +35,8 @@ Public Class dbBackup
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             conn.Close()
         End Try
