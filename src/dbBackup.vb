@@ -40,10 +40,10 @@ Public Class dbBackup
                 MsgBox(ex.Message)
             End Try
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             ' Runs whether or not the write succeeded. Errors from the count or the write are
-            ' caught in the outer block and no message is shown.
+            ' caught in the outer block and their message is shown.
             conn.Close()
         End Try
     End Sub
