@@ -126,7 +126,9 @@ Public Class dbBaixa
                     CalculaValorSugerido(FrmBaixa.TxtVencimento.Text, pagamento, FrmBaixa.TxtValor.Text, FrmBaixa.TxtDivida.Text)
                     CalculaGeral(FrmBaixa.TxtValor.Text, FrmBaixa.TxtValorSugerido.Text, valor_pago, FrmBaixa.TxtCorrecao.Text, FrmBaixa.TxtMulta.Text, FrmBaixa.TxtJuros.Text, FrmBaixa.TxtDesconto.Text)
                 End If
-                CalculaGeral(FrmBaixa.TxtValor.Text, FrmBaixa.TxtValorSugerido.Text, valor_pago, FrmBaixa.TxtCorrecao.Text, FrmBaixa.TxtMulta.Text, FrmBaixa.TxtJuros.Text, FrmBaixa.TxtDesconto.Text)
+                If FrmBaixa.TxtValor.Text <> "0,00" Then
+                    CalculaGeral(FrmBaixa.TxtValor.Text, FrmBaixa.TxtValorSugerido.Text, valor_pago, FrmBaixa.TxtCorrecao.Text, FrmBaixa.TxtMulta.Text, FrmBaixa.TxtJuros.Text, FrmBaixa.TxtDesconto.Text)
+                End If
                 ' The bill row is written first. Item rows are written only if that succeeded.
                 result = objGeral.GravarPagamentoFinanceiro(FrmBaixa.CmbSistema.SelectedValue, FrmBaixa.TxtCadastro.Text, FrmBaixa.TxtAno.Text, FrmBaixa.TxtMes.Text, FrmBaixa.TxtParcela.Text, FrmBaixa.TxtCodDivida.Text, FrmBaixa.TxtCodSubDivida.Text, valor_pago, FrmBaixa.TxtDesconto.Text, FrmBaixa.TxtJuros.Text, FrmBaixa.TxtMulta.Text, FrmBaixa.TxtCorrecao.Text, FrmBaixa.TxtOutros.Text, pagamento, banco, WkCodUsuario, credito, FrmBaixa.TxtValorSugerido.Text, tipo_baixa, FrmBaixa.TxtVencimento.Text, nossonumero, 0, "individual", 0)
                 If result = "Erro" Then
@@ -137,10 +139,10 @@ Public Class dbBaixa
                         MsgBox("Erro crítico no pagamento do seqsistema, entre em contato com o suporte técnico urgente!")
                     End If
                 End If
-                ' Parcela 0 is the single payment, which also marks the year's later installments
-                ' as paid. result then holds the outcome of that step.
+                ' Parcela 0 is the single payment, which, once the bill and its items are recorded,
+                ' also marks the year's later installments as paid. result then holds the outcome of that step.
                 pula = FrmBaixa.TxtParcela.Text
-                If pula = 0 Then
+                If pula = 0 AndAlso result = "" Then
                     result = GravaPagamentoParcelas(pagamento, FrmBaixa.CmbSistema.SelectedValue, FrmBaixa.TxtCadastro.Text, FrmBaixa.TxtAno.Text, FrmBaixa.TxtMes.Text, FrmBaixa.TxtParcela.Text, FrmBaixa.TxtCodDivida.Text, FrmBaixa.TxtCodSubDivida.Text)
                 End If
             End If
@@ -390,6 +392,7 @@ Public Class dbBaixa
                 End If
             Next
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     Public Function BuscaTributo(ByVal exercicio As Integer, ByVal sistema As Integer, ByVal Tributo As Integer)
@@ -640,6 +643,9 @@ Public Class dbBaixa
             correcao = 0
             multa = 0
             juros = 0
+            FrmBaixa.TxtCorrecao.Text = "0,00"
+            FrmBaixa.TxtMulta.Text = "0,00"
+            FrmBaixa.TxtJuros.Text = "0,00"
         End If
         If ValorPago < Valor Then
             If ValorPago < ValorSugerido Then
