@@ -46,7 +46,14 @@ Public Class FrmBaixa
         Distribuir()
     End Sub
 
+    ''' <summary>
+    ''' CalculaGeral zeroes the charges when less than the value is paid, so they are worked out
+    ''' again for the payment date before the amount now typed is shared.
+    ''' </summary>
     Private Sub Distribuir()
+        Dim pago As String = TxtValorPago.Text
+        objBaixa.CalculaValorSugerido(CDate(TxtVencimento.Text), TxtPagamento.Value.Date, CDec(TxtValor.Text), TxtDivida.Text)
+        TxtValorPago.Text = pago
         objBaixa.CalculaGeral(CDec(TxtValor.Text), CDec(TxtValorSugerido.Text), CDec(TxtValorPago.Text), CDec(TxtCorrecao.Text), CDec(TxtMulta.Text), CDec(TxtJuros.Text), CDec(TxtDesconto.Text))
     End Sub
 

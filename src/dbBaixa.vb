@@ -169,8 +169,9 @@ Public Class dbBaixa
 
                 End If
 
-                ' CalculaGeral recomputes the discount by its own rules and never rewrites the
-                ' correction, fine or interest boxes. After the block above, this second call
+                ' CalculaGeral recomputes the discount by its own rules and rewrites the
+                ' correction, fine and interest boxes only to zero them when less than the value
+                ' is paid. After the block above, this second call
                 ' therefore gives the same grid and totals; when that block was skipped, it is the
                 ' only distribution.
                 CalculaGeral(CDec(frmBaixa.TxtValor.Text), CDec(frmBaixa.TxtValorSugerido.Text), CDec(valor_pago), CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtJuros.Text), CDec(frmBaixa.TxtDesconto.Text))
@@ -183,8 +184,8 @@ Public Class dbBaixa
                         CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtOutros.Text), CType(pagamento, Date), CInt(banco), WkCodUsuario, credito, _
                             CDec(frmBaixa.TxtValorSugerido.Text), CInt(tipo_baixa), CDate(frmBaixa.TxtVencimento.Text), CStr(nossonumero), 0, "individual", 0)
 
-                ' When the bill row fails, the per-item update is skipped, but the parcela 0 step
-                ' below still runs.
+                ' When the bill row fails, the per-item update is skipped, and so is the parcela 0
+                ' step below.
                 If retorno = "Erro" Then
                     MsgBox("Erro na gravação do financeiro, contate o suporte técnico urgente!")
                 Else
@@ -199,7 +200,7 @@ Public Class dbBaixa
                 ' "parcela greater than" filter match every numbered installment of the same year
                 ' and debt, so those get the same payment date. Its result replaces retorno.
                 parcela = CInt(frmBaixa.TxtParcela.Text)
-                If parcela = 0 Then
+                If parcela = 0 And retorno = "" Then
                     retorno = GravaPagamentoParcelas(pagamento, CInt(frmBaixa.CmbSistema.SelectedValue), CDbl(frmBaixa.TxtCadastro.Text), CInt(frmBaixa.TxtAno.Text), CInt(frmBaixa.TxtMes.Text), CInt(frmBaixa.TxtParcela.Text), CInt(frmBaixa.TxtCodDivida.Text), CInt(frmBaixa.TxtCodSubDivida.Text))
                 End If
             End If
@@ -471,8 +472,8 @@ div:
                     Dim cell0A As New DataGridViewTextBoxCell()
 
                     ' The description is looked up for the current exercise WkExercicio, not for
-                    ' the bill's year. If the lookup throws, the empty Catch ends the loop and the
-                    ' grid keeps only the rows added so far.
+                    ' the bill's year. If the lookup throws, the loop ends and the exception goes
+                    ' to the caller.
                     cell0A.Value = BuscaTributo(WkExercicio, sistema, CInt(drow("tributo").ToString))
 
                     row.Cells.Add(cell0A)
@@ -518,6 +519,7 @@ div:
                 End If
             Next
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -845,12 +847,15 @@ div:
         Dim OutrosAB As Decimal = 0
 
 
-        ' Paying less than the original value drops all charges; only these local copies are
-        ' zeroed, and the text boxes keep their values.
+        ' Paying less than the original value drops all charges; the local copies and their
+        ' text boxes are zeroed.
         If ValorPago < Valor Then
             correcao = 0
             multa = 0
             juros = 0
+            frmBaixa.TxtCorrecao.Text = "0,00"
+            frmBaixa.TxtMulta.Text = "0,00"
+            frmBaixa.TxtJuros.Text = "0,00"
         End If
 
 
