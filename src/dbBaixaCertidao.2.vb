@@ -79,6 +79,7 @@ Public Class dbBaixaCertidao
             FrmBaixaCertidao.CmbBanco.DisplayMember = "nomeadd"
             FrmBaixaCertidao.CmbBanco.ValueMember = "id"
         Catch EX As Exception
+            MsgBox("Erro ao carregar a lista de bancos!")
         End Try
     End Sub
 
@@ -194,16 +195,19 @@ Public Class dbBaixaCertidao
                         Existe = VerificaPagamentoDebito(pagamento, banco, Sistema, SeqSistema, Ano, Mes, Parcela, CdDivida, CdSubDivida)
                     End If
                     If Existe = 0 Then
-                        ' The result in Erro only decides whether GravaPagamentoSeq runs. A failed
-                        ' write does not stop the loop or reach the caller.
+                        ' The result in Erro decides whether the later writes run. A failed write is
+                        ' logged as not imported and does not stop the loop or reach the caller.
                         Erro = objGeral.GravarPagamentoFinanceiro(Sistema, SeqSistema, Ano, Mes, Parcela, CdDivida, CdSubDivida, ValorSugerido, WkValorTotal, Juros, Multa, Correcao, 0, pagamento, banco, WkCodUsuario, credito, ValorSugerido, importacao, Linha("vencimento"), 0, Contribuinte, "certidao", 0)
                         If Erro = "" Then
                             Erro = objGeral.GravaPagamentoSeq(Sistema, SeqSistema, Ano, Mes, Parcela, CdDivida, CdSubDivida, ValorOriginal, ValorSugerido, WkValorTotal, Juros, Multa, Correcao, 0, pagamento, 0)
                         End If
-                        ' A line with instalment 0 also marks every later instalment of the same
-                        ' debt as paid.
-                        If Parcela = 0 Then
+                        ' When its writes succeed, a line with instalment 0 also marks every later
+                        ' instalment of the same debt as paid.
+                        If Parcela = 0 AndAlso Erro = "" Then
                             Erro = GravaPagamentoParcelas(pagamento, Sistema, SeqSistema, Ano, Mes, Parcela, CdDivida, CdSubDivida)
+                        End If
+                        If Erro <> "" Then
+                            nao_importado(id_header, id_detalhes, Sistema, SeqSistema, Ano, Mes, Parcela, CdDivida, CdSubDivida, ValorOriginal, ValorSugerido, pagamento, "Erro na gravação do pagamento")
                         End If
                     Else
                         nao_importado(id_header, id_detalhes, Sistema, SeqSistema, Ano, Mes, Parcela, CdDivida, CdSubDivida, ValorOriginal, ValorSugerido, pagamento, "Consta Pagamento")
@@ -261,6 +265,7 @@ Public Class dbBaixaCertidao
 
             Return ""
         Catch EX As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
