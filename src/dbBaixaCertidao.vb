@@ -98,7 +98,7 @@ Public Class dbBaixaCertidao
     ''' Fills the bank combo from tb_cadbanc, ordered by description. Each entry shows "banco -
     ''' agencia - descricao", and its value is the bank id. Under SQL Server's default null
     ''' handling, a NULL in any of the three columns makes the whole label NULL. Any error is
-    ''' swallowed, so the combo keeps whatever source it had before.
+    ''' shown in a message, and the combo keeps whatever source it had before.
     ''' </summary>
     Public Sub AlimentaBanco()
 
@@ -110,7 +110,7 @@ Public Class dbBaixaCertidao
             FrmBaixaCertidao.CmbBanco.DisplayMember = "nomeadd"
             FrmBaixaCertidao.CmbBanco.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
 
     End Sub
