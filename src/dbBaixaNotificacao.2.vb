@@ -177,6 +177,7 @@ Public Class dbBaixaNotificacao
 
             Dim ret As String = ""
             Dim pagou As Integer = 0
+            Dim falhou As Boolean = False
 
 
             Dim ds As New DataSet
@@ -262,6 +263,19 @@ Public Class dbBaixaNotificacao
                                            pagamento,
                                            0)
                         End If
+                        If ret <> "" Then
+                            falhou = True
+                            nao_importado(id_header, id_detalhes, sistema,
+                                          seqsistema,
+                                          ano,
+                                          mes,
+                                          parcela,
+                                          cddivida,
+                                          cdsubdivida,
+                                          valor,
+                                          valor_sugerido,
+                                          pagamento)
+                        End If
                     Else
                         ' The debt already has a payment date.
                         nao_importado(id_header, id_detalhes, sistema,
@@ -291,8 +305,9 @@ Public Class dbBaixaNotificacao
 
             Next
 
-            ' "" is returned even when every row was logged as not imported, when a write returned
-            ' an error text, or when the notice had no detail rows.
+            ' "" is returned even when every row was logged as not imported, or when the notice
+            ' had no detail rows. "Erro" is returned when a write returned an error text.
+            If falhou Then Return "Erro"
             Return ""
 
         Catch ex As Exception
