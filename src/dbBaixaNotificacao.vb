@@ -159,7 +159,8 @@ Public Class dbBaixaNotificacao
     ''' <summary>
     ''' Posts each detail debt of the notice. A debt is posted only when it exists in
     ''' tb_cadastro_financeiro and has no payment yet; every other debt goes to nao_importado. The
-    ''' function returns "" once all rows are handled, or "Erro" on any exception.
+    ''' function returns "" once all rows are handled, the first posting error message, or "Erro"
+    ''' on any exception.
     ''' </summary>
     Public Function BaixaDam(ByVal id_header As Double, ByVal id_detalhes As Double, ByVal exercicio As Integer, ByVal notificacao As Double, ByVal banco As Integer, ByVal pagamento As Date, ByVal credito As Date)
         Try
@@ -222,6 +223,7 @@ Public Class dbBaixaNotificacao
                         If msg = "" Then
                             msg = objGeral.GravaPagamentoSeq(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, valor_corrigido, 0.0, juros, multa, correcao, 0.0, pagamento, 0.0)
                         End If
+                        If msg <> "" Then Return msg
                     Else
                         Call nao_importado(id_header, id_detalhes, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, valor_corrigido, pagamento)
                     End If
