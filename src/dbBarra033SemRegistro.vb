@@ -81,9 +81,9 @@ LabelIniDV2:
         Dim DataA, DataV As Date		'Data Ancora (A) e Data Vencimento (V)
         Dim Fator As Integer
         Dim DgCodBarra As Integer		'Digitio Verificador do Codigo de Barras
-        ' This string is read in the current culture's date order, and the due-date factor counts
-        ' days from it.
-        DataA = CDate("7/10/1997")		'Data ancora para o calculo do Fator de vencimento
+        ' The due-date factor counts days from this anchor date, built independently of the
+        ' current culture.
+        DataA = New Date(1997, 10, 7)		'Data ancora para o calculo do Fator de vencimento
         Fator = DateDiff("d", DataA, Vencimento)
 
         ' Keeps the factor at four digits: 10000 becomes 1000.
