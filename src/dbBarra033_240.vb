@@ -45,7 +45,7 @@ NossoNumero_ok:
         NossoNumero = NossoNumero + CStr(Dv)
         varnossonumeroEnviado = NossoNumero
         wcodigoMoeda = CStr(9)
-        matrizdeboletodetitulo = Monta_CodBarras("033", "9", CStr(valor), CStr(vencimento), NossoNumero, agencia + CodigoCedente, NossoNumero, CodigoCedente)
+        matrizdeboletodetitulo = Monta_CodBarras("033", "9", valor.ToString("0.00", System.Globalization.CultureInfo.InvariantCulture).Replace(".", ","), CStr(vencimento), NossoNumero, agencia + CodigoCedente, NossoNumero, CodigoCedente)
         ' Length failures are only reported; the list is returned either way.
         If Len(matrizdeboletodetitulo(0)) <> 44 Then
             MsgBox("Problemas na Geração do Codigo de Barras!")
@@ -161,7 +161,7 @@ FinanceiroNada:
         Dim matriz_Cod_Barras As New ArrayList()
         Dim datacompara As Date
         Dim Fator_Vencimento As Integer
-        datacompara = "7/10/1997"
+        datacompara = New Date(1997, 10, 7)
 
         ' Fator_Vencimento is the day count from datacompara to the due date. Values above 9999
         ' are reduced by 9000, e.g. 10000 becomes 1000, so the field stays four digits.
