@@ -18,9 +18,9 @@ Public Class dbBarraBBSemRegistro
         Dim alist As New ArrayList
         Try
 
-            ' The Decimal becomes a string under the current culture; GeraValor only strips the
-            ' decimals when the separator is a comma.
-            valor = GeraValor(valor_total)
+            ' The Decimal becomes a string with two decimals and a comma separator, whatever the
+            ' current culture; GeraValor only strips the decimals when the separator is a comma.
+            valor = GeraValor(valor_total.ToString("0.00", Globalization.CultureInfo.InvariantCulture).Replace(".", ","))
 
 
             Dim baseData As Date = CDate("7/10/1997")
