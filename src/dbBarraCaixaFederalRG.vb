@@ -194,7 +194,7 @@ Public Class dbBarraCaixaFederalRG
         Next
         '*** Acha módulo e DV
         If Res < 11 Then
-            CalculoNosso_DV11 = Str(11 - CalculoNosso_DV11)
+            CalculoNosso_DV11 = CStr(11 - Res)
             MsgBox("erro na geracao do código, contate o suporte técnico!")
 
         Else
