@@ -46,9 +46,10 @@ Public Class dbBarraCaixaFederalSR
         NossoNumero = NossoNumero.PadLeft(9, "0")
 
         ' PadLeft never shortens, so this fires only above 9 digits, and after the message the
-        ' method carries on with the longer number.
+        ' method returns Nothing without building a barcode.
         If Len(NossoNumero) <> 9 Then
             MsgBox("Nosso Numero Inválido!")
+            Return Nothing
         End If
 
         'cODIGO DO SINAL CONJUNTO DE CARACTERES VARIAVEIS DEFINICAO PELO BANCO
