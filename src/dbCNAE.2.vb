@@ -158,6 +158,7 @@ Public Class dbCNAE
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            MsgBox("Não foi possível realizar a consulta.", MsgBoxStyle.Critical)
         End Try
 
     End Sub
