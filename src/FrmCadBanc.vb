@@ -137,7 +137,8 @@ Public Class FrmCadBanc
 
     Private Sub CmbUf_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbUf.SelectedIndexChanged
         Try
-            ' Any error while loading cities is ignored, and the city list is left as it was.
+            ' AlimentaCidade shows an error while loading cities, and the city list is left as it
+            ' was.
             objCadBanc.AlimentaCidade(CmbUf.SelectedValue)
         Catch ex As Exception
 

@@ -12,6 +12,7 @@ Public Class dbCadBanc
             FrmCadBanc.CmbCidade.DisplayMember = "CidNome"
             FrmCadBanc.CmbCidade.ValueMember = "CidadeId"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -28,6 +29,7 @@ Public Class dbCadBanc
             AlimentaCidade(FrmCadBanc.CmbUf.SelectedValue)
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -140,6 +142,7 @@ Public Class dbCadBanc
                 Carregar(CType(dr.Item("id").ToString(), Integer))
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -304,8 +307,10 @@ Public Class dbCadBanc
         FrmCadBanc.TxtNumero.Text = dr.Item("numero").ToString
         FrmCadBanc.TxtBairro.Text = dr.Item("bairro").ToString
         FrmCadBanc.TxtComplemento.Text = dr.Item("complemento").ToString
-        FrmCadBanc.CmbUf.Text = dr.Item("uf").ToString
-        FrmCadBanc.CmbCidade.Text = dr.Item("cidade").ToString
+        ' limpar left no state selected, so choosing one fires CmbUf_SelectedIndexChanged, which
+        ' loads that state's cities before the city is chosen.
+        FrmCadBanc.CmbUf.SelectedValue = dr.Item("uf")
+        FrmCadBanc.CmbCidade.SelectedValue = dr.Item("cidade")
         FrmCadBanc.TxtCep.Text = dr.Item("cep").ToString
         FrmCadBanc.TxtTelefone.Text = dr.Item("telefone").ToString
         FrmCadBanc.TxtContato.Text = dr.Item("contato").ToString
