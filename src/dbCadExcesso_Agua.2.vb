@@ -38,7 +38,7 @@ Public Class dbCadExcesso_Agua
             Dim row As DataRow = obj_dataset.Tables(0).Rows(0)
 
             Carregar(row.Item("exercicio").ToString, row.Item("qtd_minima").ToString, row.Item("qtd_maxima").ToString)
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
         End Try
 
     End Sub
@@ -55,7 +55,7 @@ Public Class dbCadExcesso_Agua
             obj_da.Fill(obj_dataset)
             Dim row As DataRow = obj_dataset.Tables(0).Rows(0)
             Carregar(row.Item("exercicio").ToString, row.Item("qtd_minima").ToString, row.Item("qtd_maxima").ToString)
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
         End Try
 
     End Sub
@@ -115,9 +115,12 @@ Public Class dbCadExcesso_Agua
         sql.Parameters.Add("@qtd_minima", SqlDbType.Int).Value = qtd_minima
         sql.Parameters.Add("@qtd_maxima", SqlDbType.Int).Value = qtd_maxima
         sql.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        resultado = sql.ExecuteScalar
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            resultado = sql.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
 
         If resultado = 0 Then
             ' The VALUES list names no columns, so it relies on the table's column order: the
@@ -145,18 +148,21 @@ Public Class dbCadExcesso_Agua
         sql.Parameters.Add("@valor_esgoto_industrial", SqlDbType.Decimal).Value = valor_esgoto_industrial
         sql.Parameters.Add("@valor_esgoto_outros", SqlDbType.Decimal).Value = valor_esgoto_outros
 
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        sql.ExecuteNonQuery()
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            sql.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 
     Public Sub Carregar(exercicio As Integer, qtd_minima As Integer, qtd_maxima As Integer)
         ' Clearing first means a failed lookup leaves an empty form instead of the previous band.
-        ' The query matches on year and minimum, and when no row matches, Rows(0) throws.
+        ' The query matches on year, minimum and maximum, and when no row matches, Rows(0) throws.
         limpar()
         Dim obj_dataset As New DataSet
-        Dim obj_da As New SqlDataAdapter("Select * from tb_cadexcesso_agua where exercicio = @exercicio and qtd_minima = @qtd_minima", conn)
+        Dim obj_da As New SqlDataAdapter("Select * from tb_cadexcesso_agua where exercicio = @exercicio and qtd_minima = @qtd_minima and qtd_maxima = @qtd_maxima", conn)
         obj_da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         obj_da.SelectCommand.Parameters.Add("@qtd_minima", SqlDbType.Int).Value = qtd_minima
         obj_da.SelectCommand.Parameters.Add("@qtd_maxima", SqlDbType.Int).Value = qtd_maxima
