@@ -44,7 +44,7 @@ Public Class dbCadExcesso_Agua
             ' leaves the form as limpar cleared it, and no error reaches the caller.
             Dim myrow As DataRow = ds.Tables(0).Rows(0)
             Carregar(CInt(myrow("exercicio").ToString()), CInt(myrow("qtd_minima").ToString()), CInt(myrow("qtd_maxima").ToString()))
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
         End Try
     End Sub
 
@@ -62,7 +62,7 @@ Public Class dbCadExcesso_Agua
             ' Before the first row the same empty result is swallowed, so the form stays blank.
             Dim myrow As DataRow = ds.Tables(0).Rows(0)
             Carregar(CInt(myrow("exercicio").ToString()), CInt(myrow("qtd_minima").ToString()), CInt(myrow("qtd_maxima").ToString()))
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
         End Try
     End Sub
 
@@ -177,8 +177,11 @@ Public Class dbCadExcesso_Agua
             conn.Open()
         End If
 
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
 
     End Sub
@@ -186,9 +189,9 @@ Public Class dbCadExcesso_Agua
     Public Sub Carregar(exercicio As Integer, qtd_minima As Integer, qtd_maxima As Integer)
         limpar()
         Dim ds As New DataSet
-        ' Finds the row by exercicio and qtd_minima. If no row matches, Rows(0) throws to the
+        ' Finds the row by exercicio, qtd_minima and qtd_maxima. If no row matches, Rows(0) throws to the
         ' caller, and the form keeps the values limpar set.
-        Dim da = New SqlDataAdapter("Select * from tb_cadexcesso_agua where exercicio = @exercicio and qtd_minima = @qtd_minima", conn)
+        Dim da = New SqlDataAdapter("Select * from tb_cadexcesso_agua where exercicio = @exercicio and qtd_minima = @qtd_minima and qtd_maxima = @qtd_maxima", conn)
         da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         da.SelectCommand.Parameters.Add("@qtd_minima", SqlDbType.Int).Value = qtd_minima
         da.SelectCommand.Parameters.Add("@qtd_maxima", SqlDbType.Int).Value = qtd_maxima
