@@ -81,7 +81,7 @@ Public Class dbCadLeitura_Agua
         Dim result As Integer = 0
         Try
             Dim rtDbmSqlSelect As New DataSet
-            Dim daDados As New SqlClient.SqlDataAdapter("Select cadastro,cod_logradouro,numero,sequencia from tb_cadlig_agua where cod_logradouro >= @cod_logradouro and (numero > @numero or (numero >= @numero and sequencia > @sequencia)) Order by cod_logradouro,numero,sequencia", conn)
+            Dim daDados As New SqlClient.SqlDataAdapter("Select cadastro,cod_logradouro,numero,sequencia from tb_cadlig_agua where (cod_logradouro > @cod_logradouro or (cod_logradouro = @cod_logradouro and (numero > @numero or (numero >= @numero and sequencia > @sequencia)))) Order by cod_logradouro,numero,sequencia", conn)
             daDados.SelectCommand.Parameters.Add("@cod_logradouro", SqlDbType.Int).Value = cod_logradouro
             daDados.SelectCommand.Parameters.Add("@numero", SqlDbType.VarChar).Value = numero
             daDados.SelectCommand.Parameters.Add("@sequencia", SqlDbType.BigInt).Value = sequencia
@@ -94,7 +94,7 @@ Public Class dbCadLeitura_Agua
             Else
                 FrmCadLeitura_Agua.TxtNumero.Text = ""
             End If
-            If Not IsDBNull(ws_dados("numero")) Then
+            If Not IsDBNull(ws_dados("sequencia")) Then
                 FrmCadLeitura_Agua.TxtSequencia.Text = ws_dados("sequencia")
             Else
                 FrmCadLeitura_Agua.TxtSequencia.Text = ""
@@ -122,7 +122,7 @@ Public Class dbCadLeitura_Agua
                 FrmCadLeitura_Agua.TxtNumero.Text = ""
 
             End If
-            If Not IsDBNull(ws_dados("numero")) Then
+            If Not IsDBNull(ws_dados("sequencia")) Then
                 FrmCadLeitura_Agua.TxtSequencia.Text = ws_dados("sequencia")
 
             Else
@@ -346,7 +346,7 @@ Public Class dbCadLeitura_Agua
 
         Try
             Dim rtDbmSqlSelect As New DataSet
-            Dim daDados As New SqlClient.SqlDataAdapter("Select top 1 * from tb_cadleitura_agua where exercicio < @exercicio or (exercicio = @exercicio and (mes < @mes or cadastro < @cadastro)) Order by exercicio desc,mes desc,cadastro desc", conn)
+            Dim daDados As New SqlClient.SqlDataAdapter("Select top 1 * from tb_cadleitura_agua where cadastro = @cadastro and (exercicio < @exercicio or (exercicio = @exercicio and mes < @mes)) Order by exercicio desc,mes desc,cadastro desc", conn)
             daDados.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             daDados.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             daDados.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
@@ -493,7 +493,7 @@ Public Class dbCadLeitura_Agua
             ' SET LANGUAGE only changes the month names in descricao; the average uses only
             ' consumo.
             sql = "SET LANGUAGE Portuguese SELECT TOP 13 datename(MONTH, CAST(CONVERT(datetime,CONVERT(VARCHAR (10),tb_cadleitura_agua.exercicio) + '-' + CONVERT(VARCHAR (10),tb_cadleitura_agua.mes) + '-' + CONVERT(VARCHAR (10),1),101) AS DATE)) + '/' + CAST(tb_cadleitura_agua.exercicio AS VARCHAR (4)) AS descricao,tb_cadleitura_agua.consumo" & _
-                    " FROM tb_cadleitura_agua WHERE cadastro=@cadastro AND CAST(CONVERT(datetime, CONVERT(VARCHAR (10),tb_cadleitura_agua.exercicio) + '-' + CONVERT(VARCHAR (10),tb_cadleitura_agua.mes) + '-' + CONVERT(VARCHAR (10),1),101) AS DATE) < CAST(CONVERT(datetime,CONVERT(VARCHAR (10),@ano) + '-' + CONVERT(VARCHAR (10),@mes) + '-' + CONVERT (VARCHAR (10),1),101) AS DATE) ORDER BY exercicio DESC"
+                    " FROM tb_cadleitura_agua WHERE cadastro=@cadastro AND CAST(CONVERT(datetime, CONVERT(VARCHAR (10),tb_cadleitura_agua.exercicio) + '-' + CONVERT(VARCHAR (10),tb_cadleitura_agua.mes) + '-' + CONVERT(VARCHAR (10),1),101) AS DATE) < CAST(CONVERT(datetime,CONVERT(VARCHAR (10),@ano) + '-' + CONVERT(VARCHAR (10),@mes) + '-' + CONVERT (VARCHAR (10),1),101) AS DATE) ORDER BY exercicio DESC, mes DESC"
 
             Dim da As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter(sql, conn)
             da.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = cadastro
