@@ -101,7 +101,7 @@ Public Class dbCadLeitura_Agua
             Dim ds As New DataSet
             ' The numero parameter is sent as varchar, so the number comparisons here use whatever
             ' type SQL Server gives the column against a string value.
-            Dim da As New SqlClient.SqlDataAdapter("Select cadastro,cod_logradouro,numero,sequencia from tb_cadlig_agua where cod_logradouro >= @cod_logradouro and (numero > @numero or (numero >= @numero and sequencia > @sequencia)) Order by cod_logradouro,numero,sequencia", conn)
+            Dim da As New SqlClient.SqlDataAdapter("Select cadastro,cod_logradouro,numero,sequencia from tb_cadlig_agua where cod_logradouro > @cod_logradouro or (cod_logradouro = @cod_logradouro and (numero > @numero or (numero >= @numero and sequencia > @sequencia))) Order by cod_logradouro,numero,sequencia", conn)
 
             da.SelectCommand.Parameters.Add("@cod_logradouro", SqlDbType.Int).Value = cod_logradouro
             da.SelectCommand.Parameters.Add("@numero", SqlDbType.VarChar).Value = numero
@@ -188,7 +188,7 @@ Public Class dbCadLeitura_Agua
     Sub AlimentaLeiturista()
         Try
             '-----ALIMENTANDO O LEITURISTA--------------------
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar)) as coluna12 FROM tb_leiturista_agua order by nome", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome", conn)
 
             Dim dt As New DataSet
 
@@ -370,8 +370,8 @@ Public Class dbCadLeitura_Agua
 
 
     ''' <summary>
-    ''' Consumption is leitura minus the leitura of the top row that sorts before the given key: an
-    ''' earlier exercicio, or the same exercicio with a lower mes or a lower cadastro, newest first.
+    ''' Consumption is leitura minus the leitura of this connection's top row that sorts before the
+    ''' given period: an earlier exercicio, or the same exercicio with a lower mes, newest first.
     ''' </summary>
     Function BuscaConsumo(exercicio As Integer, mes As Integer, cadastro As Double, leitura As Integer)
         Dim wleitura_anterior As Integer = 0
@@ -380,7 +380,7 @@ Public Class dbCadLeitura_Agua
 
             Dim dsRow As DataRow
             Dim ds As New DataSet
-            Dim da As New SqlClient.SqlDataAdapter("Select top 1 * from tb_cadleitura_agua where exercicio < @exercicio or (exercicio = @exercicio and (mes < @mes or cadastro < @cadastro)) Order by exercicio desc,mes desc,cadastro desc", conn)
+            Dim da As New SqlClient.SqlDataAdapter("Select top 1 * from tb_cadleitura_agua where cadastro = @cadastro and (exercicio < @exercicio or (exercicio = @exercicio and mes < @mes)) Order by exercicio desc,mes desc", conn)
 
             da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             da.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
@@ -554,7 +554,7 @@ Public Class dbCadLeitura_Agua
                 " AND CAST(CONVERT(datetime, CONVERT(VARCHAR (10),tb_cadleitura_agua.exercicio) + '-' + " &
                 "CONVERT(VARCHAR (10), " &
                 "tb_cadleitura_agua.mes) + '-' + CONVERT(VARCHAR (10),1),101) AS DATE) < CAST(CONVERT(datetime,CONVERT(VARCHAR (10)," & ano & ") + '-' + CONVERT(VARCHAR (10)," & mes & ") + '-' + CONVERT " &
-                "(VARCHAR (10),1),101) AS DATE) ORDER BY exercicio DESC"
+                "(VARCHAR (10),1),101) AS DATE) ORDER BY exercicio DESC, mes DESC"
 
 
             Dim da As New SqlClient.SqlDataAdapter(striSQL, conn)
