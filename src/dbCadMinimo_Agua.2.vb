@@ -33,7 +33,7 @@ Public Class dbCadMinimo_Agua
             ' form stays cleared by limpar().
             Dim linha As DataRow = oDs.Tables(0).Rows(0)
             Carregar(linha("exercicio").ToString, linha("quantidade").ToString)
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
         End Try
     End Sub
     Public Sub moveanterior(ByVal exercicio As Integer, ByVal quantidade As Integer)
@@ -49,7 +49,7 @@ Public Class dbCadMinimo_Agua
             ' If there is no earlier record, the form stays cleared, as in moveproximo.
             Dim linha As DataRow = oDs.Tables(0).Rows(0)
             Carregar(linha("exercicio").ToString, linha("quantidade").ToString)
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
         End Try
     End Sub
 
@@ -77,9 +77,13 @@ Public Class dbCadMinimo_Agua
         cmd.CommandText = "Select count(*) from tb_cadminimo_agua WHERE exercicio = " & exercicio & " and quantidade = " & quantidade
         cmd.Connection = conn
 
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim obj As Integer = cmd.ExecuteScalar()
-        conn.Close()
+        Dim obj As Integer
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            obj = cmd.ExecuteScalar()
+        Finally
+            conn.Close()
+        End Try
 
         Return obj
 
@@ -90,9 +94,12 @@ Public Class dbCadMinimo_Agua
         cmd = New SqlClient.SqlCommand("", conn)
         cmd.CommandText = "delete from tb_cadminimo_agua WHERE exercicio = " & exercicio & " and quantidade = " & quantidade
         cmd.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 
@@ -144,11 +151,14 @@ Public Class dbCadMinimo_Agua
         cmd.Parameters.Add("@valor_expediente", SqlDbType.Decimal).Value = valor_expediente
 
         ' conn is opened only if it is closed, and closed again after each command.
-        If conn.State = ConnectionState.Closed Then conn.Open()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
 
-        cmd.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
 
-        conn.Close()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 
