@@ -39,11 +39,15 @@ Public Class dbCadMinimo_Agua
       da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
       da.SelectCommand.Parameters.Add("@quantidade", SqlDbType.Int).Value = quantidade
       da.Fill(ds)
-      ' When no later row exists this line throws and the empty Catch swallows the error. The form
-      ' then stays as limpar left it, with blank key fields and zeroed values.
+      ' When no later row exists the current record is loaded again and stays on screen.
+      If ds.Tables(0).Rows.Count = 0 Then
+        Carregar(exercicio, quantidade)
+        Exit Sub
+      End If
       Dim dr As DataRow = ds.Tables(0).Rows(0)
       Carregar(CInt(dr.Item("exercicio").ToString), CInt(dr.Item("quantidade").ToString))
     Catch ex As Exception
+      MsgBox(ex.Message)
     End Try
   End Sub
 
@@ -59,11 +63,15 @@ Public Class dbCadMinimo_Agua
       da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
       da.SelectCommand.Parameters.Add("@quantidade", SqlDbType.Int).Value = quantidade
       da.Fill(ds)
-      ' At the first key this line throws and the error is swallowed, which leaves the form
-      ' cleared.
+      ' At the first key the current record is loaded again and stays on screen.
+      If ds.Tables(0).Rows.Count = 0 Then
+        Carregar(exercicio, quantidade)
+        Exit Sub
+      End If
       Dim dr As DataRow = ds.Tables(0).Rows(0)
       Carregar(CInt(dr.Item("exercicio").ToString), CInt(dr.Item("quantidade").ToString))
     Catch ex As Exception
+      MsgBox(ex.Message)
     End Try
   End Sub
 
