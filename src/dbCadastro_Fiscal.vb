@@ -183,7 +183,7 @@ Public Class dbCadastro_Fiscal
             Dim achei As Integer = CInt(cm.ExecuteScalar)
             conn.Close()
             If achei > 0 Then
-                cm.CommandText = "Select cadastro from tb_cadastro_fiscal where cadastro > " & cadastro
+                cm.CommandText = "Select cadastro from tb_cadastro_fiscal where cadastro > " & cadastro & " order by cadastro"
                 cm.Connection = conn
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 Carregar(cm.ExecuteScalar)
@@ -1670,9 +1670,11 @@ Public Class dbCadastro_Fiscal
         objdata = ds.Tables(0).Rows(0)
         FrmCadastro_Fiscal.TxtCpfCnpj.Text = objdata("cpf").ToString
         FrmCadastro_Fiscal.TxtRg.Text = objdata("rg").ToString
-        ' Of the two document fields, the cnpj value written here is the one that stays in the
-        ' box.
-        FrmCadastro_Fiscal.TxtCpfCnpj.Text = objdata("cnpj").ToString
+        ' Of the two document fields, a non-empty cnpj value written here is the one that stays
+        ' in the box.
+        If Not objdata("cnpj").ToString = "" Then
+            FrmCadastro_Fiscal.TxtCpfCnpj.Text = objdata("cnpj").ToString
+        End If
         ' tb_contribuinte keeps the street by name. BuscaLogradouro turns that name into the code
         ' of a street with the exact same name. When none is found, the street fields keep their
         ' earlier value. The variable bairro holds that code.
@@ -1773,8 +1775,8 @@ Public Class dbCadastro_Fiscal
     End Sub
 
     ''' <summary>
-    ''' Replaces the record's CNAE rows with the codes in column 1 of the grid. Errors are
-    ''' swallowed: a failure midway keeps the rows inserted so far, and the caller is not told.
+    ''' Replaces the record's CNAE rows with the codes in column 1 of the grid. Errors reach the
+    ''' caller: a failure midway keeps the rows inserted so far.
     ''' </summary>
     Sub GravarCNAE(ByVal grid As DataGridView, ByVal cadastro As String)
         Try
@@ -1790,6 +1792,7 @@ Public Class dbCadastro_Fiscal
             Next
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
@@ -1802,6 +1805,7 @@ Public Class dbCadastro_Fiscal
             cm.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
