@@ -901,7 +901,7 @@ Public Class dbCadlig_Agua
 
     ''' <summary>
     ''' novo = "S" with WkCep_Unico = "Sim" fills UF, city and CEP with the company's values for a
-    ''' new record; any other value clears them. GridBeneficios is not cleared here; Carregar
+    ''' new record; any other value clears them. GridBeneficios is cleared here too; Carregar
     ''' refills it through CarregaBeneficios.
     ''' </summary>
     Sub limpar(ByVal novo As String)
@@ -926,13 +926,13 @@ Public Class dbCadlig_Agua
             FrmCadlig_Agua.TxtCep.Text = ""
         End If
         FrmCadlig_Agua.CmbCategoria.SelectedItem = 0
-        FrmCadlig_Agua.CmbEsgoto.SelectedItem = 0
-        FrmCadlig_Agua.CmbSituacao.SelectedItem = 0
+        FrmCadlig_Agua.CmbEsgoto.SelectedIndex = -1
+        FrmCadlig_Agua.CmbSituacao.SelectedIndex = -1
         FrmCadlig_Agua.TxtNumero_Hidrometro.Text = ""
         FrmCadlig_Agua.TxtQuadra.Text = ""
         FrmCadlig_Agua.TxtLote.Text = ""
         FrmCadlig_Agua.CmbCod_Setor.SelectedValue = -1
-        FrmCadlig_Agua.CmbDebito_Automatico.SelectedItem = 0
+        FrmCadlig_Agua.CmbDebito_Automatico.SelectedIndex = -1
         FrmCadlig_Agua.CmbId_banco.SelectedValue = -1
         FrmCadlig_Agua.TxtNumero_Conta.Text = ""
         FrmCadlig_Agua.TxtEndereco_Entrega.Text = ""
@@ -958,6 +958,7 @@ Public Class dbCadlig_Agua
         FrmCadlig_Agua.TxtCodCompromissario.Text = ""
 
         FrmCadlig_Agua.GridItens.Rows.Clear()
+        FrmCadlig_Agua.GridBeneficios.Rows.Clear()
 
         FrmCadlig_Agua.DtGridConsumo.Rows.Clear()
     End Sub
@@ -1092,6 +1093,7 @@ Public Class dbCadlig_Agua
             FrmCadlig_Agua.CmbContribuinte.DisplayMember = "nome"
             FrmCadlig_Agua.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os contribuintes")
         End Try
     End Sub
 
