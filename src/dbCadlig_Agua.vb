@@ -993,16 +993,16 @@ Public Class dbCadlig_Agua
             FrmCadlig_Agua.CmbUf.SelectedValue = -1
             FrmCadlig_Agua.TxtCep.Text = ""
         End If
-        ' SelectedItem = 0 selects nothing unless an item equal to 0 exists, so these combos end
-        ' up with no selection.
+        ' SelectedItem = 0 selects nothing unless an item equal to 0 exists; the text-matched
+        ' combos are reset with SelectedIndex = -1 so they end up with no selection.
         FrmCadlig_Agua.CmbCategoria.SelectedItem = 0
-        FrmCadlig_Agua.CmbEsgoto.SelectedItem = 0
-        FrmCadlig_Agua.CmbSituacao.SelectedItem = 0
+        FrmCadlig_Agua.CmbEsgoto.SelectedIndex = -1
+        FrmCadlig_Agua.CmbSituacao.SelectedIndex = -1
         FrmCadlig_Agua.TxtNumero_Hidrometro.Text = ""
         FrmCadlig_Agua.TxtQuadra.Text = ""
         FrmCadlig_Agua.TxtLote.Text = ""
         FrmCadlig_Agua.CmbCod_Setor.SelectedValue = -1
-        FrmCadlig_Agua.CmbDebito_Automatico.SelectedItem = 0
+        FrmCadlig_Agua.CmbDebito_Automatico.SelectedIndex = -1
         FrmCadlig_Agua.CmbId_banco.SelectedValue = -1
         FrmCadlig_Agua.TxtNumero_Conta.Text = ""
         FrmCadlig_Agua.TxtEndereco_Entrega.Text = ""
