@@ -121,11 +121,13 @@ Partial Public Class dbCalculoIptu
             ' Only after all per-tributo entries exist are they merged into tb_cadastro_financeiro
             ' under the main taxpayer, with debt codes 0.
             CadastroPrinciapal = BuscaContribuinteIptu(exercicio, cadastro)
-            GravaFinan(CadastroPrinciapal, Sistema, cadastro, exercicio, 0, 0)
+            If CStr(GravaFinan(CadastroPrinciapal, Sistema, cadastro, exercicio, 0, 0)) = "Erro" Then
+                strRetorno = "Erro"
+            End If
 
 
             ' This is the result of the last GravarFinanceiroSeq call, or "" when there were no
-            ' tributo rows.
+            ' tributo rows, or "Erro" when the merge failed.
             GravaTributosSeq = strRetorno
 
         Catch ex As Exception
@@ -162,7 +164,7 @@ Partial Public Class dbCalculoIptu
                 nosso_numero = objGeral.BuscaNossoNumero
 
 
-                objGeral.GravarFinanceiro(contribuinte, sistema, seqsistema, CInt(row("ano").ToString), CInt(row("mes").ToString), CInt(row("parcela").ToString), cddivida, cdsubdivida, CDec(row("valor").ToString), CDate(row("vencimento").ToString), nosso_numero)
+                If objGeral.GravarFinanceiro(contribuinte, sistema, seqsistema, CInt(row("ano").ToString), CInt(row("mes").ToString), CInt(row("parcela").ToString), cddivida, cdsubdivida, CDec(row("valor").ToString), CDate(row("vencimento").ToString), nosso_numero) <> "" Then strRetorno = "Erro"
             Next
             GravaFinan = strRetorno
 
@@ -524,8 +526,11 @@ Partial Public Class dbCalculoIptu
 
         conn.Open()
 
-        comm1.ExecuteNonQuery()
-        conn.Close()
+        Try
+            comm1.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 #End Region
 
