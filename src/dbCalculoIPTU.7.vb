@@ -270,10 +270,12 @@ Partial Public Class dbCalculoIptu
                                                        "on tb_cadastro_iptu_pontos.ponto = tb_subpontos_iptu.codigo_ponto  " & _
                                                        "and tb_cadastro_iptu_pontos.subponto = tb_subpontos_iptu.codigo_subponto " & _
                                                        "where tb_cadastro_iptu_pontos.cadastro = @cadastro " & _
-                                                       "and tb_cadastro_iptu_pontos.exercicio = @exercicio " _
+                                                       "and tb_cadastro_iptu_pontos.exercicio = @exercicio " & _
+                                                       "and tb_cadastro_iptu_pontos.ponto = @ponto " _
                                                         , conn)
             RD22.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
             RD22.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
+            RD22.SelectCommand.Parameters.Add("@ponto", SqlDbType.Int).Value = ponto
 
             RD22.Fill(RS22)
             Dim rw0 As DataRow
