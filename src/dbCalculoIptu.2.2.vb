@@ -31,9 +31,13 @@ Partial Public Class dbCalculoIptu
             End If
         End If
         cmd.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+            cmd.Dispose()
+        End Try
     End Sub
 
 End Class
