@@ -47,9 +47,11 @@ Partial Public Class dbCalculoIptu
             conn.Open()
         End If
 
-        Sql.ExecuteNonQuery()
-
-        conn.Close()
+        Try
+            Sql.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 End Class
