@@ -723,14 +723,14 @@ Partial Public Class dbCalculoIptu
 
 
                                     ValorPt = ValorSubPontos(CadSis.WkExercicio, Cadastroi, 3)
-                                    StringFator = ValorIndiceInterno(CadSis.WkExercicio, Cadastroi, ValorPt, "piso")
+                                    StringFator = ValorIndiceInterno(CadSis.WkExercicio, Cadastroi, ValorPt, "cobertura")
 
                                     If StringFator <> "0" Then
                                         dFator = dFator + (Mid(StringFator, (WValorFatorR), 3) / 100)
                                     End If
 
                                     ValorPt = ValorSubPontos(CadSis.WkExercicio, Cadastroi, 4)
-                                    StringFator = ValorIndiceInterno(CadSis.WkExercicio, Cadastroi, ValorPt, "piso")
+                                    StringFator = ValorIndiceInterno(CadSis.WkExercicio, Cadastroi, ValorPt, "estrutura")
 
                                     If StringFator <> "0" Then
                                         dFator = dFator + (Mid(StringFator, (WValorFatorR), 3) / 100)
@@ -1553,7 +1553,7 @@ Partial Public Class dbCalculoIptu
                             ' quant_ufm times area. For example, 4.00 * 3 * 80 = 960.00. It is
                             ' stored under CadSis.WkExercicio.
                             If drw1("tributo") = 1 And WValorReferencia = "S" Then
-                                If drw1("quant_ufm") IsNot Nothing And drw1("quant_ufm") <> "" Then
+                                If Not IsDBNull(drw1("quant_ufm")) AndAlso drw1("quant_ufm") <> "" Then
                                     If unidadeEdificacao > 0 Then
                                         ValorCalcUFM = (WUfmCalc * (CInt(drw1("quant_ufm"))) * unidadeEdificacao)
                                     Else
@@ -1568,7 +1568,7 @@ Partial Public Class dbCalculoIptu
                                 ' times terreno. For example, 4.00 * 50% * 300 = 600.00. An empty
                                 ' percent_ufm stores 0.
                                 If drw1("tributo") = 2 And WValorReferencia = "S" Then
-                                    If drw1("percent_ufm") IsNot Nothing And drw1("percent_ufm") <> "" Then
+                                    If Not IsDBNull(drw1("percent_ufm")) AndAlso drw1("percent_ufm") <> "" Then
                                         ValorCalcUFM = (WUfmCalc * (Convert.ToDecimal(drw1("percent_ufm")) / 100)) * terreno
                                     End If
                                     GravarValorReferencia(CadSis.WkExercicio, Cadastroi, ValorCalcUFM)
