@@ -150,6 +150,7 @@ Partial Public Class dbCalculoIptu
                 ' at the end of every property.
                 My.Application.DoEvents()
                 inscricao = ""
+                WCorrecao = ""
                 ' xcadastro is a Double converted implicitly from the text of the cadastro column.
                 ' It is the key passed to every lookup, inconsistency record and save for this
                 ' property.
@@ -887,13 +888,13 @@ Partial Public Class dbCalculoIptu
                                     End If
 
                                     WSubPonto = ValorSubPontos(WkExercicio, xcadastro, 3)
-                                    WIndSubPonto = ValorIndiceInterno(WkExercicio, xcadastro, WSubPonto, "piso")
+                                    WIndSubPonto = ValorIndiceInterno(WkExercicio, xcadastro, WSubPonto, "cobertura")
                                     If WIndSubPonto <> "0" Then
                                         WSubPonto2 = WSubPonto2 + (Mid(WIndSubPonto, WPos, 3) / 100)
                                     End If
 
                                     WSubPonto = ValorSubPontos(WkExercicio, xcadastro, 4)
-                                    WIndSubPonto = ValorIndiceInterno(WkExercicio, xcadastro, WSubPonto, "piso")
+                                    WIndSubPonto = ValorIndiceInterno(WkExercicio, xcadastro, WSubPonto, "estrutura")
                                     If WIndSubPonto <> "0" Then
                                         WSubPonto2 = WSubPonto2 + (Mid(WIndSubPonto, WPos, 3) / 100)
                                     End If
@@ -1357,13 +1358,13 @@ Partial Public Class dbCalculoIptu
 
                     End If
 
-                    ' Terreno_Proporcional_Unid: when the unit area differs from the total, the
+                    ' Terreno_Proporcional_Unid: when a unit area is recorded and differs from the total, the
                     ' lot is cut to the unit's share, a percentage rounded to cents. A unit of 50
                     ' out of 200 gives 25%, so a 400 m2 lot counts as 100 m2.
                     If linhadois("item").ToString = "Terreno_Proporcional_Unid" And Mid(linhadois("tabela_calculo"), 1, 1) = "1" Then 'm2 p/ área especial unidade
                         If area_terreno > 0 Then
                             WSetor = BuscaSetor(xcadastro, exercicio, WCodSetor, WItemVenal, WTributo)
-                            If area_total <> area_unidade Then
+                            If area_unidade > 0 And area_total <> area_unidade Then
                                 Dim wArea_unid_per As Decimal = 0
                                 Dim wArea_terreno_per As Decimal = 0
                                 wArea_unid_per = Math.Round(((area_unidade * 100) / area_total), 2)
@@ -1749,7 +1750,7 @@ Partial Public Class dbCalculoIptu
 
                         If area_total > 0 Then 'predial
                             If linhadois("tributo") = 1 And WCalc_vlrreferencia = "S" Then ' iptu
-                                If linhadois("quant_ufm") IsNot Nothing And linhadois("quant_ufm") <> "" Then
+                                If linhadois("quant_ufm") IsNot Nothing AndAlso Not IsDBNull(linhadois("quant_ufm")) AndAlso linhadois("quant_ufm") <> "" Then
                                     If area_unidade > 0 Then
                                         ' CInt turns quant_ufm into a whole number before use,
                                         ' rounding halves to the nearest even number.
@@ -1763,7 +1764,7 @@ Partial Public Class dbCalculoIptu
                         Else
                             If area_terreno > 0 Then 'territorial
                                 If linhadois("tributo") = 2 And WCalc_vlrreferencia = "S" Then 'taxas
-                                    If linhadois("percent_ufm") IsNot Nothing And linhadois("percent_ufm") <> "" Then
+                                    If linhadois("percent_ufm") IsNot Nothing AndAlso Not IsDBNull(linhadois("percent_ufm")) AndAlso linhadois("percent_ufm") <> "" Then
                                         wValorRef = (WUfmCalc * (Convert.ToDecimal(linhadois("percent_ufm")) / 100)) * area_terreno
                                     End If
                                     GravarValorReferencia(WkExercicio, xcadastro, wValorRef)
@@ -1848,10 +1849,9 @@ Partial Public Class dbCalculoIptu
                     If Contribuinte <= 1 Then 'não é imune ou isento
 
                         If expediente <> 0 And dsTabelasItens.Tables(0).Rows.Count > 0 Then
-                            ' WItem here is the code of the last item read for the property, so
-                            ' this check depends on item order. The sub-point lookup itself uses
-                            ' item 99.
-                            If WkCodFirma = 21 And WItem > 2 Then
+                            ' Item 99 is above 2, so under WkCodFirma 21 it is saved only when
+                            ' the sub-point lookup for item 99 reports one.
+                            If WkCodFirma = 21 Then
                                 If VerificaSubPontos(exercicio, xcadastro, 99, 1) = 0 Then
                                     GoTo 2000
                                 End If
@@ -1863,7 +1863,7 @@ Partial Public Class dbCalculoIptu
                         End If
                     Else
                         If expediente <> 0 And dsTabelasItens.Tables(0).Rows.Count > 0 Then
-                            If WkCodFirma = 21 And WItem > 2 Then
+                            If WkCodFirma = 21 Then
                                 If VerificaSubPontos(exercicio, xcadastro, 99, 1) = 0 Then
                                     GoTo 2000
                                 End If
