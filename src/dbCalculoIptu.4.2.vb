@@ -218,8 +218,11 @@ Partial Public Class dbCalculoIptu
         cmd.Parameters.Add("@valor_calculado", SqlDbType.Decimal).Value = valor_calculado
         cmd.Parameters.Add("@cod_isencao", SqlDbType.Int).Value = cod_isencao
         con.Open()
-        cmd.ExecuteNonQuery()
-        con.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
 
     End Sub
 
@@ -265,8 +268,11 @@ Partial Public Class dbCalculoIptu
         End If
 
         con.Open()
-        cmd.ExecuteNonQuery()
-        con.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
     End Sub
 
     Public Sub GravarVenalTerritorial(exercicio As Integer, cadastro As Double, valor_venal As Decimal)
@@ -280,8 +286,11 @@ Partial Public Class dbCalculoIptu
         cmd.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
         cmd.Parameters.Add("@valor_venal", SqlDbType.Decimal).Value = valor_venal
         con.Open()
-        cmd.ExecuteNonQuery()
-        con.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
 
     End Sub
 
@@ -298,8 +307,11 @@ Partial Public Class dbCalculoIptu
         cmd.Parameters.Add("@inscricao", SqlDbType.VarChar).Value = inscricao
         cmd.Parameters.Add("@valor_venal", SqlDbType.Decimal).Value = valor_venal
         con.Open()
-        cmd.ExecuteNonQuery()
-        con.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
 
     End Sub
 
@@ -314,8 +326,11 @@ Partial Public Class dbCalculoIptu
         cmd.Parameters.Add("@valor_venal", SqlDbType.Decimal).Value = valor_venal
 
         con.Open()
-        cmd.ExecuteNonQuery()
-        con.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
 
     End Sub
 
@@ -332,8 +347,11 @@ Partial Public Class dbCalculoIptu
         cmd.Parameters.Add("@valor_venal", SqlDbType.Decimal).Value = valor_venal
 
         con.Open()
-        cmd.ExecuteNonQuery()
-        con.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
 
     End Sub
 
@@ -438,7 +456,7 @@ Partial Public Class dbCalculoIptu
 
         Catch ex As Exception
 
-            Return 0
+            Throw
 
         End Try
 
