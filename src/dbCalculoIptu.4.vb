@@ -2,8 +2,8 @@ Partial Public Class dbCalculoIptu
     
     ''' <summary>
     ''' Reads the flat processing fee for a tax year and system from tb_vencimento; it has no As
-    ''' clause, so the Decimal comes back boxed as Object, and a missing row, a NULL fee or any
-    ''' database error all yield 0.
+    ''' clause, so the Decimal comes back boxed as Object, and a missing row or a NULL fee
+    ''' yields 0, while a database error reaches the caller.
     ''' </summary>
     Public Function BuscaExpediente(ByVal exercicio As Integer, ByVal cod_sistema As Integer)
         Dim valor As Decimal = 0
@@ -23,7 +23,7 @@ Partial Public Class dbCalculoIptu
                 valor = dr.Item("vlr_expediente")
             End If
             BuscaExpediente = valor
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
             BuscaExpediente = 0
         End Try
     End Function
@@ -109,7 +109,7 @@ Partial Public Class dbCalculoIptu
 
     ''' <summary>
     ''' Returns the municipal index reference for a year, taken from its latest month; 0 when the
-    ''' year has no rows or on error.
+    ''' year has no rows, while a database error reaches the caller.
     ''' </summary>
     Public Function BuscaIndiceMunicipio(ByVal exercicio As Integer)
         Dim valor As Decimal = 0
@@ -126,7 +126,7 @@ Partial Public Class dbCalculoIptu
                 valor = dr.Item("referencia")
             End If
             BuscaIndiceMunicipio = valor
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
             BuscaIndiceMunicipio = 0
         End Try
     End Function
@@ -151,7 +151,7 @@ Partial Public Class dbCalculoIptu
             End If
             BuscaIsencao = valor
         Catch ex As Exception
-            BuscaIsencao = 0
+            BuscaIsencao = ""
         End Try
     End Function
 
@@ -184,9 +184,13 @@ Partial Public Class dbCalculoIptu
 
         ' The parameters are matched by name, so the order of the Add calls does not have to
         ' follow the column list in the INSERT.
-        connection.Open()
-        command.ExecuteNonQuery()
-        connection.Close()
+        Try
+            connection.Open()
+            command.ExecuteNonQuery()
+        Finally
+            command.Dispose()
+            connection.Close()
+        End Try
 
     End Sub
 
@@ -239,9 +243,13 @@ Partial Public Class dbCalculoIptu
             command.Parameters.Add("@cod_isencao", SqlDbType.Int).Value = cod_isencao
 
         End If
-        connection.Open()
-        command.ExecuteNonQuery()
-        connection.Close()
+        Try
+            connection.Open()
+            command.ExecuteNonQuery()
+        Finally
+            command.Dispose()
+            connection.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -255,9 +263,13 @@ Partial Public Class dbCalculoIptu
         command.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         command.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
         command.Parameters.Add("@valor_venal", SqlDbType.Decimal).Value = valor_venal
-        connection.Open()
-        command.ExecuteNonQuery()
-        connection.Close()
+        Try
+            connection.Open()
+            command.ExecuteNonQuery()
+        Finally
+            command.Dispose()
+            connection.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -273,9 +285,13 @@ Partial Public Class dbCalculoIptu
         command.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         command.Parameters.Add("@inscricao", SqlDbType.VarChar).Value = inscricao
         command.Parameters.Add("@valor_venal", SqlDbType.Decimal).Value = valor_venal
-        connection.Open()
-        command.ExecuteNonQuery()
-        connection.Close()
+        Try
+            connection.Open()
+            command.ExecuteNonQuery()
+        Finally
+            command.Dispose()
+            connection.Close()
+        End Try
 
     End Sub
 
@@ -290,9 +306,13 @@ Partial Public Class dbCalculoIptu
         command.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         command.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
         command.Parameters.Add("@valor_venal", SqlDbType.Decimal).Value = valor_venal
-        connection.Open()
-        command.ExecuteNonQuery()
-        connection.Close()
+        Try
+            connection.Open()
+            command.ExecuteNonQuery()
+        Finally
+            command.Dispose()
+            connection.Close()
+        End Try
 
     End Sub
 
@@ -309,9 +329,13 @@ Partial Public Class dbCalculoIptu
         command.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         command.Parameters.Add("@inscricao", SqlDbType.VarChar).Value = inscricao
         command.Parameters.Add("@valor_venal", SqlDbType.Decimal).Value = valor_venal
-        connection.Open()
-        command.ExecuteNonQuery()
-        connection.Close()
+        Try
+            connection.Open()
+            command.ExecuteNonQuery()
+        Finally
+            command.Dispose()
+            connection.Close()
+        End Try
 
     End Sub
 
@@ -364,7 +388,7 @@ Partial Public Class dbCalculoIptu
     ''' <summary>
     ''' Adjusts a building value VVP using the property's building-type points ('P') for one
     ''' construction type: factor rows multiply VVP straight away, and correction rows add up their
-    ''' weights as percentages, which then multiply VVP once at the end; 0 on any error.
+    ''' weights as percentages, which then multiply VVP once at the end; any error reaches the caller.
     ''' </summary>
     Public Function CalculaPontosFator(ByVal exercicio As Integer, ByVal Cadastro As Double, ByVal tipo_construcao As Integer, ByVal VVP As Decimal)
 
@@ -426,6 +450,7 @@ Partial Public Class dbCalculoIptu
 
         Catch ex As Exception
             CalculaPontosFator = 0
+            Throw
         End Try
 
     End Function
@@ -473,22 +498,19 @@ Partial Public Class dbCalculoIptu
                     ' The area reductions apply only when WkCodFirma is 201; in every other case
                     ' the factor is used exactly as stored.
                     If WkCodFirma = 201 Then
-                        ' Each band multiplies the factor by its percentage only while it is above
-                        ' 1; areas below 999.01 or above 99999.99 get no reduction. Example:
+                        ' Only the first matching band multiplies the factor by its percentage, and
+                        ' only while it is above 1; areas below 999.01 or above 99999.99 get no
+                        ' reduction. Example:
                         ' m_terreno 3000 falls in the 85 band, so peso 1.2 becomes 1.02.
                         If m_terreno >= 999.01 And m_terreno <= 2000 And fator > 1 Then
                             fator = fator * 95 / 100
-                        End If
-                        If m_terreno >= 1999.01 And m_terreno <= 5000 And fator > 1 Then
+                        ElseIf m_terreno >= 1999.01 And m_terreno <= 5000 And fator > 1 Then
                             fator = fator * 85 / 100
-                        End If
-                        If m_terreno >= 4999.01 And m_terreno <= 10000 And fator > 1 Then
+                        ElseIf m_terreno >= 4999.01 And m_terreno <= 10000 And fator > 1 Then
                             fator = fator * 75 / 100
-                        End If
-                        If m_terreno >= 9999.01 And m_terreno <= 30000 And fator > 1 Then
+                        ElseIf m_terreno >= 9999.01 And m_terreno <= 30000 And fator > 1 Then
                             fator = fator * 60 / 100
-                        End If
-                        If m_terreno >= 29999.01 And m_terreno <= 99999.99 And fator > 1 Then
+                        ElseIf m_terreno >= 29999.01 And m_terreno <= 99999.99 And fator > 1 Then
                             fator = fator * 10 / 100
                         End If
                     End If
