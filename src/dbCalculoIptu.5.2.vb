@@ -10,7 +10,7 @@ Partial Public Class dbCalculoIptu
         ' Without pontos, only exercise and code filter the rows, and the first row returned is
         ' used.
         If pontos <> "" Then
-            Sql = Sql & " and ponto>=@ponto"
+            Sql = Sql & " and ponto>=@ponto order by ponto"
         End If
         Dim comando As New SqlDataAdapter(Sql, conn)
         comando.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
@@ -250,7 +250,7 @@ Partial Public Class dbCalculoIptu
     Public Function atualiza_gerafinan(ByVal exercicio As Integer, cod_sistema As Integer, cadastro As String, cadastro1 As String)
         Try
 
-            Dim conexao As New SqlConnection(StringConexao)
+            Using conexao As New SqlConnection(StringConexao)
             Dim Comando As New SqlCommand("", conexao)
 
             'Editando o registro - atualizando o financeiro
@@ -280,6 +280,7 @@ Partial Public Class dbCalculoIptu
             conexao.Close()
 
             Return ""
+            End Using
         Catch ex As Exception
             Return "Erro"
         End Try
