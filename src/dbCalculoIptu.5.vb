@@ -49,7 +49,10 @@ Partial Public Class dbCalculoIptu
         Dim ds As DataSet
         Dim com As SqlClient.SqlDataAdapter
         Dim dr As DataRow
-        SQL = ("Select valor_predial from tb_tipoconstrucao_iptu where exercicio = @exercicio and ponto=@ponto")
+        SQL = ("Select valor_predial from tb_tipoconstrucao_iptu where exercicio = @exercicio")
+        If pontos <> "" Then
+            SQL = SQL & " and ponto=@ponto"
+        End If
         Try
             ds = New DataSet
             com = New SqlClient.SqlDataAdapter(SQL, conn)
@@ -315,8 +318,9 @@ Partial Public Class dbCalculoIptu
     ''' StringConexao. It returns an empty string on success and "Erro" on any exception.
     ''' </summary>
     Public Function atualiza_gerafinan(ByVal exercicio As Integer, cod_sistema As Integer, ByVal cadastro As String, ByVal cadastro1 As String)
+        Dim Conecta As SqlClient.SqlConnection = Nothing
         Try
-            Dim Conecta As New SqlClient.SqlConnection(StringConexao)
+            Conecta = New SqlClient.SqlConnection(StringConexao)
             Dim comando As New SqlClient.SqlCommand("", Conecta)
             Dim sql As String = "update tb_calculo_iptu set financeiro = 'S' where exercicio=@exerc and data_exclusao is null "
             ' Filter rules: with only cadastro, a single property is marked; with both values, the
@@ -345,6 +349,10 @@ Partial Public Class dbCalculoIptu
             Return ""
         Catch ex As Exception
             Return "Erro"
+        Finally
+            If Conecta IsNot Nothing Then
+                Conecta.Dispose()
+            End If
         End Try
     End Function
 
