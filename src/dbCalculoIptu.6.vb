@@ -9,8 +9,8 @@ Partial Public Class dbCalculoIptu
     ''' instalment reaches ValorMinimo. Then, for each tributo total, it writes either one payment
     ''' or QtdParcela instalments, plus a parcela 0 single-payment entry when Unica is given.
     ''' Finally GravaFinan turns the sequence rows into billing records. The return value is the
-    ''' message from the last GravarFinanceiroSeq call, or "Erro" if any exception occurs inside the
-    ''' Try.
+    ''' message from the last GravarFinanceiroSeq call, GravaFinan's error string when it fails, or
+    ''' "Erro" if any exception occurs inside the Try.
     ''' </summary>
     Public Function GravaTributosSeq(ByVal exercicio As Integer, ByVal Sistema As Integer, cadastro As Double, ByVal Vencimento As ArrayList, QtdParcela As Integer, ByVal Unica As String, VlrExpFinan As Decimal, ValorMinimo As Decimal)
         Dim msgRetorno As String = ""
@@ -118,9 +118,10 @@ Partial Public Class dbCalculoIptu
             '===================================================================================================================
             contribuinte = BuscaContribuinteIptu(exercicio, cadastro)
 
-            ' Runs only after every sequence entry exists, because GravaFinan reads them back; its
-            ' return value is discarded.
-            GravaFinan(contribuinte, Sistema, cadastro, exercicio, 0, 0)
+            ' Runs only after every sequence entry exists, because GravaFinan reads them back; a
+            ' non-empty return value is passed back to the caller.
+            Dim msgFinan As String = GravaFinan(contribuinte, Sistema, cadastro, exercicio, 0, 0)
+            If msgFinan <> "" Then Return msgFinan
             Return msgRetorno
 
         Catch exp As Exception
@@ -422,8 +423,11 @@ Partial Public Class dbCalculoIptu
         comBase.Parameters.Add("@valor_referencia", SqlDbType.Decimal).Value = valor_referencia
 
         SqlBase.Open()
-        comBase.ExecuteNonQuery()
-        SqlBase.Close()
+        Try
+            comBase.ExecuteNonQuery()
+        Finally
+            SqlBase.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Reads the latest month's tb_ufm row for the year. If none exists, it inserts a high-priority
