@@ -232,17 +232,18 @@ Partial Public Class dbCalculoIptu
         End Try
     End Function
     ''' <summary>
-    ''' Returns the weight from the first row found for the record and year. The ponto argument does
-    ''' not enter the query, and without ORDER BY the row returned is not fixed. If no rows exist,
+    ''' Returns the weight from the first row found for the record, year and point. The ponto argument
+    ''' filters the query, and without ORDER BY the row returned is not fixed. If no rows exist,
     ''' Rows(0) throws and the result is 0.
     ''' </summary>
     Public Function BuscaPesoSubPonto(ByVal exercicio As Integer, ByVal cadastro As Double, ByVal ponto As Integer)
         Dim peso As Integer = 0
         Try
             Dim Ds As New DataSet
-            Dim Da As New SqlClient.SqlDataAdapter("Select peso from tb_subpontos_iptu inner join tb_cadastro_iptu_pontos on tb_cadastro_iptu_pontos.ponto = tb_subpontos_iptu.codigo_ponto and tb_cadastro_iptu_pontos.subponto = tb_subpontos_iptu.codigo_subponto where tb_cadastro_iptu_pontos.cadastro = @cadastro and tb_cadastro_iptu_pontos.exercicio = @exercicio ", conn)
+            Dim Da As New SqlClient.SqlDataAdapter("Select peso from tb_subpontos_iptu inner join tb_cadastro_iptu_pontos on tb_cadastro_iptu_pontos.ponto = tb_subpontos_iptu.codigo_ponto and tb_cadastro_iptu_pontos.subponto = tb_subpontos_iptu.codigo_subponto where tb_cadastro_iptu_pontos.cadastro = @cadastro and tb_cadastro_iptu_pontos.exercicio = @exercicio and tb_cadastro_iptu_pontos.ponto = @ponto ", conn)
             Da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
             Da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
+            Da.SelectCommand.Parameters.Add("@ponto", SqlDbType.Int).Value = ponto
             Da.Fill(Ds)
             Dim Dr As DataRow = Ds.Tables(0).Rows(0)
             If IsDBNull(Dr(0)) = False Then
