@@ -57,9 +57,9 @@ Public Class dbCalculoIssTx
     Sub DeletaBaseIssTx(ByVal Exercicio As Integer, ByVal Cadastro As String, ByVal Sistema As Integer)
         Dim COMANDOX As New SqlCommand("", conn)
         If Cadastro = "" Then
-            COMANDOX.CommandText = "update tb_calculo_iptu set data_exclusao = GETDATE(),usuario_exclusao=" & WkCodUsuario & " where exercicio = " & Exercicio & " and data_exclusao is null"
+            COMANDOX.CommandText = "update tb_calculo_isstx set data_exclusao = GETDATE(),usuario_exclusao=" & WkCodUsuario & " where exercicio = " & Exercicio & " and sistema = " & Sistema & " and data_exclusao is null"
         Else
-            COMANDOX.CommandText = "update tb_calculo_iptu set data_exclusao = GETDATE(),usuario_exclusao=" & WkCodUsuario & " where exercicio = " & Exercicio & " and cadastro = @cadastro and data_exclusao is null"
+            COMANDOX.CommandText = "update tb_calculo_isstx set data_exclusao = GETDATE(),usuario_exclusao=" & WkCodUsuario & " where exercicio = " & Exercicio & " and sistema = " & Sistema & " and cadastro = @cadastro and data_exclusao is null"
             COMANDOX.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = Cadastro
         End If
         COMANDOX.Connection = conn
@@ -565,7 +565,7 @@ Public Class dbCalculoIssTx
             ' Consolidation runs only after every tributo has been written, because it sums the
             ' seq rows per instalment.
             contribuinte = BuscaContribuinteIss(cadastro)
-            GravaFinan(contribuinte, Sistema, cadastro, exercicio, 0, 0)
+            If GravaFinan(contribuinte, Sistema, cadastro, exercicio, 0, 0) = "Erro" Then Return "Erro"
             Return ok
         Catch ex As Exception
             Return "Erro"
@@ -947,7 +947,7 @@ Public Class dbCalculoIssTx
                     ' Zero results were skipped just above. ISS on services from a business with
                     ' electronic invoices is written only for these three regimes, and every other
                     ' regime, or a null regime, writes nothing for it.
-                    If wkcod_sistema = 3 And wkcod_tributo = 1 And (item1("notaeletronica") = "Sim") Then
+                    If wkcod_sistema = 3 And wkcod_tributo = 1 And (item1("notaeletronica").ToString = "Sim") Then
                         If Not IsDBNull(item1("regime")) Then
                             If (item1("regime") = "FIXO ANUAL") Or (item1("regime") = "AUTONOMO") Or (item1("regime") = "SOCIEDADE SIMPLES") Then
                                 If item1("regime") = "SOCIEDADE SIMPLES" Then
@@ -988,7 +988,7 @@ proximoItem:
                     ' Publicity is written even when no receita was written. It requires a
                     ' non-null regime other than AUTONOMO or MEI and a positive fixed value.
                     If (item1("regime") <> "AUTONOMO" And item1("regime") <> "MEI" And (WkTaxaPubli > CDec("0.00"))) Then
-                        Gravar(exercicio, WkCadastro, wkcod_sistema, wkItem_Tributo, "", CDec("0.00"), WkTaxaPubli, "Taxa de Publicidade")
+                        Gravar(exercicio, WkCadastro, sistema, wkItem_Tributo, "", CDec("0.00"), WkTaxaPubli, "Taxa de Publicidade")
                     End If
                 End If
                 'Fim da rotina de gravação de Taxa de Publicidade
@@ -1059,8 +1059,8 @@ proximo:
             D1.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo_isencao
             D1.SelectCommand.Parameters.Add("@cod_sistema", SqlDbType.Int).Value = cod_sistema
             D1.Fill(Ds)
-            Dim row As DataRow = Ds.Tables(0).Rows(0)
             If Ds.Tables(0).Rows.Count > 0 Then
+                Dim row As DataRow = Ds.Tables(0).Rows(0)
                 If Not IsDBNull(row("observacao")) Then
                     Desc = CStr(row("observacao"))
                 End If
@@ -1095,8 +1095,11 @@ proximo:
         COMANDO.Parameters.Add("@data", SqlDbType.DateTime).Value = Now()
         COMANDO.Parameters.Add("@usuario", SqlDbType.Int).Value = WkCodUsuario
         Conection.Open()
-        COMANDO.ExecuteNonQuery()
-        Conection.Close()
+        Try
+            COMANDO.ExecuteNonQuery()
+        Finally
+            Conection.Close()
+        End Try
 
     End Sub
     ''' <summary>
