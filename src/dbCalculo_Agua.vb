@@ -227,10 +227,10 @@ Public Class dbCalculo_Agua
                     '#23/03/2022
                     If wsequencia_credito <> wvalor_credito Then
                         ' Shares are rounded to cents, so their sum can differ from the credit by
-                        ' a few cents. The gap (allocated minus credit) is subtracted from water,
+                        ' a few cents. The gap (credit minus allocated) is subtracted from water,
                         ' sewage, services and expediente in that order. A component that cannot
                         ' take all of it drops to zero and passes the rest on.
-                        wvalor_diferenca = wsequencia_credito - wvalor_credito
+                        wvalor_diferenca = wvalor_credito - wsequencia_credito
                         If wvalor_diferenca < wagua Then
                             wagua = wagua - wvalor_diferenca
                             wvalor_diferenca = 0
@@ -381,7 +381,7 @@ Public Class dbCalculo_Agua
                 ' year before. BuscaCredito only picks credits from periods strictly before the
                 ' bill, so this keeps the credit available when the same period is calculated
                 ' again.
-                If wvalor_multajuros > CDec(0) Then
+                If wvalor_multajuros > CDec(0) AndAlso VerificaPagamento(Wparcela, wcadastro, WAno, Wmes, wcodigo_divida, wsequencia, wcodigo_subdivida) = 0 Then
                     If Wmes = 1 Then
                         WAno = WAno - 1
                         Wmes = 12
@@ -868,7 +868,7 @@ Public Class dbCalculo_Agua
                 End If
                 ' Firm 60 takes 20 percent off sewage for situation 2 when no abnormality code was
                 ' read, e.g. 25.00 becomes 20.00.
-                If CadSis.WkCodFirma = 60 And WValorEsgoto > 0 And Mid(Status_Q, 1, 1) = 2 And WCodigo_Anormalidade = 0 Then
+                If CadSis.WkCodFirma = 60 And WValorEsgoto > 0 And Mid(Status_Q, 1, 1) = "2" And WCodigo_Anormalidade = 0 Then
                     If Mid(WEsgoto, 1, 1) = "1" Or Mid(WEsgoto, 1, 1) = "S" Then
                         WValorEsgoto = WValorEsgoto - Math.Round(((WValorEsgoto * 20) / 100), 2)
                     End If
@@ -879,7 +879,7 @@ Public Class dbCalculo_Agua
                     WIsencao = BuscaCodIsencao(WCod_Isencao)
                 End If
                 ' Situation 2 keeps sewage, expediente and services but never water.
-                If Mid(Linha.Item("situacao"), 1, 1) = "2" Then
+                If Mid(Status_Q, 1, 1) = "2" Then
                     If WValorAgua > 0 Then
                         WValorAgua = 0
                     End If
@@ -1344,6 +1344,7 @@ Continuar:
                 End If
                 wvalor_esgoto = Math.Round(((wvalor_agua * 50) / 100), 2)
                 wvalor_expediente = w_vlr_multa
+                valor_adicionar = consumo
 
                 GravarCobrancaDet(exercicio, mes, categoria, cadastro, Linha.Item("consumo_minimo"), Linha.Item("consumo_maximo"), Linha.Item("valor_agua"), Linha.Item("valor_esgoto"), Linha.Item("valor_expediente"), valor_adicionar, valor_adicionar * Math.Round(Linha.Item("valor_agua"), 2), valor_adicionar * Math.Round(Linha.Item("valor_esgoto"), 2), valor_adicionar * Math.Round(Linha.Item("valor_expediente"), 2))
             Next
@@ -2068,7 +2069,7 @@ Continuar:
             ' abnormality code.
             For Each linha As DataRow In ds.Tables(0).Rows
                 'Conta as leituras anteriores seguidas com codigo de anormalidade
-                If linha.Item("codigo_anormalidade") > 0 Then
+                If Not IsDBNull(linha.Item("codigo_anormalidade")) AndAlso linha.Item("codigo_anormalidade") > 0 Then
                     conta_leituras = conta_leituras + 1
                 Else
                     Exit For
