@@ -392,8 +392,8 @@ Public Class dbCalculo_Agua_Simulacao
         Return valor
     End Function
     ''' <summary>
-    ''' Removes the unpaid receivable of each grid row. When the row carried a credit (cell 9), that
-    ''' credit is given back as a new credit movement. Returns "" when done, or "Erro" at the first
+    ''' Removes the unpaid receivable of each grid row. When the row carried a credit (cell 9) and its
+    ''' receivable was removed, that credit is given back as a new credit movement. Returns "" when done, or "Erro" at the first
     ''' row that throws.
     ''' </summary>
     Public Function DeletaFinan()
@@ -427,6 +427,7 @@ Public Class dbCalculo_Agua_Simulacao
                 wDescAntecipado = row.Cells(7).Value
                 wVencimento = row.Cells(4).Value
                 WDesCred = row.Cells(9).Value
+                Dim WExcluido As Boolean = VerificaFinanceiro(Wsistema, sequsistema, wano, wmes, wparcela, wCodDivida, wCodSubDivida) > 0 AndAlso VerificaPagamento(Wsistema, sequsistema, wano, wmes, wparcela, wCodDivida, wCodSubDivida) = 0
                 DeletaFinanceiro(Wsistema, sequsistema, wano, wmes, wparcela, wCodDivida, wCodSubDivida)
                 ' The bill's own year and month are kept for the observation text before wano and
                 ' wmes are moved back.
@@ -436,7 +437,7 @@ Public Class dbCalculo_Agua_Simulacao
                 ' BuscaCredito only offers credits from earlier periods. Month 1 rolls back to
                 ' month 12 of the year before. Recalculating the same month then offers the credit
                 ' again, as long as its due date falls inside the range handed to BuscaCredito.
-                If WDesCred > 0 Then
+                If WDesCred > 0 And WExcluido Then
                     If wmes = 1 Then
                         wano -= 1
                         wmes = 12
@@ -1245,8 +1246,11 @@ Public Class dbCalculo_Agua_Simulacao
         comm.Parameters.Add("@valor_expediente_isento", SqlDbType.Decimal).Value = valor_expediente_isento
         comm.Parameters.Add("@valor_servicos_isento", SqlDbType.Decimal).Value = valor_servicos_isento
         conn.Open()
-        comm.ExecuteNonQuery()
-        conn.Close()
+        Try
+            comm.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Prices the whole consumption at the billing code's per-m³ rates, and takes the fee as
@@ -1317,7 +1321,7 @@ Public Class dbCalculo_Agua_Simulacao
             wgranula = (consumo - limite_fin)
             Dim ds2 As New DataSet
             Dim da2 As New SqlClient.SqlDataAdapter("Select top 1 *  from tb_agua_faixa_valores where exercicio = " & exercicio & " and " & _
-                                                    "categoria = @categoria and tipo_cobranca = 'M³' and limite_fin >=@limite", conn)
+                                                    "categoria = @categoria and tipo_cobranca = 'M³' and limite_fin >=@limite order by limite_fin", conn)
             da2.SelectCommand.Parameters.Add("@categoria", SqlDbType.BigInt).Value = categoria
             da2.SelectCommand.Parameters.Add("@limite", SqlDbType.Decimal).Value = consumo
             da2.Fill(ds2)
@@ -1471,6 +1475,7 @@ Public Class dbCalculo_Agua_Simulacao
                 ' "2" or "N".
                 calculo_esgoto = Round((calculo * 50) / 100, 2)
                 wvlr_expe_excesso = wvlr_expediente
+                wgranula = consumo
                 GravarCobrancaDet(exercicio, mes, categoria, cadastro, row.Item("consumo_minimo"), row.Item("consumo_maximo"), row.Item("valor_agua"), row.Item("valor_esgoto"), row.Item("valor_expediente"), Convert.ToInt32(wgranula), wgranula * Round(row.Item("valor_agua"), 2), wgranula * Round(row.Item("valor_esgoto"), 2), wgranula * Round(row.Item("valor_expediente"), 2))
             Next
         Else
