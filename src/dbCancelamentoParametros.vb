@@ -392,9 +392,9 @@ Public Class dbCancelamentoParametros
                     ' When the two are equal the balance is 0 and the row is not staged.
                     valorOriginal = valorOriginal - valorpago
 
-                    ' When Receber is False none of this block runs. VlCorrecao, VlMulta,
-                    ' VlValorJuros and VlTotal then keep whatever an earlier row left (zero before
-                    ' the first row) and are written with those values.
+                    ' When Receber is False none of this block runs. VlCorrecao, VlMulta and
+                    ' VlValorJuros then keep whatever an earlier row left (zero before the first
+                    ' row) and are written with those values, and VlTotal is set to the balance.
                     If Receber Then
 
                         dataParam = CDate(row("vencimento").ToString)
@@ -471,6 +471,8 @@ Public Class dbCancelamentoParametros
                             VlTotal = valorOriginal
                         End If
 
+                    Else
+                        VlTotal = valorOriginal
                     End If
                     ' Only rows with a non-zero balance are staged. For a zero balance Resultado
                     ' keeps the previous row's outcome, and the check below reads that older
@@ -871,7 +873,7 @@ Public Class dbCancelamentoParametros
         Try
             ' sistema is always required, and each other non-empty argument adds an equality
             ' filter.
-            wSql = "update tb_cadastro_financeiro set pagamento = @data_cancelamento,valor_cancelado = valor_cancelado + @valor_cancelado,data_cancelamento=@data_cancelamento,codigo_isencao_cancelamento=@codigo_isencao_cancelamento where pagamento is null and sistema = @sistema"
+            wSql = "update tb_cadastro_financeiro set pagamento = @data_cancelamento,valor_cancelado = isnull(valor_cancelado,0) + @valor_cancelado,data_cancelamento=@data_cancelamento,codigo_isencao_cancelamento=@codigo_isencao_cancelamento where pagamento is null and sistema = @sistema"
             If cadastro <> "" Then
                 wSql = wSql + " and seqsistema = @cadastro"
             End If
