@@ -116,8 +116,11 @@ Public Class dbCartorio
             Dim dt As New SqlClient.SqlDataAdapter("Select * from tb_cartorio where codigo > @codigo order by codigo", conn)
             dt.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
             dt.Fill(ds)
-            ' Past the last record no row comes back and Rows(0) throws. The exception is
-            ' swallowed, so the form stays cleared by limpar.
+            ' Past the last record no row comes back, so the current record is loaded again.
+            If ds.Tables(0).Rows.Count = 0 Then
+                Carregar(codigo)
+                Exit Sub
+            End If
             Dim dr As DataRow = ds.Tables(0).Rows(0)
             Carregar(dr("codigo").ToString)
         Catch ex As Exception
@@ -134,6 +137,10 @@ Public Class dbCartorio
             Dim dt As New SqlClient.SqlDataAdapter("Select * from tb_cartorio where codigo < @codigo order by codigo desc", conn)
             dt.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
             dt.Fill(ds)
+            If ds.Tables(0).Rows.Count = 0 Then
+                Carregar(codigo)
+                Exit Sub
+            End If
             Dim dr As DataRow = ds.Tables(0).Rows(0)
             Carregar(dr("codigo").ToString)
         Catch ex As Exception
