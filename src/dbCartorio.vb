@@ -14,7 +14,7 @@ Public Class dbCartorio
 
     ''' <summary>
     ''' Binds the city combo to one state's cities sorted by name, showing CidNome and holding
-    ''' CidadeId as the value; any error leaves the combo as it was, with no message.
+    ''' CidadeId as the value; any error empties the combo and shows its message.
     ''' </summary>
     Sub AlimentaCidade(ByVal iUFID As Integer)
 
@@ -27,6 +27,8 @@ Public Class dbCartorio
             FrmCartorio.CmbCidade.DisplayMember = "CidNome"
             FrmCartorio.CmbCidade.ValueMember = "CidadeId"
         Catch ex As Exception
+            FrmCartorio.CmbCidade.DataSource = Nothing
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -34,7 +36,7 @@ Public Class dbCartorio
     ''' <summary>
     ''' Binds the state combo sorted by abbreviation, then loads cities for the state the combo
     ''' selects right after binding, which is the first abbreviation in sort order; errors are
-    ''' dropped silently, as in AlimentaCidade.
+    ''' shown in a message, as in AlimentaCidade.
     ''' </summary>
     Sub AlimentaUF()
 
@@ -49,6 +51,7 @@ Public Class dbCartorio
             ' that AlimentaCidade expects.
             AlimentaCidade(FrmCartorio.CmbUf.SelectedValue)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -187,7 +190,9 @@ Public Class dbCartorio
 
             Call Carregar(dr("codigo").ToString)
 
+        Catch ex As IndexOutOfRangeException
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
 
