@@ -10,7 +10,7 @@ Public Class dbCertidaoNegativaVarios
         ' Errors are swallowed, leaving CmbSistema unbound. Each entry shows as "codigo -
         ' descricao".
         Try
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12  " & _
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12  " & _
                                                    " FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
@@ -626,6 +626,7 @@ Public Class dbCertidaoNegativaVarios
             Dim total As Integer = 0
             Dim ds As New DataSet
             Dim wcadastro As Double = 0
+            Dim wsistemaorig As Integer = sistema
             Dim dsVinculo As New DataSet
             Dim daVinculo As New SqlClient.SqlDataAdapter("Select * from tb_vinculo_cadastros where ((sistema_origem=@sistema and cadastro_origem=@cadastro) or (sistema_vinculado=@sistema and cadastro_vinculado=@cadastro)) and data_exclusao is null", conn)
             daVinculo.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
@@ -633,10 +634,11 @@ Public Class dbCertidaoNegativaVarios
             daVinculo.Fill(dsVinculo)
             For Each row As DataRow In dsVinculo.Tables(0).Rows
                 If total = 0 Then
-                    ' The side matching sistema is taken as this record, and the other side's
-                    ' sistema and cadastro are queried. sistema itself is overwritten with the
-                    ' linked side's value, and later iterations compare against that new value.
-                    If row("sistema_origem").ToString = sistema Then
+                    ' The side matching this record's sistema and cadastro is taken as this record,
+                    ' and the other side's sistema and cadastro are queried. sistema itself is
+                    ' overwritten with the linked side's value, while every iteration compares
+                    ' against the original value kept in wsistemaorig.
+                    If row("sistema_origem").ToString = wsistemaorig AndAlso CDbl(row("cadastro_origem")) = seqsistema Then
                         sistema = row("sistema_vinculado").ToString
                         wcadastro = row("cadastro_vinculado").ToString
                     Else
