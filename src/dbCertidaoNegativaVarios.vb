@@ -427,7 +427,7 @@ Public Class dbCertidaoNegativaVarios
             Return wRet
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return "Erro"
 
         End Try
@@ -477,7 +477,7 @@ Public Class dbCertidaoNegativaVarios
             Return ""
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return "erro"
 
         End Try
@@ -541,7 +541,7 @@ Public Class dbCertidaoNegativaVarios
             Return wRet
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return "Erro"
 
         End Try
@@ -758,13 +758,14 @@ Public Class dbCertidaoNegativaVarios
             sqlConsultaVin.Fill(dsConsultaVin)
 
             Dim wCadastro As Double = 0
+            Dim wSistemaOrig As Integer = sistema
             Dim dsConsulta As New DataSet
 
             For Each dr As DataRow In dsConsultaVin.Tables(0).Rows
                 ' Once a link produces a non-zero count, cont is no longer 0, so the remaining
                 ' links are skipped and that count is returned.
                 If cont = 0 Then
-                    If dr("sistema_origem").ToString = sistema Then
+                    If dr("sistema_origem").ToString = wSistemaOrig AndAlso CDbl(dr("cadastro_origem")) = seqsistema Then
                         sistema = dr("sistema_vinculado").ToString
                         wCadastro = dr("cadastro_vinculado").ToString
                     Else
@@ -797,6 +798,7 @@ Public Class dbCertidaoNegativaVarios
                     sqlConsulta.SelectCommand.Parameters.Add("@sistema2", SqlDbType.Int).Value = sistema2
                     sqlConsulta.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = wCadastro
                     sqlConsulta.SelectCommand.Parameters.Add("@vencimento", SqlDbType.Date).Value = datalimite
+                    dsConsulta.Clear()
                     sqlConsulta.Fill(dsConsulta)
 
                     Dim dr1 As DataRow = dsConsulta.Tables(0).Rows(0)
