@@ -32,7 +32,8 @@ Public Class dbCertidaoPagamento
                 Return 1
             End If
         Catch ex As Exception
-            Return MsgBox("Não foi possível carregar o código: " & ex.Message)
+            MsgBox("Não foi possível carregar o código: " & ex.Message)
+            Return 0
         End Try
     End Function
     ''' <summary>
@@ -42,6 +43,7 @@ Public Class dbCertidaoPagamento
     ''' </summary>
     Public Function Gravar()
         Dim codigo As Integer = GerarCodigoAutomatico(WkExercicio)
+        If codigo < 1 Then Return "Erro"
         Dim resultado As Double
         Dim cmd As New SqlCommand("", conn)
         Dim contador As Integer = 0
