@@ -36,7 +36,7 @@ Public Class dbCertidaoPagamento
                 Return 1
             End If
         Catch ex As Exception
-            Return MsgBox("Não foi possível carregar o código: " & ex.Message)
+            Throw New Exception("Não foi possível carregar o código: " & ex.Message, ex)
         End Try
     End Function
 
@@ -48,18 +48,17 @@ Public Class dbCertidaoPagamento
     ''' throws.
     ''' </summary>
     Public Function Gravar()
-        ' The number is computed before the insert, on its own connection round, so it reflects
-        ' the rows present at that moment.
-        Dim c As Integer = GerarCodigoAutomatico(WkExercicio)
+        ' The number is computed by the insert itself, from the rows present for the year while
+        ' they are locked, so two saves at the same time cannot take the same number.
         Dim q As Double
         Dim cm As New SqlCommand("", conn)
         Dim i As Integer = 0
         Try
 
             cm.CommandText = "INSERT INTO tb_certidao_pagamento(ano,certidao,data_geracao,usuario) " &
-                "values (@ano,@certidao,@data_geracao,@usuario)"
+                "SELECT @ano,ISNULL(MAX(certidao),0)+1,@data_geracao,@usuario " &
+                "FROM tb_certidao_pagamento WITH (UPDLOCK, HOLDLOCK) WHERE ano=@ano"
             cm.Parameters.Add("@ano", SqlDbType.Int).Value = WkExercicio
-            cm.Parameters.Add("@certidao", SqlDbType.Int).Value = c
             cm.Parameters.Add("@data_geracao", SqlDbType.DateTime).Value = Now()
             cm.Parameters.Add("@usuario", SqlDbType.Int).Value = WkCodUsuario
 
