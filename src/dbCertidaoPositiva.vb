@@ -27,7 +27,7 @@ Public Class dbCertidaoPositiva
         Try
             Dim parid As Double
             Dim tot As Integer = 0
-            Dim vincsistema As Integer = 0
+            Dim vincsistema As Integer = sistema
             Dim ds As New DataSet
             Dim ctd_certidao As Double = 0
 
@@ -44,9 +44,9 @@ Public Class dbCertidaoPositiva
                 ' with a zero count lets the next link be tried. With no active link the result is
                 ' 0.
                 If tot = 0 Then
-                    ' sistema is overwritten here. On later link rows the comparison is therefore
-                    ' made against the previously linked system rather than the one passed in.
-                    If CDbl(daexistRow("sistema_origem").ToString) = sistema Then
+                    ' sistema is overwritten here, so every link row is compared against
+                    ' vincsistema, which keeps the system passed in.
+                    If CDbl(daexistRow("sistema_origem").ToString) = vincsistema Then
                         sistema = CInt(daexistRow("sistema_vinculado").ToString)
                         ctd_certidao = CDbl(daexistRow("cadastro_vinculado").ToString)
                     Else
@@ -81,12 +81,12 @@ Public Class dbCertidaoPositiva
                     da_parc_aux2.SelectCommand.Parameters.Add("@sistema2", SqlDbType.Int).Value = sistema2
                     da_parc_aux2.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = ctd_certidao
                     da_parc_aux2.SelectCommand.Parameters.Add("@vencimento", SqlDbType.Date).Value = datalimite
-                    If Not exercicio Then
+                    If Not CBool(exercicio) Then
                         da_parc_aux2.SelectCommand.Parameters.Add("@ano", SqlDbType.Int).Value = WkExercicio
                     End If
                     da_parc_aux2.Fill(ds)
                     Dim row As DataRow
-                    row = ds.Tables(0).Rows(0)
+                    row = ds.Tables(0).Rows(ds.Tables(0).Rows.Count - 1)
                     tot = CInt(row(0).ToString)
                 End If
             Next
@@ -336,6 +336,7 @@ Public Class dbCertidaoPositiva
         FrmCertidaoPositiva.TxtTestadaPrincipal.Text = "0,00"
         FrmCertidaoPositiva.TxtCompromissario.Text = ""
         FrmCertidaoPositiva.TxtCnpj.Text = ""
+        FrmCertidaoPositiva.TxtInscrEstadual.Text = ""
     End Sub
 
     ''' <summary>
@@ -1223,6 +1224,8 @@ Public Class dbCertidaoPositiva
         FrmCertidaoPositiva.TxtTestadaPrincipal.Text = row("testada_principal").ToString
         FrmCertidaoPositiva.TxtCompromissario.Text = row("compromissario").ToString
         FrmCertidaoPositiva.txtObservacao.Text = row("observacao").ToString
+        FrmCertidaoPositiva.TxtCnpj.Text = row("cnpj").ToString
+        FrmCertidaoPositiva.TxtInscrEstadual.Text = row("inscr_estadual").ToString
 
     End Sub
 
@@ -1283,7 +1286,7 @@ Public Class dbCertidaoPositiva
             grid.Columns(6).Width = 80
             grid.Columns(7).Width = 80
             grid.Columns(0).HeaderText = "id"
-            grid.Columns(1).HeaderText = "Nr. Certidão"
+            grid.Columns(1).HeaderText = "Exercício"
             grid.Columns(2).HeaderText = "Nr. Certidão"
             grid.Columns(3).HeaderText = "Dt. Emissão"
             grid.Columns(4).HeaderText = "Requerente"
