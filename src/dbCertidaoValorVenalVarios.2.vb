@@ -62,7 +62,7 @@ Public Class dbCertidaoValorVenalVarios
             Dim wktipo As Integer
             ' The count check comes first because max over a year with no rows gives NULL, and the
             ' +1 below cannot be applied to it. With certificates 1 to 7 in the year, the result
-            ' is 8. Any exception also gives 1.
+            ' is 8. Any exception is passed on to the caller.
             CmdCont.CommandText = "Select count(*) from tb_certidao_valorvenal where exercicio = " & exercicio & ""
             CmdCont.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
@@ -79,7 +79,7 @@ Public Class dbCertidaoValorVenalVarios
                 Return 1
             End If
         Catch ex As Exception
-            Return 1
+            Throw
         End Try
     End Function
     Sub Limpar()
@@ -319,8 +319,8 @@ Public Class dbCertidaoValorVenalVarios
         End Try
     End Function
     ''' <summary>
-    ''' The lookup helpers return "Erro" when no row matches or the query fails. That text is stored
-    ''' in the certificate fields as if it were the value.
+    ''' BuscaNomeContribuinte returns "Erro" when no row matches or the query fails. The street, city
+    ''' and state lookups return an empty text then, so no error text is stored in the certificate.
     ''' </summary>
     Function BuscaNomeContribuinte(ByVal Contribuinte As Integer)
         Try
@@ -351,7 +351,7 @@ Public Class dbCertidaoValorVenalVarios
             If Not IsDBNull(zrow("nome")) Then SRet = zrow("nome").ToString
             Return SRet
         Catch ex As Exception
-            Return "Erro"
+            Return ""
         End Try
     End Function
     Function BuscaCidade(ByVal codigo As Integer)
@@ -367,7 +367,7 @@ Public Class dbCertidaoValorVenalVarios
             If Not IsDBNull(zrow("cidnome")) Then SRet = zrow("cidnome").ToString
             Return SRet
         Catch ex As Exception
-            Return "Erro"
+            Return ""
         End Try
     End Function
     Function BuscaEstado(ByVal codigo As Integer)
@@ -383,7 +383,7 @@ Public Class dbCertidaoValorVenalVarios
             If Not IsDBNull(zrow("estadosigla")) Then SRet = zrow("estadosigla").ToString
             Return SRet
         Catch ex As Exception
-            Return "Erro"
+            Return ""
         End Try
     End Function
     Sub AlimentaContribuinteCons()
