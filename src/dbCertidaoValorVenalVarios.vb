@@ -72,8 +72,8 @@ Public Class dbCertidaoValorVenalVarios
     ''' <summary>
     ''' Works out the next certificate number for a year: 1 when the year has no certificates yet,
     ''' otherwise the highest nr_certidao for that year plus one. Example: a year holding
-    ''' certificates 1 to 41 gives a count of 41, a max of 41 and a result of 42. Any exception also
-    ''' yields 1.
+    ''' certificates 1 to 41 gives a count of 41, a max of 41 and a result of 42. Any exception is
+    ''' passed on to the caller.
     ''' </summary>
     Function codigoautomatico(exercicio As Integer)
         Try
@@ -105,8 +105,8 @@ Public Class dbCertidaoValorVenalVarios
 
         Catch ex As Exception
 
-            ' Any failure here falls back to certificate number 1.
-            Return 1
+            ' Any failure here is passed on to the caller.
+            Throw
         End Try
 
     End Function
@@ -331,7 +331,9 @@ Public Class dbCertidaoValorVenalVarios
                 ' empty or non-numeric owner throws at that conversion, and the whole lookup
                 ' returns "N".
                 TxtNomeContribuinte = BuscaNomeContribuinte(TxtContribuinte)
-                TxtEnderecoImovel = BuscaLogradouro(linha("codigo_logradouro").ToString)
+                If IsDBNull(linha("codigo_logradouro")) = False Then
+                    TxtEnderecoImovel = BuscaLogradouro(linha("codigo_logradouro").ToString)
+                End If
                 TxtNumero = linha("numero").ToString
                 TxtBairro = linha("bairro").ToString
                 TxtQuadra = linha("quadra").ToString
