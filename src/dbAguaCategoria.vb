@@ -129,6 +129,7 @@ Public Class dbAguaCategoria
             End If
         Catch ex As Exception
             ' Aqui serão tratados eventuais erros do processo. 
+            MsgBox("Erro na consulta!")
         End Try
     End Sub
 
@@ -217,7 +218,8 @@ Public Class dbAguaCategoria
             conn.Close()
 
         Catch ex As Exception
-            Return MsgBox("Não foi possível gravar o registro: " & ex.Message)
+            MsgBox("Não foi possível gravar o registro: " & ex.Message)
+            Return 0
         End Try
         Return liRetorno
     End Function
@@ -238,7 +240,8 @@ Public Class dbAguaCategoria
 
 
         Catch ex As Exception
-            Return MsgBox("Não foi possível deletar o registro: " & ex.Message)
+            MsgBox("Não foi possível deletar o registro: " & ex.Message)
+            Return 0
         End Try
         Return liRetorno
     End Function
