@@ -110,9 +110,10 @@ Public Class dbAguaIsencao
 
             conn.Close()
         Catch ex As Exception
-            ' On failure the user sees the message, and the function returns the MsgBox result
-            ' rather than a row count.
-            Return MsgBox("Não foi possível gravar o registro: " & ex.Message)
+            ' On failure the user sees the message, and the function returns 0 rows.
+            conn.Close()
+            MsgBox("Não foi possível gravar o registro: " & ex.Message)
+            Return 0
         End Try
 
         ' On success this is the number of rows affected by the INSERT or UPDATE.
@@ -162,6 +163,7 @@ Public Class dbAguaIsencao
 
         Catch ex As Exception
             ' On error the MsgBox result is returned in place of resp.
+            conn.Close()
             Return MsgBox("Não foi possível deletar o registro: " & ex.Message)
         End Try
 
@@ -205,6 +207,7 @@ Public Class dbAguaIsencao
             grid.DataMember = tabela.ToString
 
         Catch ex As Exception
+            conn.Close()
             MsgBox("Erro ao buscar os dados no banco de dados : " & ex.Message)
         End Try
     End Sub
