@@ -35,7 +35,7 @@ Public Class dbAguaIsencao
     ''' <summary>
     ''' Inserts when no row has this id, and the database assigns the new id. Otherwise only
     ''' lei_decreto is updated, so the period and consumption range of an existing rule never change
-    ''' here. Returns the affected row count, or the MsgBox result on error.
+    ''' here. Returns the affected row count, or 0 on error.
     ''' </summary>
     Public Function Gravar(id As Integer, periodo_ini As Date, periodo_fin As Date, consumo_ini As Integer, consumo_fin As Integer, lei_decreto As String)
         Dim Contador As New SqlClient.SqlCommand("", conn), Resultado As Integer
@@ -70,7 +70,8 @@ Public Class dbAguaIsencao
             If Resultado > 0 AndAlso Contador.CommandText.StartsWith("INSERT") Then FrmAguaIsencao.TxtCodigo.Text = fIdentity()
             conn.Close()
         Catch excecao As Exception
-            Return MsgBox("Não foi possível gravar o registro: " & excecao.Message)
+            MsgBox("Não foi possível gravar o registro: " & excecao.Message)
+            Return 0
         Finally
             conn.Close()
             Contador.Dispose()
