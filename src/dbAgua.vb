@@ -443,7 +443,7 @@ Public Class dbAguaRelConsumo
 
     ''' <summary>
     ''' Returns alternating label/consumption entries for the twelve months ending at mes/ano. A
-    ''' month with no reading between two found readings is filled with a generated label and 0.
+    ''' month with no reading is filled with a generated label and 0.
     ''' Returns Nothing if the query fails.
     ''' </summary>
     Public Function BuscarLeiturasAnteriores(ByVal Cadastro As Double, ByVal mes As Integer, ByVal ano As Integer)
@@ -517,7 +517,12 @@ Public Class dbAguaRelConsumo
                 Loop
             Next
 
-            ' Months older than the last reading row are not padded here; Gravar pads them.
+            ' When the rows run out, the remaining months are filled as months with no reading.
+            Do While array.Count < 24
+                array.Add(New System.Globalization.CultureInfo("pt-PT").DateTimeFormat.GetMonthName(ws_mes).ToLower & "/" & ws_ano)
+                array.Add(0)
+                If ws_mes = 1 Then ws_mes = 12 : ws_ano -= 1 Else ws_mes -= 1
+            Loop
             Return array
         Catch ex As Exception
             Return Nothing
