@@ -93,7 +93,7 @@ Public Class dbAguaRelConsumo
 
     ''' <summary>
     ''' Builds twelve month entries counting back from mes/ano, as alternating description and
-    ''' consumption. A month with no reading gets the current culture's month name in lower case,
+    ''' consumption. A month with no reading gets the Portuguese month name in lower case,
     ''' "/" and the year, with consumption 0. Returns Nothing on any error.
     ''' </summary>
     Public Function BuscarLeiturasAnteriores(Cadastro As Double, mes As Integer, ano As Integer)
@@ -128,7 +128,7 @@ NovaLeitura:
                     consumos.Add(infodescricao)
                     consumos.Add(infoconsumo)
                 Else
-                    consumos.Add(Globalization.DateTimeFormatInfo.CurrentInfo.GetMonthName(wmes).ToLower & "/" & wano)
+                    consumos.Add(New Globalization.CultureInfo("pt-PT").DateTimeFormat.GetMonthName(wmes).ToLower & "/" & wano)
                     consumos.Add(0)
                     modobi = "S"
                 End If
@@ -147,7 +147,7 @@ NovaLeitura:
             Next
             ' When the rows run out, the remaining months are filled as months with no reading.
             Do While consumos.Count < 24
-                consumos.Add(Globalization.DateTimeFormatInfo.CurrentInfo.GetMonthName(wmes).ToLower & "/" & wano)
+                consumos.Add(New Globalization.CultureInfo("pt-PT").DateTimeFormat.GetMonthName(wmes).ToLower & "/" & wano)
                 consumos.Add(0)
                 If wmes = 1 Then wmes = 12 : wano = wano - 1 Else wmes = wmes - 1
             Loop
