@@ -5,7 +5,7 @@ Public Class dbAguaDadosEstatisticos
     ''' <summary>
     ''' Shows how many connections each category has as of the chosen year: it fills a three-column
     ''' grid (category code, description, count) and then writes the total to the form's quantity
-    ''' box; any exception after the query ends the method silently.
+    ''' box; any exception after the query is shown and ends the method.
     ''' </summary>
     Public Sub ConsultaLigacoes(ByVal grid As DataGridView, ByVal exercicio As Int32)
         Try
@@ -30,7 +30,7 @@ Public Class dbAguaDadosEstatisticos
                 ' keys or unique rules while it loads.
                 ds.EnforceConstraints = False
                 daI.Fill(ds)
-            Catch exc As OleDb.OleDbException
+            Catch exc As SqlException
                 Throw New Exception("Erro BD : " & exc.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -62,7 +62,7 @@ Public Class dbAguaDadosEstatisticos
             ' it matches only when the caller passed DtGrid.
             SomarValorGrid()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -94,7 +94,7 @@ Public Class dbAguaDadosEstatisticos
 
                 ds.EnforceConstraints = False
                 daI.Fill(ds)
-            Catch exc As OleDb.OleDbException
+            Catch exc As SqlException
                 Throw New Exception("Erro BD : " & exc.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -116,7 +116,7 @@ Public Class dbAguaDadosEstatisticos
 
             SomarValorGridSituacao()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -150,7 +150,7 @@ Public Class dbAguaDadosEstatisticos
 
                 ds.EnforceConstraints = False
                 daI.Fill(ds)
-            Catch exc As OleDb.OleDbException
+            Catch exc As SqlException
                 Throw New Exception("Erro BD : " & exc.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -172,7 +172,7 @@ Public Class dbAguaDadosEstatisticos
 
             SomarValorGridMicromedido()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -210,7 +210,7 @@ Public Class dbAguaDadosEstatisticos
 
                 ds.EnforceConstraints = False
                 daI.Fill(ds)
-            Catch exc As OleDb.OleDbException
+            Catch exc As SqlException
                 Throw New Exception("Erro BD : " & exc.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -235,7 +235,7 @@ Public Class dbAguaDadosEstatisticos
 
             SomarValorGridFaturado()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
