@@ -88,7 +88,7 @@ Public Class dbAguaDadosEstatisticos
                 ds.EnforceConstraints = False
 
                 da.Fill(ds)
-            Catch sqlex As OleDbException
+            Catch sqlex As SqlException
                 Throw New Exception("Erro BD : " & sqlex.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -107,6 +107,7 @@ Public Class dbAguaDadosEstatisticos
             grid.Columns(1).HeaderText = "Qtd."
             SomarValorGridSituacao()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -141,7 +142,7 @@ Public Class dbAguaDadosEstatisticos
                 ds.EnforceConstraints = False
 
                 da.Fill(ds)
-            Catch sqlex As OleDbException
+            Catch sqlex As SqlException
                 Throw New Exception("Erro BD : " & sqlex.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -160,6 +161,7 @@ Public Class dbAguaDadosEstatisticos
 
             SomarValorGridMicromedido()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -196,7 +198,7 @@ Public Class dbAguaDadosEstatisticos
                 ds.EnforceConstraints = False
 
                 da.Fill(ds)
-            Catch sqlex As OleDbException
+            Catch sqlex As SqlException
                 Throw New Exception("Erro BD : " & sqlex.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -219,6 +221,7 @@ Public Class dbAguaDadosEstatisticos
             ' The total is read from DtGridFaturado column 2, the sum column.
             SomarValorGridFaturado()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
