@@ -28,7 +28,7 @@ Public Class dbAguaImportaImoveis
             FrmAguaImportaImoveis.CmbCod_Setor.ValueMember = "codigo"
 
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os setores")
         End Try
     End Sub
 
@@ -44,7 +44,7 @@ Public Class dbAguaImportaImoveis
             FrmAguaImportaImoveis.CmbCodigo_Isencao.ValueMember = "codigo"
 
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar as isenções")
         End Try
     End Sub
 
@@ -61,14 +61,14 @@ Public Class dbAguaImportaImoveis
             FrmAguaImportaImoveis.CmbCodigo_Cobranca.ValueMember = "codigo"
 
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os códigos de cobrança")
         End Try
     End Sub
 
 
     ''' <summary>
-    ''' This loader takes the target combo as a parameter instead of using the form directly. It is
-    ''' the only loader here that tells the user when it fails.
+    ''' This loader takes the target combo as a parameter instead of using the form directly. Like
+    ''' the other loaders, it tells the user when it fails.
     ''' </summary>
     Public Sub AlimentaCategoria(categoria As ComboBox)
         Try
