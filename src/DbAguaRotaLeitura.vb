@@ -14,8 +14,8 @@ Public Class DbAguaRotaLeitura
     Public Sub AlimentaLeiturista()
         Try
             ' The display text is "code - name", cast to varchar, sorted by name. ValueMember is
-            ' codigo, so SelectedValue gives the reader's code. Any error is swallowed silently
-            ' and leaves the combo unbound.
+            ' codigo, so SelectedValue gives the reader's code. An error is shown and leaves the
+            ' combo unbound.
             Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome", conn)
             Dim ds As New DataSet
             da.Fill(ds)
@@ -24,6 +24,7 @@ Public Class DbAguaRotaLeitura
             FrmAguaRotaLeitura.CmbCodigo_Leiturista.ValueMember = "codigo"
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -39,6 +40,7 @@ Public Class DbAguaRotaLeitura
             FrmAguaRotaLeitura.CmbLogradouro.ValueMember = "codigo"
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -75,22 +77,22 @@ Public Class DbAguaRotaLeitura
         End Try
     End Function
     ''' <summary>
-    ''' Returns the highest sequencia over every row of the reader, whatever the route. If the
-    ''' reader has no rows, MAX returns NULL and CInt of DBNull throws. The Catch then returns 0, so
-    ''' an empty reader yields 0. For rows with 1, 4 and 7 the result is 7.
+    ''' Returns the highest sequencia within the given route of the reader; a route with no rows
+    ''' gives NULL, returned as 0. For rows with 1, 4 and 7 the result is 7. Errors go to the caller.
     ''' </summary>
     Public Function BuscaSequencia(ByVal leiturista As Integer, ByVal rota As Integer)
         Try
             Dim command As SqlCommand = New SqlCommand("", conn)
-            command.CommandText = "Select max(sequencia) from tb_agua_rotaleitura where leiturista = " & leiturista
+            command.CommandText = "Select max(sequencia) from tb_agua_rotaleitura where leiturista = " & leiturista & " and rota = @rota"
+            command.Parameters.Add("@rota", SqlDbType.Int).Value = rota
             command.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
-            Dim coluna As Integer = CInt(command.ExecuteScalar)
+            Dim coluna As Object = command.ExecuteScalar
             conn.Close()
-            Return coluna
+            Return If(IsDBNull(coluna), 0, CInt(coluna))
 
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
 
@@ -98,6 +100,7 @@ Public Class DbAguaRotaLeitura
     ''' Moves every row of this reader and route at or after sequencia down one place, which opens a
     ''' slot. For example, rows 1, 2, 3 with sequencia 2 become 1, 3, 4. An UPDATE returns no result
     ''' set, so ExecuteScalar gives Nothing and the function returns 0 whether or not rows changed.
+    ''' Errors go to the caller.
     ''' </summary>
     Public Function AlterarSequencia(ByVal leiturista As Integer, ByVal rota As Integer, ByVal sequencia As Integer)
         Try
@@ -110,7 +113,7 @@ Public Class DbAguaRotaLeitura
             Return coluna
 
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
     Public Sub Incluir(ByVal leiturista As Integer, ByVal logradouro As Integer, ByVal sequencia As Integer, ByVal rota As Integer)
