@@ -83,17 +83,23 @@ Public Class FrmAguaRotaLeitura
             Return
         End If
 
-        If TxtSequencia.Text = "" Then
-            ' With no position typed, the street goes to the end of the route. For example, if the
-            ' highest sequence is 4, the new street gets 5.
-            nseq = objAguaRotaLeitura.BuscaSequencia(CmbCodigo_Leiturista.SelectedValue, TxtRota.Text) + 1
-        Else
-            'alterar sequencia na rota
-            objAguaRotaLeitura.AlterarSequencia(CmbCodigo_Leiturista.SelectedValue, TxtRota.Text, TxtSequencia.Text)
-            ' AlterarSequencia runs before Incluir, so whatever it changes in the route's
-            ' sequences cannot affect the row being added.
-            nseq = TxtSequencia.Text
-        End If
+        Try
+            If TxtSequencia.Text = "" Then
+                ' With no position typed, the street goes to the end of the route. For example, if the
+                ' highest sequence is 4, the new street gets 5.
+                nseq = objAguaRotaLeitura.BuscaSequencia(CmbCodigo_Leiturista.SelectedValue, TxtRota.Text) + 1
+            Else
+                'alterar sequencia na rota
+                objAguaRotaLeitura.AlterarSequencia(CmbCodigo_Leiturista.SelectedValue, TxtRota.Text, TxtSequencia.Text)
+                ' AlterarSequencia runs before Incluir, so whatever it changes in the route's
+                ' sequences cannot affect the row being added.
+                nseq = TxtSequencia.Text
+            End If
+        Catch ex As Exception
+            ' A failed lookup or shift adds nothing, so no sequence is given twice.
+            MsgBox(ex.Message)
+            Return
+        End Try
 
         'inclui logradouro na rota
         objAguaRotaLeitura.Incluir(CmbCodigo_Leiturista.SelectedValue, CmbLogradouro.SelectedValue, nseq, TxtRota.Text)
