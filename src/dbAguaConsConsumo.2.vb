@@ -10,7 +10,7 @@ Public Class dbAguaConsConsumo
     Public Sub AlimentaContribuinte()
         Try
             ' Only taxpayers without dt_exclusao are listed, sorted by name. If the query
-            ' fails, the combo keeps its previous contents.
+            ' fails, a message is shown and the combo keeps its previous contents.
             Dim adapter As New SqlClient.SqlDataAdapter("select codigo,nome from tb_contribuinte where dt_exclusao is null order by nome", conn)
             Dim ds As New DataSet()
             adapter.Fill(ds)
@@ -18,7 +18,7 @@ Public Class dbAguaConsConsumo
             FrmAguaConsConsumo.CmbContribuinte.DisplayMember = "nome"
             FrmAguaConsConsumo.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox("Erro na Consulta!")
         End Try
 
     End Sub
