@@ -28,7 +28,7 @@ Public Class dbAguaExtratoLancamento
         FrmAguaExtratoLancamento.CmbContribuinte.ValueMember = "cadastro"
 
     Catch ex As Exception
-
+        MsgBox("Erro ao carregar os contribuintes")
     End Try
     End Sub
     ''' <summary>
@@ -45,7 +45,7 @@ Public Class dbAguaExtratoLancamento
             FrmAguaExtratoLancamento.CmbContribuinte1.ValueMember = "cadastro"
 
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os contribuintes")
         End Try
     End Sub
     Public Sub AlimentaCategoria()
@@ -74,11 +74,15 @@ Public Class dbAguaExtratoLancamento
         cmd.CommandText = "Select count(*) from tb_cadlig_agua where cadastro = @cadastro"
         cmd.Parameters.AddWithValue("@cadastro", cadastro)
         cmd.Connection = conn
-        If conn.State = ConnectionState.Closed Then
-            conn.Open()
-        End If
-        Dim resultado As Integer = cmd.ExecuteScalar
-        conn.Close()
+        Dim resultado As Integer
+        Try
+            If conn.State = ConnectionState.Closed Then
+                conn.Open()
+            End If
+            resultado = cmd.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
         If resultado = 0 Then
             Return "Erro"
         Else
