@@ -368,6 +368,7 @@ Public Class Agua2Tests
         Assert.Contains("Davi Represa", texto)
         Assert.Contains(" 30", texto)
         Assert.Contains(" 21", texto)
+        Assert.Contains("dezembro/2094 0", texto)
         f.Close()
     End Sub
 
@@ -721,6 +722,22 @@ Public Class Agua2Tests
         f.TxtCodigoFin.Text = "980003"
         Assert.Contains("Ligações: 3", Impresso(Sub() f.Button1.PerformClick()))
         f.Close()
+    End Sub
+
+    ' Rota de leitura: a street added at the end of a reader's route takes the next sequence of
+    ' that route, whatever the reader's other routes hold.
+    <Fact>
+    Public Sub RouteStreetTakesTheNextSequenceOfItsRoute()
+        DatabaseFixture.Scalar("delete from tb_leiturista_agua where codigo = 97; insert into tb_leiturista_agua (codigo, nome) values (97, 'Leitor Três');" &
+            " delete from tb_agua_rotaleitura where leiturista = 97; insert into tb_agua_rotaleitura (leiturista, logradouro, sequencia, rota) values (97, 9801, 5, 1)")
+        Dim f = Forms.FrmAguaRotaLeitura
+        f.Show()
+        f.TxtRota.Text = "2"
+        f.CmbCodigo_Leiturista.SelectedValue = 97
+        f.CmbLogradouro.SelectedValue = 9802
+        Caixas(Sub() f.Button2.PerformClick())
+        f.Close()
+        Assert.Equal(1D, N("select sequencia from tb_agua_rotaleitura where leiturista = 97 and rota = 2"))
     End Sub
 
 End Class
