@@ -318,6 +318,10 @@ Public Class dbAguaOS
     ''' </summary>
     Sub Gravar(ByVal id As String, ByVal data_hora_abertura As String, ByVal codigo_servico As String, ByVal codigo_ocorrencia As String, ByVal cadastro_ligacao As String, ByVal observacoes As String, ByVal valor_servico As Decimal, ByVal qtd_parcela As String, ByVal prioridade As String, ByVal previsao_conclusao As String, ByVal contribuinte_requerente As Double, ByVal ano_inicio_cobranca As String, ByVal mes_inicio_cobranca As String, ByVal status As String)
         Try
+            If valor_servico > 0 And status <> "A" And (ano_inicio_cobranca = "" Or mes_inicio_cobranca = "" Or qtd_parcela = "") Then
+                Throw New Exception("Informe o ano e o mês de início da cobrança e a quantidade de parcelas.")
+            End If
+
             Dim WkRecNum As Double = 0
             Dim cmd As New SqlCommand("", conn)
 
@@ -383,10 +387,9 @@ Public Class dbAguaOS
             conn.Close()
 
             ' Instalments are written for every status except "A", using the id from fIdentity.
-            ' ano_inicio_cobranca and mes_inicio_cobranca become Integer here, so empty text fails
-            ' at this call even though the insert above stored them as NULL.
+            ' Blank year, month or count was refused above, before the insert.
             If valor_servico > 0 And status <> "A" Then
-                GravarItens(WkRecNum, ano_inicio_cobranca, mes_inicio_cobranca, valor_servico, qtd_parcela, codigo_servico, cadastro_ligacao)
+                If GravarItens(WkRecNum, ano_inicio_cobranca, mes_inicio_cobranca, valor_servico, qtd_parcela, codigo_servico, cadastro_ligacao) = "Erro" Then Throw New Exception("As parcelas da Ordem de Serviço não foram gravadas.")
             End If
 
             If status = "N" Then
@@ -473,6 +476,7 @@ Public Class dbAguaOS
 
             Return ""
         Catch ex As Exception
+            conn.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
