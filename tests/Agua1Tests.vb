@@ -282,6 +282,9 @@ Public Class Agua1Tests
         Assert.True(os > 0)
         Assert.Equal(True, db.EncerrarOS(os, New Date(2093, 7, 3), "Cavalete trocado"))
         Assert.Equal("Cavalete trocado", DatabaseFixture.Scalar("select conclusao from tb_agua_os where id = " & os))
+        ' A charged order left without its billing month (Limpar leaves it blank) is refused whole.
+        Assert.ThrowsAny(Of Exception)(Sub() db.Gravar("", "2093-07-02 09:00", "1", "2", "970001", "Religação sem mês", 30D, "2", "1", "2093-07-05", 9701, "2093", "", "N"))
+        Assert.Equal(0, N("select count(*) from tb_agua_os where observacoes = 'Religação sem mês'"))
         Forms.FrmAguaOS.Close()
     End Sub
 
