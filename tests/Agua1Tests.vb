@@ -338,6 +338,25 @@ Public Class Agua1Tests
         f.Close()
     End Sub
 
+    ' Controle de corte: the extract of overdue bills takes only the connections left ticked.
+    <Fact>
+    Public Sub CutControlExtractTakesOnlyTickedConnections()
+        DatabaseFixture.Scalar("delete from tb_cadastro_financeiro where sistema = 1 and seqsistema in (970001, 970002) and ano = 2093;" &
+            " insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento)" &
+            " values (9701, 1, 970001, 2093, 1, 1, 0, 0, 10, '2093-02-10'), (9702, 1, 970002, 2093, 1, 1, 0, 0, 20, '2093-02-10')")
+        Dim f = Forms.FrmAgua_ControleCorte
+        f.Show()
+        Dim db As New dbAgua_ControleCorte
+        db.DeletaDados(1)
+        db.ConsultaDivida(New Date(2093, 2, 1), New Date(2093, 2, 28), 1, "", "")
+        f.GridItens.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("cadastro").Value) = "970002").Cells("seleciona").Value = False
+        Dim geracao = CInt(db.GravaExtrato(New Date(2093, 2, 1), New Date(2093, 2, 28)))
+        f.Close()
+        DatabaseFixture.Scalar("delete from tb_cadastro_financeiro where sistema = 1 and seqsistema in (970001, 970002) and ano = 2093")
+        Assert.Equal(1, N("select count(*) from tb_consulta_debito where usuario = 1 and codigo_geracao = " & geracao & " and seqsistema = 970001"))
+        Assert.Equal(0, N("select count(*) from tb_consulta_debito where usuario = 1 and codigo_geracao = " & geracao & " and seqsistema = 970002"))
+    End Sub
+
     ' Outras Informações: a figure put in (its query, with @ANO and @MES) shows with its result.
     <Fact>
     Public Sub OtherInformationShowsAStoredFigure()
