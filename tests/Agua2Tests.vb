@@ -616,6 +616,24 @@ Public Class Agua2Tests
         f.Close()
         Dim linhas = IO.File.ReadAllLines(IO.Directory.GetFiles(pasta, "*.txt").Single())
         Assert.Equal(3, linhas.Count(Function(l) l.StartsWith("E") AndAlso l.Contains("98000")))
+        ' Firm 13 by street and number, narrowed by a delivery-sequence range.
+        DatabaseFixture.Scalar("update tb_cadlig_agua set sequencia_entrega = sequencia where cadastro between 980001 and 980003")
+        CadSis.WkCodFirma = 13
+        IO.Directory.Delete(pasta, True)
+        f = Forms.FrmAguaArquivoTexto
+        f.Show()
+        f.cmbTipo.SelectedIndex = 1
+        f.txtCaminho.Text = pasta
+        f.txtExercicio.Text = "2095"
+        f.txtMes.Text = "5"
+        f.CmbLeiturista.SelectedValue = 98
+        f.ChLogradouro.Checked = True
+        f.txtSequenciaIni.Text = "2"
+        f.txtSequenciaFin.Text = "3"
+        Caixas(Sub() f.btnGerar.PerformClick())
+        f.Close()
+        linhas = IO.File.ReadAllLines(IO.Directory.GetFiles(pasta, "*.txt").Single())
+        Assert.Equal(2, linhas.Count(Function(l) l.StartsWith("E") AndAlso l.Contains("98000")))
     End Sub
 
     ' The bills' message goes out as A02 lines broken between words, none of its text lost or
