@@ -33,8 +33,8 @@ Public Class dbExecucao_Exclusao
         End Try
     End Sub
     ''' <summary>
-    ''' Shows a record whose id is greater than the given one, taking the first row the query
-    ''' returns. With no such row, Rows(0) throws and the exception is discarded, so the form keeps
+    ''' Shows the record with the nearest id greater than the given one.
+    ''' With no such row, Rows(0) throws and the exception is discarded, so the form keeps
     ''' the current record.
     ''' </summary>
     Public Sub moveproximo(ByVal id As Double)
@@ -42,7 +42,7 @@ Public Class dbExecucao_Exclusao
 
             Dim dTable As DataRow
             Dim ds As New DataSet
-            Dim da As New SqlClient.SqlDataAdapter("Select * from tb_execucao_exclusao where id > @id", conn)
+            Dim da As New SqlClient.SqlDataAdapter("Select * from tb_execucao_exclusao where id > @id order by id", conn)
 
             da.SelectCommand.Parameters.Add("@id", SqlDbType.BigInt).Value = id
 
