@@ -171,6 +171,7 @@ Public Class dbAgua_ControleCorte
         Try
 
             For Each row As DataGridViewRow In FrmAgua_ControleCorte.GridItens.Rows
+                If Not CBool(row.Cells(0).Value) Then Continue For
                 ' Reads the cell by the column name "cadastro", so the grid column must keep that
                 ' name.
                 seqsistema = row.Cells("cadastro").Value
