@@ -193,6 +193,8 @@ Public Class dbAguaOS
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -219,6 +221,8 @@ Public Class dbAguaOS
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -267,6 +271,8 @@ Public Class dbAguaOS
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
