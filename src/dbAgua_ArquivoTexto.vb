@@ -242,7 +242,7 @@ Partial Public Class dbAgua_ArquivoTexto
             Sql1.SelectCommand.Parameters.Add("@exercicio", SqlDbType.VarChar).Value = exercicio
             Sql1.Fill(dt)
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return dt
@@ -264,7 +264,7 @@ Partial Public Class dbAgua_ArquivoTexto
             Sql1.SelectCommand.Parameters.Add("@exercicio", SqlDbType.VarChar).Value = exercicio
             Sql1.Fill(dt)
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return dt
@@ -307,7 +307,7 @@ Partial Public Class dbAgua_ArquivoTexto
             Dim Sql1 As New SqlClient.SqlDataAdapter("SELECT [dbo].[tb_anormalidade_agua].[codigo], [dbo].[tb_anormalidade_agua].[descricao],[dbo].[tb_anormalidade_agua].[zerar_leitura_ant],[dbo].[tb_anormalidade_agua].[media],[dbo].[tb_anormalidade_agua].[m3_inicial] FROM [dbo].[tb_anormalidade_agua]", CadSis.conn)
             Sql1.Fill(dt)
         Catch ex As Exception
-
+            Throw
         End Try
 
 
@@ -324,7 +324,7 @@ Partial Public Class dbAgua_ArquivoTexto
             Sql1.Fill(dt)
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return dt
@@ -346,7 +346,7 @@ Partial Public Class dbAgua_ArquivoTexto
             Sql1.Fill(dt)
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return dt
