@@ -30,6 +30,7 @@ Partial Public Class dbAgua_ArquivoTexto
             da.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             da.Fill(dt)
         Catch ex As Exception
+            Throw
         End Try
         Return dt
     End Function
@@ -46,6 +47,7 @@ Partial Public Class dbAgua_ArquivoTexto
             da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             da.Fill(dt)
         Catch ex As Exception
+            Throw
         End Try
         Return dt
     End Function
@@ -98,6 +100,7 @@ Partial Public Class dbAgua_ArquivoTexto
             da.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             da.Fill(dt)
         Catch ex As Exception
+            Throw
         End Try
         Return dt
     End Function
