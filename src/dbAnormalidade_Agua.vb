@@ -60,8 +60,8 @@ Public Class dbAnormalidade_Agua
     End Function
 
     ''' <summary>
-    ''' Loads the record with the lowest code into the form. When the table is empty, the form is
-    ''' not touched, and all errors are swallowed.
+    ''' Loads the record with the lowest code into the form. When the table is empty the form is
+    ''' not touched; a database error is shown to the user.
     ''' </summary>
     Public Sub MovePrimeiro()
 
@@ -99,7 +99,8 @@ Public Class dbAnormalidade_Agua
            End If
 
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -143,7 +144,8 @@ Public Class dbAnormalidade_Agua
            End If
 
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -186,7 +188,8 @@ Public Class dbAnormalidade_Agua
            End If
 
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -226,7 +229,8 @@ Public Class dbAnormalidade_Agua
            End If
 
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -336,18 +340,21 @@ Public Class dbAnormalidade_Agua
       comando.Parameters.Add("@zerar_leitura_ant", SqlDbType.VarChar, 3).Value = zerar_leitura_ant
       comando.Parameters.Add("@media", SqlDbType.VarChar, 1).Value = media
 
-      If conn.State = ConnectionState.Closed Then
-         conn.Open()
-      End If
+      Try
+         If conn.State = ConnectionState.Closed Then
+            conn.Open()
+         End If
 
-      comando.ExecuteNonQuery()
-      conn.Close()
+         comando.ExecuteNonQuery()
+      Finally
+         conn.Close()
+      End Try
 
    End Sub
 
    ''' <summary>
    ''' Clears the form and then fills it with the row for this code. When no row exists, Rows(0)
-   ''' throws after the form has been cleared. The Move methods swallow that exception, but other
+   ''' throws after the form has been cleared. The Move methods show that exception, and other
    ''' callers receive it.
    ''' </summary>
    Public Sub Carregar(ByVal codigo As Integer)
