@@ -151,7 +151,7 @@ Public Class dbCadLeitura_Agua
     Public Sub AlimentaLeiturista()
         Try
             Dim adapter As SqlClient.SqlDataAdapter
-            adapter = New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar)) as coluna12 FROM tb_leiturista_agua order by nome", conn)
+            adapter = New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome", conn)
             Dim ds As New DataSet
             adapter.Fill(ds)
             FrmCadLeitura_Agua.CmbCodigo_Leiturista.DataSource = ds.Tables(0).DefaultView
