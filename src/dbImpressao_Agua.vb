@@ -41,9 +41,7 @@ Public Class dbImpressao_Agua
 
         Try
 
-            ' In SQL Server, a cast to varchar with no length gives at most 30 characters, so
-            ' longer names are cut in the label.
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar)) as coluna12 FROM tb_leiturista_agua order by nome", conn)
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmImpressao_Agua.CmbCodigo_Leiturista.DataSource = ds.Tables(0).DefaultView
