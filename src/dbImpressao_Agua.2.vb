@@ -25,7 +25,7 @@ Public Class dbImpressao_Agua
     ''' </summary>
     Public Sub AlimentaLeiturista()
         Try
-            Dim da_leiturista As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar)) as coluna12 FROM tb_leiturista_agua order by nome", conn)
+            Dim da_leiturista As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome", conn)
             Dim ds_leiturista As New DataSet
             da_leiturista.Fill(ds_leiturista)
             FrmImpressao_Agua.CmbCodigo_Leiturista.DataSource = ds_leiturista.Tables(0).DefaultView
