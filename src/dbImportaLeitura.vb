@@ -31,7 +31,7 @@ Public Class dbImportaLeitura
 
 
             'MONTAGEM DA CONSULTA DO GRID
-            strsql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar)) as coluna12 FROM tb_leiturista_agua order by nome"
+            strsql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome"
 
             adapter = New SqlDataAdapter(strsql, conn)
             dt = New DataSet
