@@ -20,7 +20,7 @@ Public Class dbImportaLeitura
     Public Sub AlimentaLeiturista()
         Try
             ' Lists each reader as "codigo - nome". On error the combo is left unbound.
-            Dim daldg1 As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar)) as coluna12 FROM tb_leiturista_agua order by nome", CadSis.conn)
+            Dim daldg1 As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome", CadSis.conn)
             Dim dsldg1 As New DataSet()
             daldg1.Fill(dsldg1)
             FrmImportaLeitura.CmbCodigo_Leiturista.DataSource = dsldg1.Tables(0).DefaultView
