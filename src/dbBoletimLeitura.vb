@@ -26,7 +26,7 @@ Public Class dbBoletimLeitura
     End Sub
 
     Sub AlimentaLeiturista()
-        Dim da As New SqlDataAdapter("SELECT codigo, (cast(codigo as varchar) + ' - ' + cast(nome as varchar)) as coluna12 FROM tb_leiturista_agua order by nome", conn)
+        Dim da As New SqlDataAdapter("SELECT codigo, (cast(codigo as varchar) + ' - ' + cast(nome as varchar(max))) as coluna12 FROM tb_leiturista_agua order by nome", conn)
         Dim ds As New DataSet
         da.Fill(ds)
         FrmBoletimLeitura.CmbCodigo_Leiturista.DataSource = ds.Tables(0).DefaultView
