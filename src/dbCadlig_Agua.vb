@@ -1028,9 +1028,8 @@ Public Class dbCadlig_Agua
         FrmCadlig_Agua.CmbCategoria.SelectedValue = -1
         FrmCadlig_Agua.TxtEconomias.Text = ""
         FrmCadlig_Agua.TxtCodCompromissario.Text = ""
-        ' Only the links and consumption grids are cleared here; the benefits grid is refilled by
-        ' CarregaBeneficios during Carregar.
         FrmCadlig_Agua.GridItens.Rows.Clear()
+        FrmCadlig_Agua.GridBeneficios.Rows.Clear()
         FrmCadlig_Agua.DtGridConsumo.Rows.Clear()
     End Sub
 
