@@ -1173,6 +1173,7 @@ Public Class dbCadlig_Agua
             FrmCadlig_Agua.CmbContribuinte.DisplayMember = "nome"
             FrmCadlig_Agua.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os contribuintes")
         End Try
     End Sub
 
