@@ -1112,8 +1112,11 @@ Continuar:
         sqlc.Parameters.Add("@valor_servicos_isento", SqlDbType.Decimal).Value = valor_servicos_isento
 
         con.Open()
-        sqlc.ExecuteNonQuery()
-        con.Close()
+        Try
+            sqlc.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
     End Sub
 
     ''' <summary>
