@@ -1191,7 +1191,7 @@ Continuar:
         If consumo > wlimite_fin Then
             wlimite_consumo = consumo - wlimite_fin
             Dim ds1 As New DataSet
-            Dim da1 As New SqlClient.SqlDataAdapter("Select top 1 *  from tb_agua_faixa_valores where exercicio = " & exercicio & " and categoria = @categoria and tipo_cobranca = 'M³' and limite_fin >=@limite", con)
+            Dim da1 As New SqlClient.SqlDataAdapter("Select top 1 *  from tb_agua_faixa_valores where exercicio = " & exercicio & " and categoria = @categoria and tipo_cobranca = 'M³' and limite_fin >=@limite order by limite_fin", con)
             da1.SelectCommand.Parameters.Add("@limite", SqlDbType.Decimal).Value = consumo
             da1.SelectCommand.Parameters.Add("@categoria", SqlDbType.Int).Value = categoria
             da1.Fill(ds1)
