@@ -269,13 +269,13 @@ Public Class dbCalculo_Agua_Simulacao
                         wDescAntecipado -= WDescValor
                     End If
                     ' Rounding each share to cents can leave the total taken off WNovoValor. The
-                    ' gap (taken minus WNovoValor) is then moved through the remainders in the
+                    ' gap (WNovoValor minus taken) is then moved through the remainders in the
                     ' order credit, exemption, advance, punctuality. That differs from the
                     ' apportioning order above, where punctuality comes before advance. A negative
                     ' gap is smaller than any non-negative remainder, so when the credit remainder
                     ' is not negative, all of it lands on the credit and raises it.
                     If WDescAplicado <> WNovoValor Then
-                        WDiferenca = WDescAplicado - WNovoValor
+                        WDiferenca = WNovoValor - WDescAplicado
                         If WDiferenca < WDesCred Then
                             WDesCred -= WDiferenca
                             WDiferenca = 0
