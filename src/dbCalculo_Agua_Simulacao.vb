@@ -2170,7 +2170,7 @@ Public Class dbCalculo_Agua_Simulacao
             da.SelectCommand.CommandTimeout = 120
             da.Fill(ds)
             For Each row As DataRow In ds.Tables(0).Rows
-                If row.Item("codigo_anormalidade") > 0 Then
+                If Not IsDBNull(row.Item("codigo_anormalidade")) AndAlso row.Item("codigo_anormalidade") > 0 Then
                     valor_anterior = valor_anterior + 1
                 Else
                     Exit For
