@@ -926,7 +926,7 @@ Public Class dbCalculo_Agua_Simulacao
                         WValorEsgoto = Round(WValorAgua * 50 / 100, 2)
                     End If
                 End If
-                If WkCodFirma = 60 AndAlso WValorEsgoto > 0 AndAlso Mid(situacao, 1, 1) = 2 AndAlso WCodigo_Anormalidade = 0 Then
+                If WkCodFirma = 60 AndAlso WValorEsgoto > 0 AndAlso Mid(situacao, 1, 1) = "2" AndAlso WCodigo_Anormalidade = 0 Then
                     If Mid(WEsgoto, 1, 1) = "1" Or Mid(WEsgoto, 1, 1) = "S" Then
                         ' Takes 20% off sewage, rounded to cents, so 25.00 becomes 20.00.
                         WValorEsgoto = WValorEsgoto - Round(WValorEsgoto * 20 / 100, 2)
