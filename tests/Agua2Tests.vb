@@ -530,13 +530,14 @@ Public Class Agua2Tests
 
     ' A credit left from an earlier month is taken off the next bill (checked by hand: 10,00 on a
     ' 32,50 bill is 30,77 %, so water 20,00 gives up 6,15, sewage 10,00 gives 3,08 and the fee
-    ' 2,50 gives 0,77) and is marked as used by that month.
+    ' 2,50 gives 0,77) and is marked as used by that month. Shares that round short of the credit
+    ' take the rest off water: 0,07 on 59,50 takes 0,04 and 0,02, then 0,01 more off water.
     <Fact>
     Public Sub EarlierCreditIsSpreadOverTheNextBill()
         DatabaseFixture.Scalar("delete from tb_controle_debito_credito where seqsistema between 980001 and 980009; update tb_param_debitocredito set data_exclusao = getdate() where sistema = 1;" &
             " insert into tb_param_debitocredito (sistema, vencimento_inicial, vencimento_final, credito) values (1, '2095-01-01', '2095-12-31', 'Sim');" &
             " insert into tb_controle_debito_credito (credito_debito, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, vencimento_original, valor_diferenca)" &
-            " values ('C', 9801, 1, 980001, 2095, 2, 1, 0, 0, '2095-02-10', 10)")
+            " values ('C', 9801, 1, 980001, 2095, 2, 1, 0, 0, '2095-02-10', 10), ('C', 9802, 1, 980002, 2095, 2, 1, 0, 0, '2095-02-10', 0.07)")
         Try
             MesCalculado()
             Assert.Equal(10D, N("select credito from tb_calculo_agua where exercicio = 2095 and mes = 3 and cadastro = 980001 and data_exclusao is null"))
@@ -544,10 +545,19 @@ Public Class Agua2Tests
             Assert.Equal(13.85D, N("select valor from tb_cadastro_financeiro_seq where sistema = 1 and seqsistema = 980001 and ano = 2095 and mes = 3 and tributo = 1"))
             Assert.Equal(6.92D, N("select valor from tb_cadastro_financeiro_seq where sistema = 1 and seqsistema = 980001 and ano = 2095 and mes = 3 and tributo = 2"))
             Assert.Equal(1.73D, N("select valor from tb_cadastro_financeiro_seq where sistema = 1 and seqsistema = 980001 and ano = 2095 and mes = 3 and tributo = 99"))
+            Assert.Equal(37.95D, N("select valor from tb_cadastro_financeiro_seq where sistema = 1 and seqsistema = 980002 and ano = 2095 and mes = 3 and tributo = 1"))
             Assert.Equal(3D, N("select mes_lancado from tb_controle_debito_credito where seqsistema = 980001 and credito_debito = 'C'"))
         Finally
             DatabaseFixture.Scalar("update tb_param_debitocredito set data_exclusao = getdate() where sistema = 1")
         End Try
+    End Sub
+
+    ' A connection with no situation recorded is billed, and the month's run goes on to the others.
+    <Fact>
+    Public Sub ConnectionWithoutSituationIsBilled()
+        DatabaseFixture.Scalar("update tb_cadlig_agua set situacao = null where cadastro = 980002")
+        MesCalculado()
+        Assert.Equal(3D, N("select count(*) from tb_calculo_agua where exercicio = 2095 and mes = 3 and data_exclusao is null"))
     End Sub
 
     ' Without a minimum that its consumption reaches, a connection gets no bill and the user is told.
