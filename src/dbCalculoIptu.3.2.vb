@@ -1158,12 +1158,12 @@ Partial Public Class dbCalculoIptu
                             Dim dCalculoFinalTerreno As Decimal
                             WvalorAux = BuscaSetor(Cadastroi, exercicio, codigosetor, StringE, Wquant_ufm)
 
-                            ' Land is taken in proportion to this unit's built area over the total
+                            ' With a unit area, land is taken in proportion to its built area over the total
                             ' built area. For example, unidade 200 and unidadeEdificacao 50 give
                             ' 25.00%, so a terreno of 600 becomes 150 m² before the setor value is
                             ' applied. A zero unidade with a nonzero unidadeEdificacao throws and
                             ' ends the run.
-                            If unidade <> unidadeEdificacao Then
+                            If unidadeEdificacao > 0 And unidade <> unidadeEdificacao Then
                                 WPercentConst = 0
                                 dCalculoFinalTerreno = 0
                                 WPercentConst = Math.Round((unidadeEdificacao * 100) / unidade, 2)
