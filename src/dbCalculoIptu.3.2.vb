@@ -113,6 +113,7 @@ Partial Public Class dbCalculoIptu
                 ' changes.
                 My.Application.DoEvents()
                 InscricaoP = ""
+                wvalorpredial = ""
 
                 Cadastroi = drw("cadastro").ToString
                 FrmCalculoIptu.lblcalculo.Visible = True
@@ -303,7 +304,7 @@ Partial Public Class dbCalculoIptu
 
                 da2a.Fill(DsSqlCalculo2)
 
-                ' Wvalor, Wvfb, Wvfp, fracao, testada, testada_taxa and wvalorpredial are not
+                ' Wvalor, Wvfb, Wvfp, fracao, testada and testada_taxa are not
                 ' reset for each item, so a later item reads what an earlier item of this
                 ' property, or the previous property, left in them. Because of this, the order of
                 ' the items in the list affects the result.
