@@ -1619,12 +1619,12 @@ Partial Public Class dbCalculoIptu
                 Next
                 ' The expediente (tributo 99) is written once per property after all its items,
                 ' and only for properties outside a grouped inscription and with at least one
-                ' item. Wisencao and CodTributo here are those left by the last item processed.
+                ' item. Wisencao here is the one left by the last item processed.
                 If InscricaoP = "" Then
                     If Isencao <= 1 Then
                         If expediente <> 0 And DsSqlCalculo2.Tables(0).Rows.Count > 0 Then
                             'tributo 99 EXPEDIENTE nao calcula se tiver que dividir o bloco
-                            If CadSis.WkCodFirma = 21 And CodTributo > 2 Then
+                            If CadSis.WkCodFirma = 21 Then
                                 If VerificaSubPontos(exercicio, Cadastroi, 99, 1) = 0 Then
 
                                     GoTo naograva
@@ -1641,7 +1641,7 @@ Partial Public Class dbCalculoIptu
                     Else
                         If expediente <> 0 And DsSqlCalculo2.Tables(0).Rows.Count > 0 Then
                             'tributo 99 EXPEDIENTE nao calcula se tiver que dividir o bloco
-                            If CadSis.WkCodFirma = 21 And CodTributo > 2 Then
+                            If CadSis.WkCodFirma = 21 Then
                                 If VerificaSubPontos(exercicio, Cadastroi, 99, 1) = 0 Then
 
                                     GoTo naograva
