@@ -3,7 +3,7 @@ Partial Public Class dbCalculoIptu
 #Region "Buscas nas Tabelas - TB_IPTU"
     ''' <summary>
     ''' Returns valor_predial for a building type in a year. When pontos is given, only rows with
-    ''' ponto at or above it match, and the first row returned is used. If no row matches, Rows(0)
+    ''' ponto at or above it match, and the lowest of them is used. If no row matches, Rows(0)
     ''' throws; the catch logs an inconsistency and returns 0. A matching row with a null value also
     ''' yields 0, but without a log entry.
     ''' </summary>
@@ -17,7 +17,7 @@ Partial Public Class dbCalculoIptu
         ' The ponto filter and its parameter are added under the same test, so the SQL text and
         ' the parameter list stay in step.
         If pontos <> "" Then
-            SQL = SQL & " and ponto>=@ponto"
+            SQL = SQL & " and ponto>=@ponto order by ponto"
         End If
         Try
             ds = New DataSet
