@@ -377,9 +377,7 @@ Public Class dbNotaEletronica_FaturaMensal
     End Function
     ''' <summary>
     ''' Returns the observacao text of the exemption code for the given system code, or an empty
-    ''' string when that text is null. When no row matches, Rows(0) throws and the method returns
-    ''' the number 0. Fechamento stores that as the text "0" and treats it like an observacao
-    ''' starting with "0".
+    ''' string when that text is null or no row matches.
     ''' </summary>
     Public Function BuscaIsencao(ByVal codigo_isencao As Integer, cod_sistema As Integer)
         Dim Mensagem As String = ""
@@ -395,7 +393,7 @@ Public Class dbNotaEletronica_FaturaMensal
             End If
             Return Mensagem
         Catch ex As Exception
-            Return 0
+            Return ""
         End Try
     End Function
     ''' <summary>
