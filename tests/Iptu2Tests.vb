@@ -151,6 +151,13 @@ Public Class Iptu2Tests
         Assert.Contains("Total de inconsistências: 2", texto)
     End Sub
 
+    ' Reference items with no UFM quantity or percentage store no reference value, and the run goes on.
+    <Fact>
+    Public Sub ReferenceItemsWithoutUfmFiguresDoNotStopTheCalculation()
+        Exec("update tb_itens_iptu set calculo_valor_referencia = 'S' where exercicio = 2081")
+        Assert.Equal("", New dbCalculoIptu().Calcular(2081, "810001", 5D, "810002"))
+    End Sub
+
     ' The posting splits each tributo into the year's parcels (the first takes the rounding) and a
     ' single payment on its own due date; a property with nothing to pay gets no debt.
     <Fact>
