@@ -158,6 +158,14 @@ Public Class Iptu2Tests
         Assert.Equal("", New dbCalculoIptu().Calcular(2081, "810001", 5D, "810002"))
     End Sub
 
+    ' Without a unit area, the unit-share land item takes the whole lot (250 m² x 40 at 1%).
+    <Fact>
+    Public Sub UnitShareLandItemTakesTheWholeLotWithoutAUnitArea()
+        Exec("update tb_itens_iptu set item = 'Terreno_Proporcional_Unid' where exercicio = 2081 and item = 'terreno'")
+        Call New dbCalculoIptu().Calcular(2081, "810002", 5D, "")
+        Assert.Equal("1:100.00 1:400.00 2:30.00 99:5.00", Calculado(810002))
+    End Sub
+
     ' The posting splits each tributo into the year's parcels (the first takes the rounding) and a
     ' single payment on its own due date; a property with nothing to pay gets no debt.
     <Fact>
