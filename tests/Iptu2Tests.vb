@@ -166,6 +166,14 @@ Public Class Iptu2Tests
         Assert.Equal("1:100.00 1:400.00 2:30.00 99:5.00", Calculado(810002))
     End Sub
 
+    ' An exemption code with no exemption type clears no item.
+    <Fact>
+    Public Sub ExemptionCodeWithoutATypeClearsNoItem()
+        Exec("update tb_cadastro_iptu set codigo_isencao = 83 where exercicio = 2081 and cadastro = 810001")
+        Call New dbCalculoIptu().Calcular(2081, "810001", 5D, "")
+        Assert.StartsWith("1:300.00 2:30.00 ", Calculado(810001))
+    End Sub
+
     ' The posting splits each tributo into the year's parcels (the first takes the rounding) and a
     ' single payment on its own due date; a property with nothing to pay gets no debt.
     <Fact>
