@@ -201,8 +201,8 @@ Public Class FrmWeb_PermissaoUsuario
 
     ''' <summary>
     ''' Runs on every change, including each typed character. Empty text clears the screen, and
-    ''' BuscarPermissoes then throws on CInt(""); the empty Catch absorbs that, so the screen stays
-    ''' cleared.
+    ''' BuscarPermissoes then throws on CInt(""); the Catch absorbs that and sets every permission
+    ''' to denied, so a failed lookup never leaves the previous taxpayer's permissions on screen.
     ''' </summary>
     Private Sub TxtContribuinte_TextChanged(sender As Object, e As EventArgs) Handles TxtContribuinte.TextChanged
 
@@ -214,7 +214,7 @@ Public Class FrmWeb_PermissaoUsuario
             Call BuscarPermissoes()
 
         Catch ex As Exception
-
+            AlimentarPermissoes(False, False, False, False)
         End Try
 
 
