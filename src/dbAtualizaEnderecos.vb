@@ -137,8 +137,7 @@ Public Class dbAtualizaEnderecos
     ''' <summary>
     ''' Fills the street combo with streets that have no deletion date, sorted by name. The combo
     ''' displays the name through the alias descr and returns codigo as SelectedValue. Fill opens
-    ''' and closes conn itself when it is closed. Any error is ignored and leaves the combo as it
-    ''' was.
+    ''' and closes conn itself when it is closed. An error is shown and leaves the combo as it was.
     ''' </summary>
     Sub AlimentaLogradouro()
         Try
@@ -149,7 +148,7 @@ Public Class dbAtualizaEnderecos
             FrmAtualizaEnderecos.CmbLogradouro.DisplayMember = "descr"
             FrmAtualizaEnderecos.CmbLogradouro.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -292,8 +291,8 @@ Public Class dbAtualizaEnderecos
     ''' <summary>
     ''' Copies the current water-service row for cadastro into tb_cadlig_agua_alter. It adds the
     ''' user WkCodUsuario and the server time as the last two columns, matched by position to
-    ''' usuario and data_alteracao. Errors only show a message, so AtualizaAgua goes on with its
-    ''' update even if the copy failed.
+    ''' usuario and data_alteracao. An error shows a message and reaches AtualizaAgua, which
+    ''' returns "Erro" without running its update.
     ''' </summary>
     Sub GravarTabelaAlteracaoAgua(ByVal cadastro As Double)
         Try
@@ -306,13 +305,14 @@ Public Class dbAtualizaEnderecos
             conn.Close()
         Catch ex As Exception
             MsgBox("Erro na Gravação do LOG!")
+            Throw
         End Try
     End Sub
     ''' <summary>
     ''' Copies the current business-licence row into tb_cadastro_fiscal_alter. The user and server
     ''' time sit between viarapida_usuarioatualizacao and exigibilidade_iss in both lists, so the
-    ''' INSERT and SELECT column orders must stay aligned. As with water, a failure only shows a
-    ''' message and the update still runs.
+    ''' INSERT and SELECT column orders must stay aligned. A failure only shows a message and the
+    ''' update still runs.
     ''' </summary>
     Sub GravarTabelaAlteracaoFiscal(ByVal cadastro As Double)
         Try
