@@ -17,7 +17,7 @@ Public Class dbAlteracaoRuas
     Public Sub AlimentaLogradouro()
         Try
             ' Only streets without dt_exclusao are listed, so a retired street cannot be picked as
-            ' source or target. If the query fails, the combo stays unbound and no message is
+            ' source or target. If the query fails, the combo stays unbound and the error is
             ' shown.
             Dim td As New SqlClient.SqlDataAdapter("select codigo, nome as descr from tb_logradouro where dt_exclusao is null order by nome", conn)
             Dim dataSet As DataSet = New DataSet()
@@ -26,7 +26,7 @@ Public Class dbAlteracaoRuas
             FrmAlteracaoRuas.CmbLogradouro.DisplayMember = "descr"
             FrmAlteracaoRuas.CmbLogradouro.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Public Sub AlimentaLogradouro1()
@@ -40,7 +40,7 @@ Public Class dbAlteracaoRuas
             FrmAlteracaoRuas.CmbLogradouro1.DisplayMember = "descr"
             FrmAlteracaoRuas.CmbLogradouro1.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Public Function GravarLogradouroManut(logradouro_anterior As Integer, logradouro_atual As Integer, ByVal excluir_logradouro As String)
