@@ -36,6 +36,7 @@ Public Class dbAtualizacao
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "erro"
         End Try
     End Function
