@@ -115,6 +115,7 @@ Public Class dbAutenticar
             conn.Close()
             Return vl
         Catch ex As Exception
+            conn.Close()
             Return 0
         End Try
 
