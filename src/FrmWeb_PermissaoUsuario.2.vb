@@ -205,12 +205,12 @@ Public Class FrmWeb_PermissaoUsuario
                 LimparCampos()
             End If
 
-            ' With empty text, CInt in BuscarPermissoes raises and the empty Catch swallows it,
-            ' leaving the cleared form.
+            ' With empty text, CInt in BuscarPermissoes raises and the Catch sets every permission
+            ' to denied, so a failed lookup never leaves the previous taxpayer's permissions.
             BuscarPermissoes()
 
         Catch ex As Exception
-
+            AlimentarPermissoes(False, False, False, False)
         End Try
 
     End Sub
