@@ -172,9 +172,11 @@ Public Class dbBaixa
                 ' CalculaGeral recomputes the discount by its own rules and rewrites the
                 ' correction, fine and interest boxes only to zero them when less than the value
                 ' is paid. After the block above, this second call
-                ' therefore gives the same grid and totals; when that block was skipped, it is the
-                ' only distribution.
-                CalculaGeral(CDec(frmBaixa.TxtValor.Text), CDec(frmBaixa.TxtValorSugerido.Text), CDec(valor_pago), CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtJuros.Text), CDec(frmBaixa.TxtDesconto.Text))
+                ' therefore gives the same grid and totals. A bill of value 0 is not shared out,
+                ' as its items would be divided by that value.
+                If frmBaixa.TxtValor.Text <> "0,00" Then
+                    CalculaGeral(CDec(frmBaixa.TxtValor.Text), CDec(frmBaixa.TxtValorSugerido.Text), CDec(valor_pago), CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtJuros.Text), CDec(frmBaixa.TxtDesconto.Text))
+                End If
 
                 ' Writes the bill-level row with the amount actually paid (valor_pago, not the
                 ' suggested value) and the totals now in the text boxes; the result is compared
