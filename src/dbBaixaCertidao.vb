@@ -286,11 +286,15 @@ Public Class dbBaixaCertidao
                             mensagem = objGeral.GravaPagamentoSeq(sistema, SeqSistema, ano, mes, parcela, cddivida, cdsubdivida, valor, valor_sugerido, juros_multa, juros, multa, correcao, 0, pagamento, honorarios)
                         End If
 
-                        ' For a parcela 0 item this runs whatever the two previous calls returned.
-                        ' For example, an item with ano 2020 and parcela 0 also stamps instalments
-                        ' 1, 2 and so on of the same key with this payment date.
-                        If parcela = 0 Then
+                        ' For a parcela 0 item whose writes succeeded this also stamps the later
+                        ' instalments: an item with ano 2020 and parcela 0 also stamps instalments
+                        ' 1, 2 and so on of the same key with this payment date. A failed write is
+                        ' logged as not imported.
+                        If parcela = 0 And mensagem = "" Then
                             mensagem = GravaPagamentoParcelas(pagamento, sistema, SeqSistema, ano, mes, parcela, cddivida, cdsubdivida)
+                        End If
+                        If mensagem <> "" Then
+                            nao_importado(id_header, id_detalhes, sistema, SeqSistema, ano, mes, parcela, cddivida, cdsubdivida, valor, valor_sugerido, pagamento, "Erro na gravação do pagamento")
                         End If
                     Else
                         ' The detail row exists but already has a payment date, so it is logged as
@@ -360,6 +364,7 @@ Public Class dbBaixaCertidao
             Return ""
 
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
 
