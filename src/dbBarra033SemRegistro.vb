@@ -40,7 +40,7 @@ Public Class dbBarra033SemRegistro
         ' -----------Valor Documento
 
         Dim valor_boleto As String = ""
-        valor_boleto = CStr(valor_total)
+        valor_boleto = valor_total.ToString("0.00", Globalization.CultureInfo.InvariantCulture).Replace(".", ",")
 
         ' -----------Fim Valor Documento
 
@@ -64,9 +64,9 @@ LabelIniDV2:
         campolivre = campolivre & Dv1 & Dv2
 
         Dim dv_campobarras As String = ""
-        ' valor_boleto and vencimento are converted with the current culture, and GeraValor only
-        ' treats a comma as the decimal separator.
-        DadosBoletoBarras = Monta_CodBarras("033", "9", CDec(valor_boleto), CDate(vencimento), campolivre, agencia & convenio)
+        ' valor_boleto has two decimals and a comma, the only separator GeraValor treats;
+        ' vencimento is converted with the current culture.
+        DadosBoletoBarras = Monta_CodBarras("033", "9", valor_boleto, CDate(vencimento), campolivre, agencia & convenio)
         ' Result order is barcode, typeable line, slip-number check digit.
         DadosBoletoBarras.Add(dvnossonumero)
 
