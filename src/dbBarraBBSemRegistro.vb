@@ -23,7 +23,7 @@ Public Class dbBarraBBSemRegistro
             valor = GeraValor(valor_total.ToString("0.00", Globalization.CultureInfo.InvariantCulture).Replace(".", ","))
 
 
-            Dim baseData As Date = CDate("7/10/1997")
+            Dim baseData As Date = New Date(1997, 10, 7)
             Dim diferencaDatas As Integer
             diferencaDatas = DateDiff("d", baseData, CDate(vencimento))
             ' Keeps the factor at four digits, e.g. 10000 becomes 1000; the barcode length relies
