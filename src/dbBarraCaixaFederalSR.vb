@@ -25,7 +25,7 @@ Public Class dbBarraCaixaFederalSR
 
         ' CDate parses under the current culture, so it must read DataVencimento day first to
         ' match the yymmdd slice above.
-        Dim baseData As Date = CDate("7/10/1997")
+        Dim baseData As Date = New Date(1997, 10, 7)
 
         Dim iDiasDateDiff As Integer = 0
 
