@@ -181,7 +181,7 @@ Public Class dbBarraCaixaFederalSR
 
         If intProduto < 11 Then
 
-            CalculoNosso_DV11 = Str(11 - CalculoNosso_DV11)
+            CalculoNosso_DV11 = CStr(11 - intProduto)
             MsgBox("erro na geracao do código, contate o suporte técnico!")
             Exit Function
 
