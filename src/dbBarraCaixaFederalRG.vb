@@ -28,10 +28,10 @@ Public Class dbBarraCaixaFederalRG
         ValorTotal = GeraValor(ValorTotal)
 
         'ROTINA PARA CALCULAR O FATOR DE VENCIMENTO
-        menor_data = "7/10/1997"
+        menor_data = New Date(1997, 10, 7)
         Dim dias As Integer = 0
         ' The due factor is the count of days from the base date, so a due date 1500 days after it
-        ' gives 1500. CDate and the Date assignment above read both texts in the current culture.
+        ' gives 1500. CDate reads the due date's text in the current culture.
         dias = DateDiff("d", menor_data, CDate(DataVencimento))
         ' Past 9999 the factor no longer fits four digits, so 9000 is taken off: 10000 becomes
         ' 1000 and 10500 becomes 1500.
