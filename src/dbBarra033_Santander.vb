@@ -38,9 +38,9 @@ Public Class dbBarra033_Santander
         NossoNumCompleto = NossoNumero
         Carteira = 9
 
-        ' valor is turned into text by the current culture. GeraValor only recognises a comma as
-        ' the decimal separator.
-        Cod_bar = Monta_CodBarras("033", "9", valor, vencimento, NossoNumero, agencia & CodigoCedente, NossoNumero, CodigoCedente)
+        ' valor is turned into text with two decimals and a comma, the only decimal separator
+        ' GeraValor recognises.
+        Cod_bar = Monta_CodBarras("033", "9", valor.ToString("0.00", Globalization.CultureInfo.InvariantCulture).Replace(".", ","), vencimento, NossoNumero, agencia & CodigoCedente, NossoNumero, CodigoCedente)
 
         'Cod_bar(0) 'codbar
         'Cod_bar(1) 'Linha Digitável
@@ -162,9 +162,8 @@ Public Class dbBarra033_Santander
         Dim ArrayRetorno As New ArrayList
 
         'Coloca o fator de vencimento no formato 9999
-        CodVencimentoData = CDate("7/10/1997")
-        ' CDate reads the base date with the current culture, so it is 7 October 1997 only under a
-        ' day-first culture. Factors above 9999 lose 9000, so 10000 becomes 1000.
+        CodVencimentoData = New Date(1997, 10, 7)
+        ' Factors above 9999 lose 9000, so 10000 becomes 1000.
         CodVencimento = DateDiff("d", CodVencimentoData, CDate(Vencimento))
 
         If CodVencimento > 9999 Then
