@@ -44,7 +44,7 @@ Public Class dbBarra748_240Reg
 
             resultado = Monta_CodBarras("748", _
                                         ncodigo, _
-                                        valor, _
+                                        valor.ToString("0.00", Globalization.CultureInfo.InvariantCulture).Replace(".", ","), _
                                         vencimento, _
                                         NossoNumero, _
                                         agencia & CodigoCedente, _
@@ -174,7 +174,7 @@ Public Class dbBarra748_240Reg
         Dim arrCodigoBarras As New ArrayList
         Dim reslivre As String = ""
 
-        datafixa = "7/10/1997"
+        datafixa = New Date(1997, 10, 7)
         Dim wlvr As String = ""
 
 
