@@ -47,11 +47,11 @@ Public Class dbBarra033_240
         wtiporegistro = 9 'tipo de cobrança
 
         ' agencia + CodigoCedente is 4 + 7 = 11 characters; only positions 5-11, the cedente code,
-        ' reach the digit line. The Decimal amount becomes a String in the current culture, so
-        ' GeraValor's comma branch applies only where the decimal separator is a comma.
+        ' reach the digit line. The Decimal amount becomes a String with two decimals and a comma,
+        ' the separator of GeraValor's comma branch.
         sDados = Monta_CodBarras("033", _
                                 "9", _
-                                valor, _
+                                valor.ToString("0.00", Globalization.CultureInfo.InvariantCulture).Replace(".", ","), _
                                 vencimento, _
                                 NossoNumero, _
                                 agencia + CodigoCedente, _
@@ -165,7 +165,7 @@ Public Class dbBarra033_240
         'MONTAGEM DO CODIGO DE BARRAS
         b_str = ""
 
-        datai = "7/10/1997"
+        datai = New Date(1997, 10, 7)
 
         ' Days from datai to the due date. Above 9999 it wraps back by 9000, so 10000 becomes 1000
         ' and the factor stays 4 digits.
