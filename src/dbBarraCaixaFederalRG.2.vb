@@ -27,12 +27,11 @@ Public Class dbBarraCaixaFederalRG
         ValorTotal = GeraValor(ValorTotal)
 
         'CALCULA DIAS DE DESDE DE FATOR VENCIMENTOS 07/10/1997
-        Dim Dt As Date = "7/10/1997"
+        Dim Dt As Date = New Date(1997, 10, 7)
 
         'CONFIRMA SE DATA VENCIMENTO É MENOR
         Dim Dt_Vencimento As Integer = 0
-        ' The base-date literal is converted with the current culture, so it means 7 October 1997
-        ' only where the day comes first. A due date 1000 days after the base gives factor 1000.
+        ' A due date 1000 days after the base gives factor 1000.
         Dt_Vencimento = DateDiff("d", Dt, DataVencimento)
 
         ' Keeps the factor at four digits: 10000 becomes 1000 and 10001 becomes 1001. Factors
@@ -176,7 +175,7 @@ Public Class dbBarraCaixaFederalRG
         Next
 
         If intSoma < 11 Then
-            CalculoNosso_DV11 = Str(11 - CalculoNosso_DV11)
+            CalculoNosso_DV11 = CStr(11 - intSoma)
             MsgBox("erro na geracao do código, contate o suporte técnico!")
             Exit Function
         End If
