@@ -120,7 +120,7 @@ Public Class dbCadBanc
                 Carregar(CType(dr.Item("id").ToString(), Integer))
             End If
         Catch ex As Exception
-            ' First and last rethrow errors, while next and previous swallow them.
+            ' First and last rethrow errors, while next and previous show them.
             Throw ex
         End Try
     End Sub
@@ -154,11 +154,12 @@ Public Class dbCadBanc
             da.SelectCommand.Parameters.Add("@id", SqlDbType.Int).Value = id
 
             da.Fill(ds)
-            Dim dr As DataRow
-            ' When no lower id exists, Rows(0) throws, and the Catch leaves the form cleared.
-            dr = ds.Tables(0).Rows(0)
-            Carregar(CType(dr.Item("id").ToString(), Integer))
+            ' When no lower id exists, the form stays cleared.
+            If ds.Tables(0).Rows.Count > 0 Then
+                Carregar(CType(ds.Tables(0).Rows(0).Item("id").ToString(), Integer))
+            End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
