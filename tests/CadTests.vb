@@ -187,8 +187,15 @@ Public Class CadTests
         f.TxtBanco.Text = "104"
         f.TxtAgencia.Text = "0001"
         f.TxtDescricao.Text = "CAIXA"
+        f.CmbUf.SelectedValue = 35
+        f.CmbCidade.SelectedValue = 3550308
         Caixas(Sub() f.BtSalvar.PerformClick())
         Assert.Equal(2, N("select count(*) from tb_cadbanc where banco in ('001', '104')"))
+        Assert.Empty(Caixas(Sub() f.BtUltimo.PerformClick()))
+        Assert.Equal({35, 3550308}, {CInt(f.CmbUf.SelectedValue), CInt(f.CmbCidade.SelectedValue)})
+        DatabaseFixture.Scalar("insert into tb_cadbanc (banco, descricao) values ('104', 'SEM UF')")
+        Assert.Empty(Caixas(Sub() f.BtUltimo.PerformClick()))
+        Assert.Equal("SEM UF", f.TxtDescricao.Text)
         f.Close()
     End Sub
 
