@@ -411,12 +411,16 @@ Public Class CxTests
         Assert.True(sugerido > 100D)
         Assert.Equal({"Banco Inválido!"}, Caixas(Sub() baixa.BtGravar.PerformClick()))
         baixa.CmbBanco.SelectedValue = Banco("CAIXA CX")
+        baixa.TxtValorPago.Text = "90,00"
+        Evento(baixa, "TxtValorPago_Leave")
+        Assert.Equal(0D, CDec(baixa.TxtCorrecao.Text) + CDec(baixa.TxtMulta.Text) + CDec(baixa.TxtJuros.Text))
         baixa.TxtValorPago.Text = FormatNumber(sugerido + 1D, 2)
         Evento(baixa, "TxtValorPago_Leave")
         Assert.Equal(1D, CDec(baixa.TxtOutros.Text))
         Assert.Equal({"Baixa efetuada com sucesso!"}, Caixas(Sub() baixa.BtGravar.PerformClick()))
         Assert.Equal(sugerido + 1D, CDec(N("SELECT valor_pago FROM tb_cadastro_financeiro WHERE nossonumero = 88000021 AND tipo_baixa = '0' AND id_banco_baixa = " & Banco("CAIXA CX"))))
         Assert.Equal(1D, CDec(N("SELECT sum(valor_outros) FROM tb_cadastro_financeiro_seq WHERE sistema = 81 AND seqsistema = 88021 AND pagamento IS NOT NULL")))
+        Assert.Equal(sugerido - 100D, CDec(N("SELECT valor_correcao + valor_multa + valor_juros FROM tb_cadastro_financeiro WHERE nossonumero = 88000021")))
         baixa.Close()
     End Sub
 
