@@ -565,6 +565,7 @@ div:
             frmBaixa.CmbBanco.ValueMember = "id"
 
         Catch ex As Exception
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
     End Sub
 
