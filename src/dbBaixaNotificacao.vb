@@ -69,7 +69,8 @@ Public Class dbBaixaNotificacao
 
     ''' <summary>
     ''' Fills the bank combo with every tb_cadbanc row. The shown text joins bank, branch and
-    ''' description with dashes, and id is kept as the value. Failures leave the combo unbound.
+    ''' description with dashes, and id is kept as the value. A failure is shown in a message and
+    ''' leaves the combo unbound.
     ''' </summary>
     Public Sub AlimentaBanco()
         Try
@@ -80,7 +81,7 @@ Public Class dbBaixaNotificacao
             FrmBaixaNotificacao.CmbBanco.DisplayMember = "nomeadd"
             FrmBaixaNotificacao.CmbBanco.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
     End Sub
 
