@@ -28,6 +28,7 @@ Public Class dbBaixaDam
             FrmBaixaDam.CmbBanco.DisplayMember = "nomeadd"
             FrmBaixaDam.CmbBanco.ValueMember = "id"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
     End Sub
 
