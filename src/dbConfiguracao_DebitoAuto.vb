@@ -308,7 +308,8 @@ Public Class dbConfiguracao_DebitoAuto
 
     ''' <summary>
     ''' Loads bank codes and descriptions sorted by name. The combo shows the description aliased
-    ''' nomeadd and uses banco as its value. Errors leave the combo unbound.
+    ''' nomeadd and uses banco as its value. An error is shown in a message and leaves the combo
+    ''' unbound.
     ''' </summary>
     Public Sub AlimentaBanco()
         Try
@@ -319,7 +320,7 @@ Public Class dbConfiguracao_DebitoAuto
             FrmConfiguracao_DebitoAuto.CmbNome_Banco.DisplayMember = "nomeadd"
             FrmConfiguracao_DebitoAuto.CmbNome_Banco.ValueMember = "banco"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
 
 
