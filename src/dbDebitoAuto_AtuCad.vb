@@ -24,7 +24,7 @@ Public Class dbDebitoAuto_AtuCad
             FrmDebitoAuto_AtuCad.CmbNome_Banco.DisplayMember = "nomeadd"
             FrmDebitoAuto_AtuCad.CmbNome_Banco.ValueMember = "banco"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
     End Sub
     Public Function VerificarArquivo(caminho As String)
