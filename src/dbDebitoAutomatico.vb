@@ -37,6 +37,7 @@ Public Class dbDebitoAutomatico
             FrmDebitoAutomatico.CmbNome_Banco.ValueMember = "banco"
 
         Catch ex As Exception
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
     End Sub
     Sub AlimentaSistema()
