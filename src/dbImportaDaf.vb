@@ -526,7 +526,7 @@ Public Class dbImportaDaf
             FrmImportaDaf.CmbBanco.DisplayMember = "nomeadd"
             FrmImportaDaf.CmbBanco.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
 
     End Sub
