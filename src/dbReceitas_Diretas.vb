@@ -394,6 +394,7 @@ Public Class dbReceitas_Diretas
 
             End With
         Catch ex As Exception
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
     End Sub
     ''' <summary>
