@@ -57,7 +57,7 @@ Public Class dbRelResumo
             FrmRelResumo.CmbBanco.DisplayMember = "nomeadd"
             FrmRelResumo.CmbBanco.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
 
     End Sub
