@@ -521,7 +521,7 @@ Public Class dbTipoArrecadacao
     ''' Binds CmbBanco to tb_cadbanc, showing "banco - agencia - descricao" and keeping id as the
     ''' value. Carregar's bank selection depends on this binding, so this should run first. In SQL
     ''' Server, a NULL in any of the joined columns makes the whole display text NULL by default. On
-    ''' any error the combo stays unbound.
+    ''' any error a message is shown and the combo stays unbound.
     ''' </summary>
     Public Sub AlimentaBanco()
         Try
@@ -533,7 +533,7 @@ Public Class dbTipoArrecadacao
             FrmTipoArrecadacao.CmbBanco.DisplayMember = "nomeadd"
             FrmTipoArrecadacao.CmbBanco.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
     End Sub
 
