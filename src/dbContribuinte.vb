@@ -80,6 +80,7 @@ Public Class dbContribuinte
             FrmContribuinte.CmbCidade.DisplayMember = "CidNome"
             FrmContribuinte.CmbCidade.ValueMember = "CidadeId"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub AlimentaUF()
@@ -92,6 +93,7 @@ Public Class dbContribuinte
             FrmContribuinte.CmbUf.ValueMember = "EstadoID"
             AlimentaCidade(FrmContribuinte.CmbUf.SelectedValue)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub FiltraCmbRua(ByVal filtro As String)
