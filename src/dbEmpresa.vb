@@ -133,7 +133,7 @@ Public Class dbEmpresa
             FrmEmpresa.CmbCidade.DisplayMember = "CidNome"
             FrmEmpresa.CmbCidade.ValueMember = "CidadeId"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -153,7 +153,7 @@ Public Class dbEmpresa
             ' that state.
             AlimentaCidade(CInt(FrmEmpresa.CmbUf.SelectedValue))
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
