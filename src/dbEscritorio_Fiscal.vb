@@ -18,6 +18,7 @@ Public Class dbEscritorio_Fiscal
             FrmEscritorio_Fiscal.CmbCidade.DisplayMember = "CidNome"
             FrmEscritorio_Fiscal.CmbCidade.ValueMember = "CidadeId"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -31,6 +32,7 @@ Public Class dbEscritorio_Fiscal
             FrmEscritorio_Fiscal.CmbUf.ValueMember = "EstadoID"
             AlimentaCidade(FrmEscritorio_Fiscal.CmbUf.SelectedValue)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
