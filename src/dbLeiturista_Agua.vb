@@ -9,8 +9,7 @@ Imports System.Data.SqlClient
 Public Class dbLeiturista_Agua
     ''' <summary>
     ''' Loads the cities of one state into CmbCidade, sorted by name, showing CidNome and keeping
-    ''' CidadeId as the value. Any error is caught and discarded, so the combo keeps whatever list
-    ''' it had before.
+    ''' CidadeId as the value. Any error is shown, and the combo keeps whatever list it had before.
     ''' </summary>
     Sub AlimentaCidade(ByVal iUFID As Integer)
         Try
@@ -24,6 +23,7 @@ Public Class dbLeiturista_Agua
             FrmLeiturista_Agua.CmbCidade.DisplayMember = "CidNome"
             FrmLeiturista_Agua.CmbCidade.ValueMember = "CidadeId"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -42,6 +42,7 @@ Public Class dbLeiturista_Agua
             ' then queries with EstadoID 0.
             Call AlimentaCidade(FrmLeiturista_Agua.CmbUf.SelectedValue)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
