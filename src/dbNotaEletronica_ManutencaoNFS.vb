@@ -233,8 +233,8 @@ Public Class dbNotaEletronica_ManutencaoNFS
 
 #Region "Aliementa UF e Cidade do frmNotaEletronica_ManutencaoNFS"
     ''' <summary>
-    ''' Rebinds CmbCidade to the cities of one state, ordered by name. Errors are swallowed and
-    ''' leave the old list in place.
+    ''' Rebinds CmbCidade to the cities of one state, ordered by name. Errors are shown and leave
+    ''' the old list in place.
     ''' </summary>
     Public Sub AlimentaCidade(ByVal iUFID As Integer)
 
@@ -252,7 +252,7 @@ Public Class dbNotaEletronica_ManutencaoNFS
             End With
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -279,7 +279,7 @@ Public Class dbNotaEletronica_ManutencaoNFS
                 AlimentaCidade(.CmbUf.SelectedValue)
             End With
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub AlimentaCidadeServico(ByVal iUFID As Integer)
@@ -298,7 +298,7 @@ Public Class dbNotaEletronica_ManutencaoNFS
             End With
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -321,7 +321,7 @@ Public Class dbNotaEletronica_ManutencaoNFS
                 AlimentaCidadeServico(.cmbUFServico.SelectedValue)
             End With
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
