@@ -85,7 +85,7 @@ Public Class dbExecucaoBaixaParcial
 
     ''' <summary>
     ''' Binds the bank list, showing banco, agencia and descricao with id as the value. Errors are
-    ''' swallowed, and the combo then keeps its previous contents.
+    ''' shown, and the combo then keeps its previous contents.
     ''' </summary>
     Public Sub AlimentaBanco()
 
@@ -97,7 +97,7 @@ Public Class dbExecucaoBaixaParcial
             FrmExecucaoBaixaParcial.CmbBanco.DisplayMember = "nomeadd"
             FrmExecucaoBaixaParcial.CmbBanco.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
     End Sub
 
