@@ -177,6 +177,7 @@ Public Class dbReceitas_Diversas
             FrmReceitas_Diversas.CmbCidade.DisplayMember = "CidNome"
             FrmReceitas_Diversas.CmbCidade.ValueMember = "CidadeId"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -192,6 +193,7 @@ Public Class dbReceitas_Diversas
             FrmReceitas_Diversas.CmbUf.ValueMember = "EstadoID"
             AlimentaCidade(FrmReceitas_Diversas.CmbUf.SelectedValue)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
