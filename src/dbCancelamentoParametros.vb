@@ -596,7 +596,7 @@ Public Class dbCancelamentoParametros
     ''' taxpayer when agrupar is True, or per taxpayer and registration when it is False. The sum
     ''' uses valor when tipo is "valor" and valor_corrigido for any other tipo. With devedores above
     ''' zero, only groups whose total is at most devedores return; with zero or less, every group
-    ''' returns, smallest total first. Each group is listed ticked, its taxpayer's rows are marked
+    ''' returns, smallest total first. Each group is listed ticked, its own staged rows are marked
     ''' kept, and unmarked rows are then deleted.
     ''' </summary>
     Sub DeletaDivida(tipo As String, devedores As Decimal, codigo_geracao As Integer, ByVal agrupar As Boolean)
@@ -714,10 +714,9 @@ Public Class dbCancelamentoParametros
                 
                 ' Marks this taxpayer's staged rows as kept and sets their codigo_geracao to
                 ' contlinhas, the zero-based position of the row in the result, not to the
-                ' method's codigo_geracao. The update matches by taxpayer only. In ungrouped mode,
-                ' all rows of a taxpayer with at least one listed registration are therefore
-                ' marked.
-                atualiza_registro(row("contribuinte").ToString, contlinhas)
+                ' method's codigo_geracao. In ungrouped mode only the rows of the listed
+                ' registration are marked.
+                atualiza_registro(row("contribuinte").ToString, contlinhas, If(agrupar, "", row("sistema").ToString), If(agrupar, "", row("seqsistema").ToString))
                 contlinhas = contlinhas + 1
 
                 dgv = Nothing
@@ -733,12 +732,17 @@ Public Class dbCancelamentoParametros
     End Sub
 
     ''' <summary>
-    ''' Sets parcelado to 'S' and stamps codigo_geracao on all staged rows of one taxpayer for the
-    ''' current user, across every sistema and seqsistema.
+    ''' Sets parcelado to 'S' and stamps codigo_geracao on the staged rows of one taxpayer for the
+    ''' current user, across every sistema and seqsistema unless one registration is given.
     ''' </summary>
-    Sub atualiza_registro(contribuinte As Double, codigo_geracao As Integer)
+    Sub atualiza_registro(contribuinte As Double, codigo_geracao As Integer, Optional sistema As String = "", Optional seqsistema As String = "")
         Dim tmp1 As New SqlCommand("", conn)
         tmp1.CommandText = "update tb_consulta_debito set parcelado = 'S',codigo_geracao=@codigo_geracao where  contribuinte = @contribuinte and usuario = @usuario"
+        If sistema <> "" Then
+            tmp1.CommandText = tmp1.CommandText & " and sistema = @sistema and seqsistema = @seqsistema"
+            tmp1.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
+            tmp1.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
+        End If
         tmp1.Parameters.Add("@codigo_geracao", SqlDbType.Int).Value = codigo_geracao
         tmp1.Parameters.Add("@contribuinte", SqlDbType.BigInt).Value = contribuinte
         tmp1.Parameters.Add("@usuario", SqlDbType.Int).Value = WkCodUsuario
