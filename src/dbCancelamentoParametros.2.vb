@@ -331,6 +331,8 @@ Public Class dbCancelamentoParametros
                             valor_juros = 0
                             total_geral = total
                         End If
+                    Else
+                        total_geral = total
                     End If
                     Dim retorno As String = ""
 
@@ -538,7 +540,11 @@ Public Class dbCancelamentoParametros
                 FrmCancelamentoParametros.GridItens.Rows.Add(row)
                 ' The group counter qtd starts at 0 and is stored as codigo_geracao on the marked
                 ' rows: the first group gets 0, the second 1, and so on.
-                atualiza_registro(dr1("contribuinte").ToString, qtd)
+                If agrupar = True Then
+                    atualiza_registro(dr1("contribuinte").ToString, qtd)
+                Else
+                    atualiza_registro_cadastro(dr1("contribuinte").ToString, dr1("sistema").ToString, dr1("seqsistema").ToString, qtd)
+                End If
                 qtd += 1
                 row = Nothing
 13:
@@ -559,6 +565,21 @@ Public Class dbCancelamentoParametros
         ' group counter from DeletaDivida, not a generation code.
         cmd.CommandText = "update tb_consulta_debito set parcelado = 'S',codigo_geracao=" & codigo_geracao & " where  contribuinte = " & contribuinte & " and usuario = " & WkCodUsuario
         cmd.Connection = conn
+        If conn.State = ConnectionState.Closed Then
+            conn.Open()
+        End If
+        cmd.ExecuteNonQuery()
+        conn.Close()
+    End Sub
+    Private Sub atualiza_registro_cadastro(contribuinte As Double, sistema As Integer, seqsistema As Double, codigo_geracao As Integer)
+        Dim cmd As SqlCommand
+        cmd = New SqlCommand("", conn)
+        cmd.CommandText = "update tb_consulta_debito set parcelado = 'S',codigo_geracao=@codigo_geracao where contribuinte = @contribuinte and sistema = @sistema and seqsistema = @seqsistema and usuario = @usuario"
+        cmd.Parameters.Add("@codigo_geracao", SqlDbType.Int).Value = codigo_geracao
+        cmd.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
+        cmd.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
+        cmd.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
+        cmd.Parameters.Add("@usuario", SqlDbType.Int).Value = WkCodUsuario
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
