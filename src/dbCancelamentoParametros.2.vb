@@ -681,7 +681,7 @@ Public Class dbCancelamentoParametros
             ' "pagamento is null" filter used here and in ConsultaDivida. This makes each
             ' installment cancellable only once and hides it from later queries. If
             ' data_cancelamento is empty, pagamento is set to NULL and the row stays open.
-            commandtext = "update tb_cadastro_financeiro set pagamento = @data_cancelamento,valor_cancelado = valor_cancelado + @valor_cancelado,data_cancelamento=@data_cancelamento,codigo_isencao_cancelamento=@codigo_isencao_cancelamento where pagamento is null and sistema = @sistema"
+            commandtext = "update tb_cadastro_financeiro set pagamento = @data_cancelamento,valor_cancelado = isnull(valor_cancelado,0) + @valor_cancelado,data_cancelamento=@data_cancelamento,codigo_isencao_cancelamento=@codigo_isencao_cancelamento where pagamento is null and sistema = @sistema"
             ' Each empty argument drops its filter and widens the update. An empty cadastro, for
             ' example, reaches every registration of the sistema that matches the other filters.
             If cadastro <> "" Then
