@@ -548,7 +548,7 @@ Public Class dbExecucaoBaixaParcial
         Dim sql As String = ""
         Try
             'GRAVA CANCELAMENTO NA 10
-            sql = "update tb_cadastro_financeiro set pagamento = @data_cancelamento,valor_cancelado = valor_cancelado + @valor_cancelado," _
+            sql = "update tb_cadastro_financeiro set pagamento = @data_cancelamento,valor_cancelado = isnull(valor_cancelado,0) + @valor_cancelado," _
                   & "data_cancelamento=@data_cancelamento,codigo_isencao_cancelamento=@codigo_isencao_cancelamento" _
                   & " where pagamento is null and sistema = @sistema"
             ' pagamento also receives the cancellation date, so the rows leave the open list that

@@ -602,7 +602,7 @@ Public Class dbExecucaoBaixaParcial
             ' The "pagamento is null" condition means rows that are already paid or cancelled are
             ' never touched again. This update also fills pagamento, so the rows drop out of
             ' ALIMENTA_GRID's open-debt list.
-            sql = "update tb_cadastro_financeiro set pagamento = @data_cancelamento,valor_cancelado = valor_cancelado + @valor_cancelado,data_cancelamento=@data_cancelamento,codigo_isencao_cancelamento=@codigo_isencao_cancelamento where pagamento is null and sistema = @sistema"
+            sql = "update tb_cadastro_financeiro set pagamento = @data_cancelamento,valor_cancelado = isnull(valor_cancelado,0) + @valor_cancelado,data_cancelamento=@data_cancelamento,codigo_isencao_cancelamento=@codigo_isencao_cancelamento where pagamento is null and sistema = @sistema"
             'Se houver cadastro
             If cadastro <> "" Then sql += " and seqsistema = @cadastro"
             'Se houver ano
