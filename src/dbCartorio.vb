@@ -170,8 +170,8 @@ Public Class dbCartorio
     End Sub
     ''' <summary>
     ''' Loads the office with the smallest codigo above the given one. Example: with codes 3, 7 and
-    ''' 12, moveproximo(7) loads 12, while moveproximo(12) finds no row, the exception is swallowed
-    ''' and the form stays cleared.
+    ''' 12, moveproximo(7) loads 12, while moveproximo(12) finds no row and loads 12 again; a
+    ''' database error is shown.
     ''' </summary>
     Public Sub moveproximo(ByVal codigo As Integer)
 
@@ -183,14 +183,17 @@ Public Class dbCartorio
 
             da.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
             da.Fill(ds)
-
+            ' Past the last record no row comes back, so the current record is loaded again.
+            If ds.Tables(0).Rows.Count = 0 Then
+                Call Carregar(codigo)
+                Exit Sub
+            End If
 
             Dim dr As DataRow
             dr = ds.Tables(0).Rows(0)
 
             Call Carregar(dr("codigo").ToString)
 
-        Catch ex As IndexOutOfRangeException
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -199,7 +202,7 @@ Public Class dbCartorio
     End Sub
     ''' <summary>
     ''' Mirror of moveproximo: the descending order puts the nearest lower codigo in row 0, so from
-    ''' 7 among 3, 7 and 12 it loads 3. Below the first record the form stays cleared with no error.
+    ''' 7 among 3, 7 and 12 it loads 3. Below the first record the current record is loaded again.
     ''' </summary>
     Public Sub moveanterior(ByVal codigo As Integer)
 
@@ -211,7 +214,10 @@ Public Class dbCartorio
 
             da.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
             da.Fill(ds)
-
+            If ds.Tables(0).Rows.Count = 0 Then
+                Call Carregar(codigo)
+                Exit Sub
+            End If
 
             Dim dr As DataRow
             dr = ds.Tables(0).Rows(0)
@@ -219,6 +225,7 @@ Public Class dbCartorio
             Call Carregar(dr("codigo").ToString)
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
