@@ -9,6 +9,8 @@ Public Class dbCartorio
             FrmCartorio.CmbCidade.DisplayMember = "CidNome"
             FrmCartorio.CmbCidade.ValueMember = "CidadeId"
         Catch ex As Exception
+            FrmCartorio.CmbCidade.DataSource = Nothing
+            MsgBox(ex.Message)
         End Try
     End Sub
     Sub AlimentaUF()
@@ -23,6 +25,7 @@ Public Class dbCartorio
             ' are loaded.
             AlimentaCidade(FrmCartorio.CmbUf.SelectedValue)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -124,7 +127,7 @@ Public Class dbCartorio
             Dim dr As DataRow = ds.Tables(0).Rows(0)
             Carregar(dr("codigo").ToString)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -144,7 +147,7 @@ Public Class dbCartorio
             Dim dr As DataRow = ds.Tables(0).Rows(0)
             Carregar(dr("codigo").ToString)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
