@@ -374,7 +374,7 @@ Public Class dbCertidaoNegativaVarios
             End If
             Return wflag
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
@@ -411,7 +411,7 @@ Public Class dbCertidaoNegativaVarios
             ' exception returns lower-case "erro".
             Return ""
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return "erro"
         End Try
     End Function
@@ -458,7 +458,7 @@ Public Class dbCertidaoNegativaVarios
             End If
             Return flag
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
