@@ -240,7 +240,7 @@ Public Class dbCalculoIssTx
             End If
             Return resultado
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function
@@ -271,7 +271,7 @@ Public Class dbCalculoIssTx
             lista.Add(valor)
             Return lista
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function
@@ -294,7 +294,7 @@ Public Class dbCalculoIssTx
             End If
             Return resultado
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function

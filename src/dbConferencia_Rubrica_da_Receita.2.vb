@@ -179,7 +179,7 @@ Public Class dbConferencia_Rubrica_da_Receita
                 MsgBox("Erro de classificação de receita no Sistema: " & sistema & " Tributo: " & tributo)
             End If
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>

@@ -199,7 +199,7 @@ Public Class dbConferencia_Rubrica_da_Receita
 	
 	Catch ex As Exception
 		' Errors are shown and swallowed, so GerarTemporario goes on with the next plan.
-		MsgBox(ex)
+		MsgBox(ex.Message)
 	End Try
 	
 End Sub

@@ -64,7 +64,7 @@ Public Class dbConsultaCertidaoDivida
             Return mensagem
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return ""
 
         End Try
@@ -89,7 +89,7 @@ Public Class dbConsultaCertidaoDivida
             Return mensagem
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return ""
 
         End Try

@@ -399,7 +399,7 @@ Public Class dbConsultaParcelamento
             razao_social = ""
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub BuscaDadosFiscal(ByVal cadastro As Double)
@@ -443,7 +443,7 @@ Public Class dbConsultaParcelamento
             razao_social = _drpermissao("razaosocial").ToString
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>

@@ -423,7 +423,7 @@ Public Class dbConsultaParcelamento
 
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -457,7 +457,7 @@ Public Class dbConsultaParcelamento
             razao_social = row("razaosocial").ToString
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>

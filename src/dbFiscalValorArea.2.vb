@@ -103,7 +103,7 @@ Public Class dbFiscalValorArea
 
             End With
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
 
     End Sub

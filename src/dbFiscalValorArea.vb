@@ -120,7 +120,7 @@ Public Class dbFiscalValorArea
 				.txtPeriodo.Text = row("periodo").tostring
 			End With
 			Catch ex As Exception
-				MsgBox(ex)
+				MsgBox(ex.Message)
 			End Try
 		
 	End Sub

@@ -1238,7 +1238,7 @@ Public Class dbGerarExecucaoDivida
 
             End If
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -1293,7 +1293,7 @@ Public Class dbGerarExecucaoDivida
                 MsgBox("Cadastro: " & cadastro & " não encontrado!")
             End If
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>

@@ -1504,7 +1504,7 @@ proximo:
 
             End If
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -1552,7 +1552,7 @@ proximo:
                 MsgBox("Cadastro: " & cadastro & " não encontrado!")
             End If
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 

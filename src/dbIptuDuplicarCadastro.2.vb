@@ -154,7 +154,7 @@ Public Class dbIptuDuplicarCadastro
             End If
             Return vEndereco
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return ""
         End Try
     End Function

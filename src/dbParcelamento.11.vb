@@ -146,7 +146,7 @@ Partial Public Class dbParcelamento
             lote = dr.Item("lote").ToString
             razao_social = ""
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
 
 
@@ -180,7 +180,7 @@ Partial Public Class dbParcelamento
             razao_social = dr.Item("razaosocial").ToString
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
 
 

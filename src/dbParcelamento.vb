@@ -71,7 +71,7 @@ Partial Public Class dbParcelamento
             Return wParcelas
         Catch ex As Exception
             ' On any failure the caller still gets a string, "Erro", after the message box.
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
@@ -219,7 +219,7 @@ Partial Public Class dbParcelamento
             lote = dr("lote").ToString
             razao_social = ""
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -260,7 +260,7 @@ Partial Public Class dbParcelamento
             lote = ""
             razao_social = dr("razaosocial").ToString
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 

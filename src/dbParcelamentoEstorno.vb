@@ -739,7 +739,7 @@ Public Class dbParcelamentoEstorno
             razao_social = ""
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -784,7 +784,7 @@ Public Class dbParcelamentoEstorno
             razao_social = dr("razaosocial").ToString
 
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
 
     End Sub

@@ -37,7 +37,7 @@ Public Class dbReemissaoCDA
 
             Return combo
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function

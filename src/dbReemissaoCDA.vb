@@ -43,7 +43,7 @@ Public Class dbReemissaoCDA
 
         Catch ex As Exception
 
-            MsgBox(ex)
+            MsgBox(ex.Message)
             Return 0
 
         End Try

@@ -85,7 +85,7 @@ Partial Public Class dbSimulacaoAtu
             setor = row("cod_setor").ToString : quadra = row("quadra").ToString : lote = row("lote").ToString
             razao_social = ""
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub BuscaDadosFiscal(ByVal cadastro As Double)
@@ -111,7 +111,7 @@ Partial Public Class dbSimulacaoAtu
             setor = "" : quadra = "" : lote = ""
             razao_social = row("razaosocial").ToString
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>

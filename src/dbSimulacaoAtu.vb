@@ -140,7 +140,7 @@ Partial Public Class dbSimulacaoAtu
             lote = rec.Item("lote").ToString
             razao_social = ""
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -177,7 +177,7 @@ Partial Public Class dbSimulacaoAtu
             lote = ""
             razao_social = rec.Item("razaosocial").ToString
         Catch ex As Exception
-            MsgBox(ex)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
