@@ -42,15 +42,14 @@ Public Class dbCertidaoPagamento
     ''' message and returns the text "Erro" instead of a number.
     ''' </summary>
     Public Function Gravar()
-        Dim codigo As Integer = GerarCodigoAutomatico(WkExercicio)
-        If codigo < 1 Then Return "Erro"
         Dim resultado As Double
         Dim cmd As New SqlCommand("", conn)
         Dim contador As Integer = 0
         Try
-            cmd.CommandText = "INSERT INTO tb_certidao_pagamento(ano,certidao,data_geracao,usuario) values (@ano,@certidao,@data_geracao,@usuario)"
+            ' The number is taken by the insert itself while the year's rows are locked, so two
+            ' saves at the same time cannot take the same number.
+            cmd.CommandText = "INSERT INTO tb_certidao_pagamento(ano,certidao,data_geracao,usuario) SELECT @ano,ISNULL(MAX(certidao),0)+1,@data_geracao,@usuario FROM tb_certidao_pagamento WITH (UPDLOCK, HOLDLOCK) WHERE ano=@ano"
             cmd.Parameters.Add("@ano", SqlDbType.Int).Value = WkExercicio
-            cmd.Parameters.Add("@certidao", SqlDbType.Int).Value = codigo
             cmd.Parameters.Add("@data_geracao", SqlDbType.DateTime).Value = Now
             cmd.Parameters.Add("@usuario", SqlDbType.Int).Value = WkCodUsuario
             If conn.State = ConnectionState.Closed Then conn.Open()
