@@ -45,8 +45,8 @@ Public Class dbCertidaoPositiva
                 ' 0.
                 If tot = 0 Then
                     ' sistema is overwritten here, so every link row is compared against
-                    ' vincsistema, which keeps the system passed in.
-                    If CDbl(daexistRow("sistema_origem").ToString) = vincsistema Then
+                    ' vincsistema, which keeps the system passed in, and against the cadastro.
+                    If CDbl(daexistRow("sistema_origem").ToString) = vincsistema AndAlso CDbl(daexistRow("cadastro_origem").ToString) = seqsistema Then
                         sistema = CInt(daexistRow("sistema_vinculado").ToString)
                         ctd_certidao = CDbl(daexistRow("cadastro_vinculado").ToString)
                     Else
@@ -128,7 +128,7 @@ Public Class dbCertidaoPositiva
             ' Every active link is processed, so instalments of all linked records are written,
             ' not only the first.
             For Each daexistRow In dsExist.Tables(0).Rows
-                If CDbl(daexistRow("sistema_origem").ToString) = tiposistema Then
+                If CDbl(daexistRow("sistema_origem").ToString) = tiposistema AndAlso CDbl(daexistRow("cadastro_origem").ToString) = seqsistema Then
                     sistema = CInt(daexistRow("sistema_vinculado").ToString)
                     ctd_certidao = CDbl(daexistRow("cadastro_vinculado").ToString)
                 Else
@@ -137,7 +137,6 @@ Public Class dbCertidaoPositiva
                 End If
 
                 sistema1 = sistema
-                seqsistema = ctd_certidao
 
                 ' Here only system 3 also pulls rows from system 8. ConsultaDebitoVinculado
                 ' additionally adds system 4 or 3 for that pair.
@@ -160,7 +159,7 @@ Public Class dbCertidaoPositiva
                 Dim da_parc_aux2 As New SqlDataAdapter("Select sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,vencimento,data_inscricao_divida from tb_cadastro_financeiro where (sistema = @sistema or sistema=@sistema1) and seqsistema=@seqsistema and pagamento is null and vencimento <= @vencimento and parcela > 0", conn)
                 da_parc_aux2.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
                 da_parc_aux2.SelectCommand.Parameters.Add("@sistema1", SqlDbType.Int).Value = sistema1
-                da_parc_aux2.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
+                da_parc_aux2.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = ctd_certidao
                 da_parc_aux2.SelectCommand.Parameters.Add("@vencimento", SqlDbType.Date).Value = datalimite
                 da_parc_aux2.Fill(ds_parc_aux2)
                 Dim row As DataRow
