@@ -266,7 +266,9 @@ Public Class dbCertidaoValorVenalVarios
                 ' "N", and Gravar skips that registration.
                 TxtContribuinte = zrow("contribuinte").ToString
                 TxtNomeContribuinte = BuscaNomeContribuinte(CInt(TxtContribuinte))
-                TxtEnderecoImovel = BuscaLogradouro(CInt(zrow("codigo_logradouro").ToString))
+                If Not IsDBNull(zrow("codigo_logradouro")) Then
+                    TxtEnderecoImovel = BuscaLogradouro(CInt(zrow("codigo_logradouro").ToString))
+                End If
                 TxtNumero = zrow("numero").ToString
                 TxtBairro = zrow("bairro").ToString
                 TxtQuadra = zrow("quadra").ToString
