@@ -299,7 +299,7 @@ Public Class dbCertidaoValorVenalVarios
     ''' <summary>
     ''' Loads the property record for exercicio and cadastro into the fields. It returns "S" when a
     ''' row is found and "N" when none exists or any exception occurs, and Gravar skips the cadastro
-    ''' on "N". Street, city, state and owner name come from helper lookups that return "Erro"
+    ''' on "N". Street, city, state and owner name come from helper lookups that return a text
     ''' instead of throwing.
     ''' </summary>
     Function BuscaDadosIptu(exercicio As Integer, cadastro As Double)
@@ -428,8 +428,7 @@ Public Class dbCertidaoValorVenalVarios
 
     ''' <summary>
     ''' Returns the street name for a logradouro code that has no dt_exclusao. A deleted or unknown
-    ''' code yields "Erro", because Rows(0) throws on an empty table, and that text then becomes the
-    ''' certificate's address.
+    ''' code, or a failed query, yields an empty text, so no error text becomes the address.
     ''' </summary>
     Function BuscaLogradouro(ByVal codigo As Integer)
         Try
@@ -446,13 +445,12 @@ Public Class dbCertidaoValorVenalVarios
 
             Return logradouro
         Catch ex As Exception
-            Return "Erro"
+            Return ""
         End Try
     End Function
 
     ''' <summary>
-    ''' Returns the city name for a cidadeid, with the same empty-on-null and "Erro"-on-missing
-    ''' results as the other lookups.
+    ''' Returns the city name for a cidadeid, empty when it is null or missing, as BuscaLogradouro.
     ''' </summary>
     Function BuscaCidade(ByVal codigo As Integer)
         Try
@@ -469,13 +467,12 @@ Public Class dbCertidaoValorVenalVarios
 
             Return cidade
         Catch ex As Exception
-            Return "Erro"
+            Return ""
         End Try
     End Function
 
     ''' <summary>
-    ''' Returns the state abbreviation for an estadoid, with the same empty-on-null and
-    ''' "Erro"-on-missing results.
+    ''' Returns the state abbreviation for an estadoid, empty when it is null or missing.
     ''' </summary>
     Function BuscaEstado(ByVal codigo As Integer)
         Try
@@ -492,7 +489,7 @@ Public Class dbCertidaoValorVenalVarios
 
             Return estado
         Catch ex As Exception
-            Return "Erro"
+            Return ""
         End Try
     End Function
 
