@@ -561,7 +561,7 @@ Public Class dbCertidaoNegativaVarios
 
     End Function
     ''' <summary>
-    ''' Streets with dt_exclusao set are not found, and they yield "Erro" as the address text.
+    ''' Streets with dt_exclusao set are not found, and they yield an empty address text.
     ''' </summary>
     Function BuscaLogradouro(ByVal codigo As Integer)
         Try
@@ -579,7 +579,7 @@ Public Class dbCertidaoNegativaVarios
             Return wflag
 
         Catch ex As Exception
-            Return "Erro"
+            Return ""
 
         End Try
 
@@ -892,7 +892,7 @@ Public Class dbCertidaoNegativaVarios
 
     End Function
     ''' <summary>
-    ''' Returns "" for a NULL name, or "Erro" when cidadeid does not exist.
+    ''' Returns "" for a NULL name or when cidadeid does not exist.
     ''' </summary>
     Function BuscaCidade(ByVal codigo As Integer)
         Try
@@ -910,13 +910,13 @@ Public Class dbCertidaoNegativaVarios
             Return wflag
 
         Catch ex As Exception
-            Return "Erro"
+            Return ""
 
         End Try
 
     End Function
     ''' <summary>
-    ''' Returns the state abbreviation, "" when it is NULL, or "Erro" when estadoid does not exist.
+    ''' Returns the state abbreviation, or "" when it is NULL or estadoid does not exist.
     ''' </summary>
     Function BuscaEstado(ByVal codigo As Integer)
         Try
@@ -934,7 +934,7 @@ Public Class dbCertidaoNegativaVarios
             Return wflag
 
         Catch ex As Exception
-            Return "Erro"
+            Return ""
 
         End Try
 

@@ -683,7 +683,7 @@ Public Class dbCertidaoNegativaVarios
     Public Function BuscaLogradouro(ByVal codigo As Integer)
 
         ' Returns the name of a street that has not been excluded. A missing or excluded code
-        ' gives "Erro", which the loaders place in the address box.
+        ' gives an empty text, so no error text reaches the address box.
         Try
 
             Dim wRet As String = ""
@@ -702,7 +702,7 @@ Public Class dbCertidaoNegativaVarios
 
         Catch ex As Exception
 
-            Return "Erro"
+            Return ""
 
         End Try
 
@@ -1039,7 +1039,7 @@ Public Class dbCertidaoNegativaVarios
     'Buscar nome do cidade
     Public Function BuscaCidade(ByVal codigo As Integer)
 
-        ' Returns a city name by id, "" when the name is null, or "Erro" when the id is not found.
+        ' Returns a city name by id, or "" when the name is null or the id is not found.
         Try
             Dim wRet As String = ""
 
@@ -1056,7 +1056,7 @@ Public Class dbCertidaoNegativaVarios
             Return wRet
 
         Catch ex As Exception
-            Return "Erro"
+            Return ""
 
         End Try
 
@@ -1065,8 +1065,8 @@ Public Class dbCertidaoNegativaVarios
     'Buscar sigla do estado
     Public Function BuscaEstado(ByVal codigo As Integer)
 
-        ' Returns a state abbreviation by id, "" when it is null, or "Erro" when the id is not
-        ' found. The uf boxes receive this abbreviation, not the stored code.
+        ' Returns a state abbreviation by id, or "" when it is null or the id is not found. The
+        ' uf boxes receive this abbreviation, not the stored code.
         Try
             Dim wRet As String = ""
 
@@ -1083,7 +1083,7 @@ Public Class dbCertidaoNegativaVarios
             Return wRet
 
         Catch ex As Exception
-            Return "Erro"
+            Return ""
 
         End Try
 

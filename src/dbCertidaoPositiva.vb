@@ -802,7 +802,7 @@ Public Class dbCertidaoPositiva
         Try
             Dim nome As String = ""
             Dim ds As New DataSet
-            ' Deleted streets are excluded, so a code of a deleted street yields "Erro".
+            ' Deleted streets are excluded, so a code of a deleted street yields an empty text.
             Dim da As New SqlDataAdapter("Select nome from tb_logradouro where codigo = @codigo and dt_exclusao is null", conn)
             da.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
             da.Fill(ds)
@@ -814,7 +814,7 @@ Public Class dbCertidaoPositiva
             Return nome
 
         Catch ex As Exception
-            Return "Erro"
+            Return ""
         End Try
     End Function
     ''' <summary>
@@ -1117,12 +1117,12 @@ Public Class dbCertidaoPositiva
             Return nome
 
         Catch ex As Exception
-            Return "Erro"
+            Return ""
         End Try
     End Function
 
     ''' <summary>
-    ''' Returns the state abbreviation, "" when it is null, or "Erro" when the code has no row.
+    ''' Returns the state abbreviation, or "" when it is null or the code has no row.
     ''' </summary>
     Public Function BuscaEstado(ByVal codigo As Integer)
         Try
@@ -1140,7 +1140,7 @@ Public Class dbCertidaoPositiva
             Return nome
 
         Catch ex As Exception
-            Return "Erro"
+            Return ""
         End Try
     End Function
     Public Sub AlimentaContribuinteCons()
