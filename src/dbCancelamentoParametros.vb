@@ -185,14 +185,14 @@ Public Class dbCancelamentoParametros
     End Sub
 
     ''' <summary>
-    ''' Fills the sistema combo with each system shown as code, dash and description (cut at 30
-    ''' characters by the cast), with codigo as the value. Errors are swallowed.
+    ''' Fills the sistema combo with each system shown as code, dash and description, with codigo
+    ''' as the value. Errors are swallowed.
     ''' </summary>
     Sub AlimentaSistema()
 
         Try
 
-            Dim DaSistema As New System.Data.SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim DaSistema As New System.Data.SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
 
             Dim dsSistema As New DataSet
             DaSistema.Fill(dsSistema)

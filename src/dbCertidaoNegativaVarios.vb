@@ -30,9 +30,8 @@ Public Class dbCertidaoNegativaVarios
         Try
 
             ' The display column joins code and description as "code - description" while the
-            ' bound value stays the numeric codigo. CAST to varchar without a length uses the SQL
-            ' Server default of 30 characters, so a longer descricao appears cut in the combo.
-            Dim sqlCmb As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' bound value stays the numeric codigo.
+            Dim sqlCmb As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dsCmb As New DataSet
             sqlCmb.Fill(dsCmb)
             FrmCertidaoNegativaVarios.CmbSistema.DataSource = dsCmb.Tables(0).DefaultView

@@ -180,9 +180,9 @@ Public Class dbCertidaoPagamento
             ' When wkUsuarioAgua is "Sim", the list is limited to system codes 1 and 6. Each entry
             ' is shown as code, hyphen, description.
             If wkUsuarioAgua = "Sim" Then
-                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
             Dim ada As New SqlDataAdapter(sql, conn)
             Dim dst As New DataSet

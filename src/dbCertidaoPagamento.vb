@@ -199,8 +199,7 @@ Public Class dbCertidaoPagamento
 
     ''' <summary>
     ''' Fills the system combo, showing "codigo - descricao" and returning codigo. For example,
-    ''' codigo 3 with a description D shows "3 - D". A CAST to varchar with no length cuts the
-    ''' description to 30 characters in SQL Server.
+    ''' codigo 3 with a description D shows "3 - D".
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
@@ -208,9 +207,9 @@ Public Class dbCertidaoPagamento
             ' When WkUsuarioAgua is "Sim" the list holds only systems 1 and 6. Otherwise it holds
             ' every system.
             If WkUsuarioAgua = "Sim" Then
-                wSql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                wSql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                wSql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                wSql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
 
 

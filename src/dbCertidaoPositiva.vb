@@ -253,10 +253,9 @@ Public Class dbCertidaoPositiva
 
     Public Sub AlimentaSistema()
         Try
-            ' The display text is code plus description. CAST to varchar without a length keeps at
-            ' most 30 characters of the description. A failure leaves the combo unbound with no
+            ' The display text is code plus description. A failure leaves the combo unbound with no
             ' message.
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet()
             da.Fill(ds)
             FrmCertidaoPositiva.CmbSistema.DataSource = ds.Tables(0).DefaultView
