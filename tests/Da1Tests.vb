@@ -234,6 +234,20 @@ Public Class Da1Tests
         Assert.True(IsDBNull(Financeiro(919033, "data_cancelamento")))
     End Sub
 
+    ' Listed by its corrected value without the charges brought up to date, a debt shows its
+    ' balance, which the limit is compared with.
+    <Fact>
+    Public Sub BulkCancellationByCorrectedValueWithoutChargesListsTheBalance()
+        Incluir(91901, 919034, 2077, 5, 1, 80D)
+        Exec("delete from tb_consulta_debito where usuario = 7")
+        Dim f = Forms.FrmCancelamentoParametros
+        f.Show()
+        Dim db As New dbCancelamentoParametros
+        db.ConsultaDivida("", "2", "919034", "919034", "", "", "", "", "", False, False, False, New Date(2077, 12, 9), False, False, False, False, "", 1)
+        db.DeletaDivida("", 0, 1, False)
+        Assert.Equal(80D, CDec(f.GridItens.Rows(0).Cells("valor").Value))
+    End Sub
+
     ' A debt cancelled in bulk records what was cancelled, and its reversal brings it back to nothing
     ' cancelled (not a negative amount that the slips would add to the debt).
     <Fact>
