@@ -67,6 +67,7 @@ Public Class CertTests
     ' one certificate a property, numbered in turn, which the print screen prints by number.
     <Fact>
     Public Sub SaleValueCertificatesOfARangePrintByNumber()
+        DatabaseFixture.Scalar("update tb_cadastro_iptu set codigo_logradouro = null where cadastro = 950002")
         Dim f = Forms.FrmCertidaoValorVenalVarios
         f.Show()
         f.BtNovo.PerformClick()
@@ -225,6 +226,16 @@ Public Class CertTests
         Dim texto = Impresso(Sub() f.BtImprimir.PerformClick())
         Assert.Contains("CERTIDÃO POSITIVA", texto)
         Assert.Contains("10/03/2020", texto)
+    End Sub
+
+    ' A register on the linked side of a link within its own system counts the overdue debts of
+    ' the register on the other side.
+    <Fact>
+    Public Sub LinkWithinTheSystemCountsTheOtherRegistersDebts()
+        DatabaseFixture.Scalar("insert into tb_vinculo_cadastros (sistema_origem, cadastro_origem, sistema_vinculado, cadastro_vinculado) values (2, 950002, 2, 950001)")
+        Debito(2095, "2020-05-10", cadastro:=950002)
+        Assert.Equal(1, CInt(New dbCertidaoNegativaVarios().ConsultaDebitoVinculado(2, 950001, New Date(2096, 5, 2))))
+        Assert.Equal(1, CInt(New dbCertidaoPositiva().ConsultaDebitoVinculado(2, 950001, New Date(2096, 5, 2), True)))
     End Sub
 
     ' Certidões negativas de vários cadastros: a register with overdue debts gets a positive
