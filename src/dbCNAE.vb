@@ -146,7 +146,7 @@ Public Class dbCNAE
 
     ''' <summary>
     ''' Loads the record with the smallest numeric code. When the table is empty, nothing happens.
-    ''' Any error, including one raised inside Carregar, is swallowed and leaves the form as it was.
+    ''' Any error, including one raised inside Carregar, is reported in a message box.
     ''' </summary>
     Public Sub MovePrimeiro()
         Try
@@ -167,6 +167,7 @@ Public Class dbCNAE
                 conn.Close()
             End If
         Catch ex As Exception
+            MsgBox("Não foi possível realizar a consulta.", MsgBoxStyle.Critical)
         End Try
     End Sub
 
