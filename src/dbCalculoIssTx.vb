@@ -60,9 +60,9 @@ Public Class dbCalculoIssTx
     Public Sub DeletaBaseIssTx(ByVal Exercicio As Integer, ByVal Cadastro As String, ByVal Sistema As Integer)
         Dim cmd As New SqlCommand("", CadSis.conn)
         If Cadastro = "" Then
-            cmd.CommandText = "update tb_calculo_iptu set data_exclusao = GETDATE(),usuario_exclusao=" & CadSis.WkCodUsuario & " where exercicio = " & Exercicio & " and data_exclusao is null"
+            cmd.CommandText = "update tb_calculo_isstx set data_exclusao = GETDATE(),usuario_exclusao=" & CadSis.WkCodUsuario & " where exercicio = " & Exercicio & " and sistema = " & Sistema & " and data_exclusao is null"
         Else
-            cmd.CommandText = "update tb_calculo_iptu set data_exclusao = GETDATE(),usuario_exclusao=" & CadSis.WkCodUsuario & " where exercicio = " & Exercicio & " and cadastro = @cadastro and data_exclusao is null"
+            cmd.CommandText = "update tb_calculo_isstx set data_exclusao = GETDATE(),usuario_exclusao=" & CadSis.WkCodUsuario & " where exercicio = " & Exercicio & " and sistema = " & Sistema & " and cadastro = @cadastro and data_exclusao is null"
             cmd.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = Cadastro
         End If
 
@@ -609,8 +609,8 @@ Public Class dbCalculoIssTx
             vcontribuinte = BuscaContribuinteIss(cadastro)
             ' This must run after every tax of the registration has been written, because
             ' GravaFinan sums the detail rows per installment; calling it earlier would miss the
-            ' taxes not yet written. Its return value is not checked.
-            GravaFinan(vcontribuinte, Sistema, cadastro, exercicio, 0, 0)
+            ' taxes not yet written. Its "Erro" is passed on.
+            If GravaFinan(vcontribuinte, Sistema, cadastro, exercicio, 0, 0) = "Erro" Then Return "Erro"
             ' Only the reply of the last GravarFinanceiroSeq call is returned; earlier replies are
             ' overwritten in the loops.
             Return resposta
@@ -1067,7 +1067,7 @@ Public Class dbCalculoIssTx
                         End If
 
                         '***************************************
-                        If vsistema = 3 And tributo = 1 And row("notaeletronica") = "Sim" Then
+                        If vsistema = 3 And tributo = 1 And row("notaeletronica").ToString = "Sim" Then
                             ' For system 3 tax 1 with notaeletronica "Sim", the item is written
                             ' only for the regimes FIXO ANUAL, AUTONOMO and SOCIEDADE SIMPLES; a
                             ' null or any other regime skips it. For SOCIEDADE SIMPLES the value
@@ -1118,7 +1118,7 @@ proximo1:
                     ' whatever its receipt rows produced; a null regime gets no publicity row.
                     If Not IsDBNull(row("regime")) Then
                         If row("regime") <> "AUTONOMO" And row("regime") <> "MEI" And valor_base_fixo_iss > 0 Then
-                            Gravar(exercicio, vcadastro, vsistema, cod_iss, "", 0, valor_base_fixo_iss, "Taxa de Publicidade")
+                            Gravar(exercicio, vcadastro, sistema, cod_iss, "", 0, valor_base_fixo_iss, "Taxa de Publicidade")
                         End If
                     End If
                     ds_tributo = Nothing
@@ -1180,8 +1180,8 @@ proximo:
     End Function
     ''' <summary>
     ''' Returns the observacao text of an exemption type for the system, or an empty string when it
-    ''' is null. A missing type raises an exception on Rows(0), and the catch returns 0. Calcular
-    ''' reads that as "0", a skipping code, so the business is not calculated.
+    ''' is null. A missing type shows a message and returns an empty string, so the business is
+    ''' calculated.
     ''' </summary>
     Public Function BuscaIsencao(ByVal codigo_isencao As Integer, ByVal cod_sistema As Integer)
         Dim isento As String = ""
@@ -1191,9 +1191,8 @@ proximo:
             da1.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo_isencao
             da1.SelectCommand.Parameters.Add("@cod_sistema", SqlDbType.Int).Value = cod_sistema
             da1.Fill(ds1)
-            Dim dr2 As DataRow = ds1.Tables(0).Rows(0)
-
             If ds1.Tables(0).Rows.Count > 0 Then
+                Dim dr2 As DataRow = ds1.Tables(0).Rows(0)
 
                 If Not IsDBNull(dr2("observacao")) Then
                     isento = dr2("observacao")
@@ -1230,8 +1229,11 @@ proximo:
         cmd.Parameters.Add("@data", SqlDbType.DateTime).Value = Now
         cmd.Parameters.Add("@usuario", SqlDbType.Int).Value = CadSis.WkCodUsuario
         conn1.Open()
-        cmd.ExecuteNonQuery()
-        conn1.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn1.Close()
+        End Try
     End Sub
 
     ''' <summary>
