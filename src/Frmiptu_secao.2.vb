@@ -88,7 +88,7 @@ Public Class Frmiptu_secao
             MsgBox("Informe a face!", MsgBoxStyle.Critical)
         ElseIf txtSecao.Text = "" Then
             MsgBox("Informe a seção!", MsgBoxStyle.Critical)
-        ElseIf objIptu_secao.VerificaRegistro(txtExercicio.Text, txtLogradouro.Text, cmbFace.Text, txtSecao.Text) = True Or Status = "A" Then
+        ElseIf objIptu_secao.VerificaRegistro(txtExercicio.Text, txtLogradouro.Text, cmbFace.Text, txtSecao.Text) = True OrElse (Status = "A" AndAlso objIptu_secao.VerificaCodigo(txtExercicio.Text, txtLogradouro.Text, cmbFace.Text, txtSecao.Text) = codigo) Then
             objIptu_secao.Gravar(codigo, txtExercicio.Text, txtLogradouro.Text, cmbFace.Text, txtSecao.Text, txtVrTerritorial.Text, txtVrPredial.Text)
             MsgBox("Gravado com sucesso!", MsgBoxStyle.Information)
             BotaoInicio(ToolBotoes, Frame)
