@@ -117,6 +117,21 @@ Partial Public Class FiscTests
         Assert.Equal(35D, taxas(6))
     End Sub
 
+    ' A business with no electronic-invoice answer is calculated, and one with no item of the run's
+    ' system still gets its publicity fee under that system.
+    <Fact>
+    Public Sub BlankInvoiceAnswerAndNoItemsStillCalculate()
+        Tabelas()
+        Empresa(930007, "SIMPLES NACIONAL", "2090-01-10", "4/10/1")
+        Empresa(930009, "SIMPLES NACIONAL", "2090-01-10")
+        DatabaseFixture.Scalar("UPDATE tb_cadastro_fiscal SET notaeletronica = NULL WHERE cadastro = 930007")
+        Dim calc As New dbCalculoIssTx
+        calc.Calcular(2093, "930007", 4, 0D)
+        calc.Calcular(2093, "930009", 4, 0D)
+        Assert.Equal(150D, Linhas(930007, 4)(10))
+        Assert.Equal(35D, Linhas(930009, 4)(6))
+    End Sub
+
     ' A MEI business is not charged; one opened in the year is charged for the months from its
     ' opening (April: 9/12 of 150,00) when the year's parameters say so.
     <Fact>
