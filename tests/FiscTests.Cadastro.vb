@@ -106,6 +106,20 @@ Partial Public Class FiscTests
         f.Close()
     End Sub
 
+    ' Importing the address of an individual taxpayer (CPF, no CNPJ) brings the CPF.
+    <Fact>
+    Public Sub AddressImportFromAnIndividualBringsTheCpf()
+        Cadastros()
+        DatabaseFixture.Scalar("UPDATE tb_contribuinte SET cpf = '52998224725', cnpj = NULL WHERE codigo = 9301")
+        Dim f = Forms.FrmCadastro_Fiscal
+        f.Show()
+        f.BtNovo.PerformClick()
+        f.CmbContribuinte.SelectedValue = 9301
+        f.Button4.PerformClick()
+        Assert.Equal("52998224725", f.TxtCpfCnpj.Text)
+        f.Close()
+    End Sub
+
     ' The registration receipt prints the business chosen, with its CNAE codes.
     <Fact>
     Public Sub RegistrationReceiptPrintsTheBusinessAndItsCnaes()
