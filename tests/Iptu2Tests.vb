@@ -428,6 +428,37 @@ Public Class Iptu2Tests
         Assert.Contains("Imóveis: 1", metros)
     End Sub
 
+    ' Seção/face register: an edit that takes another section's fields is refused; one that keeps
+    ' its own is saved.
+    <Fact>
+    Public Sub SectionEditCannotTakeAnotherSectionsFields()
+        Exec("delete from tb_iptu_secao where exercicio = 2081; insert into tb_iptu_secao (codigo, exercicio, logradouro, secao, face, valor_territorial, valor_predial) values " &
+             "(8101, 2081, 8101, 'S1', '01 - Direita', '55,00', '44,00'), (8102, 2081, 8101, 'S2', '01 - Direita', '60,00', '40,00')")
+        Dim textos As New List(Of String)
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler relogio.Tick, Sub()
+                                     For Each m As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList()
+                                         textos.Add(CStr(m.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m)))
+                                         m.Close()
+                                     Next
+                                 End Sub
+        Dim f = Forms.Frmiptu_secao
+        f.Show()
+        Call New dbIptu_secao().Carregar(8102)
+        f.cmbLogradouro.SelectedValue = 8101
+        f.BtAlterar.PerformClick()
+        relogio.Start()
+        f.txtSecao.Text = "S1"
+        f.BtSalvar.PerformClick()
+        f.txtSecao.Text = "S2"
+        f.txtVrTerritorial.Text = "61,00"
+        f.BtSalvar.PerformClick()
+        relogio.Stop()
+        f.Close()
+        Assert.Equal({"Registro ja foi gravado anteriormente!", "Gravado com sucesso!"}, textos)
+        Assert.Equal("61,00", Valor("select valor_territorial from tb_iptu_secao where codigo = 8102 and secao = 'S2'"))
+    End Sub
+
     ' Seção/face, sub-points, owner transfers and the paid-up list.
     <Fact>
     Public Sub OtherIptuReportsPrintTheirRows()
