@@ -68,7 +68,6 @@ Public Class dbAguaIsencao
             ' Runs before conn.Close so fIdentity reads @@IDENTITY on the same open session as the
             ' write.
             If Resultado > 0 AndAlso Contador.CommandText.StartsWith("INSERT") Then FrmAguaIsencao.TxtCodigo.Text = fIdentity()
-            conn.Close()
         Catch excecao As Exception
             MsgBox("Não foi possível gravar o registro: " & excecao.Message)
             Return 0
