@@ -153,8 +153,6 @@ Public Class dbAguaVincularParcelamento
 
             cmd.ExecuteNonQuery()
 
-            conn.Close()
-
             Return ""
         Catch ex As Exception
             MsgBox(ex.Message)
