@@ -205,7 +205,6 @@ Public Class dbAlteracaoVencimento
 
             If conn.State = ConnectionState.Closed Then conn.Open()
             Comando.ExecuteNonQuery()
-            conn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
