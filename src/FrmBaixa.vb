@@ -39,21 +39,14 @@ Public Class FrmBaixa
     End Sub
 
     ''' <summary>
-    ''' Charges for the payment date, then the share of the amount paid over the taxes.
+    ''' Charges for the payment date, then the share over the taxes of the suggested value, or of
+    ''' the amount now typed when manterPago is set. CalculaGeral zeroes the charges when less than
+    ''' the value is paid, so they are always worked out again first.
     ''' </summary>
-    Private Sub Calcular()
-        objBaixa.CalculaValorSugerido(CDate(TxtVencimento.Text), TxtPagamento.Value.Date, CDec(TxtValor.Text), TxtDivida.Text)
-        Distribuir()
-    End Sub
-
-    ''' <summary>
-    ''' CalculaGeral zeroes the charges when less than the value is paid, so they are worked out
-    ''' again for the payment date before the amount now typed is shared.
-    ''' </summary>
-    Private Sub Distribuir()
+    Private Sub Calcular(Optional manterPago As Boolean = False)
         Dim pago As String = TxtValorPago.Text
         objBaixa.CalculaValorSugerido(CDate(TxtVencimento.Text), TxtPagamento.Value.Date, CDec(TxtValor.Text), TxtDivida.Text)
-        TxtValorPago.Text = pago
+        If manterPago Then TxtValorPago.Text = pago
         objBaixa.CalculaGeral(CDec(TxtValor.Text), CDec(TxtValorSugerido.Text), CDec(TxtValorPago.Text), CDec(TxtCorrecao.Text), CDec(TxtMulta.Text), CDec(TxtJuros.Text), CDec(TxtDesconto.Text))
     End Sub
 
@@ -70,7 +63,7 @@ Public Class FrmBaixa
     End Sub
 
     Private Sub TxtValorPago_Leave(sender As Object, e As EventArgs) Handles TxtValorPago.Leave
-        If Not GroupDivida.Enabled And TxtVencimento.Text <> "" Then Distribuir()
+        If Not GroupDivida.Enabled And TxtVencimento.Text <> "" Then Calcular(True)
     End Sub
 
     Private Sub BtGravar_Click(sender As Object, e As EventArgs) Handles BtGravar.Click
@@ -100,7 +93,7 @@ Public Class FrmBaixa
             MsgBox("Data do pagamento inválida, movimento encerrado!")
             Exit Sub
         End If
-        Distribuir()
+        Calcular(True)
         Dim sistema As Integer = CmbSistema.SelectedValue
         Dim retorno As String = objGeral.GravarPagamentoFinanceiro(sistema, CDbl(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text),
                                                                   CDec(TxtValorPago.Text), CDec(TxtDesconto.Text), CDec(TxtJuros.Text), CDec(TxtMulta.Text), CDec(TxtCorrecao.Text), CDec(TxtOutros.Text),
