@@ -2,11 +2,6 @@ Public Class FrmGerarExecucaoDivida
 
     Protected objGerarExecucaoDivida As New dbGerarExecucaoDivida
     ''' <summary>
-    ''' Set to "S" when the user declines the warning in RaTodos_CheckedChanged, which moves the
-    ''' selection back to RaAbertoDA. RaTodos_MouseClick reads it as well.
-    ''' </summary>
-    Dim wchek As String = ""
-    ''' <summary>
     ''' Counts clicks on RaAbertoDA. On exactly the eighth click, RaExecutados and RaTodos are
     ''' enabled, which the designer leaves disabled. Nothing shown disables them again.
     ''' </summary>
@@ -423,22 +418,8 @@ Public Class FrmGerarExecucaoDivida
             ' DefaultButton2 makes "No" the default answer, so pressing Enter declines the
             ' warning.
             If MsgBox("ATENÇÃO!!!! A seleção desta opção poderá substituir CDA(s) emitidas anteriormente, confirma a seleção desta opção mesmo assim?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.No Then
-                wchek = "S"
                 RaAbertoDA.Checked = True
-            Else
-                wchek = ""
             End If
-
-        End If
-
-
-    End Sub
-
-    Private Sub RaTodos_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RaTodos.MouseClick
-
-        If wchek = "S" And RaTodos.Checked Then
-            RaTodos.Checked = Not RaTodos.Checked
-            RaAbertoDA.Checked = True
 
         End If
 
