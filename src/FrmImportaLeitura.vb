@@ -65,11 +65,10 @@ Public Class FrmImportaLeitura
             Exit Sub
         End If
 
-        ' DefaultButton2 makes No the default, so pressing Enter cancels. TxtMes must hold one of
-        ' 01–12 for the CInt calls below to parse.
+        ' DefaultButton2 makes No the default, so pressing Enter cancels.
         If MsgBox("Confirma Importação de Leitura referente ao Exercicio: " + TxtExercicio.Text + " Mês: " + TxtMes.Text + "", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = vbYes Then
             'Conta Leitura ja Existente para o Exercicio e Mês
-            If objImportaLeituraAndroid.Conta(CInt(TxtExercicio.Text), CInt(TxtMes.Text)) > 0 Then
+            If objImportaLeituraAndroid.Conta(nExercicio, nMes) > 0 Then
                 If MsgBox("Consta Leitura digitada para o Exercicio\Mês Referente, Deseja Continuar?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = vbNo Then
                     MsgBox("Operação Cancelada!")
                     Exit Sub
@@ -81,7 +80,7 @@ Public Class FrmImportaLeitura
             PictureCarregando.Visible = True
             PictureCarregando.Refresh()
 
-            ret = objImportaLeituraAndroid.Importar(CInt(TxtExercicio.Text), CInt(TxtMes.Text), TxtCaminho.Text, CInt(CmbCodigo_Leiturista.SelectedValue))
+            ret = objImportaLeituraAndroid.Importar(nExercicio, nMes, TxtCaminho.Text, CInt(CmbCodigo_Leiturista.SelectedValue))
 
             PictureCarregando.Visible = False
             PictureCarregando.Refresh()
@@ -95,7 +94,7 @@ Public Class FrmImportaLeitura
 
             ' Runs after success and failure alike, passing ret along so the attempt and its
             ' outcome are recorded.
-            objImportaLeituraAndroid.Grava(CInt(TxtExercicio.Text), CInt(TxtMes.Text), CInt(CmbCodigo_Leiturista.SelectedValue), TxtCaminho.Text, ret)
+            objImportaLeituraAndroid.Grava(nExercicio, nMes, CInt(CmbCodigo_Leiturista.SelectedValue), TxtCaminho.Text, ret)
 
         Else
             MsgBox("Operação Cancelada!")
