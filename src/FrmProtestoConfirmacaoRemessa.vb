@@ -68,7 +68,6 @@ Public Class FrmProtestoConfirmacaoRemessa
             'SE NÃO HOUVER LINHAS
             If GridItens.Rows.Count = 0 Then
                 MsgBox("Nenhum Registro encontrado para importação!", MsgBoxStyle.Critical)
-                Button2.Enabled = True
                 Exit Sub
             End If
 
