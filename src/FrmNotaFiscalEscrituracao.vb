@@ -332,17 +332,10 @@ Public Class FrmNotaFiscalEscrituracao
 
                     ' For type "P" the totals are the sums of the non-retained items, otherwise
                     ' of the retained ones. If the chosen table is empty, the totals stay zero.
-                    If dt_findest.Rows(0)("Tipo").ToString = "P" Then
-                        For Each item As DataRow In servicos.Rows
-                            valor += CDec(item("Valor"))
-                            valorIss += CDec(item("ValorIss"))
-                        Next
-                    Else
-                        For Each item As DataRow In retidos.Rows
-                            valor += CDec(item("Valor"))
-                            valorIss += CDec(item("ValorIss"))
-                        Next
-                    End If
+                    For Each item As DataRow In If(dt_findest.Rows(0)("Tipo").ToString = "P", servicos, retidos).Rows
+                        valor += CDec(item("Valor"))
+                        valorIss += CDec(item("ValorIss"))
+                    Next
 
                     report.Dictionary.Variables("Tipo").Value = dt_findest.Rows(0)("Tipo").ToString
                     report.Dictionary.Variables("DataEscrituracao").Value = Convert.ToDateTime(dt_findest.Rows(0)("DataEscrituracao")).ToShortDateString
