@@ -303,7 +303,7 @@ Public Class FrmNotaFiscalEscrituracao
 
 
                     ' CopyToDataTable throws when Select returns no rows, so an empty table is put
-                    ' in its place and the check at the totals sees zero rows.
+                    ' in its place and the totals below sum no rows.
                     Try
                         dtItemCredito = dtItens.Select("Retido = 0").CopyToDataTable
                     Catch ex As Exception
@@ -320,17 +320,10 @@ Public Class FrmNotaFiscalEscrituracao
                     ' The totals are the sums over one item subset: credit items (Retido = 0)
                     ' for Tipo "P", debit items (Retido = 1) for any other Tipo. If that subset
                     ' is empty, the totals stay zero.
-                    If dtEscrituracao.Rows(0).Item("Tipo").ToString = "P" Then
-                        For Each rItem As DataRow In dtItemCredito.Rows
-                            vtotGeral += CDec(rItem.Item("Valor"))
-                            vtotGeralIss += CDec(rItem.Item("ValorIss"))
-                        Next
-                    Else
-                        For Each rItem As DataRow In dtItemDebito.Rows
-                            vtotGeral += CDec(rItem.Item("Valor"))
-                            vtotGeralIss += CDec(rItem.Item("ValorIss"))
-                        Next
-                    End If
+                    For Each rItem As DataRow In If(dtEscrituracao.Rows(0).Item("Tipo").ToString = "P", dtItemCredito, dtItemDebito).Rows
+                        vtotGeral += CDec(rItem.Item("Valor"))
+                        vtotGeralIss += CDec(rItem.Item("ValorIss"))
+                    Next
 
 
                     ' Assigning DataTable to StiReport
