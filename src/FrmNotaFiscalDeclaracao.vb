@@ -141,19 +141,18 @@ Public Class FrmNotaFiscalDeclaracao
         If e.KeyCode = Windows.Forms.Keys.Enter Then
 
             If TxtCpfCnpjPrestador.Text = "" Then
-                Dim Formulario As New FrmFiscalConsultaPrestador
+                Using Formulario As New FrmFiscalConsultaPrestador
                 Dim res As DialogResult = Formulario.ShowDialog
                 Dim ret As String = Formulario.ret_cpfcnpj
 
                 If ret = Nothing Or ret = "" Then
-                    Formulario.Dispose()
                     TxtCpfCnpjPrestador.Focus()
                     Exit Sub
                 Else
                     TxtCpfCnpjPrestador.Text = ret
                     TxtRazaoSocial.Text = Formulario.ret_razaosocial
-                    Formulario.Dispose()
                 End If
+                End Using
             End If
 
         End If
@@ -179,19 +178,18 @@ Public Class FrmNotaFiscalDeclaracao
     ''' fields when a value comes back.
     ''' </summary>
     Private Sub btnImprimir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImprimir.Click
-        Dim Formulario As New FrmFiscalConsultaPrestador
+        Using Formulario As New FrmFiscalConsultaPrestador
         Dim res As DialogResult = Formulario.ShowDialog
         Dim ret As String = Formulario.ret_cpfcnpj
 
         If ret = Nothing Or ret = "" Then
-            Formulario.Dispose()
             TxtCpfCnpjPrestador.Focus()
             Exit Sub
         Else
             TxtCpfCnpjPrestador.Text = ret
             TxtRazaoSocial.Text = Formulario.ret_razaosocial
-            Formulario.Dispose()
         End If
+        End Using
     End Sub
 
     ''' <summary>
