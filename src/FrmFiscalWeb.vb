@@ -228,30 +228,26 @@ Public Class FrmFiscalWeb
             If site = "" Then
                 MsgBox("Favor cadastrar o endereço do site nota eletrônica nas configurações do servidor!")
             Else
-                If GridAbertura.Rows.Count > 0 Then
-                    If p_liberar.Visible = False Then
-                        txt_empresa.Text = GridAbertura.CurrentRow.Cells("cpfcnpj").Value & "-" & GridAbertura.CurrentRow.Cells("nomeraz").Value
+                If p_liberar.Visible = False Then
+                    txt_empresa.Text = GridAbertura.CurrentRow.Cells("cpfcnpj").Value & "-" & GridAbertura.CurrentRow.Cells("nomeraz").Value
 
-                        txt_liberar.Text = CadSis.WkDescricaoFirma & Environment.NewLine
-                        txt_liberar.Text = txt_liberar.Text & "------------------------------------------------" & Environment.NewLine
-                        txt_liberar.Text = txt_liberar.Text & "Prezado(a) usuário(a)," & Environment.NewLine
-                        txt_liberar.Text = txt_liberar.Text & "este email tem o objetivo de orientá-lo a utilizar o sistema Nota Fiscal Eletrônica. Para acessar o sistema, utilize o link abaixo." & Environment.NewLine & Environment.NewLine
-                        txt_liberar.Text = txt_liberar.Text & "link de acesso: " & site & Environment.NewLine
-                        txt_liberar.Text = txt_liberar.Text & "usuário: " & GridAbertura.CurrentRow.Cells("cpfcnpj").Value + Environment.NewLine
-                        txt_liberar.Text = txt_liberar.Text & "senha: " & Mid(GridAbertura.CurrentRow.Cells("cpfcnpj").Value, 1, 4) & Environment.NewLine & Environment.NewLine
-                        txt_liberar.Text = txt_liberar.Text & "Atenciosamente." & Environment.NewLine
+                    txt_liberar.Text = CadSis.WkDescricaoFirma & Environment.NewLine
+                    txt_liberar.Text = txt_liberar.Text & "------------------------------------------------" & Environment.NewLine
+                    txt_liberar.Text = txt_liberar.Text & "Prezado(a) usuário(a)," & Environment.NewLine
+                    txt_liberar.Text = txt_liberar.Text & "este email tem o objetivo de orientá-lo a utilizar o sistema Nota Fiscal Eletrônica. Para acessar o sistema, utilize o link abaixo." & Environment.NewLine & Environment.NewLine
+                    txt_liberar.Text = txt_liberar.Text & "link de acesso: " & site & Environment.NewLine
+                    txt_liberar.Text = txt_liberar.Text & "usuário: " & GridAbertura.CurrentRow.Cells("cpfcnpj").Value + Environment.NewLine
+                    txt_liberar.Text = txt_liberar.Text & "senha: " & Mid(GridAbertura.CurrentRow.Cells("cpfcnpj").Value, 1, 4) & Environment.NewLine & Environment.NewLine
+                    txt_liberar.Text = txt_liberar.Text & "Atenciosamente." & Environment.NewLine
 
-                        p_liberar.Top = 120
-                        p_liberar.Left = 201
-                        FrameConfirma.Enabled = False
-                        p_liberar.Visible = True
+                    p_liberar.Top = 120
+                    p_liberar.Left = 201
+                    FrameConfirma.Enabled = False
+                    p_liberar.Visible = True
 
-                    Else
-                        p_liberar.Visible = False
-
-                    End If
                 Else
-                    MsgBox("Favor Selecionar uma Solicitação de Abertura!")
+                    p_liberar.Visible = False
+
                 End If
             End If
         End If
