@@ -568,8 +568,7 @@ Partial Public Class FrmNfseAlteracao
             Catch ex As Exception
 
                 ' Catches errors from reading the form, the lookups, the save, the log and the
-                ' service loop. It reports
-                ' ex.Message after closing the wait form.
+                ' service loop. It reports ex.Message after closing the wait form.
                 Application.DoEvents()
                 DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm()
 
