@@ -99,6 +99,9 @@ Public Class FrmIptuRelQuitesDebitos
             Exit Sub
         End If
 
+        ' Rebuilds the date by character position as yyyy-mm-dd, so "20/12/2022" becomes
+        ' "2022-12-20", and doubles any quote.
+        Dim WkDataBase As String = Replace(Mid(TxtDataIni.Text, 7, 4) & "-" & Mid(TxtDataIni.Text, 4, 2) & "-" & Mid(TxtDataIni.Text, 1, 2), "'", "''")
         Dim WkSql As String = ""
         ' The base query selects active properties (inativo null or 'N') of exercise WkExercicio,
         ' with their taxpayer and street.
@@ -106,7 +109,7 @@ Public Class FrmIptuRelQuitesDebitos
                 "dbo.tb_cadastro_iptu.bairro, dbo.tb_contribuinte.codigo AS contribuinte, dbo.tb_contribuinte.nome, dbo.tb_contribuinte.cpf, " & _
                 "dbo.tb_contribuinte.rg, " & _
                 "( SELECT COUNT (*) FROM tb_cadastro_financeiro AS finan " & _
-                "WHERE ( finan.sistema = 2 AND finan.seqsistema = dbo.tb_cadastro_iptu.cadastro ) AND finan.parcela > 0 AND pagamento IS NULL AND vencimento <= '" & Replace(Mid(TxtDataIni.Text, 7, 4) & "-" & Mid(TxtDataIni.Text, 4, 2) & "-" & Mid(TxtDataIni.Text, 1, 2), "'", "''") & "' " & _
+                "WHERE ( finan.sistema = 2 AND finan.seqsistema = dbo.tb_cadastro_iptu.cadastro ) AND finan.parcela > 0 AND pagamento IS NULL AND vencimento <= '" & WkDataBase & "' " & _
                 ") AS atrasadas " & _
                 "FROM dbo.tb_cadastro_iptu " & _
                 "INNER JOIN dbo.tb_contribuinte ON dbo.tb_cadastro_iptu.contribuinte = dbo.tb_contribuinte.codigo " & _
@@ -133,9 +136,6 @@ Public Class FrmIptuRelQuitesDebitos
             WkSql += " AND tb_cadastro_iptu.codigo_isencao IS NULL"
         End If
 
-        ' Rebuilds the date by character position as yyyy-mm-dd, so "20/12/2022" becomes
-        ' "2022-12-20", and doubles any quote.
-        Dim WkDataBase As String = Replace(Mid(TxtDataIni.Text, 7, 4) & "-" & Mid(TxtDataIni.Text, 4, 2) & "-" & Mid(TxtDataIni.Text, 1, 2), "'", "''")
         ' Keeps only properties that have no unpaid instalment (parcela > 0, pagamento null) due
         ' on or before the base date.
         WkSql = WkSql & " And ( " & _
