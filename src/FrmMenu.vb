@@ -121,7 +121,7 @@ Public Class FrmMenu
         Exercicio = InputBox("Digite o Exercício", "Cadastro Imobiliário", CadSis.WkExercicio, 80, 80)
         ' Any entry that is not four numeric characters, including a cancelled box, skips the
         ' form; the menu still closes.
-        If Len(Exercicio) = 4 And Exercicio Like "####" Then
+        If Exercicio Like "####" Then
             MdiPrincipal.Cadastro_Iptu(Exercicio)
         End If
         PainelAberto = False
