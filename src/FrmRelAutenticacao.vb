@@ -78,17 +78,10 @@ Public Class FrmRelAutenticacao
         End If
 
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
-            ' Each box is converted to a date and its day, month and year reassembled as
-            ' month-day-year.
-            Dim dt_ini_dia As String = Format(CDate(txtDataInicial.Text), "dd")
-            Dim dt_ini_mes As String = Format(CDate(txtDataInicial.Text), "MM")
-            Dim dt_ini_ano As String = Format(CDate(txtDataInicial.Text), "yyyy")
-            Dim dt_completa As String = dt_ini_mes & "-" & dt_ini_dia & "-" & dt_ini_ano & " 00:00:00"
-            Dim dt_fin_dia As String = Format(CDate(txtDataFinal.Text), "dd")
-            Dim dt_fin_mes As String = Format(CDate(txtDataFinal.Text), "MM")
-            Dim dt_fin_ano As String = Format(CDate(txtDataFinal.Text), "yyyy")
+            ' Each box is converted to a date and written month-day-year.
+            Dim dt_completa As String = Format(CDate(txtDataInicial.Text), "MM-dd-yyyy") & " 00:00:00"
             ' 23:59:59 makes the final day count in full.
-            Dim dt_completa_fin As String = dt_fin_mes & "-" & dt_fin_dia & "-" & dt_fin_ano & " 23:59:59"
+            Dim dt_completa_fin As String = Format(CDate(txtDataFinal.Text), "MM-dd-yyyy") & " 23:59:59"
             sql = sql & " AND tb_autenticacao.data_hora >= '" & dt_completa & "' and tb_autenticacao.data_hora <= '" & dt_completa_fin & "' order by tb_autenticacao.id"
         End If
 
