@@ -76,16 +76,10 @@ Public Class FrmRelAutenticacao
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
             ' Each box is converted to a date and written month first with dashes, so "12/05/2024"
             ' gives "05-12-2024 00:00:00".
-            Dim Mes = Format(CDate(txtDataInicial.Text), "dd")
-            Dim Dia = Format(CDate(txtDataInicial.Text), "MM")
-            Dim Ano = Format(CDate(txtDataInicial.Text), "yyyy")
-            Dim d_orig As String = Dia & "-" & Mes & "-" & Ano & " 00:00:00"
+            Dim d_orig As String = Format(CDate(txtDataInicial.Text), "MM-dd-yyyy") & " 00:00:00"
 
-            Dim mes_fin = Format(CDate(txtDataFinal.Text), "dd")
-            Dim dia_fin = Format(CDate(txtDataFinal.Text), "MM")
-            Dim ano_Fin = Format(CDate(txtDataFinal.Text), "yyyy")
             ' The 23:59:59 end keeps every entry on the last day of the range.
-            Dim df_orig As String = dia_fin & "-" & mes_fin & "-" & ano_Fin & " 23:59:59"
+            Dim df_orig As String = Format(CDate(txtDataFinal.Text), "MM-dd-yyyy") & " 23:59:59"
 
             ' The ordering is appended only when a period is given.
             wk_sql = wk_sql & " AND tb_autenticacao.data_hora >= '" & d_orig & "' and tb_autenticacao.data_hora <= '" & df_orig & "' order by tb_autenticacao.id"
