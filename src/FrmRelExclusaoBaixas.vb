@@ -96,19 +96,11 @@ Public Class FrmRelExclusaoBaixas
 
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
 
-            ' Each box is parsed as a date and split into day, month and year. For example, "05/03/2024" becomes
+            ' Each box is parsed as a date and written month first. For example, "05/03/2024" becomes
             ' "03-05-2024", the month-first text placed in the query.
-            Dim vDia As String = Format(CDate(txtDataInicial.Text), "dd")
-            Dim vMes As String = Format(CDate(txtDataInicial.Text), "MM")
-            Dim vAno As String = Format(CDate(txtDataInicial.Text), "yyyy")
+            Dim WKDataRef As String = Format(CDate(txtDataInicial.Text), "MM-dd-yyyy")
 
-            Dim WKDataRef As String = vMes & "-" & vDia & "-" & vAno
-
-            Dim vDia1 As String = Format(CDate(txtDataFinal.Text), "dd")
-            Dim vMes1 As String = Format(CDate(txtDataFinal.Text), "MM")
-            Dim vAno1 As String = Format(CDate(txtDataFinal.Text), "yyyy")
-
-            Dim WKDataRef1 As String = vMes1 & "-" & vDia1 & "-" & vAno1
+            Dim WKDataRef1 As String = Format(CDate(txtDataFinal.Text), "MM-dd-yyyy")
 
             ' Results are ordered by deletion date only when filtered.
             strsql = strsql & " AND tb_extorno_baixa.dt_exclusao >= '" & WKDataRef & "' and tb_extorno_baixa.dt_exclusao <= '" & WKDataRef1 & "' order by tb_extorno_baixa.dt_exclusao"
