@@ -88,17 +88,10 @@ Public Class FrmRelExclusaoBaixas
         ' The checks above ensure both dates are filled or both are empty, so sorting by deletion
         ' date only happens when a period is given.
         If txtDataInicial.Text <> "" And txtDataFinal.Text <> "" Then
-            ' Each box is converted to a date and its day, month and year rebuilt as mm-dd-yyyy
-            ' for the query.
-            Dim di_d_Ini As String = Format(CDate(txtDataInicial.Text), "dd")
-            Dim di_m_Ini As String = Format(CDate(txtDataInicial.Text), "MM")
-            Dim di_a_Ini As String = Format(CDate(txtDataInicial.Text), "yyyy")
-            Dim di_dt_Ini As String = di_m_Ini & "-" & di_d_Ini & "-" & di_a_Ini
+            ' Each box is converted to a date and written as mm-dd-yyyy for the query.
+            Dim di_dt_Ini As String = Format(CDate(txtDataInicial.Text), "MM-dd-yyyy")
 
-            Dim di_d_fin As String = Format(CDate(txtDataFinal.Text), "dd")
-            Dim di_m_fin As String = Format(CDate(txtDataFinal.Text), "MM")
-            Dim di_a_fin As String = Format(CDate(txtDataFinal.Text), "yyyy")
-            Dim di_dt_fin As String = di_m_fin & "-" & di_d_fin & "-" & di_a_fin
+            Dim di_dt_fin As String = Format(CDate(txtDataFinal.Text), "MM-dd-yyyy")
 
             sql = sql & " AND tb_extorno_baixa.dt_exclusao >= '" & di_dt_Ini & "' and tb_extorno_baixa.dt_exclusao <= '" & di_dt_fin & "' order by tb_extorno_baixa.dt_exclusao"
         End If
