@@ -490,9 +490,8 @@ Public Class FrmSimulacaoAtu
 
         If TxtVlrHonorario.Text <> "0,00" Then
 
-            TxtValorCorrigido.Text = CDec(TxtValorCorrigido.Text) - CDec(TxtHonorario.Text)
+            TxtValorCorrigido.Text = CDec(TxtValorCorrigido.Text) - CDec(TxtHonorario.Text) + CDec(TxtVlrHonorario.Text)
             TxtHonorario.Text = TxtVlrHonorario.Text
-            TxtValorCorrigido.Text = CDec(TxtValorCorrigido.Text) + CDec(TxtHonorario.Text)
             If TxtHonorario.Text <> "0,00" Then
                 objSimulacaoAtu.gera_honorario_grid(TxtHonorario.Text, TxtValor.Text)
             End If
