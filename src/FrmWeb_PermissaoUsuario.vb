@@ -110,14 +110,7 @@ Public Class FrmWeb_PermissaoUsuario
             AlimentarPermissoes(Query.Item("ITBI"), Query.Item("Escrituracao"), Query.Item("EscrituracaoFinanceira"), Query.Item("NotaFiscal"))
         Else
             ' With no stored row, every box is cleared and its icon set to denied.
-            ChkITBI.Checked = False
-            ChkEscrituracao.Checked = False
-            ChkEscrituracaoBancaria.Checked = False
-            ChkNotaFiscal.Checked = False
-            NegacaoITBI()
-            NegacaoEscrituracao()
-            NegacaoEscrituracaoFinanceira()
-            NegacaoNota()
+            AlimentarPermissoes(False, False, False, False)
         End If
     End Sub
 
