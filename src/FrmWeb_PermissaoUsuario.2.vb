@@ -99,14 +99,7 @@ Public Class FrmWeb_PermissaoUsuario
             End With
 
         Else
-            ChkITBI.Checked = False
-            ChkEscrituracao.Checked = False
-            ChkEscrituracaoBancaria.Checked = False
-            ChkNotaFiscal.Checked = False
-            NegacaoITBI()
-            NegacaoEscrituracao()
-            NegacaoEscrituracaoFinanceira()
-            NegacaoNota()
+            AlimentarPermissoes(False, False, False, False)
         End If
 
     End Sub
