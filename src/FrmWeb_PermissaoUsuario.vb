@@ -274,7 +274,6 @@ Public Class FrmWeb_PermissaoUsuario
         Dim permissao_nota As Boolean = False
         ' The code of the logged-in staff user, sent with the save.
         Dim usuario As Integer = CadSis.WkCodUsuario
-        Dim documento As String = WebConfig.BuscarDocumentoContribuinte(TxtContribuinte.Text)
         Dim Execucao As Integer
         Dim STATUS As Boolean = True
 
@@ -282,6 +281,7 @@ Public Class FrmWeb_PermissaoUsuario
             MsgBox("Selecione um contribuinte válido.", MsgBoxStyle.Critical)
             Exit Sub
         End If
+        Dim documento As String = WebConfig.BuscarDocumentoContribuinte(TxtContribuinte.Text)
 
         '   Definir permissões
         If ChkITBI.Checked Then permissao_itbi = True
