@@ -18,6 +18,10 @@ Public Class FrmRelContribuintes
             End If
         End If
 
+        If CmbSistema.Text <> "" Then
+            wsistema = CmbSistema.SelectedValue
+        End If
+
         'INSERIDO PARA VALIDAR CPF/CNPJ
         If ChCPF.Checked = True Then
             If MsgBox("Esta operação de validar CPF\CNPJ poderá levar alguns minutos! Deseja Continuar?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
@@ -32,11 +36,6 @@ Public Class FrmRelContribuintes
                 PictureCarregando.Visible = True
                 PictureCarregando.Refresh()
 
-                If CmbSistema.Text <> "" Then
-                    wsistema = CmbSistema.SelectedValue
-                End If
-
-
                 ' Validation runs before the report is built, so the cpfcnpj_invalido flags the
                 ' query filters on reflect this run.
                 TmpValidarCPFCNPJ(Me.TxtCodigoIni.Text, Me.TxtCodigoFin.Text, wsistema)
@@ -47,10 +46,6 @@ Public Class FrmRelContribuintes
             End If
 
 
-        End If
-
-        If CmbSistema.Text <> "" Then
-            wsistema = CmbSistema.SelectedValue
         End If
 
         'FINAL DA VALIDAÇÃO
