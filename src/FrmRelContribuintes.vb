@@ -12,8 +12,8 @@ Imports Stimulsoft.Report
 Public Class FrmRelContribuintes
     Protected objUtils As New Utils
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        ' Stays empty unless the document check runs, because only that branch reads the combo
-        ' box; the query choice below branches on this value.
+        ' Stays empty when no system is chosen; the document check and the query choice below
+        ' both use this value.
         Dim wsistema As String = ""
 
         ' Both range ends or neither: for example, Ini "5" with Fin "" shows the message and
@@ -23,6 +23,12 @@ Public Class FrmRelContribuintes
                 MsgBox("Código Inicial e Final Obrigatório!")
                 Exit Sub
             End If
+        End If
+
+        ' With the DropDownList style, Text is empty only when nothing is selected, for example
+        ' after Delete clears the combo.
+        If CmbSistema.Text <> "" Then
+            wsistema = CmbSistema.SelectedValue
         End If
 
         If ChCPF.Checked Then
@@ -36,19 +42,10 @@ Public Class FrmRelContribuintes
             Painel.Enabled = False
             PictureCarregando.Visible = True
             PictureCarregando.Refresh()
-            ' With the DropDownList style, Text is empty only when nothing is selected, for
-            ' example after Delete clears the combo.
-            If CmbSistema.Text <> "" Then
-                wsistema = CmbSistema.SelectedValue
-            End If
             TmpValidarCPFCNPJ(TxtCodigoIni.Text, TxtCodigoFin.Text, wsistema)
             Painel.Enabled = True
             PictureCarregando.Visible = False
             PictureCarregando.Refresh()
-        End If
-
-        If CmbSistema.Text <> "" Then
-            wsistema = CmbSistema.SelectedValue
         End If
 
         Dim LocalRel As New StiReport
