@@ -30,7 +30,7 @@ Partial Class MdiPrincipal
 
     Private Sub CadastroImobiliárioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroImobiliárioToolStripMenuItem.Click
         Dim exercicio As String = InputBox("Digite o Exercício", "Cadastro Imobiliário", CadSis.WkExercicio)
-        If Len(exercicio) = 4 And exercicio Like "####" Then Cadastro_Iptu(exercicio)
+        If exercicio Like "####" Then Cadastro_Iptu(exercicio)
     End Sub
 
 End Class
