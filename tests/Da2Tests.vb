@@ -118,7 +118,9 @@ Public Class Da2Tests
     End Function
 
     ' Gerar Execuções: one certificate a registration, numbered on from the year's last; the debts
-    ' carry it, the certificate holds their total and its details and taxes are copied.
+    ' carry it, the certificate holds their total and its details and taxes are copied. After it,
+    ' Visualizar with half a register range is refused and leaves generation off, so the same
+    ' result can't be generated twice.
     <Fact>
     Public Sub ExecucaoGeradaDasDividas()
         Sql("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, ano_certidao, numero_certidao) values (8202, 2, 4299, 2030, 1, 1, 0, 0, 1, '2030-01-10', 2042, 40)")
@@ -132,14 +134,6 @@ Public Class Da2Tests
         Assert.Equal(4, CInt(Valor("select count(*) from tb_execucao_debitos_det where ano_certidao = 2042 and numero_certidao in (41, 42)")))
         Assert.Equal(240D, CDec(Valor("select valor from tb_execucao_tributos where ano_certidao = 2042 and numero_certidao = 41 and parcela = 1 and tributo = 1")))
         Assert.False(f.Button2.Enabled)
-    End Sub
-
-    ' Gerar Execuções: after a generation, Visualizar with half a register range is refused and
-    ' leaves generation off, so the same result can't be generated twice.
-    <Fact>
-    Public Sub ExecucaoNaoRegeradaComFaixaIncompleta()
-        GerarExecucao()
-        Dim f = Forms.FrmGerarExecucaoDivida
         f.TxtCadastroFin.Text = ""
         Assert.Equal({"Cadastro Final Obrigatório!"}, Caixas(Sub() f.Button1.PerformClick()))
         Assert.False(f.Button2.Enabled)
