@@ -217,8 +217,9 @@ Public Class Da1Tests
         Assert.Equal(1, CInt(Scalar("select count(*) from tb_exclusao_divida where seqsistema = 919031")))
     End Sub
 
-    ' Confirming a bulk cancellation with no row ticked cancels nothing and says so; the confirm
-    ' button stays on.
+    ' Listed by its corrected value without the charges brought up to date, a debt shows its
+    ' balance, which the limit is compared with. Confirming a bulk cancellation with no row ticked
+    ' cancels nothing and says so; the confirm button stays on.
     <Fact>
     Public Sub BulkCancellationWithNoRowTickedCancelsNothing()
         Incluir(91901, 919033, 2077, 5, 1, 80D)
@@ -227,25 +228,12 @@ Public Class Da1Tests
         f.Show()
         Dim db As New dbCancelamentoParametros
         db.ConsultaDivida("", "2", "919033", "919033", "", "", "", "", "", False, False, False, New Date(2077, 12, 9), False, False, False, False, "", 1)
-        db.DeletaDivida("valor", 0, 1, False)
+        db.DeletaDivida("", 0, 1, False)
+        Assert.Equal(80D, CDec(f.GridItens.Rows(0).Cells("valor").Value))
         f.GridItens.Rows(0).Cells("seleciona").Value = False
         Assert.Equal("Nenhum Registro Selecionado para o Cancelamento!", Caixas(Sub() f.Button3.PerformClick(), DialogResult.Yes).Last())
         Assert.True(f.Button3.Enabled)
         Assert.True(IsDBNull(Financeiro(919033, "data_cancelamento")))
-    End Sub
-
-    ' Listed by its corrected value without the charges brought up to date, a debt shows its
-    ' balance, which the limit is compared with.
-    <Fact>
-    Public Sub BulkCancellationByCorrectedValueWithoutChargesListsTheBalance()
-        Incluir(91901, 919034, 2077, 5, 1, 80D)
-        Exec("delete from tb_consulta_debito where usuario = 7")
-        Dim f = Forms.FrmCancelamentoParametros
-        f.Show()
-        Dim db As New dbCancelamentoParametros
-        db.ConsultaDivida("", "2", "919034", "919034", "", "", "", "", "", False, False, False, New Date(2077, 12, 9), False, False, False, False, "", 1)
-        db.DeletaDivida("", 0, 1, False)
-        Assert.Equal(80D, CDec(f.GridItens.Rows(0).Cells("valor").Value))
     End Sub
 
     ' A debt cancelled in bulk records what was cancelled, and its reversal brings it back to nothing
