@@ -95,6 +95,23 @@ Public Class Iptu2Tests
         Return StiReport.LastRenderedText
     End Function
 
+    ''' <summary>Runs a job, answering its message boxes No, and returns their texts.</summary>
+    Private Shared Function Caixas(job As Action) As List(Of String)
+        Dim textos As New List(Of String)
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler relogio.Tick, Sub()
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList()
+                                         textos.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                         f.DialogResult = DialogResult.No
+                                         f.Close()
+                                     Next
+                                 End Sub
+        relogio.Start()
+        job()
+        relogio.Stop()
+        Return textos
+    End Function
+
     ' Hand-checked values: land only, 300 m² x 50 (setor's land value) = 15.000,00 at 2% = 300,00,
     ' 10 m of frontage x 3,00 = 30,00 and the 5,00 fee; built, 250 m² x 40 (built-lot value) = 10.000,00
     ' at 1% = 100,00 and 80 m² x 500 = 40.000,00 at 1% = 400,00, frontage 12 x 2,50 = 30,00; a total
@@ -194,19 +211,7 @@ Public Class Iptu2Tests
     Public Sub DecliningAPostingAgainKeepsTheDebtsPostedBefore()
         Calcula()
         Call New dbCalculoIptu().GerarFinanceiro(2081, 2, "810001", "810002")
-        Dim textos As New List(Of String)
-        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
-        AddHandler relogio.Tick, Sub()
-                                     For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList()
-                                         textos.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                                         f.DialogResult = DialogResult.No
-                                         f.Close()
-                                     Next
-                                 End Sub
-        relogio.Start()
-        Forms.FrmCalculoIptu.Button1.PerformClick()
-        relogio.Stop()
-        Assert.Equal({"Confirma Geração do Financeiro?"}, textos)
+        Assert.Equal({"Confirma Geração do Financeiro?"}, Caixas(Sub() Forms.FrmCalculoIptu.Button1.PerformClick()))
         Assert.Equal(335D, CDec(Valor("select valor from tb_cadastro_financeiro where sistema = 2 and seqsistema = 810001 and ano = 2081 and parcela = 0")))
     End Sub
 
@@ -434,26 +439,18 @@ Public Class Iptu2Tests
     Public Sub SectionEditCannotTakeAnotherSectionsFields()
         Exec("delete from tb_iptu_secao where exercicio = 2081; insert into tb_iptu_secao (codigo, exercicio, logradouro, secao, face, valor_territorial, valor_predial) values " &
              "(8101, 2081, 8101, 'S1', '01 - Direita', '55,00', '44,00'), (8102, 2081, 8101, 'S2', '01 - Direita', '60,00', '40,00')")
-        Dim textos As New List(Of String)
-        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
-        AddHandler relogio.Tick, Sub()
-                                     For Each m As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList()
-                                         textos.Add(CStr(m.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m)))
-                                         m.Close()
-                                     Next
-                                 End Sub
         Dim f = Forms.Frmiptu_secao
         f.Show()
         Call New dbIptu_secao().Carregar(8102)
         f.cmbLogradouro.SelectedValue = 8101
         f.BtAlterar.PerformClick()
-        relogio.Start()
-        f.txtSecao.Text = "S1"
-        f.BtSalvar.PerformClick()
-        f.txtSecao.Text = "S2"
-        f.txtVrTerritorial.Text = "61,00"
-        f.BtSalvar.PerformClick()
-        relogio.Stop()
+        Dim textos = Caixas(Sub()
+                                f.txtSecao.Text = "S1"
+                                f.BtSalvar.PerformClick()
+                                f.txtSecao.Text = "S2"
+                                f.txtVrTerritorial.Text = "61,00"
+                                f.BtSalvar.PerformClick()
+                            End Sub)
         f.Close()
         Assert.Equal({"Registro ja foi gravado anteriormente!", "Gravado com sucesso!"}, textos)
         Assert.Equal("61,00", Valor("select valor_territorial from tb_iptu_secao where codigo = 8102 and secao = 'S2'"))
