@@ -125,8 +125,6 @@ Public Class dbBaixa
                 If FrmBaixa.TxtValor.Text <> "0,00" Then
                     CalculaValorSugerido(FrmBaixa.TxtVencimento.Text, pagamento, FrmBaixa.TxtValor.Text, FrmBaixa.TxtDivida.Text)
                     CalculaGeral(FrmBaixa.TxtValor.Text, FrmBaixa.TxtValorSugerido.Text, valor_pago, FrmBaixa.TxtCorrecao.Text, FrmBaixa.TxtMulta.Text, FrmBaixa.TxtJuros.Text, FrmBaixa.TxtDesconto.Text)
-                End If
-                If FrmBaixa.TxtValor.Text <> "0,00" Then
                     CalculaGeral(FrmBaixa.TxtValor.Text, FrmBaixa.TxtValorSugerido.Text, valor_pago, FrmBaixa.TxtCorrecao.Text, FrmBaixa.TxtMulta.Text, FrmBaixa.TxtJuros.Text, FrmBaixa.TxtDesconto.Text)
                 End If
                 ' The bill row is written first. Item rows are written only if that succeeded.
