@@ -449,7 +449,6 @@ Partial Public Class dbCalculoIptu
             CalculaPontosFator = VVP
 
         Catch ex As Exception
-            CalculaPontosFator = 0
             Throw
         End Try
 
