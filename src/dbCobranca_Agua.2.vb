@@ -39,38 +39,40 @@ Public Class dbCobranca_Agua
     End Sub
     Sub moveproximo(ByVal exercicio As Integer, ByVal codigo As Integer) 'proximo da tabela
         Try
-            limpar()
             Dim DsMove As New DataSet
             ' Steps forward by the (exercicio, codigo) key in the grid's sort order. After the
-            ' last record Rows(0) throws, the empty Catch swallows it, and the form stays cleared
-            ' by limpar.
+            ' last record the current record stays on the form.
             Dim dasql As New SqlDataAdapter("Select top 1 * from tb_cobranca_agua where exercicio > @exercicio or (exercicio = @exercicio and codigo > @codigo) Order by exercicio,codigo", conn)
             dasql.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             dasql.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
             dasql.Fill(DsMove)
             Dim funcdata As DataRow
+            If DsMove.Tables(0).Rows.Count = 0 Then Exit Sub
+            limpar()
             funcdata = DsMove.Tables(0).Rows(0)
             Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
 
     Sub moveanterior(ByVal exercicio As Integer, ByVal codigo As Integer) 'anterior da tabela
         Try
-            limpar()
             Dim DsMove As New DataSet
-            ' Mirror of moveproximo with descending order. Before the first record the form is
-            ' left cleared.
+            ' Mirror of moveproximo with descending order. Before the first record the current
+            ' record stays on the form.
             Dim dasql As New SqlDataAdapter("Select top 1 * from tb_cobranca_agua where exercicio < @exercicio or (exercicio = @exercicio and codigo < @codigo) Order by exercicio desc,codigo desc", conn)
             dasql.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             dasql.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
             dasql.Fill(DsMove)
             Dim funcdata As DataRow
+            If DsMove.Tables(0).Rows.Count = 0 Then Exit Sub
+            limpar()
             funcdata = DsMove.Tables(0).Rows(0)
             Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
