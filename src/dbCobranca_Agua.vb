@@ -59,7 +59,6 @@ Public Class dbCobranca_Agua
     ''' </summary>
     Public Sub moveproximo(exercicio As Integer, codigo As Integer)
         Try
-            limpar()
             Dim comando As String = "Select top 1 * from tb_cobranca_agua where exercicio > @exercicio " &
                                     "or (exercicio = @exercicio and codigo > @codigo) " &
                                     "Order by exercicio,codigo"
@@ -70,14 +69,15 @@ Public Class dbCobranca_Agua
             myadapter.Fill(myset)
             Dim linha As DataRow
 
-            ' When there is no next row, Rows(0) throws. The Catch below ignores it, so the form
-            ' stays blank from limpar.
+            ' When there is no next row, the current record stays on the form.
+            If myset.Tables(0).Rows.Count = 0 Then Exit Sub
+            limpar()
             linha = myset.Tables(0).Rows(0)
 
 
             Carregar(linha("exercicio").ToString, linha("codigo").ToString)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -87,7 +87,6 @@ Public Class dbCobranca_Agua
     ''' </summary>
     Public Sub moveanterior(exercicio As Integer, codigo As Integer)
         Try
-            limpar()
             Dim comando = "Select top 1 * from tb_cobranca_agua where exercicio < @exercicio " &
                           "or (exercicio = @exercicio and codigo < @codigo) " &
                           "Order by exercicio desc,codigo desc"
@@ -98,12 +97,14 @@ Public Class dbCobranca_Agua
             myadapter.Fill(myset)
             Dim linha As DataRow
 
+            If myset.Tables(0).Rows.Count = 0 Then Exit Sub
+            limpar()
             linha = myset.Tables(0).Rows(0)
 
 
             Carregar(linha("exercicio").ToString, linha("codigo").ToString)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
