@@ -2,8 +2,8 @@ Imports System.Data.OleDb
 Imports System.Data.SqlClient
 Public Class dbConferencia_Rubrica_da_Receita
     ''' <summary>
-    ''' Shows the current user's scratch rows for one fiscal year. Errors are caught and not
-    ''' reported, so the caller gets no sign of a failed load.
+    ''' Shows the current user's scratch rows for one fiscal year. Errors are caught and shown
+    ''' to the user in a message box.
     ''' </summary>
     Sub AlimentaGrid(ByVal grid As DataGridView, ByVal exercicio As Integer)
         Try
@@ -31,7 +31,7 @@ Public Class dbConferencia_Rubrica_da_Receita
             grid.Columns(4).HeaderText = "Descrição"
             grid.Columns(4).Width = 400
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
