@@ -79,7 +79,7 @@ Public Class dbConfiguracaoWeb_Adm
             Dim contador As Integer = comm.ExecuteScalar
             CadSis.conn.Close()
             If contador > 0 Then
-                comm.CommandText = "Select nome from tb_configuracao_web_adm where nome > @nome"
+                comm.CommandText = "Select nome from tb_configuracao_web_adm where nome > @nome order by nome"
                 comm.Connection = CadSis.conn
                 If CadSis.conn.State = ConnectionState.Closed Then
                     CadSis.conn.Open()
