@@ -10,7 +10,7 @@ Public Class dbConfiguracaoWeb_Adm
     Public Sub MovePrimeiro()
         ' The count runs first so that Carregar is reached only when at least one row exists; with
         ' an empty table the method returns and the form is left untouched. Any exception,
-        ' including one raised inside Carregar, ends in the empty Catch.
+        ' including one raised inside Carregar, closes conn and is shown to the user.
         Try
             Dim qtd As Integer
             Dim cmd As New SqlClient.SqlCommand("", conn)
@@ -35,7 +35,8 @@ Public Class dbConfiguracaoWeb_Adm
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -232,7 +233,7 @@ Public Class dbConfiguracaoWeb_Adm
 
     ''' <summary>
     ''' Clears the form, then fills every box from the row whose nome matches. If there is no match,
-    ''' Rows(0) throws after the form has been cleared: the Move methods swallow that error, while
+    ''' Rows(0) throws after the form has been cleared: the Move methods catch that error, while
     ''' other callers receive it.
     ''' </summary>
     Public Sub Carregar(ByVal nome As String)
