@@ -30,7 +30,8 @@ Public Class dbConfiguracao_DebitoAuto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -60,7 +61,8 @@ Public Class dbConfiguracao_DebitoAuto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -89,7 +91,8 @@ Public Class dbConfiguracao_DebitoAuto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -116,7 +119,8 @@ Public Class dbConfiguracao_DebitoAuto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -184,9 +188,12 @@ Public Class dbConfiguracao_DebitoAuto
         End If
 
         vSql.Parameters.Add("@versao_layout", SqlDbType.VarChar, 2).Value = CStr(versao_layout)
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        vSql.ExecuteNonQuery()
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            vSql.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     Public Sub Carregar(codigo_convenio As String)
@@ -297,7 +304,7 @@ Public Class dbConfiguracao_DebitoAuto
             FrmConfiguracao_DebitoAuto.CmbNome_Banco.ValueMember = "banco"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
