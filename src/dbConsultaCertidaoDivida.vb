@@ -19,7 +19,7 @@ Public Class dbConsultaCertidaoDivida
             FrmConsultaCertidaoDivida.CmbSistema.DisplayMember = "coluna12"
             FrmConsultaCertidaoDivida.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Function BuscaFundamentoMulta(ByVal exercicio As Integer)
@@ -205,6 +205,7 @@ Public Class dbConsultaCertidaoDivida
             ' The inner join leaves out debts whose contribuinte has no tb_contribuinte row. The
             ' contributor expression has no alias, so it is reached only by index 4.
             Dim SQLSelect As String = "SELECT tb_execucao_debitos.id, tb_execucao_debitos.id_execucao, tb_execucao_debitos.certidao_exercicio, tb_execucao_debitos.certidao_numero, convert(VARCHAR,tb_execucao_debitos.contribuinte) + '-' + convert(varchar, tb_contribuinte.nome), tb_execucao_debitos.sistema, tb_execucao_debitos.cadastro, tb_execucao_debitos.valor_corrigido FROM tb_execucao_debitos inner join tb_contribuinte on tb_execucao_debitos.contribuinte = tb_contribuinte.codigo  WHERE tb_execucao_debitos.id_execucao= @id_execucao"
+            SQLSelect &= " and tb_execucao_debitos.data_exclusao is null"
             SQLSelect &= " ORDER BY tb_execucao_debitos.certidao_exercicio,tb_execucao_debitos.certidao_numero"
 
 
