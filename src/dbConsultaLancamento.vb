@@ -13,6 +13,7 @@ Public Class dbConsultaLancamento
             FrmConsultaLancamento.cmbSistema.DisplayMember = "coluna12"
             FrmConsultaLancamento.cmbSistema.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro na Consulta!")
         End Try
     End Sub
 
@@ -347,6 +348,7 @@ Public Class dbConsultaLancamento
             Next
         Catch ex As Exception
             ' Any failure ends the whole loop. Rows already added stay in the grid.
+            conn.Close()
             MsgBox("Erro na Consulta!")
         End Try
     End Sub
