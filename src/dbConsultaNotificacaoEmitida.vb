@@ -335,7 +335,7 @@ Public Class dbConsultaNotificacaoEmitida
             Throw New Exception("Arquivo de relatório não encontrado: rel_consulta_notificacao_emitida.mrt")
         End If
 
-        Dim rel As New StiReport()
+        Using rel As New StiReport()
         rel.Load(reportFile)
         ' Connections saved in the template are removed. A connection is added back only when
         ' rel_caminho is set.
@@ -364,7 +364,7 @@ Public Class dbConsultaNotificacaoEmitida
         Dim exportService As New StiPdfExportService()
         exportService.ExportPdf(rel, caminhoPdf)
 
-        rel.Dispose()
+        End Using
     End Sub
 
     Public Sub VisualizarRelatorio(ByVal dtOrigem As DataTable, _
