@@ -78,6 +78,8 @@ Public Class dbConsultaTipoCadastro
         If conn.State = ConnectionState.Closed Then conn.Open()
         cmd.Parameters.Add("@tipocadastro", SqlDbType.Int).Value = tipocadastro
         qtde = CInt(cmd.ExecuteScalar)
+        conn.Close()
+        cmd.Dispose()
         FrmConsultaTipoCadastro.TxtQtdeTotal.Text = CStr(qtde)
     End Sub
 End Class
