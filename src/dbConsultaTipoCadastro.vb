@@ -90,6 +90,8 @@ Public Class dbConsultaTipoCadastro
         ' ExecuteScalar returns an Object holding the count, which is converted implicitly to
         ' Integer.
         qtde = cmd.ExecuteScalar
+        conn.Close()
+        cmd.Dispose()
 
         FrmConsultaTipoCadastro.TxtQtdeTotal.Text = qtde
     End Sub
