@@ -184,7 +184,7 @@ Public Class dbConsulta_Parc
             FrmConsulta_Parc.CmbContribuinte.DisplayMember = "nome"
             FrmConsulta_Parc.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -202,7 +202,7 @@ Public Class dbConsulta_Parc
             FrmConsulta_Parc.CmbSistema.DisplayMember = "coluna12"
             FrmConsulta_Parc.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -471,7 +471,7 @@ Public Class dbConsulta_Parc
             ' Totals are recalculated only after the whole grid has been filled.
             SomarValorGrid()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
