@@ -185,8 +185,8 @@ Public Class dbConsulta_Parc
     '-------------------------------------------------------------------------------------------------------------------
     Public Sub AlimentaContribuinte()
         ' Binds CmbContribuinte to all taxpayers without dt_exclusao, sorted by nome. The combo
-        ' shows nome and returns codigo as SelectedValue. Any exception is discarded, so a failed
-        ' query leaves the combo as it was, with no message.
+        ' shows nome and returns codigo as SelectedValue. A failed query leaves the combo as it
+        ' was and shows the error message.
         Try
             Dim da As New SqlClient.SqlDataAdapter("select codigo,nome from tb_contribuinte where dt_exclusao is null order by nome", conn)
             Dim dt As New DataSet
@@ -195,6 +195,7 @@ Public Class dbConsulta_Parc
             FrmConsulta_Parc.CmbContribuinte.DisplayMember = "nome"
             FrmConsulta_Parc.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -202,7 +203,7 @@ Public Class dbConsulta_Parc
         Try
             ' SQL Server's CAST to varchar without a length gives at most 30 characters, so a
             ' longer codigo or descricao is cut in the displayed text. codigo is still returned as
-            ' SelectedValue, and exceptions are swallowed as in AlimentaContribuinte.
+            ' SelectedValue, and exceptions are swallowed.
             Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dt As New DataSet
             da.Fill(dt)
@@ -284,8 +285,8 @@ Public Class dbConsulta_Parc
         Try
             Dim da As New SqlClient.SqlDataAdapter(SqlA, conn)
             ' The values arrive as strings and are converted to the declared SQL types when the
-            ' query runs. Non-numeric text fails there, and the Catch at the end silently ends the
-            ' method.
+            ' query runs. Non-numeric text fails there, and the Catch at the end shows the message
+            ' and ends the method.
             If contribuinte <> "" Then da.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
             If sistema <> "" Then da.SelectCommand.Parameters.Add("@sistema", SqlDbType.BigInt).Value = sistema
             If cadastro <> "" Then da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
@@ -493,6 +494,7 @@ Public Class dbConsulta_Parc
             SomarValorGrid()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
