@@ -241,6 +241,7 @@ Public Class dbConsulta_Valores
             FrmConsulta_Valores.CmbContribuinte.ValueMember = "codigo"
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
     End Sub
@@ -263,6 +264,7 @@ Public Class dbConsulta_Valores
             FrmConsulta_Valores.pnParcelamento.ValueMember = "codigo"
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
     End Sub
@@ -557,6 +559,9 @@ Public Class dbConsulta_Valores
             ' valor_cancelado 50 shows 100, and all charges are calculated on that 100.
             valorunitario = valorunitario - valor_cancelado
             corrigido = 0
+            correcao = 0
+            multa = 0
+            juros_mora = 0
 
             ' Charges are only calculated for open instalments: parcela above 0 with no payment
             ' date, or any row when the "to receive" filter is on. Paid rows keep valorunitario
@@ -1028,8 +1033,11 @@ Public Class dbConsulta_Valores
                                 If Not IsDBNull(Row1("codigocompromissario")) Then
                                     ' When a registered code for the prospective buyer exists, the
                                     ' name and CPF/CNPJ looked up by that code replace the
-                                    ' free-text name.
-                                    Compromissario = CStr(BuscaCompromissario(CDbl(Row1("codigocompromissario"))))
+                                    ' free-text name when the lookup succeeds.
+                                    Dim nomeCompromissario As String = CStr(BuscaCompromissario(CDbl(Row1("codigocompromissario"))))
+                                    If nomeCompromissario <> "Erro" Then
+                                        Compromissario = nomeCompromissario
+                                    End If
                                 End If
 
                             End If
@@ -1137,8 +1145,8 @@ Public Class dbConsulta_Valores
 
             cmd.Fill(retorno)
             Dim rwRow As DataRow
-            ' When the code does not exist, Rows(0) throws, and the function returns "Erro". That
-            ' text is then stored as the buyer's name.
+            ' When the code does not exist, Rows(0) throws, and the function returns "Erro". The
+            ' caller then keeps the free-text name.
             rwRow = retorno.Tables(0).Rows(0)
             If Not IsDBNull(rwRow("nome")) Then
                 Nome = rwRow("nome").ToString
