@@ -1072,6 +1072,7 @@ Public Class dbConsulta_Valores
             For Each linha As DataGridViewRow In FrmConsulta_Valores.GridItens.Rows
                 wkcancelado = ""
                 wklocalizacao = ""
+                wkcompromissario = ""
                 If linha.Cells("seleciona").Value = True Then
                     ' The same rows that SomarValorGrid leaves out of the totals are left out of
                     ' the statement.
@@ -1178,7 +1179,8 @@ Public Class dbConsulta_Valores
                                 wklocalizacao = drrviptu("codigo_logradouro").ToString & "-" & drrviptu("nome").ToString & ", N.º " & drrviptu("numero").ToString & "   Bairro: " & drrviptu("bairro").ToString & "  Quadra: " & drrviptu("quadra").ToString & " Lote Escr.:" & drrviptu("lote_escritura").ToString & "  Inscr.: " & drrviptu("lote_inscricao").ToString & "   Compl: " & drrviptu("complemento").ToString
                                 ' The free-text compromissário is used unless a
                                 ' codigocompromissario is set. In that case the contribuinte's
-                                ' name and document from BuscaCompromissario replace it.
+                                ' name and document from BuscaCompromissario replace it when
+                                ' that taxpayer is found.
                                 If IsDBNull(drrviptu("compromissario")) Then
                                     wkcompromissario = ""
                                 Else
@@ -1186,7 +1188,10 @@ Public Class dbConsulta_Valores
                                 End If
 
                                 If IsDBNull(drrviptu("codigocompromissario")) = False Then
-                                    wkcompromissario = BuscaCompromissario(drrviptu("codigocompromissario"))
+                                    Dim wkbuscacomp As String = BuscaCompromissario(drrviptu("codigocompromissario"))
+                                    If wkbuscacomp <> "Erro" Then
+                                        wkcompromissario = wkbuscacomp
+                                    End If
                                 End If
 
 
@@ -1323,7 +1328,7 @@ Public Class dbConsulta_Valores
             If IsDBNull(drRecCompromissario("nome")) = False Then
                 Wknome = drRecCompromissario("nome").ToString
             End If
-            If IsDBNull(drRecCompromissario("cpf")) = False And drRecCompromissario("cpf") <> "" Then
+            If IsDBNull(drRecCompromissario("cpf")) = False AndAlso drRecCompromissario("cpf") <> "" Then
                 Wknome += " CPF\CNPJ: " & drRecCompromissario("cpf").ToString
             Else
                 If IsDBNull(drRecCompromissario("CNPJ")) = False Then
