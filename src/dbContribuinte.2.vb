@@ -21,6 +21,7 @@ Public Class dbContribuinte
 
             Return cont
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function
@@ -67,7 +68,7 @@ Public Class dbContribuinte
 
             Return cont
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
     Public Sub AlimentaCidade(ByVal iUFID As Integer)
@@ -193,6 +194,7 @@ Public Class dbContribuinte
                 Return 1
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function
@@ -274,7 +276,7 @@ Public Class dbContribuinte
     Public Sub MoveUltimo()
         Try
             Dim command As New SqlClient.SqlCommand("", CadSis.conn)
-            command.CommandText = "Select count(*) from tb_contribuinte"
+            command.CommandText = "Select count(*) from tb_contribuinte where dt_exclusao is null"
             command.Connection = CadSis.conn
             If CadSis.conn.State = ConnectionState.Closed Then
                 CadSis.conn.Open()
