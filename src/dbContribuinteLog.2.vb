@@ -51,6 +51,7 @@ Public Class dbContribuinteLog
             ' last day is included. A contribuinte of 0 matches every taxpayer. The INNER JOINs
             ' drop log rows whose user or taxpayer no longer exists.
             Dim command As New SqlClient.SqlDataAdapter("SELECT C.data, C.usuario, UPPER (U.usuario) AS UsuarioNome, C.contribuinte, CB.nome AS ContribuinteNome, C.cadastro, C.contribuinte_status, C.cad_fiscal_status, C.log_mensagem FROM [dbo].[tb_contribuinte_log] C INNER JOIN [dbo].[tb_usuario] U ON C.usuario = U.id INNER JOIN [dbo].[tb_contribuinte] CB ON C.contribuinte = CB.codigo WHERE C.data BETWEEN ('" & data_inicial.Year & "-" & data_inicial.Month & "-" & data_inicial.Day & " 00:00:00' AND '" & data_final.Year & "-" & data_final.Month & "-" & data_final.Day & " 23:59:59') AND C.usuario = CASE WHEN @usuario = 0 THEN C.usuario ELSE" & vbTab & "@usuario END AND C.contribuinte = CASE WHEN @contribuinte = 0 THEN C.contribuinte ELSE" & vbTab & "@contribuinte END", conn)
+            command.SelectCommand.Parameters.Add("@usuario", SqlDbType.Int).Value = 0
             command.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
 
             command.Fill(table)
@@ -96,6 +97,7 @@ Public Class dbContribuinteLog
             Return 1
 
         Catch ex As SqlClient.SqlException
+            conn.Close()
             MsgBox("Erro ao gravar o log no banco de dados: " & ex.Message, MsgBoxStyle.Critical)
             Return 0
         End Try
