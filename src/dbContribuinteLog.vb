@@ -89,13 +89,14 @@ Public Class dbContribuinteLog
             End If
             ' The insert returns no rows, so the scalar result is discarded.
             xComando.ExecuteScalar()
-            ' Closed even when conn was found open before the insert.
-            conn.Close()
 
             Return 1
         Catch ex As SqlException
             MsgBox("Erro ao gravar o log no banco de dados: " & ex.Message, MsgBoxStyle.Critical)
             Return 0
+        Finally
+            ' Closed even when conn was found open before the insert, and after an error.
+            conn.Close()
         End Try
     End Function
 
