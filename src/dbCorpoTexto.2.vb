@@ -26,7 +26,8 @@ Public Class dbCorpoTexto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -53,7 +54,8 @@ Public Class dbCorpoTexto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -78,7 +80,8 @@ Public Class dbCorpoTexto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -101,7 +104,8 @@ Public Class dbCorpoTexto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -116,8 +120,11 @@ Public Class dbCorpoTexto
         cmd.Parameters.AddWithValue("@tipo", If(tipo, ""))
         cmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        conta = cmd.ExecuteScalar
-        conn.Close()
+        Try
+            conta = cmd.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
         Return conta
     End Function
 
@@ -152,7 +159,7 @@ Public Class dbCorpoTexto
             cmd.CommandText = "INSERT INTO tb_corpotexto(tipo,observacao,texto,usuario,inclusao,titulo_rel) " _
                             & "VALUES (@tipo,@observacao,@texto,@usuario,@inclusao,@titulo_rel)"
 
-            cmd.Parameters.Add("@tipo", SqlDbType.VarChar, 30).Value = tipo
+            cmd.Parameters.Add("@tipo", SqlDbType.VarChar, 30).Value = If(tipo, "")
 
         Else
             cmd.CommandText = "UPDATE tb_corpotexto SET observacao = @observacao,texto=@texto,usuario=@usuario," _
@@ -243,6 +250,8 @@ Public Class dbCorpoTexto
             Return Ds
         Catch ex As Exception
             Return Ds
+        Finally
+            conn.Close()
         End Try
     End Function
 End Class
