@@ -70,7 +70,7 @@ Public Class dbCorpoTexto
             Dim total As Integer = CInt(sqlComm.ExecuteScalar)
             CadSis.conn.Close()
             If total > 0 Then
-                sqlComm.CommandText = "Select id from tb_corpotexto where id > " & id
+                sqlComm.CommandText = "Select id from tb_corpotexto where id > " & id & " order by id"
                 sqlComm.Connection = CadSis.conn
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 Carregar(CInt(sqlComm.ExecuteScalar))
@@ -227,6 +227,8 @@ Public Class dbCorpoTexto
             Return dsDados
         Catch ex As Exception
             Return dsDados
+        Finally
+            CadSis.conn.Close()
         End Try
     End Function
 End Class
