@@ -47,7 +47,7 @@ Public Class dbDebitoAutomatico
 
     ''' <summary>
     ''' Records one system's unpaid bills for the given month and bank under batch sequencia. It
-    ''' returns the last row's result, a message when nothing matches, or "Erro".
+    ''' returns "" when all rows are recorded, a message when nothing matches, or "Erro".
     ''' </summary>
     Function GerarRegistro(ByVal Sistema As Integer, ByVal banco As String, ByVal ano As Integer, ByVal mes As Integer, ByVal sequencia As Integer)
         Try
@@ -77,16 +77,16 @@ Public Class dbDebitoAutomatico
 
                             ' Rows without a branch or account are reported and are not recorded.
                             If Not IsDBNull(dr("agencia_debito")) And Not IsDBNull(dr("numero_conta")) Then
-                                ' Retorno is overwritten on each row, so after the loop it holds
-                                ' only the last recorded row's result: "" or "Erro".
-                                Retorno = GravaDebitoAutomatico(Sistema, ano, mes, dr("cadastro"), dr("agencia_debito"), dr("numero_conta"), dr("vencimento"), dr("valor"), dr("banco"), sequencia)
+                                ' Retorno becomes "Erro" once any recorded row fails and keeps
+                                ' that value for the rest of the loop.
+                                If GravaDebitoAutomatico(Sistema, ano, mes, dr("cadastro"), dr("agencia_debito"), dr("numero_conta"), dr("vencimento"), dr("valor"), dr("banco"), sequencia) = "Erro" Then Retorno = "Erro"
                             Else
                                 MsgBox("Cadastro: " & dr("cadastro") & " não foi incluido na geração do débito automatico, conta ou agência inválida!")
                             End If
                         End If
                     Else
                         If Not IsDBNull(dr("agencia_debito")) And Not IsDBNull(dr("numero_conta")) Then
-                            Retorno = GravaDebitoAutomatico(Sistema, ano, mes, dr("cadastro"), dr("agencia_debito"), dr("numero_conta"), dr("vencimento"), dr("valor"), dr("banco"), sequencia)
+                            If GravaDebitoAutomatico(Sistema, ano, mes, dr("cadastro"), dr("agencia_debito"), dr("numero_conta"), dr("vencimento"), dr("valor"), dr("banco"), sequencia) = "Erro" Then Retorno = "Erro"
                         Else
                             MsgBox("Cadastro: " & dr("cadastro") & " não foi incluido na geração do débito automatico, conta ou agência inválida!")
 
@@ -211,9 +211,9 @@ Public Class dbDebitoAutomatico
             Dim da As SqlClient.SqlDataAdapter
             Dim ds As New DataSet
 
-            ' Produces one grid line per batch, year, month, bank and generation timestamp.
-            ' Registros is the number of rows in each group.
-            sql = "select sequencia as Sequencia,exercicio as Ano,mes as Mês,cod_banco as Banco,data_geracao as Data,count(sequencia) as Registros from tb_debito_automatico GROUP BY Sequencia,exercicio,mes,cod_banco,data_geracao order by sequencia"
+            ' Produces one grid line per batch, year, month and bank, dated by its earliest
+            ' generation timestamp. Registros is the number of rows in each group.
+            sql = "select sequencia as Sequencia,exercicio as Ano,mes as Mês,cod_banco as Banco,min(data_geracao) as Data,count(sequencia) as Registros from tb_debito_automatico GROUP BY Sequencia,exercicio,mes,cod_banco order by sequencia"
             Dim cmdscope As New SqlClient.SqlCommand(sql, conn)
 
             Try
@@ -441,9 +441,10 @@ Public Class dbDebitoAutomatico
                             MsgBox("Problemas na geração do arquivo tipo Z, entrar em contato com suporte técnico!")
                         End If
                         writer.Close()
-
+                        Retorno = sd.FileName
+                    Else
+                        Retorno = "Erro"
                     End If
-                    Retorno = sd.FileName
 
                 Else
                     Retorno = "Erro"
