@@ -70,7 +70,7 @@ Public Class dbDebitoCredito
                 conn.Open()
             End If
 
-            resultado = mSQL.ExecuteScalar()
+            resultado = mSQL.ExecuteNonQuery()
 
             conn.Close()
 
@@ -111,7 +111,7 @@ Public Class dbDebitoCredito
                 conn.Open()
             End If
 
-            resultado = mSQL.ExecuteScalar()
+            resultado = mSQL.ExecuteNonQuery()
             conn.Close()
 
             MsgBox("Operação concluída", MsgBoxStyle.Information)
@@ -256,7 +256,7 @@ Public Class dbDebitoCredito
             da.Fill(dt)
 
         Catch ex As Exception
-
+            MsgBox("Não foi possível carregar os parâmetros: " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
         Return dt
@@ -287,7 +287,7 @@ Public Class dbDebitoCredito
             da.Fill(dt)
 
         Catch ex As Exception
-
+            MsgBox("Não foi possível carregar os sistemas: " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
         Return dt
