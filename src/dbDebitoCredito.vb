@@ -48,6 +48,8 @@ Public Class dbDebitoCredito
         Catch ex As SqlException
             MsgBox("Não foi possível gravar os parâmetros: " & ex.Message, MsgBoxStyle.Critical)
             Return 0
+        Finally
+            conn.Close()
         End Try
     End Function
 
@@ -81,6 +83,8 @@ Public Class dbDebitoCredito
         Catch ex As SqlException
             MsgBox("Erro ao tentar deletar o registro anterior: " & ex.Message, MsgBoxStyle.Critical)
             Return 0
+        Finally
+            conn.Close()
         End Try
     End Function
 
@@ -111,7 +115,7 @@ Public Class dbDebitoCredito
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
             End If
-            r = oCmd.ExecuteScalar()
+            r = oCmd.ExecuteNonQuery()
             conn.Close()
 
             MsgBox("Operação concluída", MsgBoxStyle.Information)
@@ -119,6 +123,8 @@ Public Class dbDebitoCredito
         Catch ex As Exception
             MsgBox("Não foi possível atualizar os parâmetros: " & ex.Message, MsgBoxStyle.Critical)
             Return 0
+        Finally
+            conn.Close()
         End Try
     End Function
 
@@ -151,6 +157,8 @@ Public Class dbDebitoCredito
 
         Catch ex As Exception
             Return 0
+        Finally
+            conn.Close()
         End Try
         Return r
     End Function
