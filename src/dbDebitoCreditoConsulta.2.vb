@@ -310,6 +310,7 @@ Public Class dbDebitoCreditoConsulta
             FrmDebitoCredito.pnParcelamento.DisplayMember = "coluna12"
             FrmDebitoCredito.pnParcelamento.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
 
