@@ -304,7 +304,7 @@ Public Class dbDebitoCreditoConsulta
             FrmDebitoCredito.CmbContribuinte.DisplayMember = "nome"
             FrmDebitoCredito.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -332,7 +332,7 @@ Public Class dbDebitoCreditoConsulta
             FrmDebitoCredito.pnParcelamento.DisplayMember = "coluna12"
             FrmDebitoCredito.pnParcelamento.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -352,11 +352,15 @@ Public Class dbDebitoCreditoConsulta
         End If
         ' count(*) always returns one row, so ExecuteScalar never yields Nothing here and the
         ' conversion to Integer is direct.
-        Dim resultado As Integer = CType(comando.ExecuteScalar(), Integer)
-
-        ' The connection is closed before the result is examined, matching the other methods,
-        ' which leave conn closed.
-        conn.Close()
+        Dim resultado As Integer
+        Try
+            resultado = CType(comando.ExecuteScalar(), Integer)
+        Finally
+            ' The connection is closed before the result is examined, even after an error,
+            ' matching the other methods, which leave conn closed.
+            conn.Close()
+            comando.Dispose()
+        End Try
 
         If resultado = 0 Then
             Return "Erro"
