@@ -46,7 +46,7 @@ Public Class dbDesmembramentoTributos
             FrmDesmembramentoTributos.CmbSistema.ValueMember = "codigo"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -235,9 +235,9 @@ Public Class dbDesmembramentoTributos
 
                     Wtributo = row.Cells(1).Value
 
-                    ' Retorno is overwritten on each call, so the caller sees only the last
-                    ' checked tax's result. With nothing checked it stays empty.
-                    Retorno = executadesmembramento(sistema, seqsistema, exercicio, Wtributo)
+                    ' Retorno becomes "Erro" once any checked tax fails. With nothing checked
+                    ' or no failure it stays empty.
+                    If executadesmembramento(sistema, seqsistema, exercicio, Wtributo) <> "" Then Retorno = "Erro"
 
                 End If
 
@@ -261,7 +261,7 @@ Public Class dbDesmembramentoTributos
             Dim WvalorTrib As Decimal = 0
             Dim WParcela As Integer = 0
             Dim Wmesparc As Integer = 0
-            ' WquantSub never changes, so every split row is created as sub-debt 1.
+            ' WquantSub is set per installment to the next free sub-debt number.
             Dim WquantSub As Integer = 1
 
 
@@ -285,6 +285,20 @@ Public Class dbDesmembramentoTributos
                 WvalorTrib = dlinha("valor").ToString
                 WParcela = dlinha("parcela").ToString
                 Wmesparc = dlinha("mes").ToString
+
+                Dim buscasub As New SqlClient.SqlCommand("", conn)
+                buscasub.CommandText = "Select isnull(max(cdsubdivida),0) + 1 from tb_cadastro_financeiro where sistema = @sistema and seqsistema = @seqsistema" & _
+                    " and ano = @ano and mes = @mes and parcela = @parcela and cddivida=0"
+                buscasub.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
+                buscasub.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
+                buscasub.Parameters.Add("@ano", SqlDbType.Int).Value = exercicio
+                buscasub.Parameters.Add("@mes", SqlDbType.Int).Value = Wmesparc
+                buscasub.Parameters.Add("@parcela", SqlDbType.Int).Value = WParcela
+                If conn.State = ConnectionState.Closed Then
+                    conn.Open()
+                End If
+                WquantSub = buscasub.ExecuteScalar()
+                conn.Close()
 
                 Dim insereparc As New SqlClient.SqlCommand("", conn)
                 ' The INSERT copies the parent installment row (cdsubdivida = 0) with the same
@@ -332,9 +346,9 @@ Public Class dbDesmembramentoTributos
 
                 'atualiza item desmembrado
                 Dim updateparc2 As New SqlClient.SqlCommand("", conn)
-                ' Marking the tax's detail rows with cdsubdivida = 1 takes them out of the
+                ' Marking the tax's detail rows with the new sub-debt number takes them out of the
                 ' cdsubdivida = 0 filters. A later listing or split no longer sees them.
-                updateparc2.CommandText = "update tb_cadastro_financeiro_seq set cdsubdivida=1" & _
+                updateparc2.CommandText = "update tb_cadastro_financeiro_seq set cdsubdivida=@cdsubdivida" & _
              " where sistema = @sistema and seqsistema = @seqsistema" & _
                 " and ano = @ano and mes = @mes and parcela = @parcela and cddivida=0 and cdsubdivida=0 and tributo = @tributo"
                 updateparc2.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
@@ -343,6 +357,7 @@ Public Class dbDesmembramentoTributos
                 updateparc2.Parameters.Add("@mes", SqlDbType.Int).Value = Wmesparc
                 updateparc2.Parameters.Add("@parcela", SqlDbType.Int).Value = WParcela
                 updateparc2.Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
+                updateparc2.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = WquantSub
 
                 ' The insert and the two updates run as separate statements, each opening and
                 ' closing conn. Rows already written stay when a later statement throws.
