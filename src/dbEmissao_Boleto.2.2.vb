@@ -232,10 +232,10 @@ Partial Public Class dbEmissao_Boleto
                 sb.AppendLine(String.Format("                          <CNPJ>{0}</CNPJ>", wcontribuinte_cpf_cgc))
                 ' The payer name is cut to 40 characters in both the company and the person
                 ' branch.
-                sb.AppendLine(String.Format("                          <RAZAO_SOCIAL>{0}</RAZAO_SOCIAL>", Mid(wcontribuinte_nome, 1, 40)))
+                sb.AppendLine(String.Format("                          <RAZAO_SOCIAL>{0}</RAZAO_SOCIAL>", System.Security.SecurityElement.Escape(Mid(wcontribuinte_nome, 1, 40))))
             Else
                 sb.AppendLine(String.Format("                          <CPF>{0}</CPF>", wcontribuinte_cpf_cgc))
-                sb.AppendLine(String.Format("                          <NOME>{0}</NOME>", Mid(wcontribuinte_nome, 1, 40)))
+                sb.AppendLine(String.Format("                          <NOME>{0}</NOME>", System.Security.SecurityElement.Escape(Mid(wcontribuinte_nome, 1, 40))))
             End If
             sb.AppendLine("                      </PAGADOR>")
             sb.AppendLine("                  </TITULO>")
@@ -478,7 +478,7 @@ Partial Public Class dbEmissao_Boleto
             Dim bytes = System.Text.Encoding.UTF8.GetBytes(dados)
 
             Dim requisicao = DirectCast(WebRequest.Create("https://barramento.caixa.gov.br/sibar/ManutencaoCobrancaBancaria/Boleto/Externo"), HttpWebRequest)
-            requisicao.Headers.Add("SOAPAction", "INCLUI_BOLETO")
+            requisicao.Headers.Add("SOAPAction", "ALTERA_BOLETO")
             requisicao.Headers.Add("Operation", operacao)
             requisicao.ContentType = "text/xml; charset=utf-8"
             requisicao.Method = "POST"
