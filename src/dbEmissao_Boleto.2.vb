@@ -21,6 +21,7 @@ Partial Public Class dbEmissao_Boleto
     Public Sub AtualizarSeqRemessa(tipo As String, sequencia As Double, nossonumerobw As Double)
         Dim cmdw As New SqlClient.SqlCommand("", conn)
         Dim str As String = ""
+        Dim abriuConexao As Boolean = False
 
         Try
 
@@ -40,16 +41,19 @@ Partial Public Class dbEmissao_Boleto
             cmdw.CommandText = str
             cmdw.Parameters.Add("@nossonumero", SqlDbType.BigInt).Value = nossonumerobw
             cmdw.Parameters.Add("@sequencia", SqlDbType.BigInt).Value = sequencia
-            ' State 0 is Closed. The connection is closed afterwards even if it was open on entry,
-            ' and it stays open if the command throws.
-            If conn.State = 0 Then conn.Open()
+            ' State 0 is Closed. The connection is closed afterwards only if it was opened here,
+            ' including when the command throws.
+            If conn.State = 0 Then
+                conn.Open()
+                abriuConexao = True
+            End If
             cmdw.ExecuteNonQuery()
-            conn.Close()
 
         Catch ex As Exception
             ' The exception is swallowed, and the caller gets no indication of failure.
             MsgBox("Erro na atualização de remessa!")
         Finally
+            If abriuConexao Then conn.Close()
         End Try
 
     End Sub
@@ -111,7 +115,7 @@ Partial Public Class dbEmissao_Boleto
             cmdw.Parameters.Add("@txid_qrcode", SqlDbType.VarChar).Value = txid_qrcode
             cmdw.Parameters.Add("@nome_arquivo", SqlDbType.VarChar).Value = nome_arquivo
 
-            ' The same open and close rule as AtualizarSeqRemessa applies.
+            ' The connection is opened if closed and is then closed, even if it was open on entry.
             If conn.State = 0 Then conn.Open()
             cmdw.ExecuteNonQuery()
             conn.Close()
@@ -211,8 +215,8 @@ Partial Public Class dbEmissao_Boleto
             End If
 
             If contribuinte_nome <> "" Then
-                ' These values are placed into the XML by String.Format without escaping, so they
-                ' must not contain characters such as & or <.
+                ' These values are placed into the XML by String.Format; only the name is escaped
+                ' there, so the others must not contain characters such as & or <.
                 contribuinte_nome = objUtils.RemoveUnicode(objUtils.RemoveAcentos(contribuinte_nome)).ToUpper().ToString()
             End If
 
@@ -301,10 +305,10 @@ Partial Public Class dbEmissao_Boleto
             If contribuinte_tipo_pessoa = 2 Then
                 sb.AppendLine(String.Format("                          <CNPJ>{0}</CNPJ>", contribuinte_cpfcnpj))
                 ' Names are cut to 40 characters.
-                sb.AppendLine(String.Format("                          <RAZAO_SOCIAL>{0}</RAZAO_SOCIAL>", Mid(contribuinte_nome, 1, 40)))
+                sb.AppendLine(String.Format("                          <RAZAO_SOCIAL>{0}</RAZAO_SOCIAL>", System.Security.SecurityElement.Escape(Mid(contribuinte_nome, 1, 40))))
             Else
                 sb.AppendLine(String.Format("                          <CPF>{0}</CPF>", contribuinte_cpfcnpj))
-                sb.AppendLine(String.Format("                          <NOME>{0}</NOME>", Mid(contribuinte_nome, 1, 40)))
+                sb.AppendLine(String.Format("                          <NOME>{0}</NOME>", System.Security.SecurityElement.Escape(Mid(contribuinte_nome, 1, 40))))
             End If
             sb.AppendLine("                      </PAGADOR>")
             sb.AppendLine("                  </TITULO>")
@@ -385,6 +389,7 @@ Partial Public Class dbEmissao_Boleto
                 stream.Close()
                 response.Close()
             Catch ex As System.Net.WebException
+                If ex.Response IsNot Nothing Then ex.Response.Close()
                 MsgBox("Erro: " & ex.Message)
             End Try
 
