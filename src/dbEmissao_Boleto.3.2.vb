@@ -112,10 +112,13 @@ Partial Public Class dbEmissao_Boleto
         cmdi.Parameters.Add("@valor_original", SqlDbType.Decimal).Value = valor_original
         cmdi.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        ' If the insert fails, the exception reaches the caller and the connection stays open. On
+        ' If the insert fails, the exception reaches the caller after the connection is closed. On
         ' success it is closed here even if it was already open before the call.
-        cmdi.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmdi.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         cmdi = Nothing
     End Sub
     'Grava dados em Tabela de Codigo de Barras
@@ -157,10 +160,13 @@ Partial Public Class dbEmissao_Boleto
         cmdi.Parameters.Add("@codepix", SqlDbType.VarChar, 255).Value = codepix
         cmdi.Connection = conn
         ' The connection is closed after the update even if it was open before. A failing update
-        ' leaves it open and raises to the caller.
+        ' also closes it and raises to the caller.
         If conn.State = ConnectionState.Closed Then conn.Open()
-        cmdi.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmdi.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         cmdi = Nothing
     End Sub
 
@@ -191,10 +197,13 @@ Partial Public Class dbEmissao_Boleto
         cmdi.Parameters.Add("@codepix", SqlDbType.VarChar).Value = code_pix
         cmdi.Connection = conn
         ' This opens the connection only when it is closed, then always closes it afterward. An
-        ' exception from the update propagates with the connection still open.
+        ' exception from the update propagates after the connection is closed.
         If conn.State = ConnectionState.Closed Then conn.Open()
-        cmdi.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmdi.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         cmdi = Nothing
     End Sub
 
