@@ -196,13 +196,16 @@ Partial Public Class dbEmissao_Boleto
         cmd.Parameters.Add("@valor_original", SqlDbType.Decimal).Value = valor_original
         cmd.Connection = conn
         ' The connection is opened only when it is closed, but Close always runs afterwards, so a
-        ' connection the caller had opened ends up closed. If ExecuteNonQuery throws, the
-        ' exception reaches the caller and Close is skipped.
+        ' connection the caller had opened ends up closed. If ExecuteNonQuery throws, Close
+        ' still runs and the exception reaches the caller.
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         cmd = Nothing
     End Sub
 
