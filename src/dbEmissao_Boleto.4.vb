@@ -186,7 +186,7 @@ Partial Public Class dbEmissao_Boleto
                         End If
 
                         If contribuinte <> "" Then
-                            query_debitos = query_debitos + " and contribuinte = @contribuinte"
+                            query_debitos = query_debitos + " and tb_cadastro_financeiro.contribuinte = @contribuinte"
                         End If
                         If sistema <> "" Then
                             query_debitos = query_debitos + " and sistema = @sistema"
@@ -395,7 +395,7 @@ Partial Public Class dbEmissao_Boleto
                                     If r_url_qrcode = "" Then
                                         Dim DsTmp2 = New DataSet
                                         Dim Da4 = New SqlDataAdapter("Select url_qrcode from tb_retorno_remessa where CAST(nossonumero_bw as bigint) = @nossonumero", conn)
-                                        Da4.SelectCommand.Parameters.Add("@nossonumero", SqlDbType.BigInt).Value = CInt(r_nossonumero)
+                                        Da4.SelectCommand.Parameters.Add("@nossonumero", SqlDbType.BigInt).Value = CLng(r_nossonumero)
                                         Da4.Fill(DsTmp2)
                                         If DsTmp2.Tables(0).Rows.Count > 0 Then
                                             Dim Row4 As DataRow = DsTmp2.Tables(0).Rows(0) 'pega o primeiro debito/parcela
@@ -413,9 +413,12 @@ Partial Public Class dbEmissao_Boleto
                                 objCobBB.numeroVariacaoCarteira = 19
                                 objCobBB.codigoModalidade = 1
                                 objCobBB.dataEmissao = Now.ToString("dd.MM.yyyy")
-                                If tipo_cobranca = "DAM" Or tipo_cobranca = "NOTIFICACAO" Then
+                                If tipo_cobranca = "DAM" Then
                                     objCobBB.dataVencimento = CDate(Row2("vencimento_dam")).ToString("dd.MM.yyyy")
                                     objCobBB.valorOriginal = CDec(Row2("valor_sugerido").ToString)
+                                ElseIf tipo_cobranca = "NOTIFICACAO" Then
+                                    objCobBB.dataVencimento = CDate(Row2("vencimento")).ToString("dd.MM.yyyy")
+                                    objCobBB.valorOriginal = CDec(Row2("total").ToString)
                                 Else
                                     objCobBB.dataVencimento = CDate(Row2("vencimento")).ToString("dd.MM.yyyy")
                                     objCobBB.valorOriginal = valor_op
@@ -427,12 +430,13 @@ Partial Public Class dbEmissao_Boleto
                                 objCobBB.numeroTituloCliente = "000" & r_conven_pix & temp_nosso_nro_bb.PadLeft(10, "0")
                                 'conforme doc do pix bb, tipo de pessoa do pagador
                                 Dim tipoPessoaPix As String = ""
-                                ' Once this is filled from the first row, contribuinte keeps
-                                ' that value for every later row of this call.
-                                If contribuinte = "" Then
-                                    contribuinte = Row2("contribuinte")
+                                ' Without a contributor filter, the payer is taken from the
+                                ' current row.
+                                Dim contribuinte_pix As String = contribuinte
+                                If contribuinte_pix = "" Then
+                                    contribuinte_pix = Row2("contribuinte").ToString
                                 End If
-                                Dim RcpfCnpjContribuinte As Object = BuscaCPFCNPJContribuinte(contribuinte)
+                                Dim RcpfCnpjContribuinte As Object = BuscaCPFCNPJContribuinte(contribuinte_pix)
                                 If RcpfCnpjContribuinte <> "" Then
 
                                     ' A 14-character document is sent as inscription type 2
@@ -449,7 +453,7 @@ Partial Public Class dbEmissao_Boleto
                                 End If
                                 ' The payer name is sent in upper case, with accents and
                                 ' Unicode characters removed.
-                                Dim RNomeContribuinte As Object = objUtils.RemoveUnicode(objUtils.RemoveAcentos(BuscaNomeContribuinte(contribuinte))).ToUpper.ToString
+                                Dim RNomeContribuinte As Object = objUtils.RemoveUnicode(objUtils.RemoveAcentos(BuscaNomeContribuinte(contribuinte_pix))).ToUpper.ToString
 
                                 objCobBB.pagador = New dbPagador
                                 objCobBB.pagador.tipoInscricao = CInt(tipoPessoaPix)
@@ -458,7 +462,7 @@ Partial Public Class dbEmissao_Boleto
                                 objCobBB.indicadorPix = "S"
                                 objCobBB.idLocationPix = 0
 
-                                If tipo_cobranca = "DAM" Or tipo_cobranca = "NOTIFICACAO" Then
+                                If tipo_cobranca = "DAM" Then
                                     r_url_qrcode = objPixBB.GerarBBCobranca(objCobBB, CDate(Mid(Row2("vencimento_dam").ToString, 1, 10) & " 20:59:58 PM"), r_cliente_id, r_cliente_secret, r_endpoint, r_url_api, r_key_api)
                                 Else
                                     r_url_qrcode = objPixBB.GerarBBCobranca(objCobBB, CDate(Mid(Row2("vencimento").ToString, 1, 10) & " 20:59:58 PM"), r_cliente_id, r_cliente_secret, r_endpoint, r_url_api, r_key_api)
@@ -537,6 +541,12 @@ Partial Public Class dbEmissao_Boleto
                         num_nosso_numero = num_nosso_numero.PadLeft(9, "0")
                         num_nosso_numero = "9" & num_nosso_numero
                         vetor_barra = objBarra237SemRegistro.GerarBoleto(num_nosso_numero, CDec(Row2("valor_sugerido").ToString), Row2("vencimento_dam").ToString, r_convenio, r_carteira, r_agencia, "Cobrança Sem Registro", "")
+                    ElseIf tipo_cobranca = "NOTIFICACAO" Then
+                        num_nosso_numero = Row2("notificacao_numero").ToString & Mid(Row2("notificacao_exercicio").ToString(), 3, 2)
+                        num_nosso_numero = num_nosso_numero.PadLeft(9, "0")
+                        num_nosso_numero = "8" & num_nosso_numero
+                        valor_op = CDec(Row2("total").ToString)
+                        vetor_barra = objBarra237SemRegistro.GerarBoleto(num_nosso_numero, valor_op, Row2("vencimento").ToString, r_convenio, r_carteira, r_agencia, "Cobrança Sem Registro", "")
                     Else
 
                         valor_op = CDec(Row2("valor").ToString)
@@ -556,7 +566,7 @@ Partial Public Class dbEmissao_Boleto
 
                     End If
 
-                    If tipo_cobranca = "DAM" Then
+                    If tipo_cobranca = "DAM" Or tipo_cobranca = "NOTIFICACAO" Then
                         r_nossonumero_layout = num_nosso_numero
                         r_nossonumero = num_nosso_numero
                     Else
@@ -578,6 +588,8 @@ Partial Public Class dbEmissao_Boleto
 
                     If tipo_cobranca = "DAM" Then
                         GravarCodigoDam(seqsistema, r_banco, num_nosso_numero, r_nossonumero_layout, "", r_localpagamento, r_linhadigitavel, r_codigobarra, str_obs_sicred, r_endereco, r_endereco_contribuinte, instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, r_url_qrcode)
+                    ElseIf tipo_cobranca = "NOTIFICACAO" Then
+                        GravarCodigo(Row2("contribuinte").ToString, 0, Row2("notificacao_numero").ToString, Row2("notificacao_exercicio").ToString, 0, 1, 0, 0, CDec(Row2("total").ToString), Row2("vencimento").ToString, r_banco, num_nosso_numero, r_nossonumero_layout, "", r_localpagamento, r_linhadigitavel, r_codigobarra, "", r_endereco, r_endereco_contribuinte, instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, clausulaemissao, "", 0)
                     Else
                         ' This wallet records no QR link and a zero value for the tax without
                         ' the fee.
@@ -994,7 +1006,7 @@ Partial Public Class dbEmissao_Boleto
                                 GravarCodigo(Row2("contribuinte").ToString, Row2("sistema").ToString, Row2("seqsistema").ToString, Row2("ano").ToString, Row2("mes").ToString, Row2("parcela").ToString,
                                      Row2("cddivida").ToString, Row2("cdsubdivida").ToString, valor_op, Row2("vencimento").ToString,
                                      r_banco, Row2("nossonumero").ToString, r_nossonumero_layout, "", r_localpagamento, r_linhadigitavel, r_codigobarra,
-                                     "", r_endereco, r_endereco_contribuinte, instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, clausulaemissao, r_url_qrcode, valor_imposto_sem_exped)
+                                     "", r_endereco, r_endereco_contribuinte, instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, clausulaemissao, "", valor_imposto_sem_exped)
                             End If
                         Else
                             ' Exemption rows have no sistema column, so the sistema parameter
@@ -1017,7 +1029,7 @@ Partial Public Class dbEmissao_Boleto
                         'executado somente para caixa
                         Dim SColCaixa = ""
 
-                        If tipo_cobranca <> "DAM" Then
+                        If tipo_cobranca <> "DAM" And tipo_cobranca <> "NOTIFICACAO" And FrmEmissaoBoleto.TxtIsento.Text = "" Then
                             r_url_qrcode = BuscaUrlPix(r_banco, Row2("nossonumero"), Row2("vencimento"), valor_op, Row2("sistema"), Row2("seqsistema"), Row2("ano"), Row2("mes"), Row2("parcela"))
                         End If
 
@@ -1127,7 +1139,7 @@ Partial Public Class dbEmissao_Boleto
                         ' AtualizaNossoNumeroDepara then stores both numbers together with the
                         ' printed layout from vetor_barra(3).
                         r_sicred_rat = BuscaSequenciaNossoDepara(r_banco, WkExercicio, Row2("vencimento_dam").ToString, CDec(Row2("valor_sugerido").ToString), num_nosso_numero, "DAM")
-                        vetor_barra = objBarra748_240REG.GERARBOLETO(r_agencia, r_carteira, r_convenio, r_sicred_rat, 1, CType(Row2("vencimento_dam").ToString, Date), Year(Row2("vencimento_dam")).ToString)
+                        vetor_barra = objBarra748_240REG.GERARBOLETO(r_agencia, r_carteira, r_convenio, r_sicred_rat, CDec(Row2("valor_sugerido").ToString), CType(Row2("vencimento_dam").ToString, Date), Year(Row2("vencimento_dam")).ToString)
                         r_nossonumero_layout = vetor_barra(3)
                         AtualizaNossoNumeroDepara(748, WkExercicio, r_sicred_rat, num_nosso_numero, Row2("vencimento_dam"), CDec(Row2("valor_sugerido").ToString), r_nossonumero_layout)
                         objGeral.GravarEmissaoTitulo("DAM", Now.Date, num_nosso_numero, Row2("vencimento_dam").ToString, CDec(Row2("valor_sugerido").ToString), Row2("contribuinte").ToString, 0, Row2("id").ToString, 0, 0, 1, 0, 0, id_tipo_arrecadacao, "N") 'codarrecadacao
@@ -1140,7 +1152,7 @@ Partial Public Class dbEmissao_Boleto
                                 vetor_barra = objBarra748_240REG.GERARBOLETO(r_agencia, r_segmento, r_convenio, num_nosso_numero, CDec(Row2("total").ToString), CType(Row2("vencimento").ToString, Date), Year(Row2("vencimento")).ToString)
                                 objGeral.GravarEmissaoTitulo("NOTIFICACAO", Now.Date, num_nosso_numero, Row2("vencimento").ToString, CDec(Row2("total").ToString), Row2("contribuinte").ToString, 0, Row2("notificacao_numero").ToString, Row2("notificacao_exercicio").ToString, 0, 1, 0, 0, id_tipo_arrecadacao, "N")
                             Else
-                                vetor_barra = objBarra748_240REG.GERARBOLETO(r_agencia, r_segmento, r_convenio, num_nosso_numero, CDec(Row2("total").ToString), CType(Row2("vencimento").ToString, Date), Year(Row2("vencimento")).ToString)
+                                vetor_barra = objBarra748_240REG.GERARBOLETO(r_agencia, r_carteira, r_convenio, num_nosso_numero, CDec(Row2("total").ToString), CType(Row2("vencimento").ToString, Date), Year(Row2("vencimento")).ToString)
                             End If
                         Else
                             valor_op = CDec(Row2("valor").ToString)
@@ -1322,7 +1334,7 @@ Partial Public Class dbEmissao_Boleto
                             objPixBBMap.nomeDevedor = ""
                             'codigoSolicitacao:
                             objPixBBMap.codigoSolicitacaoBancoCentralBrasil = r_chave_aleatoria
-                            r_url_qrcode = objPixBB.GerarQrCodePix(objPixBBMap, CDate(Row2("vencimento_dam") & " 20:59:58 PM"), r_cliente_id, r_cliente_secret, r_endpoint, r_url_api, r_key_api)
+                            r_url_qrcode = objPixBB.GerarQrCodePix(objPixBBMap, CDate(Mid(Row2("vencimento_dam").ToString, 1, 10) & " 20:59:58 PM"), r_cliente_id, r_cliente_secret, r_endpoint, r_url_api, r_key_api)
                             If r_url_qrcode.Contains("Erro") Then
                                 MsgBox("Erro na geração do pix para guia solicitada!")
                                 r_url_qrcode = ""
