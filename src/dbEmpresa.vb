@@ -38,6 +38,9 @@ Public Class dbEmpresa
                 conn.Close()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            conn.Close()
         End Try
     End Sub
 
@@ -273,7 +276,7 @@ Public Class dbEmpresa
         Catch ex As Exception
         End Try
 
-        arBrasao = strmBrasao.GetBuffer
+        arBrasao = strmBrasao.ToArray()
         ' A record is identified by the code and year together. The same code in another year
         ' leads to an INSERT here.
         cmd.CommandText = "Select count(*) from tb_empresa WHERE codigo = " & codigo & " and exercicio_corrente = " & exercicio_corrente
@@ -392,9 +395,8 @@ Public Class dbEmpresa
         FrmEmpresa.TxtSenhaProtesto.Text = dr("senha_protesto").ToString()
 
 
-        ' A NULL coat of arms leaves the picture empty. An empty byte array is not NULL and goes
-        ' on to FromStream.
-        If IsDBNull(dr("brasao")) Then
+        ' A NULL coat of arms or an empty byte array leaves the picture empty.
+        If IsDBNull(dr("brasao")) OrElse CType(dr("brasao"), Byte()).Length = 0 Then
             FrmEmpresa.PBrasao.Image = Nothing
         Else
             ' The stream is not closed, because an Image read from a stream needs that stream for
