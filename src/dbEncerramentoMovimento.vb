@@ -117,9 +117,9 @@ Public Class dbEncerramentoMovimento
 
     Public Function BUSCAR(chave As String, Optional exercicio As Int32 = 0) As DataRow
         Try
-            ' Matches the row for the given year or the year-0 row for the key. Returns the first
-            ' row filled, or Nothing when none exists or the query fails.
-            Dim adapter As New SqlClient.SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0))", conn)
+            ' Matches the row for the given year or the year-0 row for the key. Returns the year's
+            ' row before the year-0 row, or Nothing when none exists or the query fails.
+            Dim adapter As New SqlClient.SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0)) ORDER BY Exercicio DESC", conn)
             adapter.SelectCommand.Parameters.Add("@chave", SqlDbType.VarChar).Value = chave
             adapter.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             Dim Tabela As New DataSet()
@@ -1285,13 +1285,13 @@ Public Class dbEncerramentoMovimento
     End Function
 
     ''' <summary>
-    ''' Chooses INSERT or UPDATE from what BUSCAR finds for the key and year. Returns True once the
-    ''' statement runs, regardless of rows affected.
+    ''' Updates the key's row for the year, or inserts one when BUSCAR finds none or only the
+    ''' year-0 row. Returns True once the statement runs.
     ''' </summary>
     Public Function SALVAR(chave As String, exercicio As Int32, valor As String) As Boolean
         Try
             Dim config As DataRow = BUSCAR(chave, exercicio)
-            If config Is Nothing Then
+            If config Is Nothing OrElse CInt(config("Exercicio")) <> exercicio Then
                 Dim SqlCmd As New SqlClient.SqlCommand("INSERT INTO web_tb_Configs ([Chave], [Exercicio], [Valor]) VALUES (@Chave, @Exercicio, @Valor) ", conn)
                 SqlCmd.Parameters.Add("@Chave", SqlDbType.VarChar).Value = chave
                 SqlCmd.Parameters.Add("@Exercicio", SqlDbType.Int).Value = exercicio
