@@ -111,6 +111,11 @@ Public Class dbEquiparacaoEndereco
                          "dbo.tb_cadastro_fiscal.cadastro,dbo.tb_cadastro_fiscal.contribuinte,tb_contribuinte.nome as nom_contri FROM dbo.tb_cadastro_fiscal " & _
                          "INNER JOIN dbo.tb_logradouro ON dbo.tb_cadastro_fiscal.logradouro = " & _
                          "dbo.tb_logradouro.codigo inner join tb_contribuinte on tb_cadastro_fiscal.contribuinte = tb_contribuinte.codigo where 1=1"
+                If Ch_NaoVinculado = True Then
+                    comando = comando & " and dbo.tb_cadastro_fiscal.cadastro not in (select cadastro_origem from tb_vinculo_cadastros " & _
+                         "where sistema_origem=3 and data_exclusao is null) and dbo.tb_cadastro_fiscal.cadastro not in (select cadastro_vinculado from tb_vinculo_cadastros " & _
+                         "where sistema_vinculado=3 and data_exclusao is null)"
+                End If
             End If
             If sistema_base = "IPTU" Then
                 comando = "SELECT dbo.tb_logradouro.codigo, dbo.tb_logradouro.nome, " & _
@@ -398,7 +403,7 @@ Public Class dbEquiparacaoEndereco
             cmd.ExecuteNonQuery()
             cmd = Nothing
             conn.Close()
-            Return """"
+            Return ""
         Catch ex As Exception
             Return "Erro"
         End Try
