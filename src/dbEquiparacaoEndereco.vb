@@ -296,7 +296,7 @@ Public Class dbEquiparacaoEndereco
                 Else
                     ' A second row from the same system as the base is not paired. This is why
                     ' identical base and comparison systems never produce grid rows.
-                    If wk_logra = dRow("logradouro").ToString And wk_num = dRow("numero").ToString And wk_base <> dRow("sistema_base").ToString Then
+                    If wk_logra = dRow("logradouro").ToString And wk_num = dRow("numero").ToString And wk_base <> "" And wk_base <> dRow("sistema_base").ToString Then
                         wk_vinculo = dRow("sistema_base").ToString
                         wk_cadastro_vinculo = dRow("cadastro_base").ToString
                         wk_contribuinte_vinculo = dRow("cod_contribuinte").ToString & "-" & dRow("nome").ToString
@@ -441,7 +441,7 @@ Public Class dbEquiparacaoEndereco
             Cm = Nothing
 
             conn.Close()
-            Return """"
+            Return ""
         Catch ex As Exception
             Return "Erro"
         End Try
