@@ -119,7 +119,7 @@ Public Class dbEstatistica
             If FrmEstatistica.txtExercicio.Text <> "" Then
                 da.SelectCommand.Parameters.AddWithValue("@exercicio", FrmEstatistica.txtExercicio.Text)
             End If
-            ' Fill runs before Rows.Clear, so a failed query leaves the earlier rows on screen. An
+            ' Fill runs before Rows.Clear; a failed query clears the grid and shows the error. An
             ' empty result leaves the column visibility from the previous search.
             da.Fill(ds)
             FrmEstatistica.GridItens.Rows.Clear()
@@ -216,6 +216,8 @@ Public Class dbEstatistica
 
             Next 'ds.Tables
         Catch ex As Exception
+            FrmEstatistica.GridItens.Rows.Clear()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
