@@ -91,8 +91,8 @@ Public Class dbEstatistica
              "UL2 AS ( SELECT COUNT (*) AS QTD_CASAS" & Selects & " FROM tb_cadastro_iptu" & JoinsTabela & " WHERE edificacao > 0" & filtro & Groupbys & ") " & _
              "SELECT " & SelectsMaster & "ISNULL(UL1.QTD_TERRENOS, 0) AS TERRENOS, ISNULL(UL2.QTD_CASAS, 0) AS CASAS FROM " & joinsColuna & OrderBys
 
-        ' Any exception from the query or the grid ends the method with no message; rows already
-        ' added stay in the grid.
+        ' Any exception from the query or the grid ends the method, clears the grid and shows
+        ' the error message.
         Try
             Dim da As New SqlClient.SqlDataAdapter(sql, conn)
             ' The year goes in as text through a parameter, added only when the filter refers to
@@ -198,6 +198,8 @@ Public Class dbEstatistica
                 Row = Nothing
             Next
         Catch ex As Exception
+            FrmEstatistica.GridItens.Rows.Clear()
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class
