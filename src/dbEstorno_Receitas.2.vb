@@ -16,6 +16,7 @@ Public Class dbEstorno_Receitas
         FrmEstorno_Receitas.TxtParcela.Text = ""
         FrmEstorno_Receitas.TxtCodDivida.Text = ""
         FrmEstorno_Receitas.TxtCodSubDivida.Text = ""
+        FrmEstorno_Receitas.GridItens.DataSource = Nothing
         FrmEstorno_Receitas.GridItens.Rows.Clear()
     End Sub
 
@@ -106,7 +107,7 @@ Public Class dbEstorno_Receitas
                 Dim dtadpParc As New SqlClient.SqlDataAdapter(wSql, conn)
                 dtadpParc.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = WkExercicio
                 ' The text filters are converted to Int or BigInt when the query runs. Non-numeric
-                ' text makes Fill fail, and the catch leaves the grid unchanged.
+                ' text makes Fill fail, and the catch empties the grid and reports the error.
                 If contribuinte <> "" Then dtadpParc.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
                 If sistema <> "" Then dtadpParc.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
                 If cadastro <> "" Then dtadpParc.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
@@ -176,7 +177,8 @@ Public Class dbEstorno_Receitas
                     Linha.Cells.Add(celuladivida_ativa11)
                 Next
             Catch ex As Exception
-
+                FrmEstorno_Receitas.GridItens.DataSource = Nothing
+                MsgBox("Erro na Consulta - Verifique os filtros informados!")
             End Try
         Else
 
@@ -312,6 +314,8 @@ Public Class dbEstorno_Receitas
 
             If id_receitas > 0 Then
                 saida = GravarEstornoDetalhes(id_receitas, dt_exclusao.Date, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida)
+            Else
+                saida = "Erro"
             End If
 
             If saida = "" Then
@@ -382,6 +386,10 @@ Public Class dbEstorno_Receitas
             Dim saida As String = ""
 
             id_receitas = GravarEstorno(data_exclusao, "DAM", 0, 0, dam, 0, 0, 1, 0, 0, valor_pago, valor_pago, pagamento)
+            If id_receitas <= 0 Then
+                conn.Close()
+                Return "Erro"
+            End If
 
             Dim dtsetmov As New DataSet
             Dim dtcommov As New SqlClient.SqlCommand("", conn)
