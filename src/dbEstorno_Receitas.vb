@@ -22,6 +22,7 @@ Public Class dbEstorno_Receitas
         FrmEstorno_Receitas.TxtParcela.Text = ""
         FrmEstorno_Receitas.TxtCodDivida.Text = ""
         FrmEstorno_Receitas.TxtCodSubDivida.Text = ""
+        FrmEstorno_Receitas.GridItens.DataSource = Nothing
         FrmEstorno_Receitas.GridItens.Rows.Clear()
     End Sub
 
@@ -311,7 +312,7 @@ Public Class dbEstorno_Receitas
             Dim adp As New SqlDataAdapter("Select * from tb_cadastro_financeiro where contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida", CadSis.conn)
             adp.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
             adp.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
-            adp.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.Int).Value = seqsistema
+            adp.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
             adp.SelectCommand.Parameters.Add("@ano", SqlDbType.Int).Value = ano
             adp.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             adp.SelectCommand.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
@@ -338,7 +339,7 @@ Public Class dbEstorno_Receitas
             command.Parameters.Add("@valor_pago", SqlDbType.Decimal).Value = RegTemp.Item("valor_pago").ToString
             command.Parameters.Add("@vencimento", SqlDbType.Date).Value = RegTemp.Item("vencimento").ToString
             command.Parameters.Add("@pagamento", SqlDbType.Date).Value = RegTemp.Item("pagamento").ToString
-            command.Parameters.Add("@id_banco_baixa", SqlDbType.Int).Value = RegTemp.Item("id_banco_baixa").ToString
+            command.Parameters.Add("@id_banco_baixa", SqlDbType.Int).Value = RegTemp.Item("id_banco_baixa")
             ' A null id_usuario_baixa or tipo_baixa is logged as 0 instead of null.
             If Not IsDBNull(RegTemp.Item("id_usuario_baixa")) Then
                 command.Parameters.Add("@id_usuario_baixa", SqlDbType.Int).Value = RegTemp.Item("id_usuario_baixa").ToString
@@ -362,9 +363,11 @@ Public Class dbEstorno_Receitas
             ' returns.
             RetornoExtorno = GravarEstorno(dt_exclusao, "Baixa", contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, valor_pago, dt_pagamento)
             ' Details are written only when the header returned a positive id. If the header
-            ' returned 0 or -99, RetornoExtornoDet stays "", so the clearing below still runs.
+            ' returned 0 or -99, RetornoExtornoDet is set to "Erro", so the clearing below is skipped.
             If RetornoExtorno > 0 Then
                 RetornoExtornoDet = GravarEstornoDetalhes(RetornoExtorno, dt_exclusao.Date, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida)
+            Else
+                RetornoExtornoDet = "Erro"
             End If
             ' Payment data is cleared only after the detail snapshot has been written, because
             ' that snapshot copies the paid values that the updates below remove.
@@ -376,7 +379,7 @@ Public Class dbEstorno_Receitas
                 command2.CommandText = "update tb_cadastro_financeiro set valor_pago = null,valor_desconto = null,valor_juros = null,valor_multa = null,valor_correcao = null,valor_outros = null,pagamento = null,id_banco_baixa = null,id_usuario_baixa = null,hora_baixa = null,data_credito = null,tipo_baixa = null,codigo_movimento = null,valor_sugerido = null where contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida"
                 command2.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
                 command2.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
-                command2.Parameters.Add("@seqsistema", SqlDbType.Int).Value = seqsistema
+                command2.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
                 command2.Parameters.Add("@ano", SqlDbType.Int).Value = ano
                 command2.Parameters.Add("@mes", SqlDbType.Int).Value = mes
                 command2.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
@@ -392,7 +395,7 @@ Public Class dbEstorno_Receitas
                 command3.CommandText = "update tb_cadastro_financeiro_seq set valor_pago = null,valor_desconto = null,valor_juros = null,valor_multa = null,valor_correcao = null,valor_outros = null,pagamento = null where sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida and data_cancelamento is null"
                 command3.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
                 command3.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
-                command3.Parameters.Add("@seqsistema", SqlDbType.Int).Value = seqsistema
+                command3.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
                 command3.Parameters.Add("@ano", SqlDbType.Int).Value = ano
                 command3.Parameters.Add("@mes", SqlDbType.Int).Value = mes
                 command3.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
@@ -448,9 +451,13 @@ Public Class dbEstorno_Receitas
                         RetornoExtornoDet = GravarEstornoDetalhes(RetornoExtorno, data_exclusao.Date, RegTemp5.Item("sistema").ToString, RegTemp5.Item("seqsistema").ToString, RegTemp5.Item("ano").ToString, RegTemp5.Item("mes").ToString, RegTemp5.Item("parcela").ToString, RegTemp5.Item("cddivida").ToString, RegTemp5.Item("cdsubdivida").ToString)
 
                     End If
-                    ' A failed detail snapshot only shows a warning. The payment data for that row
-                    ' is still cleared afterwards.
-                    If RetornoExtornoDet <> "" Then MsgBox("Erro na Gravação - Detalhes Estorno - Contate o Suporte Técnico!")
+                    ' A failed detail snapshot shows a warning and stops the reversal before the
+                    ' payment data for that row is cleared.
+                    If RetornoExtornoDet <> "" Then
+                        MsgBox("Erro na Gravação - Detalhes Estorno - Contate o Suporte Técnico!")
+                        CadSis.conn.Close()
+                        Return "Erro"
+                    End If
                     Dim command2 As New SqlCommand("", CadSis.conn)
                     command2.CommandText = "update tb_cadastro_financeiro set valor_pago = null,valor_desconto = null,valor_juros = null,valor_multa = null,valor_correcao = null,valor_outros = null,pagamento = null,id_banco_baixa = null,id_usuario_baixa = null,hora_baixa = null,data_credito = null,tipo_baixa = null,codigo_movimento = null,valor_sugerido = null where contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida"
                     command2.Parameters.Add("@contribuinte", SqlDbType.Int).Value = RegTemp5.Item("contribuinte").ToString
