@@ -151,7 +151,7 @@ Public Class dbExclusao_Baixa
         End If
 
         ' The filters arrive as text and are converted to Int or BigInt by the parameters.
-        ' Non-numeric input fails inside this Try, and the failure is ignored.
+        ' Non-numeric input fails inside this Try; the failure is shown and the grid emptied.
         Try
 
             da = New SqlDataAdapter(sql, conn)
@@ -193,8 +193,8 @@ Public Class dbExclusao_Baixa
 
             da.Fill(ds)
 
-            ' The grid is cleared only after a successful Fill, so a failed search leaves the
-            ' previous rows on screen.
+            ' The grid is cleared here after a successful Fill; a failed search clears it in the
+            ' catch.
             FrmExclusao_Baixa.GridItens.Rows.Clear()
 
             For Each rs As DataRow In ds.Tables(0).Rows
@@ -257,7 +257,8 @@ Public Class dbExclusao_Baixa
             Next
 
         Catch ex As Exception
-
+            FrmExclusao_Baixa.GridItens.Rows.Clear()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -305,11 +306,11 @@ Public Class dbExclusao_Baixa
             cmd.Parameters.Add("@parcela", SqlDbType.Int).Value = dr("parcela").ToString
             cmd.Parameters.Add("@cddivida", SqlDbType.Int).Value = dr("cddivida").ToString
             cmd.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = dr("cdsubdivida").ToString
-            cmd.Parameters.Add("@valor", SqlDbType.Decimal).Value = dr("valor").ToString
+            cmd.Parameters.Add("@valor", SqlDbType.Decimal).Value = dr("valor")
             cmd.Parameters.Add("@valor_pago", SqlDbType.Decimal).Value = dr("valor_pago").ToString
-            cmd.Parameters.Add("@vencimento", SqlDbType.Date).Value = dr("vencimento").ToString
+            cmd.Parameters.Add("@vencimento", SqlDbType.Date).Value = dr("vencimento")
             cmd.Parameters.Add("@pagamento", SqlDbType.Date).Value = dr("pagamento").ToString
-            cmd.Parameters.Add("@id_banco_baixa", SqlDbType.Int).Value = dr("id_banco_baixa").ToString
+            cmd.Parameters.Add("@id_banco_baixa", SqlDbType.Int).Value = If(IsDBNull(dr("id_banco_baixa")), 0, dr("id_banco_baixa"))
 
             ' A missing user or payment type is logged as 0 rather than null.
             If Not IsDBNull(dr("id_usuario_baixa")) Then
@@ -330,9 +331,11 @@ Public Class dbExclusao_Baixa
             cmd.Parameters.Add("@id_usuario_exclusao", SqlDbType.Int).Value = WkCodUsuario
 
             cmd.Connection = conn
-            ' These statements run on the shared connection without a transaction. If a later
-            ' statement fails, the rows already inserted or updated stay changed.
+            ' These statements run on the shared connection in one transaction. If a later
+            ' statement fails, closing the connection in the catch rolls them all back.
             If conn.State = ConnectionState.Closed Then conn.Open()
+            Dim tr As SqlTransaction = conn.BeginTransaction()
+            cmd.Transaction = tr
             cmd.ExecuteNonQuery()
 
             Dim cmd1 As New SqlCommand("", conn)
@@ -350,6 +353,7 @@ Public Class dbExclusao_Baixa
             cmd1.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
             cmd1.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             cmd1.Connection = conn
+            cmd1.Transaction = tr
             cmd1.ExecuteNonQuery()
 
             Dim cmd5 As New SqlCommand("", conn)
@@ -368,21 +372,8 @@ Public Class dbExclusao_Baixa
             cmd5.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
             cmd5.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             cmd5.Connection = conn
+            cmd5.Transaction = tr
             cmd5.ExecuteNonQuery()
-
-            ' The connection is closed here because GravaPagamentoParcelas opens and closes it
-            ' itself. The delete below reopens it.
-            conn.Close()
-
-            ' Only an installment number of 0 triggers this. It also clears pagamento on every row
-            ' of the same sistema, seqsistema, ano, cddivida and cdsubdivida with parcela above 0,
-            ' in any month. Example: reversing parcela 0 clears payment dates on parcelas 1, 2 and
-            ' 3 as well.
-            If parcela = 0 Then
-                ' Its result becomes this method's return value. The delete below still runs when
-                ' it returns "Erro".
-                wk_retorno = GravaPagamentoParcelas(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida)
-            End If
 
             Dim cmd4 As New SqlCommand("", conn)
             ' Only control rows with ano_lancado null are removed. Rows already carried into a
@@ -396,9 +387,24 @@ Public Class dbExclusao_Baixa
             cmd4.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
             cmd4.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             cmd4.Connection = conn
+            cmd4.Transaction = tr
             If conn.State = ConnectionState.Closed Then conn.Open()
             cmd4.ExecuteNonQuery()
+            tr.Commit()
+
+            ' The connection is closed here because GravaPagamentoParcelas opens and closes it
+            ' itself.
             conn.Close()
+
+            ' Only an installment number of 0 triggers this. It also clears pagamento on every row
+            ' of the same sistema, seqsistema, ano, cddivida and cdsubdivida with parcela above 0,
+            ' in any month. Example: reversing parcela 0 clears payment dates on parcelas 1, 2 and
+            ' 3 as well.
+            If parcela = 0 Then
+                ' Its result becomes this method's return value. The delete above has already run
+                ' when it returns "Erro".
+                wk_retorno = GravaPagamentoParcelas(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida)
+            End If
 
 
             Return wk_retorno
