@@ -130,9 +130,8 @@ Public Class dbExclusao_Baixa
             objSQL = New SqlClient.SqlDataAdapter(selSQL, conn)
 
             ' The filter values arrive as strings and are converted to Int or BigInt only when the
-            ' command runs. Text such as "abc" in TxtAno therefore throws inside Fill, the empty
-            ' Catch swallows it, and the grid keeps its previous rows because the clear below is
-            ' never reached.
+            ' command runs. Text such as "abc" in TxtAno therefore throws inside Fill, and the
+            ' Catch clears the grid and shows the message instead of leaving the previous rows.
             objSQL.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = WkExercicio
             If contribuinte <> "" Then
                 objSQL.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
@@ -162,7 +161,7 @@ Public Class dbExclusao_Baixa
 
             objSQL.Fill(ds)
 
-            ' The grid is cleared only after a successful Fill, so each search replaces the
+            ' The grid is cleared after a successful Fill, so each search replaces the
             ' earlier results instead of adding to them.
             Arrecadacao.FrmExclusao_Baixa.GridItens.Rows.Clear()
 
@@ -225,7 +224,8 @@ Public Class dbExclusao_Baixa
             Next
 
         Catch ex As Exception
-
+            Arrecadacao.FrmExclusao_Baixa.GridItens.Rows.Clear()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
