@@ -129,8 +129,8 @@ Public Class dbExclusao_Divida
                 Adapter.SelectCommand.Parameters.Add("@codsubdivida", SqlDbType.Int).Value = codsubdivida
             End If
             Adapter.Fill(dsSQL)
-            ' The grid is cleared only after Fill succeeds, so a failed search leaves the previous
-            ' results on screen.
+            ' The grid is cleared after Fill succeeds, and also when the search fails, so failed
+            ' searches leave no previous results on screen.
             FrmExclusaoDivida.GridItens.Rows.Clear()
             For Each linha As DataRow In dsSQL.Tables(0).Rows
 
@@ -193,6 +193,8 @@ Public Class dbExclusao_Divida
                 row = Nothing
             Next
         Catch ex As Exception
+            FrmExclusaoDivida.GridItens.Rows.Clear()
+            MsgBox("Erro na consulta: " & ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -217,20 +219,23 @@ Public Class dbExclusao_Divida
         comando.Parameters.Add("@cdsubdivida", SqlDbType.BigInt).Value = cdsubdivida
         comando.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        comando.ExecuteNonQuery()
-        conn.Close()
-        comando.Dispose()
-        comando.CommandText = "DELETE FROM tb_cadastro_financeiro where sistema = @sistema and seqsistema = @cadastro and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida"
-        comando.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        comando.ExecuteNonQuery()
-        conn.Close()
-        comando.Dispose()
-        comando.CommandText = "DELETE FROM tb_inclusao_divida where sistema = @sistema and seqsistema = @cadastro and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida"
-        comando.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        comando.ExecuteNonQuery()
-        conn.Close()
+        Dim transacao As SqlClient.SqlTransaction = Nothing
+        Try
+            transacao = conn.BeginTransaction()
+            comando.Transaction = transacao
+            comando.ExecuteNonQuery()
+            comando.CommandText = "DELETE FROM tb_cadastro_financeiro where sistema = @sistema and seqsistema = @cadastro and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida"
+            comando.ExecuteNonQuery()
+            comando.CommandText = "DELETE FROM tb_inclusao_divida where sistema = @sistema and seqsistema = @cadastro and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida"
+            comando.ExecuteNonQuery()
+            transacao.Commit()
+        Catch
+            If transacao IsNot Nothing Then transacao.Rollback()
+            Throw
+        Finally
+            conn.Close()
+            comando.Dispose()
+        End Try
     End Sub
     ''' <summary>
     ''' Copies the debt's tb_inclusao_divida rows into tb_exclusao_divida and its
@@ -308,6 +313,7 @@ Public Class dbExclusao_Divida
             Next
             Return ""
         Catch ex As Exception
+            If conn.State <> ConnectionState.Closed Then conn.Close()
             Return "Erro na Exclusão - Contate o Suporte técnico informando o erro: 933"
         End Try
 
