@@ -132,7 +132,7 @@ Public Class dbExclusao_Divida
             ' Each parameter is added under exactly the same condition as its clause above. If the
             ' two lists drift apart, SQL Server rejects the query with an undeclared-variable
             ' error, or the query carries an unused parameter. A non-numeric filter string fails
-            ' conversion at Fill and is swallowed by the Catch.
+            ' conversion at Fill and is reported by the Catch.
             If contribuinte <> "" Then
                 da.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.BigInt).Value = contribuinte
             End If
@@ -161,8 +161,8 @@ Public Class dbExclusao_Divida
 
             da.Fill(ds)
 
-            ' The grid is cleared only after Fill succeeds, so a failed search leaves the previous
-            ' results on screen.
+            ' The grid is cleared here after Fill succeeds. A failed search clears it in the
+            ' Catch, so previous results are not left on screen.
             FrmExclusaoDivida.GridItens.Rows.Clear()
 
             For Each rw As DataRow In ds.Tables(0).Rows
@@ -230,6 +230,8 @@ Public Class dbExclusao_Divida
 
             Next
         Catch ex As Exception
+            FrmExclusaoDivida.GridItens.Rows.Clear()
+            MsgBox(ex.Message)
 
         End Try
     End Sub
@@ -375,6 +377,7 @@ Public Class dbExclusao_Divida
             Return ""
 
         Catch ex As Exception
+            If conn.State <> ConnectionState.Closed Then conn.Close()
             ' Every failure in either phase returns this fixed message and discards the exception,
             ' so callers can only test for a non-empty result.
             Dim erro As String = "Erro na Exclusão - Contate o Suporte técnico informando o erro: 933"
@@ -384,8 +387,9 @@ Public Class dbExclusao_Divida
     End Function
 
     ''' <summary>
-    ''' Returns the vencimento of the matching financial row as a Date, or DBNull.Value if any step
-    ''' throws. When several rows match, ExecuteScalar takes the first column of the first row.
+    ''' Returns the vencimento of the matching financial row as a Date, or DBNull.Value if no row
+    ''' matches or any step throws. When several rows match, ExecuteScalar takes the first column
+    ''' of the first row.
     ''' </summary>
     Function BuscaVencimento(ByVal sistema As String, ByVal cadastro As String, ByVal ano As String, ByVal mes As String, ByVal parcela As String, ByVal cddivida As String, ByVal cdsubdivida As String)
         Dim cmd As New SqlCommand("", conn)
@@ -401,9 +405,14 @@ Public Class dbExclusao_Divida
             cmd.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
 
-            ' If no row matches, ExecuteScalar returns Nothing, and assigning it to a Date yields
-            ' the default Date value instead of an error.
-            Dim dvenc As Date = cmd.ExecuteScalar
+            ' If no row matches, ExecuteScalar returns Nothing, and DBNull.Value is returned so
+            ' that the due date is stored as NULL.
+            Dim venc As Object = cmd.ExecuteScalar
+            If venc Is Nothing Then
+                conn.Close()
+                Return DBNull.Value
+            End If
+            Dim dvenc As Date = venc
             conn.Close()
 
             Return dvenc
@@ -416,7 +425,8 @@ Public Class dbExclusao_Divida
     End Function
 
     ''' <summary>
-    ''' Returns False when data_inscricao_divida is null or later than WkEncerrado.Value. It returns
+    ''' Returns False when no row matches or data_inscricao_divida is null or later than
+    ''' WkEncerrado.Value. It returns
     ''' True when that date is on or before WkEncerrado.Value, and DBNull.Value if anything throws.
     ''' </summary>
     Function VerificaEncerramento(ByVal sistema As String, ByVal cadastro As String, ByVal ano As String, ByVal mes As String, ByVal parcela As String, ByVal cddivida As String, ByVal cdsubdivida As String)
@@ -434,15 +444,13 @@ Public Class dbExclusao_Divida
             If conn.State = ConnectionState.Closed Then conn.Open()
 
             Dim status As Boolean
-            ' The query runs twice, once for the null test and again for the comparison, so it
-            ' makes two round trips on the same open connection.
-            If IsDBNull(cmd.ExecuteScalar) Then
+            ' The query runs once and its result is kept for the null test and the comparison.
+            ' If no row matches, ExecuteScalar returns Nothing, which is treated like a null date.
+            Dim dinsc As Object = cmd.ExecuteScalar
+            If dinsc Is Nothing OrElse IsDBNull(dinsc) Then
                 status = False
             Else
-                ' If no row matches, ExecuteScalar returns Nothing, which passes the IsDBNull
-                ' test. CDate then yields the default Date, and that value is compared with
-                ' WkEncerrado.Value.
-                If CDate(cmd.ExecuteScalar) > WkEncerrado.Value Then
+                If CDate(dinsc) > WkEncerrado.Value Then
                     status = False
                 Else
                     status = True
@@ -479,9 +487,10 @@ Public Class dbExclusao_Divida
             If conn.State = ConnectionState.Closed Then conn.Open()
 
             Dim status As Boolean
-            ' IsDBNull is False for Nothing, so when no financial row matches, ExecuteScalar
-            ' returns Nothing and the method returns True, the same result as a paid debt.
-            If IsDBNull(cmd.ExecuteScalar) Then
+            ' IsDBNull is False for Nothing, so when no financial row matches, the Nothing from
+            ' ExecuteScalar is tested separately and False is returned, as for an unpaid debt.
+            Dim pag As Object = cmd.ExecuteScalar
+            If pag Is Nothing OrElse IsDBNull(pag) Then
                 status = False
             Else
                 status = True
