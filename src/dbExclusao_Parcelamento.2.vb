@@ -29,6 +29,7 @@ Public Class dbExclusao_Parcelamento
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -52,6 +53,7 @@ Public Class dbExclusao_Parcelamento
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -139,12 +141,12 @@ Public Class dbExclusao_Parcelamento
             Da = New SqlDataAdapter(Sql, conn)
             Da.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
             ' sistema and cadastro arrive as text but are sent as BigInt. Text that is not a
-            ' number makes Fill throw, which the empty Catch swallows, and the grid stays empty.
+            ' number makes Fill throw, the Catch shows the message, and the grid stays empty.
             Da.SelectCommand.Parameters.Add("@sistema", SqlDbType.BigInt).Value = sistema
             Da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
 
             Da.Fill(Ds)
-            FrmParcelamento.GridItens.Rows.Clear()
+            FrmExclusao_Parcelamento.GridItens.Rows.Clear()
 
             For Each Dr In Ds.Tables(0).Rows
                 Row = New DataGridViewRow()
@@ -206,6 +208,7 @@ Public Class dbExclusao_Parcelamento
             Next
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
