@@ -151,7 +151,7 @@ Public Class dbExclusao_Parcelamento
             da.SelectCommand.Parameters.Add("@sistema", SqlDbType.BigInt).Value = sistema
             da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
             da.Fill(ds)
-            FrmParcelamento.GridItens.Rows.Clear()
+            FrmExclusao_Parcelamento.GridItens.Rows.Clear()
             ' Rows are built unbound and cells are added by position, so these twelve cells must
             ' stay in the same order as the grid's columns.
             For Each dr As DataRow In ds.Tables(0).Rows
@@ -312,6 +312,7 @@ Public Class dbExclusao_Parcelamento
             Return ""
 
         Catch ex As Exception
+            CadSis.conn.Close()
             Return "Erro"
         End Try
     End Function
@@ -378,6 +379,7 @@ Public Class dbExclusao_Parcelamento
             Return ""
 
         Catch ex As Exception
+            CadSis.conn.Close()
             Return "Erro"
         End Try
     End Function
