@@ -497,16 +497,20 @@ Public Class dbExecucaoBaixaParcial
                             ' "".
                             If cancelamentoFinan = "" Then
                                 GravaCancelamentoFinanSeq(Sistema, Seq, Ano, Ano, Mes, Parcela, Coddivida, Codsubdivida, Date.Now, 0)
+                            Else
+                                Return "Erro"
                             End If
                         End If
 
                     Else
                         'TABELA DE ORIGEM
-                        BaixaOrigemParcial(Sistema, Seq, Ano, Mes, Parcela, Coddivida, Codsubdivida, pagamento, id_geracao)
+                        If BaixaOrigemParcial(Sistema, Seq, Ano, Mes, Parcela, Coddivida, Codsubdivida, pagamento, id_geracao) <> "" Then
+                            Return "Erro"
+                        End If
 
                         'CRIAR NOVA PARCELA PARA SER PAGA
                         'DUPLICAR PARCELA SEQ PARA A PARCELA ANTIGA DE SEQ
-                        Exerc_Cda = DesmembrarDebito(id_geracao, pagamento, exercicioCda, numeroCda, Contribuinte, Sistema, Seq, Ano, Mes, Parcela, Coddivida, Codsubdivida, Atualizado, VlrPagoParcela, data_parcelamento, wcddivida, wcdsubdivida)
+                        Exerc_Cda = DesmembrarDebito(id_geracao, Data_Inscricao_Divida, exercicioCda, numeroCda, Contribuinte, Sistema, Seq, Ano, Mes, Parcela, Coddivida, Codsubdivida, Atualizado, VlrPagoParcela, data_parcelamento, wcddivida, wcdsubdivida)
 
                         'BUSCAR NOSSO NUMERO DAS COTAS PARA GRAVAR O LANCAMENTO DA BAIXA
                         'GRAVAR LANCAMENTO DA BAIXA CONTABIL NO BANCO DA COTA PARA CADA COTA
@@ -802,7 +806,7 @@ Verifica:
             'GRAVA DEBITO VALOR CANCELADO E O EXEC DE SUBS PAGO INTEGRAL 
             res = InserirFinanSeq1(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, sudivida, porcentgemVlrPago)
             If res = "" Then
-                GravaFinan(id_movimento, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, sudivida, data_inscricao, exercicioCda, numeroCda, dataParcelamento, wcddivida, wcdsubdivida)
+                res = GravaFinan(id_movimento, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, sudivida, data_inscricao, exercicioCda, numeroCda, dataParcelamento, wcddivida, wcdsubdivida)
             End If
 
             'GRAVA DEBITO "SOMENTE DO VALOR PAGO NO BANCO DA COTA" E SUB NORMAL PAGO POR CREDITO
@@ -810,7 +814,7 @@ Verifica:
                 res = InserirFinanSeq2(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, sudivida)
             End If
             If res = "" Then
-                GravaFinan(id_movimento, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, sudivida + 1, data_inscricao, exercicioCda, numeroCda, dataParcelamento, wcddivida, wcdsubdivida)
+                res = GravaFinan(id_movimento, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, sudivida + 1, data_inscricao, exercicioCda, numeroCda, dataParcelamento, wcddivida, wcdsubdivida)
             End If
 
             ' On success the paid piece's sub-division number is returned as text. GravarGeracao
@@ -1036,8 +1040,8 @@ Verifica:
     Public Function GravaFinan(id_execucao_movto As Integer, contribuinte As Integer, sistema As Integer, seqsistema As Double, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer,
                                cdsubdivida As Integer, Data_Inscricao_Divida As String, ano_certidao As Integer, numero_certidao As Integer, data_parcelamento As String, wcddivida As String, wcdsubdivida As String)
         ' Sums the _seq rows of one sub-division per vencimento and writes one consolidated row
-        ' per group. NULL sums become 0. Returns "" on success; on failure it shows the message
-        ' and returns "Erro".
+        ' per group. NULL sums become 0. Returns "" on success and "Erro" on failure; an
+        ' exception also shows its message.
         Dim sql As String = ""
         Dim id_media As Integer
         Dim ds As New DataSet
@@ -1089,9 +1093,11 @@ Verifica:
                     honorario_parcelamento = 0
                 End If
 
-                GravarFinanceiro(id_execucao_movto, contribuinte, sistema, seqsistema, dataRow("ano").ToString, dataRow("mes").ToString, dataRow("parcela").ToString, cddivida,
+                If GravarFinanceiro(id_execucao_movto, contribuinte, sistema, seqsistema, dataRow("ano").ToString, dataRow("mes").ToString, dataRow("parcela").ToString, cddivida,
                                  cdsubdivida, dataRow("valor").ToString, dataRow("vencimento").ToString, id_media, Data_Inscricao_Divida, correcao_parcelamento, multa_parcelamento, juros_parcelamento, honorario_parcelamento,
-                                 ano_certidao, numero_certidao, desconto_parcelamento, data_parcelamento, wcddivida, wcdsubdivida)
+                                 ano_certidao, numero_certidao, desconto_parcelamento, data_parcelamento, wcddivida, wcdsubdivida) <> "" Then
+                    Return "Erro"
+                End If
 
             Next
             Return sql
