@@ -464,7 +464,7 @@ Public Class dbExecucaoBaixaParcial
     ''' under id_geracao, then split by DesmembrarDebito, and the paid piece is settled or cancelled
     ''' the same way. Each helper opens and closes the shared connection itself and no transaction
     ''' spans them, so rows handled before a failure stay written. Returns "" at the end, or "Erro"
-    ''' if anything throws.
+    ''' if anything throws or the original row of a split cannot be marked paid.
     ''' </summary>
     Public Function GravarGeracao(id_geracao As Integer, exercicioCda As Integer, numeroCda As Integer, pagamento As Date, credito As Date, id_banco As Integer, vlrPago As Decimal, observacoes As String, wcancelamento As String)
         Try
@@ -558,11 +558,11 @@ Public Class dbExecucaoBaixaParcial
                     Else
                         ' Step one of a split: the original row is marked paid on the payment date
                         ' and tied to id_geracao. This also removes it from the open-debt query.
-                        BaixaOrigemParcial(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, pagamento, id_geracao)
+                        If BaixaOrigemParcial(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, pagamento, id_geracao) <> "" Then Return "Erro"
                         ' The updated value and the paid amount decide the split ratio. The return
                         ' value is the subdivision code given to the paid piece, or "Erro". The
-                        ' payment date is passed in the inscription-date position.
-                        resultNossoNumero = DesmembrarDebito(id_geracao, pagamento, exercicioCda, numeroCda, wkcontribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, atualizado, vlrpago, wkdata_parcelamento, wkwcddivida, wkwcdsubdivida)
+                        ' original inscription date is passed on to both pieces.
+                        resultNossoNumero = DesmembrarDebito(id_geracao, wkdata_inscricao_divida, exercicioCda, numeroCda, wkcontribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, atualizado, vlrpago, wkdata_parcelamento, wkwcddivida, wkwcdsubdivida)
                         ' The returned code is converted to Integer here. A non-numeric "Erro"
                         ' result raises, and the outer Catch ends the whole loop.
                         nossonumero = BuscaNossoNumero(wkcontribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, resultNossoNumero)
@@ -817,11 +817,11 @@ Public Class dbExecucaoBaixaParcial
             ' give 40.00. A zero valor divides by zero and returns "Erro" through the Catch.
             wkporcentagem = Math.Round(valorpago * 100 / valor, 2)
 
-            ' Moves up one code at a time until no tb_cadastro_financeiro row uses it. Only this
-            ' first code is probed; the remaining piece takes the next number after it.
+            ' Moves up one code at a time until no tb_cadastro_financeiro row uses it or the next
+            ' code, which the remaining piece takes.
             While 1
 1:
-                If VerificaDuplicidadeFinan(sistema, seqsistema, ano, mes, parcela, cddivida, wknovasubdivida) > 0 Then
+                If VerificaDuplicidadeFinan(sistema, seqsistema, ano, mes, parcela, cddivida, wknovasubdivida) > 0 OrElse VerificaDuplicidadeFinan(sistema, seqsistema, ano, mes, parcela, cddivida, wknovasubdivida + 1) > 0 Then
                     wknovasubdivida = wknovasubdivida + 1
                 Else
                     Exit While
@@ -832,15 +832,15 @@ Public Class dbExecucaoBaixaParcial
             result = InserirFinanSeq1(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, wknovasubdivida, wkporcentagem)
             If result = "" Then
                 ' The main-table entry is built from the detail rows just inserted, so it must
-                ' follow InserirFinanSeq1. Its own result is not checked.
-                GravaFinan(id_movimento, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, wknovasubdivida, data_inscricao, exercicioCda, numeroCda, dataParcelamento, wcddivida, wcdsubdivida)
+                ' follow InserirFinanSeq1. Its result decides whether the split goes on.
+                result = GravaFinan(id_movimento, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, wknovasubdivida, data_inscricao, exercicioCda, numeroCda, dataParcelamento, wcddivida, wcdsubdivida)
             End If
             If result = "" Then
                 ' Remainder detail rows are created under the code after the paid piece.
                 result = InserirFinanSeq2(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, wknovasubdivida)
             End If
             If result = "" Then
-                GravaFinan(id_movimento, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, wknovasubdivida + 1, data_inscricao, exercicioCda, numeroCda, dataParcelamento, wcddivida, wcdsubdivida)
+                result = GravaFinan(id_movimento, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, wknovasubdivida + 1, data_inscricao, exercicioCda, numeroCda, dataParcelamento, wcddivida, wcdsubdivida)
             End If
             If result = "" Then
                 ' The Integer code is stored in the String result. The caller converts it back to
@@ -996,8 +996,8 @@ Public Class dbExecucaoBaixaParcial
     End Function
     ''' <summary>
     ''' Counts tb_cadastro_financeiro rows that use the given full key, including the subdivision.
-    ''' DesmembrarDebito uses it to find an unused code. Any error returns 1, so a failed check
-    ''' counts the code as taken.
+    ''' DesmembrarDebito uses it to find an unused code. Any error goes on to DesmembrarDebito,
+    ''' which returns "Erro".
     ''' </summary>
     Public Function VerificaDuplicidadeFinan(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer)
         Try
@@ -1023,15 +1023,15 @@ Public Class dbExecucaoBaixaParcial
             CadSis.conn.Close()
             Return result
         Catch ex As Exception
-            Return 1
+            Throw
         End Try
     End Function
     ''' <summary>
     ''' Creates the tb_cadastro_financeiro entry for one split piece from its detail rows in
     ''' tb_cadastro_financeiro_seq. Amounts are summed per key and due date, so a piece whose tax
     ''' rows share one due date gives one entry. Each entry gets a fresh number from
-    ''' objGeral.BuscaNossoNumero. Returns "" when done or "Erro" after showing the error text in a
-    ''' message box.
+    ''' objGeral.BuscaNossoNumero. Returns "" when done, or "Erro" when an entry is not written or
+    ''' after showing the error text in a message box.
     ''' </summary>
     Public Function GravaFinan(ByVal id_execucao_movto As Integer, ByVal contribuinte As Integer, ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal Data_Inscricao_Divida As String, ByVal ano_certidao As Integer, ByVal numero_certidao As Integer, ByVal data_parcelamento As String, ByVal wcddivida As String, ByVal wcdsubdivida As String)
         Dim sistema_prenota As String = ""
@@ -1065,7 +1065,7 @@ Public Class dbExecucaoBaixaParcial
                 ' Year, month, installment, value and due date are taken from the summed row
                 ' through text conversions. The key fields and the certificate and source codes
                 ' passed in by DesmembrarDebito are used as given.
-                GravarFinanceiro(id_execucao_movto, contribuinte, sistema, seqsistema, row.Item("ano").ToString(), Integer.Parse(row.Item("mes").ToString()), row.Item("parcela").ToString(), cddivida, cdsubdivida, Decimal.Parse(row.Item("valor").ToString()), Date.Parse(row.Item("vencimento").ToString()), nossonumero, Data_Inscricao_Divida, correcao_parcelamento, multa_parcelamento, juros_parcelamento, honorario_parcelamento, ano_certidao, numero_certidao, desconto_parcelamento, data_parcelamento, wcddivida, wcdsubdivida)
+                If GravarFinanceiro(id_execucao_movto, contribuinte, sistema, seqsistema, row.Item("ano").ToString(), Integer.Parse(row.Item("mes").ToString()), row.Item("parcela").ToString(), cddivida, cdsubdivida, Decimal.Parse(row.Item("valor").ToString()), Date.Parse(row.Item("vencimento").ToString()), nossonumero, Data_Inscricao_Divida, correcao_parcelamento, multa_parcelamento, juros_parcelamento, honorario_parcelamento, ano_certidao, numero_certidao, desconto_parcelamento, data_parcelamento, wcddivida, wcdsubdivida) <> "" Then Return "Erro"
             Next
             ' sistema_prenota is never assigned in this method, so success always returns "".
             Return sistema_prenota
