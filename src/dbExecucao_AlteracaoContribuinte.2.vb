@@ -203,6 +203,7 @@ Public Class dbExecucao_AlteracaoContribuinte
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
@@ -352,6 +353,7 @@ Public Class dbExecucao_AlteracaoContribuinte
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
