@@ -117,7 +117,7 @@ Public Class dbExecucao_AlteracaoContribuinte
             FrmExecucao_AlteracaoContribuinte.CmbContribuinte.DisplayMember = "nome"
             FrmExecucao_AlteracaoContribuinte.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -237,6 +237,7 @@ Public Class dbExecucao_AlteracaoContribuinte
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
 
@@ -405,6 +406,7 @@ Public Class dbExecucao_AlteracaoContribuinte
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
 
