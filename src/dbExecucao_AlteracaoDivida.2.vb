@@ -144,6 +144,7 @@ Public Class dbExecucao_AlteracaoDivida
                                 If Not IsDBNull(.Item("desconto_parcelamento")) Then
                                     desconto_parcelamento = .Item("desconto_parcelamento").ToString
                                 Else
+                                    desconto_parcelamento = 0
                                 End If
                             End With
                         Else
@@ -612,11 +613,11 @@ Public Class dbExecucao_AlteracaoDivida
     ''' </summary>
     Public Function ReverterInsercao(ByVal ano_certidao As Integer, ByVal numero_certidao As Double, ByVal id_execucao As Double, ByVal data_atualizacao As Date)
         Dim cmd_del As New SqlCommand("", conn)
-        ' The date filter casts data_atualizacao to a date. Every log row of this CDA and
-        ' execution written on that calendar day is deleted, not only the row from the failed
-        ' step, even though InserirDebito_Alteracao stores the full date and time.
-        cmd_del.CommandText = "DELETE FROM tb_execucao_debitos_ALT WHERE ano_certidao = @ano_certidao AND numero_certidao = @numero_certidao AND id_execucao = @id_execucao AND CAST(data_atualizacao As Date) = @data_atualizacao"
-        cmd_del.Parameters.Add("@data_atualizacao", SqlDbType.Date).Value = data_atualizacao
+        ' The filter matches data_atualizacao with its full date and time, as stored by
+        ' InserirDebito_Alteracao, so only the log rows of this CDA and execution written at
+        ' that moment are deleted.
+        cmd_del.CommandText = "DELETE FROM tb_execucao_debitos_ALT WHERE ano_certidao = @ano_certidao AND numero_certidao = @numero_certidao AND id_execucao = @id_execucao AND data_atualizacao = @data_atualizacao"
+        cmd_del.Parameters.Add("@data_atualizacao", SqlDbType.DateTime).Value = data_atualizacao
         cmd_del.Parameters.Add("@ano_certidao", SqlDbType.Int).Value = ano_certidao
         cmd_del.Parameters.Add("@numero_certidao", SqlDbType.BigInt).Value = numero_certidao
         cmd_del.Parameters.Add("@id_execucao", SqlDbType.BigInt).Value = id_execucao
@@ -700,7 +701,7 @@ Public Class dbExecucao_AlteracaoDivida
         Dim valor, correcao, multa, juros, valor_sugerido, id_execucao, ano_certidao, numero_certidao, vencimento, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida As Object
         Try
 
-            Dim sql As String = "UPDATE tb_execucao set data_geracao=@data where id"
+            Dim sql As String = "UPDATE tb_execucao set data_geracao=@data where id=@id"
             Dim cmd_upd_debito As New SqlCommand(sql, conn)
             cmd_upd_debito.Parameters.Add("@valor", SqlDbType.Decimal).Value = valor
             cmd_upd_debito.Parameters.Add("@correcao", SqlDbType.Decimal).Value = correcao
@@ -718,6 +719,9 @@ Public Class dbExecucao_AlteracaoDivida
             cmd_upd_debito.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
             cmd_upd_debito.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
             cmd_upd_debito.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
+            cmd_upd_debito.Parameters.Clear()
+            cmd_upd_debito.Parameters.Add("@data", SqlDbType.DateTime).Value = data
+            cmd_upd_debito.Parameters.Add("@id", SqlDbType.BigInt).Value = idexecucao
 
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
@@ -751,7 +755,7 @@ Public Class dbExecucao_AlteracaoDivida
             cmd_ins_debito.CommandText = "INSERT INTO tb_execucao_debitos_alt(data_atualizacao, usuario_atualizacao, ano_certidao, numero_certidao, id_execucao, contribuinte, sistema, seqsistema, " +
                 "ano, mes, parcela, cddivida, cdsubdivida, valor, correcao, multa, juros, valor_sugerido, vencimento, data_geracao, data_inscricao, usuario_criador, status) VALUES (@data_atualizacao, @usuario_atualizacao, @ano_certidao, " +
                 "@numero_certidao, @id_execucao, @contribuinte, @sistema, @seqsistema, @ano, @mes, @parcela, @cddivida, @cdsubdivida, @valor, @correcao, @multa, @juros, @valor_sugerido, @vencimento, @data_geracao, @data_inscricao, @usuario_criador, @status)"
-            ' The time is kept here, but ReverterInsercao matches log rows on the date part only.
+            ' The time is kept here, and ReverterInsercao matches log rows on it in full.
             cmd_ins_debito.Parameters.Add("@data_atualizacao", SqlDbType.DateTime).Value = data_atualizacao
             cmd_ins_debito.Parameters.Add("@usuario_atualizacao", SqlDbType.Int).Value = usuario_atualizacao
             cmd_ins_debito.Parameters.Add("@ano_certidao", SqlDbType.Int).Value = ano_certidao
@@ -828,8 +832,8 @@ Public Class dbExecucao_AlteracaoDivida
             Return resposta
         Catch ex As Exception
             ' On a failed delete, both earlier steps are undone: the header value goes back to
-            ' valor_antigo and that day's log rows are removed. If the first call throws, the
-            ' second is skipped and the exception leaves this Catch.
+            ' valor_antigo and the log rows written at data_atualizacao are removed. If the first
+            ' call throws, the second is skipped and the exception leaves this Catch.
             ReverterAtualizacao(valor_antigo, ano_certidao, numero_certidao, id_execucao)
             ReverterInsercao(ano_certidao, numero_certidao, id_execucao, data_atualizacao)
             Return MsgBox("Não foi possível atualizar a CDA " & numero_certidao & ". Erro: " & ex.Message)
