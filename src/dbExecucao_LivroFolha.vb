@@ -162,8 +162,8 @@ Public Class dbExecucao_LivroFolha
                 If r.Cells("seleciona").Value = True Then
                     ' Either value alone is enough, so a row with book 0 and page 12 still sets
                     ' the flag.
-                    If r.Cells("livro").Value > 0 Then Flag = "S"
-                    If r.Cells("folha").Value > 0 Then Flag = "S"
+                    If Val(r.Cells("livro").Value) > 0 Then Flag = "S"
+                    If Val(r.Cells("folha").Value) > 0 Then Flag = "S"
                 End If
             Next
             Return Flag
