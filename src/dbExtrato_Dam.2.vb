@@ -828,11 +828,12 @@ Public Class dbExtrato_Dam
                 count = count + 1
                 linha = Nothing
             Next
-            ' Any exception is swallowed. The grid may keep only the rows added before the
-            ' failure.
+            ' On an exception the grid is cleared, the totals are rebuilt and the error is shown.
             SomarValorGrid()
         Catch ex As Exception
-
+            FrmExtrato_Dam.GridItens.Rows.Clear()
+            SomarValorGrid()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -1520,10 +1521,14 @@ Public Class dbExtrato_Dam
                                         End If
                                     End If
                                 End If
+                                If wdif <> 0 And correjuromula = 0 Then
+                                    row.Cells("correcao").Value = CDec(row.Cells("correcao").Value) - wdif
+                                    wdif = 0
+                                End If
                             Else
                                 wdif = wdif * -1
                                 If wdif <> 0 Then
-                                    If CDec(row.Cells("correcao").Value) >= 0 Then
+                                    If CDec(row.Cells("correcao").Value) >= 0 Or correjuromula = 0 Then
                                         row.Cells("correcao").Value = CDec(row.Cells("correcao").Value) + wdif
                                         wdif = 0
                                     End If
