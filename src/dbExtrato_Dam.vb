@@ -581,8 +581,8 @@ Public Class dbExtrato_Dam
     ''' Loads the unpaid items of one taxpayer into GridItens and computes their charges up to
     ''' Pagamento. An empty string drops its filter, and the SQL text and its parameters are added
     ''' under identical conditions, so every placeholder gets a value. Each item becomes one checked
-    ''' grid row, and SomarValorGrid then fills the totals. Any exception is swallowed, leaving the
-    ''' grid with whatever rows were added before it.
+    ''' grid row, and SomarValorGrid then fills the totals. On any exception the grid is cleared,
+    ''' the totals are reset and a message is shown.
     ''' </summary>
     Public Sub ConsultaDivida(ByVal contribuinte As Integer, ByVal sistema As String, ByVal cadastro As String, ByVal cadastrofinal As String, ByVal ano As String, ByVal anofinal As String, ByVal mes As String, ByVal parcela As String _
          , ByVal coddivida As String, ByVal codsubdivida As String, ByVal Pagamento As Date, ByVal chcorrecao As Boolean, ByVal chmulta As Boolean, ByVal chjuros As Boolean, ByVal vencidos As Boolean, ByVal unica As Boolean, ByVal parcelamento As Boolean, ByVal wvalor_honorarios As Decimal)
@@ -731,8 +731,8 @@ Public Class dbExtrato_Dam
         instrucao = instrucao & " order by finan.contribuinte,finan.seqsistema,finan.ano,finan.cddivida,finan.cdsubdivida,finan.mes,finan.parcela"
         Try
             ' Filter texts are bound as strings and converted by SqlClient to the declared types,
-            ' so non-numeric text makes Fill throw. The grid then keeps its previous rows, because
-            ' Rows.Clear runs only after Fill succeeds.
+            ' so non-numeric text makes Fill throw. The Catch then clears the grid, so no previous
+            ' rows remain.
             Dim da As New SqlDataAdapter(instrucao, conn)
             da.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
             If sistema <> "" Then
@@ -1024,6 +1024,9 @@ Public Class dbExtrato_Dam
             SomarValorGrid()
 
         Catch ex As Exception
+            FrmExtrato_Dam.GridItens.Rows.Clear()
+            SomarValorGrid()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -1809,7 +1812,12 @@ Public Class dbExtrato_Dam
                         ' multa, then juros, row after row, and no cell goes below zero. Example:
                         ' a remainder of 0.03 on a row with correcao 0.01 and multa 5.00 leaves
                         ' correcao 0 and multa 4.98.
-                        If VlrDifProp > 0 Then
+                        If correjuromula = 0 Then
+                            ' With no charges, a remainder of either sign is absorbed by the
+                            ' correcao of the first checked row, which may be negative.
+                            row2.Cells("correcao").Value = CDec(row2.Cells("correcao").Value) - VlrDifProp
+                            VlrDifProp = 0
+                        ElseIf VlrDifProp > 0 Then
                             If VlrDifProp <> 0 Then
                                 If CDec(row2.Cells("correcao").Value) > 0 Then
                                     If CDec(row2.Cells("correcao").Value) >= VlrDifProp Then
