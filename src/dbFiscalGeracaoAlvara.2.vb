@@ -253,7 +253,7 @@ Public Class dbFiscalGeracaoAlvara
 
             If codigo > 0 Then
                 ' The count above includes deleted licences but this maximum does not.
-                cmd.CommandText = "Select max(numero_alvara) from tb_fiscal_alvara where exercicio = @exercicio and data_exclusao is null"
+                cmd.CommandText = "Select isnull(max(numero_alvara), 0) from tb_fiscal_alvara where exercicio = @exercicio and data_exclusao is null"
                 cmd.Connection = conn
 
                 If conn.State = ConnectionState.Closed Then
@@ -418,6 +418,9 @@ Public Class dbFiscalGeracaoAlvara
             Dim numero_alvara As String = ""
             If numero_alvara = "" Then
                 numero_alvara = codigoautomatico()
+            End If
+            If numero_alvara = "0" Then
+                Return "Erro"
             End If
 #End Region
 
