@@ -228,11 +228,10 @@ Public Class dbFiscalGeracaoAlvara
 
     End Function
     ''' <summary>
-    ''' Returns the next permit number for the year in `WkExercicio`. That is the global year, not
-    ''' the `exercicio` passed to Gravar. It returns 1 when the year has no permits and 0 on any
-    ''' error.
+    ''' Returns the next permit number for `exercicio`, the year passed to Gravar. It returns 1
+    ''' when the year has no permits and 0 on any error.
     ''' </summary>
-    Public Function codigoautomatico()
+    Public Function codigoautomatico(ByVal exercicio As Integer)
 
         Try
             Dim cmdConta As New SqlCommand("", conn)
@@ -242,14 +241,14 @@ Public Class dbFiscalGeracaoAlvara
             ' The count includes deleted permits, while the MAX below excludes them. The first
             ' query only decides whether to look for a maximum at all.
             cmdConta.CommandText = "Select count(*) from tb_fiscal_alvara where exercicio = @exercicio"
-            cmdConta.Parameters.Add("@exercicio", SqlDbType.Int).Value = WkExercicio
+            cmdConta.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             cmdConta.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
             codigoQuant = cmdConta.ExecuteScalar()
             conn.Close()
 
             If codigoQuant > 0 Then
-                cmdConta.CommandText = "Select max(numero_alvara) from tb_fiscal_alvara where exercicio = @exercicio and data_exclusao is null"
+                cmdConta.CommandText = "Select isnull(max(numero_alvara),0) from tb_fiscal_alvara where exercicio = @exercicio and data_exclusao is null"
                 cmdConta.Connection = conn
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 ' The next number is the highest non-deleted number plus one. For example, if the
@@ -267,8 +266,8 @@ Public Class dbFiscalGeracaoAlvara
     End Function
     ''' <summary>
     ''' Generates one permit per marked grid row, using the year, validity date and observations
-    ''' typed by the clerk. It returns an empty string when the loop finishes and the exception
-    ''' message if anything throws.
+    ''' typed by the clerk. It returns an empty string when the loop finishes without a failed
+    ''' write, a message when a write failed, and the exception message if anything throws.
     ''' </summary>
     Public Function GerarAlvaras(ByVal exercicio As Integer, ByVal vencimento As Date, ByVal observacoes As String)
 
@@ -277,6 +276,7 @@ Public Class dbFiscalGeracaoAlvara
             Dim cadastro As Double = 0
             Dim MensagemAlvara As Integer = 0
             Dim duplicado As String = ""
+            Dim erroGravacao As String = ""
             ' The hour variables and `MensagemAlvara` are declared once outside the loop. Every
             ' field is reassigned on each marked row, including the empty or zero defaults, so no
             ' value from one business carries into the next.
@@ -330,10 +330,11 @@ Public Class dbFiscalGeracaoAlvara
                     ' Passes 0 as the permit type. The vencimento date becomes the validity date
                     ' that Gravar also uses for the document check.
                     retornoGravar = Gravar(exercicio, cadastro, vencimento, observacoesAlvara, 0, HoraFuncIni, HoraFuncFin, HoraSabIni, HoraSabFin, HoraDomIni, HoraDomFin, HoraFerIni, HoraFerFin)
-                    ' Only the "duplicado" result is recorded. A business skipped for missing
-                    ' documents, or a write that returned "Erro", moves on to the next row without
-                    ' a message.
+                    ' Only the "duplicado" and "Erro" results are recorded, each for one message
+                    ' after the loop. A business skipped for missing documents moves on to the
+                    ' next row without a message.
                     If retornoGravar = "duplicado" Then duplicado = "S"
+                    If retornoGravar = "Erro" Then erroGravacao = "S"
 
                 End If
             Next
@@ -343,6 +344,7 @@ Public Class dbFiscalGeracaoAlvara
                 ' were skipped.
                 MsgBox("Foram encontrados alvará(s) emitido(s) anteriormente(s), os mesmos não foram gerados!")
             End If
+            If erroGravacao = "S" Then Return "Não foi possível gerar um ou mais alvarás."
             Return ""
         Catch ex As Exception
             Return ex.Message
@@ -352,8 +354,8 @@ Public Class dbFiscalGeracaoAlvara
     ''' <summary>
     ''' Inserts one permit for a business and year after the checks pass. It returns an empty string
     ''' when the permit is inserted or skipped for documents, "duplicado" when a non-deleted permit
-    ''' already exists for that year, and "Erro" on any exception. Each command opens the shared
-    ''' connection if it is closed and closes it afterwards.
+    ''' already exists for that year, and "Erro" on any exception or failed numbering. Each command
+    ''' opens the shared connection if it is closed and closes it afterwards.
     ''' </summary>
     Public Function Gravar(ByVal exercicio As Integer, ByVal cadastro As Double, ByVal validade As Date, ByVal observacoes As String, ByVal tipo As Integer, ByVal horario_func_ini As String, ByVal horario_func_fin As String, ByVal HoraSabIni As String, ByVal HoraSabFin As String, ByVal HoraDomIni As String, ByVal HoraDomFin As String, ByVal HoraFerIni As String, ByVal HoraFerFin As String)
 
@@ -371,7 +373,8 @@ Public Class dbFiscalGeracaoAlvara
 
             ' `numeroAlvara` is always empty here, so a number is fetched on every call. It is
             ' fetched before the duplicate check but is stored only if the insert happens.
-            If numeroAlvara = "" Then numeroAlvara = codigoautomatico()
+            If numeroAlvara = "" Then numeroAlvara = codigoautomatico(exercicio)
+            If numeroAlvara = "0" Then Return "Erro"
             ' Deleted permits (those with `data_exclusao` set) are not counted, so a business
             ' whose permit for the year was deleted can be issued a new one.
             cmd.CommandText = "Select count(*) from tb_fiscal_alvara WHERE exercicio = @exercicio and cadastro = @cadastro and data_exclusao is null"
@@ -391,7 +394,7 @@ Public Class dbFiscalGeracaoAlvara
                 cmd.CommandText = "INSERT INTO tb_fiscal_alvara(exercicio,numero_alvara,cadastro,validade,observacoes,datageracao,usuario,tipo,horario_func_ini,horario_func_fin,HoraSabIni,HoraSabFin,HoraDomIni,HoraDomFin,HoraFerIni,HoraFerFin) VALUES (@exercicio,@numero_alvara,@cadastro,@validade,@observacoes,@datageracao,@usuario,@tipo,@horario_func_ini,@horario_func_fin,@HoraSabIni,@HoraSabFin,@HoraDomIni,@HoraDomFin,@HoraFerIni,@HoraFerFin)"
                 cmd.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
                 ' The number arrives as a string from codigoautomatico and is sent as a BigInt. If
-                ' numbering failed, it is stored as 0.
+                ' numbering failed, Gravar has already returned "Erro".
                 cmd.Parameters.Add("@numero_alvara", SqlDbType.BigInt).Value = numeroAlvara
                 cmd.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
                 cmd.Parameters.Add("@validade", SqlDbType.Date).Value = validade
