@@ -24,6 +24,7 @@ Public Class dbFiscalItemServico
             If conn.State = ConnectionState.Closed Then conn.Open()
             If comm.ExecuteScalar > 0 Then
                 MsgBox("Erro - Cód. Lei Municipal já cadastrado!")
+                conn.Close()
                 Return ""
             End If
             conn.Close()
@@ -76,6 +77,7 @@ Public Class dbFiscalItemServico
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
@@ -123,6 +125,7 @@ Public Class dbFiscalItemServico
             FrmFiscalItemServico.CmbGrupoDescricao.DisplayMember = "descri"
             FrmFiscalItemServico.CmbGrupoDescricao.ValueMember = "grupo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
