@@ -32,7 +32,7 @@ Public Class dbFiscalNotasEmitidas
         cmd.Parameters.Add("@cpfcnpj", SqlDbType.VarChar).Value = If(cpfcnpj, "")
         cmd.Connection = CadSis.conn
         If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
-        Dim nome As String = cmd.ExecuteScalar
+        Dim nome As String = Convert.ToString(cmd.ExecuteScalar)
         CadSis.conn.Close()
 
         ' In VB, an empty string also compares equal to Nothing, so both a missing record and an
@@ -113,10 +113,10 @@ Public Class dbFiscalNotasEmitidas
     Public Function BUSCAR(chave As String, Optional exercicio As Integer = 0) As DataRow
 
         Try
-            ' Rows for the requested year and the generic Exercicio = 0 row both match. There is
-            ' no ORDER BY, so when both exist, which one is Rows(0) is not fixed by the query.
+            ' Rows for the requested year and the generic Exercicio = 0 row both match. The
+            ' ORDER BY puts the year-specific row first, so it is Rows(0) when both exist.
             ' With the default exercicio of 0, only the generic row qualifies.
-            Dim sda As New SqlClient.SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0))", conn)
+            Dim sda As New SqlClient.SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0)) ORDER BY Exercicio DESC", conn)
             sda.SelectCommand.Parameters.Add("@chave", SqlDbType.VarChar).Value = chave
             sda.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             Dim ds As New DataSet
