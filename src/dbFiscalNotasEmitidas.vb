@@ -118,10 +118,10 @@ Public Class dbFiscalNotasEmitidas
     ''' </summary>
     Function BUSCAR(chave As String, Optional exercicio As Integer = 0) As DataRow
         Try
-            ' The query has no ORDER BY. When both a year row and a 0 row exist, which of them
-            ' becomes Rows(0) is left to the server.
+            ' The query orders by Exercicio descending. When both a year row and a 0 row exist,
+            ' the year row becomes Rows(0).
             Dim cmd As New SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE " & _
-                                          "Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0))", conn)
+                                          "Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0)) ORDER BY Exercicio DESC", conn)
             cmd.SelectCommand.Parameters.Add("@chave", SqlDbType.VarChar).Value = chave
             cmd.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             Dim ds As New DataSet
