@@ -107,7 +107,7 @@ Public Class dbFiscalTipoCadastro
             Dim contador As Integer = comm.ExecuteScalar
             CadSis.conn.Close()
             If contador > 0 Then
-                comm.CommandText = "Select codigo from tb_fiscal_tipocadastro where codigo > " & codigo
+                comm.CommandText = "Select codigo from tb_fiscal_tipocadastro where codigo > " & codigo & " order by codigo"
                 comm.Connection = CadSis.conn
                 If CadSis.conn.State = ConnectionState.Closed Then
                     CadSis.conn.Open()
