@@ -64,7 +64,8 @@ Public Class dbFiscalTipoCadastro
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -93,7 +94,8 @@ Public Class dbFiscalTipoCadastro
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -123,7 +125,8 @@ Public Class dbFiscalTipoCadastro
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -150,7 +153,8 @@ Public Class dbFiscalTipoCadastro
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
