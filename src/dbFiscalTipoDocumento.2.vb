@@ -287,7 +287,7 @@ Public Class dbFiscalTipoDocumento
         Else
             'atualiza registro existente
             cmd.CommandText = "UPDATE tb_fiscal_tipodocumento SET codigo=@codigo, descricao = @descricao WHERE codigo = @codigo_antigo"
-            cmd.Parameters.Add("@codigo_antigo", SqlDbType.VarChar).Value = codigo_antigo
+            cmd.Parameters.Add("@codigo_antigo", SqlDbType.VarChar).Value = If(codigo_antigo = "", codigo, codigo_antigo)
 
         End If
         'preenchimento do campo
@@ -301,8 +301,10 @@ Public Class dbFiscalTipoDocumento
 
         cmd.ExecuteNonQuery()
         conn.Close()
-        ' This runs after every save, not only when the code changed.
-        AtualizaFiscal(codigo, codigo_antigo)
+        ' This runs after every save that has an old code, not only when the code changed.
+        If codigo_antigo <> "" Then
+            AtualizaFiscal(codigo, codigo_antigo)
+        End If
 
     End Sub
 
