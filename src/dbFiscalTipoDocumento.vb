@@ -258,6 +258,7 @@ Public Class dbFiscalTipoDocumento
         If codigo_antigo <> codigo And codigo_antigo <> "" Then
             verificado = 1
         Else
+            If codigo_antigo = "" Then codigo_antigo = codigo
             ' Verifica se a chave existe
             existencia.CommandText = ("Select count(*) from tb_fiscal_tipodocumento WHERE codigo = @codigo")
             existencia.Parameters.Add("@codigo", SqlDbType.VarChar).Value = codigo
