@@ -228,7 +228,7 @@ Public Class dbFiscalWeb
                     smtp1.Credentials = New System.Net.NetworkCredential(smtp_email, senha_email)
                     smtp1.Port = porta_email
                     smtp1.Host = smtp_sever_email
-                    smtp1.EnableSsl = False
+                    smtp1.EnableSsl = True
                     smtp1.Send(mail1)
                     smtp1.Dispose()
                     mail1.Dispose()
@@ -404,6 +404,7 @@ Public Class dbFiscalWeb
             Abertura_bulk.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             conn_internet.Close()
             Return "Erro"
         End Try
@@ -424,6 +425,7 @@ Public Class dbFiscalWeb
             Abertura_bulk.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             conn_internet.Close()
             Return "Erro"
         End Try
@@ -447,6 +449,7 @@ Public Class dbFiscalWeb
             Abertura_bulk.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             conn_internet.Close()
             Return "Erro"
 
@@ -549,6 +552,7 @@ Public Class dbFiscalWeb
     Public Function Importar(ByVal ftp As String, ByVal usuario As String, ByVal senha As String)
         Dim enderecocompleto As String = ""
         Dim removerscraiz As String = ""
+        Dim responsereader As System.IO.StreamReader = Nothing
         Try
             Dim ds_anexo As New DataSet
             Dim query_anexo As String = ""
@@ -561,7 +565,12 @@ Public Class dbFiscalWeb
                 Dim request As System.Net.FtpWebRequest = System.Net.WebRequest.Create(enderecocompleto)
                 request.Credentials = New System.Net.NetworkCredential(usuario, senha)
                 request.Method = System.Net.WebRequestMethods.Ftp.ListDirectory
-                Dim responsereader As New System.IO.StreamReader(request.GetResponse().GetResponseStream())
+                Try
+                    responsereader = New System.IO.StreamReader(request.GetResponse().GetResponseStream())
+                Catch ex As WebException When TypeOf ex.Response Is FtpWebResponse AndAlso DirectCast(ex.Response, FtpWebResponse).StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable
+                    ex.Response.Close()
+                    Continue For 'pasta do cadastro não existe no servidor
+                End Try
                 Dim line As String = responsereader.ReadLine 'linha de caracteres solta capturado do reader - o nome do arquivo
                 While Not line Is Nothing
                     Console.WriteLine(line)
@@ -585,8 +594,12 @@ Public Class dbFiscalWeb
                     Dim conexao_ftp_exclui As FtpWebRequest = FtpWebRequest.Create(enderecocompleto_fim)
                     conexao_ftp_exclui.Method = WebRequestMethods.Ftp.RemoveDirectory
                     conexao_ftp_exclui.Credentials = New System.Net.NetworkCredential(usuario_fim, senha_fim)
-                    Dim resposta_ftp_exclui As FtpWebResponse = conexao_ftp_exclui.GetResponse()
-                    resposta_ftp_exclui.Close()
+                    Try
+                        Dim resposta_ftp_exclui As FtpWebResponse = conexao_ftp_exclui.GetResponse()
+                        resposta_ftp_exclui.Close()
+                    Catch ex As WebException
+                        'pasta ainda contém arquivos; permanece no servidor
+                    End Try
                     removerscraiz = ""
                 End If
             Next
@@ -594,6 +607,7 @@ Public Class dbFiscalWeb
             conn.Close()
             Return ""
         Catch ex As Exception
+            If responsereader IsNot Nothing Then responsereader.Close()
             conn.Close()
             Return "Erro na importação do Anexo!"
         End Try
@@ -678,6 +692,7 @@ Public Class dbFiscalWeb
             conexao_ftp_exclui.Method = WebRequestMethods.Ftp.DeleteFile
             conexao_ftp_exclui.Credentials = New System.Net.NetworkCredential(usuario, senha)
             Dim resposta_ftp_exclui As FtpWebResponse = conexao_ftp_exclui.GetResponse()
+            resposta_ftp_exclui.Close()
         Catch ex As Exception
             MsgBox("Error " & ex.ToString)
         End Try
