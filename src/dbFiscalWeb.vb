@@ -383,9 +383,8 @@ Public Class dbFiscalWeb
                     ' enviado!".
                     SmtpClient1.Port = zPorta
                     SmtpClient1.Host = Smtp_mail
-                    ' This sender connects without SSL, whereas EnviarEmail enables it, so the two
-                    ' methods can behave differently against the same configured server.
-                    SmtpClient1.EnableSsl = False
+                    ' This sender connects with SSL, like EnviarEmail.
+                    SmtpClient1.EnableSsl = True
 
                     SmtpClient1.Send(Message1)
 
@@ -640,6 +639,7 @@ Public Class dbFiscalWeb
             bulkData.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             conn_internet.Close()
             Return "Erro"
         End Try
@@ -665,6 +665,7 @@ Public Class dbFiscalWeb
             bulkData.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             conn_internet.Close()
             Return "Erro"
         End Try
@@ -694,6 +695,7 @@ Public Class dbFiscalWeb
             Return ""
 
         Catch ex As Exception
+            conn.Close()
             conn_internet.Close()
             Return "Erro"
         End Try
@@ -850,12 +852,13 @@ Public Class dbFiscalWeb
 
     ''' <summary>
     ''' For each local request still "aberto", it lists the FTP folder named after the request's
-    ''' cpf_cnpj. Each listed file is downloaded, deleted from the server, stored in tb_web_anexos
-    ''' and deleted locally, and the folder is then removed. The first exception, for example a
+    ''' cpf_cnpj. Each listed file is downloaded, stored in tb_web_anexos, deleted locally and
+    ''' deleted from the server, and the folder is then removed. The first exception, for example a
     ''' request that has no folder, ends the loop and returns "Erro na importação do Anexo!", so the
     ''' remaining requests are not processed in that run.
     ''' </summary>
     Function Importar(ByVal ftp As String, ByVal usuario As String, ByVal senha As String)
+        Dim reader As System.IO.StreamReader = Nothing
         Try
             Dim DtSet As New DataSet
             Dim sql As String = ""
@@ -879,7 +882,7 @@ Public Class dbFiscalWeb
 
                     request.Method = System.Net.WebRequestMethods.Ftp.ListDirectory
 
-                    Dim reader As New System.IO.StreamReader(request.GetResponse().GetResponseStream())
+                    reader = New System.IO.StreamReader(request.GetResponse().GetResponseStream())
                     Dim line As String = reader.ReadLine()
                     While line IsNot Nothing
                         Console.WriteLine(line)
@@ -893,13 +896,13 @@ Public Class dbFiscalWeb
                             ' next run.
                             descarregarArquivo(usuario, senha, endereco & "/" & line, line)
                         End If
-                        ' DeletaArquivoFtp reports its own errors and returns, so a failed delete
-                        ' does not stop the file from being stored.
-                        DeletaArquivoFtp(endereco & "/" & line, usuario, senha)
                         If caminhoLocal IsNot Nothing Then
                             anexar_arquivo_banco(caminhoLocal, line, ctRow.Item("cpf_cnpj").ToString)
                             DeletaArquivoLocal(caminhoLocal)
                         End If
+                        ' DeletaArquivoFtp reports its own errors and returns; it runs only after
+                        ' the file has been stored, so the server copy is kept until then.
+                        DeletaArquivoFtp(endereco & "/" & line, usuario, senha)
                         line = reader.ReadLine()
                         ' Set after each listed entry, so the folder is removed only when the
                         ' listing returned at least one name; an empty folder is left on the
@@ -930,6 +933,7 @@ Public Class dbFiscalWeb
             conn.Close()
             Return ""
         Catch ex As Exception
+            If reader IsNot Nothing Then reader.Close()
             conn.Close()
             Return "Erro na importação do Anexo!"
         End Try
@@ -1050,6 +1054,7 @@ Public Class dbFiscalWeb
             request1.Method = System.Net.WebRequestMethods.Ftp.DeleteFile
             request1.Credentials = New System.Net.NetworkCredential(usuario, senha)
             Dim response As System.Net.FtpWebResponse = DirectCast(request1.GetResponse(), System.Net.FtpWebResponse)
+            response.Close()
         Catch ex As Exception
             MsgBox("Error " & ex.ToString)
         End Try
