@@ -125,7 +125,7 @@ Public Class dbGuiaPagamento
         Dim commandstring As String = "Select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,vencimento,data_inscricao_divida,valor_cancelado,nossonumero,numero_certidao from tb_cadastro_financeiro where pagamento is null and parcela >= 0"
         ' Each filter is added to the SQL only when its text is not empty. The parameter block
         ' below uses the same conditions. The two must stay paired, because a placeholder with no
-        ' matching parameter makes Fill fail, and that failure is swallowed by the Catch.
+        ' matching parameter makes Fill fail, and the Catch then shows that failure in a message.
         If contribuinte <> "" Then
             commandstring = commandstring & " and contribuinte = @contribuinte"
         End If
@@ -364,6 +364,7 @@ Public Class dbGuiaPagamento
             SomarValorGrid()
 
         Catch ex As Exception
+            MsgBox("Erro ao consultar dívidas: " & ex.Message)
         End Try
     End Sub
 
