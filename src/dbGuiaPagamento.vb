@@ -84,7 +84,7 @@ Public Class dbGuiaPagamento
 
     ''' <summary>
     ''' Binds the contributor combo to contributors that have no dt_exclusao, sorted by name,
-    ''' showing nome and returning codigo. If an error occurs it is swallowed and the combo stays
+    ''' showing nome and returning codigo. If an error occurs its message is shown and the combo stays
     ''' unbound.
     ''' </summary>
     Sub AlimentaContribuinte()
@@ -96,6 +96,7 @@ Public Class dbGuiaPagamento
             FrmGuiaPagamento.CmbContribuinte.DisplayMember = "nome"
             FrmGuiaPagamento.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
     End Sub
@@ -194,7 +195,7 @@ Public Class dbGuiaPagamento
         Try
             da = New SqlClient.SqlDataAdapter(qry, conn)
             ' The filters arrive as strings and are converted to the SQL type when the command
-            ' runs. Non-numeric text throws, the outer Catch swallows it, and the grid keeps
+            ' runs. Non-numeric text throws, the outer Catch shows its message, and the grid keeps
             ' whatever it showed before.
             If contribuinte <> "" Then da.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
             If sistema <> "" Then da.SelectCommand.Parameters.Add("@sistema", SqlDbType.BigInt).Value = sistema
@@ -402,6 +403,8 @@ Public Class dbGuiaPagamento
             SomarValorGrid()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
+            SomarValorGrid()
         End Try
     End Sub
 
