@@ -22,7 +22,7 @@ Public Class dbHistoricoContribuinte
                 Dim adapter As New SqlDataAdapter(cmd)
                 ds.EnforceConstraints = False
                 adapter.Fill(ds)
-            Catch ex As OleDb.OleDbException
+            Catch ex As SqlException
                 Throw New Exception("Erro BD : " & ex.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -90,6 +90,7 @@ Public Class dbHistoricoContribuinte
 
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class
