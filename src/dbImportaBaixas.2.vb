@@ -71,6 +71,7 @@ Partial Public Class dbImportaBaixas
         If System.IO.File.Exists(caminho) Then
             'define leitor do arquivo, o converte a partir da variavel aceita na funcao
             linha = New StreamReader(caminho)
+            Try
 
             'Le a primeira linha apenas
             LinhaArquivo = linha.ReadLine
@@ -763,6 +764,9 @@ pular:
                 End If
 
             End If
+            Finally
+                linha.Close()
+            End Try
         End If
 
         Return MsgErro
