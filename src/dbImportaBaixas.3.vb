@@ -45,6 +45,7 @@ Partial Public Class dbImportaBaixas
         ' Both must change together.
         sqlGrava.Parameters.Add("@sobescrever", SqlDbType.VarChar, 1).Value = wsobrescrever
 
+        Try
         If conn.State = ConnectionState.Closed Then conn.Open()
         qtd = sqlGrava.ExecuteNonQuery()
         If qtd > 0 Then
@@ -52,7 +53,10 @@ Partial Public Class dbImportaBaixas
             ' connection loses it.
             qtd = fIdentity()
         End If
+        Finally
         conn.Close()
+        sqlGrava.Dispose()
+        End Try
         sqlGrava = Nothing
 
         Return qtd
