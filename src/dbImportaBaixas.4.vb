@@ -132,7 +132,7 @@ Partial Public Class dbImportaBaixas
                                 wref_ano = Mid(barra, 38, 4)
                                 wref_mes = Mid(barra, 36, 2)
 
-                                If wref_ano = 2023 And (wref_mes >= 1 Or wref_mes <= 12) Then
+                                If wref_ano = 2023 And (wref_mes >= 1 And wref_mes <= 12) Then
                                     ' References from 2023 are settled by the water routine and
                                     ' then the line is done. Its result is not written by this
                                     ' method.
@@ -196,7 +196,7 @@ Partial Public Class dbImportaBaixas
                                     End If
 
                                     If resultado = "" Then
-                                        resultado = objBaixa.Importar(wfatura, wdata_pagto, wdata_credito, valor1, agencia, valor1, "N", wdata_pagtoD, 3, "")
+                                        resultado = objBaixa.Importar(wfatura, wdata_pagto, wdata_credito, valor1, agencia, valor1, "N", wdata_pagtoD, 3, wsobrescrever)
                                         GravarDetalhes(id_detalhe, "Sim", resultado)
                                     Else
                                         GravarDetalhes(id_detalhe, "Não", resultado)
@@ -713,7 +713,7 @@ retornos_antigos:
 
                                                             If rw_nosso_num_ok = 0 Then
 
-                                                                If (CDbl(agencia) = 237 Or CDbl(agencia) = 33) And WkCodFirma = 45 Then
+                                                                If (CDbl(agencia) = 237 Or CDbl(agencia) = 33) And WkCodFirma = 45 AndAlso wfatura <> CDbl(Mid(barra, 29, 15)) Then
                                                                     wfatura = Mid(barra, 29, 15)
                                                                     GoTo retornos_antigos
                                                                 Else
@@ -733,7 +733,7 @@ retornos_antigos:
 
                                                                 If rw_nosso_num_ok = 0 Then
 
-                                                                    If WkCodFirma = 95 Then
+                                                                    If WkCodFirma = 95 AndAlso wfatura <> CDbl(Mid(barra, 29, 15)) Then
                                                                         wfatura = Mid(barra, 29, 15)
                                                                         GoTo retornos_antigos
                                                                     End If
@@ -866,7 +866,7 @@ retornos_antigos:
                                                                 ' summing. Example: 100.00 + 1.50 + 0.80 + 2.00 +
                                                                 ' 0.00 = 104.30, which becomes the amount passed to
                                                                 ' Importar.
-                                                                vvalor_recebidorr = CDec(Math.Round(r5("valor_its"), 2) + Math.Round(r5("corre_its"), 2) + Math.Round(r5("juros_its"), 2) + Math.Round(r5("multa_its"), 2) + Math.Round(r5("acre_its"), 2))
+                                                                vvalor_recebidorr += CDec(Math.Round(r5("valor_its"), 2) + Math.Round(r5("corre_its"), 2) + Math.Round(r5("juros_its"), 2) + Math.Round(r5("multa_its"), 2) + Math.Round(r5("acre_its"), 2))
                                                                 valor_recebidor = CDec(Math.Round(r5("valor_its"), 2) + Math.Round(r5("corre_its"), 2) + Math.Round(r5("juros_its"), 2) + Math.Round(r5("multa_its"), 2) + Math.Round(r5("acre_its"), 2))
 
 
