@@ -36,7 +36,7 @@ Partial Public Class dbImportaBaixas
                 ' Characters 2 to 12 hold the 11-digit nosso número.
                 nossonumero = Mid(retorno, 2, 11)
                 If tipo = 2 Then
-                    retorno = BuscaPagamento(nossonumero, pagamento, credito, cod_banco, "", 0, 0, valor_pago, "", 0)
+                    retorno = BuscaPagamento(nossonumero, pagamento, credito, cod_banco, "", 0, 0, valor_pago, "", wvalor_original)
                     ' Empty means no paid row was found, so the bill can be paid. Any text,
                     ' including "Erro" from a failed lookup, is stored as the reason next to
                     ' "Não".
@@ -69,9 +69,9 @@ Partial Public Class dbImportaBaixas
                         ' nossonumero now holds the item's debt code. The value used from here on
                         ' is whatever BuscaNossoNumero returns for that code and instalment.
                         nossonumero = BuscaNossoNumero(nossonumero, parcela)
-                        ' valor_parcela here is the running sum so far. BuscaPagamento uses it as
+                        ' total_juros here is this item's own total. BuscaPagamento uses it as
                         ' the amount of any duplicate-payment credit it writes.
-                        retorno = BuscaPagamento(nossonumero, pagamento, credito, cod_banco, "", 0, 0, valor_parcela, "", 0)
+                        retorno = BuscaPagamento(nossonumero, pagamento, credito, cod_banco, "", 0, 0, total_juros, "", 0)
                         If retorno = "" Then
                             retorno = objBaixa.Importar(nossonumero, pagamento, credito, total_juros, cod_banco, wvalor_original, "N", "", 3, "")
                             ' Every item updates the same detail row idd, so the note left at the
@@ -243,7 +243,7 @@ Partial Public Class dbImportaBaixas
                 strsql = "Select * from tb_cadastro_financeiro where nossonumero = @nossonumero and " & _
                       " not pagamento is null"
             End If
-            ' Firm 113 also needs the row value to equal valor_origem, or parcela to be 0. The
+            ' Firm 113 also needs the row value to equal valor_origem, or parcela to be 0. Some
             ' callers in this file pass 0, so for them only zero-value or parcela 0 rows match.
             If WkCodFirma = 113 Then
                 strsql &= " and (valor = @valor or parcela=0)"
