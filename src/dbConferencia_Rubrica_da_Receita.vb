@@ -198,8 +198,9 @@ Public Class dbConferencia_Rubrica_da_Receita
     End If
 	
 	Catch ex As Exception
-		' Errors are shown and swallowed, so GerarTemporario goes on with the next plan.
+		' Errors are shown, conn is closed, and GerarTemporario goes on with the next plan.
 		MsgBox(ex.Message)
+		conn.Close()
 	End Try
 	
 End Sub
@@ -222,7 +223,7 @@ End Sub
 	Dim Contador As Integer 
 	Contador = cmd2.ExecuteScalar()
 	' The connection is closed after the count and reopened for the write, so this works whether
-	' or not conn was open on entry, and it always leaves it closed.
+	' or not conn was open on entry, and it leaves it closed (on an error its caller closes it).
 	conn.Close()
 	If Contador = 0 Then	
 		' The INSERT lists no columns, so the values must follow the table's column order:
