@@ -4,8 +4,7 @@ Imports System.Data.SqlClient
 Public Class dbConferencia_Rubrica_da_Receita
 	''' <summary>
 	''' Fills the grid with the current user's rows in tmp_conferencia_rubricas for one exercicio,
-	''' as left there by GerarTemporario. Any failure is swallowed, including a missing table or
-	''' column, so the grid can stay as it was or end up only partly set up.
+	''' as left there by GerarTemporario. Any failure is shown in a message box.
 	''' </summary>
 	Public Sub AlimentaGrid(grid As DataGridView, exercicio As Integer)
 		
@@ -37,6 +36,7 @@ Public Class dbConferencia_Rubrica_da_Receita
 		grid.Columns(4).HeaderText = "Descrição"
 		grid.Columns(4).Width = 400
 		Catch ex As Exception
+			MsgBox(ex.Message)
 		End Try
 	End Sub
 	
