@@ -70,7 +70,8 @@ Public Class dbConfiguracaoWeb_Adm
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -102,7 +103,8 @@ Public Class dbConfiguracaoWeb_Adm
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -131,7 +133,8 @@ Public Class dbConfiguracaoWeb_Adm
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
