@@ -9,7 +9,7 @@
 Public Class dbConfiguracao_DebitoAuto
     ''' <summary>
     ''' Counting first means the code query runs only when the table has rows. Any error is
-    ''' swallowed, so the form simply stays as it was.
+    ''' shown to the user in a message box.
     ''' </summary>
     Public Sub MovePrimeiro()
         Try
@@ -40,7 +40,7 @@ Public Class dbConfiguracao_DebitoAuto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -73,7 +73,7 @@ Public Class dbConfiguracao_DebitoAuto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -104,7 +104,7 @@ Public Class dbConfiguracao_DebitoAuto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -133,7 +133,7 @@ Public Class dbConfiguracao_DebitoAuto
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
