@@ -68,7 +68,8 @@ Public Class FrmConfiguracao_DebitoAuto
             End With
         Catch ex As Exception
             ' Any exception from the checks or from Gravar lands here, and BotaoInicio is then
-            ' skipped.
+            ' skipped; conn, left open by a failed write, is closed.
+            conn.Close()
             MsgBox("Erro na Gravação!" & vbCrLf & ex.Message)
         End Try
 
