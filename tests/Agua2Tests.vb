@@ -203,6 +203,19 @@ Public Class Agua2Tests
         r.Close()
     End Sub
 
+    ' Próximo past the last billing code keeps that code on the form.
+    <Fact>
+    Public Sub NextPastTheLastBillingCodeKeepsItOnTheForm()
+        DatabaseFixture.Scalar("delete from tb_cobranca_agua where exercicio = 2095; delete from tb_agua_categoria where codigo = 7; insert into tb_agua_categoria (codigo, descricao) values (7, 'Pública');" &
+            " insert into tb_cobranca_agua (exercicio, codigo, descricao, valor_agua, valor_esgoto, valor_expediente, consumo_minimo, consumo_maximo) values (2095, 7, 'Pública', 3.10, 1.55, 1, 0, 10)")
+        Dim f = Forms.FrmCobranca_Agua
+        f.Show()
+        Call New dbCobranca_Agua().Carregar(2095, 7)
+        f.BtProximo.PerformClick()
+        Assert.Equal({"2095", "7"}, {f.TxtExercicio.Text, CStr(f.CmbCategoria.SelectedValue)})
+        f.Close()
+    End Sub
+
     ' Parâmetros de isenção: a consumption range exempted by law for a period; the month's
     ' calculation then bills nothing in the range and records the exempted values and the law.
     <Fact>
