@@ -413,6 +413,18 @@ Public Class Da1Tests
         Assert.Contains("CERTIDÃO DE DÍVIDA ATIVA Nº 919700/2077", texto)
     End Sub
 
+    ' A cancelled certificate is left out of its generation's detail, as out of its count.
+    <Fact>
+    Public Sub GenerationDetailLeavesOutACancelledCertificate()
+        Dim wid = NovaCertidao(919800)
+        Exec("delete from tb_execucao_debitos where certidao_numero = 919801")
+        Exec("insert into tb_execucao_debitos(id_execucao,certidao_exercicio,certidao_numero,contribuinte,sistema,cadastro,valor_corrigido,data_exclusao) values (" & wid & ",2077,919801,91901,2,919801,50,'2077-12-20')")
+        Dim c = Forms.FrmConsultaCertidaoDivida
+        SelecionarGeracao(c, wid)
+        c.Button4.PerformClick()
+        Assert.Equal({"919800"}, c.DtGrid1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(3).Value)))
+    End Sub
+
     ''' <summary>Lists the generations on FrmConsultaCertidaoDivida and makes wid the current one.</summary>
     Private Shared Sub SelecionarGeracao(c As FrmConsultaCertidaoDivida, wid As Integer)
         c.Show()
