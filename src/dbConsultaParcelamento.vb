@@ -127,7 +127,7 @@ Public Class dbConsultaParcelamento
     Public Sub AlimentaSistema()
 
         Try
-            Dim sdaSistema As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim sdaSistema As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dtsSistema As New DataSet
             sdaSistema.Fill(dtsSistema)
             FrmConsultaParcelamento.CmbSistema.DataSource = dtsSistema.Tables(0).DefaultView
@@ -569,8 +569,8 @@ Public Class dbConsultaParcelamento
             endereco = row("logradouro").ToString & ", N.º " & row("numero").ToString
             bairro = row("bairro").ToString
             complemento = row("complemento").ToString
-            cidade = row("cidade").ToString
-            estado = row("uf").ToString
+            If Not IsDBNull(row("cidade")) Then cidade = row("cidade").ToString
+            If Not IsDBNull(row("uf")) Then estado = row("uf").ToString
             cep = row("cep").ToString
             setor = ""
             quadra = ""
