@@ -100,9 +100,8 @@ Public Class dbConsultaParcelamento
 
 
 
-            ' Only the start date is tested, yet both dates are bound. So a start date with an
-            ' empty end date sends "--" as the upper bound. BETWEEN includes both ends.
-            If datainicial <> "" Then
+            ' The date filter applies only when both dates are filled. BETWEEN includes both ends.
+            If datainicial <> "" And datafinal <> "" Then
                 strsql += " and tb_parcelamento.data_parcelamento BETWEEN @datainicial and @datafinal"
 
             End If
@@ -132,7 +131,7 @@ Public Class dbConsultaParcelamento
             ' variable.
             Dim Comando As New SqlCommand(strsql, conn)
 
-            If datainicial <> "" Then
+            If datainicial <> "" And datafinal <> "" Then
                 ' Mid takes characters 7-10, 4-5 and 1-2, so dd/mm/yyyy text becomes yyyy-mm-dd.
                 ' The input must keep that exact layout, or the parameter gets scrambled text.
                 Comando.Parameters.AddWithValue("@datainicial", Mid(datainicial, 7, 4) & "-" & Mid(datainicial, 4, 2) & "-" & Mid(datainicial, 1, 2))
@@ -572,8 +571,8 @@ Public Class dbConsultaParcelamento
             endereco = _drpermissao("logradouro").ToString & ", N.º " & _drpermissao("numero").ToString
             bairro = _drpermissao("bairro").ToString
             complemento = _drpermissao("complemento").ToString
-            cidade = _drpermissao("cidade").ToString
-            estado = _drpermissao("uf").ToString
+            If Not IsDBNull(_drpermissao("cidade")) Then cidade = _drpermissao("cidade").ToString
+            If Not IsDBNull(_drpermissao("uf")) Then estado = _drpermissao("uf").ToString
             cep = _drpermissao("cep").ToString
             setor = ""
             quadra = ""
