@@ -683,9 +683,12 @@ Public Class dbConsulta_Valores
             ' part. For example, valor 150 with valor_cancelado 50 gives 100.
             wkValor = wkValor - wkValor_Cancelado
             wkValorCorrigido = 0
+            wkCorrecao = 0
+            wkMulta = 0
+            wkJuros = 0
             ' Interest is computed only for open launches, meaning no payment date and parcela
-            ' above zero, or for every row when Receber is set. Paid rows keep wkValorCorrigido =
-            ' 0.
+            ' above zero, or for every row when Receber is set. Paid rows keep wkValorCorrigido
+            ' and the charges at 0.
             If Receber = True Or (IsDBNull(drConsulta("pagamento")) = True And drConsulta("parcela") > 0) Then
 
                 wkVenc = drConsulta("vencimento").ToString
