@@ -318,12 +318,13 @@ Public Class dbConsulta_Valores
             FrmConsulta_Valores.CmbContribuinte.DisplayMember = "nome"
             FrmConsulta_Valores.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
     ''' <summary>
     ''' Fills the sistema combo, named pnParcelamento, with "codigo - descricao" labels. Users with
-    ''' WkUsuarioAgua = "Sim" see only codes 1 and 6. Any exception is discarded, which leaves the
+    ''' WkUsuarioAgua = "Sim" see only codes 1 and 6. An error shows its message and leaves the
     ''' combo as it was.
     ''' </summary>
     Public Sub AlimentaSistema()
@@ -342,6 +343,7 @@ Public Class dbConsulta_Valores
             FrmConsulta_Valores.pnParcelamento.DisplayMember = "coluna12"
             FrmConsulta_Valores.pnParcelamento.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
