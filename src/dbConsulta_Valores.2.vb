@@ -935,6 +935,7 @@ Public Class dbConsulta_Valores
             For Each Row As DataGridViewRow In FrmConsulta_Valores.GridItens.Rows
                 Situacao = ""
                 logradouro = ""
+                Compromissario = ""
                 If Row.Cells("seleciona").Value = True Then
                     ' This is the same exclusion rule SomarValorGrid uses, so the saved statement
                     ' matches the totals shown on screen.
