@@ -203,7 +203,7 @@ Public Class dbConsulta_Parc
         Try
             ' SQL Server's CAST to varchar without a length gives at most 30 characters, so a
             ' longer codigo or descricao is cut in the displayed text. codigo is still returned as
-            ' SelectedValue, and exceptions are swallowed.
+            ' SelectedValue, and an error shows its message.
             Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dt As New DataSet
             da.Fill(dt)
@@ -211,6 +211,7 @@ Public Class dbConsulta_Parc
             FrmConsulta_Parc.CmbSistema.DisplayMember = "coluna12"
             FrmConsulta_Parc.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     '-----------------------------------------------------------------------------------------------------------------------------
