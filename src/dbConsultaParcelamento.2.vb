@@ -76,9 +76,7 @@ Public Class dbConsultaParcelamento
     End Function
     Public Sub AlimentaSistema()
         Try
-            ' CAST to varchar without a length keeps at most 30 characters in SQL Server, so long
-            ' descriptions are cut in the list.
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmConsultaParcelamento.CmbSistema.DataSource = ds.Tables(0).DefaultView
