@@ -1,12 +1,11 @@
 Public Class dbConsultaLancamento
 
     ''' <summary>
-    ''' Binds the system combo box. The value is the code and the text is "code - description", with
-    ''' the description cut to 30 characters by the CAST.
+    ''' Binds the system combo box. The value is the code and the text is "code - description".
     ''' </summary>
     Sub AlimentaSistema()
         Try
-            Dim dta As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim dta As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             dta.Fill(ds)
             FrmConsultaLancamento.cmbSistema.DataSource = ds.Tables(0).DefaultView
