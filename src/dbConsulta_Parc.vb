@@ -201,10 +201,9 @@ Public Class dbConsulta_Parc
 
     Public Sub AlimentaSistema()
         Try
-            ' SQL Server's CAST to varchar without a length gives at most 30 characters, so a
-            ' longer codigo or descricao is cut in the displayed text. codigo is still returned as
+            ' The text reads "codigo - descricao", the whole description; codigo is returned as
             ' SelectedValue, and an error shows its message.
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dt As New DataSet
             da.Fill(dt)
             FrmConsulta_Parc.CmbSistema.DataSource = dt.Tables(0).DefaultView
