@@ -191,9 +191,8 @@ Public Class dbConsulta_Parc
 
     Public Sub AlimentaSistema()
         Try
-            ' The label reads "codigo - descricao". A varchar cast without a length is cut to 30
-            ' characters by SQL Server, so long descriptions are cut short.
-            Dim adp As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' The label reads "codigo - descricao", with the whole description.
+            Dim adp As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim Tb As New DataSet
             adp.Fill(Tb)
 
