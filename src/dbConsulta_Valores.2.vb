@@ -252,9 +252,9 @@ Public Class dbConsulta_Valores
             Dim strSql As String = ""
             ' Users with water access can only pick systems 1 and 6.
             If WkUsuarioAgua = "Sim" Then
-                strSql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                strSql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                strSql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                strSql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
             Dim da As New SqlClient.SqlDataAdapter(strSql, conn)
             Dim ds As New DataSet
