@@ -56,6 +56,22 @@ Partial Public Class FinTests
         Assert.Matches("2041\s+2\s+2\s+0/0\s+10/02/2041\s+100,00\s+2,97\s+10,30\s+3,40\s+0,00\s+116,67", StiReport.LastRenderedText)
     End Sub
 
+    ' Consulta geral de valores, all rows: Ana's paid second installment, listed after her open
+    ' overdue first one, shows no correction, fine or interest of its own.
+    <Fact>
+    Public Sub ConsultaGeralDeValoresPagoAposAberto()
+        Sql("update tb_cadastro_financeiro set pagamento = '2041-02-09', valor_pago = 500 where seqsistema = 4101 and parcela = 2")
+        Dim f = Forms.FrmConsulta_Valores
+        f.Show()
+        f.Button2.PerformClick()
+        f.TxtContribuinte.Text = "8101"
+        f.RaTodos.Checked = True
+        f.TxtVencimento.Value = #4/20/2041#
+        f.Button1.PerformClick()
+        Dim pago = f.GridItens.Rows(1).Cells
+        Assert.Equal({"2", "0", "0", "0"}, {CStr(pago("parcela").Value), CStr(CDec(pago("valor_correcao").Value)), CStr(CDec(pago("valor_multa").Value)), CStr(CDec(pago("valor_juros").Value))})
+    End Sub
+
     ' Emissão DAM: Ana's open debts, updated, become one DAM with its debts and taxes, printed with
     ' its bar code, not marked as a changed value; a DAM without debts is refused.
     <Fact>
