@@ -245,6 +245,14 @@ Public Class ParcTests
         Assert.Contains("Total 403,70", StiReport.LastRenderedText)
     End Sub
 
+    ' Consulta Parcelamentos of a system-6 agreement: the address comes from the taxpayer, one
+    ' with no city or state on record too.
+    <Fact>
+    Public Sub AgreementOfSystem6ShowsTheTaxpayersAddress()
+        Exec("update tb_contribuinte set logradouro = 'RUA DAS FLORES', numero = '10' where codigo = 92201")
+        Assert.Equal("Ref. Contrib\Imovel: End.: RUA DAS FLORES, N.º 10 - ", New dbConsultaParcelamento().endereco_parcelado(92201, 6, ""))
+    End Sub
+
     ' The simulation prints the updated debts and what each rule of the year would make of them.
     <Fact>
     Public Sub SimulationPrintsTheDebtsAndTheRules()
