@@ -18,6 +18,7 @@ Public Class dbContribuinte
             conn.Close()
             Return CodSist
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function
@@ -64,7 +65,7 @@ Public Class dbContribuinte
             conn.Close()
             Return CodSist
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
     Public Sub AlimentaCidade(ByVal iUFID As Integer)
@@ -174,6 +175,7 @@ Public Class dbContribuinte
                 Return 1
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function
@@ -197,7 +199,7 @@ Public Class dbContribuinte
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
         End Try
     End Sub
     Public Sub MoveAnterior(ByVal codigo As Integer)
@@ -233,7 +235,7 @@ Public Class dbContribuinte
             conn.Close()
 
             If ntotal > 0 Then
-                cmd.CommandText = "Select codigo from tb_contribuinte where dt_exclusao is null and codigo > " & codigo
+                cmd.CommandText = "Select codigo from tb_contribuinte where dt_exclusao is null and codigo > " & codigo & " order by codigo"
                 cmd.Connection = conn
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 codigo = cmd.ExecuteScalar()
@@ -249,7 +251,7 @@ Public Class dbContribuinte
             Dim codigo As Integer
             Dim cmd As New SqlCommand("", conn)
             Dim ntotal As Integer
-            cmd.CommandText = "Select count(*) from tb_contribuinte"
+            cmd.CommandText = "Select count(*) from tb_contribuinte where dt_exclusao is null"
             cmd.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
             ntotal = cmd.ExecuteScalar
