@@ -221,7 +221,7 @@ Public Class dbContribuinte
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
         End Try
     End Sub
     Public Sub MoveProximo(ByVal codigo As Integer)
@@ -243,7 +243,7 @@ Public Class dbContribuinte
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
         End Try
     End Sub
     Public Sub MoveUltimo()
@@ -266,7 +266,7 @@ Public Class dbContribuinte
                 conn.Close()
             End If
         Catch ex As Exception
-
+            conn.Close()
         End Try
     End Sub
     Public Function VerificaChave(ByVal codigo As Integer)
