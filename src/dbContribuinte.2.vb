@@ -84,7 +84,7 @@ Public Class dbContribuinte
             FrmContribuinte.CmbCidade.DisplayMember = "CidNome"
             FrmContribuinte.CmbCidade.ValueMember = "CidadeId"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -102,7 +102,7 @@ Public Class dbContribuinte
             AlimentaCidade(FrmContribuinte.CmbUf.SelectedValue)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub FiltraCmbRua(ByVal filtro As String)
@@ -219,7 +219,7 @@ Public Class dbContribuinte
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
         End Try
     End Sub
 
@@ -245,7 +245,7 @@ Public Class dbContribuinte
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
         End Try
     End Sub
     Public Sub MoveProximo(ByVal codigo As Integer)
@@ -270,7 +270,7 @@ Public Class dbContribuinte
             End If
 
         Catch ex As Exception
-
+            CadSis.conn.Close()
         End Try
     End Sub
     Public Sub MoveUltimo()
@@ -294,7 +294,7 @@ Public Class dbContribuinte
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
         End Try
     End Sub
 
