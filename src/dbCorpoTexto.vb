@@ -11,8 +11,8 @@ Imports System.Data.SqlClient
 Public Class dbCorpoTexto
     ''' <summary>
     ''' Loads the lowest id. The count runs first because an empty table makes ExecuteScalar return
-    ''' Nothing, CInt turns that into 0, and Carregar(0) would then fail. Errors from either step
-    ''' are swallowed by the empty Catch.
+    ''' Nothing, CInt turns that into 0, and Carregar(0) would then fail. An error from either step
+    ''' closes the connection and is shown.
     ''' </summary>
     Sub MovePrimeiro()
         Try 'Verifica se há registros cadastrados 
@@ -33,6 +33,8 @@ Public Class dbCorpoTexto
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -55,6 +57,8 @@ Public Class dbCorpoTexto
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -77,6 +81,8 @@ Public Class dbCorpoTexto
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -100,6 +106,8 @@ Public Class dbCorpoTexto
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -168,7 +176,7 @@ Public Class dbCorpoTexto
     ''' <summary>
     ''' Clears the editor first so no field from the previous record lingers. A missing id makes
     ''' Rows(0) throw, and with no Catch here the exception goes to the caller; the Move methods
-    ''' swallow it.
+    ''' show it.
     ''' </summary>
     Sub Carregar(ByVal id As Integer)
         FrmEditorCorpoTexto.Limpar()
