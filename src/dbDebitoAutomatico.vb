@@ -24,7 +24,7 @@ Public Class dbDebitoAutomatico
     End Sub
 
     Sub AlimentaBanco()
-        ' Any failure, such as an unreachable database, is swallowed and the combo is simply left
+        ' Any failure, such as an unreachable database, is shown in a message and the combo is left
         ' unbound.
         Try
             ' The shown text joins bank code, agency and description, while the value kept is the
@@ -58,9 +58,8 @@ Public Class dbDebitoAutomatico
     ''' Selects the unpaid first installment (parcela 1, cddivida and cdsubdivida 0, pagamento null)
     ''' of each connection enrolled with 'Sim' in automatic debit at the chosen bank. It inserts one
     ''' tb_debito_automatico row per customer, stamped with sequencia. It returns an empty string
-    ''' when the last insert succeeded, "Erro" when the last insert or the query failed, or a notice
-    ''' when nothing matched; WkRetorno is overwritten per row, so an earlier failed insert does not
-    ''' show in the result.
+    ''' when every insert succeeded, "Erro" when any insert or the query failed, or a notice
+    ''' when nothing matched.
     ''' </summary>
     Function GerarRegistro(ByVal Sistema As Integer, ByVal banco As String, ByVal ano As Integer, ByVal mes As Integer, ByVal sequencia As Integer)
         Try
@@ -87,14 +86,14 @@ Public Class dbDebitoAutomatico
                             ' Rows without agency or account are never inserted; the user is told
                             ' and the loop goes on to the next customer.
                             If Not (IsDBNull(dr("agencia_debito"))) And Not (IsDBNull(dr("numero_conta"))) Then
-                                WkRetorno = GravaDebitoAutomatico(Sistema, ano, mes, dr("cadastro"), dr("agencia_debito"), dr("numero_conta"), dr("vencimento"), dr("valor"), dr("banco"), sequencia)
+                                If GravaDebitoAutomatico(Sistema, ano, mes, dr("cadastro"), dr("agencia_debito"), dr("numero_conta"), dr("vencimento"), dr("valor"), dr("banco"), sequencia) <> "" Then WkRetorno = "Erro"
                             Else
                                 MsgBox("Cadastro: " & dr("cadastro") & " não foi incluido na geração do débito automatico, conta ou agência inválida!")
                             End If
                         End If
                     Else
                         If Not (IsDBNull(dr("agencia_debito"))) And Not (IsDBNull(dr("numero_conta"))) Then
-                            WkRetorno = GravaDebitoAutomatico(Sistema, ano, mes, dr("cadastro"), dr("agencia_debito"), dr("numero_conta"), dr("vencimento"), dr("valor"), dr("banco"), sequencia)
+                            If GravaDebitoAutomatico(Sistema, ano, mes, dr("cadastro"), dr("agencia_debito"), dr("numero_conta"), dr("vencimento"), dr("valor"), dr("banco"), sequencia) <> "" Then WkRetorno = "Erro"
                         Else
                             MsgBox("Cadastro: " & dr("cadastro") & " não foi incluido na geração do débito automatico, conta ou agência inválida!")
                         End If
@@ -231,13 +230,13 @@ Public Class dbDebitoAutomatico
     End Function
 
     ''' <summary>
-    ''' Fills the grid with one line per sequence, year, month, bank and generation time, where
-    ''' Registros counts the rows in each group.
+    ''' Fills the grid with one line per sequence, year, month and bank, showing the earliest
+    ''' generation time, where Registros counts the rows in each group.
     ''' </summary>
     Sub AlimentaGrid(ByVal grid As DataGridView)
         Try
             Dim Ds As New DataSet
-            Dim selectcmd As String = "select sequencia as Sequencia,exercicio as Ano,mes as Mês,cod_banco as Banco,data_geracao as Data,count(sequencia) as Registros from tb_debito_automatico GROUP BY Sequencia,exercicio,mes,cod_banco,data_geracao order by sequencia"
+            Dim selectcmd As String = "select sequencia as Sequencia,exercicio as Ano,mes as Mês,cod_banco as Banco,min(data_geracao) as Data,count(sequencia) as Registros from tb_debito_automatico GROUP BY Sequencia,exercicio,mes,cod_banco order by sequencia"
             Dim SQLcmd As SqlCommand = New SqlCommand(selectcmd, CadSis.conn)
             Try
                 If CadSis.conn.State = ConnectionState.Closed Then
@@ -293,7 +292,7 @@ Public Class dbDebitoAutomatico
     ''' Writes the file for one sequence and bank. It has a type A header built from the bank's
     ''' header data, one type E record per recorded row of that month, and a type Z trailer. Returns
     ''' the chosen path, or "Erro" when there is no header data, the header is not 150 characters,
-    ''' or anything throws.
+    ''' the dialog is cancelled, or anything throws.
     ''' </summary>
     Function GravarRegistroDebito(ByVal sequencia As Integer, ByVal banco As String, ByVal data_geracao As String, ByVal mes As Integer)
         Dim Registro As String = ""
@@ -345,8 +344,7 @@ Public Class dbDebitoAutomatico
                 ' and "e.txt"; bank 1 with sequence 42 gives 001_000042e.txt.
                 dlg.FileName = banco & "_" & Num_Sequencial_Arquivo & "e.txt"
                 dlg.Filter = "(*txt)|*.txt|Todos os Arquivos (*.*)|*.*"
-                ' If the dialog is cancelled, nothing is written, yet dlg.FileName with the
-                ' default name is still returned below.
+                ' If the dialog is cancelled, nothing is written and "Erro" is returned below.
                 If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                     Dim arquivo As New StreamWriter(dlg.FileName)
                     arquivo.WriteLine(Registro)
@@ -396,9 +394,6 @@ Public Class dbDebitoAutomatico
                         ' Under a comma-decimal culture, 123,45 becomes 12345, then
                         ' 000000000012345 after padding to 15.
                         valor = Replace(Trim(dr_body("valor")), ",", "")
-                        ' The value is added before the length check, so a row whose record is
-                        ' rejected still counts in the trailer total.
-                        valor_acumulado = valor_acumulado + dr_body("valor")
                         Uso_Empresa = dr_body("uso_empresa")
                         Cliente_Codigo = Cliente_Codigo.PadRight(25, " ")
                         Cliente_Agencia = Cliente_Agencia.PadRight(4, " ")
@@ -414,6 +409,8 @@ Public Class dbDebitoAutomatico
                         If Len(Registro) = 150 Then
 
                             Contador = Contador + 1
+                            ' Only records actually written count in the trailer total.
+                            valor_acumulado = valor_acumulado + dr_body("valor")
                             arquivo.WriteLine(Registro)
 
                         Else
@@ -444,8 +441,9 @@ Public Class dbDebitoAutomatico
                     End If
 
                     arquivo.Close()
+                    Return dlg.FileName
                 End If
-                Return dlg.FileName
+                Return "Erro"
 
             Else
                 Return "Erro"
