@@ -18,8 +18,8 @@ Public Class dbDebitoAuto_AtuCad
             Dim da2 As SqlDataAdapter = New SqlDataAdapter("select banco,banco + ' - ag: ' + agencia + ' - conta: ' + conta + ' - ' + descricao as nomeadd from tb_cadbanc order by descricao", conn)
             Dim data As DataSet = New DataSet
             da2.Fill(data)
-            ' The bank code is the ValueMember. On any failure the empty catch leaves the list
-            ' unfilled.
+            ' The bank code is the ValueMember. On any failure the list stays unfilled and the
+            ' error is shown.
             FrmDebitoAuto_AtuCad.CmbNome_Banco.DataSource = data.Tables(0).DefaultView
             FrmDebitoAuto_AtuCad.CmbNome_Banco.DisplayMember = "nomeadd"
             FrmDebitoAuto_AtuCad.CmbNome_Banco.ValueMember = "banco"
@@ -46,7 +46,7 @@ Public Class dbDebitoAuto_AtuCad
     End Sub
     Public Function Importar(caminho As String, nome_arquivo As String, banco As String)
         Dim achou As String = ""
-        Dim fs As System.IO.StreamReader
+        Dim fs As System.IO.StreamReader = Nothing
         Dim registro As String
         Dim campo_banco As String = ""
         Dim convenio As String = ""
@@ -69,17 +69,18 @@ Public Class dbDebitoAuto_AtuCad
             registro = fs.ReadLine
             ' The first line must be the A header, or the import returns "Erro".
             If Mid(registro, 1, 1) = "A" Then
-                ' All earlier occurrences are marked 'S' before this file adds new ones. The
-                ' return file takes only rows with gerado null, so it holds just this import's
-                ' unknown customers.
-                atualiza_ocorrencias()
                 campo_banco = Mid(registro, 43, 3)
                 ' Columns 43-45 of the header must equal the selected bank code. Otherwise nothing
                 ' is imported.
                 If campo_banco <> banco Then
                     ocorrencia = "Erro Banco"
+                    fs.Close()
                     Return ocorrencia
                 End If
+                ' All earlier occurrences are marked 'S' before this file adds new ones. The
+                ' return file takes only rows with gerado null, so it holds just this import's
+                ' unknown customers.
+                atualiza_ocorrencias()
                 convenio = Mid(registro, 3, 20)
                 ' A blank line ends the loop just as end of file does, because VB treats Nothing
                 ' as equal to an empty string. Records after a blank line are not read.
@@ -122,6 +123,7 @@ Public Class dbDebitoAuto_AtuCad
                 Return "Erro"
             End If
         Catch ex As Exception
+            If fs IsNot Nothing Then fs.Close()
             Return "Erro"
         End Try
         ' Returns "" when every B record matched and "Ocorrencia" if any did not. Returns "Erro"
@@ -302,6 +304,7 @@ Public Class dbDebitoAuto_AtuCad
         Try
             Dim nome_arquivo_data As String = Now.Year.ToString & Now.Month.ToString & Now.Day.ToString
             sequencia = BuscaSequencia(banco)
+            If sequencia = 0 Then Return "Erro"
             Dim ds As New DataSet
             Dim daheader As New SqlDataAdapter("Select * from tb_debitoautomatico_header where codigo_banco = @codigo_banco", conn)
             daheader.SelectCommand.Parameters.Add("@codigo_banco", SqlDbType.VarChar, 3).Value = banco
@@ -330,7 +333,7 @@ Public Class dbDebitoAuto_AtuCad
                 save1.FileName = banco & "_" & sequencia_arquivo & "_tipo_c.txt"
                 save1.Filter = "(*txt)|*.txt|Todos os Arquivos (*.*)|*.*"
                 If save1.ShowDialog() = DialogResult.OK Then
-                    Dim file_text As New System.IO.StreamWriter(save1.FileName)
+                    Using file_text As New System.IO.StreamWriter(save1.FileName)
                     file_text.WriteLine(texto)
                     Dim campo1 As String = "C"
                     Dim contador As Integer = 1
@@ -367,9 +370,10 @@ Public Class dbDebitoAuto_AtuCad
                     Else
                         MsgBox("Problemas na geração do arquivo tipo Z, entrar em contato com suporte técnico!")
                     End If
-                    file_text.Close()
+                    End Using
+                    Return save1.FileName
                 End If
-                Return save1.FileName
+                Return "Erro"
             Else
                 Return "Erro"
             End If
