@@ -26,7 +26,7 @@ Public Class dbDebitoAutomatico
             FrmDebitoAutomatico.CmbNome_Banco.DisplayMember = "nomeadd"
             FrmDebitoAutomatico.CmbNome_Banco.ValueMember = "banco"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
 
     End Sub
@@ -400,7 +400,6 @@ Public Class dbDebitoAutomatico
                             ' the value converting to text with a comma separator, and the trailer
                             ' total uses the same conversion.
                             T_VALOR = Replace(Trim(dr("valor")), ",", "")
-                            T_TOTAL = T_TOTAL + dr("valor")
                             T_USO_EMPRESA = dr("uso_empresa")
 
                             T_CODIGO_CLIENTE = T_CODIGO_CLIENTE.PadRight(25, " ")
@@ -417,9 +416,10 @@ Public Class dbDebitoAutomatico
                               & T_VALOR & T_COD_MOEDA & T_USO_EMPRESA & T_COMPLEMENTO _
                              & T_ISENTO
                             ' A detail line of the wrong length is reported and left out of the
-                            ' file and of the record count.
+                            ' file, the record count and the total.
                             If Len(codificacao) = 150 Then
                                 T_QTDE_REGISTRO = T_QTDE_REGISTRO + 1
+                                T_TOTAL = T_TOTAL + dr("valor")
                                 writer.WriteLine(codificacao)
                             Else
                                 MsgBox("Problemas na geração do arquivo tipo E, entrar em contato com suporte técnico!")
