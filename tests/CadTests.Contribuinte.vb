@@ -77,6 +77,12 @@ Partial Public Class CadTests
         Assert.Equal({"Confirma Exclusão do Registro Atual?", "Operação Cancelada, contribuinte vinculado no cadastro de ligação!"},
                      Caixas(Sub() f.BtExcluir.PerformClick(), DialogResult.Yes))
         Assert.Equal(1, N("select count(*) from tb_contribuinte where codigo = " & segundo & " and dt_exclusao is null"))
+
+        ' Próximo loads the next code, also after that taxpayer was edited.
+        DatabaseFixture.Scalar("insert into tb_contribuinte (codigo, nome) values (7405, 'ANA'), (7406, 'BIA'), (7407, 'CAIO'); update tb_contribuinte set nome = 'BEATRIZ' where codigo = 7406")
+        Call (New dbContribuinte).Carregar(7405)
+        f.BtProximo.PerformClick()
+        Assert.Equal("7406", f.TxtCodigo.Text)
         f.Close()
     End Sub
 
