@@ -577,6 +577,10 @@ Public Class CxTests
         Assert.Equal(1, atualizacao.DtGrid.Rows.Count)
         Assert.Equal("Sim|001|00000123456789|1234", N("SELECT debito_automatico + '|' + banco + '|' + numero_conta + '|' + agencia_debito FROM tb_cadlig_agua WHERE cadastro = 88601"))
         Assert.Equal("88699", Trim(CStr(N("SELECT campo2 FROM tb_debitoautomatico_ocorrencias WHERE nome_arquivo = 'cx_cadastro_b.txt' AND gerado IS NULL"))))
+        ' A file of another bank is refused and leaves that occurrence pending.
+        File.WriteAllLines(arquivo, {("A2" & "1234567".PadRight(20) & "BRADESCO".PadRight(20) & "237").PadRight(150)})
+        Assert.Equal({"Arquivo não pertence ao banco selecionado!"}, Caixas(Sub() atualizacao.BtImportar.PerformClick()))
+        Assert.Equal(1, CInt(N("SELECT count(*) FROM tb_debitoautomatico_ocorrencias WHERE nome_arquivo = 'cx_cadastro_b.txt' AND gerado IS NULL")))
         atualizacao.Close()
     End Sub
 
