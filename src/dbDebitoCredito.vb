@@ -7,7 +7,7 @@ Imports System.Data
 ''' only if it is closed and close it after executing, while the DataTable readers leave opening to
 ''' SqlDataAdapter.Fill. Writes stamp the current user from WkCodUsuario. Deletion is soft, and the
 ''' active-row queries filter on data_exclusao IS NULL. Failures show as message boxes in the write
-''' methods and as 0 or an empty table in the readers.
+''' methods and the two list readers, and as 0 or an empty table in the other readers.
 ''' </summary>
 Public Class dbDebitoCredito
 
@@ -74,9 +74,7 @@ Public Class dbDebitoCredito
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
             End If
-            ' The UPDATE produces no result set, so ExecuteScalar returns Nothing and r stays 0;
-            ' the return value does not carry the affected row count.
-            r = oCmd.ExecuteScalar()
+            r = oCmd.ExecuteNonQuery()
             conn.Close()
 
             Return r
@@ -241,6 +239,7 @@ Public Class dbDebitoCredito
             Dim da As New SqlDataAdapter("SELECT p.id, p.sistema, p.vencimento_inicial, p.vencimento_final, p.debito, p.credito, p.observacoes, CAST ( p.usuario_cadastro AS VARCHAR ) + '-' + u.usuario AS usuario_cadastro, p.data_cadastro FROM [dbo].[tb_param_debitocredito] p INNER JOIN [dbo].[tb_usuario] u ON p.usuario_cadastro = u.id WHERE p.data_exclusao IS NULL ORDER BY p.sistema, p.vencimento_inicial, p.vencimento_final", conn)
             da.Fill(Tabela)
         Catch ex As Exception
+            MsgBox("Não foi possível carregar os parâmetros: " & ex.Message, MsgBoxStyle.Critical)
         End Try
         Return Tabela
     End Function
@@ -265,6 +264,7 @@ Public Class dbDebitoCredito
             Dim da As New SqlDataAdapter(consulta, conn)
             da.Fill(Tabela)
         Catch ex As Exception
+            MsgBox("Não foi possível carregar os sistemas: " & ex.Message, MsgBoxStyle.Critical)
         End Try
         Return Tabela
     End Function
