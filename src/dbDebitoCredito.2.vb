@@ -44,6 +44,8 @@ Public Class dbDebitoCredito
         Catch ex As SqlException
             MsgBox("Não foi possível gravar os parâmetros: " & ex.Message, MsgBoxStyle.Critical)
             resultado = 0
+        Finally
+            conn.Close()
         End Try
 
         Return resultado
@@ -77,6 +79,8 @@ Public Class dbDebitoCredito
         Catch ex As SqlException
             MsgBox("Erro ao tentar deletar o registro anterior: " & ex.Message, MsgBoxStyle.Critical)
             resultado = 0
+        Finally
+            conn.Close()
         End Try
 
         Return resultado
@@ -119,6 +123,8 @@ Public Class dbDebitoCredito
         Catch ex As Exception
             MsgBox("Não foi possível atualizar os parâmetros: " & ex.Message, MsgBoxStyle.Critical)
             resultado = 0
+        Finally
+            conn.Close()
         End Try
 
         Return resultado
@@ -158,6 +164,8 @@ Public Class dbDebitoCredito
         Catch ex As Exception
             ' Any error gives 0, the same as no match, with no message.
             resultado = 0
+        Finally
+            conn.Close()
         End Try
 
         Return resultado
