@@ -284,6 +284,7 @@ Public Class dbDebitoCreditoConsulta
             FrmDebitoCredito.CmbContribuinte.DisplayMember = "nome"
             FrmDebitoCredito.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
 
@@ -328,9 +329,12 @@ Public Class dbDebitoCreditoConsulta
         myCmd.CommandText = "Select count(*) from tb_contribuinte where codigo = " & codigo
         myCmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        retorno = myCmd.ExecuteScalar()
-        ' The connection is closed here even if it was open before the call.
-        conn.Close()
+        Try
+            retorno = myCmd.ExecuteScalar()
+        Finally
+            ' The connection is closed here, after an error too, even if it was open before.
+            conn.Close()
+        End Try
 
         If retorno = 0 Then
             Return "Erro"
