@@ -293,8 +293,12 @@ Partial Public Class dbEmissao_Boleto
             conn.Open()
         End If
         ' The affected-row count is discarded, so an update that matched nothing raises no error.
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        ' Close runs after an error too, and the exception reaches the caller.
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         cmd = Nothing
     End Sub
 
@@ -344,12 +348,15 @@ Partial Public Class dbEmissao_Boleto
         cmd.Parameters.Add("@codepix", SqlDbType.VarChar).Value = code_pix
         cmd.Connection = conn
         ' Connection handling follows GravarCodigo: the connection is opened only when closed and
-        ' closed even if the caller had opened it.
+        ' closed even if the caller had opened it, or if the update throws.
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         cmd = Nothing
     End Sub
 
