@@ -545,9 +545,9 @@ Partial Public Class dbEmissao_Boleto
             ' Same comparison as in the registration method: an empty tipo_pessoa throws here and
             ' the method returns "Erro".
             If contribuinte_tipo_pessoa = 2 Then
-                sb.AppendLine(String.Format("                          <RAZAO_SOCIAL>{0}</RAZAO_SOCIAL>", Mid(contribuinte_nome, 1, 40)))
+                sb.AppendLine(String.Format("                          <RAZAO_SOCIAL>{0}</RAZAO_SOCIAL>", System.Security.SecurityElement.Escape(Mid(contribuinte_nome, 1, 40))))
             Else
-                sb.AppendLine(String.Format("                          <NOME>{0}</NOME>", Mid(contribuinte_nome, 1, 40)))
+                sb.AppendLine(String.Format("                          <NOME>{0}</NOME>", System.Security.SecurityElement.Escape(Mid(contribuinte_nome, 1, 40))))
             End If
             sb.AppendLine("                      </PAGADOR>")
             sb.AppendLine("                  </TITULO>")
@@ -563,9 +563,7 @@ Partial Public Class dbEmissao_Boleto
 
             Dim Request As System.Net.HttpWebRequest = System.Net.WebRequest.Create("https://barramento.caixa.gov.br/sibar/ManutencaoCobrancaBancaria/Boleto/Externo")
 
-            ' SOAPAction stays INCLUI_BOLETO. Only the Operation header and the OPERACAO element
-            ' carry ALTERA_BOLETO.
-            Request.Headers.Add("SOAPAction", "INCLUI_BOLETO")
+            Request.Headers.Add("SOAPAction", "ALTERA_BOLETO")
             Request.Headers.Add("Operation", operacao)
             Request.ContentType = "text/xml; charset=utf-8"
             Request.Method = "POST"
@@ -603,6 +601,7 @@ Partial Public Class dbEmissao_Boleto
                 stream.Close()
                 response.Close()
             Catch ex As System.Net.WebException
+                If ex.Response IsNot Nothing Then ex.Response.Close()
                 MsgBox("Erro: " & ex.Message)
             End Try
 
