@@ -13,6 +13,7 @@ Partial Public Class dbEmissao_Boleto
     Public Sub AtualizarSeqRemessa(ByVal tipo As String, ByVal sequencia As Double, ByVal nossonumerobw As Double)
         Dim cmd As New SqlClient.SqlCommand("", conn)
         Dim cSql As String = ""
+        Dim abriuConexao As Boolean = False
         Try
             If tipo = "nossonumero" Then
                 cSql = "update dbo.tb_nossonumero set dbo.tb_nossonumero.seq_remessa_registro=@sequencia where dbo.tb_nossonumero.nossonumero =  @nossonumero and (seq_remessa_registro is null or seq_remessa_registro='')"
@@ -23,15 +24,18 @@ Partial Public Class dbEmissao_Boleto
             cmd.Parameters.Add("@nossonumero", SqlDbType.BigInt).Value = nossonumerobw
             cmd.Parameters.Add("@sequencia", SqlDbType.BigInt).Value = sequencia
 
-            ' The shared connection is opened only if closed and is closed again afterwards, even
-            ' if it was open on entry.
-            If conn.State = ConnectionState.Closed Then conn.Open()
+            ' The shared connection is opened only if closed, and then closed again afterwards,
+            ' after an error too.
+            If conn.State = ConnectionState.Closed Then
+                conn.Open()
+                abriuConexao = True
+            End If
 
             cmd.ExecuteNonQuery()
-
-            conn.Close()
         Catch ex As Exception
             MsgBox("Erro na atualização de remessa!")
+        Finally
+            If abriuConexao Then conn.Close()
         End Try
     End Sub
 
@@ -328,6 +332,7 @@ Partial Public Class dbEmissao_Boleto
                 resposta.Close()
 
             Catch ex As WebException
+                If ex.Response IsNot Nothing Then ex.Response.Close()
                 MsgBox("Erro: " & ex.Message)
             End Try
 
@@ -461,9 +466,9 @@ Partial Public Class dbEmissao_Boleto
             ' Only the payer name tag changes with the document kind. No CPF or CNPJ is sent in a
             ' change request.
             If wcontribuinte_cnpj = 2 Then
-                sb.AppendLine(String.Format("                          <RAZAO_SOCIAL>{0}</RAZAO_SOCIAL>", Mid(wcontribuinte_nome, 1, 40)))
+                sb.AppendLine(String.Format("                          <RAZAO_SOCIAL>{0}</RAZAO_SOCIAL>", System.Security.SecurityElement.Escape(Mid(wcontribuinte_nome, 1, 40))))
             Else
-                sb.AppendLine(String.Format("                          <NOME>{0}</NOME>", Mid(wcontribuinte_nome, 1, 40)))
+                sb.AppendLine(String.Format("                          <NOME>{0}</NOME>", System.Security.SecurityElement.Escape(Mid(wcontribuinte_nome, 1, 40))))
             End If
             sb.AppendLine("                      </PAGADOR>")
             sb.AppendLine("                  </TITULO>")
@@ -515,6 +520,7 @@ Partial Public Class dbEmissao_Boleto
                 resposta.Close()
 
             Catch ex As WebException
+                If ex.Response IsNot Nothing Then ex.Response.Close()
                 MsgBox("Erro: " & ex.Message)
             End Try
 
