@@ -643,10 +643,10 @@ Public Class dbPixControle
             ' to 40 characters.
             If wproprietario_tipopessoa = 2 Then
                 request.AppendLine($"                          <CNPJ>{wproprietario_cpf}</CNPJ>")
-                request.AppendLine($"                          <RAZAO_SOCIAL>{Mid(wproprietario_nome, 1, 40)}</RAZAO_SOCIAL>")
+                request.AppendLine($"                          <RAZAO_SOCIAL>{System.Security.SecurityElement.Escape(Mid(wproprietario_nome, 1, 40))}</RAZAO_SOCIAL>")
             Else
                 request.AppendLine($"                          <CPF>{wproprietario_cpf}</CPF>")
-                request.AppendLine($"                          <NOME>{Mid(wproprietario_nome, 1, 40)}</NOME>")
+                request.AppendLine($"                          <NOME>{System.Security.SecurityElement.Escape(Mid(wproprietario_nome, 1, 40))}</NOME>")
             End If
             request.AppendLine("                      </PAGADOR>")
             request.AppendLine("                  </TITULO>")
@@ -723,6 +723,7 @@ Public Class dbPixControle
                 dataStream.Close()
                 response.Close()
             Catch ex As WebException
+                If ex.Response IsNot Nothing Then ex.Response.Close()
                 MsgBox("Erro: " & ex.Message)
             End Try
 
