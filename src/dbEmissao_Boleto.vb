@@ -137,7 +137,7 @@ Partial Public Class dbEmissao_Boleto
                     End If
 
                     If contribuinte <> "" Then
-                        comando = comando & " and contribuinte = @contribuinte"
+                        comando = comando & " and tb_cadastro_financeiro.contribuinte = @contribuinte"
                     End If
 
                     If sistema <> "" Then
@@ -361,10 +361,7 @@ Partial Public Class dbEmissao_Boleto
                                 If wkUrlPix = "" Then
                                     Dim DtUrl As New DataSet
                                     Dim daUrl As SqlDataAdapter = New SqlDataAdapter("Select url_qrcode from tb_retorno_remessa where CAST(nossonumero_bw as bigint) = @nossonumero_bw", conn)
-                                    ' CInt accepts values only up to 2,147,483,647. A longer
-                                    ' number throws, and the outer Catch then ends the whole batch
-                                    ' with "Erro".
-                                    daUrl.SelectCommand.Parameters.Add("@nossonumero_bw", SqlDbType.BigInt).Value = CInt(str_nossonumero_barra)
+                                    daUrl.SelectCommand.Parameters.Add("@nossonumero_bw", SqlDbType.BigInt).Value = CLng(str_nossonumero_barra)
                                     daUrl.Fill(DtUrl)
                                     If DtUrl.Tables(0).Rows.Count > 0 Then
                                         Dim rowurl As DataRow = DtUrl.Tables(0).Rows(0)
@@ -382,9 +379,12 @@ Partial Public Class dbEmissao_Boleto
                             objCobrancaBB.numeroVariacaoCarteira = 19
                             objCobrancaBB.codigoModalidade = 1
                             objCobrancaBB.dataEmissao = Now.ToString("dd.MM.yyyy")
-                            If tipo_cobranca = "DAM" Or tipo_cobranca = "NOTIFICACAO" Then
+                            If tipo_cobranca = "DAM" Then
                                 objCobrancaBB.dataVencimento = CDate(Row1("vencimento_dam")).ToString("dd.MM.yyyy")
                                 objCobrancaBB.valorOriginal = CDec(Row1("valor_sugerido").ToString())
+                            ElseIf tipo_cobranca = "NOTIFICACAO" Then
+                                objCobrancaBB.dataVencimento = CDate(Row1("vencimento")).ToString("dd.MM.yyyy")
+                                objCobrancaBB.valorOriginal = CDec(Row1("total").ToString())
                             Else
                                 objCobrancaBB.dataVencimento = CDate(Row1("vencimento")).ToString("dd.MM.yyyy")
                                 objCobrancaBB.valorOriginal = wkValorDoc
@@ -395,10 +395,12 @@ Partial Public Class dbEmissao_Boleto
                             ' "00012345670000000055".
                             objCobrancaBB.numeroTituloCliente = "000" & wkConvenioPix & NumerodocTmp.PadLeft(10, "0")
                             Dim indicadorTipoPessoa As String = ""
-                            If contribuinte = "" Then
-                                contribuinte = CStr(Row1("contribuinte"))
+                            ' Without a contributor filter, the payer is taken from the current row.
+                            Dim contribuintePix As String = contribuinte
+                            If contribuintePix = "" Then
+                                contribuintePix = CStr(Row1("contribuinte"))
                             End If
-                            Dim wkCpfCnpj = objGerarExecucaoDivida.BuscaCPFCNPJContribuinte(contribuinte)
+                            Dim wkCpfCnpj = objGerarExecucaoDivida.BuscaCPFCNPJContribuinte(contribuintePix)
                             If wkCpfCnpj <> "" Then
                                 ' A 14-character document is sent as type 2 and any other
                                 ' non-empty one as type 1. No document is sent as 0.
@@ -412,14 +414,14 @@ Partial Public Class dbEmissao_Boleto
                             End If
                             ' Accents and non-ASCII characters are removed and the name is
                             ' uppercased before it goes to the bank.
-                            Dim NomePagador = objUtils.RemoveUnicode(objUtils.RemoveAcentos(objGerarExecucaoDivida.BuscaNomeContribuinte(contribuinte))).ToUpper.ToString
+                            Dim NomePagador = objUtils.RemoveUnicode(objUtils.RemoveAcentos(objGerarExecucaoDivida.BuscaNomeContribuinte(contribuintePix))).ToUpper.ToString
                             objCobrancaBB.pagador = New dbPagador
                             objCobrancaBB.pagador.tipoInscricao = indicadorTipoPessoa
                             objCobrancaBB.pagador.numeroInscricao = wkCpfCnpj
                             objCobrancaBB.pagador.nome = NomePagador
                             objCobrancaBB.indicadorPix = "S"
                             objCobrancaBB.idLocationPix = 0
-                            If tipo_cobranca = "DAM" Or tipo_cobranca = "NOTIFICACAO" Then
+                            If tipo_cobranca = "DAM" Then
                                 ' The charge expires at 20:59:58 on the due date. Only the first
                                 ' 10 characters of the date text are used.
                                 wkUrlPix = objPixBB.GerarBBCobranca(objCobrancaBB, CDate(Mid(Row1("vencimento_dam").ToString(), 1, 10) & " 20:59:58 PM"), wkClientId, wkClientSecret, wkTokenEndpoint, wkUrlApi, wkAppKey)
@@ -496,6 +498,12 @@ Partial Public Class dbEmissao_Boleto
                         nossonumero = nossonumero.PadLeft(9, "0")
                         nossonumero = "9" & nossonumero
                         lista = objBarraBradesco.GerarBoleto(nossonumero, CDec(Row1("valor_sugerido").ToString()), Row1("vencimento_dam").ToString(), boleto_convenio, boleto_carteira, boleto_agencia, "Cobrança Sem Registro", "")
+                    ElseIf tipo_cobranca = "NOTIFICACAO" Then
+                        nossonumero = Row1("notificacao_numero").ToString() & Mid(Row1("notificacao_exercicio").ToString(), 3, 2)
+                        nossonumero = nossonumero.PadLeft(9, "0")
+                        nossonumero = "8" & nossonumero
+                        wkValorDoc = CDec(Row1("total").ToString())
+                        lista = objBarraBradesco.GerarBoleto(nossonumero, wkValorDoc, Row1("vencimento").ToString(), boleto_convenio, boleto_carteira, boleto_agencia, "Cobrança Sem Registro", "")
                     Else
                         wkValorDoc = CDec(Row1("valor").ToString())
                         If wkValorDoc <> 0 And desconto_unica <> 0 And Row1("parcela") = 0 Then
@@ -510,7 +518,7 @@ Partial Public Class dbEmissao_Boleto
                         lista = objBarraBradesco.GerarBoleto(CDbl(Row1("nossonumero").ToString()), wkValorDoc, Row1("vencimento").ToString(), boleto_convenio, boleto_carteira, boleto_agencia, "Cobrança Sem Registro", "")
                     End If
 
-                    If tipo_cobranca = "DAM" Then
+                    If tipo_cobranca = "DAM" Or tipo_cobranca = "NOTIFICACAO" Then
                         Str_nossonumero_fatura = nossonumero 'montando numero da fatura
                         str_nossonumero_barra = nossonumero 'numero para o codigo de barra
                     Else
@@ -534,6 +542,8 @@ Partial Public Class dbEmissao_Boleto
 
                     If tipo_cobranca = "DAM" Then
                         GravarCodigoDam(seqsistema, boleto_banco, nossonumero, Str_nossonumero_fatura, "", str_agencia, linhadigitavel, codigobarra, "", "", "", instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, wkUrlPix)
+                    ElseIf tipo_cobranca = "NOTIFICACAO" Then
+                        GravarCodigo(Row1("contribuinte").ToString(), 0, Row1("notificacao_numero").ToString(), Row1("notificacao_exercicio").ToString(), 0, 1, 0, 0, Row1("total").ToString(), Row1("vencimento").ToString(), boleto_banco, nossonumero, Str_nossonumero_fatura, "", str_agencia, linhadigitavel, codigobarra, "", "", "", instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, wkDebitoAnterior, "", 0)
                     Else
                         ' This layout records no Pix URL and no registration value.
                         GravarCodigo(Row1("contribuinte").ToString(), Row1("sistema").ToString(), Row1("seqsistema").ToString(), Row1("ano").ToString(), Row1("mes").ToString(), Row1("parcela").ToString(), Row1("cddivida").ToString(), Row1("cdsubdivida").ToString(), wkValorDoc, Row1("vencimento").ToString(), boleto_banco, CDbl(Row1("nossonumero").ToString()), Str_nossonumero_fatura, "", str_agencia, linhadigitavel, codigobarra, "", "", "", instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, wkDebitoAnterior, "", 0)
@@ -944,7 +954,7 @@ Partial Public Class dbEmissao_Boleto
                                 Else
                                     wkDebitoAnterior = ""
                                 End If
-                                GravarCodigo(Row1("contribuinte").ToString(), Row1("sistema").ToString(), Row1("seqsistema").ToString(), Row1("ano").ToString(), Row1("mes").ToString(), Row1("parcela").ToString(), Row1("cddivida").ToString(), Row1("cdsubdivida").ToString(), wkValorDoc, Row1("vencimento").ToString(), boleto_banco, CDbl(Row1("nossonumero").ToString()), Str_nossonumero_fatura, "", str_agencia, linhadigitavel, codigobarra, "", "", "", instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, wkDebitoAnterior, wkUrlPix, wkValorDelRegistro)
+                                GravarCodigo(Row1("contribuinte").ToString(), Row1("sistema").ToString(), Row1("seqsistema").ToString(), Row1("ano").ToString(), Row1("mes").ToString(), Row1("parcela").ToString(), Row1("cddivida").ToString(), Row1("cdsubdivida").ToString(), wkValorDoc, Row1("vencimento").ToString(), boleto_banco, CDbl(Row1("nossonumero").ToString()), Str_nossonumero_fatura, "", str_agencia, linhadigitavel, codigobarra, "", "", "", instrucoes, id_tipo_arrecadacao, WkCodUsuario, descricao_debito, wkDebitoAnterior, "", wkValorDelRegistro)
                             End If
                         Else 'opção imprimir isenção
                             ' Exemption rows have no sistema column, so the caller's sistema is
@@ -964,7 +974,7 @@ Partial Public Class dbEmissao_Boleto
                         (tipo_cobranca = "carne_iptu_todos" And seqsistema = seqsistemafinal And wkRegistroWebService = "S") Then
 
                         Dim comandoRemessa As String = ""
-                        If tipo_cobranca <> "DAM" Then
+                        If tipo_cobranca <> "DAM" And tipo_cobranca <> "NOTIFICACAO" And FrmEmissaoBoleto.TxtIsento.Text = "" Then
                             wkUrlPix = objImpressaoArq.BuscaUrlPix(boleto_banco, Row1("nossonumero"), Row1("vencimento"), wkValorDoc, Row1("sistema"), Row1("seqsistema"), Row1("ano"), Row1("mes"), Row1("parcela"))
                         End If
                         ' Online registration runs only when no Pix URL exists yet and the stored
@@ -1065,7 +1075,7 @@ Partial Public Class dbEmissao_Boleto
                         ' AtualizaNossoNumeroDepara then stores the pair together with the
                         ' formatted number lista(3).
                         Nosso_numero_refatura = BuscaSequenciaNossoDepara(boleto_banco, WkExercicio, CDate(Row1("vencimento_dam").ToString()), CDec(Row1("valor_sugerido").ToString()), nossonumero, "DAM")
-                        lista = objBarraSicredi.GERARBOLETO(boleto_agencia, boleto_carteira, boleto_convenio, Nosso_numero_refatura, 1, CDate(Row1("vencimento_dam").ToString()), Year(CDate(Row1("vencimento_dam"))).ToString)
+                        lista = objBarraSicredi.GERARBOLETO(boleto_agencia, boleto_carteira, boleto_convenio, Nosso_numero_refatura, CDec(Row1("valor_sugerido").ToString()), CDate(Row1("vencimento_dam").ToString()), Year(CDate(Row1("vencimento_dam"))).ToString)
                         Str_nossonumero_fatura = lista(3)
                         AtualizaNossoNumeroDepara(748, WkExercicio, CDbl(Nosso_numero_refatura), CDbl(nossonumero), CDate(Row1("vencimento_dam")), CDec(Row1("valor_sugerido").ToString()), Str_nossonumero_fatura)
                         objGeral.GravarEmissaoTitulo("DAM", Now.Date, nossonumero, CDate(Row1("vencimento_dam").ToString()), CDec(Row1("valor_sugerido").ToString()), CDbl(Row1("contribuinte").ToString()), 0, CDbl(Row1("id").ToString()), 0, 0, 1, 0, 0, id_tipo_arrecadacao, "N")
@@ -1078,7 +1088,7 @@ Partial Public Class dbEmissao_Boleto
                                 lista = objBarraSicredi.GERARBOLETO(boleto_agencia, wkSegmento, boleto_convenio, nossonumero, CDec(Row1("total").ToString()), CDate(Row1("vencimento").ToString()), Year(CDate(Row1("vencimento"))).ToString)
                                 objGeral.GravarEmissaoTitulo("NOTIFICACAO", Now.Date, nossonumero, CDate(Row1("vencimento").ToString()), CDec(Row1("total").ToString()), CDbl(Row1("contribuinte").ToString()), 0, CDbl(Row1("notificacao_numero").ToString()), CInt(Row1("notificacao_exercicio").ToString()), 0, 1, 0, 0, id_tipo_arrecadacao, "N")
                             Else
-                                lista = objBarraSicredi.GERARBOLETO(boleto_agencia, wkSegmento, boleto_convenio, nossonumero, CDec(Row1("total").ToString()), CDate(Row1("vencimento").ToString()), Year(CDate(Row1("vencimento"))).ToString)
+                                lista = objBarraSicredi.GERARBOLETO(boleto_agencia, boleto_carteira, boleto_convenio, nossonumero, CDec(Row1("total").ToString()), CDate(Row1("vencimento").ToString()), Year(CDate(Row1("vencimento"))).ToString)
                             End If
                         Else  'gerando boleto iptu,issqn
                             wkValorDoc = CDec(Row1("valor").ToString())
@@ -1263,7 +1273,7 @@ Partial Public Class dbEmissao_Boleto
                             objPix.valorOriginalSolicitacao = CDec(Row1("valor_sugerido").ToString())
                             objPix.nomeDevedor = "" 'Nome associado.
                             objPix.codigoSolicitacaoBancoCentralBrasil = wkChaveAleatoria
-                            wkUrlPix = objPixBB.GerarQrCodePix(objPix, CDate(Row1("vencimento_dam") & " 20:59:58 PM"), wkClientId, wkClientSecret, wkTokenEndpoint, wkUrlApi, wkAppKey)
+                            wkUrlPix = objPixBB.GerarQrCodePix(objPix, CDate(Mid(Row1("vencimento_dam").ToString(), 1, 10) & " 20:59:58 PM"), wkClientId, wkClientSecret, wkTokenEndpoint, wkUrlApi, wkAppKey)
                             If wkUrlPix.Contains("Erro") Then
                                 MsgBox("Erro na geração do pix para guia solicitada!")
                                 wkUrlPix = ""
