@@ -174,6 +174,27 @@ Partial Public Class FinTests
         Assert.Equal(100D, CDec(Valor("select valor from tb_cadastro_financeiro where seqsistema = 4101 and parcela = 1 and cdsubdivida = 1")))
     End Sub
 
+    ' Two taxes split at once each take their own sub-debt, 1 and 2.
+    <Fact>
+    Public Sub DesmembramentoDeDoisTributos()
+        Sql("update tb_cadastro_financeiro_seq set valor = 350 where seqsistema = 4101 and tributo = 1;" &
+            "insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, vencimento, valor) values (2, 4101, 2041, 1, 1, 0, 0, 3, '2041-01-10', 50), (2, 4101, 2041, 2, 2, 0, 0, 3, '2041-02-10', 50);" &
+            "insert into tb_tributos (exercicio, sistema, tributo, descricao) values (2041, 2, 3, 'TAXA DE BOMBEIROS')")
+        Dim f = Forms.FrmDesmembramentoTributos
+        f.Show()
+        f.CmbSistema.SelectedValue = 2
+        f.TxtCadastro.Text = "4101"
+        f.TxtAno.Text = "2041"
+        f.Button1.PerformClick()
+        For Each r In f.DataGridDetalhes.Rows.Cast(Of DataGridViewRow).Where(Function(x) CInt(x.Cells(1).Value) > 1)
+            r.Cells(0).Value = True
+        Next
+        Caixas(Sub() f.Button3.PerformClick(), DialogResult.Yes)
+        Assert.Equal(350D, CDec(Valor("select valor from tb_cadastro_financeiro where seqsistema = 4101 and parcela = 1 and cdsubdivida = 0")))
+        Assert.Equal(150D, CDec(Valor("select sum(valor) from tb_cadastro_financeiro where seqsistema = 4101 and parcela = 1 and cdsubdivida in (1, 2)")))
+        Assert.Equal(3, CInt(Valor("select count(distinct cdsubdivida) from tb_cadastro_financeiro_seq where seqsistema = 4101 and parcela = 1")))
+    End Sub
+
     ' Inclusão de débito e crédito: a credit is recorded for a debt, found on the consult screen and
     ' printed on its report; one without type is refused.
     <Fact>
