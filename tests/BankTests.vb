@@ -169,6 +169,31 @@ Public Class BankTests
         Assert.Contains("CPF/CNPJ do pagador inválido", resposta)
     End Sub
 
+    ' A run over two registrations with no taxpayer given registers each charge with its own
+    ' payer: Pedro's is registered, the one without CPF/CNPJ is refused.
+    <Fact>
+    Public Sub PixOfEachSlipOfARunHasItsOwnPayer()
+        Dim tipo = TipoBB("Cobrança Sem Registro", "2304705", "2304705", "segredo")
+        Dim f = Forms.FrmEmissaoBoleto
+        f.Show()
+        f.CmbArrecadacao.SelectedValue = tipo
+        f.TxtContribuinte.Text = ""
+        f.TxtSistema.Text = "2"
+        f.TxtSeqSistema.Text = "2301"
+        f.TxtSeqSistemaFinal.Text = "2302"
+        f.TxtAno.Text = "2047"
+        f.TxtMes.Text = "1"
+        f.TxtParcela.Text = "1"
+        f.TxtCdDivida.Text = "0"
+        f.TxtCdSubDivida.Text = "0"
+        Assert.Equal({"Erro no registro\geração do pix da guia solicitada!"}, Caixas(Sub() f.BtCarne.PerformClick()))
+        f.TxtSeqSistemaFinal.Text = ""
+        f.Close()
+        Assert.Equal(1, CInt(Valor("select count(*) from tb_pix_controle where ano = 2047")))
+        Assert.Equal(2301, CInt(Valor("select seqsistema from tb_pix_controle where ano = 2047")))
+        Sql("delete from tb_tipo_arrecadacao where id = " & tipo)
+    End Sub
+
     ' Geração URL Pix API: the open installments of the year on a collection agreement get their Pix
     ' charge at the bank (bar code of the guide, value, due date), one row each in the Pix control;
     ' those that already hold a Pix of the bank (the slip's) are left, and a second run finds none.
