@@ -238,9 +238,8 @@ Public Class dbExclusao_Divida
 
     ''' <summary>
     ''' Deletes the debt from tb_cadastro_financeiro_seq, then tb_cadastro_financeiro, then
-    ''' tb_inclusao_divida. Each delete runs and commits on its own open/close cycle with no
-    ''' transaction, so a failure on a later step leaves the earlier deletions in place. There is no
-    ''' Try, so errors reach the caller.
+    ''' tb_inclusao_divida, in one transaction: a failure on a later step rolls back the earlier
+    ''' deletions, closes the connection and reaches the caller.
     ''' </summary>
     Sub ExcluiDividas(ByVal sistema As String, ByVal cadastro As String, ByVal ano As String, ByVal mes As String, ByVal parcela As String, ByVal cddivida As String, ByVal cdsubdivida As String)
         Dim query As String = "DELETE FROM tb_cadastro_financeiro_seq where sistema = @sistema and seqsistema = @cadastro and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida"
@@ -260,25 +259,24 @@ Public Class dbExclusao_Divida
 
         cmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
+        cmd.Transaction = conn.BeginTransaction()
+        Try
+            cmd.ExecuteNonQuery()
 
-        cmd.ExecuteNonQuery()
-        conn.Close()
-        cmd.Dispose()
+            ' The same command and its parameter collection are reused for the second and third
+            ' deletes, which works because all three statements use the same seven parameter names.
+            cmd.CommandText = query1
+            cmd.ExecuteNonQuery()
 
-        ' The same command and its parameter collection are reused for the second and third
-        ' deletes, which works because all three statements use the same seven parameter names.
-        cmd.CommandText = query1
-        cmd.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        cmd.ExecuteNonQuery()
-        conn.Close()
-        cmd.Dispose()
-
-        cmd.CommandText = query2
-        cmd.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        cmd.ExecuteNonQuery()
-        conn.Close()
+            cmd.CommandText = query2
+            cmd.ExecuteNonQuery()
+            cmd.Transaction.Commit()
+        Catch
+            cmd.Transaction.Rollback()
+            Throw
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     ''' <summary>
