@@ -320,8 +320,8 @@ Public Class dbExclusao_Divida
 
     End Function
     ''' <summary>
-    ''' Returns the due date as Object. If no row matches, ExecuteScalar gives Nothing and the Date
-    ''' variable takes its default value, not null. Errors return DBNull.
+    ''' Returns the due date as Object. If no row matches, ExecuteScalar gives Nothing and DBNull
+    ''' is returned, so the due date is stored as null. Errors return DBNull.
     ''' </summary>
     Public Function BuscaVencimento(sistema As String, cadastro As String, ano As String, mes As String, parcela As String, cddivida As String, cdsubdivida As String)
         Dim comando As New SqlClient.SqlCommand("", conn)
@@ -337,9 +337,9 @@ Public Class dbExclusao_Divida
             comando.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             comando.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
-            Dim ValVencimento As Date = comando.ExecuteScalar
+            Dim ValVencimento As Object = comando.ExecuteScalar
             conn.Close()
-            Return ValVencimento
+            Return If(ValVencimento, DBNull.Value)
         Catch ex As Exception
 
             If conn.State <> ConnectionState.Closed Then conn.Close()
@@ -348,9 +348,9 @@ Public Class dbExclusao_Divida
 
     End Function
     ''' <summary>
-    ''' Gives one of three results. False when data_inscricao_divida is null or later than
-    ''' CadSis.WkEncerrado.Value. True when it is on or before that value. DBNull on error, so
-    ''' callers must test for DBNull before using the result as Boolean.
+    ''' Gives one of three results. False when no row matches or data_inscricao_divida is null or
+    ''' later than CadSis.WkEncerrado.Value. True when it is on or before that value. DBNull on
+    ''' error, so callers must test for DBNull before using the result as Boolean.
     ''' </summary>
     Public Function VerificaEncerramento(sistema As String, cadastro As String, ano As String, mes As String, parcela As String, cddivida As String, cdsubdivida As String)
         Dim comando As New SqlClient.SqlCommand("", conn)
@@ -367,7 +367,7 @@ Public Class dbExclusao_Divida
             comando.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             comando.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
-            If IsDBNull(comando.ExecuteScalar) Then
+            If IsDBNull(If(comando.ExecuteScalar, DBNull.Value)) Then
                 conn.Close()
                 Return False
             End If
@@ -387,7 +387,8 @@ Public Class dbExclusao_Divida
         End Try
     End Function
     ''' <summary>
-    ''' True when pagamento holds any value, False when it is null, DBNull on error.
+    ''' True when pagamento holds any value, False when it is null or no row matches, DBNull on
+    ''' error.
     ''' </summary>
     Public Function VerificaPagamento(sistema As String, cadastro As String, ano As String, mes As String, parcela As String, cddivida As String, cdsubdivida As String)
         Dim comando As New SqlClient.SqlCommand("", conn)
@@ -403,7 +404,7 @@ Public Class dbExclusao_Divida
             comando.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             comando.Connection = conn
             If conn.State = ConnectionState.Closed Then conn.Open()
-            If IsDBNull(comando.ExecuteScalar) Then
+            If IsDBNull(If(comando.ExecuteScalar, DBNull.Value)) Then
                 conn.Close()
                 Return False
 
