@@ -408,6 +408,7 @@ Public Class dbExclusao_Parcelamento
             Return ""
 
         Catch ex As Exception
+            CadSis.conn.Close()
             Return "Erro"
         End Try
     End Function
@@ -434,6 +435,7 @@ Public Class dbExclusao_Parcelamento
             Return ""
 
         Catch ex As Exception
+            CadSis.conn.Close()
             Return "Erro"
         End Try
     End Function
