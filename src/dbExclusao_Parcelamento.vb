@@ -25,8 +25,7 @@ Public Class dbExclusao_Parcelamento
         FrmExclusao_Parcelamento.GridItens.Rows.Clear()
     End Sub
     Public Sub AlimentaContribuinte()
-        ' Any error is swallowed here, so the combo keeps whatever data source it had before and
-        ' the user sees no message.
+        ' Any error is shown, and the combo keeps whatever data source it had before.
         Try
             ' Lists only taxpayers with no exclusion date, sorted by name. da.Fill opens and
             ' closes the shared connection itself when it is closed.
@@ -39,7 +38,7 @@ Public Class dbExclusao_Parcelamento
             ' lookups in this class take.
             FrmExclusao_Parcelamento.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Public Sub AlimentaSistema()
@@ -53,7 +52,7 @@ Public Class dbExclusao_Parcelamento
             FrmExclusao_Parcelamento.CmbSistema.DisplayMember = "coluna12"
             FrmExclusao_Parcelamento.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -119,7 +118,7 @@ Public Class dbExclusao_Parcelamento
     ''' Fills GridItens with the agreements that have no exclusion date and match the taxpayer,
     ''' system and registration, oldest agreement first. sistema and cadastro arrive as text and are
     ''' converted to BigInt when the query runs. Non-numeric text makes the query throw, the error
-    ''' is swallowed, and the grid stays empty.
+    ''' is shown, and the grid stays empty.
     ''' </summary>
     Public Sub ConsultaDivida(ByVal contribuinte As Integer, ByVal sistema As String, ByVal cadastro As String)
         Dim t_id As DataGridViewCell
@@ -214,7 +213,7 @@ Public Class dbExclusao_Parcelamento
                 Row = Nothing
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
