@@ -293,6 +293,7 @@ Public Class dbExclusao_Parcelamento
             Return ""
 
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
 
@@ -340,6 +341,7 @@ Public Class dbExclusao_Parcelamento
             Return ""
 
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
 
@@ -369,6 +371,7 @@ Public Class dbExclusao_Parcelamento
             Return ""
 
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
 
@@ -394,6 +397,7 @@ Public Class dbExclusao_Parcelamento
             Return ""
 
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
 
