@@ -529,6 +529,8 @@ Public Class dbExecucaoBaixaParcial
                             ' succeeds.
                             If cancelamentoFinan = "" Then
                                 GravaCancelamentoFinanSeq(Sistema, Seq, Ano, Ano, Mes, Parcela, Coddivida, Exerc_Cda, Date.Now, 0)
+                            Else
+                                Return "Erro"
                             End If
                         End If
                     End If
