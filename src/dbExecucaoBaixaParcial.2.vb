@@ -795,11 +795,11 @@ Public Class dbExecucaoBaixaParcial
             porcentgemVlrPago = Math.Round((valorpago * 100) / valor, 2)
 
 ' Starts at cdsubdivida + 1 and climbs until no consolidated row in tb_cadastro_financeiro uses
-' that number for this installment.
+' that number, or the next one that the remaining piece takes, for this installment.
 Verifica:
 
             'VERIFICAR SE JÁ NÃO EXISTE MAIS DE UMA PARCELA COM A MESMA SUBDIVIDA
-            If VerificaDuplicidadeFinan(sistema, seqsistema, ano, mes, parcela, cddivida, sudivida) > 0 Then
+            If VerificaDuplicidadeFinan(sistema, seqsistema, ano, mes, parcela, cddivida, sudivida) > 0 OrElse VerificaDuplicidadeFinan(sistema, seqsistema, ano, mes, parcela, cddivida, sudivida + 1) > 0 Then
                 sudivida = sudivida + 1
                 GoTo Verifica
             End If
@@ -1033,8 +1033,8 @@ Verifica:
             conn.Close()
             VerificaDuplicidadeFinan = total
         Catch ex As Exception
-            ' Any failure counts as one existing row, so callers treat the probed number as taken.
-            VerificaDuplicidadeFinan = 1
+            ' A failure goes to DesmembrarDebito, which returns "Erro".
+            Throw
         End Try
     End Function
 
