@@ -464,7 +464,8 @@ Public Class dbExecucaoBaixaParcial
     ''' under id_geracao, then split by DesmembrarDebito, and the paid piece is settled or cancelled
     ''' the same way. Each helper opens and closes the shared connection itself and no transaction
     ''' spans them, so rows handled before a failure stay written. Returns "" at the end, or "Erro"
-    ''' if anything throws or the original row of a split cannot be marked paid.
+    ''' if anything throws, the original row of a split cannot be marked paid or a cancellation
+    ''' fails.
     ''' </summary>
     Public Function GravarGeracao(id_geracao As Integer, exercicioCda As Integer, numeroCda As Integer, pagamento As Date, credito As Date, id_banco As Integer, vlrPago As Decimal, observacoes As String, wcancelamento As String)
         Try
@@ -549,9 +550,11 @@ Public Class dbExecucaoBaixaParcial
                             ' therefore stored as 0 rather than null.
                             result = GravaCancelamentoFinan(sistema, seqsistema, ano, ano, mes, parcela, cddivida, cdsubdivida, vlrpago, Date.Now, 0)
                             ' The detail table is only cancelled when the main table update
-                            ' reported success.
+                            ' reported success; a failure returns "Erro".
                             If result = "" Then
                                 GravaCancelamentoFinanSeq(sistema, seqsistema, ano, ano, mes, parcela, cddivida, cdsubdivida, Date.Now, 0)
+                            Else
+                                Return "Erro"
                             End If
                         End If
                         Continue For
@@ -576,6 +579,8 @@ Public Class dbExecucaoBaixaParcial
                             result = GravaCancelamentoFinan(sistema, seqsistema, ano, ano, mes, parcela, cddivida, resultNossoNumero, vlrpago, Date.Now, 0)
                             If result = "" Then
                                 GravaCancelamentoFinanSeq(sistema, seqsistema, ano, ano, mes, parcela, cddivida, resultNossoNumero, Date.Now, 0)
+                            Else
+                                Return "Erro"
                             End If
                         End If
                         Continue For
