@@ -91,8 +91,8 @@ Public Class dbExecucao_AlteracaoContribuinte
     End Function
     ''' <summary>
     ''' Lists only taxpayers without dt_exclusao, sorted by name. nome is shown and codigo is
-    ''' the selected value. On error the combo keeps its previous contents and nothing is
-    ''' reported.
+    ''' the selected value. On error the combo keeps its previous contents and the message is
+    ''' shown.
     ''' </summary>
     Sub AlimentaContribuinte()
         Try
@@ -103,7 +103,7 @@ Public Class dbExecucao_AlteracaoContribuinte
             FrmExecucao_AlteracaoContribuinte.CmbContribuinte.DisplayMember = "nome"
             FrmExecucao_AlteracaoContribuinte.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
