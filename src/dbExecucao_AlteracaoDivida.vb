@@ -150,11 +150,14 @@ Public Class dbExecucao_AlteracaoDivida
                         ' explicit Open is needed for this read or the other adapter reads in this
                         ' class.
                         daparc.Fill(dtparc)
-                        ' No matching financial row resets the discount to zero.
+                        ' No matching financial row, or a null discount, resets the discount to
+                        ' zero.
                         If dtparc.Tables(0).Rows.Count > 0 Then
                             Dim rowparc As DataRow = dtparc.Tables(0).Rows(0)
                             If Not IsDBNull(rowparc("desconto_parcelamento")) Then
                                 desconto_parcelamento = rowparc("desconto_parcelamento").ToString
+                            Else
+                                desconto_parcelamento = 0
                             End If
                         Else
                             desconto_parcelamento = 0
