@@ -12,8 +12,8 @@ Imports Stimulsoft.Report
 ''' WkAcumulaMulta flag. Every query and command runs on the shared connection conn. AlterarDebito
 ''' changes the header total, InserirDebito_Alteracao logs an entry into tb_execucao_debitos_alt and
 ''' ExluirDebito deletes an entry. When logging or deleting fails, ReverterAtualizacao restores the
-''' previous header total and ReverterInsercao removes that day's log rows, so the header update is
-''' expected to run before them.
+''' previous header total and ReverterInsercao removes the log rows of that change, so the header
+''' update is expected to run before them.
 ''' </summary>
 Public Class dbExecucao_AlteracaoDivida
 
@@ -586,15 +586,14 @@ Public Class dbExecucao_AlteracaoDivida
         Return linhasAfetadas
     End Function
     ''' <summary>
-    ''' Deletes a record's change-log rows whose update timestamp falls on the given calendar day
-    ''' and returns how many were removed.
+    ''' Deletes a record's change-log rows written at the given update timestamp and returns how
+    ''' many were removed.
     ''' </summary>
     Public Function ReverterInsercao(ByVal ano_certidao As Integer, ByVal numero_certidao As Double, ByVal id_execucao As Double, ByVal data_atualizacao As Date)
         Dim comando As New SqlClient.SqlCommand("", conn)
-        ' CAST drops the time part, so every log row written that day for this record and
-        ' execution is removed, not only the latest one.
-        comando.CommandText = "DELETE FROM tb_execucao_debitos_ALT WHERE ano_certidao = @ano_certidao AND numero_certidao = @numero_certidao AND id_execucao = @id_execucao AND CAST(data_atualizacao As Date) = @data_atualizacao"
-        comando.Parameters.Add("@data_atualizacao", SqlDbType.Date).Value = data_atualizacao
+        ' The full date and time is matched, so log rows of earlier changes that day stay.
+        comando.CommandText = "DELETE FROM tb_execucao_debitos_ALT WHERE ano_certidao = @ano_certidao AND numero_certidao = @numero_certidao AND id_execucao = @id_execucao AND data_atualizacao = @data_atualizacao"
+        comando.Parameters.Add("@data_atualizacao", SqlDbType.DateTime).Value = data_atualizacao
         comando.Parameters.Add("@ano_certidao", SqlDbType.Int).Value = ano_certidao
         comando.Parameters.Add("@numero_certidao", SqlDbType.BigInt).Value = numero_certidao
         comando.Parameters.Add("@id_execucao", SqlDbType.BigInt).Value = id_execucao
@@ -708,8 +707,7 @@ Public Class dbExecucao_AlteracaoDivida
             Dim cda_row As DataRow = cdas.Rows(0)
             Dim comando As New SqlClient.SqlCommand("", conn)
             comando.CommandText = "INSERT INTO tb_execucao_debitos_alt(data_atualizacao, usuario_atualizacao, ano_certidao, numero_certidao, id_execucao, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, correcao, multa, juros, valor_sugerido, vencimento, data_geracao, data_inscricao, usuario_criador, status) VALUES (@data_atualizacao, @usuario_atualizacao, @ano_certidao, @numero_certidao, @id_execucao, @contribuinte, @sistema, @seqsistema, @ano, @mes, @parcela, @cddivida, @cdsubdivida, @valor, @correcao, @multa, @juros, @valor_sugerido, @vencimento, @data_geracao, @data_inscricao, @usuario_criador, @status)"
-            ' Stored as DateTime with its time part; ReverterInsercao later matches it only by
-            ' day.
+            ' Stored as DateTime with its time part, which ReverterInsercao matches in full.
             comando.Parameters.Add("@data_atualizacao", SqlDbType.DateTime).Value = data_atualizacao
             comando.Parameters.Add("@usuario_atualizacao", SqlDbType.Int).Value = usuario_atualizacao
             comando.Parameters.Add("@ano_certidao", SqlDbType.Int).Value = ano_certidao
@@ -778,8 +776,8 @@ Public Class dbExecucao_AlteracaoDivida
             conn.Close()
             Return linhasAfetadas
         Catch ex As Exception
-            ' Undoes both earlier steps of the change, the header total first and then that day's
-            ' log rows, before reporting the failure.
+            ' Undoes both earlier steps of the change, the header total first and then the log
+            ' rows written at data_atualizacao, before reporting the failure.
             ReverterAtualizacao(valor_antigo, ano_certidao, numero_certidao, id_execucao)
             ReverterInsercao(ano_certidao, numero_certidao, id_execucao, data_atualizacao)
             Return MsgBox("Não foi possível atualizar a CDA " & numero_certidao & ". Erro: " & ex.Message)
