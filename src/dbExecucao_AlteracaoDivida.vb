@@ -667,7 +667,7 @@ Public Class dbExecucao_AlteracaoDivida
     Public Function AlterarDataAtualizacao(ByVal idexecucao As Double, ByVal data As Date)
         Dim valor, correcao, multa, juros, valor_sugerido, id_execucao, ano_certidao, numero_certidao, vencimento, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida As Object
         Try
-            Dim sql As String = "UPDATE tb_execucao set data_geracao=@data where id"
+            Dim sql As String = "UPDATE tb_execucao set data_geracao=@data where id=@id"
             Dim cmd As New SqlClient.SqlCommand(sql, conn)
             cmd.Parameters.Add("@valor", SqlDbType.Decimal).Value = valor
             cmd.Parameters.Add("@correcao", SqlDbType.Decimal).Value = correcao
@@ -685,6 +685,9 @@ Public Class dbExecucao_AlteracaoDivida
             cmd.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
             cmd.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
             cmd.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
+            cmd.Parameters.Clear()
+            cmd.Parameters.Add("@data", SqlDbType.DateTime).Value = data
+            cmd.Parameters.Add("@id", SqlDbType.BigInt).Value = idexecucao
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
             End If
