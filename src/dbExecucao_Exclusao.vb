@@ -149,8 +149,8 @@ Public Class dbExecucao_Exclusao
     End Sub
     ''' <summary>
     ''' Sets year and number to null on financial entries in an inclusive range: numbers 100 to 120
-    ''' of the given year clear all 21 certificates. Any failure is discarded, so Gravar still goes
-    ''' on to AtualizaProcesso.
+    ''' of the given year clear all 21 certificates. A failure goes on to the caller, which shows
+    ''' it.
     ''' </summary>
     Public Sub AtualizaFinanceiro(ByVal ano_certidao As Integer, ByVal numero_Certidao As Integer, ByVal certidao_final As Integer)
         If conn.State = ConnectionState.Closed Then conn.Open()
@@ -169,14 +169,14 @@ Public Class dbExecucao_Exclusao
             conn.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
     ''' <summary>
     ''' Stamps the current time and user as the reversal of the proceedings in the range. The
     ''' data_extorno is null condition keeps earlier stamps, so repeating a cancellation does not
-    ''' overwrite them. Failures are discarded.
+    ''' overwrite them. A failure goes on to the caller, which shows it.
     ''' </summary>
     Public Sub AtualizaProcesso(ByVal ano_certidao As Integer, ByVal numero_Certidao As Integer, ByVal certidao_final As Integer)
         If conn.State = ConnectionState.Closed Then conn.Open()
@@ -199,14 +199,14 @@ Public Class dbExecucao_Exclusao
             conn.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
     ''' <summary>
     ''' Stamps exclusion time and user on execution debts of certificate year ano_certidao numbered
     ''' from numero_Certidao to numero_Certidao_final inclusive, skipping rows already excluded.
-    ''' Failures are discarded.
+    ''' A failure goes on to the caller, which shows it.
     ''' </summary>
     Public Sub AtualizaExecucaoDebitos(ByVal ano_certidao As Double, ByVal numero_Certidao As Double, ByVal ano_certidao_final As Double, ByVal numero_Certidao_final As Double)
         If conn.State = ConnectionState.Closed Then conn.Open()
@@ -225,7 +225,7 @@ Public Class dbExecucao_Exclusao
             conn.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
