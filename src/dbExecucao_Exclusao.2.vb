@@ -180,7 +180,7 @@ Public Class dbExecucao_Exclusao
             Comando_sql.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
