@@ -452,7 +452,8 @@ Public Class Da2Tests
     End Sub
 
     ' Movimentação CDA (partial payment): 100,00 paid on a certificate of 500,00 settles the oldest
-    ' debt in part and records the movement; paying the whole or more is refused.
+    ' debt in part and records the movement; both pieces of the split keep the debt's inscription
+    ' date. Paying the whole or more is refused.
     <Fact>
     Public Sub CdaPagaEmParte()
         Dim primeira = GerarExecucao()
@@ -474,6 +475,7 @@ Public Class Da2Tests
         Assert.Equal({"Operação Concluída com Sucesso!"}, Caixas(Sub() f.Button1.PerformClick()))
         Assert.Equal(100D, CDec(Valor("select valor_pago from tb_execucao_movimento where cda_ano = 2042 and cda_numero = " & primeira)))
         Assert.Equal(100D, CDec(Valor("select sum(valor_pago) from tb_cadastro_financeiro where seqsistema = 4201 and pagamento is not null")))
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_cadastro_financeiro where seqsistema = 4201 and cdsubdivida > 0 and data_inscricao_divida = '2041-01-05'")))
     End Sub
 
 End Class
