@@ -172,9 +172,8 @@ Public Class dbFiscalValorArea
 	End Sub
 	
 	''' <summary>
-	''' Moves to the record after the one given. The key joins exercicio and codigo as text, e.g.
-	''' exercicio 1 and codigo 23 give "123". The next record is the first row, in exercicio, codigo
-	''' order, whose joined text compares greater.
+	''' Moves to the record after the one given: the first row, in exercicio, codigo order, that
+	''' comes after the given exercicio and codigo.
 	''' </summary>
 	Public Sub moveproximo(exercicio As Integer, codigo As Integer)
 		Try
@@ -183,10 +182,10 @@ Public Class dbFiscalValorArea
 			Limpar()
 			
 			Dim ds As New DataSet
-			Dim da As New SqlClient.SqlDataAdapter("select top 1 *, (cast(exercicio as varchar) + cast(codigo as varchar)) as controle from tb_fiscal_valor_area where (cast(exercicio as varchar) + cast(codigo as varchar)) > @controle order by exercicio, codigo", conn)
-			' & turns both integers into text the same way, so @controle has the same form as the
-			' computed column.
-			da.SelectCommand.Parameters.Add("@controle", SqlDbType.VarChar).Value = exercicio & codigo
+			Dim da As New SqlClient.SqlDataAdapter("select top 1 *, (cast(exercicio as varchar) + cast(codigo as varchar)) as controle from tb_fiscal_valor_area where exercicio > @exercicio or (exercicio = @exercicio and codigo > @codigo) order by exercicio, codigo", conn)
+			' The key columns are compared as numbers, exercicio first, then codigo.
+			da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
+			da.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
 			da.Fill(ds)
 			
 			Dim row As DataRow
@@ -203,8 +202,8 @@ Public Class dbFiscalValorArea
 	End Sub
 	
 	''' <summary>
-	''' Mirror of moveproximo: takes the row with the highest exercicio and codigo whose joined text
-	''' compares less than the given key's.
+	''' Mirror of moveproximo: takes the row with the highest exercicio and codigo that comes
+	''' before the given exercicio and codigo.
 	''' </summary>
 	Public Sub moveanterior(exercicio As Integer, codigo As Integer)
 		Try
@@ -213,8 +212,9 @@ Public Class dbFiscalValorArea
 			Limpar()
 			
 			Dim ds As New DataSet
-			Dim da As New SqlClient.SqlDataAdapter("select top 1 *, (cast(exercicio as varchar) + cast(codigo as varchar)) as controle from tb_fiscal_valor_area where (cast(exercicio as varchar) + cast(codigo as varchar)) < @controle order by exercicio desc, codigo desc", conn)
-			da.SelectCommand.Parameters.Add("@controle", SqlDbType.VarChar).Value = exercicio & codigo
+			Dim da As New SqlClient.SqlDataAdapter("select top 1 *, (cast(exercicio as varchar) + cast(codigo as varchar)) as controle from tb_fiscal_valor_area where exercicio < @exercicio or (exercicio = @exercicio and codigo < @codigo) order by exercicio desc, codigo desc", conn)
+			da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
+			da.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
 			da.Fill(ds)
 			
 			Dim row As DataRow
