@@ -853,8 +853,8 @@ Public Class dbFiscalWeb
     ''' <summary>
     ''' For each local request still "aberto", it lists the FTP folder named after the request's
     ''' cpf_cnpj. Each listed file is downloaded, stored in tb_web_anexos, deleted locally and
-    ''' deleted from the server, and the folder is then removed. The first exception, for example a
-    ''' request that has no folder, ends the loop and returns "Erro na importação do Anexo!", so the
+    ''' deleted from the server, and the folder is then removed. A request with no folder is passed
+    ''' over; any other exception ends the loop and returns "Erro na importação do Anexo!", so the
     ''' remaining requests are not processed in that run.
     ''' </summary>
     Function Importar(ByVal ftp As String, ByVal usuario As String, ByVal senha As String)
@@ -882,7 +882,12 @@ Public Class dbFiscalWeb
 
                     request.Method = System.Net.WebRequestMethods.Ftp.ListDirectory
 
-                    reader = New System.IO.StreamReader(request.GetResponse().GetResponseStream())
+                    Try
+                        reader = New System.IO.StreamReader(request.GetResponse().GetResponseStream())
+                    Catch ex As System.Net.WebException When TypeOf ex.Response Is System.Net.FtpWebResponse AndAlso CType(ex.Response, System.Net.FtpWebResponse).StatusCode = System.Net.FtpStatusCode.ActionNotTakenFileUnavailable
+                        ex.Response.Close()
+                        Continue For
+                    End Try
                     Dim line As String = reader.ReadLine()
                     While line IsNot Nothing
                         Console.WriteLine(line)
@@ -912,9 +917,8 @@ Public Class dbFiscalWeb
                     reader.Close()
                     reader = Nothing
                     request = Nothing
-                    ' RemoveDirectory runs only after every listed file has been handled; the
-                    ' server can refuse to remove a folder that still holds files, and that
-                    ' refusal throws into the handler.
+                    ' RemoveDirectory runs only after every listed file has been handled; a folder
+                    ' that still holds files, whose deletion failed, stays on the server.
                     If arq_apagado = "S" Then
                         Dim usuar As String = usuario
                         Dim senh As String = senha
@@ -923,8 +927,11 @@ Public Class dbFiscalWeb
                         request1.Method = System.Net.WebRequestMethods.Ftp.RemoveDirectory
                         request1.Credentials = New System.Net.NetworkCredential(usuar, senh)
 
-                        Dim response As System.Net.FtpWebResponse = DirectCast(request1.GetResponse(), System.Net.FtpWebResponse)
-                        response.Close()
+                        Try
+                            Dim response As System.Net.FtpWebResponse = DirectCast(request1.GetResponse(), System.Net.FtpWebResponse)
+                            response.Close()
+                        Catch ex As System.Net.WebException
+                        End Try
                         arq_apagado = ""
                     End If
 
