@@ -1186,8 +1186,8 @@ proximo:
                     wcontribuinte = fRow2.Item("contribuinte")
                     Dim cmd2 As New SqlCommand("", conn)
                     ' The insert below is skipped whenever a tb_execucao_socios row already exists
-                    ' for this execution, certificate and cadastro.
-                    cmd2.CommandText = "Select count(*) from tb_execucao_socios WHERE id_execucao = " & id_execucao & " and certidao_exercicio = " & wano_certidao & " and certidao_numero = " & wnumero_certidao & " and sistema = " & wsistema & " and cadastro = " & wseqsistema
+                    ' for this execution, certificate, cadastro and partner.
+                    cmd2.CommandText = "Select count(*) from tb_execucao_socios WHERE id_execucao = " & id_execucao & " and certidao_exercicio = " & wano_certidao & " and certidao_numero = " & wnumero_certidao & " and sistema = " & wsistema & " and cadastro = " & wseqsistema & " and socio = " & wcontribuinte
                     cmd2.Connection = conn
                     Dim registro As Integer
                     If conn.State = ConnectionState.Closed Then conn.Open()
