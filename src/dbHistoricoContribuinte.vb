@@ -49,7 +49,7 @@ Public Class dbHistoricoContribuinte
                 Dim da As New SqlDataAdapter(cmd)
                 sdr.EnforceConstraints = False
                 da.Fill(sdr)
-            Catch ex As OleDbException
+            Catch ex As SqlException
                 Throw New Exception("Erro BD : " & ex.Message)
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -61,8 +61,6 @@ Public Class dbHistoricoContribuinte
             End Try
             'Garrando o tamanho das  colunas
             grid.DataSource = sdr
-            ' After a failed fill there is no table, so this throws, and the outer Catch ends the
-            ' method without configuring columns.
             grid.DataMember = sdr.Tables(0).ToString
 
             grid1.ClearColumnsFilter()
@@ -118,6 +116,7 @@ Public Class dbHistoricoContribuinte
             grid1.Columns(7).OptionsColumn.AllowEdit = False
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
