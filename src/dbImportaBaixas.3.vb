@@ -127,11 +127,14 @@ Partial Public Class dbImportaBaixas
         End If
 
 
+        Try
         If conn.State = ConnectionState.Closed Then conn.Open()
         ' The row count is not checked here. A failed insert shows up only as an exception.
         sqlGrava.ExecuteNonQuery()
 
+        Finally
         conn.Close()
+        End Try
         sqlGrava = Nothing
 
     End Sub
