@@ -872,7 +872,7 @@ retornos_antigos:
 
                                                                 wfatura = BuscaNossoNumero(wfatura, wmes_ref)
                                                                 resultado = BuscaPagamento(wfatura, wdata_pagto, wdata_credito, agencia, wdata_pagtoD, sequencia, id,
-                                                                                       valor1, "", 0)
+                                                                                       valor_recebidor, "", 0)
                                                                 If resultado = "" Then
                                                                     resultado = objBaixa.Importar(wfatura, wdata_pagto, wdata_credito, valor_recebidor, agencia, valor_recebido, "N", wdata_pagtoD, _
                                                                                                   3, wsobrescrever)
