@@ -23,6 +23,7 @@ Partial Public Class FiscTests
         "DELETE FROM tb_cadastro_fiscal WHERE cadastro BETWEEN 930001 AND 930009",
         "DELETE FROM tb_fiscal_documentos_alvara WHERE cadastro BETWEEN 930001 AND 930009",
         "DELETE FROM tb_cnae_fiscal_documentos WHERE cnae = '9399999'",
+        "DELETE FROM tb_fiscal_tipodocumento WHERE codigo = 939",
         "DELETE FROM tb_fiscal_alvara WHERE exercicio = 2093",
         "DELETE FROM tb_receitas_diversas_tributos WHERE numero_guia IN (SELECT numero_guia FROM tb_receitas_diversas WHERE descricao LIKE 'TESTE FISC%')",
         "DELETE FROM tb_receitas_diversas WHERE descricao LIKE 'TESTE FISC%'",
@@ -259,6 +260,15 @@ Partial Public Class FiscTests
         Assert.Equal("N", db.VerificaCnaeAlvara(930007, #12/31/2093#))
         Assert.Equal("S", db.VerificaCnaeAlvara(930007, #6/30/2093#))
         Assert.Equal("S", db.VerificaCnaeAlvara(930008, #12/31/2093#))
+    End Sub
+
+    ' A new document type is saved with no old code; the businesses' CNAE codes stay as they are.
+    <Fact>
+    Public Sub NewDocumentTypeLeavesTheCnaeCodes()
+        DatabaseFixture.Scalar("INSERT INTO tb_cadastro_fiscal_cnae (cadastro, cnae) VALUES (930009, '')")
+        Call New dbFiscalTipoDocumento().Gravar("939", "ALVARA SANITARIO", "")
+        Assert.Equal("ALVARA SANITARIO", DatabaseFixture.Scalar("SELECT descricao FROM tb_fiscal_tipodocumento WHERE codigo = 939"))
+        Assert.Equal("", DatabaseFixture.Scalar("SELECT cnae FROM tb_cadastro_fiscal_cnae WHERE cadastro = 930009"))
     End Sub
 
     ' The licence's payment guide is a sundry-revenue guide found again by its text.
