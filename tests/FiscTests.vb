@@ -24,6 +24,7 @@ Partial Public Class FiscTests
         "DELETE FROM tb_fiscal_documentos_alvara WHERE cadastro BETWEEN 930001 AND 930009",
         "DELETE FROM tb_cnae_fiscal_documentos WHERE cnae = '9399999'",
         "DELETE FROM tb_fiscal_tipodocumento WHERE codigo = 939",
+        "DELETE FROM tb_fiscal_valor_area WHERE exercicio = 2093",
         "DELETE FROM tb_fiscal_alvara WHERE exercicio = 2093",
         "DELETE FROM tb_receitas_diversas_tributos WHERE numero_guia IN (SELECT numero_guia FROM tb_receitas_diversas WHERE descricao LIKE 'TESTE FISC%')",
         "DELETE FROM tb_receitas_diversas WHERE descricao LIKE 'TESTE FISC%'",
@@ -269,6 +270,17 @@ Partial Public Class FiscTests
         Call New dbFiscalTipoDocumento().Gravar("939", "ALVARA SANITARIO", "")
         Assert.Equal("ALVARA SANITARIO", DatabaseFixture.Scalar("SELECT descricao FROM tb_fiscal_tipodocumento WHERE codigo = 939"))
         Assert.Equal("", DatabaseFixture.Scalar("SELECT cnae FROM tb_cadastro_fiscal_cnae WHERE cadastro = 930009"))
+    End Sub
+
+    ' The area values step by year, then by code as a number: after code 9 comes code 10.
+    <Fact>
+    Public Sub AreaValuesStepFromNineToTen()
+        DatabaseFixture.Scalar("INSERT INTO tb_fiscal_valor_area (exercicio, codigo, descricao) VALUES (2093, 9, 'NOVE'); INSERT INTO tb_fiscal_valor_area (exercicio, codigo, descricao) VALUES (2093, 10, 'DEZ')")
+        Dim db As New dbFiscalValorArea
+        db.moveproximo(2093, 9)
+        Assert.Equal("DEZ", Global.Arrecadacao.My.MyProject.Forms.FrmFiscalValorArea.txtDescricao.Text)
+        db.moveanterior(2093, 10)
+        Assert.Equal("NOVE", Global.Arrecadacao.My.MyProject.Forms.FrmFiscalValorArea.txtDescricao.Text)
     End Sub
 
     ' The licence's payment guide is a sundry-revenue guide found again by its text.
