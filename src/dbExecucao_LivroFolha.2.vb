@@ -156,10 +156,10 @@ Public Class dbExecucao_LivroFolha
             ' otherwise "".
             For Each dr As DataGridViewRow In FrmExecucao_LivroFolha.GridItens.Rows
                 If dr.Cells("seleciona").Value = True Then
-                    If dr.Cells("livro").Value > 0 Then
+                    If Val(dr.Cells("livro").Value) > 0 Then
                         stRetorno = "S"
                     End If
-                    If dr.Cells("folha").Value > 0 Then
+                    If Val(dr.Cells("folha").Value) > 0 Then
                         stRetorno = "S"
                     End If
 
