@@ -333,9 +333,12 @@ Public Class Da1Tests
         End Try
 
         NovaCertidao(919310)
+        Exec("update tb_execucao_debitos_det set folha = 5 where numero_certidao = 919310")
         Dim lf As New dbExecucao_LivroFolha
         lf.ConsultaDivida(2077, 919310)
         Assert.Equal(1, Forms.FrmExecucao_LivroFolha.GridItens.Rows.Count)
+        ' A page already written is found though the book is empty, so saving asks first.
+        Assert.Equal("S", lf.VerificaLivroFolha())
         Assert.Equal("", lf.AtualizarRegistros(9, 12))
         Assert.Equal(12, CInt(Financeiro(919310, "livro_folha")))
         Assert.Equal(12, CInt(Scalar("select folha from tb_execucao_debitos_det where numero_certidao = 919310")))
