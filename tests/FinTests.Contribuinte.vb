@@ -94,6 +94,12 @@ Partial Public Class FinTests
         Assert.Equal(2, CInt(Valor("select count(*) from tb_dam_detalhes where id = " & id)))
         Assert.Equal(4, CInt(Valor("select count(*) from tb_dam_tributos where nr_dam = " & id)))
         Assert.Contains(CStr(Valor("select linha_digitavel from tb_dam where id = " & id)), StiReport.LastRenderedText)
+        ' A failed query (a month that is no number) says why and clears the grid of the last one.
+        Dim db As New dbExtrato_Dam
+        Assert.Empty(Caixas(Sub() db.ConsultaDivida(8101, Nothing, "", "", "", "", "", "", "", "", #4/20/2041#, True, True, True, False, False, False, 0)))
+        Assert.Equal(2, f.GridItens.Rows.Count)
+        Assert.Single(Caixas(Sub() db.ConsultaDivida(8101, Nothing, "", "", "", "", "x", "", "", "", #4/20/2041#, True, True, True, False, False, False, 0)))
+        Assert.Equal(0, f.GridItens.Rows.Count)
     End Sub
 
     ' Receitas diversas: a guide of two taxes for Ana (15,00 and 25,50) is saved with its receivable and tax rows and
