@@ -237,6 +237,7 @@ Public Class dbFiscalDocumentosAlvara
             Return ""
 
         Catch ex As Exception
+            conn.Close()
             Return ex.Message
         End Try
     End Function
@@ -325,6 +326,7 @@ Public Class dbFiscalDocumentosAlvara
                 connPDF.Close()
             End Using
         Catch ex As Exception
+            connPDF.Close()
             MsgBox("Erro ao gravar pdf:" & ex.Message)
         End Try
     End Sub
