@@ -229,6 +229,7 @@ Public Class dbFiscalDocumentosAlvara
             Return ""
 
         Catch ex As Exception
+            conn.Close()
             Return ex.Message
         End Try
 
@@ -268,8 +269,11 @@ Public Class dbFiscalDocumentosAlvara
         command.Connection = conn
 
         If conn.State = ConnectionState.Closed Then conn.Open()
-        command.ExecuteNonQuery()
-        conn.Close()
+        Try
+            command.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 
@@ -334,6 +338,7 @@ Public Class dbFiscalDocumentosAlvara
             End Using
 
         Catch ex As Exception
+            connPDF.Close()
             MsgBox("Erro ao gravar pdf:" & ex.Message)
 
         End Try
