@@ -272,10 +272,12 @@ Public Class dbFiscalDocumentosAlvara
         If conn.State = ConnectionState.Closed Then conn.Open()
 
         'Gravando as atualizações
-        cmd.ExecuteNonQuery()
-
-        'Fechando conexão
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            'Fechando conexão
+            conn.Close()
+        End Try
     End Sub
 
     ''' <summary>
