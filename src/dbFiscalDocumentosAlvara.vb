@@ -168,7 +168,7 @@ Public Class dbFiscalDocumentosAlvara
 
         If conn.State = ConnectionState.Closed Then conn.Open()
 
-        razaosocial = cmdConsultaCadastro.ExecuteScalar
+        razaosocial = Convert.ToString(cmdConsultaCadastro.ExecuteScalar)
 
         'Fechando conexão
         conn.Close()
