@@ -151,7 +151,7 @@ Public Class dbFiscalDocumentosAlvara
 
         ' ExecuteScalar returns Nothing when no registration matches. VB string comparison also
         ' treats "" as equal to Nothing, so both cases return "0".
-        Dim strResult As String = command.ExecuteScalar()
+        Dim strResult As String = Convert.ToString(command.ExecuteScalar())
 
         conn.Close()
 
