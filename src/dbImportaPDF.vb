@@ -63,6 +63,7 @@ Public Class dbImportaPDF
                 limpar()
             End Using
         Catch ex As Exception
+            connPDF.Close()
             MsgBox("Erro ao importar:" & ex.Message)
         End Try
     End Sub
@@ -82,6 +83,7 @@ Public Class dbImportaPDF
                 limpar()
             End Using
         Catch ex As Exception
+            connPDF.Close()
             MsgBox("Erro ao alterar o registro:" & ex.Message)
         End Try
     End Sub
