@@ -61,6 +61,7 @@ Public Class dbImportaPDF
                 limpar()
             End Using
         Catch ex As Exception
+            connPDF.Close()
             MsgBox("Erro ao importar:" + ex.Message)
         End Try
 
@@ -83,6 +84,7 @@ Public Class dbImportaPDF
                 limpar()
             End Using
         Catch ex As Exception
+            connPDF.Close()
             MsgBox("Erro ao alterar o registro:" + ex.Message)
         End Try
 
