@@ -228,16 +228,16 @@ Public Class dbFiscalGeracaoAlvara
     End Function
 
     ''' <summary>
-    ''' Next licence number for the year in WkExercicio, not for the year passed to the caller.
+    ''' Next licence number for the year passed to Gravar.
     ''' Returns 1 when the year has no licences at all, otherwise the highest live number plus one,
     ''' e.g. 17 gives 18. Any failure returns 0.
     ''' </summary>
-    Public Function codigoautomatico()
+    Public Function codigoautomatico(ByVal exercicio As Integer)
         Try
 #Region " GERAÇÃO DO CODIGO "
             Dim cmd As New SqlCommand("", conn)
             cmd.CommandText = "Select count(*) from tb_fiscal_alvara where exercicio = @exercicio"
-            cmd.Parameters.AddWithValue("@exercicio", WkExercicio)
+            cmd.Parameters.AddWithValue("@exercicio", exercicio)
             cmd.Connection = conn
 
             ' Each step opens the shared connection only if closed and closes it right after,
@@ -275,9 +275,9 @@ Public Class dbFiscalGeracaoAlvara
 
 
     ''' <summary>
-    ''' Issues a licence for each ticked row. Only duplicates are reported to the user. A business
-    ''' skipped for documents or failing in the insert is not reported. An exception stops the batch
-    ''' and returns its message, and licences already inserted stay.
+    ''' Issues a licence for each ticked row. Duplicates are shown to the user and a failed insert is
+    ''' returned as a message; a business skipped for documents is not reported. An exception stops
+    ''' the batch and returns its message, and licences already inserted stay.
     ''' </summary>
     Public Function GerarAlvaras(ByVal exercicio As Integer, ByVal vencimento As Date, ByVal observacoes As String)
         Try
@@ -286,6 +286,7 @@ Public Class dbFiscalGeracaoAlvara
             Dim mensagem As Integer = 0
             Dim cmsgatual As String = ""
             Dim cduplicado As String = ""
+            Dim cerro As String = ""
             Dim horario_Func_Ini As String = ""
             Dim horario_Func_Fin As String = ""
             Dim HoraSabIni As String = ""
@@ -382,6 +383,9 @@ Public Class dbFiscalGeracaoAlvara
                     If msg = "duplicado" Then
                         cduplicado = "S"
                     End If
+                    If msg = "Erro" Then
+                        cerro = "S"
+                    End If
                 End If
             Next
             
@@ -390,6 +394,9 @@ Public Class dbFiscalGeracaoAlvara
                 MsgBox("Foram encontrados alvará(s) emitido(s) anteriormente(s), os mesmos não foram gerados!")
             End If
 #End Region
+            If cerro = "S" Then
+                Return "Não foi possível gerar um ou mais alvarás."
+            End If
             ' Empty means the loop finished, not that every ticked business got a licence.
             Return ""
         Catch ex As Exception
@@ -417,7 +424,7 @@ Public Class dbFiscalGeracaoAlvara
 
             Dim numero_alvara As String = ""
             If numero_alvara = "" Then
-                numero_alvara = codigoautomatico()
+                numero_alvara = codigoautomatico(exercicio)
             End If
             If numero_alvara = "0" Then
                 Return "Erro"
