@@ -31,6 +31,7 @@ Public Class dbFiscalItemServico
                 MsgBox("Erro - Cód. Lei Municipal já cadastrado!")
                 ' This rejection returns "", the same value as a save; only an exception yields
                 ' "Erro".
+                CadSis.conn.Close()
                 Return ""
             End If
             CadSis.conn.Close()
@@ -106,6 +107,7 @@ Public Class dbFiscalItemServico
 
         Catch ex As Exception
             ' Any database or conversion error is shown to the user here and reported as "Erro".
+            CadSis.conn.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
@@ -165,6 +167,7 @@ Public Class dbFiscalItemServico
             FrmFiscalItemServico.CmbGrupoDescricao.ValueMember = "grupo"
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
