@@ -31,8 +31,8 @@ Public Class dbFiscalNotasEmitidas
         cmm.Parameters.Add("@cpfcnpj", SqlDbType.VarChar).Value = If(cpfcnpj, "")
         cmm.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        ' ExecuteScalar gives Nothing when no row matches, which leaves razaosocial as Nothing.
-        Dim razaosocial As String = cmm.ExecuteScalar
+        ' No matching row, or a null name, leaves razaosocial empty.
+        Dim razaosocial As String = Convert.ToString(cmm.ExecuteScalar)
         conn.Close()
         ' VB string comparison treats Nothing and "" as equal, so both a missing row and an empty
         ' name return "0".
