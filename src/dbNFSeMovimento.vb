@@ -38,7 +38,7 @@ Public Class dbNFSeMovimento
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        Dim contribuinte As String = cmd.ExecuteScalar
+        Dim contribuinte As String = Convert.ToString(cmd.ExecuteScalar)
         conn.Close()
         ' In VB, comparing a String to Nothing with = is true both for Nothing (no row found) and
         ' for an empty string, so an empty razaosocial also yields "0".
