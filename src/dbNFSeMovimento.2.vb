@@ -78,7 +78,7 @@ Public Class dbNFSeMovimento
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        Dim razaoSocial As String = consulta.ExecuteScalar()
+        Dim razaoSocial As String = Convert.ToString(consulta.ExecuteScalar())
         conn.Close()
         If razaoSocial = Nothing Then
             Return "0"
