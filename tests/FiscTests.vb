@@ -261,6 +261,10 @@ Partial Public Class FiscTests
         Assert.Equal("N", db.VerificaCnaeAlvara(930007, #12/31/2093#))
         Assert.Equal("S", db.VerificaCnaeAlvara(930007, #6/30/2093#))
         Assert.Equal("S", db.VerificaCnaeAlvara(930008, #12/31/2093#))
+        ' Generation numbers from 1 again when every licence of the year was deleted.
+        DatabaseFixture.Scalar("INSERT INTO tb_fiscal_alvara (exercicio, numero_alvara, cadastro, data_exclusao) VALUES (2093, 1, 930007, GETDATE())")
+        Assert.Equal("", New dbFiscalGeracaoAlvara().Gravar(2093, 930008, #12/31/2093#, "", 0, "", "", "", "", "", "", "", ""))
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("SELECT numero_alvara FROM tb_fiscal_alvara WHERE cadastro = 930008")))
     End Sub
 
     ' A new document type is saved with no old code; the businesses' CNAE codes stay as they are.
