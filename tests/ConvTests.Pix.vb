@@ -134,7 +134,7 @@ Partial Public Class ConvTests
         SaveSetting("BWarrecadacao", "Padrao", "host_internet", "127.0.0.1")
         Using bancos As New BancosNoAr
             Dim url = "http://127.0.0.1:" & bancos.Porta & "/"
-            ComDados("insert into tb_cadbanc (banco, descricao) values ('001', 'BB CONV');" &
+            ComDados("insert into tb_cadbanc (banco, descricao) values ('001', 'BB CONV'); delete from tb_tipo_arrecadacao where id = 11;" &
                 " set identity_insert tb_tipo_arrecadacao on; insert into tb_tipo_arrecadacao (id, banco, tipo, convenioPix, chaveAleatoria, clientId, clientSecret, tokenEndpoint, urlApi, appKey)" &
                 " select 11, id, 'Arrecadação', '98001', 'chave-conv', 'conv-9801', 'segredo', '" & url & "oauth/token', '" & url & "pix-bb/v1/arrecadacao-qrcodes?gw-dev-app-key=', 'app-key' from tb_cadbanc where descricao = 'BB CONV'; set identity_insert tb_tipo_arrecadacao off;" &
                 " insert into tb_codigo_barras (cadastro, nparcela, codigobarras, tipoParcela, urlPix) values ('9801', '1', '81690000001234500012046123100000000000009801', 1, null), ('9802', '1', '81690000000500000012046123100000000000009802', 1, 'pago')",
