@@ -68,6 +68,9 @@ Public Class dbEmpresa
                 conn.Close()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            conn.Close()
         End Try
     End Sub
 
@@ -95,6 +98,9 @@ Public Class dbEmpresa
                 conn.Close()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            conn.Close()
         End Try
     End Sub
 
@@ -121,6 +127,9 @@ Public Class dbEmpresa
                 conn.Close()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            conn.Close()
         End Try
     End Sub
 
