@@ -117,15 +117,14 @@ Public Class dbNFSeMovimento
     ''' </summary>
     Public Function BUSCAR(chave As String, Optional exercicio As Integer = 0) As DataRow
         Try
-            Dim da As New SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0))", conn)
+            Dim da As New SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0)) ORDER BY Exercicio DESC", conn)
             da.SelectCommand.Parameters.Add("@chave", SqlDbType.VarChar).Value = chave
             da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             Dim ds As New DataSet
             ' Fill opens and closes conn by itself when it is closed, so no explicit Open or Close
             ' is needed here.
             da.Fill(ds)
-            ' There is no ORDER BY. When both an exercicio-specific row and an exercicio-0 row
-            ' exist, the row returned is whichever SQL Server yields first. On an empty result,
+            ' The exercicio's own row comes before the exercicio-0 row. On an empty result,
             ' Rows(0) throws and the catch turns that into Nothing.
             Return ds.Tables(0).Rows(0)
         Catch ex As Exception
