@@ -176,7 +176,7 @@ Public Class dbNFSeMovimento
         Try
             ' Rows with Exercicio = 0 match for every exercise. With the default exercicio of 0,
             ' only those rows match.
-            Dim sdt As New SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0))", conn)
+            Dim sdt As New SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0)) ORDER BY Exercicio DESC", conn)
             sdt.SelectCommand.Parameters.Add("@chave", SqlDbType.VarChar).Value = chave
             sdt.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             Dim valorConfiguracao As New DataSet
