@@ -143,13 +143,12 @@ Public Class dbNotaFiscalDeclaracao
     ''' <summary>
     ''' Reads a configuration row by key. It accepts either the row for the given exercicio or the
     ''' general row stored with Exercicio 0. With the default exercicio of 0 only the general row
-    ''' can match. When both a year row and a general row exist, the first row the server returns is
-    ''' taken.
+    ''' can match. When both a year row and a general row exist, the year row is taken.
     ''' </summary>
     Function BUSCAR(chave As String, Optional exercicio As Integer = 0) As DataRow
         Try
             Dim da As New SqlClient.SqlDataAdapter(
-            "SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0))", conn)
+            "SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0)) ORDER BY Exercicio DESC", conn)
             da.SelectCommand.Parameters.Add("@chave", SqlDbType.VarChar).Value = chave
             da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
 
