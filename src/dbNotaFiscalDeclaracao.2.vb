@@ -112,13 +112,12 @@ Public Class dbNotaFiscalDeclaracao
 #End Region
 
     ''' <summary>
-    ''' Matches the given exercise or the exercise-0 default. When both exist, the row returned is
-    ''' whichever the database returns first, since there is no ORDER BY. Returns Nothing when
-    ''' nothing matches or on any error.
+    ''' Matches the given exercise or the exercise-0 default. When both exist, the given
+    ''' exercise's row is returned. Returns Nothing when nothing matches or on any error.
     ''' </summary>
     Public Function BUSCAR(ByVal chave As String, Optional ByVal exercicio As Integer = 0) As DataRow
         Try
-            Dim Adp As New SqlClient.SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0))", conn)
+            Dim Adp As New SqlClient.SqlDataAdapter("SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0)) ORDER BY Exercicio DESC", conn)
             Adp.SelectCommand.Parameters.Add("@chave", SqlDbType.VarChar).Value = chave
             Adp.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             Dim Ds As New DataSet
