@@ -87,13 +87,14 @@ Public Class dbNotaFiscalEscrituracao
 
     ''' <summary>
     ''' Rows stored for the requested year and rows with Exercicio 0 both match. Only the first row
-    ''' returned is used, and the default exercicio of 0 matches only year-0 rows.
+    ''' returned, the year's row before the year-0 row, is used, and the default exercicio of 0
+    ''' matches only year-0 rows.
     ''' </summary>
     Public Function BUSCAR(chave As String, Optional ByVal exercicio As Integer = 0) As DataRow
 
         Try
 
-            Dim Sql As String = "SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0))"
+            Dim Sql As String = "SELECT Chave, Exercicio, Valor FROM web_tb_Configs WHERE Chave = @chave AND ((Exercicio = @exercicio) OR (Exercicio = 0)) ORDER BY Exercicio DESC"
 
             Dim da As New SqlClient.SqlDataAdapter(Sql, conn)
             da.SelectCommand.Parameters.Add("@chave", SqlDbType.VarChar).Value = chave
