@@ -133,14 +133,18 @@ Public Class dbEquiparacaoEndereco
                 End If
             End If
 
-            ' This query has no WHERE clause, and the not-linked filter is not applied to this
-            ' system.
+            ' Same exclusion as for water, using system code 3. This query has no WHERE clause,
+            ' so the filters join the inner join's ON condition, which filters the same way.
             If sistema_base = "FISCAL" Then
                 wk_sql = "SELECT dbo.tb_logradouro.codigo, dbo.tb_logradouro.nome, " & _
                 " replicate('0',15 - len(dbo.tb_cadastro_fiscal.numero)) + rtrim(dbo.tb_cadastro_fiscal.numero) as num, " & _
                 "dbo.tb_cadastro_fiscal.cadastro,dbo.tb_cadastro_fiscal.contribuinte,tb_contribuinte.nome as nom_contri FROM dbo.tb_cadastro_fiscal " & _
                 "INNER JOIN dbo.tb_logradouro ON dbo.tb_cadastro_fiscal.logradouro = dbo.tb_logradouro.codigo " & _
                 "inner join tb_contribuinte on tb_cadastro_fiscal.contribuinte = tb_contribuinte.codigo"
+                If Ch_NaoVinculado = True Then
+                    wk_sql = wk_sql & " and dbo.tb_cadastro_fiscal.cadastro not in (select cadastro_origem from tb_vinculo_cadastros where sistema_origem=3 and data_exclusao is null) and " & _
+                    "dbo.tb_cadastro_fiscal.cadastro not in (select cadastro_vinculado from tb_vinculo_cadastros where sistema_vinculado=3 and data_exclusao is null)"
+                End If
             End If
 
             ' Property records are limited to exercise WkExercicio. The same limit is applied when
