@@ -462,7 +462,7 @@ Public Class dbEstorno_Receitas
                     command2.CommandText = "update tb_cadastro_financeiro set valor_pago = null,valor_desconto = null,valor_juros = null,valor_multa = null,valor_correcao = null,valor_outros = null,pagamento = null,id_banco_baixa = null,id_usuario_baixa = null,hora_baixa = null,data_credito = null,tipo_baixa = null,codigo_movimento = null,valor_sugerido = null where contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida"
                     command2.Parameters.Add("@contribuinte", SqlDbType.Int).Value = RegTemp5.Item("contribuinte").ToString
                     command2.Parameters.Add("@sistema", SqlDbType.Int).Value = RegTemp5.Item("sistema").ToString
-                    command2.Parameters.Add("@seqsistema", SqlDbType.Int).Value = RegTemp5.Item("seqsistema").ToString
+                    command2.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = RegTemp5.Item("seqsistema").ToString
                     command2.Parameters.Add("@ano", SqlDbType.Int).Value = RegTemp5.Item("ano").ToString
                     command2.Parameters.Add("@mes", SqlDbType.Int).Value = RegTemp5.Item("mes").ToString
                     command2.Parameters.Add("@parcela", SqlDbType.Int).Value = RegTemp5.Item("parcela").ToString
@@ -478,7 +478,7 @@ Public Class dbEstorno_Receitas
                     ' As in debt reversal, cancelled installment rows are left untouched.
                     command3.CommandText = "update tb_cadastro_financeiro_seq set valor_pago = null,valor_desconto = null,valor_juros = null,valor_multa = null,valor_correcao = null,valor_outros = null,pagamento = null where sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida and data_cancelamento is null"
                     command3.Parameters.Add("@sistema", SqlDbType.Int).Value = RegTemp5.Item("sistema").ToString
-                    command3.Parameters.Add("@seqsistema", SqlDbType.Int).Value = RegTemp5.Item("seqsistema").ToString
+                    command3.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = RegTemp5.Item("seqsistema").ToString
                     command3.Parameters.Add("@ano", SqlDbType.Int).Value = RegTemp5.Item("ano").ToString
                     command3.Parameters.Add("@mes", SqlDbType.Int).Value = RegTemp5.Item("mes").ToString
                     command3.Parameters.Add("@parcela", SqlDbType.Int).Value = RegTemp5.Item("parcela").ToString
