@@ -435,6 +435,11 @@ Public Class dbEstorno_Receitas
             ' cdsubdivida are all 0, seqsistema holds the DAM number, parcela is 1, and both valor
             ' and valor_pago are the amount paid.
             RetornoExtorno = GravarEstorno(data_exclusao, "DAM", 0, 0, dam, 0, 0, 1, 0, 0, valor_pago, valor_pago, pagamento)
+            ' With no header (0 or -99) nothing is cleared.
+            If RetornoExtorno <= 0 Then
+                CadSis.conn.Close()
+                Return "Erro"
+            End If
             Dim DrTemp5 As New DataSet
             Dim command As New SqlCommand("", CadSis.conn)
             Dim DaTemp5 As New SqlDataAdapter("Select * from tb_dam_detalhes where id=@id", CadSis.conn)
