@@ -131,8 +131,8 @@ Public Class dbEstorno_Receitas
             Try
                 Dim adp As New SqlDataAdapter(dtTemp, CadSis.conn)
                 ' String values are assigned to Int or BigInt parameters and are converted when
-                ' the query runs. Non-numeric text makes Fill throw, the empty Catch swallows the
-                ' error, and the grid keeps its earlier contents.
+                ' the query runs. Non-numeric text makes Fill throw, and the Catch empties the
+                ' grid and reports the error.
                 adp.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = CadSis.WkExercicio
                 If contribuinte <> "" Then adp.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
                 If sistema <> "" Then adp.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
@@ -230,6 +230,8 @@ Public Class dbEstorno_Receitas
                     NewRow.Cells.Add(Cell)
                 Next
             Catch ex As Exception
+                FrmEstorno_Receitas.GridItens.DataSource = Nothing
+                MsgBox("Erro na Consulta - Verifique os filtros informados!")
             End Try
         Else
             ' DAM mode ignores every filter except id_dam and contribuinte.
