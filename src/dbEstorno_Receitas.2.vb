@@ -253,7 +253,7 @@ Public Class dbEstorno_Receitas
             Dim dtadpdtset As New SqlClient.SqlDataAdapter("Select * from tb_cadastro_financeiro where contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida", conn)
             dtadpdtset.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
             dtadpdtset.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
-            dtadpdtset.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.Int).Value = seqsistema
+            dtadpdtset.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
             dtadpdtset.SelectCommand.Parameters.Add("@ano", SqlDbType.Int).Value = ano
             dtadpdtset.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
             dtadpdtset.SelectCommand.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
@@ -331,7 +331,7 @@ Public Class dbEstorno_Receitas
                 dtcom.CommandText = "update tb_cadastro_financeiro set valor_pago = null,valor_desconto = null,valor_juros = null,valor_multa = null,valor_correcao = null,valor_outros = null,pagamento = null,id_banco_baixa = null,id_usuario_baixa = null,hora_baixa = null,data_credito = null,tipo_baixa = null,codigo_movimento = null,valor_sugerido = null where contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida"
                 dtcom.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
                 dtcom.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
-                dtcom.Parameters.Add("@seqsistema", SqlDbType.Int).Value = seqsistema
+                dtcom.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
                 dtcom.Parameters.Add("@ano", SqlDbType.Int).Value = ano
                 dtcom.Parameters.Add("@mes", SqlDbType.Int).Value = mes
                 dtcom.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
@@ -346,7 +346,7 @@ Public Class dbEstorno_Receitas
                 dtsequencial.CommandText = "update tb_cadastro_financeiro_seq set valor_pago = null,valor_desconto = null,valor_juros = null,valor_multa = null,valor_correcao = null,valor_outros = null,pagamento = null where sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida and data_cancelamento is null"
                 dtsequencial.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
                 dtsequencial.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
-                dtsequencial.Parameters.Add("@seqsistema", SqlDbType.Int).Value = seqsistema
+                dtsequencial.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
                 dtsequencial.Parameters.Add("@ano", SqlDbType.Int).Value = ano
                 dtsequencial.Parameters.Add("@mes", SqlDbType.Int).Value = mes
                 dtsequencial.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
@@ -418,7 +418,7 @@ Public Class dbEstorno_Receitas
                 dtcom.CommandText = "update tb_cadastro_financeiro set valor_pago = null,valor_desconto = null,valor_juros = null,valor_multa = null,valor_correcao = null,valor_outros = null,pagamento = null,id_banco_baixa = null,id_usuario_baixa = null,hora_baixa = null,data_credito = null,tipo_baixa = null,codigo_movimento = null,valor_sugerido = null where contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida"
                 dtcom.Parameters.Add("@contribuinte", SqlDbType.Int).Value = Item("contribuinte").ToString
                 dtcom.Parameters.Add("@sistema", SqlDbType.Int).Value = Item("sistema").ToString
-                dtcom.Parameters.Add("@seqsistema", SqlDbType.Int).Value = Item("seqsistema").ToString
+                dtcom.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = Item("seqsistema").ToString
                 dtcom.Parameters.Add("@ano", SqlDbType.Int).Value = Item("ano").ToString
                 dtcom.Parameters.Add("@mes", SqlDbType.Int).Value = Item("mes").ToString
                 dtcom.Parameters.Add("@parcela", SqlDbType.Int).Value = Item("parcela").ToString
@@ -432,7 +432,7 @@ Public Class dbEstorno_Receitas
                 Dim dtsequencial As New SqlClient.SqlCommand("", conn)
                 dtsequencial.CommandText = "update tb_cadastro_financeiro_seq set valor_pago = null,valor_desconto = null,valor_juros = null,valor_multa = null,valor_correcao = null,valor_outros = null,pagamento = null where sistema=@sistema and seqsistema=@seqsistema and ano=@ano and mes=@mes and parcela=@parcela and cddivida=@cddivida and cdsubdivida=@cdsubdivida and data_cancelamento is null"
                 dtsequencial.Parameters.Add("@sistema", SqlDbType.Int).Value = Item("sistema").ToString
-                dtsequencial.Parameters.Add("@seqsistema", SqlDbType.Int).Value = Item("seqsistema").ToString
+                dtsequencial.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = Item("seqsistema").ToString
                 dtsequencial.Parameters.Add("@ano", SqlDbType.Int).Value = Item("ano").ToString
                 dtsequencial.Parameters.Add("@mes", SqlDbType.Int).Value = Item("mes").ToString
                 dtsequencial.Parameters.Add("@parcela", SqlDbType.Int).Value = Item("parcela").ToString
