@@ -269,7 +269,7 @@ Public Class dbEstorno_Receitas
             ' Values are passed as text and converted by SqlClient to the declared types when the
             ' command runs. A null column turns into "", which cannot convert to Int, Decimal or
             ' Date. The whole call then ends in "Erro" before anything is written, so only the
-            ' user and type of the original write-off may be null.
+            ' bank, user and type of the original write-off may be null.
             dtcommov.Parameters.Add("@contribuinte", SqlDbType.Int).Value = dtrow("contribuinte").ToString
             dtcommov.Parameters.Add("@sistema", SqlDbType.Int).Value = dtrow("sistema").ToString
             dtcommov.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = dtrow("seqsistema").ToString
@@ -282,7 +282,7 @@ Public Class dbEstorno_Receitas
             dtcommov.Parameters.Add("@valor_pago", SqlDbType.Decimal).Value = dtrow("valor_pago").ToString
             dtcommov.Parameters.Add("@vencimento", SqlDbType.Date).Value = dtrow("vencimento").ToString
             dtcommov.Parameters.Add("@pagamento", SqlDbType.Date).Value = dtrow("pagamento").ToString
-            dtcommov.Parameters.Add("@id_banco_baixa", SqlDbType.Int).Value = dtrow("id_banco_baixa").ToString
+            dtcommov.Parameters.Add("@id_banco_baixa", SqlDbType.Int).Value = dtrow("id_banco_baixa")
             ' These two are the only guarded columns. A missing original user or write-off type is
             ' logged as 0.
             If Not IsDBNull(dtrow("id_usuario_baixa")) Then
