@@ -403,15 +403,16 @@ Public Class dbEstorno_Receitas
 
             For Each Item As DataRow In dtsetmov.Tables(0).Rows
 
-                ' saida is overwritten on every item. Failures are reported per item through
-                ' MsgBox, the loop goes on clearing the payment, and the function still returns
-                ' "".
+                ' saida is overwritten on every item. A failed copy is reported through MsgBox and
+                ' stops the reversal before that item's payment is cleared.
                 If id_receitas > 0 Then
                     saida = GravarEstornoDetalhes(id_receitas, data_exclusao.Date, Item("sistema").ToString, Item("seqsistema").ToString, Item("ano").ToString, Item("mes").ToString, Item("parcela").ToString, Item("cddivida").ToString, Item("cdsubdivida").ToString)
                 End If
 
                 If saida <> "" Then
                     MsgBox("Erro na Gravação - Detalhes Estorno - Contate o Suporte Técnico!")
+                    conn.Close()
+                    Return "Erro"
                 End If
 
                 Dim dtcom As New SqlClient.SqlCommand("", conn)
