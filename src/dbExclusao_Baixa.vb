@@ -260,8 +260,8 @@ Public Class dbExclusao_Baixa
 
             Cmd.CommandText = "insert into tb_extorno_baixa (contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,valor_pago,vencimento,pagamento,id_banco_baixa,id_usuario_baixa,tipo_baixa,dt_exclusao,id_usuario_exclusao) values (@contribuinte,@sistema,@seqsistema,@ano,@mes,@parcela,@cddivida,@cdsubdivida,@valor,@valor_pago,@vencimento,@pagamento,@id_banco_baixa,@id_usuario_baixa,@tipo_baixa,@dt_exclusao,@id_usuario_exclusao)"
             ' Values are passed as text and converted by the parameter types at execution. A null
-            ' column becomes "", and the conversion then fails for it, except for the two user and
-            ' type columns handled below.
+            ' column becomes "", and the conversion then fails for it, except for valor,
+            ' vencimento, the bank id and the two user and type columns handled below.
             Cmd.Parameters.Add("@contribuinte", SqlDbType.Int).Value = row.Item("contribuinte").ToString()
             Cmd.Parameters.Add("@sistema", SqlDbType.Int).Value = row.Item("sistema").ToString()
             Cmd.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = row.Item("seqsistema").ToString()
@@ -270,11 +270,11 @@ Public Class dbExclusao_Baixa
             Cmd.Parameters.Add("@parcela", SqlDbType.Int).Value = row.Item("parcela").ToString()
             Cmd.Parameters.Add("@cddivida", SqlDbType.Int).Value = row.Item("cddivida").ToString()
             Cmd.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = row.Item("cdsubdivida").ToString()
-            Cmd.Parameters.Add("@valor", SqlDbType.Decimal).Value = row.Item("valor").ToString()
+            Cmd.Parameters.Add("@valor", SqlDbType.Decimal).Value = row.Item("valor")
             Cmd.Parameters.Add("@valor_pago", SqlDbType.Decimal).Value = row.Item("valor_pago").ToString()
-            Cmd.Parameters.Add("@vencimento", SqlDbType.Date).Value = row.Item("vencimento").ToString()
+            Cmd.Parameters.Add("@vencimento", SqlDbType.Date).Value = row.Item("vencimento")
             Cmd.Parameters.Add("@pagamento", SqlDbType.Date).Value = row.Item("pagamento").ToString()
-            Cmd.Parameters.Add("@id_banco_baixa", SqlDbType.Int).Value = row.Item("id_banco_baixa").ToString()
+            Cmd.Parameters.Add("@id_banco_baixa", SqlDbType.Int).Value = If(IsDBNull(row.Item("id_banco_baixa")), 0, row.Item("id_banco_baixa"))
             ' A null id_usuario_baixa or tipo_baixa is logged as 0 rather than null.
             If IsDBNull(row.Item("id_usuario_baixa")) = False Then
                 Cmd.Parameters.Add("@id_usuario_baixa", SqlDbType.Int).Value = row.Item("id_usuario_baixa").ToString()
