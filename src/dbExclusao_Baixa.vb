@@ -232,10 +232,9 @@ Public Class dbExclusao_Baixa
     ''' Reverses one payment, identified by its full debt key, in a fixed order. First it reads the
     ''' current row. Then it writes that snapshot into tb_extorno_baixa with the reversal date and
     ''' the WkCodUsuario user. It then clears the payment columns on tb_cadastro_financeiro and on
-    ''' the non-cancelled tb_cadastro_financeiro_seq rows. For parcela 0 it also clears later
-    ''' installments. Last, it deletes the pending debit/credit control rows. Each statement commits
-    ''' on its own, so an error midway leaves the earlier steps applied. It returns "" on success
-    ''' and "Erro" on failure.
+    ''' the non-cancelled tb_cadastro_financeiro_seq rows and deletes the pending debit/credit
+    ''' control rows, in one transaction that closing the connection on an error rolls back. Last,
+    ''' for parcela 0, it clears later installments. It returns "" on success and "Erro" on failure.
     ''' </summary>
     Function GravarExtornoBaixa(contribuinte As Double, sistema As Integer, seqsistema As Double, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer, dt_exclusao As Date)
         Try
@@ -292,6 +291,8 @@ Public Class dbExclusao_Baixa
             ' The shared conn may be left closed by earlier adapter calls, so it is opened here
             ' before the first direct command.
             If conn.State = ConnectionState.Closed Then conn.Open()
+            Dim tr As SqlClient.SqlTransaction = conn.BeginTransaction()
+            Cmd.Transaction = tr
             Cmd.ExecuteNonQuery()
 
             Dim Cmd1 As New SqlClient.SqlCommand("", conn)
@@ -308,6 +309,7 @@ Public Class dbExclusao_Baixa
             Cmd1.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
             Cmd1.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             Cmd1.Connection = conn
+            Cmd1.Transaction = tr
             Cmd1.ExecuteNonQuery()
 
             Dim Cmd2 As New SqlClient.SqlCommand("", conn)
@@ -323,8 +325,25 @@ Public Class dbExclusao_Baixa
             Cmd2.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
             Cmd2.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             Cmd2.Connection = conn
+            Cmd2.Transaction = tr
             Cmd2.ExecuteNonQuery()
 
+            Dim CmdX As New SqlClient.SqlCommand("", conn)
+            ' Only control rows not yet carried into a year are deleted, those with ano_lancado
+            ' null.
+            CmdX.CommandText = "delete from tb_controle_debito_credito WHERE sistema = @sistema and seqsistema = @seqsistema and ano= @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida and ano_lancado is null"
+            CmdX.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
+            CmdX.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
+            CmdX.Parameters.Add("@ano", SqlDbType.Int).Value = ano
+            CmdX.Parameters.Add("@mes", SqlDbType.Int).Value = mes
+            CmdX.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
+            CmdX.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
+            CmdX.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
+            CmdX.Connection = conn
+            CmdX.Transaction = tr
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            CmdX.ExecuteNonQuery()
+            tr.Commit()
             ' The connection is closed here because GravaPagamentoParcelas opens and closes it for
             ' each of its own statements.
             conn.Close()
@@ -336,23 +355,6 @@ Public Class dbExclusao_Baixa
             If parcela = 0 Then
                 WkOk = GravaPagamentoParcelas(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida)
             End If
-
-            Dim CmdX As New SqlClient.SqlCommand("", conn)
-            ' Only control rows not yet carried into a year are deleted, those with ano_lancado
-            ' null. This step runs even when GravaPagamentoParcelas returned "Erro", and that
-            ' "Erro" is still passed on through WkOk.
-            CmdX.CommandText = "delete from tb_controle_debito_credito WHERE sistema = @sistema and seqsistema = @seqsistema and ano= @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida and ano_lancado is null"
-            CmdX.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
-            CmdX.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
-            CmdX.Parameters.Add("@ano", SqlDbType.Int).Value = ano
-            CmdX.Parameters.Add("@mes", SqlDbType.Int).Value = mes
-            CmdX.Parameters.Add("@parcela", SqlDbType.Int).Value = parcela
-            CmdX.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
-            CmdX.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
-            CmdX.Connection = conn
-            If conn.State = ConnectionState.Closed Then conn.Open()
-            CmdX.ExecuteNonQuery()
-            conn.Close()
             Return WkOk
         Catch ex As Exception
             ' On any error the connection is closed, the message is shown to the user and "Erro"
