@@ -84,4 +84,16 @@ Public Class StartTests
         Assert.True(Today > CadSis.WkLiberado)
     End Sub
 
+    ' An entity saved without a coat of arms loads back on its screen.
+    <Fact>
+    Public Sub EntityWithoutCoatOfArmsLoadsBack()
+        DatabaseFixture.Scalar("delete from tb_empresa where exercicio_corrente = 2032")
+        Dim emp As New dbEmpresa
+        emp.Gravar(8, "Prefeitura Sem Brasão", "Rua Dois", "2", "", "Centro", 0, 0, "13000-000", "", "", "", 2032,
+                   "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "")
+        emp.Carregar(2032)
+        Assert.Equal("Prefeitura Sem Brasão", Forms.FrmEmpresa.TxtNome.Text)
+        Assert.Null(Forms.FrmEmpresa.PBrasao.Image)
+    End Sub
+
 End Class
