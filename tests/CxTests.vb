@@ -25,6 +25,7 @@ Public Class CxTests
         "DELETE FROM tb_movimento",
         "DELETE FROM tb_estorno_receitas WHERE tipo = 'DAM' AND seqsistema IN (SELECT id FROM tb_dam WHERE contribuinte IN (8801, 8802))",
         "DELETE FROM tb_estorno_receitas_seq WHERE sistema = 81",
+        "DELETE FROM tb_estorno_receitas WHERE tipo = 'Baixa' AND sistema = 81",
         "DELETE FROM tb_dam_baixa WHERE id_dam IN (SELECT id FROM tb_dam WHERE contribuinte IN (8801, 8802))",
         "DELETE FROM tb_dam_detalhes WHERE contribuinte IN (8801, 8802)",
         "DELETE FROM tb_dam WHERE contribuinte IN (8801, 8802)",
@@ -393,6 +394,22 @@ Public Class CxTests
         Assert.Equal(0, CInt(N("SELECT count(*) FROM tb_cadastro_financeiro WHERE sistema = 81 AND seqsistema = 88031 AND pagamento IS NOT NULL")))
         Assert.Equal(Today, CDate(N("SELECT data_exclusao FROM tb_dam_baixa WHERE id_dam = " & id)))
         estorno.Close()
+    End Sub
+
+    ' A payment recorded with no bank (id_banco_baixa null) is reversed by Estorno Receitas and by
+    ' Exclusão de Baixa alike: logged, and the debt back to unpaid.
+    <Fact>
+    Public Sub BaixaSemBancoEstornada()
+        AbrirMovimento()
+        Divida(88041, 1, 50D, Today.AddDays(5), 88000041)
+        Divida(88042, 1, 50D, Today.AddDays(5), 88000042)
+        N("UPDATE tb_cadastro_financeiro SET valor_pago = 50, pagamento = '" & Format(Today, "yyyy-MM-dd") & "' WHERE sistema = 81 AND seqsistema IN (88041, 88042)")
+        Assert.Equal("", New dbEstorno_Receitas().GravarExtornoBaixa(8801, 81, 88041, Today.Year, 0, 1, 0, 0, Today, 50D, 50D, Today))
+        Dim retorno As Object = Nothing
+        Assert.Empty(Caixas(Sub() retorno = New dbExclusao_Baixa().GravarExtornoBaixa(8801, 81, 88042, Today.Year, 0, 1, 0, 0, Today)))
+        Assert.Equal("", retorno)
+        Assert.Equal(2, CInt(N("SELECT count(*) FROM tb_extorno_baixa WHERE sistema = 81 AND seqsistema IN (88041, 88042)")))
+        Assert.Equal(0, CInt(N("SELECT count(*) FROM tb_cadastro_financeiro WHERE sistema = 81 AND seqsistema IN (88041, 88042) AND pagamento IS NOT NULL")))
     End Sub
 
     ' A late debt settled by hand from its nosso número: charges for the payment date, and 1,00
