@@ -19,7 +19,7 @@ Public Class dbEncerramentoMovimento
         SqlCmd.Parameters.Add("@cpfcnpj", SqlDbType.VarChar).Value = If(cpfcnpj, "")
         SqlCmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim razao As String = CStr(SqlCmd.ExecuteScalar())
+        Dim razao As String = Convert.ToString(SqlCmd.ExecuteScalar())
         conn.Close()
         ' In VB an empty string compares equal to Nothing, so an unknown document and a blank name
         ' both return the text "0". Callers test for "0", not Nothing.
