@@ -10,7 +10,7 @@ Public Class dbConfiguracaoWeb_Adm
     
     ''' <summary>
     ''' Counts the rows first, so an empty table leaves the form untouched. Any failure, including
-    ''' one inside Carregar, is swallowed silently.
+    ''' one inside Carregar, closes the connection and is shown to the user.
     ''' </summary>
     Public Sub MovePrimeiro()
         Try
@@ -36,7 +36,8 @@ Public Class dbConfiguracaoWeb_Adm
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -64,7 +65,8 @@ Public Class dbConfiguracaoWeb_Adm
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub MoveProximo(nome As String)
@@ -88,7 +90,8 @@ Public Class dbConfiguracaoWeb_Adm
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -114,7 +117,8 @@ Public Class dbConfiguracaoWeb_Adm
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
