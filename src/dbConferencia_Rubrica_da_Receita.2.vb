@@ -146,7 +146,7 @@ Public Class dbConferencia_Rubrica_da_Receita
     End Function
     ''' <summary>
     ''' The LEFT JOIN keeps plan-local rows that have no chart-of-accounts match. They are written
-    ''' with id_planodecontas 0 and an empty code. Exceptions are shown and swallowed, so
+    ''' with id_planodecontas 0 and an empty code. Exceptions are shown, conn is closed, and
     ''' GerarTemporario moves on to the next id.
     ''' </summary>
     Public Sub BuscaDadosPlanoLocal(ByVal exercicio As Integer, ByVal id_planolocal As Integer, ByVal sistema As Integer, ByVal tributo As Integer)
@@ -180,6 +180,7 @@ Public Class dbConferencia_Rubrica_da_Receita
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+            conn.Close()
         End Try
     End Sub
     ''' <summary>
@@ -195,7 +196,8 @@ Public Class dbConferencia_Rubrica_da_Receita
         comando.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
         Dim result As Integer = comando.ExecuteScalar
-        ' The shared connection is closed after each statement, whoever opened it.
+        ' The shared connection is closed after each statement, whoever opened it; on an error,
+        ' by the caller.
         conn.Close()
         ' If a row already exists, CommandText stays the count query. The ExecuteNonQuery below
         ' then only reruns that select, and the table is not changed.
