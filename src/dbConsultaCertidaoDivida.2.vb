@@ -16,7 +16,7 @@ Public Class dbConsultaCertidaoDivida
 
     ''' <summary>
     ''' The display text is "codigo - descricao", with descricao cut to 30 characters by CAST
-    ''' without a length. Any error is swallowed and the combo stays unbound.
+    ''' without a length. Any error is shown and the combo stays unbound.
     ''' </summary>
     Public Sub AlimentaSistema()
 
@@ -34,7 +34,7 @@ Public Class dbConsultaCertidaoDivida
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
 
@@ -242,13 +242,14 @@ Public Class dbConsultaCertidaoDivida
             Dim sql As String
 
             ' The inner join drops debts whose contributor has no tb_contribuinte row, and deleted
-            ' debts are not filtered out, so the row count can differ from the Qtd shown in the
-            ' batch list, which counts distinct non-deleted certificate numbers.
+            ' debts are left out, as in the Qtd shown in the batch list, which counts distinct
+            ' non-deleted certificate numbers.
             sql = "SELECT tb_execucao_debitos.id, tb_execucao_debitos.id_execucao, tb_execucao_debitos.certidao_exercicio, tb_execucao_debitos.certidao_numero, convert(VARCHAR,tb_execucao_debitos.contribuinte) + '-' + convert(varchar, tb_contribuinte.nome), tb_execucao_debitos.sistema, tb_execucao_debitos.cadastro, tb_execucao_debitos.valor_corrigido FROM tb_execucao_debitos " & _
             "inner join tb_contribuinte on tb_execucao_debitos.contribuinte = tb_contribuinte.codigo " & _
             " WHERE tb_execucao_debitos.id_execucao= @id_execucao"
 
 
+            sql = sql & " and tb_execucao_debitos.data_exclusao is null"
             sql = sql & " ORDER BY tb_execucao_debitos.certidao_exercicio,tb_execucao_debitos.certidao_numero"
 
             'Ordenaçao
