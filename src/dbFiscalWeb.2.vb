@@ -577,9 +577,9 @@ Public Class dbFiscalWeb
                     Dim caminhoLocal As String = CaminhoLocalAnexo(line)
                     If caminhoLocal <> "" Then
                         descarregarArquivo(usuario, senha, enderecocompleto & "/" & line, line)
-                        DeletaArquivoFtp(enderecocompleto & "/" & line, usuario, senha)
                         anexar_arquivo_banco(caminhoLocal, line, DR("cpf_cnpj").ToString)
                         DeletaArquivoLocal(caminhoLocal) 'Deleta o arquivo baixado
+                        DeletaArquivoFtp(enderecocompleto & "/" & line, usuario, senha)
                     End If
                     line = responsereader.ReadLine
                     removerscraiz = "S"
