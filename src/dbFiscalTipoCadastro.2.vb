@@ -42,7 +42,7 @@ Public Class dbFiscalTipoCadastro
         End Try
     End Function
     ''' <summary>
-    ''' Loads the lowest codigo. An empty table or any failure leaves the form as it is.
+    ''' Loads the lowest codigo. An empty table leaves the form as it is; a failure is shown.
     ''' </summary>
     Public Sub MovePrimeiro()
         Try
@@ -66,7 +66,8 @@ Public Class dbFiscalTipoCadastro
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -93,7 +94,8 @@ Public Class dbFiscalTipoCadastro
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub MoveProximo(codigo As Integer)
@@ -116,7 +118,8 @@ Public Class dbFiscalTipoCadastro
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -142,7 +145,8 @@ Public Class dbFiscalTipoCadastro
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            CadSis.conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
