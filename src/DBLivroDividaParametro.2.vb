@@ -8,7 +8,7 @@ Public Class dbLivroDividaParametro
 
         Try
             ' Both columns are cast to varchar so that + joins text instead of adding numbers.
-            Dim adapter As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim adapter As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
 
             Dim resultado As New DataSet
             adapter.Fill(resultado)

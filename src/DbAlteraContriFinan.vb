@@ -84,10 +84,10 @@ Public Class DbAlteraContriFinan
             ' When wkUsuarioAgua is exactly "Sim" the list is limited to codigo 1 and 6; any other
             ' value of the flag shows every system.
             If wkUsuarioAgua = "Sim" Then
-                cmdsql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas " & _
+                cmdsql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas " & _
                              "where codigo=1 or codigo=6 order by codigo"
             Else
-                cmdsql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas " & _
+                cmdsql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas " & _
                              "order by codigo"
             End If
 

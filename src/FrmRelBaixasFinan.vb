@@ -155,11 +155,11 @@ Public Class FrmRelBaixasFinan
         Try
             ' When wkUsuarioAgua is "Sim", only systems 1 and 6 are offered.
             If wkUsuarioAgua = "Sim" Then
-                cmd = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12 " & _
+                cmd = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12 " & _
                         "  FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
 
             Else
-                cmd = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12 " & _
+                cmd = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12 " & _
                         "  FROM tb_sistemas order by codigo"
             End If
             daSistema = New SqlClient.SqlDataAdapter(cmd, conn)

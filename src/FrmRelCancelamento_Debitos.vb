@@ -104,7 +104,7 @@ Public Class FrmRelCancelamento_Debitos
 
     Sub AlimentaSistema()
         Try
-            Dim adp As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
+            Dim adp As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
             Dim ds As DataSet = New DataSet()
             adp.Fill(ds)
             CmbModulo.DataSource = ds.Tables(0).DefaultView

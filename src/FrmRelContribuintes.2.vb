@@ -116,7 +116,7 @@ Public Class FrmRelContribuintes
         Try
             ' coluna12 is shown as "codigo - descricao". The codigo value is what Button1_Click
             ' compares with "1" and "2".
-            Dim dr As SqlDataAdapter = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim dr As SqlDataAdapter = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
 
             Dim ds As New DataSet
             dr.Fill(ds)

@@ -40,9 +40,9 @@ Public Class DbAlteraContriFinan
             Dim sql As String = ""
             ' When WkUsuarioAgua is "Sim", only sistemas 1 and 6 are offered.
             If WkUsuarioAgua = "Sim" Then
-                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
             Dim selec As New SqlDataAdapter(sql, conn)
             Dim dsselec As New DataSet

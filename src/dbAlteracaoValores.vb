@@ -32,14 +32,13 @@ Public Class dbAlteracaoValores
     End Sub
 
     ''' <summary>
-    ''' Fills the system picker with "codigo - descricao". In T-SQL, a CAST to varchar without a
-    ''' length keeps at most 30 characters, so longer descriptions are cut. Any error leaves the
-    ''' combo as it was.
+    ''' Fills the system picker with "codigo - descricao". A CAST to varchar(max) keeps the whole
+    ''' description. Any error leaves the combo as it was.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
 
-            Dim cmd1 As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim cmd1 As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             cmd1.Fill(ds)
 

@@ -15,9 +15,8 @@ Public Class dbAlteracaoVencimento
     End Sub
     Public Sub AlimentaSistema()
         Try
-            ' A cast to varchar without a length is varchar(30) in SQL Server, so descriptions
-            ' longer than 30 characters are cut in the combo text.
-            Dim td As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12 " & _
+            ' A cast to varchar(max) keeps the whole description in the combo text.
+            Dim td As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12 " & _
                                                "  FROM tb_sistemas order by codigo", conn)
             Dim dataSet As DataSet = New DataSet()
             td.Fill(dataSet)

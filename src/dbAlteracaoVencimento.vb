@@ -19,8 +19,8 @@ Public Class dbAlteracaoVencimento
     Sub AlimentaSistema()
         Try
             ' The label is "codigo - descricao", so code 3 with description ABC shows "3 - ABC". A
-            ' varchar cast with no length keeps at most 30 characters of descricao.
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' varchar(max) cast keeps the whole descricao.
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             With FrmAlteracaoVencimento

@@ -283,11 +283,10 @@ Public Class dbBaixa
     End Sub
     Public Sub AlimentaSistema()
         Try
-            ' In SQL Server, CAST to varchar without a length truncates to 30 characters, so long
-            ' descriptions are cut in the list.
+            ' In SQL Server, CAST to varchar(max) keeps the whole description in the list.
             Dim adapterSis As New SqlDataAdapter("SELECT  codigo," + _
                                                "(cast(codigo as varchar) + ' - ' +  " + _
-                                               "cast(descricao as varchar)) as coluna12  " + _
+                                               "cast(descricao as varchar(max))) as coluna12  " + _
                                                " FROM tb_sistemas order by codigo", conn)
             Dim dssistema As New DataSet()
             adapterSis.Fill(dssistema)

@@ -367,16 +367,15 @@ div:
 
     ''' <summary>
     ''' Fills the system combo with "codigo - descricao" as display and codigo as value. CAST to
-    ''' varchar without a length gives varchar(30) in SQL Server, so longer descriptions are cut in
-    ''' the display. Fill opens and closes the connection itself, and errors leave the combo
-    ''' unchanged without a message.
+    ''' varchar(max) keeps the whole description in the display. Fill opens and closes the
+    ''' connection itself, and errors leave the combo unchanged without a message.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
             Dim da As SqlDataAdapter
             Dim ds As DataSet
 
-            da = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            da = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             ds = New DataSet
 
             da.Fill(ds)

@@ -1006,7 +1006,7 @@ Public Class dbCadastro_Fiscal
     Sub AlimentaSistema()
         Try
             ' Only sistemas 3 and 4 are offered for revenues.
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo = 3 or codigo = 4 order by codigo", conn)
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo = 3 or codigo = 4 order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmCadastro_Fiscal.CmbSistema.DataSource = ds.Tables(0).DefaultView

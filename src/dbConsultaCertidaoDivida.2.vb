@@ -15,13 +15,13 @@ Public Class dbConsultaCertidaoDivida
     End Sub
 
     ''' <summary>
-    ''' The display text is "codigo - descricao", with descricao cut to 30 characters by CAST
-    ''' without a length. Any error is shown and the combo stays unbound.
+    ''' The display text is "codigo - descricao", with the whole descricao through CAST to
+    ''' varchar(max). Any error is shown and the combo stays unbound.
     ''' </summary>
     Public Sub AlimentaSistema()
 
         Try
-            Dim sql As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim sql As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
 
             Dim ds12 As New DataSet
             sql.Fill(ds12)

@@ -8,9 +8,8 @@ Public Class dbConsultaCertidaoDivida
     End Sub
     Public Sub AlimentaSistema()
         Try
-            ' CAST to varchar with no length keeps at most 30 characters, so long descriptions are
-            ' cut in the label.
-            Dim Adp9 As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12  " &
+            ' CAST to varchar(max) keeps the whole description in the label.
+            Dim Adp9 As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12  " &
                                                      " FROM tb_sistemas order by codigo", CadSis.conn)
             Dim Ds9 As New DataSet
 

@@ -44,7 +44,7 @@ Public Class dbDebitoAutomatico
         Try
             ' codigo is both the value and the prefix of the shown text, so Limpar's SelectedValue
             ' of 1 picks the row whose codigo is 1.
-            Dim dbSistema As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
+            Dim dbSistema As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
             Dim dsSistema As New DataSet
             dbSistema.Fill(dsSistema)
             FrmDebitoAutomatico.CmbSistema.DataSource = dsSistema.Tables(0).DefaultView

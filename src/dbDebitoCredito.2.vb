@@ -282,12 +282,11 @@ Public Class dbDebitoCredito
             ' Only the exact text "Sim" limits the list to codes 1 and 6; any other value lists
             ' every system.
             If wkUsuarioAgua = "Sim" Then
-                ' CAST to varchar with no length keeps at most 30 characters, so a longer
-                ' descricao is cut short in the label, for example "6 - " followed by only its
-                ' first 30 characters.
-                _Query = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                ' CAST to varchar(max) keeps the whole descricao in the label, for example "6 - "
+                ' followed by all of it.
+                _Query = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                _Query = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                _Query = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
 
             Dim da As New SqlDataAdapter(_Query, conn)

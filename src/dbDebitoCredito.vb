@@ -246,8 +246,8 @@ Public Class dbDebitoCredito
 
     ''' <summary>
     ''' Builds the system list with a display column coluna12 made of code, dash and description, so
-    ''' code 6 with description ABC gives '6 - ABC'. CAST to varchar without a length keeps at most
-    ''' 30 characters of each part.
+    ''' code 6 with description ABC gives '6 - ABC'. CAST to varchar(max) keeps the whole
+    ''' description.
     ''' </summary>
     Public Function BuscarSistemas()
         Dim Tabela As DataTable = New DataTable
@@ -256,9 +256,9 @@ Public Class dbDebitoCredito
             ' When wkUsuarioAgua equals "Sim", only codes 1 and 6 are listed; any other value gets
             ' every row of tb_sistemas.
             If wkUsuarioAgua = "Sim" Then
-                consulta = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                consulta = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                consulta = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                consulta = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
 
             Dim da As New SqlDataAdapter(consulta, conn)

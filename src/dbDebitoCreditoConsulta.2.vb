@@ -297,11 +297,10 @@ Public Class dbDebitoCreditoConsulta
             Dim cmd As String = ""
             ' Users flagged "Sim" see only systems 1 and 6.
             If wkUsuarioAgua = "Sim" Then
-                ' CAST to varchar without a length keeps at most 30 characters, so long
-                ' descriptions are cut in the "code - description" label.
-                cmd = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                ' CAST to varchar(max) keeps the whole description in the label.
+                cmd = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                cmd = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                cmd = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
 
             Dim da As New SqlDataAdapter(cmd, conn)

@@ -314,12 +314,11 @@ Public Class dbDebitoCreditoConsulta
             ' When CadSis.wkUsuarioAgua is "Sim", the list is limited to system codes 1 and 6. Any
             ' other value lists every system.
             If CadSis.wkUsuarioAgua = "Sim" Then
-                ' The display text joins code and description; a code of 6 shows as "6 - "
-                ' followed by the description. CAST to varchar with no length keeps at most 30
-                ' characters of each part.
-                sQuery = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                ' The display text joins code and description; a code of 6 shows as "6 - " followed
+                ' by the description. CAST to varchar(max) keeps the whole description.
+                sQuery = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                sQuery = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                sQuery = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
 
 

@@ -18,7 +18,7 @@ Public Class dbDesmembramentoTributos
     Sub AlimentaSistema()
         ' Any failure is swallowed, so the combo keeps its previous data source.
         Try
-            Dim sql As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim sql As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             sql.Fill(ds)
             FrmDesmembramentoTributos.CmbSistema.DataSource = ds.Tables(0).DefaultView

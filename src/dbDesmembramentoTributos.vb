@@ -32,9 +32,9 @@ Public Class dbDesmembramentoTributos
     Public Sub AlimentaSistema()
 
         Try
-            ' Each item shows "codigo - descricao" but binds codigo as its value; CAST to varchar
-            ' with no length keeps at most 30 characters of the description.
-            Dim daSistemas As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' Each item shows "codigo - descricao" but binds codigo as its value; CAST to
+            ' varchar(max) keeps the whole description.
+            Dim daSistemas As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
 
             Dim dtSistemas As New DataSet
             daSistemas.Fill(dtSistemas)

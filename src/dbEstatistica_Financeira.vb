@@ -12,7 +12,7 @@ Public Class dbEstatistica_Financeira
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim da As New SqlDataAdapter("SELECT codigo, (cast(codigo as varchar) + ' - ' + cast(descricao as varchar)) as coluna12 FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlDataAdapter("SELECT codigo, (cast(codigo as varchar) + ' - ' + cast(descricao as varchar(max))) as coluna12 FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmRelEstatisticaFinanceira.cmbSistema.DataSource = ds.Tables(0).DefaultView

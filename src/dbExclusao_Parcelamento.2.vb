@@ -40,10 +40,9 @@ Public Class dbExclusao_Parcelamento
         Dim Dr As System.Data.DataRow
         Dim Sql As String
         Try
-            ' CAST to varchar without a length keeps only 30 characters, so a long descricao is
-            ' cut in the display text. Codigo 3 shows as "3 - " followed by at most 30 characters
-            ' of descricao.
-            Sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+            ' CAST to varchar(max) keeps the whole descricao in the display text. Codigo 3 shows as
+            ' "3 - " followed by all of descricao.
+            Sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             Da = New SqlDataAdapter(Sql, conn)
             Ds = New DataSet
             Da.Fill(Ds)

@@ -44,8 +44,8 @@ Public Class dbExclusao_Parcelamento
     Public Sub AlimentaSistema()
         Try
             ' Builds display text such as "5 - " plus the description. In SQL Server, CAST to
-            ' varchar with no length gives 30 characters, so longer descriptions show cut short.
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' varchar(max) keeps the whole description.
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmExclusao_Parcelamento.CmbSistema.DataSource = ds.Tables(0).DefaultView

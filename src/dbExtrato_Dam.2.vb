@@ -420,16 +420,16 @@ Public Class dbExtrato_Dam
     End Sub
 
     ''' <summary>
-    ''' Water users are offered only systems 1 and 6. CAST to varchar without a length keeps at most
-    ''' 30 characters of the description.
+    ''' Water users are offered only systems 1 and 6. CAST to varchar(max) keeps the whole
+    ''' description.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
             Dim sql As String = ""
             If CadSis.wkUsuarioAgua = "Sim" Then
-                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
             Dim da As New SqlDataAdapter(sql, CadSis.conn)
             Dim ds As New DataSet

@@ -534,11 +534,11 @@ Public Class dbExtrato_Dam
             'Mudando para Codigo do Sistema e Descricao
             If wkUsuarioAgua = "Sim" Then
                 ' Water users see only systems 1 and 6. The display column joins code and
-                ' description while SelectedValue stays the numeric codigo. A CAST to varchar
-                ' without a length keeps at most 30 characters of each part.
-                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                ' description while SelectedValue stays the numeric codigo. A CAST to varchar(max)
+                ' keeps the whole description.
+                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                sql = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
 
             Dim da As New SqlDataAdapter(sql, conn)

@@ -103,7 +103,7 @@ Public Class dbGerarExecucaoDivida
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim sql As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim sql As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             sql.Fill(ds)
             FrmGerarExecucaoDivida.CmbSistema.DataSource = ds.Tables(0).DefaultView

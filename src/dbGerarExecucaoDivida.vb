@@ -168,12 +168,11 @@ Public Class dbGerarExecucaoDivida
 
     ''' <summary>
     ''' Binds CmbSistema with "code - description" as display text and codigo as value. CAST to
-    ''' varchar without a length yields at most 30 characters in SQL Server, so a longer description
-    ''' shows only its first 30 characters. Failures are swallowed.
+    ''' varchar(max) keeps the whole description. Failures are swallowed.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim DS As New DataSet
             da.Fill(DS)
 

@@ -332,9 +332,8 @@ Public Class dbGerarNotificacaoDebito
     End Sub
     Public Sub AlimentaSistema()
         Try
-            ' CAST to varchar without a length yields at most 30 characters, so longer
-            ' descriptions appear cut in the combo.
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' CAST to varchar(max) keeps the whole description in the combo.
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmGerarNotificacaoDebito.CmbSistema.DataSource = ds.Tables(0).DefaultView

@@ -379,12 +379,12 @@ Public Class dbGerarNotificacaoDebito
     End Sub
 
     ''' <summary>
-    ''' Binds the system combo, showing "code - description" and returning the code. CAST to varchar
-    ''' without a length cuts values to 30 characters. Errors leave the combo unbound.
+    ''' Binds the system combo, showing "code - description" and returning the code. CAST to
+    ''' varchar(max) keeps the whole description. Errors leave the combo unbound.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
 

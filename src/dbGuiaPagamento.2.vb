@@ -75,9 +75,8 @@ Public Class dbGuiaPagamento
     Public Sub AlimentaSistema()
 
         Try
-            ' In SQL Server a CAST to varchar with no length keeps 30 characters, so longer
-            ' descriptions are cut short in the combo.
-            Dim dataadapter As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' In SQL Server a CAST to varchar(max) keeps the whole description in the combo.
+            Dim dataadapter As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dataset As New DataSet()
             dataadapter.Fill(dataset)
             FrmGuiaPagamento.CmbSistema.DataSource = dataset.Tables(0).DefaultView

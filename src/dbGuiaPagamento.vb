@@ -103,11 +103,11 @@ Public Class dbGuiaPagamento
 
     ''' <summary>
     ''' Binds the system combo to entries shown as "codigo - descricao". On SQL Server, CAST to
-    ''' varchar with no length keeps at most 30 characters. Errors are swallowed.
+    ''' varchar(max) keeps the whole description. Errors are swallowed.
     ''' </summary>
     Sub AlimentaSistema()
         Try
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds = New DataSet()
             da.Fill(ds)
             FrmGuiaPagamento.CmbSistema.DataSource = ds.Tables(0).DefaultView

@@ -74,9 +74,8 @@ Public Class dbImpressaoArq
     End Sub
     Sub AlimentaSistema()
         Try
-            ' CAST to varchar with no length keeps 30 characters, so longer descriptions are cut
-            ' in the list.
-            Dim Dasistema As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' CAST to varchar(max) keeps the whole description in the list.
+            Dim Dasistema As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dtsistema As New DataSet
             Dasistema.Fill(dtsistema)
             FrmImpressaoArq.CmbSistema.DataSource = dtsistema.Tables(0).DefaultView

@@ -86,12 +86,12 @@ Public Class dbImpressaoArq
     End Sub
     ''' <summary>
     ''' Binds CmbSistema to tb_sistemas, showing "codigo - descricao" and using codigo as the value
-    ''' that GerarArquivo receives as sistema. Both parts are cast to varchar without a length,
-    ''' which SQL Server takes as 30 characters.
+    ''' that GerarArquivo receives as sistema. codigo is cast to varchar, and descricao to
+    ''' varchar(max), so the whole description shows.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim ad As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim ad As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim t As New DataSet
             ad.Fill(t)
             FrmImpressaoArq.CmbSistema.DataSource = t.Tables(0).DefaultView

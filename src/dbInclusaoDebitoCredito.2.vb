@@ -60,9 +60,9 @@ Public Class dbInclusaoDebitoCredito
 
                 ' coluna12 holds the code and description joined, for example "1 - " followed by
                 ' the description. The code itself stays in ValueMember.
-                strSQL = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                strSQL = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                strSQL = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                strSQL = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
             Dim da As New SqlClient.SqlDataAdapter(strSQL, conn)
             Dim ds As New DataSet

@@ -92,8 +92,7 @@ Public Class dbInclusaoDebitoCredito
 
     ''' <summary>
     ''' Fills cmbSistema with "codigo - descricao" labels. For example, codigo 6 with descricao
-    ''' "ABC" shows as "6 - ABC". SQL Server's cast to varchar without a length keeps at most 30
-    ''' characters of descricao.
+    ''' "ABC" shows as "6 - ABC". The cast to varchar(max) keeps the whole descricao.
     ''' </summary>
     Public Sub AlimentaSistema()
 
@@ -102,9 +101,9 @@ Public Class dbInclusaoDebitoCredito
             ' Users with wkUsuarioAgua = "Sim" see only codes 1 and 6. Every other value,
             ' including an empty one, sees every row of tb_sistemas.
             If CadSis.wkUsuarioAgua = "Sim" Then
-                _Query = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                _Query = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                _Query = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                _Query = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
 
             Dim Da As New SqlClient.SqlDataAdapter(_Query, CadSis.conn)

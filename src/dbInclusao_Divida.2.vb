@@ -201,10 +201,9 @@ Public Class dbInclusao_Divida
     Sub AlimentaSistema()
         Try
 
-            ' In SQL Server, a cast to varchar without a length keeps at most 30 characters, so
-            ' long descriptions are cut in the combo text. The combo shows "codigo - descricao"
-            ' but its value is codigo alone.
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12  " & _
+            ' In SQL Server, a cast to varchar(max) keeps the whole description in the combo text.
+            ' The combo shows "codigo - descricao" but its value is codigo alone.
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12  " & _
                                                    " FROM tb_sistemas order by codigo", conn)
 
             Dim ds As New DataSet

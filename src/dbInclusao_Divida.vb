@@ -196,12 +196,11 @@ Public Class dbInclusao_Divida
     ''' <summary>
     ''' Loads all systems ordered by code into CmbSistema. The displayed text coluna12 is built in
     ''' SQL as code, " - ", description; for example, code 2 with description "ABC" shows "2 - ABC".
-    ''' In SQL Server, a cast to varchar with no length keeps at most 30 characters of the
-    ''' description.
+    ''' In SQL Server, a cast to varchar(max) keeps the whole description.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmInclusao_Divida.CmbSistema.DataSource = ds.Tables(0).DefaultView

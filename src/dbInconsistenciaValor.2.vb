@@ -24,7 +24,7 @@ Public Class dbInconsistenciaValor
     ''' checks. A failure is ignored and leaves the list unfilled.
     ''' </summary>
     Public Sub AlimentaSistema()
-        Dim da As New SqlClient.SqlDataAdapter("SELECT codigo, (CAST(codigo AS VARCHAR) + ' - ' +  CAST(descricao AS VARCHAR)) AS descricao FROM tb_sistemas ORDER BY codigo", conn)
+        Dim da As New SqlClient.SqlDataAdapter("SELECT codigo, (CAST(codigo AS VARCHAR) + ' - ' +  CAST(descricao AS VARCHAR(MAX))) AS descricao FROM tb_sistemas ORDER BY codigo", conn)
         Dim ds As New DataSet
         Try
 

@@ -38,9 +38,8 @@ Public Class dbInconsistenciaValor
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            ' In SQL Server, CAST to VARCHAR with no length keeps at most 30 characters, so longer
-            ' descriptions appear cut off in the combo.
-            Dim dr As SqlDataAdapter = New SqlDataAdapter("SELECT codigo, (CAST(codigo AS VARCHAR) + ' - ' +  CAST(descricao AS VARCHAR)) AS descricao FROM tb_sistemas ORDER BY codigo", conn)
+            ' In SQL Server, CAST to VARCHAR(MAX) keeps the whole description in the combo.
+            Dim dr As SqlDataAdapter = New SqlDataAdapter("SELECT codigo, (CAST(codigo AS VARCHAR) + ' - ' +  CAST(descricao AS VARCHAR(MAX))) AS descricao FROM tb_sistemas ORDER BY codigo", conn)
             Dim ds As DataSet = New DataSet
             dr.Fill(ds)
             With FrmInconsistenciaValor.cmbSistema

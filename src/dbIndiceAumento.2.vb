@@ -12,7 +12,7 @@ Public Class dbIndiceAumento
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmIndiceAumento.CmbSistema.DataSource = ds.Tables(0).DefaultView

@@ -14,7 +14,7 @@ Public Class dbIndiceAumento
         Try
             ' Each combo entry shows code and description as "codigo - descricao", while the
             ' selected value stays the bare code.
-            Dim daSistema As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim daSistema As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dsSistema As New DataSet
             daSistema.Fill(dsSistema)
             FrmIndiceAumento.CmbSistema.DataSource = dsSistema.Tables(0).DefaultView

@@ -10,7 +10,7 @@ Public Class dbItens_Fiscal
 
     Public Sub AlimentaSistema()
         Try
-            Dim da As New SqlDataAdapter("SELECT codigo,(cast(codigo as varchar) + ' - ' + cast(descricao as varchar)) as coluna12 FROM tb_sistemas where codigo = 3 or codigo = 4 order by codigo", conn)
+            Dim da As New SqlDataAdapter("SELECT codigo,(cast(codigo as varchar) + ' - ' + cast(descricao as varchar(max))) as coluna12 FROM tb_sistemas where codigo = 3 or codigo = 4 order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmItens_Fiscal.CmbSistema.DataSource = ds.Tables(0).DefaultView

@@ -8,7 +8,7 @@ Public Class dbLivroDivida
 
     Public Sub AlimentaSistema()
         Try
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmLivroDivida.CmbSistema.DataSource = ds.Tables(0).DefaultView

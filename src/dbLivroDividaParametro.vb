@@ -7,7 +7,7 @@ Public Class dbLivroDividaParametro
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim sql As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim sql As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             sql.Fill(ds)
             FrmLivroDividaParametro.CmbSistema.DataSource = ds.Tables(0).DefaultView

@@ -120,7 +120,7 @@ Public Class dbMaiores_Devedores
 
 
         Try
-            da = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            da = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             dr = New DataSet
             da.Fill(dr)
             FrmMaioresDevedores.CmbSistema.DataSource = dr.Tables(0).DefaultView

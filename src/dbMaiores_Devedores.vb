@@ -135,9 +135,9 @@ Public Class dbMaiores_Devedores
 
     Sub AlimentaSistema()
         Try
-            ' The display text is "codigo - descricao". CAST to varchar without a length gives 30
-            ' characters in SQL Server, so longer descriptions are cut.
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' The display text is "codigo - descricao". CAST to varchar(max) keeps the whole
+            ' description.
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmMaioresDevedores.CmbSistema.DataSource = ds.Tables(0).DefaultView

@@ -131,9 +131,8 @@ Public Class dbMaiores_Pagadores
     Public Sub AlimentaSistema()
         Try
             Dim dbLista As SqlDataAdapter
-            ' A CAST to varchar with no length yields at most 30 characters, so longer
-            ' descriptions are cut short in the display text.
-            dbLista = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' A CAST to varchar(max) keeps the whole description in the display text.
+            dbLista = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
 
             Dim table As DataSet = New DataSet()
 

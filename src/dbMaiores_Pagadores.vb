@@ -154,13 +154,13 @@ Public Class dbMaiores_Pagadores
     End Sub
     ''' <summary>
     ''' Binds the system combo with a label built as "code - description". In SQL Server, a cast to
-    ''' varchar with no length keeps only the first 30 characters of each part.
+    ''' varchar(max) keeps the whole description.
     ''' </summary>
     Public Sub AlimentaSistema()
 
         Try
 
-            Dim daLog As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim daLog As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dsLog As New DataSet
             daLog.Fill(dsLog)
 

@@ -26,7 +26,7 @@ Public Class dbNotificacao
     Public Sub AlimentaSistema()
         Try
             Dim ds = New DataSet
-            Dim da = New SqlDataAdapter("SELECT codigo,(CAST (codigo AS VARCHAR)+' - '+CAST (descricao AS VARCHAR)) AS coluna12 FROM tb_sistemas WHERE codigo<=6 ORDER BY codigo", conn)
+            Dim da = New SqlDataAdapter("SELECT codigo,(CAST (codigo AS VARCHAR)+' - '+CAST (descricao AS VARCHAR(MAX))) AS coluna12 FROM tb_sistemas WHERE codigo<=6 ORDER BY codigo", conn)
             da.Fill(ds)
             FrmNotificacao.CmbSistema.DataSource = ds.Tables(0).DefaultView
             FrmNotificacao.CmbSistema.DisplayMember = "coluna12"

@@ -53,7 +53,7 @@ Public Class dbNotificacao
     Public Sub AlimentaSistema()
         Try
 
-            Dim strsql As String = "SELECT codigo,(CAST (codigo AS VARCHAR)+' - '+CAST (descricao AS VARCHAR)) AS coluna12 FROM tb_sistemas WHERE codigo<=6 ORDER BY codigo"
+            Dim strsql As String = "SELECT codigo,(CAST (codigo AS VARCHAR)+' - '+CAST (descricao AS VARCHAR(MAX))) AS coluna12 FROM tb_sistemas WHERE codigo<=6 ORDER BY codigo"
             Dim da As New SqlDataAdapter(strsql, conn)
             Dim ds As New DataSet
             da.Fill(ds)

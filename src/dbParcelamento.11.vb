@@ -442,9 +442,8 @@ Partial Public Class dbParcelamento
     End Sub
     Sub AlimentaSistema()
         Try
-            ' A cast to varchar with no length keeps 30 characters, so longer descriptions are cut
-            ' in the list.
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' A cast to varchar(max) keeps the whole description in the list.
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
 

@@ -544,12 +544,11 @@ Partial Public Class dbParcelamento
 
     ''' <summary>
     ''' Shows each system as "codigo - descricao", so codigo 2 with descricao "X" displays "2 - X".
-    ''' In SQL Server, CAST to varchar without a length keeps at most 30 characters, so longer
-    ''' descriptions are cut. Errors leave the combo unchanged.
+    ''' CAST to varchar(max) keeps the whole description. Errors leave the combo unchanged.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim Da As SqlDataAdapter = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
+            Dim Da As SqlDataAdapter = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
             Dim Ds As New DataSet
             Da.Fill(Ds)
             FrmParcelamento.CmbSistema.DataSource = Ds.Tables(0).DefaultView

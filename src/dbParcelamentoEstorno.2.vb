@@ -428,7 +428,7 @@ Public Class dbParcelamentoEstorno
     End Function
     Public Sub AlimentaSistema()
         Try
-            Dim dad As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12 " & _
+            Dim dad As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12 " & _
                                           "  FROM tb_sistemas order by codigo", conn)
             Dim tab As New DataSet
             dad.Fill(tab)

@@ -440,11 +440,11 @@ Public Class dbParcelamentoEstorno
 
     ''' <summary>
     ''' Fills the system combo with items displayed as "codigo - descricao" and valued by codigo. A
-    ''' CAST to varchar without a length keeps at most 30 characters of descricao.
+    ''' CAST to varchar(max) keeps the whole descricao.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim da As New System.Data.SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim da As New System.Data.SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dt As New System.Data.DataSet
             da.Fill(dt)
             FrmParcelamentoEstorno.CmbSistema.DataSource = dt.Tables(0).DefaultView

@@ -30,9 +30,9 @@ Public Class dbParcelamento_Parametros
             If wkUsuarioAgua = "Sim" Then
                 ' Each item is shown as "codigo - descricao", while its value stays the bare
                 ' codigo that Gravar stores.
-                strQuery = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                strQuery = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                strQuery = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                strQuery = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
             Dim da As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter(strQuery, conn)
             Dim ds As DataSet = New DataSet()

@@ -36,9 +36,9 @@ Public Class dbParcelamento_Parametros
 
             'se estiver gerando cadastro de usuário para o agua mostra apenas agua
             If wkUsuarioAgua = "Sim" Then
-                sSQL = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
+                sSQL = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                sSQL = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo"
+                sSQL = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo"
             End If
             ' The adapter gets the shared conn; Fill opens it when closed and restores the closed
             ' state afterwards, so no Open or Close is needed here.

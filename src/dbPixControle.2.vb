@@ -155,10 +155,10 @@ Public Class dbPixControle
             Dim str As String = ""
             ' Water-service users see only systems 1 and 6.
             If wkUsuarioAgua = "Sim" Then
-                str = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12  " & _
+                str = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12  " & _
                                        " FROM tb_sistemas where codigo=1 or codigo=6 order by codigo"
             Else
-                str = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12  " & _
+                str = "SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12  " & _
                                       " FROM tb_sistemas order by codigo"
 
             End If

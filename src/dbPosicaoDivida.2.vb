@@ -720,9 +720,8 @@ CTL:
     End Function
     Public Sub AlimentaSistema()
         Try
-            ' CAST to varchar without a length gives 30 characters in SQL Server, so longer
-            ' descriptions are cut in the list. Errors leave the list unbound.
-            Dim d As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
+            ' CAST to varchar(max) keeps the whole description. Errors leave the list unbound.
+            Dim d As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
             Dim ds As New DataSet
             d.Fill(ds)
             FrmPosicaoDivida.CmbSistema.DataSource = ds.Tables(0).DefaultView

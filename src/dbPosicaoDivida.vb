@@ -821,7 +821,7 @@ Proximo:
     ''' </summary>
     Sub AlimentaSistema()
         Try
-            Dim wadap As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim wadap As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dss As New DataSet
             wadap.Fill(dss)
             FrmPosicaoDivida.CmbSistema.DataSource = dss.Tables(0).DefaultView

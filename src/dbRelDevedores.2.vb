@@ -24,7 +24,7 @@ Public Class dbRelDevedores
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
-            Dim Adp As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim Adp As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim Ds As New DataSet
             Adp.Fill(Ds)
             FrmRelDevedores.CmbSistema.DataSource = Ds.Tables(0).DefaultView

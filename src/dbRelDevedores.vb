@@ -17,7 +17,7 @@ Public Class dbRelDevedores
     ''' </summary>
     Sub AlimentaSistema()
         Try
-            Dim da As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12  " & _
+            Dim da As SqlClient.SqlDataAdapter = New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12  " & _
                                                    " FROM tb_sistemas order by codigo", CadSis.conn)
             Dim ds As New DataSet
             da.Fill(ds)

@@ -76,9 +76,8 @@ Public Class dbRelParcelamentos
 
     Public Sub AlimentaSistema()
         Try
-            ' CAST to varchar without a length keeps 30 characters, so longer descriptions are cut
-            ' in the combo.
-            Dim dadaptlei As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
+            ' CAST to varchar(max) keeps the whole description in the combo.
+            Dim dadaptlei As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
             Dim dsetlei As New DataSet
 
             dadaptlei.Fill(dsetlei)

@@ -81,9 +81,9 @@ Public Class dbRelParcelamentos
 
     Public Sub AlimentaSistema()
         Try
-            ' The display column is codigo, a hyphen and descricao. CAST to varchar without a
-            ' length keeps at most 30 characters of each part.
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' The display column is codigo, a hyphen and descricao. CAST to varchar(max) keeps the
+            ' whole descricao.
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmRelParcelamentos.CmbSistema.DataSource = ds.Tables(0).DefaultView

@@ -283,9 +283,8 @@ Partial Public Class dbSimulacaoAtu
     End Sub
     Public Sub AlimentaSistema()
         Try
-            ' CAST to varchar without a length keeps at most 30 characters of the description in
-            ' the combo text.
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' CAST to varchar(max) keeps the whole description in the combo text.
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmSimulacaoAtu.CmbSistema.DataSource = ds.Tables(0).DefaultView

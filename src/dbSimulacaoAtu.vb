@@ -420,12 +420,12 @@ Partial Public Class dbSimulacaoAtu
 
     ''' <summary>
     ''' Binds the system combo to every system, showing "codigo - descricao". For example, code 2
-    ''' shows as "2 - " followed by its description. CAST to varchar without a length uses 30
-    ''' characters in SQL Server, so longer descriptions are cut. Errors are swallowed.
+    ''' shows as "2 - " followed by its description. CAST to varchar(max) keeps the whole
+    ''' description. Errors are swallowed.
     ''' </summary>
     Sub AlimentaSistema()
         Try
-            Dim adapter As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            Dim adapter As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dataset As New DataSet
             adapter.Fill(dataset)
             FrmSimulacaoAtu.CmbSistema.DataSource = dataset.Tables(0).DefaultView

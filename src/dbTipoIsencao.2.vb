@@ -415,7 +415,7 @@ Public Class dbTipoIsencao
         Try
 
             'cria comando sql
-            Dim cmd As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12 FROM tb_sistemas order by codigo", CadSis.conn)
+            Dim cmd As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12 FROM tb_sistemas order by codigo", CadSis.conn)
 
             Dim DT As New DataSet
 

@@ -307,12 +307,12 @@ Public Class dbTipoIsencao
 
     ''' <summary>
     ''' Binds the subsystem combo to tb_sistemas. Each item shows "codigo - descricao" through the
-    ''' alias coluna12 and carries codigo as its value. A varchar cast with no length keeps only the
-    ''' first 30 characters of descricao. Errors are swallowed, which leaves the combo unbound.
+    ''' alias coluna12 and carries codigo as its value. A varchar(max) cast keeps the whole
+    ''' descricao. Errors are swallowed, which leaves the combo unbound.
     ''' </summary>
     Sub AlimentaSistema()
         Try
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12 FROM tb_sistemas order by codigo", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12 FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
             da.Fill(ds)
             FrmTipoIsencao.CmbSistema.DataSource = ds.Tables(0).DefaultView

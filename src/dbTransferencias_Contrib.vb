@@ -33,7 +33,7 @@ Public Class dbTransferencias_Contrib
     End Sub
 
     Private Function Sistemas(ByVal codigos As String) As DataView
-        Dim da As New SqlClient.SqlDataAdapter("SELECT codigo,(cast(codigo as varchar) + ' - ' + cast(descricao as varchar)) as coluna12 FROM tb_sistemas WHERE codigo in (" & codigos & ") order by codigo", conn)
+        Dim da As New SqlClient.SqlDataAdapter("SELECT codigo,(cast(codigo as varchar) + ' - ' + cast(descricao as varchar(max))) as coluna12 FROM tb_sistemas WHERE codigo in (" & codigos & ") order by codigo", conn)
         Dim dt As New DataTable
         da.Fill(dt)
         Return dt.DefaultView

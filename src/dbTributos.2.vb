@@ -382,10 +382,9 @@ Public Class dbTributos
 
     Public Sub AlimentaSistema()
         Try
-            ' CAST to varchar without a length yields 30 characters in SQL Server, so longer
-            ' system descriptions show truncated. The value is codigo, which is what Gravar stores
-            ' in sistema.
-            Dim adaptador As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' CAST to varchar(max) keeps the whole system description. The value is codigo, which is
+            ' what Gravar stores in sistema.
+            Dim adaptador As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim Ds As New DataSet
             adaptador.Fill(Ds)
             FrmTributos.CmbSistema.DataSource = Ds.Tables(0).DefaultView

@@ -350,9 +350,8 @@ Public Class dbTributos
     ''' </summary>
     Sub AlimentaSistema()
         Try
-            ' CAST to varchar with no length defaults to 30 characters in SQL Server, so longer
-            ' codes or descriptions are cut in the display text.
-            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' CAST to varchar(max) keeps the whole description in the display text.
+            Dim da As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As DataSet = New DataSet
             da.Fill(ds)
             FrmTributos.CmbSistema.DataSource = ds.Tables(0).DefaultView

@@ -375,9 +375,9 @@ Public Class dbVencimento
 
     Public Sub AlimentaSistema()
         Try
-            ' Each item is shown as "codigo - descricao". CAST to varchar without a length gives
-            ' SQL Server's default of 30 characters, so longer descriptions are cut.
-            Dim cmd As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' Each item is shown as "codigo - descricao". CAST to varchar(max) keeps the whole
+            ' description.
+            Dim cmd As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim _ds As New DataSet()
             cmd.Fill(_ds)
 
