@@ -51,9 +51,9 @@ Public Class dbEstorno_Receitas
 
     Public Sub AlimentaSistema()
         Try
-            ' CAST to varchar without a length keeps only the first 30 characters of the
-            ' description. Load errors are swallowed and the combo stays unbound.
-            Dim dtadpSistemas As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' CAST to varchar(max) keeps the whole description. Load errors are swallowed and the
+            ' combo stays unbound.
+            Dim dtadpSistemas As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim dtsetSistemas As New DataSet
             dtadpSistemas.Fill(dtsetSistemas)
             FrmEstorno_Receitas.CmbSistema.DataSource = dtsetSistemas.Tables(0).DefaultView

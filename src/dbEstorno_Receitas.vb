@@ -67,9 +67,8 @@ Public Class dbEstorno_Receitas
     Sub AlimentaSistema()
         Try
             Dim adp As SqlDataAdapter
-            ' In SQL Server, CAST to varchar with no length defaults to 30 characters, so a longer
-            ' description is cut off in the combo text.
-            adp = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
+            ' CAST to varchar(max) keeps the whole description in the combo text.
+            adp = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", CadSis.conn)
             Dim TabelaTemp As New DataSet
             adp.Fill(TabelaTemp)
             FrmEstorno_Receitas.CmbSistema.DataSource = TabelaTemp.Tables(0).DefaultView

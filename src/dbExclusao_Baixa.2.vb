@@ -82,9 +82,8 @@ Public Class dbExclusao_Baixa
         ' Any failure is ignored and leaves the combo unbound.
         Try
             ' The display text joins code and description, e.g. "3 - " followed by the
-            ' description. In SQL Server, a cast to varchar without a length keeps at most 30
-            ' characters.
-            da = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' whole description (cast to varchar(max)).
+            da = New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             ds = New DataSet
             da.Fill(ds)
             FrmExclusao_Baixa.CmbSistema.DataSource = ds.Tables(0).DefaultView

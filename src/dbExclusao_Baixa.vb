@@ -53,9 +53,8 @@ Public Class dbExclusao_Baixa
     ''' </summary>
     Sub AlimentaSistema()
         Try
-            ' In SQL Server, CAST to varchar without a length defaults to 30 characters, so longer
-            ' descriptions are cut in the display column coluna12.
-            Dim Da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_sistemas order by codigo", conn)
+            ' CAST to varchar(max) keeps the whole description in the display column coluna12.
+            Dim Da As New SqlClient.SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim Ds As New DataSet
             Da.Fill(Ds)
             Arrecadacao.FrmExclusao_Baixa.CmbSistema.DataSource = Ds.Tables(0).DefaultView
