@@ -41,7 +41,7 @@ Public Class dbNotaFiscalDeclaracao
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        Dim razaosocial As String = sqlCom.ExecuteScalar
+        Dim razaosocial As String = Convert.ToString(sqlCom.ExecuteScalar)
         conn.Close()
         ' In Visual Basic a String compared to Nothing is also true when it is empty, so a blank
         ' razaosocial returns "0" as well.

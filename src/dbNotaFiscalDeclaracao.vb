@@ -44,9 +44,9 @@ Public Class dbNotaFiscalDeclaracao
         cmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
         ' ExecuteScalar reads the first column of the first row only. If several registry rows
-        ' share the document, whichever the server lists first is used. With no row it yields
-        ' Nothing.
-        Dim nome As String = cmd.ExecuteScalar
+        ' share the document, whichever the server lists first is used. No row and a null name
+        ' both read as an empty string.
+        Dim nome As String = Convert.ToString(cmd.ExecuteScalar)
         conn.Close()
         ' In Visual Basic a String compared with Nothing is also equal when it is empty, so both a
         ' missing row and a blank razaosocial return "0".

@@ -20,7 +20,7 @@ Public Class dbNotaFiscalEscrituracao
         cmd.Parameters.Add("@cpfcnpj", SqlDbType.VarChar).Value = If(cpfcnpj, "")
         cmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim cad As String = cmd.ExecuteScalar
+        Dim cad As String = Convert.ToString(cmd.ExecuteScalar)
         conn.Close()
         If cad = vbNullString Then Return "0" Else Return cad
     End Function
