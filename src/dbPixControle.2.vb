@@ -552,10 +552,10 @@ Public Class dbPixControle
             If wkrCodigoRetorno = 2 Then
                 soapEnvelope.AppendLine($"                          <CNPJ>{WkCpfCnpj}</CNPJ>")
                 ' Payer names are cut to 40 characters.
-                soapEnvelope.AppendLine($"                          <RAZAO_SOCIAL>{Mid(wkNome, 1, 40)}</RAZAO_SOCIAL>")
+                soapEnvelope.AppendLine($"                          <RAZAO_SOCIAL>{System.Security.SecurityElement.Escape(Mid(wkNome, 1, 40))}</RAZAO_SOCIAL>")
             Else
                 soapEnvelope.AppendLine($"                          <CPF>{WkCpfCnpj}</CPF>")
-                soapEnvelope.AppendLine($"                          <NOME>{Mid(wkNome, 1, 40)}</NOME>")
+                soapEnvelope.AppendLine($"                          <NOME>{System.Security.SecurityElement.Escape(Mid(wkNome, 1, 40))}</NOME>")
             End If
             soapEnvelope.AppendLine("                      </PAGADOR>")
             soapEnvelope.AppendLine("                  </TITULO>")
@@ -622,6 +622,7 @@ Public Class dbPixControle
                 responseStream.Close()
                 response.Close()
             Catch ex As Net.WebException
+                If ex.Response IsNot Nothing Then ex.Response.Close()
                 MsgBox("Erro: " & ex.Message)
             End Try
 
