@@ -40,8 +40,8 @@ Public Class dbNFSeMovimento
         End If
         Dim contribuinte As String = Convert.ToString(cmd.ExecuteScalar)
         conn.Close()
-        ' In VB, comparing a String to Nothing with = is true both for Nothing (no row found) and
-        ' for an empty string, so an empty razaosocial also yields "0".
+        ' Convert.ToString reads no row (Nothing) and a null razaosocial as "", and in VB a String
+        ' compared to Nothing with = is true for "", so these and an empty razaosocial yield "0".
         If contribuinte = Nothing Then
             Return "0"
         Else
