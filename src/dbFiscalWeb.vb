@@ -900,8 +900,6 @@ Public Class dbFiscalWeb
                             ' DeletaArquivoFtp is not reached and the remote file is kept for the
                             ' next run.
                             descarregarArquivo(usuario, senha, endereco & "/" & line, line)
-                        End If
-                        If caminhoLocal IsNot Nothing Then
                             anexar_arquivo_banco(caminhoLocal, line, ctRow.Item("cpf_cnpj").ToString)
                             DeletaArquivoLocal(caminhoLocal)
                         End If
