@@ -98,9 +98,8 @@ Public Class dbExecucao_Exclusao
 
         comando_sql.ExecuteNonQuery()
         conn.Close()
-        ' Each follow-up update reopens conn and passes its errors on to the caller of Gravar.
-        ' CInt rounds to nearest even and throws above the
-        ' Int32 range, e.g. 12.5 becomes 12.
+        ' Each follow-up update reopens conn and passes its errors on to the caller of Gravar. CInt
+        ' rounds to nearest even and throws above the Int32 range, e.g. 12.5 becomes 12.
         AtualizaFinanceiro(exercicio_certidao, CInt(certidao_inicial), CInt(certidao_final))
         AtualizaProcesso(exercicio_certidao, CInt(certidao_inicial), CInt(certidao_final))
     End Sub
