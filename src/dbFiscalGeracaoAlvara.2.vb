@@ -228,9 +228,8 @@ Public Class dbFiscalGeracaoAlvara
     End Function
 
     ''' <summary>
-    ''' Next licence number for the year passed to Gravar.
-    ''' Returns 1 when the year has no licences at all, otherwise the highest live number plus one,
-    ''' e.g. 17 gives 18. Any failure returns 0.
+    ''' Next licence number for the year passed to Gravar. Returns 1 when the year has no licences
+    ''' at all, otherwise the highest live number plus one, e.g. 17 gives 18. Any failure returns 0.
     ''' </summary>
     Public Function codigoautomatico(ByVal exercicio As Integer)
         Try
