@@ -75,7 +75,6 @@ Public Class dbDebitoCredito
                 conn.Open()
             End If
             r = oCmd.ExecuteNonQuery()
-            conn.Close()
 
             Return r
         Catch ex As SqlException
@@ -151,7 +150,6 @@ Public Class dbDebitoCredito
                 conn.Open()
             End If
             r = oCmd.ExecuteScalar()
-            conn.Close()
 
         Catch ex As Exception
             Return 0
