@@ -74,8 +74,6 @@ Public Class dbDebitoCredito
 
             resultado = mSQL.ExecuteNonQuery()
 
-            conn.Close()
-
         Catch ex As SqlException
             MsgBox("Erro ao tentar deletar o registro anterior: " & ex.Message, MsgBoxStyle.Critical)
             resultado = 0
@@ -158,8 +156,6 @@ Public Class dbDebitoCredito
             End If
 
             resultado = mSQL.ExecuteScalar()
-
-            conn.Close()
 
         Catch ex As Exception
             ' Any error gives 0, the same as no match, with no message.
