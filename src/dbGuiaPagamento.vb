@@ -84,8 +84,8 @@ Public Class dbGuiaPagamento
 
     ''' <summary>
     ''' Binds the contributor combo to contributors that have no dt_exclusao, sorted by name,
-    ''' showing nome and returning codigo. If an error occurs its message is shown and the combo stays
-    ''' unbound.
+    ''' showing nome and returning codigo. If an error occurs its message is shown and the combo
+    ''' stays unbound.
     ''' </summary>
     Sub AlimentaContribuinte()
         Try
