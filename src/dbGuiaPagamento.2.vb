@@ -363,7 +363,7 @@ Public Class dbGuiaPagamento
             SomarValorGrid()
 
         Catch ex As Exception
-            MsgBox("Erro ao consultar dívidas: " & ex.Message)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
