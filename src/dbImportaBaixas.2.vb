@@ -131,7 +131,6 @@ Partial Public Class dbImportaBaixas
                     End While
 
 
-                    linha.Close()
                     ' On success the header id is returned as text.
                     MsgErro = id_Transmissao_DetailGridView
 
@@ -213,7 +212,6 @@ Partial Public Class dbImportaBaixas
 
                             End While
 
-                            linha.Close()
 
                             MsgErro = id_Transmissao_DetailGridView
 
@@ -223,7 +221,6 @@ Partial Public Class dbImportaBaixas
                         End If
 
                     Else
-                        linha.Close()
                         ' In the collection layout the header must start with "A". Any other first
                         ' character rejects the file.
                         MsgErro = "Arquivo não compatível com o tipo de arrecadação!"
@@ -333,7 +330,6 @@ pular:
 
                             End While
 
-                            linha.Close()
                             MsgErro = id_Transmissao_DetailGridView
                         Else
                             MsgErro = "Erro - Arquivo Selecionado não é compativel com o banco/convênio selecionado no tipo de arrecadação!"
@@ -597,7 +593,6 @@ pular:
                                 End While
                             End If
 
-                            linha.Close()
                             MsgErro = id_Transmissao_DetailGridView
                         Else
                             MsgErro = "Erro - Arquivo Selecionado não é compativel com o banco selecionado no tipo de arrecadação!"
@@ -689,14 +684,12 @@ pular:
 
                                     LinhaArquivo = linha.ReadLine
                                 End While
-                                linha.Close()
                                 MsgErro = id_Transmissao_DetailGridView
                             Else
                                 MsgErro = "Erro - Arquivo Selecionado não é compativel com o banco selecionado no tipo de arrecadação!"
                             End If
 
                         Else
-                            linha.Close()
                             MsgErro = "Arquivo não compatível com o tipo de arrecadação!"
 
                         End If
@@ -753,11 +746,9 @@ pular:
                             LinhaArquivo = linha.ReadLine
 
                         End While
-                        linha.Close()
                         MsgErro = id_Transmissao_DetailGridView
 
                     Else
-                        linha.Close()
                         MsgErro = "Erro - Arquivo Selecionado não é compativel com o banco selecionado no tipo de arrecadação!"
 
                     End If
