@@ -133,15 +133,16 @@ Partial Public Class dbImportaBaixas
                                 wref_mes = Mid(barra, 36, 2)
 
                                 If wref_ano = 2023 And (wref_mes >= 1 And wref_mes <= 12) Then
-                                    ' References from 2023 are settled by the water routine and
-                                    ' then the line is done. Its result is not written by this
-                                    ' method.
+                                    ' References from 2023 with a month from 1 to 12 are settled
+                                    ' by the water routine and then the line is done. Its result
+                                    ' is not written by this method.
                                     resultado = BaixarAguaRincao(barra, wdata_pagto, wdata_credito, id_detalhe, CInt(agencia), valor1, 0, wref_ano, wref_mes)
                                     GoTo proximo
                                 Else
                                     ' Earlier four-digit years are only logged as not found,
                                     ' together with the registration looked up from characters
-                                    ' 28–35. Later years fall through to the generic rules below.
+                                    ' 28–35. Later years, and 2023 with another month, fall
+                                    ' through to the generic rules below.
                                     If wref_ano < 2023 And Len(wref_ano.ToString) = 4 Then
                                         Dim wmatricula1 As Double = 0
                                         Dim wmatricula2 As Double = 0
