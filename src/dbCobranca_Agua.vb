@@ -71,7 +71,6 @@ Public Class dbCobranca_Agua
 
             ' When there is no next row, the current record stays on the form.
             If myset.Tables(0).Rows.Count = 0 Then Exit Sub
-            limpar()
             linha = myset.Tables(0).Rows(0)
 
 
@@ -98,7 +97,6 @@ Public Class dbCobranca_Agua
             Dim linha As DataRow
 
             If myset.Tables(0).Rows.Count = 0 Then Exit Sub
-            limpar()
             linha = myset.Tables(0).Rows(0)
 
 
