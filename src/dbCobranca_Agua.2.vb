@@ -48,7 +48,6 @@ Public Class dbCobranca_Agua
             dasql.Fill(DsMove)
             Dim funcdata As DataRow
             If DsMove.Tables(0).Rows.Count = 0 Then Exit Sub
-            limpar()
             funcdata = DsMove.Tables(0).Rows(0)
             Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString)
         Catch ex As Exception
@@ -68,7 +67,6 @@ Public Class dbCobranca_Agua
             dasql.Fill(DsMove)
             Dim funcdata As DataRow
             If DsMove.Tables(0).Rows.Count = 0 Then Exit Sub
-            limpar()
             funcdata = DsMove.Tables(0).Rows(0)
             Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString)
         Catch ex As Exception
