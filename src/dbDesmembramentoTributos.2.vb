@@ -16,7 +16,7 @@ Public Class dbDesmembramentoTributos
         FrmDesmembramentoTributos.Button3.Enabled = True
     End Sub
     Sub AlimentaSistema()
-        ' Any failure is swallowed, so the combo keeps its previous data source.
+        ' A failure is shown, and the combo keeps its previous data source.
         Try
             Dim sql As New SqlDataAdapter("SELECT  codigo,(cast(codigo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_sistemas order by codigo", conn)
             Dim ds As New DataSet
@@ -25,7 +25,7 @@ Public Class dbDesmembramentoTributos
             FrmDesmembramentoTributos.CmbSistema.DisplayMember = "coluna12"
             FrmDesmembramentoTributos.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -143,8 +143,8 @@ Public Class dbDesmembramentoTributos
         FrmDesmembramentoTributos.TxtValorFinal.Text = FormatNumber(soma - soma_selecao, 2)
     End Sub
     ''' <summary>
-    ''' Splits each checked row in turn. The return holds only the last selected item's result, and
-    ''' it is an empty string when nothing is checked.
+    ''' Splits each checked row in turn. The return is "Erro" once any checked item fails, and an
+    ''' empty string when nothing is checked or none fails.
     ''' </summary>
     Function BuscaTributosDesmembrar(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal exercicio As Integer)
         Dim tributo As Integer = 0
@@ -153,7 +153,7 @@ Public Class dbDesmembramentoTributos
             For Each dgvnew As DataGridViewRow In FrmDesmembramentoTributos.DataGridDetalhes.Rows
                 If dgvnew.Cells(0).Value = True Then
                     tributo = dgvnew.Cells(1).Value
-                    retorno = executadesmembramento(sistema, seqsistema, exercicio, tributo)
+                    If executadesmembramento(sistema, seqsistema, exercicio, tributo) <> "" Then retorno = "Erro"
                 End If
             Next
 
@@ -166,7 +166,8 @@ Public Class dbDesmembramentoTributos
 
     ''' <summary>
     ''' Splits one tax item off every open, non-debt installment of the year: each matching detail
-    ''' row yields a new installment entry with cdsubdivida 1, and its amount leaves the base entry.
+    ''' row yields a new installment entry with the next free cdsubdivida, and its amount leaves the
+    ''' base entry.
     ''' Example: base installment 150,00 with this item at 40,00 gives a new 40,00 entry and leaves
     ''' 110,00.
     ''' </summary>
@@ -188,6 +189,16 @@ Public Class dbDesmembramentoTributos
                 valor = dRow("valor").ToString
                 Parcela = dRow("parcela").ToString
                 Mes = dRow("mes").ToString
+
+                Dim buscasub As New SqlCommand("Select isnull(max(cdsubdivida),0) + 1 from tb_cadastro_financeiro where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida=0", conn)
+                buscasub.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
+                buscasub.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
+                buscasub.Parameters.Add("@ano", SqlDbType.Int).Value = exercicio
+                buscasub.Parameters.Add("@mes", SqlDbType.Int).Value = Mes
+                buscasub.Parameters.Add("@parcela", SqlDbType.Int).Value = Parcela
+                If conn.State = ConnectionState.Closed Then conn.Open()
+                subtributo = buscasub.ExecuteScalar()
+                conn.Close()
 
                 Dim cmdMyd5 As New SqlCommand("", conn)
                 With cmdMyd5
@@ -211,9 +222,10 @@ Public Class dbDesmembramentoTributos
                 conn.Close()
 
                 Dim cmdMyd3 As New SqlCommand("", conn)
-                ' Marking the detail rows with cdsubdivida 1 takes them out of the filters above
-                ' and in AlimentaTributos, so the same amount is not split again on a second run.
-                cmdMyd3.CommandText = "update tb_cadastro_financeiro_seq set cdsubdivida=1 where sistema = " & sistema & " and seqsistema = " & seqsistema & " and ano = " & exercicio & " and mes = " & Mes & " and parcela = " & Parcela & " and cddivida=0 and cdsubdivida=0 and tributo = " & tributo
+                ' Marking the detail rows with the new cdsubdivida takes them out of the filters
+                ' above and in AlimentaTributos, so the same amount is not split again on a second
+                ' run.
+                cmdMyd3.CommandText = "update tb_cadastro_financeiro_seq set cdsubdivida=" & subtributo & " where sistema = " & sistema & " and seqsistema = " & seqsistema & " and ano = " & exercicio & " and mes = " & Mes & " and parcela = " & Parcela & " and cddivida=0 and cdsubdivida=0 and tributo = " & tributo
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 cmdMyd3.ExecuteNonQuery()
                 conn.Close()
