@@ -38,9 +38,8 @@ Public Class dbEmpresa
                 conn.Close()
             End If
         Catch ex As Exception
-            MsgBox(ex.Message)
-        Finally
             conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -68,9 +67,8 @@ Public Class dbEmpresa
                 conn.Close()
             End If
         Catch ex As Exception
-            MsgBox(ex.Message)
-        Finally
             conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -98,9 +96,8 @@ Public Class dbEmpresa
                 conn.Close()
             End If
         Catch ex As Exception
-            MsgBox(ex.Message)
-        Finally
             conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -127,9 +124,8 @@ Public Class dbEmpresa
                 conn.Close()
             End If
         Catch ex As Exception
-            MsgBox(ex.Message)
-        Finally
             conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
