@@ -364,7 +364,8 @@ Public Class dbEstorno_Receitas
             ' returns.
             RetornoExtorno = GravarEstorno(dt_exclusao, "Baixa", contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, valor_pago, dt_pagamento)
             ' Details are written only when the header returned a positive id. If the header
-            ' returned 0 or -99, RetornoExtornoDet is set to "Erro", so the clearing below is skipped.
+            ' returned 0 or -99, RetornoExtornoDet is set to "Erro", so the clearing below is
+            ' skipped.
             If RetornoExtorno > 0 Then
                 RetornoExtornoDet = GravarEstornoDetalhes(RetornoExtorno, dt_exclusao.Date, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida)
             Else
