@@ -340,7 +340,6 @@ Public Class dbExclusao_Baixa
             CmdX.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             CmdX.Connection = conn
             CmdX.Transaction = tr
-            If conn.State = ConnectionState.Closed Then conn.Open()
             CmdX.ExecuteNonQuery()
             tr.Commit()
             ' The connection is closed here because GravaPagamentoParcelas opens and closes it for
