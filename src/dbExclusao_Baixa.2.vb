@@ -387,7 +387,6 @@ Public Class dbExclusao_Baixa
             cmd4.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             cmd4.Connection = conn
             cmd4.Transaction = tr
-            If conn.State = ConnectionState.Closed Then conn.Open()
             cmd4.ExecuteNonQuery()
             tr.Commit()
 
