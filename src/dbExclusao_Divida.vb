@@ -271,9 +271,6 @@ Public Class dbExclusao_Divida
             cmd.CommandText = query2
             cmd.ExecuteNonQuery()
             cmd.Transaction.Commit()
-        Catch
-            cmd.Transaction.Rollback()
-            Throw
         Finally
             conn.Close()
         End Try
