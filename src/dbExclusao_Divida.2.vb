@@ -219,19 +219,14 @@ Public Class dbExclusao_Divida
         comando.Parameters.Add("@cdsubdivida", SqlDbType.BigInt).Value = cdsubdivida
         comando.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim transacao As SqlClient.SqlTransaction = Nothing
         Try
-            transacao = conn.BeginTransaction()
-            comando.Transaction = transacao
+            comando.Transaction = conn.BeginTransaction()
             comando.ExecuteNonQuery()
             comando.CommandText = "DELETE FROM tb_cadastro_financeiro where sistema = @sistema and seqsistema = @cadastro and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida"
             comando.ExecuteNonQuery()
             comando.CommandText = "DELETE FROM tb_inclusao_divida where sistema = @sistema and seqsistema = @cadastro and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida"
             comando.ExecuteNonQuery()
-            transacao.Commit()
-        Catch
-            If transacao IsNot Nothing Then transacao.Rollback()
-            Throw
+            comando.Transaction.Commit()
         Finally
             conn.Close()
             comando.Dispose()
