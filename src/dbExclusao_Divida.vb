@@ -403,14 +403,9 @@ Public Class dbExclusao_Divida
             ' If no row matches, ExecuteScalar returns Nothing, and DBNull.Value is returned so
             ' that the due date is stored as NULL.
             Dim venc As Object = cmd.ExecuteScalar
-            If venc Is Nothing Then
-                conn.Close()
-                Return DBNull.Value
-            End If
-            Dim dvenc As Date = venc
             conn.Close()
 
-            Return dvenc
+            Return If(venc, DBNull.Value)
 
         Catch ex As Exception
             If conn.State <> ConnectionState.Closed Then conn.Close()
