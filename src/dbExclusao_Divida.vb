@@ -416,8 +416,8 @@ Public Class dbExclusao_Divida
 
     ''' <summary>
     ''' Returns False when no row matches or data_inscricao_divida is null or later than
-    ''' WkEncerrado.Value. It returns
-    ''' True when that date is on or before WkEncerrado.Value, and DBNull.Value if anything throws.
+    ''' WkEncerrado.Value. It returns True when that date is on or before WkEncerrado.Value, and
+    ''' DBNull.Value if anything throws.
     ''' </summary>
     Function VerificaEncerramento(ByVal sistema As String, ByVal cadastro As String, ByVal ano As String, ByVal mes As String, ByVal parcela As String, ByVal cddivida As String, ByVal cdsubdivida As String)
         Dim cmd As New SqlCommand("", conn)
