@@ -150,7 +150,6 @@ Public Class dbExclusao_Parcelamento
             da.SelectCommand.Parameters.Add("@sistema", SqlDbType.BigInt).Value = sistema
             da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
             da.Fill(ds)
-            FrmExclusao_Parcelamento.GridItens.Rows.Clear()
             ' Rows are built unbound and cells are added by position, so these twelve cells must
             ' stay in the same order as the grid's columns.
             For Each dr As DataRow In ds.Tables(0).Rows
