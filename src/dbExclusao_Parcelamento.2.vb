@@ -145,7 +145,6 @@ Public Class dbExclusao_Parcelamento
             Da.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
 
             Da.Fill(Ds)
-            FrmExclusao_Parcelamento.GridItens.Rows.Clear()
 
             For Each Dr In Ds.Tables(0).Rows
                 Row = New DataGridViewRow()
