@@ -170,6 +170,7 @@ Partial Public Class WebTests
 
     ' The open requests' attachments come from the portal's FTP server (stubs/Ftp): each file is
     ' downloaded, stored in tb_web_anexos and deleted there, and the request's emptied folder goes.
+    ' A request that sent no attachment has no folder there; the next request's still come.
     <Fact>
     Public Sub OpenRequestAttachmentsComeFromTheFtpServer()
         Dim pasta = Path.Combine(Path.GetTempPath(), "arrecadacao_ftp_" & PortaFtp)
@@ -177,26 +178,11 @@ Partial Public Class WebTests
         Directory.CreateDirectory(Path.Combine(pasta, "11444777000161"))
         File.WriteAllBytes(Path.Combine(pasta, "11444777000161", "contrato.pdf"), {37, 80, 68, 70, 0, 255})
         NoAr("Ftp", PortaFtp, pasta)
-        DatabaseFixture.Scalar("DELETE FROM tb_web_anexos; DELETE FROM tb_web_abertura; INSERT INTO tb_web_abertura (cpf_cnpj, status) VALUES ('11444777000161', 'aberto'); " &
+        DatabaseFixture.Scalar("DELETE FROM tb_web_anexos; DELETE FROM tb_web_abertura; INSERT INTO tb_web_abertura (cpf_cnpj, status) VALUES ('22333444000155', 'aberto'); INSERT INTO tb_web_abertura (cpf_cnpj, status) VALUES ('11444777000161', 'aberto'); " &
                                "UPDATE tb_configuracao_web_adm SET end_ftp_anexo = 'ftp://127.0.0.1:" & PortaFtp & "/', usuario_ftp_anexo = 'portal', senha_ftp_anexo = '" & CadSis.Crypt("segredo") & "'")
         Assert.Equal("", New dbFiscalWeb().ImportaAnexos())
         Assert.Equal(New Byte() {37, 80, 68, 70, 0, 255}, DatabaseFixture.Scalar("SELECT arquivo FROM tb_web_anexos WHERE cpfcnpj = '11444777000161' AND nome = 'contrato.pdf'"))
         Assert.False(Directory.Exists(Path.Combine(pasta, "11444777000161")))
-        DatabaseFixture.Scalar("DELETE FROM tb_web_anexos; DELETE FROM tb_web_abertura")
-    End Sub
-
-    ' A request that sent no attachment has no folder on the server; the next request's still come.
-    <Fact>
-    Public Sub RequestWithNoFolderDoesNotStopTheAttachments()
-        Dim pasta = Path.Combine(Path.GetTempPath(), "arrecadacao_ftp_" & PortaFtp)
-        If Directory.Exists(pasta) Then Directory.Delete(pasta, True)
-        Directory.CreateDirectory(Path.Combine(pasta, "11444777000161"))
-        File.WriteAllBytes(Path.Combine(pasta, "11444777000161", "contrato.pdf"), {37, 80, 68, 70})
-        NoAr("Ftp", PortaFtp, pasta)
-        DatabaseFixture.Scalar("DELETE FROM tb_web_anexos; DELETE FROM tb_web_abertura; INSERT INTO tb_web_abertura (cpf_cnpj, status) VALUES ('22333444000155', 'aberto'); INSERT INTO tb_web_abertura (cpf_cnpj, status) VALUES ('11444777000161', 'aberto'); " &
-                               "UPDATE tb_configuracao_web_adm SET end_ftp_anexo = 'ftp://127.0.0.1:" & PortaFtp & "/', usuario_ftp_anexo = 'portal', senha_ftp_anexo = '" & CadSis.Crypt("segredo") & "'")
-        Assert.Equal("", New dbFiscalWeb().ImportaAnexos())
-        Assert.Equal(New Byte() {37, 80, 68, 70}, DatabaseFixture.Scalar("SELECT arquivo FROM tb_web_anexos WHERE cpfcnpj = '11444777000161' AND nome = 'contrato.pdf'"))
         DatabaseFixture.Scalar("DELETE FROM tb_web_anexos; DELETE FROM tb_web_abertura")
     End Sub
 
