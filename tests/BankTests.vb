@@ -187,11 +187,9 @@ Public Class BankTests
         f.TxtCdDivida.Text = "0"
         f.TxtCdSubDivida.Text = "0"
         Assert.Equal({"Erro no registro\geração do pix da guia solicitada!"}, Caixas(Sub() f.BtCarne.PerformClick()))
-        f.TxtSeqSistemaFinal.Text = ""
         f.Close()
         Assert.Equal(1, CInt(Valor("select count(*) from tb_pix_controle where ano = 2047")))
         Assert.Equal(2301, CInt(Valor("select seqsistema from tb_pix_controle where ano = 2047")))
-        Sql("delete from tb_tipo_arrecadacao where id = " & tipo)
     End Sub
 
     ' Geração URL Pix API: the open installments of the year on a collection agreement get their Pix
