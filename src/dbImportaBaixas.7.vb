@@ -275,9 +275,12 @@ Partial Public Class dbImportaBaixas
                     Dim wdata_ate As Date = ws(2)
                     ' Both ends of the window are inclusive.
                     If (vencimento_original >= wdata_de And vencimento_original <= wdata_ate) Then
-                        DuplicaPagamento(contribuinte, sistema, seqsistema, ano, mes, _
+                        Dim wretorno As String = DuplicaPagamento(contribuinte, sistema, seqsistema, ano, mes, _
                                          parcela, cddivida, cdsubdivida, valor_original, _
                                          vencimento_original, valor_pago, pagamento, credito, id_banco)
+                        If wretorno <> "" Then
+                            Return wretorno
+                        End If
                     End If
                 End If
 
@@ -346,7 +349,7 @@ Partial Public Class dbImportaBaixas
             "and cddivida=@cddivida and cdsubdivida=@cdsubdivida"
             cmd2.Parameters.Add("@novo_cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             cmd2.Parameters.Add("@novo_nossonumero", SqlDbType.BigInt).Value = nosssonumero
-            cmd2.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
+            cmd2.Parameters.Add("@contribuinte", SqlDbType.BigInt).Value = contribuinte
             cmd2.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
             cmd2.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
             cmd2.Parameters.Add("@ano", SqlDbType.Int).Value = ano
@@ -392,9 +395,11 @@ Partial Public Class dbImportaBaixas
             cmd3 = Nothing
 
             ' Settles the new copy, using its nosso numero as the barcode and the second payment's
-            ' amount and dates. The result is not checked, so this method returns "" even when
-            ' Importar reports an error.
-            objBaixa.Importar(nosssonumero, pagamento, credito, valor_pago, id_banco_baixa, valor, "", vencimento, 3, "") ' 3 e a seq da fila_arquivo
+            ' amount and dates. When Importar reports an error, its text is returned.
+            Dim wmensagem As String = objBaixa.Importar(nosssonumero, pagamento, credito, valor_pago, id_banco_baixa, valor, "", vencimento, 3, "") ' 3 e a seq da fila_arquivo
+            If wmensagem <> "" Then
+                Return wmensagem
+            End If
 
             Return ""
         Catch ex As Exception
