@@ -14,12 +14,16 @@ Partial Public Class dbImportaBaixas
 
         cmd.Connection = conn
 
-        ' Opens only if closed, but the Close below runs either way, so a connection the caller
-        ' had open is closed on return.
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        ' When no row matches the id, ExecuteScalar returns Nothing, which becomes 0 here.
-        Dim resultado As Integer = cmd.ExecuteScalar
-        conn.Close()
+        Dim resultado As Integer
+        Try
+            ' Opens only if closed, but the Close below runs either way, so a connection the caller
+            ' had open is closed on return.
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            ' When no row matches the id, ExecuteScalar returns Nothing, which becomes 0 here.
+            resultado = cmd.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
 
         Return resultado
 
@@ -33,10 +37,14 @@ Partial Public Class dbImportaBaixas
 
         cmd.Connection = conn
 
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        ' When no row matches the id, the result is Nothing rather than an empty string.
-        resultado = cmd.ExecuteScalar
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            ' When no row matches the id, the result is Nothing rather than an empty string.
+            Dim valor As Object = cmd.ExecuteScalar
+            If Not IsDBNull(valor) Then resultado = valor
+        Finally
+            conn.Close()
+        End Try
 
         Return resultado
 
@@ -76,7 +84,7 @@ Partial Public Class dbImportaBaixas
             FrmImportaBaixas.CmbArrecadacao.ValueMember = "id"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
