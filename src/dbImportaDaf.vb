@@ -157,7 +157,7 @@ Public Class dbImportaDaf
             '****************************************************************************************************************
             '*** FILESTREAM PARA IMPORTACAO CABECALHO
             If System.IO.File.Exists(CAMINHO_ARQUIVO) Then
-                Dim s1 As New System.IO.StreamReader(CAMINHO_ARQUIVO)
+                Using s1 As New System.IO.StreamReader(CAMINHO_ARQUIVO)
                 Dim txt1 As String = ""
                 '*** LE PRIMAIRA LINHA DO ARQUIVO
                 txt1 = s1.ReadLine()
@@ -259,7 +259,7 @@ Public Class dbImportaDaf
                     End If
                     txt1 = s1.ReadLine()
                 End While
-                s1.Close()
+                End Using
                 ' The return is the header id as text. It is "" when the file does not exist and
                 ' "Erro na Importação" on any failure, so callers must tell these apart.
                 _pagGerado = _id_header
@@ -427,11 +427,12 @@ Public Class dbImportaDaf
         Dim wseq As Integer = 0
         Dim wcpf As String = ""
         ' The credit date is read once per header and applied to every instalment posted below.
-        Dim _DATA_CREDITO As Date = BuscaDataCredito(id)
+        Dim _DATA_CREDITO As Date
         '================================================
         Dim ds As New Data.DataSet
         Dim da As SqlDataAdapter
         Try
+            _DATA_CREDITO = BuscaDataCredito(id)
             da = New SqlDataAdapter("Select * from tb_simplesnacional_daf_det where id_daf = @id order by id", conn)
             da.SelectCommand.Parameters.Add("@id", SqlDbType.BigInt).Value = id
             da.Fill(ds)
@@ -455,9 +456,9 @@ Public Class dbImportaDaf
                 _wdatapag = row("data_arrecadacao")
 
                 ' This looks for the first instalment number not yet present for sistema 7,
-                ' starting at wcont. wcont is declared outside the row loop and is not reset, so
-                ' each row starts its search from the number the previous row used. A failed check
-                ' returns 0 and counts as free.
+                ' starting at wcont. wcont is reset to 1 for each row, so each row searches from
+                ' the first instalment number. A failed check returns 0 and counts as free.
+                wcont = 1
                 Do While True
 151:                wseq = Verificar_Parcela_Finan(7, _SEQSISTEMA, _ano, _mes, wcont, 0, 0)
                     If wseq <= 0 Then Exit Do
