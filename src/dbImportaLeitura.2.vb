@@ -27,7 +27,7 @@ Public Class dbImportaLeitura
             FrmImportaLeitura.CmbCodigo_Leiturista.DisplayMember = "coluna12"
             FrmImportaLeitura.CmbCodigo_Leiturista.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -216,10 +216,12 @@ Public Class dbImportaLeitura
         cmd.Parameters.Add("@leitura_anterior", SqlDbType.Int).Value = leitura_anterior
         cmd.Parameters.Add("@total_dias", SqlDbType.Int).Value = total_dias
         If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
-        cmd.ExecuteNonQuery()
-
-        ' The connection is closed after every row, so each row opens it again.
-        CadSis.conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            ' The connection is closed after every row, so each row opens it again.
+            CadSis.conn.Close()
+        End Try
     End Sub
 
     Public Sub Grava(ano_referencia As Integer, mes_referencia As Integer, leiturista As Integer, caminho As String, erro_importacao As String)
