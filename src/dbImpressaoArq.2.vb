@@ -158,7 +158,7 @@ Public Class dbImpressaoArq
             ' Encoding.Default is the system ANSI code page, so each accented letter takes one
             ' byte and the fixed widths in characters equal the widths in bytes. FileMode.Create
             ' overwrites an existing file.
-            Dim arquivo As New StreamWriter(New FileStream(saveFileDialog.FileName, FileMode.Create), System.Text.Encoding.Default)
+            Using arquivo As New StreamWriter(New FileStream(saveFileDialog.FileName, FileMode.Create), System.Text.Encoding.Default)
 
             '############################ BUSCA INFORMAÇÕES DO TIPO DE ARRECADAÇÃO ###########################################
             Dim dsTpArrecad As New DataSet
@@ -658,6 +658,7 @@ Public Class dbImpressaoArq
 
             ' Closing flushes the buffered writer, and without it the end of the file is lost.
             arquivo.Close()
+            End Using
 
             '#######################################################################################################################################
 
@@ -711,7 +712,11 @@ Public Class dbImpressaoArq
             dadosiptu += Space(50)
         End If
 
-        dadosiptu += Mid(BuscaContribuinte(linha_iptu("contribuinte")).ToString.PadRight(50, " "), 1, 50)
+        If Not Information.IsDBNull(linha_iptu("contribuinte")) Then
+            dadosiptu += Mid(BuscaContribuinte(linha_iptu("contribuinte")).ToString.PadRight(50, " "), 1, 50)
+        Else
+            dadosiptu += Space(50)
+        End If
 
         'IMOVEL
         If Not Information.IsDBNull(linha_iptu("compromissario")) Then
@@ -824,7 +829,7 @@ Public Class dbImpressaoArq
         If Not Information.IsDBNull(linha_iptu("valor_venal_territorial")) Then
             ' Price per square metre is venal value divided by area, rounded to 2 places. Both
             ' must be above zero, which avoids division by zero. Otherwise the field is 18 zeros.
-            If linha_iptu("valor_venal_territorial") > 0 And linha_iptu("terreno") > 0 Then
+            If linha_iptu("valor_venal_territorial") > 0 AndAlso Not Information.IsDBNull(linha_iptu("terreno")) AndAlso linha_iptu("terreno") > 0 Then
                 dadosiptu += Mid(Replace(CStr(System.Math.Round((linha_iptu("valor_venal_territorial") / linha_iptu("terreno")), 2)), ",", "").ToString.PadLeft(18, "0"), 1, 18)
             Else
                 dadosiptu += "000000000000000000"
@@ -882,7 +887,11 @@ Public Class dbImpressaoArq
         If Not Information.IsDBNull(linha_iptu("valor_venal_predial")) Then
             ' With a building value, the total is land plus building. Without one, it is the land
             ' value alone.
-            dadosiptu += Mid(Replace(CStr(linha_iptu("valor_venal_territorial") + linha_iptu("valor_venal_predial")), ",", "").ToString.PadLeft(18, "0"), 1, 18)
+            If Not Information.IsDBNull(linha_iptu("valor_venal_territorial")) Then
+                dadosiptu += Mid(Replace(CStr(linha_iptu("valor_venal_territorial") + linha_iptu("valor_venal_predial")), ",", "").ToString.PadLeft(18, "0"), 1, 18)
+            Else
+                dadosiptu += Mid(Replace(CStr(linha_iptu("valor_venal_predial")), ",", "").ToString.PadLeft(18, "0"), 1, 18)
+            End If
         Else
             If Not Information.IsDBNull(linha_iptu("valor_venal_territorial")) Then
                 dadosiptu += Mid(Replace(CStr(linha_iptu("valor_venal_territorial")), ",", "").ToString.PadLeft(18, "0"), 1, 18)
@@ -1571,7 +1580,7 @@ Public Class dbImpressaoArq
     End Function
 
     ''' <summary>
-    ''' Returns the active street name, Nothing when there is no active row, or "" on error.
+    ''' Returns the active street name, or "" when there is no active row or on error.
     ''' </summary>
     Function BuscaLogradouro(ByVal codigo As Integer)
         Dim concmd As New SqlCommand("", conn)
@@ -1585,7 +1594,7 @@ Public Class dbImpressaoArq
             conn.Close()
 
 
-            Return vlr
+            Return If(vlr, "")
         Catch ex As Exception
             Return ""
         End Try
@@ -1595,7 +1604,7 @@ Public Class dbImpressaoArq
     ''' <summary>
     ''' Returns land rate (0) and building rate (1). WkCodFirma 16 reads tributo 13 and any other
     ''' reads tributo 1. WkCodFirma 113 reads the tipo 1 'edificacao' item instead. Null columns
-    ''' stay 0. On a failure the function returns Nothing.
+    ''' stay 0. On a failure both rates are 0.
     ''' </summary>
     Function BuscaAliquota(ByVal exercicio As Integer)
         Try
@@ -1647,6 +1656,7 @@ Public Class dbImpressaoArq
 
             Return vetor
         Catch ex As Exception
+            Return New ArrayList(New Decimal() {0D, 0D})
 
 
         End Try
