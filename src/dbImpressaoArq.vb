@@ -180,7 +180,7 @@ Public Class dbImpressaoArq
             ' FileMode.Create replaces any existing file. Encoding.Default is the machine's ANSI
             ' code page; with a single-byte code page each accented character takes one byte, so
             ' the fixed character widths below are also byte widths.
-            Dim sw As New StreamWriter(New FileStream(saveFileDialog1.FileName, FileMode.Create), System.Text.Encoding.Default)
+            Using sw As New StreamWriter(New FileStream(saveFileDialog1.FileName, FileMode.Create), System.Text.Encoding.Default)
             Dim dst As New DataSet
             Dim adpt As New SqlClient.SqlDataAdapter("Select tb_tipo_arrecadacao.*,tb_cadbanc.banco as banc from tb_tipo_arrecadacao inner join tb_cadbanc on tb_tipo_arrecadacao.banco =  tb_cadbanc.id where tb_tipo_arrecadacao.id = @id", conn)
             adpt.SelectCommand.Parameters.Add("@id", SqlDbType.Int).Value = tipo_Arrecadacao
@@ -645,6 +645,7 @@ Public Class dbImpressaoArq
             ' Closing the writer flushes the buffered text to the file; only then is the success
             ' message built.
             sw.Close()
+            End Using
             arquivo_gerado = saveFileDialog1.FileName & " gerado com sucesso!"
         End If
         Return arquivo_gerado
@@ -692,7 +693,11 @@ Public Class dbImpressaoArq
         Else
             linha = linha & Space(50)
         End If
-        linha = linha & Mid(BuscaContribuinte(row("contribuinte")).ToString().PadRight(50, " "), 1, 50)
+        If Not IsDBNull(row("contribuinte")) Then
+            linha = linha & Mid(BuscaContribuinte(row("contribuinte")).ToString().PadRight(50, " "), 1, 50)
+        Else
+            linha = linha & Space(50)
+        End If
         If Not IsDBNull(row("compromissario")) Then
             linha = linha & Mid(row("compromissario").ToString().PadRight(50, " "), 1, 50)
         Else
@@ -858,7 +863,7 @@ Public Class dbImpressaoArq
         If Not IsDBNull(row("desconto_iptu")) Then
             ' The flag is "S" when desconto_iptu or desconto_tsu is positive. It is "N" otherwise,
             ' and also when desconto_iptu is null.
-            If row("desconto_iptu") > 0 Or row("desconto_tsu") > 0 Then
+            If row("desconto_iptu") > 0 OrElse (Not IsDBNull(row("desconto_tsu")) AndAlso row("desconto_tsu") > 0) Then
                 linha = linha & "S"
             Else
                 linha = linha & "N"
@@ -1434,7 +1439,7 @@ Public Class dbImpressaoArq
             End If
             nome = cmd.ExecuteScalar()
             conn.Close()
-            Return nome
+            Return If(nome, "")
         Catch ex As Exception
             Return ""
         End Try
@@ -1444,7 +1449,7 @@ Public Class dbImpressaoArq
     ''' (valor) and the building rate (valor_predial), with nulls left at 0. WkCodFirma decides
     ''' which row is read: 16 selects tributo 13, 113 selects tipo 1 and item 'edificacao' with no
     ''' tributo filter, and any other value selects tributo 1. On a missing row or an error, the
-    ''' Catch swallows the exception and the function returns Nothing.
+    ''' Catch swallows the exception and the function returns both rates as 0.
     ''' </summary>
     Public Function BuscaAliquota(exercicio As Integer)
         Try
@@ -1492,7 +1497,7 @@ Public Class dbImpressaoArq
             aliquota.Add(valor_predial)
             Return aliquota
         Catch ex As Exception
-
+            Return New ArrayList(New Decimal() {0D, 0D})
         End Try
     End Function
     ''' <summary>
