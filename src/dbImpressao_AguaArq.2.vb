@@ -11,8 +11,8 @@ Imports System.IO
 Public Class dbImpressao_AguaArq
     ''' <summary>
     ''' These are set only by LeituraAtual and read by GerarDisco right after calling it for each
-    ''' connection. LeituraAtual assigns them only when it finds a reading row, so otherwise they
-    ''' keep the values of the last connection that had one.
+    ''' connection. LeituraAtual clears them first and assigns them only when it finds a reading
+    ''' row, so otherwise they are empty.
     ''' </summary>
     Dim wDataLeitura As String = ""
     Dim wLeitura As String = ""
@@ -160,8 +160,8 @@ Public Class dbImpressao_AguaArq
     ''' <summary>
     ''' Creates a batch: the header row first, then one detail row with payment data for each
     ''' connection billed in exercicio/mes. Returns an empty string on success and "Erro" otherwise.
-    ''' The two steps run without a transaction, so a failure in the details leaves the header and
-    ''' the details already written in place.
+    ''' The two steps run without a transaction; when the details fail, the header and the details
+    ''' already written for lote are deleted again.
     ''' </summary>
     Public Function GerarArquivo(ByVal exercicio As Integer, ByVal mes As Integer, ByVal ordem As String, _
                                  ByVal lote As Integer, ByVal tipo_arrecadacao As Integer, ByVal mens1 As String, _
@@ -173,6 +173,9 @@ Public Class dbImpressao_AguaArq
             ' written only after the header exists.
             If res = "" Then
                 res = GravarDetalhes(exercicio, mes, lote, tipo_arrecadacao)
+                If res <> "" Then
+                    ApagarLote(lote)
+                End If
             Else
                 MsgBox("Erro na Gravação Header!")
             End If
@@ -182,6 +185,20 @@ Public Class dbImpressao_AguaArq
         End Try
 
     End Function
+
+    Private Sub ApagarLote(ByVal lote As Integer)
+        Try
+            Dim cmd As New Data.SqlClient.SqlCommand("DELETE FROM tb_agua_impressao_arq_detalhe WHERE lote = @lote; DELETE FROM tb_agua_impressao_arq WHERE lote = @lote", conn)
+            cmd.Parameters.Add("@lote", SqlDbType.Int).Value = lote
+            If conn.State = ConnectionState.Closed Then
+                conn.Open()
+            End If
+            cmd.ExecuteNonQuery()
+            conn.Close()
+        Catch ex As Exception
+            conn.Close()
+        End Try
+    End Sub
 
     Public Function GravarDetalhes(ByVal ano As Integer, ByVal mes As Integer, ByVal lote As Integer, ByVal tipo_arrecadacao As Integer)
         Try
@@ -283,8 +300,8 @@ Public Class dbImpressao_AguaArq
                 ' The string values are converted to the Double, Integer, Decimal and Date
                 ' parameters here, at the call, so a conversion failure is caught by this method
                 ' and not by GravarImpressaoArqDet. If no branch above matched, lista is still
-                ' empty and Item(2) throws. That ends the batch with "Erro" after the header has
-                ' already been written.
+                ' empty and Item(2) throws. That ends the batch with "Erro", and GerarArquivo then
+                ' deletes the header already written.
                 detalhe = GravarImpressaoArqDet(lote, contdor, tb.Item("seqsistema").ToString, tb.Item("contribuinte").ToString, _
                                                 tb.Item("cod_logradouro").ToString, tb.Item("numero").ToString, tb.Item("valor").ToString, _
                                                 tb.Item("vencimento").ToString, tb.Item("nossonumero").ToString, lista.Item(2).ToString, _
@@ -340,6 +357,7 @@ Public Class dbImpressao_AguaArq
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
@@ -417,7 +435,7 @@ Public Class dbImpressao_AguaArq
             ' Encoding.Default writes in the machine's ANSI code page. On a single-byte code page,
             ' the character widths counted with Len are also byte widths in the file.
             ' FileMode.Create replaces an existing file of the same name.
-            Dim file As New StreamWriter(New FileStream(dlgSalvar.FileName, System.IO.FileMode.Create), System.Text.Encoding.Default)
+            Using file As New StreamWriter(New FileStream(dlgSalvar.FileName, System.IO.FileMode.Create), System.Text.Encoding.Default)
 
             For Each tb As DataRow In tabela.Tables(0).Rows
                 ' Refresh repaints the indicator immediately, because the loop does not return to
@@ -1685,6 +1703,7 @@ Public Class dbImpressao_AguaArq
                 file.WriteLine(retorno)
             Next
             file.Close()
+            End Using
             retorno = dlgSalvar.FileName & " gerado com sucesso!"
         End If
         Return retorno
@@ -1778,7 +1797,7 @@ Public Class dbImpressao_AguaArq
 
     ''' <summary>
     ''' Loads the current month's reading, reading date and consumption into the class fields.
-    ''' Errors are swallowed and leave the fields unchanged.
+    ''' Errors are swallowed and leave the fields empty.
     ''' </summary>
     Public Sub LeituraAtual(ByVal exercicio As Integer, ByVal mes As Integer, ByVal cadastro As Double)
         Try
@@ -1786,6 +1805,9 @@ Public Class dbImpressao_AguaArq
             Dim dt As DataRow
             Dim tabela As New DataSet
 
+            wLeitura = ""
+            wDataLeitura = ""
+            wConsumo = ""
             da = New SqlDataAdapter("Select leitura,dataleitura,consumo from tb_cadleitura_agua where exercicio = @exercicio and mes = @mes and cadastro=@cadastro", conn)
             da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             da.SelectCommand.Parameters.Add("@mes", SqlDbType.Int).Value = mes
