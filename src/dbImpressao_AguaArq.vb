@@ -15,13 +15,12 @@ Imports System.IO
 Public Class dbImpressao_AguaArq
     ''' <summary>
     ''' Text of the bill month's reading date, written by LeituraAtual and read by GerarDisco right
-    ''' after that call. It is not reset between bills, so a bill with no reading row keeps the
-    ''' value left by the previous bill.
+    ''' after that call. It is cleared on each call, so a bill with no reading row gets empty text.
     ''' </summary>
     Dim wDataLeitura As String = ""
     ''' <summary>
     ''' Text of the bill month's meter reading, filled by LeituraAtual under the same rule as
-    ''' wDataLeitura: it is only overwritten when a reading row is found.
+    ''' wDataLeitura: it is cleared on each call and set when a reading row is found.
     ''' </summary>
     Dim wLeitura As String = ""
     ''' <summary>
@@ -307,16 +306,15 @@ Public Class dbImpressao_AguaArq
                 ' When no branch matched, arraybo is still empty and arraybo(2) throws, which ends
                 ' the whole loop through the Catch with "Erro". String column values are converted
                 ' to GravarImpressaoArqDet's parameter types on the way in.
-                wret = GravarImpressaoArqDet(lote, Sequencia, rowi.Item("seqsistema").ToString, rowi.Item("contribuinte").ToString, rowi.Item("cod_logradouro").ToString, rowi.Item("numero").ToString, rowi.Item("valor").ToString, rowi.Item("vencimento").ToString, rowi.Item("nossonumero").ToString, arraybo(2).ToString, WAGENCIA_CONVENIO, LINHADIGITAVEL, GBARRA, wbanc)
+                If GravarImpressaoArqDet(lote, Sequencia, rowi.Item("seqsistema").ToString, rowi.Item("contribuinte").ToString, rowi.Item("cod_logradouro").ToString, rowi.Item("numero").ToString, rowi.Item("valor").ToString, rowi.Item("vencimento").ToString, rowi.Item("nossonumero").ToString, arraybo(2).ToString, WAGENCIA_CONVENIO, LINHADIGITAVEL, GBARRA, wbanc) <> "" Then wret = "Erro"
                 ' Counter starting at 1, so the detail rows of a batch are numbered in the
                 ' delivery order of the query. GerarDisco later writes the lines in this order.
                 Sequencia = Sequencia + 1
                 ' Lets the form repaint and handle input between rows during long batches.
                 My.Application.DoEvents()
             Next
-            ' Only the last row's insert result comes back: a failure on an earlier row is
-            ' overwritten by later successes. A month with no bills returns the initial empty
-            ' string.
+            ' Any failed insert leaves "Erro" here, even when later rows succeed. A month with
+            ' no bills returns the initial empty string.
             Return wret
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -356,6 +354,7 @@ Public Class dbImpressao_AguaArq
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
 
@@ -455,7 +454,7 @@ Public Class dbImpressao_AguaArq
             ' Encoding.Default is the system ANSI code page, so an accented letter takes one byte
             ' and widths counted in characters stay fixed in bytes. FileMode.Create overwrites an
             ' existing file of the same name.
-            Dim sw As New StreamWriter(New FileStream(dlg.FileName, FileMode.Create), System.Text.Encoding.Default)
+            Using sw As New StreamWriter(New FileStream(dlg.FileName, FileMode.Create), System.Text.Encoding.Default)
 
             For Each row As DataRow In Tb.Tables(0).Rows
                 ' Shown and refreshed on every row so the loading picture paints even though the
@@ -876,7 +875,7 @@ Public Class dbImpressao_AguaArq
                     w_linha = w_linha & wleituraant
 
                     ' Must run before the next three fields, which read the class fields it fills.
-                    ' When no reading exists, those fields still hold the previous bill's values.
+                    ' When no reading exists, those fields hold empty text.
                     LeituraAtual(exercicio, mes, row.Item("cadastro"))
 
                     Dim wleituraatual As String = ""
@@ -1630,6 +1629,7 @@ Public Class dbImpressao_AguaArq
             Next
             ' Closing flushes the buffered lines to disk; the success text is only set after that.
             sw.Close()
+            End Using
             wret = dlg.FileName & " gerado com sucesso!"
         End If
         Return wret
@@ -1734,10 +1734,13 @@ Public Class dbImpressao_AguaArq
 
     ''' <summary>
     ''' Stores the bill month's reading, its date and its consumption as text in the class fields
-    ''' instead of returning them. The fields are only overwritten when a row is found, and errors
-    ''' are swallowed, so after a miss the caller sees what the last successful call left.
+    ''' instead of returning them. The fields are cleared first and set only when a row is found,
+    ''' and errors are swallowed, so after a miss the caller sees empty text.
     ''' </summary>
     Public Sub LeituraAtual(ByVal exercicio As Integer, ByVal mes As Integer, ByVal cadastro As Double)
+        wLeitura = ""
+        wDataLeitura = ""
+        wConsumo = ""
         Try
 
 

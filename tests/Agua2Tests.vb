@@ -521,15 +521,20 @@ Public Class Agua2Tests
         Assert.Equal(3D, N("select count(*) from tb_agua_impressao_arq_detalhe where lote = " & lote))
         Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_imp_agua.txt")
         IO.File.Delete(arquivo)
+        ' A bill whose month reading is gone prints no reading, not the previous bill's.
+        DatabaseFixture.Scalar("delete from tb_cadleitura_agua where exercicio = 2095 and mes = 3 and cadastro = 980003")
         Dim avisos = Caixas(Sub() f.Button1.PerformClick(), , Sub(d)
                                                       Todos(d).OfType(Of ComboBox).First(Function(c) c.Text.EndsWith("_imp_agua.txt")).Text = arquivo
                                                       Todos(d).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
                                                   End Sub)
         f.Close()
+        Leitura(980003, 3, 335, 35)
         Dim linhas = IO.File.ReadAllLines(arquivo, Text.Encoding.Default)
         Assert.Equal(arquivo & " gerado com sucesso!", avisos.Last())
         Assert.Equal(3, linhas.Length)
         Assert.StartsWith("980001".PadRight(25) & "9801".PadRight(25) & "Carla Cisterna", linhas(0))
+        Dim campo = linhas(1).IndexOf("216".PadRight(10))
+        Assert.Equal(Space(10), linhas(2).Substring(campo, 10))
     End Sub
 
     Private Shared Iterator Function Todos(c As Control) As IEnumerable(Of Control)
