@@ -46,7 +46,7 @@ Public Class dbInclusaoDebitoCredito
             My.Forms.FrmInclusaoDebitoCredito.cmbContribuinte.DisplayMember = "nome"
             My.Forms.FrmInclusaoDebitoCredito.cmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub AlimentaSistema()
@@ -179,6 +179,7 @@ Public Class dbInclusaoDebitoCredito
             Gravar = IDdoCodigoGerado
         Catch ex As Exception
             ' Any failure returns 0, the same value as an insert that affected no rows.
+            conn.Close()
             Gravar = 0
         End Try
     End Function
