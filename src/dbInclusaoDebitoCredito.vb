@@ -191,7 +191,7 @@ Public Class dbInclusaoDebitoCredito
     ''' exception, which is swallowed. The caller supplies only the business fields. The new id is
     ''' not returned; ObterUltimoID reads the highest id afterwards.
     ''' </summary>
-    Public Function Gravar(credito_debito As String, contribuinte As Long, sistema As Integer, seqsistema As Long, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer, nossonumero As String, vencimento As Date, pagamento As String, credito As String, valor_original As Decimal, valor_pago As Integer, valor_diferenca As Integer, observacao As String) As Integer
+    Public Function Gravar(credito_debito As String, contribuinte As Long, sistema As Integer, seqsistema As Long, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer, nossonumero As String, vencimento As Date, pagamento As String, credito As String, valor_original As Decimal, valor_pago As Decimal, valor_diferenca As Decimal, observacao As String) As Integer
 
         Try
             Dim Qtd As Integer = 0
@@ -270,7 +270,7 @@ Public Class dbInclusaoDebitoCredito
     ''' WkCodUsuario. The import columns are forced back to 0. Null handling for nossonumero,
     ''' pagamento and credito matches Gravar.
     ''' </summary>
-    Public Function Atualizar(id As Integer, credito_debito As String, contribuinte As Long, sistema As Integer, seqsistema As Long, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer, nossonumero As String, vencimento As Date, pagamento As String, credito As String, valor_original As Decimal, valor_pago As Integer, valor_diferenca As Integer, observacao As String) As Integer
+    Public Function Atualizar(id As Integer, credito_debito As String, contribuinte As Long, sistema As Integer, seqsistema As Long, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer, nossonumero As String, vencimento As Date, pagamento As String, credito As String, valor_original As Decimal, valor_pago As Decimal, valor_diferenca As Decimal, observacao As String) As Integer
 
         Try
             Dim Qtd As Integer = 0

@@ -201,8 +201,8 @@ Partial Public Class FinTests
         Assert.Equal(3, CInt(Valor("select count(distinct cdsubdivida) from tb_cadastro_financeiro_seq where seqsistema = 4101 and parcela = 1")))
     End Sub
 
-    ' Inclusão de débito e crédito: a credit is recorded for a debt, found on the consult screen and
-    ' printed on its report; one without type is refused.
+    ' Inclusão de débito e crédito: a credit is recorded for a debt with its cents, found on the
+    ' consult screen and printed on its report; one without type is refused.
     <Fact>
     Public Sub DebitoECredito()
         Sql("delete from tb_controle_debito_credito where contribuinte in (8101, 8102)")
@@ -221,17 +221,19 @@ Partial Public Class FinTests
         f.txtCodSubDivida.Text = "0"
         f.txtVencimento.Text = "10/01/2041"
         f.txtValor.Text = "100,00"
-        f.txtValorPago.Text = "130,00"
-        f.txtValorCredito.Text = "30,00"
+        f.txtValorPago.Text = "130,45"
+        f.txtValorCredito.Text = "30,45"
         f.txtObservacao.Text = "PAGO EM DOBRO A TAXA"
         Assert.Contains("Registro salvo com sucesso!", Caixas(Sub() f.BtSalvar.PerformClick()))
         Assert.Equal("C", CStr(Valor("select credito_debito from tb_controle_debito_credito where contribuinte = 8102")))
+        Assert.Equal(30.45D, CDec(Valor("select valor_diferenca from tb_controle_debito_credito where contribuinte = 8102")))
         ' An edit keeps the edited entry's id, even when a later entry exists.
         Dim id = f.txtID.Text
         Sql("insert into tb_controle_debito_credito (credito_debito, contribuinte) values ('D', 8101)")
         f.BtAlterar.PerformClick()
         Assert.Contains("Registro atualizado com sucesso!", Caixas(Sub() f.BtSalvar.PerformClick()))
         Assert.Equal(id, f.txtID.Text)
+        Assert.Equal(130.45D, CDec(Valor("select valor_pago from tb_controle_debito_credito where contribuinte = 8102")))
         Sql("delete from tb_controle_debito_credito where contribuinte = 8101")
         Dim c = Forms.FrmDebitoCredito
         c.Show()
@@ -243,7 +245,7 @@ Partial Public Class FinTests
         Dim r = Forms.FrmRelInclusaoDebitoCredito
         r.Show()
         Caixas(Sub() r.btnImprimir.PerformClick())
-        Assert.Matches("Crédito.*4102/2041/1/1/0/0.*100,00\s+130,00", StiReport.LastRenderedText)
+        Assert.Matches("Crédito.*4102/2041/1/1/0/0.*100,00\s+130,45", StiReport.LastRenderedText)
     End Sub
 
     ' Alteração do contribuinte financeiro: Ana's 2041 debts move to Bruno.
