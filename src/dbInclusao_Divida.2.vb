@@ -143,8 +143,7 @@ Public Class dbInclusao_Divida
     End Sub
 
     Sub AlimentaContribuinte()
-        ' Any load error is swallowed and the combo is left without data. The form gets no
-        ' indication of the failure.
+        ' Any load error is shown to the user in a message and the combo is left without data.
         Try
 
             ' Only taxpayers without an exclusion date are listed, ordered by name, so excluded
@@ -157,7 +156,7 @@ Public Class dbInclusao_Divida
             FrmInclusao_Divida.CmbContribuinte.DisplayMember = "nome"
             FrmInclusao_Divida.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -212,7 +211,7 @@ Public Class dbInclusao_Divida
             FrmInclusao_Divida.CmbSistema.DisplayMember = "coluna12"
             FrmInclusao_Divida.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -232,7 +231,7 @@ Public Class dbInclusao_Divida
             ' no item carries that value, so the user must pick a tributo explicitly.
             FrmInclusao_Divida.CmbTributo.SelectedValue = -1
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -268,6 +267,7 @@ Public Class dbInclusao_Divida
             Return ("")
 
         Catch ex As Exception
+            conn.Close()
             Return ("Erro")
         End Try
 
@@ -445,6 +445,7 @@ Public Class dbInclusao_Divida
             Return (id)
 
         Catch ex As Exception
+            conn.Close()
             Return ("Erro")
         End Try
     End Function
