@@ -313,10 +313,9 @@ Public Class dbInclusao_Divida
         Dim sugerido As Decimal = 0.0
         Dim endereco As String = ""
         Dim id As Integer = 0
-        Dim rmd As New Random
-        ' Random.Next(999) gives an integer from 0 to 998 inclusive, from a new Random seeded when
-        ' it is created in this call.
-        id = rmd.Next(999)
+        ' The id is taken from a new Guid's hash, masked to a non-negative Integer, so ids from
+        ' quick successive calls or from different users are not expected to repeat.
+        id = Guid.NewGuid().GetHashCode() And Integer.MaxValue
         Try
             endereco = ""
             contribuinte = contribuinte
