@@ -241,13 +241,13 @@ Public Class dbInconsistenciaValor
 
             End If
         End If
-        ' The year condition is always appended with " and", so it depends on an earlier condition
-        ' having already opened the WHERE clause.
+        ' The year condition is appended with " and", or with " where" when no earlier condition
+        ' has opened the WHERE clause.
         If FrmInconsistenciaValor.TxtAno.Text <> "" Then
             If wPagto = True Then
                 SelectSql = SelectSql & " and year(pagamento) = @anofiltro"
             Else
-                SelectSql = SelectSql & " and year(vencimento) = @anofiltro"
+                SelectSql = SelectSql & If(SelectSql.Contains(" where "), " and", " where") & " year(vencimento) = @anofiltro"
             End If
 
         End If
@@ -332,9 +332,9 @@ Public Class dbInconsistenciaValor
     End Sub
     ''' <summary>
     ''' Paid-amount variant of Gerar_Inconsistencia. For installments with a positive valor_pago, it
-    ''' compares valor with the sum of the breakdown rows paid on wpagamento. When the "estorna"
-    ''' checkbox is ticked, it also reverses the payment of each mismatched installment before
-    ''' recording the difference.
+    ''' compares valor with the sum of the breakdown rows paid on the installment's payment date
+    ''' (wpagamento when wPagto is set). When the "estorna" checkbox is ticked, it also reverses the
+    ''' payment of each mismatched installment before recording the difference.
     ''' </summary>
     Public Sub Gerar_Inconsistencia1(ByVal sistema As String, ByVal divida As Boolean, ByVal wPagto As Boolean, ByVal wpagamento As Date)
         Dim SelectSql As String = ""
@@ -343,7 +343,7 @@ Public Class dbInconsistenciaValor
         Dim Diferenca As Decimal = 0
         Delete_Temp(WkCodUsuario)
         If sistema <> Nothing Then
-            SelectSql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor from tb_cadastro_financeiro where sistema=@sistema"
+            SelectSql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,pagamento from tb_cadastro_financeiro where sistema=@sistema"
 
             If divida = True Then
                 SelectSql = SelectSql & " and not data_inscricao_divida is null"
@@ -352,7 +352,7 @@ Public Class dbInconsistenciaValor
                 SelectSql = SelectSql & " and pagamento = @pagamento"
             End If
         Else
-            SelectSql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor from tb_cadastro_financeiro"
+            SelectSql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,pagamento from tb_cadastro_financeiro"
             If divida = True Then
                 SelectSql = SelectSql & " where not data_inscricao_divida is null"
                 If wPagto = True Then
@@ -366,7 +366,7 @@ Public Class dbInconsistenciaValor
             End If
         End If
         ' Limits the installments to those with a positive paid amount.
-        SelectSql = SelectSql & " and valor_pago>0"
+        SelectSql = SelectSql & If(SelectSql.Contains(" where "), " and", " where") & " valor_pago>0"
         Dim dr As SqlDataAdapter = New SqlDataAdapter(SelectSql, conn)
         If sistema <> Nothing Then
             dr.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
@@ -378,9 +378,9 @@ Public Class dbInconsistenciaValor
         For Each myrow As DataRow In dsPesquisa.Tables(0).Rows
             somaFinanceiro = 0
             Diferenca = 0
-            ' The breakdown sum always filters on wpagamento, even when wPagto is False, so only
-            ' breakdown rows paid on that exact date are counted.
-            somaFinanceiro = SomaValorSeqPago(wpagamento, myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
+            ' The breakdown sum filters on wpagamento when wPagto is True, and otherwise on the
+            ' installment's own pagamento, so only breakdown rows paid on that date are counted.
+            somaFinanceiro = SomaValorSeqPago(If(wPagto OrElse IsDBNull(myrow("pagamento")), wpagamento, myrow("pagamento")), myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
             ' A paid installment with no breakdown rows paid on that date sums to 0. It is
             ' therefore always recorded here, with the full valor as the difference, and atualiza
             ' later creates its breakdown row.
@@ -441,7 +441,8 @@ Public Class dbInconsistenciaValor
     End Function
     ''' <summary>
     ''' Same as SomaValorSeq, but it counts only breakdown rows paid on the given date with a
-    ''' positive valor_pago. It still sums valor, not valor_pago.
+    ''' positive valor_pago, and a query error reaches the caller. It still sums valor, not
+    ''' valor_pago.
     ''' </summary>
     Public Function SomaValorSeqPago(ByVal pagamento As Date, ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer)
         Try
@@ -473,7 +474,7 @@ Public Class dbInconsistenciaValor
 
             Return somaValor
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
     ''' <summary>
@@ -716,7 +717,7 @@ Public Class dbInconsistenciaValor
 
             End If
         End If
-        SelectSql = SelectSql & " and valor_pago>0"
+        SelectSql = SelectSql & If(SelectSql.Contains(" where "), " and", " where") & " valor_pago>0"
         Dim dr As SqlDataAdapter = New SqlDataAdapter(SelectSql, conn)
         If sistema <> Nothing Then
             dr.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
@@ -741,7 +742,7 @@ Public Class dbInconsistenciaValor
                 If FrmInconsistenciaValor.chestorna.Checked = True Then
                     EstornaFinan(myrow("contribuinte"), myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
                 End If
-                Diferenca = myrow("valor") - somaFinanceiro
+                Diferenca = myrow("valor_pago") - somaFinanceiro
                 Gravar_Temp(myrow("contribuinte"), myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"), Diferenca)
             End If
             My.Application.DoEvents()

@@ -329,6 +329,12 @@ Public Class RelTests
         Dim texto = StiReport.LastRenderedText
         Assert.Matches("^\s+93\s+8001\s+2041\s+0\s+1\s+0/0\s+99103 - CARLA TESTE\s+1,50$", Linha(texto, "CARLA"))
         Assert.Contains("Parcelas inconsistentes: 1", texto)
+
+        ' No system chosen: the typed year alone filters the instalments.
+        f.TxtAno.Text = "2041"
+        Executar(Sub() Call New dbInconsistenciaValor().Gerar_Inconsistencia(Nothing, False, False, Today))
+        f.TxtAno.Text = ""
+        Assert.Equal(1.5D, CDec(Tabela("SELECT diferenca FROM tb_tmp_posicao WHERE seqsistema = 8001").Rows(0)(0)))
     End Sub
 
     ' "Atualizar valores" adds the difference to the breakdown row with the lowest tax, so the
