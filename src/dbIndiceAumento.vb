@@ -22,7 +22,7 @@ Public Class dbIndiceAumento
             FrmIndiceAumento.CmbSistema.ValueMember = "codigo"
 
         Catch x As Exception
-
+            MsgBox(x.Message)
         End Try
     End Sub
 
@@ -117,8 +117,8 @@ Public Class dbIndiceAumento
     End Sub
 
     ''' <summary>
-    ''' Returns the edificacao value for the registration and year. If no row matches, Rows(0)
-    ''' throws, and the exception is caught, returning 0.
+    ''' Returns the edificacao value for the registration and year. If no row matches, it
+    ''' returns 0; a query error is shown and also returns 0.
     ''' </summary>
     Function TipoCadastro(ByVal exercicio As Integer, ByVal cadastro As Double)
         Dim tipo As Integer = 0
@@ -131,6 +131,9 @@ Public Class dbIndiceAumento
 
             Dim ds As New DataSet
             da2.Fill(ds)
+            If ds.Tables(0).Rows.Count = 0 Then
+                Return 0
+            End If
             With ds.Tables(0).Rows(0)
                 If Not IsDBNull(.Item(0)) Then
                     tipo = .Item(0)
@@ -139,6 +142,7 @@ Public Class dbIndiceAumento
 
             Return tipo
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function
