@@ -59,7 +59,8 @@ Public Class dbIptuDuplicarCadastro
     ''' then holds the registration number, not the taxpayer code.
     ''' </summary>
     Public Sub AlimentaContribuinte()
-        ' Any failure is swallowed, so the combo keeps whatever data source it had before.
+        ' Any failure is reported in a message box, and the combo keeps whatever data source it had
+        ' before.
         Try
             Dim DadaAdapter As SqlDataAdapter = New SqlDataAdapter("SELECT tb_cadastro_iptu.exercicio, tb_cadastro_iptu.cadastro, tb_contribuinte.nome FROM tb_cadastro_iptu INNER JOIN tb_contribuinte ON tb_cadastro_iptu.contribuinte = tb_contribuinte.codigo where tb_cadastro_iptu.exercicio = @exercicio order by nome", CONN)
             DadaAdapter.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = WkExercicio
@@ -70,6 +71,7 @@ Public Class dbIptuDuplicarCadastro
             FrmIptuDuplicarCadastro.CmbContribuinte.DisplayMember = "nome"
             FrmIptuDuplicarCadastro.CmbContribuinte.ValueMember = "cadastro"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -143,7 +145,7 @@ Public Class dbIptuDuplicarCadastro
             End If
             Return endereco
         Catch dr As Exception
-            MsgBox(dr)
+            MsgBox(dr.Message)
             Return ""
         End Try
     End Function
