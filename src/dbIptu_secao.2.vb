@@ -334,7 +334,7 @@ Public Class dbIptu_secao
             Dim ds As New DataSet
             Dim comando As String
 
-            If logradouro = 0 Then
+            If logradouro = "" OrElse logradouro = 0 Then
                 comando = "SELECT codigo,exercicio,logradouro,face,secao,valor_territorial,valor_predial FROM tb_iptu_secao where exercicio = " & WkExercicio & " ORDER BY codigo"
             Else
 
