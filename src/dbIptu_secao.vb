@@ -176,8 +176,8 @@ Public Class dbIptu_secao
 
 
     ''' <summary>
-    ''' Loads the first row the server returns among codes greater than the current one. When no
-    ''' greater code exists, the form stays on the current record.
+    ''' Loads the nearest greater code: ascending order puts it in the first row. When no greater
+    ''' code exists, the form stays on the current record.
     ''' </summary>
     Sub MoveProximo(ByVal codigo As Integer)
         Try
@@ -192,7 +192,7 @@ Public Class dbIptu_secao
             If Ok > 0 Then
 
 
-                cmd.CommandText = "Select codigo from tb_iptu_secao where codigo > " & codigo
+                cmd.CommandText = "Select codigo from tb_iptu_secao where codigo > " & codigo & " order by codigo"
                 cmd.Connection = conn
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 Carregar(cmd.ExecuteScalar)
@@ -378,8 +378,8 @@ Public Class dbIptu_secao
             Dim ds As New DataSet
             Dim sqlSelectCmd As String
 
-            ' A value of 0 lists every section of the year. Any other value filters by street.
-            If logradouro = 0 Then
+            ' A value of 0 or "" lists every section of the year. Any other value filters by street.
+            If logradouro = "" OrElse logradouro = 0 Then
 
                 sqlSelectCmd = "SELECT codigo,exercicio,logradouro,face,secao,valor_territorial,valor_predial FROM tb_iptu_secao where exercicio = " & WkExercicio & " ORDER BY codigo"
             Else
