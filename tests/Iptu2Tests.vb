@@ -597,6 +597,9 @@ Public Class Iptu2Tests
         Forms.FrmItbi.Show()
         Call New dbItbi().Carregar(Valor("select max(numero_guia) from tb_itbi where cadastro = 810003"))
         Assert.Equal({#2081-06-15#, "M-81", "1.250,500000"}, {Forms.FrmItbi.TxtData_Transacao.Value, Forms.FrmItbi.TxtMatricula.Text, Forms.FrmItbi.TxtHectares.Text})
+        ' The search by its number lists it too, though nothing of it is posted yet.
+        Call New dbItbi().AlimentaGrid(Forms.FrmItbi.DtGrid, CStr(Valor("select max(numero_guia) from tb_itbi where cadastro = 810003")), "")
+        Assert.Equal(1, Forms.FrmItbi.DtGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         Forms.FrmItbi.Close()
     End Sub
 
