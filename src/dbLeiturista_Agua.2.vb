@@ -159,6 +159,8 @@ Public Class dbLeiturista_Agua
                 conn.Close()
             End If
         Catch ex As Exception
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     Sub MoveAnterior(ByVal codigo As Integer)
