@@ -357,8 +357,11 @@ Public Class dbLeiturista_Agua
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     ''' <summary>
