@@ -123,7 +123,7 @@ Public Class dbLogradouro
             Dim Cont As Integer = consulta.ExecuteScalar
             conn.Close()
             If Cont > 0 Then
-                consulta.CommandText = "Select codigo from tb_logradouro where dt_exclusao is null and codigo > " & codigo
+                consulta.CommandText = "Select codigo from tb_logradouro where dt_exclusao is null and codigo > " & codigo & " order by codigo"
                 consulta.Connection = conn
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 Carregar(consulta.ExecuteScalar)
