@@ -331,6 +331,8 @@ Public Class dbMaiores_Devedores
                     End If
 
 
+                Else
+                    valor_sugerido = valor
                 End If
 
                 ' One row per installment goes into tb_consulta_debito under the current user. The
