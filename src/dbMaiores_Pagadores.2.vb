@@ -311,6 +311,8 @@ Public Class dbMaiores_Pagadores
                     inscricao_divida = ""
                 End If
 
+                valor_sugerido = valor_pago + valor_correcao + valor_multa + valor_juros
+
 
                 ' Each paid row becomes one working-table row, stored in the order set by the
                 ' ORDER BY above. The paid amount goes into valor and the payment date into both
