@@ -100,7 +100,7 @@ Public Class dbMotivo_Cancelamento
             CadSis.conn.Close()
 
             If n > 0 Then
-                q.CommandText = "Select codigo from tb_motivo_cancelamento where codigo > " & codigo
+                q.CommandText = "Select codigo from tb_motivo_cancelamento where codigo > " & codigo & " order by codigo"
                 q.Connection = CadSis.conn
                 If CadSis.conn.State = ConnectionState.Closed Then
                     CadSis.conn.Open()
