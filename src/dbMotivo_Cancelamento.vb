@@ -78,8 +78,8 @@ Public Class dbMotivo_Cancelamento
     End Sub
     Public Sub MoveProximo(ByVal codigo As Integer)
         Try
-            ' Acts only when at least one code is above the current one, and loads the first code
-            ' the second query returns among those.
+            ' Acts only when at least one code is above the current one, and loads the lowest of
+            ' those.
             Dim cm As New SqlClient.SqlCommand("", conn)
             cm.CommandText = "Select count(*) from tb_motivo_cancelamento where codigo > " & codigo
             cm.Connection = conn
@@ -87,7 +87,7 @@ Public Class dbMotivo_Cancelamento
             Dim ct As Integer = cm.ExecuteScalar
             conn.Close()
             If ct > 0 Then
-                cm.CommandText = "Select codigo from tb_motivo_cancelamento where codigo > " & codigo
+                cm.CommandText = "Select codigo from tb_motivo_cancelamento where codigo > " & codigo & " order by codigo"
                 cm.Connection = conn
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 Carregar(cm.ExecuteScalar)
