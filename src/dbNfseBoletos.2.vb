@@ -138,8 +138,12 @@ Public Class dbNfseBoletos
         cmd.Parameters.Add("@cpfcnpj", SqlDbType.VarChar).Value = If(cpfcnpj, "")
         cmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim vlr As Integer = cmd.ExecuteScalar()
-        conn.Close()
+        Dim vlr As Integer
+        Try
+            vlr = cmd.ExecuteScalar()
+        Finally
+            conn.Close()
+        End Try
         If vlr = 0 Then
             Return "Erro"
         Else
