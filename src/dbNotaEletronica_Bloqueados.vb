@@ -170,7 +170,7 @@ Public Class dbNotaEletronica_Bloqueados
                     ' ConectaInternet reports success with an empty string, and only then is the
                     ' portal login updated.
                     If msg = "" Then
-                        incorporar_prestadores(cpfcnpj, tipo)
+                        msg = incorporar_prestadores(cpfcnpj, tipo)
                     End If
                 End If
             Else
