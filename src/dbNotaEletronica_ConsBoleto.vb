@@ -36,8 +36,12 @@ Public Class dbNotaEletronica_ConsBoleto
         ' Opens conn only if it is closed, but always closes it afterwards, even when it was
         ' already open before the call.
         If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim x As Integer = comand.ExecuteScalar()
-        conn.Close()
+        Dim x As Integer
+        Try
+            x = comand.ExecuteScalar()
+        Finally
+            conn.Close()
+        End Try
         If x = 0 Then
             Return "Erro"
         Else
@@ -155,7 +159,7 @@ Public Class dbNotaEletronica_ConsBoleto
     ''' the grid is bound to an empty table with these headers.
     ''' </summary>
     Public Sub CarregaDetalheBoleto(ByVal grid As DataGridView, ByVal nosso_numero As Integer)
-        ' Errors are swallowed, which leaves the grid unchanged.
+        ' Errors are shown and the grid is cleared, so no previous slip's invoices remain.
         Try
             Dim ds As New DataSet
 
@@ -192,7 +196,8 @@ Public Class dbNotaEletronica_ConsBoleto
             ' Fill mode lets the last column take any spare width of the grid.
             grid.Columns(3).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         Catch ex As Exception
-
+            grid.DataSource = Nothing
+            MsgBox(ex.Message)
         End Try
     End Sub
 
