@@ -33,8 +33,12 @@ Public Class dbNotaEletronica_Declaracao
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        Dim total As Integer = cmd.ExecuteScalar
-        conn.Close()
+        Dim total As Integer
+        Try
+            total = cmd.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
 
         If total = 0 Then
             Return "Erro"
