@@ -315,6 +315,7 @@ Public Class dbNotaEletronica_ExclusaoFaturamento
                     ' Request slips had their statuses reset above, so only the other kinds
                     ' continue here.
                     If nrnota = "solicitacao" Then
+                        conn_internet.Close()
                     Else
                         ' With no control-number list, every status-3 row of this taxpayer whose
                         ' emission date falls in the slip period is reset.
@@ -427,6 +428,7 @@ Public Class dbNotaEletronica_ExclusaoFaturamento
             End If
             Return ConfMsg
         Catch ex As Exception
+            conn_internet.Close()
             Return "Erro"
         End Try
     End Function
