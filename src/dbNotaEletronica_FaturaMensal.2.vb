@@ -206,8 +206,8 @@ Public Class dbNotaEletronica_FaturaMensal
             Dim CheckColumn As DataGridViewCheckBoxCell
             Dim linha As DataGridViewRow
 
-            ' Cleared only after Fill succeeds, so a failed query leaves the previous rows on
-            ' screen.
+            ' Cleared here after Fill succeeds; a failed query clears the rows in the handler
+            ' below.
             FrmNotaEletronica_FaturaMensal.GridItens.Rows.Clear()
 
             ' Cells are added in the grid's column order: seleciona, cpfcnpj, razaosocial, total.
@@ -237,7 +237,8 @@ Public Class dbNotaEletronica_FaturaMensal
             Next
 
         Catch ex As Exception
-
+            FrmNotaEletronica_FaturaMensal.GridItens.Rows.Clear()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -304,7 +305,7 @@ Public Class dbNotaEletronica_FaturaMensal
     ''' Records every document of one taxpayer that Fechamento is about to bill. It must run before
     ''' the StatusNF update there, because its query skips StatusNF '3' and would find nothing
     ''' afterwards. The filters match that update for the same tipo, so the recorded set is the set
-    ''' that gets marked. Returns "Erro" on any exception, and Fechamento does not read the result.
+    ''' that gets marked. Returns "Erro" on any exception or failed insert, and Fechamento stops on it.
     ''' </summary>
     Function GravaNotasFaturadas(ByVal Tipo As String, ByVal Nrnota As String, ByVal mes As String, ByVal ano As String, ByVal WDataini As Date, ByVal WDataFin As Date, ByVal cpfcnpj As String, ByVal nosso_numero As Double)
         Try
@@ -378,9 +379,9 @@ Public Class dbNotaEletronica_FaturaMensal
                 ' 0 and the current time in both date columns.
                 If Tipo <> "4" Then
 
-                    GravaNotas(Tipo, WDataini, WDataFin, cpfcnpj, dr("codigonf").ToString(), dr("numerocontrole").ToString(), nosso_numero)
+                    If GravaNotas(Tipo, WDataini, WDataFin, cpfcnpj, dr("codigonf").ToString(), dr("numerocontrole").ToString(), nosso_numero) = "Erro" Then Return "Erro"
                 Else
-                    GravaNotas(Tipo, Now, Now, cpfcnpj, 0, dr("numerocontrole").ToString(), nosso_numero)
+                    If GravaNotas(Tipo, Now, Now, cpfcnpj, 0, dr("numerocontrole").ToString(), nosso_numero) = "Erro" Then Return "Erro"
                 End If
 
             Next
@@ -574,7 +575,7 @@ Public Class dbNotaEletronica_FaturaMensal
                         End If
 
                         ' Must stay before the StatusNF update below.
-                        GravaNotasFaturadas(wtipo, nrnota, mes, ano, WDataIni, WDataFin, WCPF_CNPJ, nosso_numero)
+                        If GravaNotasFaturadas(wtipo, nrnota, mes, ano, WDataIni, WDataFin, WCPF_CNPJ, nosso_numero) = "Erro" Then Return "Erro"
 
                         ' Marks the billed documents with StatusNF '3'. AlimentaGrid and
                         ' GravaNotasFaturadas exclude that status, so a second run does not bill
@@ -820,16 +821,16 @@ Public Class dbNotaEletronica_FaturaMensal
                         conn_internet.Close()
                         cmd2.Dispose()
 
-                        GravaBoletos(WCPF_CNPJ, WIdTipoArrecadacao, WVencimento, total_arrecadacao, WDataIni, WDataFin, nosso_numero, parcela, wtipo, nrnota)
+                        If GravaBoletos(WCPF_CNPJ, WIdTipoArrecadacao, WVencimento, total_arrecadacao, WDataIni, WDataFin, nosso_numero, parcela, wtipo, nrnota) = "Erro" Then Return "Erro"
+
+900:                    dbgeral.GravarControleImpressao(nosso_numero, total_arrecadacao, WIdTipoArrecadacao)
 
                     Else
                         MsgBox("Erro no Cpf/Cnpj: " & WCPF_CNPJ & " problemas no cadastro ou código do contribuinte!")
                     End If
 
-' Skipped taxpayers jump here as well, so the print-control call runs once per checked row. For a
-' skipped row, nosso_numero still holds the last billed taxpayer's number, or 0.
+' Skipped taxpayers jump here and get no print-control entry.
 proximo:
-900:                dbgeral.GravarControleImpressao(nosso_numero, total_arrecadacao, WIdTipoArrecadacao)
 
                 End If
 
@@ -839,6 +840,7 @@ proximo:
 
         Catch ex As Exception
 
+            If conn_internet.State <> ConnectionState.Closed Then conn_internet.Close()
             Return "Erro"
 
         End Try
