@@ -120,8 +120,8 @@ Public Class dbNotaEletronica_FaturaMensal
     ''' Lists one grid row per taxpayer with the summed tax for the chosen source. Tipo 1 sums
     ''' VALORISSQN of issued invoices. Tipo 2 sums withheld items of TOMADOR bookkeeping, and tipo 3
     ''' sums non-withheld items of PRESTADOR bookkeeping. Tipo 4 sums declared services by
-    ''' competence month and year. Any other tipo leaves sql empty, so the fill fails and the empty
-    ''' catch leaves the grid untouched.
+    ''' competence month and year. Any other tipo leaves sql empty, so the fill fails and the catch
+    ''' empties the grid.
     ''' </summary>
     Public Sub AlimentaGrid(cpfcnpj As String, datainicial As Date, datafinal As Date, tipo As String, mes As String, ano As String, nrnota As String)
         Try
@@ -189,8 +189,8 @@ Public Class dbNotaEletronica_FaturaMensal
             End If
 
             da.Fill(ds)
-            ' The grid is cleared only after a successful fill, so a failed query keeps the
-            ' previous listing.
+            ' The grid is cleared here after a successful fill, and by the catch below after a
+            ' failed one.
             FrmNotaEletronica_FaturaMensal.GridItens.Rows.Clear()
             For Each Row As DataRow In ds.Tables(0).Rows
                 ' Cells are added in grid column order: selection check box, cpfcnpj, razaosocial,
@@ -217,7 +217,8 @@ Public Class dbNotaEletronica_FaturaMensal
                 wrow = Nothing
             Next
         Catch ex As Exception
-
+            FrmNotaEletronica_FaturaMensal.GridItens.Rows.Clear()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -449,6 +450,7 @@ Public Class dbNotaEletronica_FaturaMensal
             End If
             For Each Row As DataGridViewRow In FrmNotaEletronica_FaturaMensal.GridItens.Rows
                 If Row.Cells("seleciona").Value = True Then
+                    wKNossoNumero1 = 0
                     ' For example, a row total of 120.00 with a fee of 5.00 gives a slip value of
                     ' 125.00. The 120.00 is booked as sequence 1 and the 5.00 as sequence 99
                     ' below.
@@ -496,7 +498,7 @@ Public Class dbNotaEletronica_FaturaMensal
                         End If
                         ' The invoices must be logged before the update below. The logging query
                         ' excludes StatusNF '3', so it would find nothing once they are marked.
-                        GravaNotasFaturadas(wtipo, nrnota, mes, ano, WDataIni, WDataFin, wCpfcnpj, wKNossoNumero1)
+                        If GravaNotasFaturadas(wtipo, nrnota, mes, ano, WDataIni, WDataFin, wCpfcnpj, wKNossoNumero1) = "Erro" Then Return "Erro"
                         Dim cmd1 As New MySqlCommand("", conn_internet)
                         ' Each update repeats the filter used to list the invoices, restricted to
                         ' this taxpayer, and sets StatusNF to '3' so later listings leave those
@@ -710,16 +712,19 @@ Public Class dbNotaEletronica_FaturaMensal
                         ' billing.
                         MsgBox("Erro no Cpf/Cnpj: " & wCpfcnpj & " problemas no cadastro ou código do contribuinte!")
                     End If
-' All checked rows reach this label and the print-control call after it, whether they were billed,
-' skipped or rejected.
+' All checked rows reach this label, whether they were billed, skipped or rejected; only billed
+' rows record the print control after it.
 Pula:
 900:
-                    db.GravarControleImpressao(wKNossoNumero1, wtotal, WIdTipoArrecadacao)
+                    If wKNossoNumero1 <> 0 Then
+                        db.GravarControleImpressao(wKNossoNumero1, wtotal, WIdTipoArrecadacao)
+                    End If
                 End If
 
             Next
             Return ""
         Catch ex As Exception
+            conn_internet.Close()
             Return "Erro"
         End Try
     End Function

@@ -62,6 +62,29 @@ Partial Public Class NfseTests
         End Try
     End Sub
 
+    ' Fechamento Mensal: a listed provider that the local register shows as Simples Nacional is
+    ' passed over and gets no print-control entry; only Alfa's slip is recorded.
+    <Fact>
+    Public Sub PrestadorPuladoSemControleDeImpressao()
+        Try
+            Dim tipo = PrepararFaturamento()
+            Mysql(BaseWeb, "UPDATE cadfiscal SET regime = 'OUTROS', optantesimples = 'N' WHERE cpfcnpj = '" & Beta & "'")
+            Dim f = Forms.FrmNotaEletronica_FaturaMensal
+            f.Show()
+            f.CmbTipo.SelectedIndex = 0
+            f.TxtDataIni.Value = New Date(2041, 3, 1)
+            f.TxtDataFin.Value = New Date(2041, 3, 31)
+            f.Button1.PerformClick()
+            Assert.Equal(2, f.GridItens.Rows.Count)
+            f.CmbArrecadacao.SelectedValue = tipo
+            f.TxtVencimento.Value = New Date(2041, 4, 10)
+            Assert.Equal("Operação concluída com sucesso!", Caixas(Sub() f.BtGerar.PerformClick(), DialogResult.Yes).Last())
+            Assert.Equal(29D, CDec(Valor("select sum(valor_docto) from tb_controle_impressao")))
+        Finally
+            LimparFaturamento()
+        End Try
+    End Sub
+
     ' Extorno Fechamento Exclusão de Boletos: the reason is required, a paid slip stays, an unpaid
     ' one goes with its debt and its notes are open again.
     <Fact>
