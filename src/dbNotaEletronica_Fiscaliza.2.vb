@@ -54,7 +54,7 @@ Public Class dbNotaEletronica_Fiscaliza
             FrmNotaEletronica_Fiscaliza.CmbCadFiscal.DisplayMember = "razaosocial"
             FrmNotaEletronica_Fiscaliza.CmbCadFiscal.ValueMember = "cpfcnpj"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -192,11 +192,13 @@ Public Class dbNotaEletronica_Fiscaliza
 
                     ' Data Última Emissão - Inicio
                     Dim cmd As New MySqlCommand("", conn_internet)
-                    ' This compares the full dataemissao value with the cutoff, while the count
-                    ' query compares only date(dataemissao).
-                    SQL = "Select max(dataemissao) from notas_emitidas WHERE cpfcnpj = @cpfcnpj and dataemissao <= @data_limite"
+                    ' This compares only date(dataemissao) with the cutoff, as the count
+                    ' query does.
+                    SQL = "Select max(dataemissao) from notas_emitidas WHERE cpfcnpj = @cpfcnpj and date(dataemissao) <= @data_limite"
                     If status <> 9 Then
                         SQL &= " and statusnf = @status"
+                    Else
+                        SQL &= " and not statusnf is null"
                     End If
                     cmd.CommandText = SQL
                     cmd.Parameters.Add("cpfcnpj", MySqlDbType.VarChar, 14).Value = CpfCnpjEmitidas
