@@ -53,7 +53,7 @@ Public Class dbNotaEletronica_Fiscaliza
             FrmNotaEletronica_Fiscaliza.CmbCadFiscal.ValueMember = "cpfcnpj"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -173,7 +173,7 @@ Public Class dbNotaEletronica_Fiscaliza
                     Dim sqlCmd_UltimaNota As New MySqlCommand("", conn_internet)
                     ' The last issue date uses the same date limit and, when status is not 9, the
                     ' same status as the count, so it describes the same set of notes.
-                    sql_pbx = "Select max(dataemissao) from notas_emitidas WHERE cpfcnpj = @cpfcnpj and dataemissao <= @data_limite"
+                    sql_pbx = "Select max(dataemissao) from notas_emitidas WHERE cpfcnpj = @cpfcnpj and date(dataemissao) <= @data_limite"
                     If status <> 9 Then
                         sql_pbx += " and statusnf = @status"
                     End If
