@@ -226,6 +226,7 @@ Public Class dbNotaEletronica_ManutencaoNFS
             MsgBox("Gravado com sucesso!", MsgBoxStyle.Information)
 
         Catch ex As Exception
+            conn_internet.Close()
             MsgBox(ex.Message)
         End Try
 
@@ -444,11 +445,11 @@ Public Class dbNotaEletronica_ManutencaoNFS
                     ' Only the exact text "Sim" stores 1. Any other text stores 0.
                     sqlCMD.Parameters.Add("@iss_tomador", MySqlDbType.Int32).Value = IIf(grid.Rows(i).Cells(6).Value = "Sim", 1, 0)
                 Catch ex As Exception
-                    ' If the lookup throws, both columns get -1, including iss_tomador, which did
-                    ' not depend on the lookup. On reload, -1 shows as "Não" and as a blank city,
-                    ' since no IBGE code matches.
+                    ' If the lookup throws, the city column gets -1, while iss_tomador still
+                    ' follows cell 6. On reload, -1 shows as a blank city, since no IBGE code
+                    ' matches.
                     sqlCMD.Parameters.Add("@cidadeservico", MySqlDbType.VarChar).Value = -1
-                    sqlCMD.Parameters.Add("@iss_tomador", MySqlDbType.Int32).Value = -1
+                    sqlCMD.Parameters.Add("@iss_tomador", MySqlDbType.Int32).Value = IIf(grid.Rows(i).Cells(6).Value = "Sim", 1, 0)
                 End Try
 
                 If conn_internet.State = ConnectionState.Closed Then conn_internet.Open()
