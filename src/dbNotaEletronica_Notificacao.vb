@@ -14,7 +14,8 @@ Public Class dbNotaEletronica_Notificacao
 
     ''' <summary>
     ''' Returns how many provider credential rows exist for cpfcnpj, where 0 means none. Nothing is
-    ''' sent as an empty string. There is no Try, so connection or query errors reach the caller.
+    ''' sent as an empty string. Errors are not caught, so connection or query errors reach the
+    ''' caller.
     ''' </summary>
     Function VerificaChave(ByVal cpfcnpj As String)
         Dim sqlcommand As SqlCommand = New SqlCommand("", conn)
@@ -23,9 +24,12 @@ Public Class dbNotaEletronica_Notificacao
         sqlcommand.CommandText = "Select count(*) from tb_notaeletronica_senha_prestador where cpfcnpj = @cpfcnpj"
         sqlcommand.Parameters.AddWithValue("@cpfcnpj", If(cpfcnpj, ""))
         sqlcommand.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        preco = CInt(sqlcommand.ExecuteScalar())
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            preco = CInt(sqlcommand.ExecuteScalar())
+        Finally
+            conn.Close()
+        End Try
         Return preco
     End Function
 
@@ -40,9 +44,12 @@ Public Class dbNotaEletronica_Notificacao
         sqlcommand.CommandText = "Select count(*) from tb_cadastro_fiscal where cpfcnpj = @cpfcnpj"
         sqlcommand.Parameters.AddWithValue("@cpfcnpj", If(cpfcnpj, ""))
         sqlcommand.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        preco = CInt(sqlcommand.ExecuteScalar())
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            preco = CInt(sqlcommand.ExecuteScalar())
+        Finally
+            conn.Close()
+        End Try
 
         If preco = 0 Then
             Return "Erro"
