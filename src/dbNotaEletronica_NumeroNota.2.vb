@@ -25,7 +25,7 @@ Public Class dbNotaEletronica_NumeroNota
             FrmNotaEletronica_NumeroNota.CmbCadFiscal.ValueMember = "cpfcnpj"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -97,13 +97,13 @@ Public Class dbNotaEletronica_NumeroNota
                 ' ConectaInternet.
                 If host_name = "" Or sBanco = "" Or sUsuario = "" Or sSenha = "" Or sversao = "" Then
                     msg = "Parâmetros de configuração inválido!"
-                    Exit Try
+                    Return msg
                 End If
                 ' An empty message means the web connection was set up, and only then is the
                 ' placeholder invoice inserted.
                 msg = ConectaInternet(host_name, sUsuario, sSenha, sBanco, sPorta)
                 If msg = "" Then
-                    adicionar(cpfcnpj, nota)
+                    msg = adicionar(cpfcnpj, nota)
 
                 End If
             Else
