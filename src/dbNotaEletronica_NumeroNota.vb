@@ -35,7 +35,7 @@ Public Class dbNotaEletronica_NumeroNota
             FrmNotaEletronica_NumeroNota.CmbCadFiscal.DisplayMember = "razaosocial"
             FrmNotaEletronica_NumeroNota.CmbCadFiscal.ValueMember = "cpfcnpj"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -102,7 +102,7 @@ Public Class dbNotaEletronica_NumeroNota
     ''' <summary>
     ''' Reads the 'notaeletronica' row of tb_configuracao_web. It returns a configuration message
     ''' when that row is missing or a required field is blank, returns ConectaInternet's message
-    ''' when the connection fails, and returns "" otherwise.
+    ''' when the connection fails, and returns adicionar's result otherwise.
     ''' </summary>
     Public Function Incorporar(ByVal cpfcnpj As String, ByVal nota As Double)
 
@@ -144,7 +144,7 @@ Public Class dbNotaEletronica_NumeroNota
                     resultado = ConectaInternet(wkHostname, wkUsuario, wkSenha, wkBancoDados, wkPorta)
                     ' adicionar runs only when ConectaInternet returned an empty string.
                     If resultado = "" Then
-                        adicionar(cpfcnpj, nota)
+                        resultado = adicionar(cpfcnpj, nota)
                     End If
                 End If
 
