@@ -58,6 +58,7 @@ Public Class dbNotaEletronica_PagamentoBoletos
             conn_internet.Close()
             Return ""
         Catch ex As Exception
+            conn_internet.Close()
             Return "Erro"
         End Try
     End Function
