@@ -46,6 +46,7 @@ Public Class dbNotaEletronica_Senha_Prestador
             FrmNotaEletronica_Senha_Prestador.CmbCadFiscal.ValueMember = "cpfcnpj"
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -238,6 +239,8 @@ Public Class dbNotaEletronica_Senha_Prestador
                     End If
                 End If
 
+            Else
+                Return "Erro: CPF/CNPJ não encontrado"
             End If
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand("", conn_internet)
             cmd.CommandText = "delete from cadfiscal WHERE cpfcnpj = @cpfcnpj"
@@ -340,6 +343,8 @@ Public Class dbNotaEletronica_Senha_Prestador
             Return ""
         Catch ex As Exception
             Return "Erro: " & ex.Message
+        Finally
+            If conn_internet.State <> ConnectionState.Closed Then conn_internet.Close()
         End Try
     End Function
     Function contar_fr_usuario(ByVal cpfcnpj As String)
