@@ -309,7 +309,7 @@ Public Class dbNotaEletronica_SoliFechamento
                 bd = dr("data_base").ToString
                 username = dr("usuario").ToString
                 pass = Crypt(dr("senha"))
-                porta = Crypt(dr("porta"))
+                porta = dr("porta").ToString
                 versao = dr("versao").ToString
                 If hostname = "" Or bd = "" Or username = "" Or pass = "" Or versao = "" Then
                     respostaParam = "Parâmetros de configuração inválido!"
@@ -642,7 +642,9 @@ Public Class dbNotaEletronica_SoliFechamento
                     objGeral.GravarFinanceiroSeq(8, wid_cadastro, Year(WVencimento), Month(WVencimento), wnrparcela, 0, 0, 99, WMulta, WVencimento)
                 End If
 
-                GravaNotasFaturadas(wid, wtipo, cpfcnpj, wnr_guia)
+                If GravaNotasFaturadas(wid, wtipo, cpfcnpj, wnr_guia) <> "" Then
+                    Return "Erro Rotina Fechamento"
+                End If
 
                 Dim cmd_update As New MySqlCommand("", conn_internet)
                 ' Only invoices still at statusnf 0 are moved to 3. VerificaStatusWEB blocks a
@@ -816,9 +818,12 @@ Public Class dbNotaEletronica_SoliFechamento
                 cmd_ins.ExecuteNonQuery()
                 conn_internet.Close()
                 cmd_ins.Dispose()
-                GravaBoletos(cpfcnpj, WIdTipoArrecadacao, WVencimento, wtotal, wnr_guia, wnrparcela, wtipo, "solicitacao web", wid)
+                If GravaBoletos(cpfcnpj, WIdTipoArrecadacao, WVencimento, wtotal, wnr_guia, wnrparcela, wtipo, "solicitacao web", wid) <> "" Then
+                    Return "Erro Rotina Fechamento"
+                End If
             Else
                 MsgBox("Erro no Cpf/Cnpj: " & cpfcnpj & " problemas no cadastro ou código do contribuinte!")
+                Return "Erro Rotina Fechamento"
             End If
             ' Situacao 1 removes the request from VerificaSolicitacoes, which lists only situacao
             ' 0. The nosso número is stored as the guide and the total as the corrected value.
@@ -826,6 +831,7 @@ Public Class dbNotaEletronica_SoliFechamento
             objGeral.GravarControleImpressao(wnr_guia, wtotal, WIdTipoArrecadacao)
             Return ""
         Catch ex As Exception
+            conn_internet.Close()
             Return "Erro Rotina Fechamento"
         End Try
     End Function
@@ -1047,9 +1053,9 @@ Public Class dbNotaEletronica_SoliFechamento
             da.Fill(ds)
             For Each row As DataRow In ds.Tables(0).Rows
                 If Tipo <> "4" Then
-                    GravaNotas(Tipo, Now, Now, cpfcnpj, row("codigonf").ToString, row("id_encerramento").ToString, nosso_numero)
+                    If GravaNotas(Tipo, Now, Now, cpfcnpj, row("codigonf").ToString, row("id_encerramento").ToString, nosso_numero) <> "" Then Return "Erro"
                 Else
-                    GravaNotas(Tipo, Now, Now, cpfcnpj, 0, row("id_encerramento").ToString, nosso_numero)
+                    If GravaNotas(Tipo, Now, Now, cpfcnpj, 0, row("id_encerramento").ToString, nosso_numero) <> "" Then Return "Erro"
                 End If
             Next
             Return ""

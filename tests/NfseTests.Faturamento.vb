@@ -275,4 +275,24 @@ Partial Public Class NfseTests
         End Try
     End Sub
 
+    ' Solicitações de Fechamento: a request of a provider without its register codes is reported
+    ' and stays pending; it is not answered as released.
+    <Fact>
+    Public Sub SolicitacaoSemCadastroFicaPendente()
+        Try
+            Dim tipo = PrepararFaturamento()
+            Sql("update tb_cadastro_fiscal set contribuinte = 0 where cpfcnpj = '" & Alfa & "'")
+            Mysql(BaseWeb, "INSERT INTO tb_encerramento (wid, tipo, data_solicitacao, ano_ref, mes_ref, valor_total_iss, vencimento, cpfcnpj, situacao, status) VALUES (71, 1, '2041-04-02', 2041, 3, 29, '2041-04-10', '" & Alfa & "', 0, 'pendente');" &
+                  "INSERT INTO tb_encerramento_det (id_encerramento, numero_controle) VALUES (71, 901), (71, 902)")
+            Dim f = Forms.FrmNotaEletronica_SoliFechamento
+            f.Show()
+            f.Button1.PerformClick()
+            f.CmbArrecadacao.SelectedValue = tipo
+            Assert.Contains("Erro no Cpf/Cnpj: " & Alfa & " problemas no cadastro ou código do contribuinte!", Caixas(Sub() f.Button4.PerformClick(), DialogResult.Yes))
+            Assert.Equal(0, CInt(ValorWeb("SELECT situacao FROM tb_encerramento WHERE wid = 71")))
+        Finally
+            LimparFaturamento()
+        End Try
+    End Sub
+
 End Class
