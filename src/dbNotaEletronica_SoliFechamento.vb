@@ -140,7 +140,7 @@ Public Class dbNotaEletronica_SoliFechamento
             ' list.
             da.SelectCommand.Parameters.Add("@situacao", MySqlDbType.Int32).Value = 0
             da.Fill(ds)
-            FrmFiscalWeb.GridAbertura.Rows.Clear()
+            FrmNotaEletronica_SoliFechamento.GridItens.Rows.Clear()
 
             Dim dgvRow As DataGridViewRow
             For Each wrow As DataRow In ds.Tables(0).Rows
@@ -373,9 +373,9 @@ Public Class dbNotaEletronica_SoliFechamento
                     vdatabase = .Item("data_base").ToString
                     vusuario = .Item("usuario").ToString
                     vsenha = Crypt(.Item("senha"))
-                    ' Here the port, like the password, is read through Crypt rather than as plain
-                    ' text before being passed to ConectaInternet.
-                    vporta = Crypt(.Item("porta"))
+                    ' Here the port is read as plain text, while the password goes through Crypt,
+                    ' before both are passed to ConectaInternet.
+                    vporta = .Item("porta").ToString
                     vversao = .Item("versao").ToString
                     vmetodo = .Item("versao").ToString
                     vp_autenticacao = .Item("p_autenticacao").ToString
@@ -738,7 +738,7 @@ Public Class dbNotaEletronica_SoliFechamento
 
                 ' Records the linked documents locally while their web status is still 0, before
                 ' the update below changes it.
-                GravaNotasFaturadas(wid, wtipo, cpfcnpj, wnossonumero)
+                If GravaNotasFaturadas(wid, wtipo, cpfcnpj, wnossonumero) <> "" Then Throw New Exception("Erro GravaNotasFaturadas")
 
                 Dim cmd_2 As MySqlCommand
                 cmd_2 = New MySqlCommand("", conn_internet)
@@ -924,11 +924,11 @@ Public Class dbNotaEletronica_SoliFechamento
                 GravaBoletos(cpfcnpj, WIdTipoArrecadacao, WVencimento, wvalor_total, wnossonumero, parcela, wtipo, "solicitacao web", wid)
             Else
                 MsgBox("Erro no Cpf/Cnpj: " & cpfcnpj & " problemas no cadastro ou código do contribuinte!")
+                Return ""
             End If
 
-            ' Runs whether or not the taxpayer was found. In the not-found case wnossonumero is 0
-            ' and wcodigo_cedente is empty, and the request still moves to situacao 1 with status
-            ' 'guia liberada'.
+            ' Runs only when the taxpayer was found; otherwise the method returns above and the
+            ' request stays at situacao 0.
             atualiza_encerramento(wid, 1, "guia liberada", wcodigo_cedente, wvalor_total)
             objGeral.GravarControleImpressao(wnossonumero, wvalor_total, WIdTipoArrecadacao)
             Fechamento = ""
@@ -1167,9 +1167,9 @@ Public Class dbNotaEletronica_SoliFechamento
                 ' request id (id_encerramento) goes into the numero_controle argument, and both
                 ' dates are the current time.
                 If Tipo <> "4" Then
-                    GravaNotas(Tipo, Now, Now, cpfcnpj, CDbl(wrow("codigonf").ToString), CDbl(wrow("id_encerramento").ToString), nosso_numero)
+                    If GravaNotas(Tipo, Now, Now, cpfcnpj, CDbl(wrow("codigonf").ToString), CDbl(wrow("id_encerramento").ToString), nosso_numero) <> "" Then Return "Erro"
                 Else
-                    GravaNotas(Tipo, Now, Now, cpfcnpj, 0, CDbl(wrow("id_encerramento").ToString), nosso_numero)
+                    If GravaNotas(Tipo, Now, Now, cpfcnpj, 0, CDbl(wrow("id_encerramento").ToString), nosso_numero) <> "" Then Return "Erro"
                 End If
 
             Next
