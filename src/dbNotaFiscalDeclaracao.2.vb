@@ -217,6 +217,7 @@ Public Class dbNotaFiscalDeclaracao
             conn.Close()
             Return controle
         Catch ex As Exception
+            conn.Close()
             Return 0
         End Try
     End Function
@@ -493,6 +494,7 @@ Public Class dbNotaFiscalDeclaracao
 
             Dim com As New SqlCommand(SQL, conn)
             com.CommandTimeout = "999999999"
+            Adp.SelectCommand.CommandTimeout = com.CommandTimeout
             Try
                 If conn.State = ConnectionState.Closed Then conn.Open()
 
@@ -514,6 +516,8 @@ Public Class dbNotaFiscalDeclaracao
             Catch ex As Exception
 
             End Try
+
+            conn.Close()
 
             ' If the fill failed, the grid is still bound to the empty prebuilt table, so every
             ' column index below still exists.
@@ -637,8 +641,8 @@ Public Class dbNotaFiscalDeclaracao
             ' Sums the Total and TotalISS fields of every row in the grid table.
             For Each Dr As DataRow In Ds.Tables(0).Rows
                 total_os += 1
-                vl_total_os += Dr.Item("Total")
-                vl_total_iss += Dr.Item("TotalISS")
+                If Not IsDBNull(Dr.Item("Total")) Then vl_total_os += Dr.Item("Total")
+                If Not IsDBNull(Dr.Item("TotalISS")) Then vl_total_iss += Dr.Item("TotalISS")
             Next
             label1.Text = "Total de notas emitidas: " & total_os
             ' The format groups thousands with two decimals, using the current culture's
