@@ -467,7 +467,7 @@ Public Class dbNotificacao
         Catch ex As Exception
             MsgBox(ex.Message)
             Dim cmdDeleta As New SqlCommand("", conn)
-            cmdDeleta.CommandText = "DELETE FROM tb_notificacao_aviso WHERE id = @id"
+            cmdDeleta.CommandText = "DELETE FROM tb_notificacao_aviso_det WHERE id_notificacao_aviso = @id; DELETE FROM tb_notificacao_aviso WHERE id = @id"
             cmdDeleta.Parameters.Add("@id", SqlDbType.BigInt).Value = id
 
             If conn.State = ConnectionState.Closed Then
