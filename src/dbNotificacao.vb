@@ -424,8 +424,8 @@ Public Class dbNotificacao
 
     ''' <summary>
     ''' Next notice number for an exercise, counting only rows whose data_exclusao is null. If the
-    ''' highest is 57, it returns 58. With no rows, ExecuteScalar returns DBNull, assigning it to
-    ''' Integer throws, and the catch returns 1. The first notice of a year is therefore 1.
+    ''' highest is 57, it returns 58. With no rows, ExecuteScalar returns DBNull, which counts as 0,
+    ''' so the first notice of a year is 1. A failed query closes conn and passes the error on.
     ''' </summary>
     Public Function BuscaSequencial(wexercicio As Integer)
         Dim seq As Integer
@@ -441,14 +441,20 @@ Public Class dbNotificacao
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
             End If
-            seq = cm.ExecuteScalar
+            Dim r As Object = cm.ExecuteScalar
+            If IsDBNull(r) Then
+                seq = 0
+            Else
+                seq = r
+            End If
             seq = seq + 1
 
             conn.Close()
             Return seq
 
         Catch ex As Exception
-            Return 1
+            conn.Close()
+            Throw
 
         End Try
 
@@ -509,7 +515,7 @@ Public Class dbNotificacao
                         conn.Open()
                     End If
                     ' Each row runs as its own command with its own open and close, so rows
-                    ' inserted before a failure stay in tb_notificacao_aviso_det.
+                    ' inserted before a failure are removed by the error handler below.
                     comando.ExecuteNonQuery()
                     comando = Nothing
                     conn.Close()
@@ -523,10 +529,10 @@ Public Class dbNotificacao
             Return ""
         Catch ex As Exception
             MsgBox(ex.Message)
-            ' After showing the error, deletes the header created by Gravar, using the id passed
-            ' in. Detail rows already written for that id are not touched here.
+            ' After showing the error, deletes the detail rows already written and the header
+            ' created by Gravar, using the id passed in.
             Dim comando2 As New SqlCommand("", conn)
-            comando2.CommandText = "DELETE FROM tb_notificacao_aviso WHERE id = @id"
+            comando2.CommandText = "DELETE FROM tb_notificacao_aviso_det WHERE id_notificacao_aviso = @id; DELETE FROM tb_notificacao_aviso WHERE id = @id"
             comando2.Parameters.Add("@id", SqlDbType.BigInt).Value = id
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
