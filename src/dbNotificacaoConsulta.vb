@@ -20,7 +20,7 @@ Imports System.Windows.Forms
 Public Class dbNotificacaoConsulta
 
     ''' <summary>
-    ''' Fills the grid and formats its columns by position; the outer Try discards any error raised
+    ''' Fills the grid and formats its columns by position; the outer Try shows any error raised
     ''' while binding or formatting, so the caller gets no signal when the grid stays unbound.
     ''' </summary>
     Public Sub AlimentaGrid(ByVal grid As DevExpress.XtraGrid.GridControl, ByVal grid1 As DevExpress.XtraGrid.Views.Grid.GridView)
@@ -110,12 +110,14 @@ Public Class dbNotificacaoConsulta
             grid1.Columns.Item(7).Visible = True
             grid1.Columns.Item(7).OptionsColumn.AllowEdit = False
 
-            grid1.Columns.Item(8).Caption = ""
-            grid1.Columns.Item(8).Width = 80
-            grid1.Columns.Item(8).Visible = True
-            grid1.Columns.Item(8).OptionsColumn.AllowEdit = False
+            If grid1.Columns.Count > 8 Then
+                grid1.Columns.Item(8).Caption = ""
+                grid1.Columns.Item(8).Width = 80
+                grid1.Columns.Item(8).Visible = True
+                grid1.Columns.Item(8).OptionsColumn.AllowEdit = False
+            End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -154,6 +156,7 @@ Public Class dbNotificacaoConsulta
             cmB.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
+            conn.Close()
             Throw ex
         End Try
 
