@@ -21,6 +21,7 @@ Partial Public Class dbParcelamento
                 Return "S"
             End If
         Catch ex As Exception
+            conn.Close()
             Return ""
         End Try
     End Function
@@ -259,7 +260,7 @@ Partial Public Class dbParcelamento
                         Dim diaSemana As Integer = Weekday(vencimento)
                         If diaSemana = 1 Then dias = dias - 1
                         If diaSemana = 7 Then dias = dias - 2
-
+                        If dias < 0 Then dias = 0
                     End If
                     If chmulta Then
                         ' The fine is computed twice, once with no discount and once with
