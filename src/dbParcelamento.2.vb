@@ -271,7 +271,7 @@ Partial Public Class dbParcelamento
             x.Fill(ds)
 
             ' The grid is cleared only after Fill succeeds. If the query throws, the previous rows
-            ' stay on screen and the empty Catch hides the error.
+            ' stay on screen and the Catch shows the error message.
             FrmParcelamento.GridItens.Rows.Clear()
 
             For Each RowDS As DataRow In ds.Tables(0).Rows
@@ -571,6 +571,7 @@ Partial Public Class dbParcelamento
             SomarValorGrid()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
