@@ -75,7 +75,7 @@ nv0:
                     If diferenca <> 0 Then
                         ' When the total is too high, the excess is taken from correcao, then
                         ' multa, then juros of each selected row in grid order. No amount goes
-                        ' below zero.
+                        ' below zero in this step.
                         If diferenca > 0 Then
 
 
@@ -121,12 +121,12 @@ nv0:
 
                         Else 'SE FOR NEGATIVO
                             ' When the total is too low, the shortfall is added to the correcao of
-                            ' a selected row whose correcao is not negative.
+                            ' the first selected row, even when that correcao is negative.
                             diferenca = diferenca * -1
 
                             If diferenca <> 0 Then
 
-                                If Not (item.Cells("correcao").Value < 0) Then
+                                If diferenca > 0 Then
                                     item.Cells("correcao").Value = item.Cells("correcao").Value + diferenca
                                     diferenca = 0
                                 End If
@@ -141,6 +141,20 @@ nv0:
                 End If
 
             Next
+
+            ' What no selected row could absorb is taken from the correcao of the first
+            ' selected row, which may then go below zero.
+            If diferenca > 0 Then
+                For Each item As DataGridViewRow In FrmParcelamento.GridItens.Rows
+                    If item.Cells("seleciona").Value = True Then
+                        If diferenca > 0 Then
+                            item.Cells("correcao").Value = item.Cells("correcao").Value - diferenca
+                            item.Cells("corrigido").Value = item.Cells("valor").Value + item.Cells("correcao").Value + item.Cells("multa").Value + item.Cells("juros").Value
+                            diferenca = 0
+                        End If
+                    End If
+                Next
+            End If
 
             GoTo nv0
 
@@ -192,15 +206,15 @@ nv0:
                         If diferenca > 0 Then
 
                             If diferenca <> 0 Then
-                                If dr.Cells("desconto").Value > 0 Then
+                                If dr.Cells("desconto").Value >= 0 Then
                                     If Not (dr.Cells("desconto").Value < diferenca) Then
                                         ' Raising the discount lowers the row's corrigido, and so
                                         ' the total, by the same amount.
                                         dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
                                         diferenca = 0
                                     Else
-                                        diferenca = diferenca - dr.Cells("desconto").Value
-                                        dr.Cells("desconto").Value = 0
+                                        dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
+                                        diferenca = 0
                                     End If
 
                                 End If
@@ -271,13 +285,13 @@ nv0:
                         If diferenca > 0 Then
 
                             If diferenca <> 0 Then
-                                If dr.Cells("desconto").Value > 0 Then
+                                If dr.Cells("desconto").Value >= 0 Then
                                     If Not (dr.Cells("desconto").Value < diferenca) Then
                                         dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
                                         diferenca = 0
                                     Else
-                                        diferenca = diferenca - dr.Cells("desconto").Value
-                                        dr.Cells("desconto").Value = 0
+                                        dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
+                                        diferenca = 0
                                     End If
 
                                 End If
