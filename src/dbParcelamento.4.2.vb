@@ -198,6 +198,7 @@ Partial Public Class dbParcelamento
 
             Return nr_parcelamento
         Catch ex As Exception
+            conn_temp.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
@@ -269,6 +270,9 @@ Partial Public Class dbParcelamento
 
             ' The agreement row must be written before the Seq and Finan calls, because its
             ' returned number is the cadastro they record.
+            If valor_desconto = 0 And FrmParcelamento.TxtVlDesc.Text <> "0,00" Then
+                valor_desconto = FrmParcelamento.TxtVlDesc.Text
+            End If
             nr_parcelamento = GravaTbParcelamento(DtParcelamento, Vencimento, QtdParcela, contribuinte, 100, 0, FrmParcelamento.TxtValor.Text, _
                                   FrmParcelamento.TxtCorrecao.Text, FrmParcelamento.TxtMulta.Text, FrmParcelamento.TxtJuros.Text, _
                                   FrmParcelamento.TxtValorCorrigido.Text, id_DivParc, id_SubDivParc, desconto, _
@@ -280,6 +284,7 @@ Partial Public Class dbParcelamento
                 GravaParcelamentoDet(nr_parcelamento)
             Else
                 ' This early return skips GravaParcelamentoSeq, GravaFinan and the ledger updates.
+                conn_temp.Close()
                 Return "Erro"
             End If
 
@@ -297,10 +302,6 @@ Partial Public Class dbParcelamento
             AtualizaRegistrosFinan(DtParcelamento, id_DivParc, id_SubDivParc, nr_parcelamento)
             AtualizaRegistrosFinanSeq(DtParcelamento)
             conn_temp.Close()
-
-            If valor_desconto = 0 And FrmParcelamento.TxtVlDesc.Text <> "0,00" Then
-                valor_desconto = FrmParcelamento.TxtVlDesc.Text
-            End If
 
             Return nr_parcelamento
 
@@ -381,8 +382,12 @@ Partial Public Class dbParcelamento
                 End If
 
 
-                vComando.ExecuteNonQuery()
-                conn.Close()
+                Try
+                    vComando.ExecuteNonQuery()
+                Finally
+                    conn.Close()
+                    vComando.Dispose()
+                End Try
                 vComando = Nothing
             End If
         Next
