@@ -150,10 +150,10 @@ Partial Public Class dbParcelamento
         diferenca = total_honorario - honorario
 
         ' The whole gap goes to the first selected row whose fee is at least the gap; this pass
-        ' checks only seleciona, not divida. With a gap of 0.02 and fees 0.01 and 50.00, the
+        ' checks seleciona and a non-empty divida. With a gap of 0.02 and fees 0.01 and 50.00, the
         ' second row drops to 49.98.
         For Each dr As DataGridViewRow In FrmParcelamento.GridItens.Rows
-            If dr.Cells("seleciona").Value = True Then
+            If dr.Cells("seleciona").Value = True And dr.Cells("divida").Value <> "" Then
                 If dr.Cells("honorario").Value >= diferenca Then
                     dr.Cells("honorario").Value = dr.Cells("honorario").Value - diferenca
                     Exit For
@@ -191,7 +191,7 @@ Partial Public Class dbParcelamento
 
         diferenca = total_honorario - honorario
 
-        ' Unlike gera_honorario_grid, the gap row must also have a non-empty divida.
+        ' As in gera_honorario_grid, the gap row must also have a non-empty divida.
         For Each dr As DataGridViewRow In FrmParcelamento.GridItens.Rows
             If dr.Cells("seleciona").Value = True And dr.Cells("divida").Value <> "" Then
                 If dr.Cells("honorario").Value >= diferenca Then
@@ -388,6 +388,11 @@ Partial Public Class dbParcelamento
             FrmParcelamento.TxtWcddivida.Text = cdDivi
             FrmParcelamento.TxtWcdsubdivida.Text = cdSubDivi
 
+            ' This runs before GravaTbParcelamento, so the value set here is part of that call.
+            If valor_desconto = 0 And FrmParcelamento.TxtVlDesc.Text <> "0,00" Then
+                valor_desconto = FrmParcelamento.TxtVlDesc.Text
+            End If
+
             ' System 100 and record 0 mark this agreement as covering several records.
             cdParcelamento = GravaTbParcelamento(DtParcelamento, Vencimento, QtdParcela, contribuinte, 100, 0, FrmParcelamento.TxtValor.Text, FrmParcelamento.TxtCorrecao.Text, FrmParcelamento.TxtMulta.Text, FrmParcelamento.TxtJuros.Text, FrmParcelamento.TxtValorCorrigido.Text, cdDivi, cdSubDivi, desconto, valor_desconto, correcao_original, multa_original, juros_original, FrmParcelamento.TxtHonorario.Text)
 
@@ -401,6 +406,7 @@ Partial Public Class dbParcelamento
             Else
                 ' Returns before the sequence and ledger writes, which need the agreement number
                 ' as their key.
+                conn_temp.Close()
                 Return "Erro"
             End If
 
@@ -431,15 +437,11 @@ Partial Public Class dbParcelamento
 
             conn_temp.Close()
 
-            ' This runs after GravaTbParcelamento, so the value set here is not part of that call.
-            If valor_desconto = 0 And FrmParcelamento.TxtVlDesc.Text <> "0,00" Then
-                valor_desconto = FrmParcelamento.TxtVlDesc.Text
-            End If
-
             Return cdParcelamento
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            conn_temp.Close()
             Return "Erro"
         End Try
 
