@@ -234,7 +234,7 @@ Partial Public Class dbParcelamento
 
     ''' <summary>
     ''' Inserts one process link for an installment with situacao 0 and today's date. It returns ""
-    ''' on success. Exceptions are caught and turned into "Erro" with no message shown.
+    ''' on success. Exceptions are caught and turned into "Erro" after showing the message.
     ''' </summary>
     Public Function GravaProcessoParcelas(ByVal najuizamento As Integer, ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer,
                                              ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer,
@@ -265,6 +265,7 @@ Partial Public Class dbParcelamento
             conn.Close()
             Return ""
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
@@ -376,7 +377,11 @@ Partial Public Class dbParcelamento
                             If i = 4 Then
                                 Vencimento = "2026-12-21"
                             End If
-                            wv = Vencimento
+                            If i > 4 And vencimento_unico = False Then
+                                wv = Vencimento.AddMonths(i - 4)
+                            Else
+                                wv = Vencimento
+                            End If
 
                         End If
                         If i = 1 Then
