@@ -286,12 +286,14 @@ Partial Public Class dbParcelamento
                 ' is passed before element 0 in the argument order.
                 objGeral.GravarFinanceiroParc(contribuinte, sistema, seqsistema, dr("ano").ToString, dr("mes").ToString, dr("parcela").ToString, cddivida, cdsubdivida, dr("valor").ToString, dr("vencimento").ToString, wnparcelamento, Data_Inscricao_Divida, dr("correcao").ToString, dr("multa").ToString, dr("juros").ToString, dr("honorario").ToString, objNcertidao(1), objNcertidao(0), dr("desconto").ToString)
                 ' A non-zero element 2 links each new instalment to that proceeding, passing 0 for
-                ' correcao, multa and juros so only valor_parcela carries an amount. The "Erro"
-                ' result is not checked, so a failed link doesn't stop the loop. seqsistema goes
+                ' correcao, multa and juros so only valor_parcela carries an amount. An "Erro"
+                ' result is returned at the end but doesn't stop the loop. seqsistema goes
                 ' from Double to an Integer parameter, and a value outside Integer range throws
                 ' OverflowException, which the Catch below handles.
                 If objNcertidao(2) <> 0 Then
-                    GravaProcessoParcelas(objNcertidao(2), sistema, seqsistema, dr("ano").ToString, dr("mes").ToString, dr("parcela").ToString, cddivida, cdsubdivida, dr("valor").ToString, 0, 0, 0)
+                    If GravaProcessoParcelas(objNcertidao(2), sistema, seqsistema, dr("ano").ToString, dr("mes").ToString, dr("parcela").ToString, cddivida, cdsubdivida, dr("valor").ToString, 0, 0, 0) = "Erro" Then
+                        wmensagem = "Erro"
+                    End If
                 End If
             Next
             Return wmensagem
@@ -304,8 +306,7 @@ Partial Public Class dbParcelamento
     ''' <summary>
     ''' Inserts one tb_processo_parcelas row tying an instalment to proceeding najuizamento, with
     ''' situacao 0 and data_situacao set to today (the Date type drops the time). It returns "" on
-    ''' success and "Erro" on any exception without showing a message, so callers learn of a failure
-    ''' only through the return value.
+    ''' success and "Erro" on any exception after showing the message.
     ''' </summary>
     Public Function GravaProcessoParcelas(ByVal najuizamento As Integer, ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal valor_parcela As Decimal, ByVal correcao As Decimal, ByVal multa As Decimal, ByVal juros As Decimal)
         Try
@@ -334,6 +335,7 @@ Partial Public Class dbParcelamento
             conn.Close()
             Return ""
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
