@@ -284,7 +284,7 @@ Partial Public Class dbParcelamento
                     honorario_p = row("honorario_parcelamento").ToString
                 End If
 
-                tbl_tributos.Add(New classe_tributos(row("tributo").ToString, row("valor").ToString, correcao_proporcional, multa_proporcional, juros_proporcional, desconto_proporcional, valor_outros, honorario_proporcional, correcao_p, multa_p, juros_p, honorario_p, desconto_p))
+                tbl_tributos.Add(New classe_tributos(row("tributo").ToString, row("valor").ToString, correcao_proporcional, multa_proporcional, juros_proporcional, desconto_proporcional, outros_proporcional, honorario_proporcional, correcao_p, multa_p, juros_p, honorario_p, desconto_p))
             Next
 
             Dim correcao_soma As Decimal = 0
