@@ -152,7 +152,11 @@ Partial Public Class dbParcelamento
                             If wparcela = 4 Then
                                 Vencimento = "2026-12-21"
                             End If
-                            wvencimentoN = Vencimento
+                            If wparcela <= 4 Then
+                                wvencimentoN = Vencimento
+                            ElseIf vencimento_unico = False Then
+                                wvencimentoN = Vencimento.AddMonths(wparcela - 4)
+                            End If
                         End If
 
                         If wparcela = 1 Then
@@ -392,13 +396,13 @@ Partial Public Class dbParcelamento
                 .Parameters.Add("@desconto_parcelamento", SqlDbType.Decimal).Value = desconto_parcelamento
                 .Parameters.Add("@honorario_parcelamento", SqlDbType.Decimal).Value = honorario_parcelamento
                 ' Runs on conn_temp without opening it, so it relies on the connection
-                ' CriarTempTributos used; errors are swallowed, and a failed call leaves the
-                ' totals unchanged with no message.
+                ' CriarTempTributos used; errors are passed on to the caller, so totals are
+                ' never left short without notice.
                 .Connection = conn_temp
                 .ExecuteNonQuery()
             End With
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

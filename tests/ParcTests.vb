@@ -83,10 +83,11 @@ Public Class ParcTests
     ''' the debts looked up, the number of instalments chosen, confirmed and generated. Returns the
     ''' messages shown.
     ''' </summary>
-    Private Shared Function Parcelar(qtd As Integer, Optional vencimento As Date = #2/10/2078#, Optional cadastro As Integer = 922001, Optional manter As Boolean = False) As List(Of String)
+    Private Shared Function Parcelar(qtd As Integer, Optional vencimento As Date = #2/10/2078#, Optional cadastro As Integer = 922001, Optional manter As Boolean = False, Optional desconto As String = "0,00") As List(Of String)
         Dim f = Forms.FrmParcelamento
         Dim textos = Caixas(Sub()
                                 f.Show()
+                                f.TxtDesconto.Text = desconto
                                 f.TxtVencimento.Value = vencimento
                                 f.TxtDataParcelamento.Value = vencimento.AddDays(-9)
                                 f.TxtContribuinte.Text = "92201"
@@ -128,6 +129,21 @@ Public Class ParcTests
         Assert.Equal(30D, CDec(Scalar("select multa from tb_parcelamento where id = " & id)))
         Assert.Equal(2, CInt(Scalar("select count(*) from tb_parcelamento_det where id = " & id)))
         Assert.Equal(2, CInt(Scalar("select count(*) from tb_cadastro_financeiro where seqsistema = 922001 and cddivida = 0 and pagamento = '2078-02-01'")))
+    End Sub
+
+    ' Firm 60's campaign: an agreement made before 21/09/2026 with a discount has its first four
+    ' instalments on the campaign's dates and the next ones a month apart from the fourth.
+    <Fact>
+    Public Sub CampaignInstalmentsAfterTheFourthAreMonthly()
+        Debito(922001, 2076, 3, 600D)
+        Dim firma = CadSis.WkCodFirma
+        CadSis.WkCodFirma = 60
+        Try
+            Parcelar(6, New Date(2026, 9, 10), desconto:="10,00")
+        Finally
+            CadSis.WkCodFirma = firma
+        End Try
+        Assert.Equal("1:100,00@21/09/2026 2:100,00@20/10/2026 3:100,00@20/11/2026 4:100,00@21/12/2026 5:100,00@21/01/2027 6:100,00@21/02/2027", Parcelas())
     End Sub
 
     ' Parâmetros: the year's rule (two instalments at most) grants its discount on fine and
