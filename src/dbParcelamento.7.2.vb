@@ -133,6 +133,9 @@ Partial Public Class dbParcelamento
         ' for both divida codes. With nothing selected, both identifiers are 0.
         wok = SimularSeq(wsistema, wcadastro, Vencimento, wparcela, wparcela, QtdParcela, honorario)
         conn_temp.Close()
+        If wok <> "" Then
+            MsgBox("Erro ao calcular a simulação do parcelamento!")
+        End If
     End Sub
     Public Function SimularSeq(ByVal Sistema As Integer, ByVal SeqSistema As Double, ByVal Vencimento As Date, ByVal ParcCdDivida As Integer, ByVal ParcCdSubDivida As Integer, ByVal QtdParcela As Integer, honorario As Decimal)
         Dim reto As Object
