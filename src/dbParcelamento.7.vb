@@ -349,6 +349,9 @@ Partial Public Class dbParcelamento
                 ' installment amounts. Each call replaces the previous status in
                 ' wkAplicadoAtualiza.
                 wkAplicadoAtualiza = AtualizaValoresSeq(wk_sistema, wk_seqsistema, wk_ano, wk_mes, wk_parcela, wk_cddivida, wk_cdsubdivida, wk_valor, wk_valor_corrigido, wk_desconto, wk_juros, wk_multa, wk_correcao, 0, wk_honorario, wk_correcao_parcelamento, wk_multa_parcelamento, wk_juros_parcelamento)
+                If wkAplicadoAtualiza = "Erro" Then
+                    MsgBox("Erro ao distribuir os valores dos tributos da divida selecionada.")
+                End If
 
 
             End If
