@@ -217,17 +217,18 @@ Partial Public Class dbParcelamento
         If valor_do_desconto <> desconto Then
             ' Spreads the rounding gap between the total the user typed and the sum of per-row
             ' discounts. Example: typed 100.00, rows sum to 100.02, so dif = 0.02 is taken off the
-            ' first selected row whose discount is at least 0.02, and the total becomes 100.00.
-            ' When dif is negative, the first selected row always qualifies and the gap is added
+            ' first counted selected row whose discount is at least 0.02, and the total becomes 100.00.
+            ' When dif is negative, the first counted selected row always qualifies and the gap is added
             ' to it instead. Only one row is ever adjusted.
             Dim dif As Decimal = desconto - valor_do_desconto
             For Each tmp_dr As DataGridViewRow In FrmParcelamento.GridItens.Rows
-                If tmp_dr.Cells("seleciona").Value = True Then
+                If tmp_dr.Cells("seleciona").Value = True AndAlso (tmp_dr.Cells("divida").Value <> "" Or corrente = "S") Then
                     ' A row is skipped when its discount is smaller than dif, so a positive gap
                     ' never pushes a discount below zero. If no row qualifies, the total stays as
                     ' computed.
                     If Not CDec(tmp_dr.Cells("desconto").Value) < dif Then
                         tmp_dr.Cells("desconto").Value = CDec(tmp_dr.Cells("desconto").Value) - dif
+                        tmp_dr.Cells("corrigido").Value = CDec(tmp_dr.Cells("valor").Value) + CDec(tmp_dr.Cells("correcao").Value) + CDec(tmp_dr.Cells("multa").Value) + CDec(tmp_dr.Cells("juros").Value) - CDec(tmp_dr.Cells("desconto").Value)
                         desconto = desconto - dif
                         Exit For
                     End If
@@ -291,6 +292,7 @@ Partial Public Class dbParcelamento
             End If
 
         Catch ex As Exception
+            SplashScreenManager.CloseForm(False, True)
             MsgBox(ex.Message)
             Return ""
         End Try
@@ -353,8 +355,12 @@ Partial Public Class dbParcelamento
         ' The connection is opened only if closed, but it is always closed after the insert. A
         ' caller that had it open gets it back closed.
         If conn.State = ConnectionState.Closed Then conn.Open()
-        myCmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            myCmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+            myCmd.Dispose()
+        End Try
 
     End Sub
 End Class
