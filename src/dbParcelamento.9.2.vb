@@ -43,8 +43,12 @@ Partial Public Class dbParcelamento
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+            cmd.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -57,8 +61,11 @@ Partial Public Class dbParcelamento
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         ' Clearing the parameters is required before adding @usuario again; a duplicate name would
         ' make the second delete fail.
         cmd.Parameters.Clear()
@@ -67,8 +74,12 @@ Partial Public Class dbParcelamento
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+            cmd.Dispose()
+        End Try
         cmd = Nothing
     End Sub
     Public Sub CalculaParametrosSimulacao(ByVal qtd_parcela As Integer, _
