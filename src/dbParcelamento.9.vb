@@ -297,6 +297,7 @@ Partial Public Class dbParcelamento
                     ' first loop skipped.
                     If CDec(companhia.Cells("desconto").Value) >= diferenca Then
                         companhia.Cells("desconto").Value = CDec(companhia.Cells("desconto").Value) - diferenca
+                        companhia.Cells("corrigido").Value = CDec(companhia.Cells("valor").Value) + CDec(companhia.Cells("correcao").Value) + CDec(companhia.Cells("multa").Value) + CDec(companhia.Cells("juros").Value) - CDec(companhia.Cells("desconto").Value)
                         total_corrigido = total_corrigido - diferenca
                         Exit For
                     End If
@@ -376,6 +377,7 @@ Partial Public Class dbParcelamento
         Catch ex As Exception
             ' Any exception, including one from the database writes, is shown to the user and
             ' turns into an empty key, so callers must treat "" as failure.
+            DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm(False, True)
             MsgBox(ex.Message)
             Return ""
         End Try
