@@ -118,6 +118,7 @@ Partial Public Class dbParcelamento
             CadSis.conn.Close()
             Return quantregistros
         Catch ex As Exception
+            CadSis.conn.Close()
             Return 0
         End Try
     End Function
@@ -569,8 +570,12 @@ Partial Public Class dbParcelamento
         comando.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
         comando.Connection = CadSis.conn
         If CadSis.conn.State = System.Data.ConnectionState.Closed Then CadSis.conn.Open()
-        Dim quantregistros As Integer = comando.ExecuteScalar()
-        CadSis.conn.Close()
+        Dim quantregistros As Integer
+        Try
+            quantregistros = comando.ExecuteScalar()
+        Finally
+            CadSis.conn.Close()
+        End Try
         If quantregistros = 0 Then
             Return "Erro"
         End If
