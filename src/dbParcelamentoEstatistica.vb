@@ -16,7 +16,7 @@ Public Class dbParcelamentoEstatistica
             FrmParcelamentoEstatistica.CmbLei.DisplayMember = "lei"
             FrmParcelamentoEstatistica.CmbLei.ValueMember = "lei"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -148,7 +148,7 @@ Public Class dbParcelamentoEstatistica
 
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Sub ValorParcelado(ByVal data_inicial As Date, ByVal data_final As Date, ByVal lei As String)
