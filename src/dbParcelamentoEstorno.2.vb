@@ -80,7 +80,7 @@ Public Class dbParcelamentoEstorno
             sqladaptador.Fill(tabela)
             For Each linha As DataRow In tabela.Tables(0).Rows
                 If wvalor > 0 Then
-                    If wvalor > linha("valor") Then
+                    If wvalor >= linha("valor") Then
                         wvalor = wvalor - linha("valor")
                     Else
                         wvalortot = linha("valor")
@@ -101,7 +101,7 @@ Public Class dbParcelamentoEstorno
                             ' Rounding gap between the copied shares and the remainder, 0.01 in
                             ' the example above. It is positive when the copies came out too high.
                             wvalorPago = Wvalor_gravado - w_percent
-                            AlterarFinanceiroSeq(linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida"), wvalorPago)
+                            AlterarFinanceiroSeq(linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida") + 1, wvalorPago)
                         End If
                     End If
                 Else
@@ -127,7 +127,7 @@ Public Class dbParcelamentoEstorno
         Try
             ' SET valor = valor - @valor_atual. A positive diferenca lowers the row and a negative
             ' one raises it.
-            Dim cmm As New SqlCommand("Update top(1) tb_cadastro_financeiro_seq set valor = valor - @valor_atual where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida order by valor desc", conn)
+            Dim cmm As New SqlCommand("Update top(1) tb_cadastro_financeiro_seq set valor = valor - @valor_atual where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida and valor = (select max(valor) from tb_cadastro_financeiro_seq where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida)", conn)
             cmm.Parameters.Add("@valor_atual", SqlDbType.Decimal).Value = diferenca
             cmm.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
             cmm.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
@@ -875,8 +875,12 @@ Public Class dbParcelamentoEstorno
             endereco = contrib.Item("logradouro").ToString & ", N.º " & contrib.Item("numero").ToString
             bairro = contrib.Item("bairro").ToString
             complemento = contrib.Item("complemento").ToString
-            cidade = contrib.Item("cidade").ToString
-            estado = contrib.Item("uf").ToString
+            If Not IsDBNull(contrib.Item("cidade")) Then
+                cidade = contrib.Item("cidade").ToString
+            End If
+            If Not IsDBNull(contrib.Item("uf")) Then
+                estado = contrib.Item("uf").ToString
+            End If
             cep = contrib.Item("cep").ToString
             setor = ""
             quadra = ""
