@@ -87,7 +87,7 @@ Public Class dbParcelamentoEstorno
                     ' Worked case: valor_pago 150 against debts of 100, 80 and 50. The 100 is
                     ' covered and tv drops to 50. The 80 falls to the Else branch with tf 30. The
                     ' 50 arrives with tv 0 and is restored whole.
-                    If tv > dr("valor") Then
+                    If tv >= dr("valor") Then
                         tv = tv - dr("valor")
                     Else
                         ' The payment ends inside this debt. tf is what remains unpaid, and tv
@@ -100,8 +100,8 @@ Public Class dbParcelamentoEstorno
                         Dim opcp As Decimal = Math.Round(((tf * 100) / tm), 2)
                         ' data_inscricao_divida is a String parameter, so Date.Now is passed as
                         ' its text form. GravarFinanceiroInclusao converts it back to a date.
-                        GravarFinanceiroInclusao(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, tf, dr("vencimento"), Date.Now, Date.Now, 0)
-                        GravarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), opcp)
+                        If GravarFinanceiroInclusao(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, tf, dr("vencimento"), Date.Now, Date.Now, 0) <> "" Then Return "Erro"
+                        If GravarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), opcp) <> "" Then Return "Erro"
                         ' Each copied breakdown value is rounded separately, so the sum can miss
                         ' tf. With three rows of 10 at 33.33%, each copy is 3.33, so ts is 9.99
                         ' against a tf of 10.
@@ -109,18 +109,17 @@ Public Class dbParcelamentoEstorno
                         If ts <> tf Then
                             ' diferencap is ts - tf. In the example above it is -0.01, and because
                             ' AlterarFinanceiroSeq subtracts it, a negative difference raises a
-                            ' value. The call passes the debt's own cdsubdivida, not the + 1 key
-                            ' used for the copies.
+                            ' value. The call passes the + 1 key used for the copies.
                             diferencap = ts - tf
-                            AlterarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), diferencap)
+                            AlterarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, diferencap)
                         End If
                     End If
                 Else
                     ' The payment is already used up, so the debt comes back with its full valor.
                     ' Its breakdown is copied with percentage 0, which GravarFinanceiroSeq treats
                     ' as an unscaled copy.
-                    GravarFinanceiroInclusao(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, dr("valor"), dr("vencimento"), Date.Now, Date.Now, 0)
-                    GravarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), 0)
+                    If GravarFinanceiroInclusao(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, dr("valor"), dr("vencimento"), Date.Now, Date.Now, 0) <> "" Then Return "Erro"
+                    If GravarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), 0) <> "" Then Return "Erro"
                 End If
             Next
             Return ""
@@ -133,13 +132,13 @@ Public Class dbParcelamentoEstorno
 
     ''' <summary>
     ''' Applies a rounding correction to a single tb_cadastro_financeiro_seq row of the given key
-    ''' through an UPDATE TOP(1). The row's valor is reduced by diferenca, so a negative diferenca
-    ''' increases it. Nothing is returned to the caller.
+    ''' through an UPDATE TOP(1) of a row with the highest valor. The row's valor is reduced by
+    ''' diferenca, so a negative diferenca increases it. Nothing is returned to the caller.
     ''' </summary>
     Public Sub AlterarFinanceiroSeq(sistema As Integer, seqsistema As Double, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer, diferenca As Decimal)
-        Dim tributo As Object
+        Dim tributo As Object = DBNull.Value
         Try
-            Dim comm As New System.Data.SqlClient.SqlCommand("Update top(1) tb_cadastro_financeiro_seq set valor = valor - @valor_atual where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida order by valor desc", conn)
+            Dim comm As New System.Data.SqlClient.SqlCommand("Update top(1) tb_cadastro_financeiro_seq set valor = valor - @valor_atual where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida and valor = (select max(valor) from tb_cadastro_financeiro_seq where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida)", conn)
             comm.Parameters.Add("@valor_atual", SqlDbType.Decimal).Value = diferenca
             comm.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
             comm.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema

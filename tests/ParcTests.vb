@@ -205,6 +205,27 @@ Public Class ParcTests
         Assert.Equal(Today, CDate(Scalar("select data_cancelamento from tb_cadastro_financeiro where seqsistema = 922001 and cddivida > 0 and parcela = 2")))
     End Sub
 
+    ' Estorno: a first instalment that pays exactly the first debt leaves it settled; only the
+    ' second comes back, with its tax as it was.
+    <Fact>
+    Public Sub ReversalLeavesOutTheDebtThePaymentCovered()
+        Debito(922001, 2076, 3, 50D)
+        Debito(922001, 2076, 4, 50D)
+        Parcelar(2, New Date(2026, 10, 10))
+        Exec("update tb_cadastro_financeiro set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
+        Exec("update tb_cadastro_financeiro_seq set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
+        Dim e = Forms.FrmParcelamentoEstorno
+        Dim textos = Caixas(Sub()
+                                e.Show()
+                                e.TxtContribuinte.Text = "92201"
+                                e.Button1.PerformClick()
+                                e.Button5.PerformClick()
+                            End Sub)
+        e.Close()
+        Assert.Contains("Operação Concluída com Sucesso!", textos)
+        Assert.Equal("2076/4:50,00=50,00", Restaurados(922001))
+    End Sub
+
     ' The agreement's request prints with its values and its slips are asked for it; the query
     ' screen and the agreements' report list it with its debts.
     <Fact>
@@ -417,6 +438,14 @@ Public Class ParcTests
         c.Close()
         Assert.Equal({"1:67,65@10/02/2078", "2:67,65@10/03/2078"}, linhas)
     End Sub
+
+    ''' <summary>The debts a reversal brought back for a registration: year/month:value=sum of its taxes.</summary>
+    Private Shared Function Restaurados(cadastro As Integer) As String
+        Dim ds As New DataSet
+        Dim da As New SqlClient.SqlDataAdapter("select f.ano, f.mes, f.valor, (select isnull(sum(s.valor), 0) from tb_cadastro_financeiro_seq s where s.seqsistema = f.seqsistema and s.ano = f.ano and s.mes = f.mes and s.cddivida = 0 and s.cdsubdivida = f.cdsubdivida) as tributos from tb_cadastro_financeiro f where f.seqsistema = " & cadastro & " and f.cddivida = 0 and f.pagamento is null order by f.ano, f.mes", CadSis.conn)
+        da.Fill(ds)
+        Return String.Join(" ", ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("ano") & "/" & r("mes") & ":" & CDec(r("valor")).ToString("0.00") & "=" & CDec(r("tributos")).ToString("0.00")))
+    End Function
 
     ''' <summary>A rule of 2078 for IPTU, saved on FrmParcelamentoParametros as the clerk does.</summary>
     Private Shared Sub Regra(parcelas As Integer, descMulta As Decimal, descJuros As Decimal, limite As Decimal)
