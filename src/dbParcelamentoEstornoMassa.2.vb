@@ -125,7 +125,7 @@ Public Class dbParcelamentoEstornoMassa
             End Try
 
             ' If Fill failed, the DataSet has no table, Tables(0) throws, and the outer catch
-            ' silently leaves the grid as it was.
+            ' reports the error and leaves the grid as it was.
             grid.DataSource = dset
             grid.DataMember = dset.Tables(0).ToString
             grid1.ClearColumnsFilter()
@@ -241,7 +241,7 @@ Public Class dbParcelamentoEstornoMassa
             grid1.Columns(20).OptionsColumn.AllowEdit = False
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
         End Try
 
     End Sub
@@ -435,7 +435,7 @@ Public Class dbParcelamentoEstornoMassa
             ' third is recreated at 50 with its seq rows copied unchanged.
             For Each dr As DataRow In dsparcelamento.Tables(0).Rows
                 If subvalor_pago > 0 Then
-                    If subvalor_pago > dr("valor") Then
+                    If subvalor_pago >= dr("valor") Then
                         subvalor_pago = subvalor_pago - dr("valor")
                     Else
                         ' In this branch subvalor is at least subvalor_pago, which is above zero,
@@ -448,9 +448,9 @@ Public Class dbParcelamentoEstornoMassa
                         ' not by the amount.
                         subvalor_diferenca = Math.Round(((subvalor_total * 100) / subvalor), 2)
                         'gravar novo iten aqui - subvalor_total ano,mes,parcela,cddivida + 1
-                        GravarFinanceiroInclusao(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, subvalor_total, dr("vencimento"), Date.Now, Date.Now, 0)
+                        If GravarFinanceiroInclusao(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, subvalor_total, dr("vencimento"), Date.Now, Date.Now, 0) <> "" Then Return "Erro"
                         'atualiza o que pagou
-                        GravarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), subvalor_diferenca)
+                        If GravarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), subvalor_diferenca) <> "" Then Return "Erro"
                         'soma o seq
                         subvalor_seq = SomaValorSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1)
                         'verifica se os valores dao certo
@@ -460,15 +460,15 @@ Public Class dbParcelamentoEstornoMassa
                             ' Scaled seq rows are each rounded to 2 places, so their sum can miss
                             ' subvalor_total by a few cents. A positive difference is subtracted
                             ' and a negative one added through AlterarFinanceiroSeq.
-                            AlterarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), subdiferenca)
+                            AlterarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, subdiferenca)
                         End If
                     End If
                 Else
                     ' Debts reached after the payment is used up are recreated at full value.
                     ' Passing porcentagem 0 makes GravarFinanceiroSeq copy the seq values
                     ' unchanged.
-                    GravarFinanceiroInclusao(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, dr("valor"), dr("vencimento"), Date.Now, Date.Now, 0)
-                    GravarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), 0)
+                    If GravarFinanceiroInclusao(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida") + 1, dr("valor"), dr("vencimento"), Date.Now, Date.Now, 0) <> "" Then Return "Erro"
+                    If GravarFinanceiroSeq(dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), 0) <> "" Then Return "Erro"
                 End If
             Next
             Return ""
@@ -477,17 +477,20 @@ Public Class dbParcelamentoEstornoMassa
         End Try
     End Function
     ''' <summary>
-    ''' Changes only the largest seq row of the key, chosen by top(1) ordered by valor desc, by
-    ''' subtracting diferenca. A negative diferenca raises that row. Errors are swallowed.
+    ''' Changes only the largest seq row of the key, chosen by top(1) among those of the highest
+    ''' valor, by subtracting diferenca. A negative diferenca raises that row. Errors are swallowed.
     ''' </summary>
     Public Sub AlterarFinanceiroSeq(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal diferenca As Decimal)
-        Dim tributo
+        Dim tributo As Object = DBNull.Value
         Try
             Dim cmd1 As New SqlClient.SqlCommand("Update top(1) tb_cadastro_financeiro_seq " & _
                                                 "set valor = valor - @valor_atual " & _
                                                 "where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and " & _
                                                 "mes = @mes and parcela = @parcela and cddivida = @cddivida and " & _
-                                                "cdsubdivida = @cdsubdivida order by valor desc", conn)
+                                                "cdsubdivida = @cdsubdivida and valor = (select max(valor) from tb_cadastro_financeiro_seq " & _
+                                                "where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and " & _
+                                                "mes = @mes and parcela = @parcela and cddivida = @cddivida and " & _
+                                                "cdsubdivida = @cdsubdivida)", conn)
             cmd1.Parameters.Add("@valor_atual", SqlDbType.Decimal).Value = diferenca
             cmd1.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
             cmd1.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
