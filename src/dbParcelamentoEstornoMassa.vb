@@ -340,6 +340,9 @@ Public Class dbParcelamentoEstornoMassa
                             If dr = "" Then
                                 'da baixa do cadastro do parcelamento
                                 dr = atualizaParcelamento(id, Now.Date)
+                                If dr <> "" Then
+                                    MsgBox("Problemas na baixa do parcelamento, entre em contato com o suporte técnico! ID Parcelamento: " & id)
+                                End If
                             Else
                                 MsgBox("Problemas na geração da origem do débito, entre em contato com o suporte técnico! ID Parcelamento: " & id)
                             End If
@@ -459,7 +462,7 @@ Public Class dbParcelamentoEstornoMassa
                     ' covered, leaving 50, and nothing is written for it. Once the amount reaches
                     ' zero, as for the final 50 row, the Else branch copies the row and its
                     ' breakdown unchanged.
-                    If diferenca > row1.Item("valor") Then
+                    If diferenca >= row1.Item("valor") Then
                         diferenca = diferenca - row1.Item("valor")
                     Else
                         valor_corrigido = row1.Item("valor")
@@ -469,11 +472,10 @@ Public Class dbParcelamentoEstornoMassa
                         valor_original = row1.Item("valor") - diferenca
                         diferenca = 0
                         porcentagem_pago = Math.Round((valor_original * 100) / valor_corrigido, 2)
-                        ' The return values of these inserts are not checked, so a failed insert
-                        ' neither stops the loop nor changes the "" result.
-                        Me.GravarFinanceiroInclusao(row1.Item("contribuinte"), row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida") + 1, valor_original, row1.Item("vencimento"), Date.Now, Date.Now, 0)
+                        ' A failed insert stops the loop and makes the result "Erro".
+                        If Me.GravarFinanceiroInclusao(row1.Item("contribuinte"), row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida") + 1, valor_original, row1.Item("vencimento"), Date.Now, Date.Now, 0) <> "" Then Return "Erro"
                         'desta forma primeiro preciso gerar os fihos para depois fazer uma query para saber o valor total dos filhos deste débito que está sendo analisado, o subtraindo pelo valor original do pai
-                        Me.GravarFinanceiroSeq(row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida"), porcentagem_pago)
+                        If Me.GravarFinanceiroSeq(row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida"), porcentagem_pago) <> "" Then Return "Erro"
                         ' Sums the scaled child breakdown just written under cdsubdivida + 1;
                         ' because each row is rounded separately, the sum can differ from
                         ' valor_original.
@@ -487,16 +489,16 @@ Public Class dbParcelamentoEstornoMassa
                             ' 9.99, so diferenca_seq = -0.01, and AlterarFinanceiroSeq subtracts
                             ' -0.01, which adds a cent.
                             diferenca_seq = valor_seq - valor_original
-                            Me.AlterarFinanceiroSeq(row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida"), diferenca_seq)
+                            Me.AlterarFinanceiroSeq(row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida") + 1, diferenca_seq)
                         End If
 
 
                     End If
                 Else
                     'gerando o restante do débito que não foi pago com seus filhos
-                    Me.GravarFinanceiroInclusao(row1.Item("contribuinte"), row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida") + 1, row1.Item("valor"), row1.Item("vencimento"), Date.Now, Date.Now, 0)
+                    If Me.GravarFinanceiroInclusao(row1.Item("contribuinte"), row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida") + 1, row1.Item("valor"), row1.Item("vencimento"), Date.Now, Date.Now, 0) <> "" Then Return "Erro"
                     'copiando no financeiro_seq registro para registro sem alterar nada, desta forma já que se trata de débito não parcelado
-                    Me.GravarFinanceiroSeq(row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida"), 0)
+                    If Me.GravarFinanceiroSeq(row1.Item("sistema"), row1.Item("seqsistema"), row1.Item("ano"), row1.Item("mes"), row1.Item("parcela"), row1.Item("cddivida"), row1.Item("cdsubdivida"), 0) <> "" Then Return "Erro"
                 End If
             Next
             Return ""
@@ -505,14 +507,14 @@ Public Class dbParcelamentoEstornoMassa
         End Try
     End Function
     ''' <summary>
-    ''' Subtracts diferenca from valor through an update limited by top(1) on the matching seq rows,
-    ''' so a positive diferenca lowers the value and a negative one raises it. Any exception is
-    ''' swallowed, so the caller gets no sign of whether a row changed.
+    ''' Subtracts diferenca from valor through an update limited by top(1) to a matching seq row of
+    ''' the highest valor, so a positive diferenca lowers the value and a negative one raises it.
+    ''' Any exception is swallowed, so the caller gets no sign of whether a row changed.
     ''' </summary>
     Sub AlterarFinanceiroSeq(sistema As Integer, seqsistema As Integer, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer, diferenca As Decimal)
         Dim tributo As Object = DBNull.Value
         Try
-            Dim cmd As New SqlClient.SqlCommand("Update top(1) tb_cadastro_financeiro_seq set valor = valor - @valor_atual where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida order by valor desc", conn)
+            Dim cmd As New SqlClient.SqlCommand("Update top(1) tb_cadastro_financeiro_seq set valor = valor - @valor_atual where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida and valor = (select max(valor) from tb_cadastro_financeiro_seq where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida)", conn)
             cmd.Parameters.Add("@valor_atual", SqlDbType.Decimal).Value = diferenca
             cmd.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
             cmd.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema

@@ -393,6 +393,33 @@ Public Class ParcTests
         Assert.Equal(180D, CDec(Scalar("select sum(valor) from tb_cadastro_financeiro where contribuinte = 92201 and cddivida = 0 and pagamento is null")))
     End Sub
 
+    ' Estorno em massa: one agreement's paid instalment covers its first debt exactly; the
+    ' other's covers its first debt and 5,00 of a debt of three taxes of 10,00, which comes back
+    ' as 25,00 with taxes of 8,33 that the rounding cent brings to 25,00.
+    <Fact>
+    Public Sub ReversalsTogetherBringBackWhatIsUnpaidTaxByTax()
+        Debito(922001, 2076, 3, 50D)
+        Debito(922001, 2076, 4, 50D)
+        Debito(922002, 2076, 3, 20D)
+        Exec("insert into tb_tributos(exercicio,sistema,tributo,descricao) values (2076,2,2,'TAXA DE LIXO'),(2076,2,3,'TAXA DE LUZ')")
+        Exec("insert into tb_cadastro_financeiro(contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,vencimento,data_inscricao_divida) values (92201,2,922002,2076,4,1,0,0,30,'2076-04-10','2076-12-31')")
+        Exec("insert into tb_cadastro_financeiro_seq(sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,tributo,valor,vencimento) select 2,922002,2076,4,1,0,0,tributo,10,'2076-04-10' from tb_tributos where exercicio = 2076 and sistema = 2")
+        Parcelar(2, New Date(2026, 10, 10))
+        Parcelar(2, New Date(2026, 10, 10), 922002)
+        Exec("update tb_cadastro_financeiro set pagamento = '2026-10-10', valor_pago = valor where seqsistema in (922001, 922002) and cddivida > 0 and parcela = 1")
+        Dim m = Forms.FrmParcelamentoEstornoMassa
+        Dim textos = Caixas(Sub()
+                                m.Show()
+                                m.TxtContribuinte.Text = "92201"
+                                m.Button1.PerformClick()
+                                m.Button5.PerformClick()
+                            End Sub)
+        m.Close()
+        Assert.Contains("Estorno Efetuado com Sucesso!", textos)
+        Assert.Equal("2076/4:50,00=50,00", Restaurados(922001))
+        Assert.Equal("2076/4:25,00=25,00", Restaurados(922002))
+    End Sub
+
     ' Estatística: an agreement of 403,70 with its first instalment paid; the period's figures and
     ' their print.
     <Fact>
