@@ -41,6 +41,7 @@ Public Class dbParcelamento_Parametros
             FrmParcelamentoParametros.CmbSistema.DisplayMember = "coluna12"
             FrmParcelamentoParametros.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             clsC.Dispose()
         End Try
