@@ -168,7 +168,7 @@ Public Class dbPixBB
     End Function
     Private Function VerificaConexaoInternet() As Boolean
         Try
-            Dim ping As System.Net.NetworkInformation.Ping = New System.Net.NetworkInformation.Ping()
+            Using ping As System.Net.NetworkInformation.Ping = New System.Net.NetworkInformation.Ping()
             Dim pingAddress As String = "google.com"
             Dim buffer As Byte() = New Byte(31) {}
             Dim timeout As Integer = 1000
@@ -178,6 +178,7 @@ Public Class dbPixBB
             Dim pingReply As PingReply = ping.Send(pingAddress, timeout, buffer, pingOptions)
 
             Return (pingReply.Status = IPStatus.Success)
+            End Using
 
         Catch ex As Exception
             Return False
