@@ -241,13 +241,14 @@ Public Class dbPixBB
     Private Function VerificaConexaoInternet() As Boolean
 
         Try
-            Dim ping As New System.Net.NetworkInformation.Ping()
+            Using ping As New System.Net.NetworkInformation.Ping()
             Dim hostNameOrAddress As String = GetSetting("BWarrecadacao", "Padrao", "host_internet", "google.com")
             Dim buffer As Byte() = New Byte(31) {}
             Dim timeout As Integer = 1000
             Dim pingOptions As New System.Net.NetworkInformation.PingOptions()
             Dim reply As System.Net.NetworkInformation.PingReply = ping.Send(hostNameOrAddress, timeout, buffer, pingOptions)
             Return reply.Status = System.Net.NetworkInformation.IPStatus.Success
+            End Using
         Catch ex As Exception
             Return False
         End Try
