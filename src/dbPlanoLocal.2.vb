@@ -20,28 +20,30 @@ Public Class dbPlanoLocal
         Try
             limpar()
             Dim dSet As New DataSet
-            Dim dAdapter As New SqlClient.SqlDataAdapter("select top 1 * from tb_planolocal where exercicio = " & exercicio & " and (id_planodecontas > " & id_planodecontas & " or (id_planodecontas > " & id_planodecontas & " and ficha > " & ficha & ")) order by exercicio,id_planodecontas,ficha", conn)
+            Dim dAdapter As New SqlClient.SqlDataAdapter("select top 1 * from tb_planolocal where exercicio = " & exercicio & " and (id_planodecontas > " & id_planodecontas & " or (id_planodecontas = " & id_planodecontas & " and ficha > " & ficha & ")) order by exercicio,id_planodecontas,ficha", conn)
             dAdapter.Fill(dSet)
-            ' When there is no next row, Rows(0) throws and the Catch below discards it. The form
-            ' then stays blank instead of keeping the current entry.
+            ' When there is no next row, Rows(0) throws and the Catch below reloads the current
+            ' entry, so the form keeps it instead of staying blank.
             With dSet.Tables(0).Rows(0)
                 Carregar(.Item("exercicio").ToString, .Item("id_planodecontas").ToString, .Item("ficha").ToString)
             End With
         Catch ex As Exception
+            Carregar(exercicio, id_planodecontas, ficha)
         End Try
     End Sub
     Sub moveanterior(exercicio As Integer, id_planodecontas As Integer, ficha As Integer)
         Try
             limpar()
             Dim dSet As New DataSet
-            Dim dAdapter As New SqlClient.SqlDataAdapter("select top 1 * from tb_planolocal where exercicio = " & exercicio & " and (id_planodecontas < " & id_planodecontas & " or (id_planodecontas < " & id_planodecontas & " and ficha < " & ficha & ")) order by exercicio desc,id_planodecontas desc,ficha desc", conn)
+            Dim dAdapter As New SqlClient.SqlDataAdapter("select top 1 * from tb_planolocal where exercicio = " & exercicio & " and (id_planodecontas < " & id_planodecontas & " or (id_planodecontas = " & id_planodecontas & " and ficha < " & ficha & ")) order by exercicio desc,id_planodecontas desc,ficha desc", conn)
             dAdapter.Fill(dSet)
-            ' As in moveproximo, running past the first entry leaves the form cleared and raises
-            ' nothing.
+            ' As in moveproximo, running past the first entry reloads the current entry into the
+            ' form.
             With dSet.Tables(0).Rows(0)
                 Carregar(.Item("exercicio").ToString, .Item("id_planodecontas").ToString, .Item("ficha").ToString)
             End With
         Catch ex As Exception
+            Carregar(exercicio, id_planodecontas, ficha)
         End Try
     End Sub
     Sub MoveUltimo()
