@@ -36,9 +36,9 @@ Public Class dbPlanoLocal
             'seleciona o registro posterior ao da chave passada por parametro
             Dim ds As New DataSet
             ' Within the same year, TOP 1 with ascending order returns the first row by
-            ' id_planodecontas, then ficha, whose id_planodecontas is greater than the one passed.
-            ' From id 5, the next row loaded has id 6 or higher.
-            Dim da As New SqlClient.SqlDataAdapter("select top 1 * from tb_planolocal where exercicio = " & exercicio & " and (id_planodecontas > " & id_planodecontas & " or (id_planodecontas > " & id_planodecontas & " and ficha > " & ficha & ")) order by exercicio,id_planodecontas,ficha", conn)
+            ' id_planodecontas, then ficha, that comes after the key passed.
+            ' From id 5, the next row loaded has id 5 with a higher ficha, or id 6 or higher.
+            Dim da As New SqlClient.SqlDataAdapter("select top 1 * from tb_planolocal where exercicio = " & exercicio & " and (id_planodecontas > " & id_planodecontas & " or (id_planodecontas = " & id_planodecontas & " and ficha > " & ficha & ")) order by exercicio,id_planodecontas,ficha", conn)
             da.Fill(ds)
             Dim dr As DataRow
             dr = ds.Tables(0).Rows(0)
@@ -64,9 +64,9 @@ Public Class dbPlanoLocal
             limpar()
             'seleciona o registro anterior ao da chave passada por parametro
             Dim ds As New DataSet
-            ' Descending order makes TOP 1 the nearest row whose id_planodecontas is lower than
-            ' the one passed. From id 5, it loads the highest id below 5.
-            Dim da As New SqlClient.SqlDataAdapter("select top 1 * from tb_planolocal where exercicio = " & exercicio & " and (id_planodecontas < " & id_planodecontas & " or (id_planodecontas < " & id_planodecontas & " and ficha < " & ficha & ")) order by exercicio desc,id_planodecontas desc,ficha desc", conn)
+            ' Descending order makes TOP 1 the nearest row that comes before the key passed.
+            ' From id 5, it loads id 5 with a lower ficha, or else the highest id below 5.
+            Dim da As New SqlClient.SqlDataAdapter("select top 1 * from tb_planolocal where exercicio = " & exercicio & " and (id_planodecontas < " & id_planodecontas & " or (id_planodecontas = " & id_planodecontas & " and ficha < " & ficha & ")) order by exercicio desc,id_planodecontas desc,ficha desc", conn)
             da.Fill(ds)
             Dim dr As DataRow
             dr = ds.Tables(0).Rows(0)
