@@ -27,10 +27,11 @@ Public Class dbPlanodeContas
             mCmd.Fill(ds)
             Dim mReg As DataRow
             ' At the last code no row comes back, so Rows(0) fails; the form stays blank from
-            ' limpar and no error reaches the caller.
+            ' limpar and the error is shown.
             mReg = ds.Tables(0).Rows(0)
             Carregar(mReg("exercicio").ToString, mReg("codigo").ToString)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub moveanterior(ByVal exercicio As Integer, ByVal codigo As String)
@@ -47,6 +48,7 @@ Public Class dbPlanodeContas
             mReg = ds.Tables(0).Rows(0)
             Carregar(mReg("exercicio").ToString, mReg("codigo").ToString)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub MoveUltimo()
@@ -70,8 +72,12 @@ Public Class dbPlanodeContas
         ' The connection is shared, so it is opened only when closed and closed again afterwards.
         If conn.State = ConnectionState.Closed Then conn.Open()
         ' The count is the result: 0 means the code is free in that year.
-        Dim ResultadoSoma As Integer = mCmd.ExecuteScalar()
-        conn.Close()
+        Dim ResultadoSoma As Integer
+        Try
+            ResultadoSoma = mCmd.ExecuteScalar()
+        Finally
+            conn.Close()
+        End Try
         Return ResultadoSoma
     End Function
     Public Sub DeletaRegistro(ByVal exercicio As Integer, ByVal codigo As String)
@@ -80,8 +86,11 @@ Public Class dbPlanodeContas
         mCmd.Parameters.Add("@codigo", SqlDbType.VarChar, 20).Value = codigo
         mCmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        mCmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            mCmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     Sub Gravar(ByVal exercicio As Integer, ByVal codigo As String, ByVal descricao As String, ByVal id As String)
@@ -102,8 +111,11 @@ Public Class dbPlanodeContas
 
         mCmd.Parameters.Add("@descricao", SqlDbType.VarChar, 200).Value = descricao
         If conn.State = ConnectionState.Closed Then conn.Open()
-        mCmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            mCmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     Public Sub Carregar(ByVal exercicio As Integer, ByVal codigo As String)
