@@ -42,6 +42,7 @@ Public Class dbPlanodeContas
             rw = m_dataset.Tables(0).Rows(0)
             Carregar(rw("exercicio").ToString, rw("codigo").ToString)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -60,6 +61,7 @@ Public Class dbPlanodeContas
             rw = m_dataset.Tables(0).Rows(0)
             Carregar(rw("exercicio").ToString, rw("codigo").ToString)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -97,9 +99,12 @@ Public Class dbPlanodeContas
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        Dim contador As Integer = cr.ExecuteScalar()
-        conn.Close()
-        Return contador
+        Try
+            Dim contador As Integer = cr.ExecuteScalar()
+            Return contador
+        Finally
+            conn.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -114,8 +119,11 @@ Public Class dbPlanodeContas
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cr.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cr.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -140,8 +148,11 @@ Public Class dbPlanodeContas
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cr.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cr.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     ''' <summary>
