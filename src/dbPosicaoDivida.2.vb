@@ -27,7 +27,7 @@ Public Class dbPosicaoDivida
         Dim Vparaprogramar As Decimal = 0
         Dim Vdiferenca As Decimal = 0
         Dim Vnovo As Decimal = 0
-        ' Starts from an empty tb_tmp_posicao so rows from an earlier run are not mixed in.
+        ' Clears this user's rows in tb_tmp_posicao so rows from an earlier run are not mixed in.
         deletetmp()
 
         If CadSis.WkCodFirma = 96 Then
@@ -296,7 +296,7 @@ Public Class dbPosicaoDivida
                     strsql = "Select * from tb_cadastro_financeiro inner join tb_processo p on tb_cadastro_financeiro.ano_certidao = p.ano_certidao and tb_cadastro_financeiro.numero_certidao = p.n_certidao left outer join tb_processo_parcelas as processo on (tb_cadastro_financeiro.sistema = processo.sistema and tb_cadastro_financeiro.seqsistema=processo.seqsistema and tb_cadastro_financeiro.ano=processo.ano and tb_cadastro_financeiro.mes=processo.mes and tb_cadastro_financeiro.parcela=processo.parcela and tb_cadastro_financeiro.cddivida=processo.cddivida and tb_cadastro_financeiro.cdsubdivida=processo.cdsubdivida and p.najuizamento = processo.najuizamento) where p.data_extorno is null and not data_inscricao_divida is null and tb_cadastro_financeiro.parcela <> 0 and data_inscricao_divida BETWEEN @dataini and @datafin"
                 End If
             End If
-            If tipo = "Paga(s)" Then strsql = "Select * from tb_cadastro_financeiro where not data_inscricao_divida is null and (valor_pago <> 0 or not valor_pago is null) and pagamento BETWEEN @dataini and @datafin"
+            If tipo = "Paga(s)" Then strsql = "Select * from tb_cadastro_financeiro where not data_inscricao_divida is null and (valor_pago <> 0 and not valor_pago is null) and pagamento BETWEEN @dataini and @datafin"
             If tipo = "Cancelada(s)" Then strsql = "Select * from tb_cadastro_financeiro where not data_inscricao_divida is null and data_cancelamento BETWEEN @dataini and @datafin"
             If tipo = "Inscrita(s)" Then strsql = "Select * from tb_cadastro_financeiro where not data_inclusao_divida is null and data_inscricao_divida BETWEEN @dataini and @datafin"
             '* caso nao for parcelado nao mostrar registros com nr_parcelamento maior que 0
@@ -362,9 +362,9 @@ Public Class dbPosicaoDivida
                     End If
                 End If
                 wksistema = CInt(dt("sistema"))
-                ' GravarTemp's result is not checked, so a row whose insert fails is left out and
-                ' the loop goes on.
+                ' When GravarTemp fails, the run stops with a message and returns "Erro".
                 result = GravarTemp(dt("contribuinte"), wksistema, dt("seqsistema"), CInt(dt("ano")), CInt(dt("mes")), CInt(dt("parcela")), CInt(dt("cddivida")), CInt(dt("cdsubdivida")), dt("data_inscricao_divida"))
+                If result = "Erro" Then Throw New Exception("Erro ao gravar o temporário!")
 CTL:
 100:
                 ' DoEvents keeps the form repainting during long loops. It also lets other form
@@ -454,7 +454,7 @@ CTL:
         Return ""
     End Function
     ''' <summary>
-    ''' Clears every row of all users, even though rows are written and read per usuario. The
+    ''' Clears only the current user's rows, as rows are written and read per usuario. The
     ''' connection is closed at the end even if it was open on entry. A failure is only shown in a
     ''' message box, and the caller carries on.
     ''' </summary>
@@ -464,7 +464,8 @@ CTL:
         Try
             If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
             sqldel.Connection = CadSis.conn
-            sqldel.CommandText = "delete from tb_tmp_posicao"
+            sqldel.CommandText = "delete from tb_tmp_posicao where usuario=@usuario"
+            sqldel.Parameters.Add("@usuario", SqlDbType.Int).Value = CadSis.WkCodUsuario
             sqldel.ExecuteNonQuery()
             CadSis.conn.Close()
         Catch ex As Exception
@@ -621,6 +622,9 @@ CTL:
                     End If
                     ' Recalculation runs only for positive values that are already overdue at the
                     ' final date.
+                    CorrecaoCalc = 0
+                    MultaCalc = 0
+                    JurosCalc = 0
                     If vencimento < datavenc And valor > 0 Then
 
                         CorrecaoCalc = objGeral.CalculaCorrecao(vencimento, datavenc, valor)
