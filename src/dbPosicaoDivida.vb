@@ -343,7 +343,7 @@ Public Class dbPosicaoDivida
             If tipo = "Paga(s)" Then
                 ' Paid debts are chosen by payment date inside the period rather than by
                 ' inscription date.
-                sSQL = "Select * from tb_cadastro_financeiro where not data_inscricao_divida is null and (valor_pago <> 0 or not valor_pago is null) and pagamento BETWEEN @dataini and @datafin"
+                sSQL = "Select * from tb_cadastro_financeiro where not data_inscricao_divida is null and (valor_pago <> 0 and not valor_pago is null) and pagamento BETWEEN @dataini and @datafin"
             End If
             If tipo = "Cancelada(s)" Then
                 sSQL = "Select * from tb_cadastro_financeiro where not data_inscricao_divida is null and data_cancelamento BETWEEN @dataini and @datafin"
@@ -495,10 +495,10 @@ Public Class dbPosicaoDivida
             If Not IsDBNull(wkrow("desconto_parcelamento")) Then
                 wdesconto = CDec(wkrow("desconto_parcelamento"))
             End If
-            ' And evaluates both sides, so data_inscricao_divida must not be null. Rows written by
-            ' GravarTemp always carry it. The fee counts only for inscriptions from a fixed year
+            ' data_inscricao_divida is checked before conversion, because rows written by
+            ' GravarTemp_Cancel leave it null. The fee counts only for inscriptions from a fixed year
             ' onward.
-            If Not IsDBNull(wkrow("honorario_parcelamento")) And Year(CDate(wkrow("data_inscricao_divida"))) >= 2017 Then
+            If Not IsDBNull(wkrow("honorario_parcelamento")) AndAlso Not IsDBNull(wkrow("data_inscricao_divida")) AndAlso Year(CDate(wkrow("data_inscricao_divida"))) >= 2017 Then
                 whonorario = CDec(wkrow("honorario_parcelamento"))
             End If
             If Not IsDBNull(wkrow("valor")) Then
@@ -714,6 +714,9 @@ Proximo:
 
                 ' Correction, fine and interest are computed only for positive amounts already due
                 ' before the reference date.
+                wcorrecaoA = 0
+                wmultaA = 0
+                wjurosA = 0
                 If wvencimento < wdatainicial And wvalor > 0 Then
                     wcorrecaoA = CDec(objGeral.CalculaCorrecao(wvencimento, wdatainicial, wvalor))
                     ' The fine is applied on top of the corrected value, so correction must be

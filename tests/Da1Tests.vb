@@ -362,6 +362,31 @@ Public Class Da1Tests
         Assert.Contains("BRUNO DEVEDOR", texto)
     End Sub
 
+    ' The debt position of paid debts lists those paid with a value, not those closed without one;
+    ' brought up to the final date (Atualizar Débitos), a tax not yet due carries no fine.
+    <Fact>
+    Public Sub PositionOfPaidAndUpdatedDebts()
+        Exec("delete from tb_indice where exercicio = 2077")
+        Exec("insert into tb_indice(exercicio,divida,qtd_dias,multa,juros,multa_diaria) values (2077,'Sim',1,10,0,'Não')")
+        Incluir(91902, 919410, 2076, 9, 1, 100D, 3, 20D)
+        Incluir(91902, 919411, 2076, 9, 1, 100D)
+        Exec("update tb_cadastro_financeiro set data_inscricao_divida = '2077-12-02', pagamento = '2077-12-05', valor_pago = 0 where seqsistema in (919410, 919411)")
+        Exec("update tb_cadastro_financeiro set valor_pago = 100 where seqsistema = 919411")
+        Exec("update tb_cadastro_financeiro_seq set vencimento = '2078-01-10' where seqsistema = 919410 and tributo = 3")
+        Dim f = Forms.FrmPosicaoDivida
+        f.Show()
+        f.ChAtualizado.Checked = False
+        Dim db As New dbPosicaoDivida
+        Assert.Empty(Caixas(Sub() db.GerarDivida(New Date(2077, 12, 1), New Date(2077, 12, 31), "", "Paga(s)", "", False, False, "", False)))
+        Assert.Equal(0, CInt(Scalar("select count(*) from tb_tmp_posicao where usuario = 7 and seqsistema = 919410")))
+        Assert.Equal(1, CInt(Scalar("select count(*) from tb_tmp_posicao where usuario = 7 and seqsistema = 919411")))
+        f.TxtDataFinal.Value = New Date(2077, 12, 31)
+        f.ChAtualizado.Checked = True
+        Assert.Empty(Caixas(Sub() db.GerarDivida(New Date(2077, 12, 1), New Date(2077, 12, 31), "", "Inscrita(s)", "", False, False, "", False)))
+        Assert.Equal(10D, CDec(Scalar("select multa from tb_tmp_posicao_detalhada where usuario = 7 and seqsistema = 919410 and tributo = 1")))
+        Assert.Equal(0D, CDec(Scalar("select multa from tb_tmp_posicao_detalhada where usuario = 7 and seqsistema = 919410 and tributo = 3")))
+    End Sub
+
     ' The payment slip of an open debt carries what is left after a partial cancellation.
     <Fact>
     Public Sub PaymentSlipCarriesTheBalanceLeftAfterCancellation()
