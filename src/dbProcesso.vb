@@ -220,8 +220,8 @@ Public Class dbProcesso
 
     ''' <summary>
     ''' This is a soft delete. The row stays in tb_processo with the void time and user, and the
-    ''' navigation, grid and VerificaChave filters on data_extorno hide it. Errors are ignored, so a
-    ''' failed void gives no message.
+    ''' navigation, grid and VerificaChave filters on data_extorno hide it. A failed void shows the
+    ''' error message.
     ''' </summary>
     Public Sub DeletarRegistro(ano_certidao As Integer, n_certidao As Integer, najuizamento As Double)
         Try
@@ -238,7 +238,7 @@ Public Class dbProcesso
             conn.Close()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -283,7 +283,7 @@ Public Class dbProcesso
 
             sql = New SqlClient.SqlCommand("", conn)
             If b > 0 Then
-                sql.CommandText = "Update tb_processo set ano_processo = @ano_processo, n_processo = @n_processo, data_distribuicao = @data_distribuicao, comarca = @comarca, vara = @vara, honorarios = @honorarios, percentual_honorarios = @percentual_honorarios, observacao = @observacao, data_geracao = @data_geracao, usuario = @usuario,processo_adm=@processo_adm where ano_certidao = @ano_certidao and n_certidao = @n_certidao"
+                sql.CommandText = "Update tb_processo set ano_processo = @ano_processo, n_processo = @n_processo, data_distribuicao = @data_distribuicao, comarca = @comarca, vara = @vara, honorarios = @honorarios, percentual_honorarios = @percentual_honorarios, observacao = @observacao, data_geracao = @data_geracao, usuario = @usuario,processo_adm=@processo_adm where ano_certidao = @ano_certidao and n_certidao = @n_certidao and data_extorno is null"
             Else
                 sql.CommandText = "Insert into tb_processo (ano_certidao, n_certidao, ano_processo, n_processo, data_distribuicao, comarca, vara, honorarios, percentual_honorarios, observacao, data_geracao, usuario,processo_adm) values (@ano_certidao, @n_certidao, @ano_processo, @n_processo, @data_distribuicao, @comarca, @vara, @honorarios, @percentual_honorarios, @observacao, @data_geracao, @usuario,@processo_adm)"
             End If
@@ -310,15 +310,21 @@ Public Class dbProcesso
             If auxNajuizamento > 0 Then
                 ' @@IDENTITY belongs to the database session, so it is read before conn.Close
                 ' while the same session is still open. If the read fails, fIdentity returns -99,
-                ' which fails the test at 279, so no installments are copied.
-                auxNajuizamento = Me.fIdentity
+                ' which fails the test at 279, so no installments are copied. For an update the
+                ' key of the active case is read instead.
+                If b > 0 Then
+                    vr_sql.CommandText = "Select najuizamento from tb_processo where ano_certidao = @ano_certidao and n_certidao = @n_certidao and data_extorno is null"
+                    auxNajuizamento = vr_sql.ExecuteScalar
+                Else
+                    auxNajuizamento = Me.fIdentity
+                End If
                 FrmProcesso.txtNajuizamento.Text = auxNajuizamento
             End If
             conn.Close()
 
-            ' Installments are copied only when a case key was obtained. Zero rows written or a
-            ' failed identity read both lead to the "Erro 001" message.
-            If auxNajuizamento > 0 Then
+            ' Installments are copied only for a new case and when a case key was obtained. Zero
+            ' rows written or a failed key read both lead to the "Erro 001" message.
+            If auxNajuizamento > 0 And b = 0 Then
                 Dim dtMovimento As Date
                 dtMovimento = Now.Date
 
@@ -337,7 +343,7 @@ Public Class dbProcesso
                 sql_in.ExecuteNonQuery()
                 conn.Close()
 
-            Else
+            ElseIf auxNajuizamento <= 0 Then
                 MsgBox("Erro 001 - Processo Parcelas! Entre em contato suporte técnico!")
             End If
 
@@ -428,6 +434,7 @@ Public Class dbProcesso
             grid.Columns(6).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

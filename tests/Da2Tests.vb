@@ -225,15 +225,19 @@ Public Class Da2Tests
         Assert.Equal(8201, CInt(Valor("select contribuinte_anterior from tb_execucao_alteracao_contribuinte where certidao_exercicio = 2042 and certidao_numero = " & primeira)))
     End Sub
 
-    ' Abertura Processo and Inclusão de Custas: the process holds the certificate's debts; a second
-    ' process of one certificate and a cost with both a percentage and a fixed value are refused;
-    ' the query of processes and costs and the list of processes show them.
+    ' Abertura Processo and Inclusão de Custas: the process holds the certificate's debts, and saved
+    ' again it keeps its key and debts; a second process of one certificate and a cost with both a
+    ' percentage and a fixed value are refused; the query of processes and costs and the list of
+    ' processes show them.
     <Fact>
     Public Sub ProcessoComCustas()
         Dim primeira = GerarExecucao()
         Dim najuizamento = AbrirProcesso(primeira, "123")
-        Assert.Equal(2, CInt(Valor("select count(*) from tb_processo_parcelas where najuizamento = " & najuizamento)))
         Dim p = Forms.FrmProcesso
+        p.BtAlterar.PerformClick()
+        Assert.Empty(Caixas(Sub() p.BtSalvar.PerformClick()))
+        Assert.Equal(CStr(najuizamento), p.txtNajuizamento.Text)
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_processo_parcelas where najuizamento = " & najuizamento)))
         p.BtNovo.PerformClick()
         p.txtAnoCertidao.Text = "2042"
         p.txtNCertidao.Text = CStr(primeira)
