@@ -234,6 +234,7 @@ Public Class dbProcessoCustas
 
         Catch ex As Exception
 
+            conn.Close()
             MsgBox("Erro na Gravação das Custas!")
             Return (-1)
         End Try
