@@ -254,6 +254,7 @@ Public Class dbProcessoCustas
             Return id
 
         Catch ex As Exception
+            conn.Close()
             MsgBox("Erro na Gravação das Custas!")
             Return -1
         End Try
@@ -297,7 +298,7 @@ Public Class dbProcessoCustas
             'fecha banco
             conn.Close()
         Catch ex As Exception
-
+            conn.Close()
         End Try
     End Sub
 End Class
