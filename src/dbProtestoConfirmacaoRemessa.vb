@@ -347,6 +347,7 @@ Public Class dbProtestoConfirmacaoRemessa
             Return Msg
 
         Catch ex As Exception
+            If conn.State <> ConnectionState.Closed Then conn.Close()
             Return "Erro"
         End Try
     End Function
