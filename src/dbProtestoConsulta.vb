@@ -434,6 +434,9 @@ Public Class dbProtestoConsulta
         Catch ex As Exception
             ' Every failure shows this same message. An error after the bind keeps whatever the
             ' grid already shows.
+            FrmProtestoConsulta.Label3.Text = "Qtd Registro(s): 0"
+            FrmProtestoConsulta.TxtTotal.Text = FormatNumber(0, 2)
+            FrmProtestoConsulta.Label3.Refresh()
             MsgBox("Não foi possível realizar a consulta.", vbCritical)
         End Try
     End Sub
