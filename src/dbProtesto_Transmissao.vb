@@ -53,6 +53,7 @@ Public Class dbProtesto_Transmissao
             ' Every new row starts unchecked, so this resets the shown count to 0 after a reload.
             contaSelecionado()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
