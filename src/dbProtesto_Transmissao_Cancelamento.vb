@@ -24,8 +24,8 @@ Public Class dbProtesto_Transmissao_Cancelamento
             da.SelectCommand.Parameters.AddWithValue("@tipo", If(tipo, ""))
             da.Fill(Tabela)
 
-            ' Cleared only after the query succeeded. If Fill throws, the empty catch leaves the
-            ' previous rows on screen.
+            ' Cleared only after the query succeeded. If Fill throws, the catch shows the error and
+            ' leaves the previous rows on screen.
             FrmProtesto_Transmissao_Cancelamento.GridItens.Rows.Clear()
 
             For Each Item_Tabela As DataRow In Tabela.Tables(0).Rows
@@ -73,6 +73,7 @@ Public Class dbProtesto_Transmissao_Cancelamento
             ' Every new row starts unchecked, so the count shown is 0 after a reload.
             contaSelecionado()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -302,14 +303,17 @@ Public Class dbProtesto_Transmissao_Cancelamento
 
             Dim user_dados = ""
             ' Chooses the payload builder: "C" cancellation, "D" withdrawal, any other value
-            ' authorization. A builder that fails returns the text "Erro", and that text is still
-            ' wrapped and sent.
+            ' authorization. A builder that fails returns the text "Erro", and then nothing is
+            ' sent.
             If tipo = "C" Then
                 user_dados = XMLCancelamento(wid_protesto, ibge, sequencial, tipo)
             ElseIf tipo = "D" Then
                 user_dados = XmlDesistencia(wid_protesto, ibge, sequencial, tipo)
             Else
                 user_dados = XMLAutorizacaoCancelamento(wid_protesto, ibge, sequencial, tipo)
+            End If
+            If user_dados = "Erro" Then
+                Return "Erro na geração do arquivo!"
             End If
             ' The inner document, including its own XML declaration, is sent as character data
             ' inside user_dados. A declaration would not be legal in the middle of the envelope
@@ -607,7 +611,7 @@ Public Class dbProtesto_Transmissao_Cancelamento
                     conteudoArquivo.AppendLine("                          <numero_protocolo>" & Trim(row2("t02").ToString.Replace(Chr(0), "")) & "</numero_protocolo>")
                     conteudoArquivo.AppendLine("                          <data_protocolo>" & Trim(row2("t03").ToString.Replace(Chr(0), "")) & "</data_protocolo>")
                     conteudoArquivo.AppendLine("                          <numero_titulo>" & Trim(row2("t04").ToString.Replace(Chr(0), "")) & "</numero_titulo>")
-                    conteudoArquivo.AppendLine("                          <nome_devedor>" & Trim(row2("t05").ToString.Replace(Chr(0), "")) & "</nome_devedor>")
+                    conteudoArquivo.AppendLine("                          <nome_devedor>" & System.Security.SecurityElement.Escape(Trim(row2("t05").ToString.Replace(Chr(0), ""))) & "</nome_devedor>")
                     Dim valortt As Decimal
                     ' t06 holds the amount as a digit string with two implied decimals: characters
                     ' 1 to 12 are the whole part and 13 to 14 the cents, joined with a comma for
@@ -779,7 +783,7 @@ Public Class dbProtesto_Transmissao_Cancelamento
                     conteudoArquivo.AppendLine("                          <numero_protocolo>" & Trim(row2("t02").ToString.Replace(Chr(0), "")) & "</numero_protocolo>")
                     conteudoArquivo.AppendLine("                          <data_protocolo>" & Trim(row2("t03").ToString.Replace(Chr(0), "")) & "</data_protocolo>")
                     conteudoArquivo.AppendLine("                          <numero_titulo>" & Trim(row2("t04").ToString.Replace(Chr(0), "")) & "</numero_titulo>")
-                    conteudoArquivo.AppendLine("                          <nome_devedor>" & Trim(row2("t05").ToString.Replace(Chr(0), "")) & "</nome_devedor>")
+                    conteudoArquivo.AppendLine("                          <nome_devedor>" & System.Security.SecurityElement.Escape(Trim(row2("t05").ToString.Replace(Chr(0), ""))) & "</nome_devedor>")
                     Dim valortt As Decimal
                     ' Same amount rule as in XmlDesistencia: 12 whole digits, then 2 cents digits,
                     ' parsed with a comma and written with a point.

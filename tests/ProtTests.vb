@@ -32,7 +32,7 @@ Public Class ProtTests
             " delete from tb_protesto_log_detalhes where exercicio = 2094; delete from tb_protesto_detalhe where exercicio = 2094;" &
             " insert into tb_empresa (codigo, nome, cnpj, endereco, numero, cep, exercicio_corrente, ibge, ibge_comarca, praca_protesto, codigo_bp, url_protesto, usuario_protesto, senha_protesto)" &
             " values (1, 'Prefeitura de Teste', '12345678000199', 'Praça Central', '1', '01001000', 2094, '3550308', '3550308', 'SAO PAULO', '999', 'http://127.0.0.1:" & Porta & "/', 'teste', 'senha');" &
-            " insert into tb_contribuinte (codigo, nome) values (9401, 'Paula Protesto'), (9402, 'Quirino Cartório');" &
+            " insert into tb_contribuinte (codigo, nome) values (9401, 'Paula Protesto'), (9402, 'Quirino & Filhos Cartório');" &
             " insert into tb_execucao_debitos (certidao_exercicio, certidao_numero, contribuinte, sistema, cadastro, valor_corrigido, cpf_cnpj, endereco, bairro, cep) values" &
             " (2094, 701, 9401, 2, 9401, 150.25, '12345678901', 'Rua A, 10', 'Centro', '01002000'), (2094, 702, 9402, 2, 9402, 80, '12345678000100', 'Rua B, 20', 'Vila', '01003000')," &
             " (2094, 703, 9401, 2, 9401, 50, '12345678901', 'Rua A, 10', 'Centro', '01002000'), (2094, 704, 9402, 2, 9402, 60, '12345678000100', 'Rua B, 20', 'Vila', '');" &
@@ -155,7 +155,8 @@ Public Class ProtTests
 
     ' Transmissão, confirmação, consulta, desistência: the batch goes to the notaries' stand-in (once:
     ' the same file again is refused), its confirmation brings office and protocol into the log, the
-    ' query finds the protocolled title, and a withdrawal of one title is written to its file and transmitted.
+    ' query finds the protocolled title, and a withdrawal of one title (its debtor's name holds an &) is
+    ' written to its file and transmitted.
     <Fact>
     Public Sub RemittanceIsTransmittedConfirmedAndWithdrawn()
         Remessa("701", "702")
