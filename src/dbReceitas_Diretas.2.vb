@@ -4,13 +4,13 @@ Public Class dbReceitas_Diretas
     Protected objGeral As dbGeral = New dbGeral
 
     ''' <summary>
-    ''' On any error the combo is left unbound and nothing is reported.
+    ''' On any error the combo is left unbound and the error message is shown.
     ''' </summary>
     Public Sub AlimentaTributo()
         Try
-            ' In SQL Server, CAST to varchar without a length keeps at most 30 characters, so long
-            ' descriptions are cut in the combo text.
-            Dim da As New SqlDataAdapter(("SELECT  tributo,(cast(tributo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_tributos where exercicio = @exercicio and  sistema = 66 order by descricao"), conn)
+            ' In SQL Server, CAST to varchar without a length keeps at most 30 characters, so
+            ' descricao is cast to varchar(max) to keep the whole text in the combo.
+            Dim da As New SqlDataAdapter(("SELECT  tributo,(cast(tributo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_tributos where exercicio = @exercicio and  sistema = 66 order by descricao"), conn)
             da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = WkExercicio
             Dim ds As DataSet = New DataSet
             da.Fill(ds)
@@ -18,6 +18,7 @@ Public Class dbReceitas_Diretas
             FrmReceitas_Diretas.CmbTributo.DisplayMember = "coluna12"
             FrmReceitas_Diretas.CmbTributo.ValueMember = "tributo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Function VerificaPagamento(contribuinte As Double, numero_guia As Double, ano As Integer, mes As Integer)
@@ -79,22 +80,30 @@ Public Class dbReceitas_Diretas
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        sqlcomando.ExecuteNonQuery()
-        conn.Close()
-        sqlcomando.Dispose()
-        ' The parameters from the first statement are still on this command, so the second
-        ' statement uses the names ending in 1.
-        sqlcomando.CommandText = "DELETE from tb_cadastro_financeiro  WHERE contribuinte=@contribuinte1 and seqsistema = @seqsistema1 and ano=@ano1 and mes=@mes1 AND sistema=66"
-        sqlcomando.Parameters.Add("@seqsistema1", SqlDbType.BigInt).Value = numero_guia
-        sqlcomando.Parameters.Add("@contribuinte1", SqlDbType.BigInt).Value = contribuinte
-        sqlcomando.Parameters.Add("@ano1", SqlDbType.Int).Value = ano
-        sqlcomando.Parameters.Add("@mes1", SqlDbType.Int).Value = mes
-        sqlcomando.Connection = conn
-        If conn.State = ConnectionState.Closed Then
-            conn.Open()
-        End If
-        sqlcomando.ExecuteNonQuery()
-        conn.Close()
+        Dim trans As SqlTransaction = conn.BeginTransaction()
+        Try
+            sqlcomando.Transaction = trans
+            sqlcomando.ExecuteNonQuery()
+            sqlcomando.Dispose()
+            ' The parameters from the first statement are still on this command, so the second
+            ' statement uses the names ending in 1.
+            sqlcomando.CommandText = "DELETE from tb_cadastro_financeiro  WHERE contribuinte=@contribuinte1 and seqsistema = @seqsistema1 and ano=@ano1 and mes=@mes1 AND sistema=66"
+            sqlcomando.Parameters.Add("@seqsistema1", SqlDbType.BigInt).Value = numero_guia
+            sqlcomando.Parameters.Add("@contribuinte1", SqlDbType.BigInt).Value = contribuinte
+            sqlcomando.Parameters.Add("@ano1", SqlDbType.Int).Value = ano
+            sqlcomando.Parameters.Add("@mes1", SqlDbType.Int).Value = mes
+            sqlcomando.Connection = conn
+            If conn.State = ConnectionState.Closed Then
+                conn.Open()
+            End If
+            sqlcomando.ExecuteNonQuery()
+            trans.Commit()
+        Catch
+            trans.Rollback()
+            Throw
+        Finally
+            conn.Close()
+        End Try
     End Sub
     Public Sub AlimentaContribuinteCons()
         Try
@@ -208,6 +217,14 @@ Public Class dbReceitas_Diretas
             ' callers must tell the two apart.
             Gravar = NumeroGuia
         Catch ex As Exception
+            conn.Close()
+            If NumeroGuia > 0 Then
+                Try
+                    DeletaRegistro(NumeroGuia)
+                Catch
+                    conn.Close()
+                End Try
+            End If
             Gravar = "Erro"
         End Try
     End Function
@@ -288,6 +305,7 @@ Public Class dbReceitas_Diretas
             FrmReceitas_Diretas.CmbBanco.DisplayMember = "nomeadd"
             FrmReceitas_Diretas.CmbBanco.ValueMember = "id"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub CarregaItens(ByVal numero_guia As Integer)
@@ -412,15 +430,13 @@ Public Class dbReceitas_Diretas
             grid.Columns(0).Width = 60
             grid.Columns(1).Width = 70
             grid.Columns(2).Width = 70
-            grid.Columns(3).Width = 70
-            grid.Columns(4).Width = 250
-            grid.Columns(5).Width = 80
+            grid.Columns(3).Width = 250
+            grid.Columns(4).Width = 80
             grid.Columns(0).HeaderText = "Guia"
             grid.Columns(1).HeaderText = "Emissão"
-            grid.Columns(2).HeaderText = "Vencimento"
-            grid.Columns(3).HeaderText = "Contribuinte"
-            grid.Columns(4).HeaderText = "Nome"
-            grid.Columns(5).HeaderText = "Valor"
+            grid.Columns(2).HeaderText = "Contribuinte"
+            grid.Columns(3).HeaderText = "Nome"
+            grid.Columns(4).HeaderText = "Valor"
         Catch
         End Try
     End Sub
