@@ -530,16 +530,14 @@ Public Class dbReceitas_Diretas
             grid.Columns(0).Width = 60
             grid.Columns(1).Width = 70
             grid.Columns(2).Width = 70
-            grid.Columns(3).Width = 70
-            grid.Columns(4).Width = 250
-            grid.Columns(5).Width = 80
+            grid.Columns(3).Width = 250
+            grid.Columns(4).Width = 80
 
             grid.Columns(0).HeaderText = "Guia"
             grid.Columns(1).HeaderText = "Emissão"
-            grid.Columns(2).HeaderText = "Vencimento"
-            grid.Columns(3).HeaderText = "Contribuinte"
-            grid.Columns(4).HeaderText = "Nome"
-            grid.Columns(5).HeaderText = "Valor"
+            grid.Columns(2).HeaderText = "Contribuinte"
+            grid.Columns(3).HeaderText = "Nome"
+            grid.Columns(4).HeaderText = "Valor"
         Catch ex As Exception
         End Try
     End Sub
