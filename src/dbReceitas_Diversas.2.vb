@@ -320,7 +320,12 @@ Public Class dbReceitas_Diversas
             ' Close.
             If iRetorno > 0 Then iRetorno = fIdentity()
             conn.Close()
-            GravaItens(iRetorno)
+            Try
+                GravaItens(iRetorno)
+            Catch
+                DeletaRegistro(iRetorno)
+                Throw
+            End Try
             Return iRetorno
         Catch ex As Exception
             Return "Erro"
@@ -466,7 +471,7 @@ Public Class dbReceitas_Diversas
             Dim Ret As String = ""
             Dim ds As New DataSet
             Dim da As New SqlDataAdapter("Select descricao from tb_tributos where exercicio = @exercicio and sistema = 6 and tributo = @tributo", conn)
-            da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = WkExercicio
+            da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             da.SelectCommand.Parameters.Add("@tributo", SqlDbType.Int).Value = Tributo
             da.Fill(ds)
             Dim row As DataRow = ds.Tables(0).Rows(0)
