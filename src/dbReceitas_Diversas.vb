@@ -425,6 +425,8 @@ Public Class dbReceitas_Diversas
             End If
         Next
 
+        conn.Close()
+
         Return retorno
 
     End Function
@@ -689,8 +691,8 @@ Public Class dbReceitas_Diversas
         linha = Nothing
     End Sub
     ''' <summary>
-    ''' Returns the description of a sistema-6 tax in WkExercicio. An empty string is returned when
-    ''' the tax is missing, the description is NULL or the query fails.
+    ''' Returns the description of a sistema-6 tax in the given exercicio. An empty string is
+    ''' returned when the tax is missing, the description is NULL or the query fails.
     ''' </summary>
     Public Function BuscaNomeTributo(ByVal Tributo As Integer, ByVal exercicio As Integer)
 
@@ -698,7 +700,7 @@ Public Class dbReceitas_Diversas
         Try
             Dim Trib_Descricao As String = ""
             Dim da As New SqlDataAdapter("Select descricao from tb_tributos where exercicio = @exercicio and sistema = 6 and tributo = @tributo", conn)
-            da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = WkExercicio
+            da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             da.SelectCommand.Parameters.Add("@tributo", SqlDbType.Int).Value = Tributo
             da.Fill(ds)
             Dim dr As DataRow
@@ -732,16 +734,16 @@ Public Class dbReceitas_Diversas
                     ",tb4.usuario as usr_exclu, tb1.imovel" & _
                     " FROM tb_receitas_diversas as tb1 inner join tb_contribuinte as tb2 on tb1.contribuinte = tb2.codigo" & _
                     " left join tb_usuario on tb1.usuario=tb_usuario.id LEFT JOIN tb_usuario as tb4 on tb1.usuario_exclusao = tb4.id" & _
-                    " LEFT JOIN tb_cadastro_financeiro as tb5 on tb1.numero_guia = tb5.seqsistema and tb1.data_vencimento=tb5.vencimento " & _
-                    " where tb5.sistema=6"
+                    " LEFT JOIN tb_cadastro_financeiro as tb5 on tb1.numero_guia = tb5.seqsistema and tb1.data_vencimento=tb5.vencimento and tb5.sistema=6 " & _
+                    " where 1=1"
             Else
                 sql = "SELECT tb1.numero_guia,tb1.data_emissao,tb1.data_vencimento,tb5.pagamento" & _
                     ",tb1.contribuinte,tb2.nome,tb1.valor_total,tb1.usuario,tb_usuario.usuario as usr,tb1.data_exclusao,tb1.usuario_exclusao" & _
                     ",tb4.usuario as usr_exclu, tb1.imovel" & _
                     " FROM tb_receitas_diversas as tb1 inner join tb_contribuinte as tb2 on tb1.contribuinte = tb2.codigo" & _
                     " left join tb_usuario on tb1.usuario=tb_usuario.id LEFT JOIN tb_usuario as tb4 on tb1.usuario_exclusao = tb4.id" & _
-                    " LEFT JOIN tb_cadastro_financeiro as tb5 on tb1.numero_guia = tb5.seqsistema and tb1.data_vencimento=tb5.vencimento " & _
-                    " where tb5.sistema=6 and tb1.contribuinte = @contribuinte"
+                    " LEFT JOIN tb_cadastro_financeiro as tb5 on tb1.numero_guia = tb5.seqsistema and tb1.data_vencimento=tb5.vencimento and tb5.sistema=6 " & _
+                    " where tb1.contribuinte = @contribuinte"
             End If
 
             ' The filters are added as named parameters rather than concatenated values, and each
