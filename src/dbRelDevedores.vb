@@ -437,7 +437,8 @@ Public Class dbRelDevedores
     ''' </summary>
     Function VerificaConsulta(ByVal codigo_geracao As Double, ByVal contribuinte As Double, ByVal sistema As Integer, ByVal cadastro As Double)
         Dim cmd As New SqlClient.SqlCommand("", CadSis.conn)
-        cmd.CommandText = "Select count(*) from tb_consulta_debito WHERE codigo_geracao=@codigo_geracao and contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema"
+        cmd.CommandText = "Select count(*) from tb_consulta_debito WHERE usuario=@usuario and codigo_geracao=@codigo_geracao and contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema"
+        cmd.Parameters.Add("@usuario", SqlDbType.Int).Value = CadSis.WkCodUsuario
         cmd.Parameters.Add("@codigo_geracao", SqlDbType.BigInt).Value = codigo_geracao
         cmd.Parameters.Add("@contribuinte", SqlDbType.BigInt).Value = contribuinte
         cmd.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
