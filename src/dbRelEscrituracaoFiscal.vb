@@ -82,8 +82,12 @@ Public Class dbRelEscrituracaoFiscal
         End If
 
         ' The Object returned by ExecuteScalar is converted to Integer implicitly.
-        Dim dados As Integer = Comando.ExecuteScalar
-        conn.Close()
+        Dim dados As Integer
+        Try
+            dados = Comando.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
 
         If dados = 0 Then
             Return "Erro"
