@@ -92,9 +92,9 @@ Public Class dbRelLogOperacoes
             ' The key goes through a 50-character parameter, so a longer key is cut.
             id_operacao = dr("sistema") & "-" & dr("cadastro") & "-" & dr("ano") & "-" & dr("mes") & "-" & dr("parcela") & "-" & dr("coddivida") & "-" & dr("codsubdivida")
 
-            ' The generating user comes from CadSis.WkCodUsuario. A failed insert only returns
-            ' "Erro", which is ignored, and the loop continues.
-            GravarLogOperacoes(wcodigo_geracao, CadSis.WkCodUsuario, user_operacao, tipo_operacao, data_operacao, id_operacao)
+            ' The generating user comes from CadSis.WkCodUsuario. A failed insert returns
+            ' "Erro" and ends the generation.
+            If GravarLogOperacoes(wcodigo_geracao, CadSis.WkCodUsuario, user_operacao, tipo_operacao, data_operacao, id_operacao) <> "" Then Exit Sub
             ' Lets the form repaint during long runs, but form events can also fire while the loop
             ' is still running.
             My.Application.DoEvents()
@@ -134,7 +134,7 @@ Public Class dbRelLogOperacoes
             data_operacao = CDate(dr("dt_geracao"))
             id_operacao = dr("sistema") & "-" & dr("seqsistema") & "-" & dr("ano") & "-" & dr("mes") & "-" & dr("parcela") & "-" & dr("cddivida") & "-" & dr("cdsubdivida")
 
-            GravarLogOperacoes(wcodigo_geracao, CadSis.WkCodUsuario, user_operacao, tipo_operacao, data_operacao, id_operacao)
+            If GravarLogOperacoes(wcodigo_geracao, CadSis.WkCodUsuario, user_operacao, tipo_operacao, data_operacao, id_operacao) <> "" Then Exit Sub
             My.Application.DoEvents()
         Next
 
@@ -175,7 +175,7 @@ Public Class dbRelLogOperacoes
             data_operacao = CDate(dr("hora_baixa"))
             id_operacao = dr("sistema") & "-" & dr("seqsistema") & "-" & dr("ano") & "-" & dr("mes") & "-" & dr("parcela") & "-" & dr("cddivida") & "-" & dr("cdsubdivida")
 
-            GravarLogOperacoes(wcodigo_geracao, CadSis.WkCodUsuario, user_operacao, tipo_operacao, data_operacao, id_operacao)
+            If GravarLogOperacoes(wcodigo_geracao, CadSis.WkCodUsuario, user_operacao, tipo_operacao, data_operacao, id_operacao) <> "" Then Exit Sub
             My.Application.DoEvents()
         Next
     End Sub
@@ -212,6 +212,7 @@ Public Class dbRelLogOperacoes
             'SE chegar até aqui tudo foi bem sucedido e retorna uma string vazia
             Return ("")
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return ("Erro")
         End Try
     End Function
