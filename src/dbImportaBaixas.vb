@@ -58,9 +58,13 @@ Partial Public Class dbImportaBaixas
 
         cmd.Connection = conn
 
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        resultado = cmd.ExecuteScalar
-        conn.Close()
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            Dim valor As Object = cmd.ExecuteScalar
+            If Not IsDBNull(valor) Then resultado = valor
+        Finally
+            conn.Close()
+        End Try
 
         Return resultado
 
