@@ -19,7 +19,7 @@ Public Class dbImportaLeitura
     ''' <summary>
     ''' Binds the reader combo to tb_leiturista_agua, ordered by name. Each item shows "codigo -
     ''' nome" through the computed column coluna12 and uses codigo as its value. Any error is
-    ''' swallowed, and the combo stays as it was.
+    ''' shown to the user, and the combo stays as it was.
     ''' </summary>
     Public Sub AlimentaLeiturista()
 
@@ -40,6 +40,7 @@ Public Class dbImportaLeitura
             FrmImportaLeitura.CmbCodigo_Leiturista.DisplayMember = "coluna12"
             FrmImportaLeitura.CmbCodigo_Leiturista.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
             Exit Sub
         End Try
     End Sub
@@ -79,11 +80,12 @@ Public Class dbImportaLeitura
                     Codigo_Anormalidade = Row.Item("anormalidade").ToString
                     cadastro = Row.Item("cadastro").ToString
 
-                    ' data_leitura is declared outside the loop. A row with an empty date
-                    ' therefore keeps the previous row's date, or Date's default value on the
-                    ' first row.
+                    ' data_leitura is declared outside the loop, so a row with an empty date
+                    ' is skipped rather than saved with a date that is not its own.
                     If Row.Item("data_leitura") <> "" Then
                         data_leitura = Row.Item("data_leitura").ToString
+                    Else
+                        Continue For
                     End If
 
                     Leitura_Anterior = Row.Item("leitura_anterior").ToString
