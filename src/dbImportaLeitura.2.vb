@@ -66,9 +66,11 @@ Public Class dbImportaLeitura
 
                     'PEGA A DATA DA LEITURA
                     If DR("data_leitura") <> "" Then
-                        ' An empty data_leitura keeps the previous row's date. On the first row
-                        ' that is Date's default, which fails the month check below.
+                        ' A row with an empty data_leitura is skipped rather than saved with the
+                        ' previous row's date, or Date's default on the first row.
                         dataleituraX = DR("data_leitura").ToString
+                    Else
+                        Continue For
                     End If
 
                     'PEGA A LEITURA ANTERIOR NA TABELA DO LEITURISTA
