@@ -911,7 +911,7 @@ Public Class dbImpressaoArq
         dadosiptu += sequencial.ToString.PadLeft(6, "0")
         If Not Information.IsDBNull(linha_iptu("desconto_iptu")) Then
             ' "S" when either the IPTU discount or the TSU discount is above zero.
-            If linha_iptu("desconto_iptu") > 0 Or linha_iptu("desconto_tsu") > 0 Then
+            If linha_iptu("desconto_iptu") > 0 OrElse (Not Information.IsDBNull(linha_iptu("desconto_tsu")) AndAlso linha_iptu("desconto_tsu") > 0) Then
                 dadosiptu += "S"
             Else
                 dadosiptu += "N"
