@@ -793,7 +793,7 @@ Public Class dbImpressaoArq
             ' Both values must be positive, which also keeps the division from running on a zero
             ' area. valor_venal_territorial is divided by terreno and rounded to 2 places, so
             ' 50000 over 300 gives 166.67, written as 000000000000016667.
-            If row("valor_venal_territorial") > 0 And row("terreno") > 0 Then
+            If row("valor_venal_territorial") > 0 AndAlso Not IsDBNull(row("terreno")) AndAlso row("terreno") > 0 Then
                 linha = linha & Mid(Replace(Math.Round(row("valor_venal_territorial") / row("terreno"), 2), ",", "").ToString().PadLeft(18, "0"), 1, 18)
             Else
                 linha = linha & "000000000000000000"
@@ -846,7 +846,11 @@ Public Class dbImpressaoArq
         ' The total is land plus building when the building value exists. When it is null, the
         ' total is the land value alone, or zeros if that is null too.
         If Not IsDBNull(row("valor_venal_predial")) Then
-            linha = linha & Mid(Replace(row("valor_venal_territorial") + row("valor_venal_predial"), ",", "").ToString().PadLeft(18, "0"), 1, 18)
+            If Not IsDBNull(row("valor_venal_territorial")) Then
+                linha = linha & Mid(Replace(row("valor_venal_territorial") + row("valor_venal_predial"), ",", "").ToString().PadLeft(18, "0"), 1, 18)
+            Else
+                linha = linha & Mid(Replace(row("valor_venal_predial"), ",", "").ToString().PadLeft(18, "0"), 1, 18)
+            End If
         Else
             If Not IsDBNull(row("valor_venal_territorial")) Then
                 linha = linha & Mid(Replace(row("valor_venal_territorial"), ",", "").ToString().PadLeft(18, "0"), 1, 18)
