@@ -181,7 +181,8 @@ Public Class dbImpressao_AguaArq
     ''' Creates a batch in two steps: the header row first, then one detail row per bill. Details
     ''' are only written when the header insert returns the empty string that means success.
     ''' Otherwise a message is shown and the header step's "Erro" is returned. On success the result
-    ''' is whatever GravarDetalhes returns, so callers test for an empty string.
+    ''' is whatever GravarDetalhes returns, so callers test for an empty string. When the details
+    ''' fail, the header and the details already written for lote are deleted again.
     ''' </summary>
     Public Function GerarArquivo(ByVal exercicio As Integer, ByVal mes As Integer, ByVal ordem As String, ByVal lote As Integer, ByVal tipo_arrecadacao As Integer, ByVal mens1 As String, ByVal mens2 As String, ByVal mens3 As String, ByVal mens4 As String)
         Try
@@ -190,6 +191,9 @@ Public Class dbImpressao_AguaArq
 
             If lj = "" Then
                 lj = GravarDetalhes(exercicio, mes, lote, tipo_arrecadacao)
+                If lj <> "" Then
+                    ApagarLote(lote)
+                End If
             Else
                 MsgBox("Erro na Gravação Header!")
             End If
@@ -199,6 +203,20 @@ Public Class dbImpressao_AguaArq
         End Try
 
     End Function
+
+    Private Sub ApagarLote(ByVal lote As Integer)
+        Try
+            Dim cmd As New SqlCommand("DELETE FROM tb_agua_impressao_arq_detalhe WHERE lote = @lote; DELETE FROM tb_agua_impressao_arq WHERE lote = @lote", conn)
+            cmd.Parameters.Add("@lote", SqlDbType.Int).Value = lote
+            If conn.State = ConnectionState.Closed Then
+                conn.Open()
+            End If
+            cmd.ExecuteNonQuery()
+            conn.Close()
+        Catch ex As Exception
+            conn.Close()
+        End Try
+    End Sub
     ''' <summary>
     ''' Generates and stores the payment codes for every bill of ano and mes. It reads the bank code
     ''' and account data of the chosen collection type once. It then walks the financial records of
@@ -387,6 +405,7 @@ Public Class dbImpressao_AguaArq
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
