@@ -393,6 +393,7 @@ Public Class dbImpressao_AguaArq
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
