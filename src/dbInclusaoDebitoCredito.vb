@@ -70,7 +70,7 @@ Public Class dbInclusaoDebitoCredito
 
     ''' <summary>
     ''' Binds the taxpayer combo to taxpayers whose dt_exclusao is null, sorted by nome, so
-    ''' SelectedValue yields codigo. Any error leaves the combo as it was and shows no message.
+    ''' SelectedValue yields codigo. Any error leaves the combo as it was and shows its message.
     ''' </summary>
     Public Sub AlimentaContribuinte()
 
@@ -86,6 +86,7 @@ Public Class dbInclusaoDebitoCredito
             FrmInclusaoDebitoCredito.cmbContribuinte.ValueMember = "codigo"
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -116,7 +117,7 @@ Public Class dbInclusaoDebitoCredito
             FrmInclusaoDebitoCredito.cmbSistema.ValueMember = "codigo"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -259,6 +260,7 @@ Public Class dbInclusaoDebitoCredito
             Return Qtd
 
         Catch ex As Exception
+            conn.Close()
             Return 0
         End Try
 
@@ -329,6 +331,7 @@ Public Class dbInclusaoDebitoCredito
             Return Qtd
 
         Catch ex As Exception
+            conn.Close()
             Return 0
         End Try
 
