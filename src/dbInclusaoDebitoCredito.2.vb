@@ -71,7 +71,7 @@ Public Class dbInclusaoDebitoCredito
             My.Forms.FrmInclusaoDebitoCredito.cmbSistema.DisplayMember = "coluna12"
             My.Forms.FrmInclusaoDebitoCredito.cmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Function BuscaContribuinte(ByVal codigo As Double) As String
@@ -120,7 +120,7 @@ Public Class dbInclusaoDebitoCredito
                            ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, _
                            ByVal cddivida As Integer, ByVal cdsubdivida As Integer, _
                            ByVal nossonumero As String, ByVal vencimento As Date, ByVal pagamento As String, ByVal credito As String, _
-                           ByVal valor_original As Decimal, ByVal valor_pago As Integer, ByVal valor_diferenca As Integer, _
+                           ByVal valor_original As Decimal, ByVal valor_pago As Decimal, ByVal valor_diferenca As Decimal, _
                            ByVal observacao As String) As Integer
         Try
             Dim IDdoCodigoGerado As Integer = 0
@@ -188,7 +188,7 @@ Public Class dbInclusaoDebitoCredito
                            ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer,
                            ByVal cddivida As Integer, ByVal cdsubdivida As Integer,
                            ByVal nossonumero As String, ByVal vencimento As Date, ByVal pagamento As String, ByVal credito As String,
-                           ByVal valor_original As Decimal, ByVal valor_pago As Integer, ByVal valor_diferenca As Integer,
+                           ByVal valor_original As Decimal, ByVal valor_pago As Decimal, ByVal valor_diferenca As Decimal,
                            ByVal observacao As String) As Integer
         Try
             Dim vaivalor As Integer = 0
@@ -242,6 +242,7 @@ Public Class dbInclusaoDebitoCredito
             ' Returns the rows affected: 1 for an existing id, 0 for a missing id or an error.
             Atualizar = vaivalor
         Catch ex As Exception
+            conn.Close()
             Atualizar = 0
         End Try
     End Function
