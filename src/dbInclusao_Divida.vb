@@ -143,7 +143,7 @@ Public Class dbInclusao_Divida
     ''' <summary>
     ''' Fills CmbContribuinte with taxpayers whose dt_exclusao is null, sorted by name, showing nome
     ''' and holding codigo as the value. DataAdapter.Fill opens conn itself when it is closed and
-    ''' restores that state afterward. Any exception leaves the list as it was, with no message.
+    ''' restores that state afterward. Any exception is shown and leaves the list as it was.
     ''' </summary>
     Public Sub AlimentaContribuinte()
         Try
@@ -154,6 +154,7 @@ Public Class dbInclusao_Divida
             FrmInclusao_Divida.CmbContribuinte.DisplayMember = "nome"
             FrmInclusao_Divida.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -207,6 +208,7 @@ Public Class dbInclusao_Divida
             FrmInclusao_Divida.CmbSistema.DisplayMember = "coluna12"
             FrmInclusao_Divida.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -226,6 +228,7 @@ Public Class dbInclusao_Divida
             FrmInclusao_Divida.CmbTributo.ValueMember = "tributo"
             FrmInclusao_Divida.CmbTributo.SelectedValue = -1
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -261,6 +264,7 @@ Public Class dbInclusao_Divida
             conn.Close()
             Return ""
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
@@ -423,6 +427,7 @@ Public Class dbInclusao_Divida
             ' the row just written.
             Return id
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
