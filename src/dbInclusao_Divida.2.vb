@@ -321,11 +321,10 @@ Public Class dbInclusao_Divida
 
         Dim endereco_localizacao As String = ""
         Dim id As Integer = 0
-        Dim RandomClass As New Random()
 
-        ' Random.Next(999) gives an id from 0 to 998, never 999. It is the only key written for
-        ' this slip and is returned to the caller, so two slips can draw the same id.
-        id = RandomClass.Next(999)
+        ' The id is taken from a new Guid's hash, masked to a non-negative Integer, so ids from
+        ' quick successive calls or from different users are not expected to repeat.
+        id = Guid.NewGuid().GetHashCode() And Integer.MaxValue
 
         Try
             endereco_localizacao = ""
