@@ -477,7 +477,7 @@ Public Class dbGuiaPagamento
 
     ''' <summary>
     ''' Inserts each ticked grid row, together with an address, into tb_tmp_guias_pagto. All rows of
-    ''' one call share one id, drawn at random from 0 to 998. The function returns that Integer id,
+    ''' one call share one id, taken from a new Guid's hash. The function returns that Integer id,
     ''' or the string "Erro" if any step throws.
     ''' </summary>
     Function GerarGuias(contribuinte As String) As Object
@@ -498,8 +498,7 @@ Public Class dbGuiaPagamento
         Dim nosso As Double = 0
 
         Dim id As Integer = 0
-        Dim rand As New Random
-        id = rand.Next(999)
+        id = Guid.NewGuid().GetHashCode() And Integer.MaxValue
 
         Try
             ' Each insert opens and closes the connection on its own, with no transaction, so rows
