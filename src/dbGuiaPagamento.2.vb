@@ -422,7 +422,7 @@ Public Class dbGuiaPagamento
 
     ''' <summary>
     ''' This stages the selected grid rows in tb_tmp_guias_pagto. It returns the batch id, or "Erro"
-    ''' if any step fails. Random.Next(999) gives a number from 0 to 998, and every row of one call
+    ''' if any step fails. The id is taken from a new Guid's hash, and every row of one call
     ''' shares it. Each insert runs as its own command, so rows written before a failure stay in the
     ''' table.
     ''' </summary>
@@ -443,9 +443,8 @@ Public Class dbGuiaPagamento
         Dim dataInscricao As String = ""
         Dim nossonumero As Double = 0
 
-        Dim random As New Random
         Dim iduser As Integer = 0
-        iduser = random.Next(999)
+        iduser = Guid.NewGuid().GetHashCode() And Integer.MaxValue
         Try
             For Each r As DataGridViewRow In FrmGuiaPagamento.GridItens.Rows
                 If r.Cells("seleciona").Value = True Then
