@@ -480,7 +480,7 @@ Public Class dbInconsistenciaValor
     ''' <summary>
     ''' Rebuilds the amount actually received for an installment from its breakdown rows paid on the
     ''' given date. The total is paid minus discount plus correction, fine, interest and other
-    ''' charges, and each null sum counts as 0.
+    ''' charges, and each null sum counts as 0; a query error reaches the caller.
     ''' </summary>
     Public Function SomaValorSeqPagoPago(ByVal pagamento As Date, ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer)
         Try
@@ -540,8 +540,7 @@ Public Class dbInconsistenciaValor
 
             Return somaValor
         Catch ex As Exception
-
-            Return 0
+            Throw
         End Try
     End Function
 
@@ -695,7 +694,7 @@ Public Class dbInconsistenciaValor
         Dim Diferenca As Decimal = 0
         Delete_Temp(WkCodUsuario)
         If sistema <> Nothing Then
-            SelectSql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,valor_pago from tb_cadastro_financeiro where sistema=@sistema"
+            SelectSql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,valor_pago,pagamento from tb_cadastro_financeiro where sistema=@sistema"
 
             If divida = True Then
                 SelectSql = SelectSql & " and not data_inscricao_divida is null"
@@ -704,7 +703,7 @@ Public Class dbInconsistenciaValor
                 SelectSql = SelectSql & " and pagamento = @pagamento"
             End If
         Else
-            SelectSql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,valor_pago from tb_cadastro_financeiro"
+            SelectSql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,valor_pago,pagamento from tb_cadastro_financeiro"
             If divida = True Then
                 SelectSql = SelectSql & " where not data_inscricao_divida is null"
                 If wPagto = True Then
@@ -730,8 +729,9 @@ Public Class dbInconsistenciaValor
             somaFinanceiro = 0
             Diferenca = 0
             ' Discounts and charges are included here, so an installment paid 101 on a 100 valor
-            ' matches when its breakdown sums to 101, counting fees and discounts.
-            somaFinanceiro = SomaValorSeqPagoPago(wpagamento, myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
+            ' matches when its breakdown sums to 101, counting fees and discounts. Without wPagto the
+            ' breakdown is read on the installment's own pagamento.
+            somaFinanceiro = SomaValorSeqPagoPago(If(wPagto OrElse IsDBNull(myrow("pagamento")), wpagamento, myrow("pagamento")), myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
 
             ' The check is an exact decimal comparison, so a rounding difference of 0.01 is enough
             ' to count as a mismatch.

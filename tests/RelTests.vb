@@ -354,6 +354,24 @@ Public Class RelTests
         Assert.Equal(38.5D, CDec(seq.Rows(1)("valor")))
     End Sub
 
+    ' The paid comparisons with no payment date chosen read each instalment's breakdown on its own
+    ' payment date: 7002, 190,00 paid on 200,00, has 190,00 of breakdown value paid, which
+    ' rebuilds (less 10,00 discount, plus 4,00 interest) to 184,00 received.
+    <Fact>
+    Public Sub PaidInconsistenciesCompareEachInstalmentOnItsOwnPaymentDate()
+        Dim f = Global.Arrecadacao.My.MyProject.Forms.FrmInconsistenciaValor
+        f.Show()
+        f.cmbSistema.SelectedValue = 91
+        Executar(Sub() f.Button1.PerformClick(), "95129512")
+        Assert.Matches("^\s+91\s+7002\s+2041\s+0\s+1\s+0/0\s+99102 - BRUNO TESTE\s+10,00$", Linha(StiReport.LastRenderedText, "BRUNO"))
+        Assert.Contains("Parcelas inconsistentes: 1", StiReport.LastRenderedText)
+
+        ' Against the amount paid, the difference is paid less received.
+        Executar(Sub() f.Button2.PerformClick(), "95129512")
+        Assert.Matches("^\s+91\s+7002\s+2041\s+0\s+1\s+0/0\s+99102 - BRUNO TESTE\s+6,00$", Linha(StiReport.LastRenderedText, "BRUNO"))
+        Assert.Contains("Parcelas inconsistentes: 1", StiReport.LastRenderedText)
+    End Sub
+
     ' The paid amount of each instalment against its breakdown (paid plus charges less discount);
     ' "somente com inconsistências", checked at first, keeps only the instalments where they differ.
     <Fact>
