@@ -148,8 +148,8 @@ Public Class dbIndiceAumento
     End Function
 
     ''' <summary>
-    ''' Returns codigo_setor for the registration and year, or 0 if the value is NULL, no row exists
-    ''' or the query fails.
+    ''' Returns codigo_setor for the registration and year, or 0 if the value is NULL or no row
+    ''' exists; a query error is shown and also returns 0.
     ''' </summary>
     Function SetorCadastro(ByVal exercicio As Integer, ByVal cadastro As Double)
         Dim codigo_setor As Integer = 0
@@ -162,6 +162,9 @@ Public Class dbIndiceAumento
 
             Dim ds As New DataSet
             da2.Fill(ds)
+            If ds.Tables(0).Rows.Count = 0 Then
+                Return 0
+            End If
             With ds.Tables(0).Rows(0)
                 If Not IsDBNull(.Item(0)) Then
                     codigo_setor = .Item(0)
@@ -170,6 +173,7 @@ Public Class dbIndiceAumento
 
             Return codigo_setor
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return 0
         End Try
     End Function
