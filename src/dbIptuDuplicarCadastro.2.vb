@@ -47,8 +47,8 @@ Public Class dbIptuDuplicarCadastro
 
     'Alimentar combo das contribuintes conforme exercicio
     Sub AlimentaContribuinte()
-        ' On any failure the combo keeps whatever data source it had before, and nothing is
-        ' reported.
+        ' On any failure the combo keeps whatever data source it had before, and the error
+        ' message is shown.
         Try
             Dim Adp As New SqlDataAdapter("SELECT tb_cadastro_iptu.exercicio, tb_cadastro_iptu.cadastro, tb_contribuinte.nome FROM tb_cadastro_iptu INNER JOIN tb_contribuinte ON tb_cadastro_iptu.contribuinte = tb_contribuinte.codigo where tb_cadastro_iptu.exercicio = @exercicio order by nome", conn)
             Adp.SelectCommand.Parameters.AddWithValue("@exercicio", WkExercicio)
@@ -60,6 +60,7 @@ Public Class dbIptuDuplicarCadastro
             ' code.
             FrmIptuDuplicarCadastro.CmbContribuinte.ValueMember = "cadastro"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
