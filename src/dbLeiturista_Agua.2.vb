@@ -185,6 +185,8 @@ Public Class dbLeiturista_Agua
                 conn.Close()
             End If
         Catch ex As Exception
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     Sub MoveProximo(ByVal codigo As Integer)
@@ -209,6 +211,8 @@ Public Class dbLeiturista_Agua
                 conn.Close()
             End If
         Catch ex As Exception
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     Sub MoveUltimo()
@@ -231,6 +235,8 @@ Public Class dbLeiturista_Agua
                 conn.Close()
             End If
         Catch ex As Exception
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
 #End Region
