@@ -163,7 +163,7 @@ Public Class dbLeiturista_Agua
     End Function
     ''' <summary>
     ''' Loads the reader with the lowest code into the form. If the table is empty, nothing happens
-    ''' and the form keeps its contents. Errors are discarded.
+    ''' and the form keeps its contents. Errors are shown.
     ''' </summary>
     Public Sub MovePrimeiro()
         Try
@@ -189,7 +189,8 @@ Public Class dbLeiturista_Agua
             End If
 
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -221,7 +222,8 @@ Public Class dbLeiturista_Agua
             End If
 
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -251,7 +253,8 @@ Public Class dbLeiturista_Agua
             End If
 
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -281,7 +284,8 @@ Public Class dbLeiturista_Agua
             End If
 
         Catch ex As Exception
-
+            conn.Close()
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
