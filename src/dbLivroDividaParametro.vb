@@ -145,9 +145,6 @@ Public Class dbLivroDividaParametro
     ''' </summary>
     Public Function Gravar(ByVal exercicio As Integer, ByVal livro As Integer, ByVal folha As Integer, ByVal contribuinte As Double, ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal vencimento As Date, ByVal valor As Decimal, ByVal data_inscricao_divida As Date, ByVal observacao As String)
         Try
-            If seqsistema = 121403 Then
-                MsgBox("f")
-            End If
             Dim sqlcmd As New SqlCommand("", conn)
             sqlcmd.CommandTimeout = 120
             sqlcmd.CommandText = "insert into tb_livro_divida(exercicio,livro,folha,contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,vencimento,valor,data_inscricao_divida,dt_geracao,usuario,observacao)" &
