@@ -180,9 +180,6 @@ Public Class dbLivroDividaParametro
     ''' </summary>
     Public Function Gravar(exercicio As Integer, livro As Integer, folha As Integer, contribuinte As Double, sistema As Integer, seqsistema As Double, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer, vencimento As Date, valor As Decimal, data_inscricao_divida As Date, observacao As String)
         Try
-            If seqsistema = 121403 Then
-                MsgBox("f")
-            End If
             Dim comando As New SqlClient.SqlCommand("", conn)
 
             comando.CommandTimeout = 120
