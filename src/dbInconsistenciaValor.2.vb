@@ -306,9 +306,9 @@ Public Class dbInconsistenciaValor
 
     ''' <summary>
     ''' Compares paid instalments (valor_pago &gt; 0) with their paid breakdown rows.
-    ''' SomaValorSeqPago always filters by wpagamento, even when wPagto is False, so only breakdown
-    ''' rows paid on that date are counted. When chestorna is checked, each mismatch is reversed
-    ''' before it is recorded.
+    ''' SomaValorSeqPago filters by wpagamento when wPagto is True, and otherwise by the instalment's
+    ''' own pagamento, so only breakdown rows paid on that date are counted. When chestorna is
+    ''' checked, each mismatch is reversed before it is recorded.
     ''' </summary>
     Public Sub Gerar_Inconsistencia1(ByVal sistema As String, ByVal divida As Boolean, ByVal wPagto As Boolean, ByVal wpagamento As Date)
         Dim ds As New DataSet
@@ -319,12 +319,12 @@ Public Class dbInconsistenciaValor
         dif = 0.0
         Delete_Temp(WkCodUsuario)
         If sistema <> Nothing Then
-            sql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor from tb_cadastro_financeiro where sistema=@sistema"
+            sql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,pagamento from tb_cadastro_financeiro where sistema=@sistema"
             If divida Then sql = sql & " and not data_inscricao_divida is null"
             If wPagto Then sql = sql & " and pagamento = @pagamento"
         Else
 
-            sql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor from tb_cadastro_financeiro"
+            sql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,pagamento from tb_cadastro_financeiro"
             If divida Then
                 sql = sql & " where not data_inscricao_divida is null"
                 If wPagto Then sql = sql & " and pagamento = @pagamento"
@@ -346,7 +346,7 @@ Public Class dbInconsistenciaValor
         For Each dr As DataRow In ds.Tables(0).Rows
             soma = 0.0
             dif = 0.0
-            soma = SomaValorSeqPago(wpagamento, dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"))
+            soma = SomaValorSeqPago(If(wPagto OrElse IsDBNull(dr("pagamento")), wpagamento, dr("pagamento")), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"))
             If soma <> dr("valor") Then
                 ' The reversal runs before Gravar_Temp, and the difference is recorded either way.
                 ' EstornaFinan closes the connection, and Gravar_Temp reopens it.
@@ -412,15 +412,15 @@ Public Class dbInconsistenciaValor
             End If
             Return valor
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
 
     ''' <summary>
     ''' Rebuilds the paid total from the breakdown as valor_pago minus valor_desconto plus
     ''' valor_correcao, valor_multa, valor_juros and valor_outros, with a NULL sum counted as zero.
-    ''' Example: sums of 100, 5, 2, 3, 1 and 0 give 100 - 5 + 2 + 3 + 1 + 0 = 101. It returns 0 both
-    ''' when nothing matches and on any exception.
+    ''' Example: sums of 100, 5, 2, 3, 1 and 0 give 100 - 5 + 2 + 3 + 1 + 0 = 101. It returns 0
+    ''' when nothing matches, and a query error reaches the caller.
     ''' </summary>
     Public Function SomaValorSeqPagoPago(ByVal pagamento As Date, ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer)
         Try
@@ -482,7 +482,7 @@ Public Class dbInconsistenciaValor
             End If
             Return valor
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
 
@@ -592,12 +592,12 @@ Public Class dbInconsistenciaValor
         dif = 0.0
         Delete_Temp(WkCodUsuario)
         If sistema <> Nothing Then
-            sql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,valor_pago from tb_cadastro_financeiro where sistema=@sistema"
+            sql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,valor_pago,pagamento from tb_cadastro_financeiro where sistema=@sistema"
             If divida Then sql = sql & " and not data_inscricao_divida is null"
             If wPagto Then sql = sql & " and pagamento = @pagamento"
         Else
 
-            sql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,valor_pago from tb_cadastro_financeiro"
+            sql = "select contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,valor_pago,pagamento from tb_cadastro_financeiro"
             If divida Then
                 sql = sql & " where not data_inscricao_divida is null"
                 If wPagto Then sql = sql & " and pagamento = @pagamento"
@@ -620,12 +620,12 @@ Public Class dbInconsistenciaValor
         For Each dr As DataRow In ds.Tables(0).Rows
             soma = 0.0
             dif = 0.0
-            soma = SomaValorSeqPagoPago(wpagamento, dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"))
+            soma = SomaValorSeqPagoPago(If(wPagto OrElse IsDBNull(dr("pagamento")), wpagamento, dr("pagamento")), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"))
             ' Example: valor 100, valor_pago 101 and a rebuilt total of 99 count as a mismatch,
-            ' and 100 - 99 = 1.00 is recorded.
+            ' and 101 - 99 = 2.00 is recorded.
             If soma <> dr("valor_pago") Then
                 If FrmInconsistenciaValor.chestorna.Checked Then EstornaFinan(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"))
-                dif = dr("valor") - soma
+                dif = dr("valor_pago") - soma
                 Gravar_Temp(dr("contribuinte"), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"), dif)
             Else
             End If
