@@ -7,8 +7,8 @@ Public Class dbIndiceAumento
     End Sub
 
     ''' <summary>
-    ''' Each item shows "code - description" and keeps the code as its value. On any error the list
-    ''' is left unfilled.
+    ''' Each item shows "code - description" and keeps the code as its value. On any error the
+    ''' message is shown and the list is left unfilled.
     ''' </summary>
     Public Sub AlimentaSistema()
         Try
@@ -20,7 +20,7 @@ Public Class dbIndiceAumento
             FrmIndiceAumento.CmbSistema.ValueMember = "codigo"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -112,8 +112,8 @@ Public Class dbIndiceAumento
     End Sub
 
     ''' <summary>
-    ''' Returns 0 when the property has no tb_cadastro_iptu row for that year, because Rows(0)
-    ''' throws and the error is caught.
+    ''' Returns 0 when the property has no tb_cadastro_iptu row for that year; a query error is
+    ''' shown and also returns 0.
     ''' </summary>
     Public Function TipoCadastro(exercicio As Integer, cadastro As Double)
         Dim tipo As Integer = 0
@@ -124,6 +124,9 @@ Public Class dbIndiceAumento
             da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
 
             da.Fill(ds)
+            If ds.Tables(0).Rows.Count = 0 Then
+                Return 0
+            End If
             Dim rw As DataRow = ds.Tables(0).Rows(0)
 
             If Not IsDBNull(rw(0)) Then
@@ -132,14 +135,15 @@ Public Class dbIndiceAumento
 
             TipoCadastro = tipo
         Catch ex As Exception
+            MsgBox(ex.Message)
             TipoCadastro = 0
 
         End Try
     End Function
 
     ''' <summary>
-    ''' Returns 0 when the property has no record for that year. The number is shown in the grid as
-    ''' text.
+    ''' Returns 0 when the property has no record for that year; a query error is shown and also
+    ''' returns 0. The number is shown in the grid as text.
     ''' </summary>
     Public Function SetorCadastro(exercicio As Integer, cadastro As Double)
         Dim setor As Integer = 0
@@ -150,6 +154,9 @@ Public Class dbIndiceAumento
             da.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
 
             da.Fill(ds)
+            If ds.Tables(0).Rows.Count = 0 Then
+                Return 0
+            End If
             Dim rw As DataRow = ds.Tables(0).Rows(0)
 
             If Not IsDBNull(rw(0)) Then
@@ -158,7 +165,7 @@ Public Class dbIndiceAumento
 
             SetorCadastro = setor
         Catch ex As Exception
-
+            MsgBox(ex.Message)
             SetorCadastro = 0
         End Try
     End Function
