@@ -308,8 +308,11 @@ Public Class dbLeiturista_Agua
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        sql.ExecuteNonQuery()
-        conn.Close()
+        Try
+            sql.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
     Sub Carregar(ByVal codigo As Integer)
         Call limpar()
