@@ -134,8 +134,12 @@ Public Class dbNFSeMovimento
             conn.Open()
         End If
 
-        Dim existeCadastro As Integer = cmdExists.ExecuteScalar()
-        conn.Close()
+        Dim existeCadastro As Integer
+        Try
+            existeCadastro = cmdExists.ExecuteScalar()
+        Finally
+            conn.Close()
+        End Try
 
         ' MAX runs only after COUNT found rows, because MAX over an empty set returns NULL rather
         ' than a number.
@@ -162,8 +166,11 @@ Public Class dbNFSeMovimento
                 conn.Open()
             End If
 
-            parcela = cmdMaxParcela.ExecuteScalar()
-            conn.Close()
+            Try
+                parcela = cmdMaxParcela.ExecuteScalar()
+            Finally
+                conn.Close()
+            End Try
 
             parcela = parcela + 1
         End If
@@ -291,6 +298,7 @@ Public Class dbNFSeMovimento
             Return ultimoNossoNumero
         Catch ex As Exception
             ' 0 is the failure signal; callers must not use it as a control number.
+            conn.Close()
             Return 0
         End Try
     End Function
