@@ -415,9 +415,8 @@ Public Class dbNFSeMovimento
             label2.Text = "Total a recolher: R$ 0,00"
             sql = "SELECT dbo.nfs_nota.PrestadorCpfCnpj, dbo.nfs_nota.PrestadorRazaoSocial, dbo.nfs_nota.NumeroNfs, dbo.nfs_nota.CodigoVerificacao, dbo.nfs_nota.DataEmissaoNfs, dbo.nfs_nota.Competencia, dbo.nfs_nota.ValorServicos, dbo.nfs_nota.ValorDeducoes, dbo.nfs_nota.AliquotaServicos, dbo.nfs_nota.IssRetido, dbo.nfs_nota.ItemListaServico, dbo.nfs_nota.MunicipioIncidenciaCod, dbo.tb_cidades.CidNome, dbo.nfs_nota.OptanteSimplesNacional, dbo.nfs_nota.ValorRecolher, dbo.nfs_nota.TomadorCpfCnpj, dbo.nfs_nota.TomadorRazaoSocial, dbo.nfs_nota.TomadorEndereco, dbo.nfs_nota.TomadorEnderecoNumero, dbo.nfs_nota.TomadorEnderecoCidade, dbo.nfs_nota.TomadorTelefone, dbo.nfs_nota.Status FROM dbo.nfs_nota INNER JOIN dbo.tb_cidades ON dbo.nfs_nota.MunicipioIncidenciaCod = dbo.tb_cidades.CidadeID"
 
-            ' BETWEEN includes both ends. The parameters are typed Date, so any time of day passed
-            ' in is dropped.
-            sql += " where nfs_nota.DataEmissaoNfs BETWEEN @dataini and @datafin"
+            ' The upper bound is the day after data_final, so the whole final day is included.
+            sql += " where nfs_nota.DataEmissaoNfs >= @dataini and nfs_nota.DataEmissaoNfs < @datafin"
             If cpfcnpj <> "" Then
                 sql += " and nfs_nota.PrestadorCpfCnpj = @cpfcnpj"
             End If
@@ -432,7 +431,7 @@ Public Class dbNFSeMovimento
             sql += " order by nfs_nota.PrestadorCpfCnpj,nfs_nota.NumeroNfs"
             Dim adp As New SqlDataAdapter(sql, conn)
             adp.SelectCommand.Parameters.Add("@dataini", SqlDbType.Date).Value = data_inicial
-            adp.SelectCommand.Parameters.Add("@datafin", SqlDbType.Date).Value = data_final
+            adp.SelectCommand.Parameters.Add("@datafin", SqlDbType.Date).Value = data_final.Date.AddDays(1)
             If cpfcnpj <> "" Then
                 adp.SelectCommand.Parameters.Add("@cpfcnpj", SqlDbType.VarChar).Value = cpfcnpj
             End If
