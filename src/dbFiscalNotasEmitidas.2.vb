@@ -402,7 +402,7 @@ Public Class dbFiscalNotasEmitidas
             label2.Text = "Total a recolher: R$ 0,00"
 
             Dim sql As String = "SELECT dbo.nfs_nota.PrestadorCpfCnpj, dbo.nfs_nota.PrestadorRazaoSocial, dbo.nfs_nota.NumeroNfs, dbo.nfs_nota.CodigoVerificacao, dbo.nfs_nota.DataEmissaoNfs, dbo.nfs_nota.Competencia, dbo.nfs_nota.ValorServicos, dbo.nfs_nota.ValorDeducoes, dbo.nfs_nota.AliquotaServicos, dbo.nfs_nota.IssRetido, dbo.nfs_nota.ItemListaServico, dbo.nfs_nota.MunicipioIncidenciaCod, dbo.tb_cidades.CidNome, dbo.nfs_nota.OptanteSimplesNacional, dbo.nfs_nota.ValorRecolher, dbo.nfs_nota.TomadorCpfCnpj, dbo.nfs_nota.TomadorRazaoSocial, dbo.nfs_nota.TomadorEndereco, dbo.nfs_nota.TomadorEnderecoNumero, dbo.nfs_nota.TomadorEnderecoCidade, dbo.nfs_nota.TomadorTelefone, dbo.nfs_nota.Status FROM dbo.nfs_nota INNER JOIN dbo.tb_cidades ON dbo.nfs_nota.MunicipioIncidenciaCod = dbo.tb_cidades.CidadeID"
-            sql += " where nfs_nota.DataEmissaoNfs BETWEEN @dataini and @datafin"
+            sql += " where nfs_nota.DataEmissaoNfs >= @dataini and nfs_nota.DataEmissaoNfs < @datafin"
             ' In VB, a Nothing cpfcnpj also equals "", so both an empty and a missing document
             ' list every provider. This check and the parameter check below must stay in step.
             If cpfcnpj <> "" Then
@@ -412,7 +412,7 @@ Public Class dbFiscalNotasEmitidas
             Dim sda As New SqlClient.SqlDataAdapter(sql, conn)
 
             sda.SelectCommand.Parameters.Add("@dataini", SqlDbType.Date).Value = data_inicial
-            sda.SelectCommand.Parameters.Add("@datafin", SqlDbType.Date).Value = data_final
+            sda.SelectCommand.Parameters.Add("@datafin", SqlDbType.Date).Value = data_final.Date.AddDays(1)
             If cpfcnpj <> "" Then
                 sda.SelectCommand.Parameters.Add("@cpfcnpj", SqlDbType.VarChar).Value = cpfcnpj
             End If

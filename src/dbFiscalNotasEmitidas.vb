@@ -460,9 +460,9 @@ Public Class dbFiscalNotasEmitidas
             label2.Text = "Total a recolher: R$ 0,00"
             Dim qry As String = "SELECT dbo.nfs_nota.PrestadorCpfCnpj, dbo.nfs_nota.PrestadorRazaoSocial, dbo.nfs_nota.NumeroNfs, dbo.nfs_nota.CodigoVerificacao, dbo.nfs_nota.DataEmissaoNfs, dbo.nfs_nota.Competencia, dbo.nfs_nota.ValorServicos, dbo.nfs_nota.ValorDeducoes, dbo.nfs_nota.AliquotaServicos, dbo.nfs_nota.IssRetido, dbo.nfs_nota.ItemListaServico, dbo.nfs_nota.MunicipioIncidenciaCod, dbo.tb_cidades.CidNome, dbo.nfs_nota.OptanteSimplesNacional, dbo.nfs_nota.ValorRecolher, dbo.nfs_nota.TomadorCpfCnpj, dbo.nfs_nota.TomadorRazaoSocial, dbo.nfs_nota.TomadorEndereco, dbo.nfs_nota.TomadorEnderecoNumero, dbo.nfs_nota.TomadorEnderecoCidade, dbo.nfs_nota.TomadorTelefone, dbo.nfs_nota.Status FROM dbo.nfs_nota INNER JOIN dbo.tb_cidades ON dbo.nfs_nota.MunicipioIncidenciaCod = dbo.tb_cidades.CidadeID"
 
-            ' Both bounds are sent as SqlDbType.Date, so any time of day in data_inicial or
-            ' data_final is dropped. BETWEEN includes both ends.
-            qry &= " where nfs_nota.DataEmissaoNfs BETWEEN @dataini and @datafin"
+            ' Both bounds are sent as SqlDbType.Date. The upper bound is the day after data_final,
+            ' so the whole final day is included.
+            qry &= " where nfs_nota.DataEmissaoNfs >= @dataini and nfs_nota.DataEmissaoNfs < @datafin"
             ' An empty cpfcnpj leaves out the provider filter and lists every provider, and the
             ' @cpfcnpj parameter is then not added.
             If cpfcnpj <> "" Then
@@ -472,7 +472,7 @@ Public Class dbFiscalNotasEmitidas
 
             Dim cmm As New SqlDataAdapter(qry, conn)
             cmm.SelectCommand.Parameters.Add("@dataini", SqlDbType.Date).Value = data_inicial
-            cmm.SelectCommand.Parameters.Add("@datafin", SqlDbType.Date).Value = data_final
+            cmm.SelectCommand.Parameters.Add("@datafin", SqlDbType.Date).Value = data_final.Date.AddDays(1)
             If cpfcnpj <> "" Then
                 cmm.SelectCommand.Parameters.Add("@cpfcnpj", SqlDbType.VarChar).Value = cpfcnpj
             End If
