@@ -90,8 +90,12 @@ Public Class dbNfseBoletos
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        Dim retorno As Integer = cmd.ExecuteScalar
-        conn.Close()
+        Dim retorno As Integer
+        Try
+            retorno = cmd.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
         If retorno = 0 Then
             Return "Erro"
         Else
