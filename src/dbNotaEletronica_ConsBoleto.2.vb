@@ -28,9 +28,13 @@ Public Class dbNotaEletronica_ConsBoleto
         cmd.Parameters.AddWithValue("@cpfcnpj", If(cpfcnpj, ""))
         cmd.Connection = conn
         If (conn.State = ConnectionState.Closed) Then conn.Open()
-        Dim Buscou As Integer = cmd.ExecuteScalar()
-        ' The shared connection is closed here even if a caller had it open.
-        conn.Close()
+        Dim Buscou As Integer
+        Try
+            Buscou = cmd.ExecuteScalar()
+        Finally
+            ' The shared connection is closed here even if a caller had it open.
+            conn.Close()
+        End Try
 
         If Buscou = 0 Then
             Return "Erro"
@@ -162,8 +166,8 @@ Public Class dbNotaEletronica_ConsBoleto
     End Sub
 
     ''' <summary>
-    ''' Lists the invoices billed under one slip's nosso_numero. Failures are ignored and the grid
-    ''' keeps its previous contents.
+    ''' Lists the invoices billed under one slip's nosso_numero. Failures are shown and the grid is
+    ''' cleared.
     ''' </summary>
     Public Sub CarregaDetalheBoleto(grid As DataGridView, nosso_numero As Integer)
         Try
@@ -194,6 +198,8 @@ Public Class dbNotaEletronica_ConsBoleto
             ' Set after the widths so the last column takes up the remaining space.
             grid.Columns(3).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         Catch ex As Exception
+            grid.DataSource = Nothing
+            MsgBox(ex.Message)
         End Try
     End Sub
 
