@@ -168,7 +168,7 @@ Public Class dbNotaEletronica_Bloqueados
                 Else
                     erro_incorporacao = ConectaInternet(hostname, usuario, senha, database, porta)
                     If erro_incorporacao = "" Then
-                        incorporar_prestadores(cpfcnpj, tipo)
+                        erro_incorporacao = incorporar_prestadores(cpfcnpj, tipo)
 
                     End If
 
@@ -178,7 +178,7 @@ Public Class dbNotaEletronica_Bloqueados
                 erro_incorporacao = "Configurar conexão com o banco de dados web"
             End If
             ' An empty string means success; it is only empty when the configuration was complete
-            ' and the web connection succeeded.
+            ' and the web connection and update succeeded.
             Return erro_incorporacao
         Catch ex As Exception
             ' Every failure, including a missing column in the configuration row, collapses to
