@@ -373,6 +373,7 @@ Public Class dbMaiores_Pagadores
                     Else
                         inscricao = ""
                     End If
+                    valor_sugerido = vl_pagamento + correcao + multas + juros
 
                     ' The paid amount goes into the valor argument and the payment date into the
                     ' vencimento argument. The string columns are converted to GravaExtrato's

@@ -241,7 +241,8 @@ Partial Public Class FinTests
         Assert.DoesNotContain("BRUNO", StiReport.LastRenderedText)
     End Sub
 
-    ' Maiores pagadores: what each taxpayer paid in a period.
+    ' Maiores pagadores: what each taxpayer paid in a period; the summary report gives it as the
+    ' suggested value too.
     <Fact>
     Public Sub MaioresPagadores()
         Dim f = Forms.FrmMaioresPagadores
@@ -255,6 +256,9 @@ Partial Public Class FinTests
         Dim linhas = f.GridItens.Rows.Cast(Of DataGridViewRow).ToList
         Assert.Equal({8102}, linhas.Select(Function(r) CInt(r.Cells("contribuinte").Value)))
         Assert.Equal(100D, CDec(linhas(0).Cells("valor").Value))
+        f.ChResumido.Checked = True
+        Caixas(Sub() f.Button3.PerformClick())
+        Assert.Matches("BRUNO PAGADOR\s+100,00\s+0,00\s+0,00\s+0,00\s+100,00$", Linha(StiReport.LastRenderedText, "BRUNO PAGADOR"))
     End Sub
 
     ' Alteração de vencimento: a new due date typed on the grid moves the debt and its taxes and is
