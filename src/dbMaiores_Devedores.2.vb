@@ -110,7 +110,7 @@ Public Class dbMaiores_Devedores
             FrmMaioresDevedores.CmbContribuinte.DisplayMember = "nome"
             FrmMaioresDevedores.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox("Erro na Consulta!")
         End Try
     End Sub
 
@@ -127,7 +127,7 @@ Public Class dbMaiores_Devedores
             FrmMaioresDevedores.CmbSistema.DisplayMember = "coluna12"
             FrmMaioresDevedores.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox("Erro na Consulta!")
         End Try
     End Sub
 
