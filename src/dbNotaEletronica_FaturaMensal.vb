@@ -279,7 +279,7 @@ Public Class dbNotaEletronica_FaturaMensal
     ''' Lists the individual invoices behind one taxpayer's total and logs each one through
     ''' GravaNotas with the nosso número of the new slip. The filters repeat those of AlimentaGrid
     ''' for the same tipo, but without the join to cadfiscal and its regime conditions. Returns
-    ''' "Erro" if the query fails and "" otherwise, even when some GravaNotas calls returned "Erro".
+    ''' "Erro" if the query or a GravaNotas call fails and "" otherwise.
     ''' </summary>
     Public Function GravaNotasFaturadas(Tipo As String, Nrnota As String, mes As String, ano As String, WDataini As Date, WDataFin As Date, cpfcnpj As String, nosso_numero As Double)
         Try
@@ -337,11 +337,11 @@ Public Class dbNotaEletronica_FaturaMensal
                 ' Row values are passed as text to Double parameters and converted there; a
                 ' non-numeric numerocontrole throws and ends the loop with "Erro".
                 If Tipo <> "4" Then
-                    GravaNotas(Tipo, WDataini, WDataFin, cpfcnpj, Row("codigonf").ToString, Row("numerocontrole").ToString, nosso_numero)
+                    If GravaNotas(Tipo, WDataini, WDataFin, cpfcnpj, Row("codigonf").ToString, Row("numerocontrole").ToString, nosso_numero) = "Erro" Then Return "Erro"
                 Else
                     ' For tipo 4 the logged period is the current moment for both dates and the
                     ' note is 0.
-                    GravaNotas(Tipo, Now, Now, cpfcnpj, 0, Row("numerocontrole").ToString, nosso_numero)
+                    If GravaNotas(Tipo, Now, Now, cpfcnpj, 0, Row("numerocontrole").ToString, nosso_numero) = "Erro" Then Return "Erro"
                 End If
 
             Next
@@ -706,7 +706,7 @@ Public Class dbNotaEletronica_FaturaMensal
 
                         ' A copy of the slip is also logged on conn, with the current user, the
                         ' chosen collection type and the period.
-                        GravaBoletos(wCpfcnpj, WIdTipoArrecadacao, WVencimento, wtotal, WDataIni, WDataFin, wKNossoNumero1, wKParcela, wtipo, nrnota)
+                        If GravaBoletos(wCpfcnpj, WIdTipoArrecadacao, WVencimento, wtotal, WDataIni, WDataFin, wKNossoNumero1, wKParcela, wtipo, nrnota) = "Erro" Then Return "Erro"
                     Else
                         ' Taxpayers lacking either code are reported one at a time and get no
                         ' billing.
