@@ -171,11 +171,13 @@ Public Class dbNotaEletronica_Fiscaliza
                     wqtd_notas_emitidas = drow("qtd").ToString
                     'Recupera a data da última emissão
                     Dim sqlCmd_UltimaNota As New MySqlCommand("", conn_internet)
-                    ' The last issue date uses the same date limit and, when status is not 9, the
-                    ' same status as the count, so it describes the same set of notes.
+                    ' The last issue date uses the same date limit and status filter as the count,
+                    ' so it describes the same set of notes.
                     sql_pbx = "Select max(dataemissao) from notas_emitidas WHERE cpfcnpj = @cpfcnpj and date(dataemissao) <= @data_limite"
                     If status <> 9 Then
                         sql_pbx += " and statusnf = @status"
+                    Else
+                        sql_pbx += " and not statusnf is null"
                     End If
                     sqlCmd_UltimaNota.CommandText = sql_pbx
                     sqlCmd_UltimaNota.Parameters.Add("cpfcnpj", MySqlDbType.String, 14).Value = wcpfcnpj
