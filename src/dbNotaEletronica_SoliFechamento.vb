@@ -921,7 +921,7 @@ Public Class dbNotaEletronica_SoliFechamento
                 cmd.Dispose()
                 ' Logs the slip on the local SQL Server with 'solicitacao web' as the note number
                 ' and the request id.
-                GravaBoletos(cpfcnpj, WIdTipoArrecadacao, WVencimento, wvalor_total, wnossonumero, parcela, wtipo, "solicitacao web", wid)
+                If GravaBoletos(cpfcnpj, WIdTipoArrecadacao, WVencimento, wvalor_total, wnossonumero, parcela, wtipo, "solicitacao web", wid) <> "" Then Throw New Exception("Erro GravaBoletos")
             Else
                 MsgBox("Erro no Cpf/Cnpj: " & cpfcnpj & " problemas no cadastro ou código do contribuinte!")
                 Return ""
@@ -933,6 +933,7 @@ Public Class dbNotaEletronica_SoliFechamento
             objGeral.GravarControleImpressao(wnossonumero, wvalor_total, WIdTipoArrecadacao)
             Fechamento = ""
         Catch ex As Exception
+            conn_internet.Close()
             Fechamento = "Erro Rotina Fechamento"
         End Try
     End Function
