@@ -591,9 +591,10 @@ Public Class dbNotaFiscalDeclaracao
 
             Dim command As New SqlCommand(sqlex, conn)
             command.CommandTimeout = "999999999"
+            da.SelectCommand.CommandTimeout = command.CommandTimeout
 
             Try
-                ' Because conn is opened here before Fill, Fill leaves it open when it finishes.
+                ' Because conn is opened here before Fill, Fill leaves it open; Finally closes it.
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 ' Constraints are turned off so that rows loaded into the predefined table are not
                 ' rejected during Fill.
@@ -614,6 +615,8 @@ Public Class dbNotaFiscalDeclaracao
 
             Catch ex As Exception
 
+            Finally
+                conn.Close()
             End Try
 
             ' The grid is bound even when the inner handler swallowed a Fill error, so the user
@@ -751,8 +754,8 @@ Public Class dbNotaFiscalDeclaracao
 
             For Each dr As DataRow In ds.Tables(0).Rows
                 total_notas += 1
-                total_escriturado += dr("Total")
-                total_iss += dr("TotalISS")
+                total_escriturado += If(IsDBNull(dr("Total")), 0D, CDec(dr("Total")))
+                total_iss += If(IsDBNull(dr("TotalISS")), 0D, CDec(dr("TotalISS")))
             Next
 
             label1.Text = "Total de notas emitidas: " & total_notas

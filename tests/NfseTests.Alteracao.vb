@@ -33,6 +33,11 @@ Partial Public Class NfseTests
         Assert.Empty(Caixas(Sub() f.buscarButton.PerformClick()))
         Assert.Equal("Total de notas emitidas: 2", f.totalEmitidasLabel.Text)
         Assert.Equal("Total ISS: R$4,00", f.totalISSLabel.Text)
+        ' An entry with no item to collect has no Total; it is counted and adds nothing.
+        Sql("insert into web_tb_escrituracaofinanceira (AnoCompetencia, MesCompetencia, CpfCnpj, Nome, DataEscrituracao, Status) values (2041, 3, '" & Alfa & "', 'Alfa', '2041-03-20', 0)")
+        Assert.Empty(Caixas(Sub() f.buscarButton.PerformClick()))
+        Assert.Equal("Total de notas emitidas: 3", f.totalEmitidasLabel.Text)
+        Assert.Equal("Total ISS: R$4,00", f.totalISSLabel.Text)
     End Sub
 
     ' Consulta de Movimentações Declarações: the web database's declarations of a provider and
