@@ -456,15 +456,13 @@ Public Class dbNotaFiscalEscrituracao
                         FROM
 	                        web_tb_Escrituracao e
                         INNER JOIN web_tb_EscrituracaoItens ei ON ei.IDEscrituracao = e.ID
-                        inner join web_tb_EscrituracaoLogs log on e.ID = log.IDEscrituracao 
-                        inner join tb_cadastro_financeiro as finan on log.BoletoNossoNumero=finan.nossonumero
 
                         WHERE
 	                         e.ID > 0"
                 ' In the paid branch an entry is kept only if a log row ties it to a financial
                 ' record of sistema 8 that has a payment. The NFStatus filter is not applied in
                 ' this branch.
-                sql += " AND finan.sistema=8 and not finan.pagamento is null"
+                sql += " AND EXISTS (SELECT 1 FROM web_tb_EscrituracaoLogs log inner join tb_cadastro_financeiro as finan on log.BoletoNossoNumero=finan.nossonumero WHERE log.IDEscrituracao = e.ID AND finan.sistema=8 and not finan.pagamento is null)"
                 ' An empty cpfcnpj leaves out the document filter and its parameter together, so
                 ' the SQL and the parameters must stay paired.
                 If cpfcnpj <> "" Then sql += " AND e.CPFCNPJOrigem = @documento"
@@ -536,6 +534,7 @@ Public Class dbNotaFiscalEscrituracao
 
             Dim cmd As New SqlClient.SqlCommand(sql, conn)
             cmd.CommandTimeout = "999999999"
+            da.SelectCommand.CommandTimeout = cmd.CommandTimeout
             Try
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 ds.EnforceConstraints = False
@@ -551,7 +550,8 @@ Public Class dbNotaFiscalEscrituracao
                     Next
                 End If
 
-            Catch
+            Finally
+                conn.Close()
             End Try
 
             consultaGridControl.DataSource = ds
@@ -654,9 +654,8 @@ Public Class dbNotaFiscalEscrituracao
 
             Dim num As Integer = 0
             Dim vlr_total As Decimal = 0
-            ' The count is of result rows, and the query returns one row per item. In the paid
-            ' branch it is also one row per matching log and financial record, so an invoice with
-            ' two items counts as 2.
+            ' The count is of result rows, and the query returns one row per item, so an invoice
+            ' with two items counts as 2.
             For Each row As DataRow In ds.Tables(0).Rows
                 num += 1
                 vlr_total += row("ValorISS")
@@ -956,15 +955,15 @@ Public Class dbNotaFiscalEscrituracao
                         INNER JOIN web_tb_EscrituracaoItens ei ON ei.IDEscrituracao = e.ID
                         inner join web_tb_EscrituracaoLogs log on e.ID = log.IDEscrituracao
                         inner join tb_cadastro_financeiro as finan on log.BoletoNossoNumero=finan.nossonumero
-                        INNER JOIN tb_cadastro_fiscal cf ON cf.cpfcnpj = e.CPFCNPJOrigem
+                        INNER JOIN (SELECT *, ROW_NUMBER() OVER (PARTITION BY cpfcnpj ORDER BY cpfcnpj) AS rn FROM tb_cadastro_fiscal) cf ON cf.cpfcnpj = e.CPFCNPJOrigem AND cf.rn = 1
                         INNER JOIN tb_cidades c ON c.CidadeID = cf.cidade
                         INNER JOIN tb_estados uf ON uf.EstadoID = cf.uf
                         INNER JOIN tb_contribuinte ct ON ct.codigo = cf.contribuinte
                         INNER JOIN tb_logradouro lgr ON lgr.codigo = cf.logradouro
                         WHERE
 	                         e.ID > 0"
-                ' The paid branch joins tb_cadastro_fiscal directly, so an origin document with
-                ' several fiscal records repeats each item once per record.
+                ' The paid branch keeps one fiscal record per cpfcnpj (rn = 1), as the other
+                ' branch does, so items are not repeated per fiscal record.
                 sql += " AND finan.sistema=8 and not finan.pagamento is null"
                 If cpfCnpj <> "" Then sql += " AND e.CPFCNPJOrigem = @documento"
                 sql += " AND ((e.DataEscrituracao >= @dataInicial)AND (e.DataEscrituracao <= @dataFinal))"

@@ -40,6 +40,28 @@ Partial Public Class NfseTests
         Assert.Equal("Total ISS: R$4,00", f.totalISSLabel.Text)
     End Sub
 
+    ' Consulta Escrituração, status Pago: a note paid through two slips shows its item once, and
+    ' the ISS total is the item's.
+    <Fact>
+    Public Sub EscrituracaoPagaUmaVez()
+        Sql("delete from web_tb_escrituracaoitens where IDEscrituracao in (select ID from web_tb_escrituracao where NFNumero = '9401');" &
+            "delete from web_tb_escrituracaologs where IDEscrituracao in (select ID from web_tb_escrituracao where NFNumero = '9401');" &
+            "delete from web_tb_escrituracao where NFNumero = '9401';" &
+            "insert into web_tb_escrituracao (CPFCNPJOrigem, Tipo, Nome, NFNumero, DataEscrituracao, NFStatus) values ('" & Alfa & "', 'P', 'Alfa', '9401', '2041-03-10', 10);" &
+            "insert into web_tb_escrituracaoitens (IDEscrituracao, Valor, ValorISS) select ID, 500, 10 from web_tb_escrituracao where NFNumero = '9401';" &
+            "insert into web_tb_escrituracaologs (IDEscrituracao, BoletoNossoNumero) select ID, 94011 from web_tb_escrituracao where NFNumero = '9401' union all select ID, 94012 from web_tb_escrituracao where NFNumero = '9401';" &
+            "insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, nossonumero, pagamento) values " &
+            "(9101, 8, 9101, 2041, 4, 1, 0, 0, 5, '2041-04-10', 94011, '2041-04-09'), (9101, 8, 9101, 2041, 4, 2, 0, 0, 5, '2041-04-10', 94012, '2041-04-09')")
+        Dim f = Forms.FrmNotaFiscalEscrituracao
+        f.Show()
+        f.TxtDataIni.Text = "01/03/2041"
+        f.TxtDataFin.Text = "31/03/2041"
+        f.CmbStatus.SelectedIndex = 4
+        Assert.Empty(Caixas(Sub() f.buscarButton.PerformClick()))
+        Assert.Equal("Total de notas emitidas: 1", f.totalEmitidasLabel.Text)
+        Assert.Equal("Total ISS: R$10,00", f.totalISSLabel.Text)
+    End Sub
+
     ' Consulta de Movimentações Declarações: the web database's declarations of a provider and
     ' year, its query naming the table's alias DS and ds (one name to MySQL on Windows).
     <Fact>
