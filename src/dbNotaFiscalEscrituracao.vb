@@ -953,8 +953,6 @@ Public Class dbNotaFiscalEscrituracao
                         FROM
                         web_tb_Escrituracao e
                         INNER JOIN web_tb_EscrituracaoItens ei ON ei.IDEscrituracao = e.ID
-                        inner join web_tb_EscrituracaoLogs log on e.ID = log.IDEscrituracao
-                        inner join tb_cadastro_financeiro as finan on log.BoletoNossoNumero=finan.nossonumero
                         INNER JOIN (SELECT *, ROW_NUMBER() OVER (PARTITION BY cpfcnpj ORDER BY cpfcnpj) AS rn FROM tb_cadastro_fiscal) cf ON cf.cpfcnpj = e.CPFCNPJOrigem AND cf.rn = 1
                         INNER JOIN tb_cidades c ON c.CidadeID = cf.cidade
                         INNER JOIN tb_estados uf ON uf.EstadoID = cf.uf
@@ -963,8 +961,9 @@ Public Class dbNotaFiscalEscrituracao
                         WHERE
 	                         e.ID > 0"
                 ' The paid branch keeps one fiscal record per cpfcnpj (rn = 1), as the other
-                ' branch does, so items are not repeated per fiscal record.
-                sql += " AND finan.sistema=8 and not finan.pagamento is null"
+                ' branch does, and finds the payment through EXISTS, so items are not repeated
+                ' per fiscal record, log or financial row.
+                sql += " AND EXISTS (SELECT 1 FROM web_tb_EscrituracaoLogs log inner join tb_cadastro_financeiro as finan on log.BoletoNossoNumero=finan.nossonumero WHERE log.IDEscrituracao = e.ID AND finan.sistema=8 and not finan.pagamento is null)"
                 If cpfCnpj <> "" Then sql += " AND e.CPFCNPJOrigem = @documento"
                 sql += " AND ((e.DataEscrituracao >= @dataInicial)AND (e.DataEscrituracao <= @dataFinal))"
                 sql += " AND e.Tipo = (CASE @tipo WHEN '0' THEN e.Tipo ELSE @tipo END)"
