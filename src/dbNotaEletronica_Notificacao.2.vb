@@ -21,9 +21,13 @@ Public Class dbNotaEletronica_Notificacao
         ' Nothing becomes an empty string so the parameter always has a value.
         cmd.Parameters.AddWithValue("@cpfcnpj", If(cpfcnpj, ""))
         cmd.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim i As Integer = cmd.ExecuteScalar()
-        conn.Close()
+        Dim i As Integer
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            i = cmd.ExecuteScalar()
+        Finally
+            conn.Close()
+        End Try
         Return i
     End Function
 
@@ -35,9 +39,13 @@ Public Class dbNotaEletronica_Notificacao
         cmd.CommandText = "Select count(*) from tb_cadastro_fiscal where cpfcnpj = @cpfcnpj"
         cmd.Parameters.AddWithValue("@cpfcnpj", If(cpfcnpj, ""))
         cmd.Connection = conn
-        If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim i As Integer = cmd.ExecuteScalar()
-        conn.Close()
+        Dim i As Integer
+        Try
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            i = cmd.ExecuteScalar()
+        Finally
+            conn.Close()
+        End Try
         If i = 0 Then
             Return "Erro"
         Else
