@@ -395,12 +395,15 @@ Public Class dbNotificacao
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
             End If
-            Dim codigo As Integer = cmdCodigo.ExecuteScalar
+            Dim r As Object = cmdCodigo.ExecuteScalar
+            Dim codigo As Integer = 0
+            If Not IsDBNull(r) Then codigo = r
             codigo = codigo + 1
             conn.Close()
             Return codigo
         Catch ex As Exception
-            Return 1
+            conn.Close()
+            Throw
         End Try
     End Function
     Public Function GravarDetalhamento(ByVal grid As DevExpress.XtraGrid.GridControl, ByVal grid1 As DevExpress.XtraGrid.Views.Grid.GridView,
