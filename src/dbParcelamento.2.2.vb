@@ -45,6 +45,7 @@ Partial Public Class dbParcelamento
                 Return "S"
             End If
         Catch ex As Exception
+            conn.Close()
             Return ""
         End Try
     End Function
