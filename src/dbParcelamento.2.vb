@@ -39,6 +39,7 @@ Partial Public Class dbParcelamento
             Return "S"
 
         Catch ex As Exception
+            conn.Close()
             Return ""
         End Try
     End Function
@@ -67,6 +68,7 @@ Partial Public Class dbParcelamento
             Return "S"
 
         Catch ex As Exception
+            conn.Close()
             Return ""
         End Try
     End Function
