@@ -115,7 +115,7 @@ Partial Public Class dbParcelamento
                             'mvalortemp * -1 dava erro pq n multiplicava geral
                             mvalortemp = CDec(mvalortemp * -1)
                             If mvalortemp <> 0 Then
-                                If CDec(dw.Cells("correcao").Value) >= 0 Then
+                                If mvalortemp > 0 Then
                                     dw.Cells("correcao").Value = CDec(dw.Cells("correcao").Value) + mvalortemp
                                     mvalortemp = 0
                                 End If
@@ -125,6 +125,20 @@ Partial Public Class dbParcelamento
                     End If
                 End If
             Next
+
+            ' What no selected row could absorb is taken from the correcao of the first
+            ' selected row, which may then go below zero.
+            If mvalortemp > 0 Then
+                For Each dw As DataGridViewRow In FrmParcelamento.GridItens.Rows
+                    If dw.Cells("seleciona").Value = True Then
+                        If mvalortemp > 0 Then
+                            dw.Cells("correcao").Value = CDec(dw.Cells("correcao").Value) - mvalortemp
+                            dw.Cells("corrigido").Value = CDec(dw.Cells("valor").Value) + CDec(dw.Cells("correcao").Value) + CDec(dw.Cells("multa").Value) + CDec(dw.Cells("juros").Value)
+                            mvalortemp = 0
+                        End If
+                    End If
+                Next
+            End If
         Loop
     End Sub
 
@@ -171,16 +185,16 @@ Partial Public Class dbParcelamento
                     If mvalortemp <> 0 Then
                         If mvalortemp > 0 Then
                             If mvalortemp <> 0 Then
-                                ' Only rows that already carry a positive discount can absorb an
-                                ' excess. When the discount covers it, the discount grows by the
-                                ' excess, and corrigido drops by that amount.
-                                If CDec(dw.Cells("desconto").Value) > 0 Then
+                                ' The first row whose discount is not negative absorbs the
+                                ' excess: the discount grows by it, and corrigido drops by that
+                                ' amount.
+                                If CDec(dw.Cells("desconto").Value) >= 0 Then
                                     If CDec(dw.Cells("desconto").Value) >= mvalortemp Then
                                         dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
                                         mvalortemp = 0
                                     Else
-                                        mvalortemp = CDec(mvalortemp - dw.Cells("desconto").Value)
-                                        dw.Cells("desconto").Value = 0
+                                        dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
+                                        mvalortemp = 0
                                     End If
                                 End If
                             End If
@@ -244,13 +258,13 @@ Partial Public Class dbParcelamento
                     If mvalortemp <> 0 Then
                         If mvalortemp > 0 Then
                             If mvalortemp <> 0 Then
-                                If CDec(dw.Cells("desconto").Value) > 0 Then
+                                If CDec(dw.Cells("desconto").Value) >= 0 Then
                                     If CDec(dw.Cells("desconto").Value) >= mvalortemp Then
                                         dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
                                         mvalortemp = 0
                                     Else
-                                        mvalortemp = CDec(mvalortemp - dw.Cells("desconto").Value)
-                                        dw.Cells("desconto").Value = 0
+                                        dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
+                                        mvalortemp = 0
                                     End If
                                 End If
                             End If

@@ -290,6 +290,32 @@ Public Class ParcTests
         Assert.Equal("Ref. Contrib\Imovel: End.: RUA DAS FLORES, N.º 10 - ", New dbConsultaParcelamento().endereco_parcelado(92201, 6, ""))
     End Sub
 
+    ' Altera Valor: a debt without charges, a fee of 30,00 and a new value of 310,00 take 20,00 off
+    ' the debt to the cent, where the rounded cut left a cent short and the screen hung.
+    <Fact>
+    Public Sub NewValueBelowTheFeesIsReachedToTheCent()
+        Debito(922001, 2078, 3, 300D)
+        Dim f = Forms.FrmParcelamento
+        Caixas(Sub()
+                   f.Show()
+                   f.TxtVencimento.Value = #2/10/2078#
+                   f.TxtContribuinte.Text = "92201"
+                   Evento(f, "TxtContribuinte_LostFocus")
+                   f.CmbSistema.SelectedValue = 2
+                   f.TxtCadastro.Text = "922001"
+                   f.Button1.PerformClick()
+                   f.Button4.PerformClick()
+                   f.TxtVlrHonorario.Text = "30,00"
+                   f.Button5.PerformClick()
+                   f.Button2.PerformClick()
+                   f.TxtNovoValor.Text = "310,00"
+                   f.BtAlteraValor.PerformClick()
+               End Sub)
+        Dim valores = f.TxtValorCorrigido.Text & " " & f.TxtCorrecao.Text
+        f.Close()
+        Assert.Equal("310,00 -20,00", valores)
+    End Sub
+
     ' The simulation prints the updated debts and what each rule of the year would make of them.
     <Fact>
     Public Sub SimulationPrintsTheDebtsAndTheRules()
