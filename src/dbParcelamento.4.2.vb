@@ -306,6 +306,7 @@ Partial Public Class dbParcelamento
             Return nr_parcelamento
 
         Catch ex As Exception
+            conn_temp.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
