@@ -316,6 +316,7 @@ Partial Public Class dbParcelamento
             ' Any exception in the Try is shown to the user and reported as "Erro". No transaction
             ' is opened here, so writes already made stay in place.
             MsgBox(ex.Message)
+            conn_temp.Close()
             Return "Erro"
 
 
