@@ -258,9 +258,13 @@ Partial Public Class dbParcelamento
                     honorario = dr.Cells("honorario").Value
 
                     ' Each selected row goes to AtualizaValoresSeq with 0 in the fourteenth slot
-                    ' and the three Falta amounts, which stay zero here. Its return is overwritten
-                    ' below.
+                    ' and the three Falta amounts, which stay zero here. An "Erro" stops the
+                    ' agreement before anything is written.
                     cdParcelamento = AtualizaValoresSeq(cdSist, cdCadastro, cdAno, cdMes, cdParcela, cddivida, cdsubdivida, valor, corrigido, desconto_item, juros, multa, correcao, 0, honorario, correcaoFalta, multaFalta, jurosFalta)
+                    If cdParcelamento = "Erro" Then
+                        conn_temp.Close()
+                        Return "Erro"
+                    End If
                 End If
             Next
 
@@ -379,6 +383,10 @@ Partial Public Class dbParcelamento
                     honorario = dr.Cells("honorario").Value
 
                     retornoSeq = AtualizaValoresSeq(cdSist, cdCadastro, cdAno, cdMes, cdParcela, cddivida, cdsubdivida, valor, corrigido, desconto_item, juros, multa, correcao, 0, honorario, correcaoFalta, multaFalta, jurosFalta)
+                    If retornoSeq = "Erro" Then
+                        conn_temp.Close()
+                        Return "Erro"
+                    End If
                 End If
             Next
 
