@@ -148,11 +148,15 @@ Partial Public Class dbParcelamento
                     juros = registro.Cells("juros").Value
                     desconto_pref = registro.Cells("desconto").Value
                     honorario = registro.Cells("honorario").Value
-                    ' Each selected item is copied through AtualizaValoresSeq. The returned value
-                    ' is discarded, because nr_parcelamento is overwritten further down.
+                    ' Each selected item is copied through AtualizaValoresSeq. An "Erro" stops the
+                    ' agreement before anything is written.
                     nr_parcelamento = AtualizaValoresSeq(sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida, _
                                                          valor, corrigido, desconto_pref, juros, multa, correcao, 0, honorario, _
                                                          cadastro_novo, valor_corrigido_novo, honorario_novo)
+                    If nr_parcelamento = "Erro" Then
+                        conn_temp.Close()
+                        Return "Erro"
+                    End If
                 End If
             Next
 
@@ -258,6 +262,10 @@ Partial Public Class dbParcelamento
                     sw_termina = AtualizaValoresSeq(sistema, cadastro, ano, mes, parcela, cddivida, cdsubdivida, _
                                                          valor, corrigido, desconto_pref, juros, multa, correcao, 0, honorario, _
                                                          cadastro_novo, valor_corrigido_novo, honorario_novo)
+                    If sw_termina = "Erro" Then
+                        conn_temp.Close()
+                        Return "Erro"
+                    End If
                 End If
             Next
 
