@@ -149,8 +149,8 @@ Partial Public Class dbParcelamento
 
     ''' <summary>
     ''' Adds the amounts into the one row per tributo, inserting it on first use. conn_temp must
-    ''' already be open, because this method never opens it. Any error is ignored, so a failed write
-    ''' leaves the totals short.
+    ''' already be open, because this method never opens it. Any error is passed on to the caller,
+    ''' so a failed write never leaves the totals short unnoticed.
     ''' </summary>
     Public Sub InserirTributo(ByVal tributo As Integer, ByVal valor As Decimal, ByVal valorcorrigido As Decimal, ByVal correcao_parcelamento As Decimal, ByVal multa_parcelamento As Decimal, ByVal juros_parcelamento As Decimal, ByVal desconto_parcelamento As Decimal, ByVal honorario_parcelamento As Decimal)
 
@@ -184,7 +184,7 @@ Partial Public Class dbParcelamento
             cmd.ExecuteNonQuery()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
