@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Partial Public Class dbParcelamento
     ''' <summary>
     ''' Writes one tb_parcelamento_det row per ticked row in FrmParcelamento.GridItens, and every
-    ''' row carries the given id as its first value. There is no Try here, so a failed cast or
+    ''' row carries the given id as its first value. Nothing is caught here, so a failed cast or
     ''' insert propagates to the caller. No transaction wraps the loop, so rows already inserted
     ''' before a failure stay written.
     ''' </summary>
@@ -75,8 +75,11 @@ Partial Public Class dbParcelamento
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
                 End If
-                cmd.ExecuteNonQuery()
-                conn.Close()
+                Try
+                    cmd.ExecuteNonQuery()
+                Finally
+                    conn.Close()
+                End Try
                 cmd = Nothing
             End If
         Next
