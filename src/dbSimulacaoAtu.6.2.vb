@@ -58,7 +58,7 @@ Partial Public Class dbSimulacaoAtu
                 If IsDBNull(rowL("desconto_parcelamento")) Then desconto_jajurou = 0 Else desconto_jajurou = CDec(rowL("desconto_parcelamento").ToString)
                 If IsDBNull(rowL("honorario_parcelamento")) Then honorario_jajurou = 0 Else honorario_jajurou = CDec(rowL("honorario_parcelamento").ToString)
 
-                varray.Add(New classe_tributos(CInt(rowL("tributo").ToString), CDec(rowL("valor").ToString), fator_correcao, fator_multa, fator_juros, fator_desconto, valor_outros, fator_honorario, correcao_jajurou, multa_jajurou, juros_jajurou, honorario_jajurou, desconto_jajurou))
+                varray.Add(New classe_tributos(CInt(rowL("tributo").ToString), CDec(rowL("valor").ToString), fator_correcao, fator_multa, fator_juros, fator_desconto, fator_outros, fator_honorario, correcao_jajurou, multa_jajurou, juros_jajurou, honorario_jajurou, desconto_jajurou))
 
             Next
 
