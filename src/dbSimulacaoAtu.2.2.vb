@@ -518,10 +518,10 @@ NovaBaixa:
                             End If
                         Else
                             ' A shortfall is made positive and added in full to the correcao of
-                            ' the first selected row whose correcao is not negative.
+                            ' the first selected row, even when that correcao is negative.
                             DifValor = DifValor * (-1)
                             If DifValor <> 0 Then
-                                If CDec(Listemns.Cells("correcao").Value) >= 0 Then
+                                If DifValor > 0 Then
                                     Listemns.Cells("correcao").Value = CDec(Listemns.Cells("correcao").Value) + DifValor
                                     DifValor = 0
                                 End If
@@ -533,6 +533,19 @@ NovaBaixa:
                     End If
                 End If
             Next
+            ' What no selected row could absorb is taken from the correcao of the first
+            ' selected row, which may then go below zero.
+            If DifValor > 0 Then
+                For Each Listemns In FrmSimulacaoAtu.GridItens.Rows
+                    If Listemns.Cells("seleciona").Value = True Then
+                        If DifValor > 0 Then
+                            Listemns.Cells("correcao").Value = CDec(Listemns.Cells("correcao").Value) - DifValor
+                            Listemns.Cells("corrigido").Value = CDec(Listemns.Cells("valor").Value) + CDec(Listemns.Cells("correcao").Value) + CDec(Listemns.Cells("multa").Value) + CDec(Listemns.Cells("juros").Value)
+                            DifValor = 0
+                        End If
+                    End If
+                Next
+            End If
             GoTo NovaBaixa
         End If
     End Sub
