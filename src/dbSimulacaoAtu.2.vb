@@ -491,10 +491,10 @@ Partial Public Class dbSimulacaoAtu
                             End If
                         Else
                             ' A shortfall is made positive and added entirely to the first
-                            ' selected row whose correcao is zero or more.
+                            ' selected row, even when its correcao is negative.
                             diferenca = diferenca * -1
                             If diferenca <> 0 Then
-                                If CDec(drgrid.Cells("correcao").Value) >= 0 Then
+                                If diferenca > 0 Then
                                     drgrid.Cells("correcao").Value = CDec(drgrid.Cells("correcao").Value) + diferenca
                                     diferenca = 0
                                 End If
@@ -506,6 +506,19 @@ Partial Public Class dbSimulacaoAtu
                     End If
                 End If
             Next
+            ' What no selected row could absorb is taken from the correcao of the first
+            ' selected row, which may then go below zero.
+            If diferenca > 0 Then
+                For Each drgrid As DataGridViewRow In FrmSimulacaoAtu.GridItens.Rows
+                    If drgrid.Cells("seleciona").Value = True Then
+                        If diferenca > 0 Then
+                            drgrid.Cells("correcao").Value = CDec(drgrid.Cells("correcao").Value) - diferenca
+                            drgrid.Cells("corrigido").Value = CDec(drgrid.Cells("valor").Value) + CDec(drgrid.Cells("correcao").Value) + CDec(drgrid.Cells("multa").Value) + CDec(drgrid.Cells("juros").Value)
+                            diferenca = 0
+                        End If
+                    End If
+                Next
+            End If
         Loop
     End Sub
 End Class
