@@ -367,6 +367,9 @@ Partial Public Class dbParcelamento
         ' The connection is closed only on normal completion; after an exception it stays open
         ' until the check at the start of the next call.
         conn_temp.Close()
+        If wkAplicadoAtualiza <> "" Then
+            MsgBox("Erro ao calcular a simulação do parcelamento!")
+        End If
 
     End Sub
 
