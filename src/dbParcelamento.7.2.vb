@@ -127,6 +127,9 @@ Partial Public Class dbParcelamento
                 wnovajuros = transacao_registros.Cells("nova_juros_parcto").Value
 
                 wok = AtualizaValoresSeq(wsistema, wcadastro, wano, wmes, wnparcela, wcddivida, wcdsubdivida, wvalor, wcorrigido, wdesconto, wjuros, wmulta, wcorrecao, 0, whonorario, wnovacorre, wnovamulta, wnovajuros)
+                If wok = "Erro" Then
+                    MsgBox("Erro ao distribuir os valores dos tributos da divida selecionada.")
+                End If
             End If
         Next
         ' SimularSeq receives the sistema and cadastro left over from the last selected row, and 0
