@@ -32,8 +32,12 @@ Partial Public Class dbParcelamento
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+            cmd.Dispose()
+        End Try
     End Sub
     ''' <summary>
     ''' Removes all of the current user's simulation rows, first from tb_tmp_simulacao_parc and then
@@ -46,8 +50,11 @@ Partial Public Class dbParcelamento
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         ' The parameters are cleared before the command is reused, so the second delete carries
         ' only the one @usuario parameter.
         cmd.Parameters.Clear()
@@ -56,8 +63,12 @@ Partial Public Class dbParcelamento
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+            cmd.Dispose()
+        End Try
         cmd = Nothing
     End Sub
     ''' <summary>
