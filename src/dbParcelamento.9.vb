@@ -455,8 +455,12 @@ Partial Public Class dbParcelamento
         ' if it was open on entry. A failing insert throws to the caller, which in GerarSimulacao
         ' ends with an empty key.
         If conn.State = ConnectionState.Closed Then conn.Open()
-        grava.ExecuteNonQuery()
-        conn.Close()
+        Try
+            grava.ExecuteNonQuery()
+        Finally
+            conn.Close()
+            grava.Dispose()
+        End Try
     End Sub
 #End Region
 
