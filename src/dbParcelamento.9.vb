@@ -289,12 +289,10 @@ Partial Public Class dbParcelamento
             Dim diferenca As Decimal = total_corrigido - valor_do_desconto
 
             For Each companhia As DataGridViewRow In FrmParcelamento.GridItens.Rows
-                If companhia.Cells("seleciona").Value = True Then
+                If companhia.Cells("seleciona").Value = True AndAlso (companhia.Cells("divida").Value <> "" Or corrente = "S") Then
                     ' Only the first row meeting this test is changed; if none does, the total
                     ' keeps its mismatch. When diferenca is negative every discount passes, so the
-                    ' first selected row takes the shortfall as an increase. This loop does not
-                    ' repeat the divida/corrente test, so it can adjust a selected row that the
-                    ' first loop skipped.
+                    ' first counted row takes the shortfall as an increase.
                     If CDec(companhia.Cells("desconto").Value) >= diferenca Then
                         companhia.Cells("desconto").Value = CDec(companhia.Cells("desconto").Value) - diferenca
                         companhia.Cells("corrigido").Value = CDec(companhia.Cells("valor").Value) + CDec(companhia.Cells("correcao").Value) + CDec(companhia.Cells("multa").Value) + CDec(companhia.Cells("juros").Value) - CDec(companhia.Cells("desconto").Value)
