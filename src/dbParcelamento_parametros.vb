@@ -56,7 +56,7 @@ Public Class dbParcelamento_Parametros
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
