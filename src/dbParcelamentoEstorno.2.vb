@@ -90,8 +90,8 @@ Public Class dbParcelamentoEstorno
                         ' Example: valor 200 with 50 of payment left gives w_percent 150 and
                         ' wdiferenca 75.00.
                         wdiferenca = Math.Round(((w_percent * 100) / wvalortot), 2)
-                        GravarFinanceiroInclusao(linha("contribuinte"), linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida") + 1, w_percent, linha("vencimento"), Date.Now, Date.Now, 0)
-                        GravarFinanceiroSeq(linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida"), wdiferenca)
+                        If GravarFinanceiroInclusao(linha("contribuinte"), linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida") + 1, w_percent, linha("vencimento"), Date.Now, Date.Now, 0) <> "" Then Return "Erro"
+                        If GravarFinanceiroSeq(linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida"), wdiferenca) <> "" Then Return "Erro"
                         Wvalor_gravado = SomaValorSeq(linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida") + 1)
                         ' Each seq share is rounded to two places on its own, so the copied shares
                         ' can add up to a little more or less than w_percent. Example: shares of
@@ -107,12 +107,11 @@ Public Class dbParcelamentoEstorno
                 Else
                     ' The payment is used up, so the whole row comes back. Passing 0 makes
                     ' GravarFinanceiroSeq copy the seq values unscaled.
-                    GravarFinanceiroInclusao(linha("contribuinte"), linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida") + 1, linha("valor"), linha("vencimento"), Date.Now, Date.Now, 0)
-                    GravarFinanceiroSeq(linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida"), 0)
+                    If GravarFinanceiroInclusao(linha("contribuinte"), linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida") + 1, linha("valor"), linha("vencimento"), Date.Now, Date.Now, 0) <> "" Then Return "Erro"
+                    If GravarFinanceiroSeq(linha("sistema"), linha("seqsistema"), linha("ano"), linha("mes"), linha("parcela"), linha("cddivida"), linha("cdsubdivida"), 0) <> "" Then Return "Erro"
                 End If
             Next
-            ' The helper writes report their own errors as strings that are not checked here. ""
-            ' only means the read and the loop did not throw.
+            ' A helper write that reports an error stops the loop with "Erro".
             Return ""
         Catch ex As Exception
             Return "Erro"
