@@ -122,7 +122,7 @@ Public Class dbParcelamentoEstorno
 
     Public Sub AlterarFinanceiroSeq(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal diferenca As Decimal)
 
-        Dim tributo
+        Dim tributo As Object = DBNull.Value
         Try
             ' SET valor = valor - @valor_atual. A positive diferenca lowers the row and a negative
             ' one raises it.
