@@ -924,8 +924,12 @@ Public Class dbParcelamentoEstorno
             endereco = dr("logradouro").ToString & ", N.º " & dr("numero").ToString
             bairro = dr("bairro").ToString
             complemento = dr("complemento").ToString
-            cidade = dr("cidade").ToString
-            estado = dr("uf").ToString
+            If Not IsDBNull(dr("cidade")) Then
+                cidade = dr("cidade").ToString
+            End If
+            If Not IsDBNull(dr("uf")) Then
+                estado = dr("uf").ToString
+            End If
             cep = dr("cep").ToString
             setor = ""
             quadra = ""
