@@ -308,6 +308,10 @@ Public Class dbParcelamentoEstornoMassa
                             retorno = VoltarDebitosOrigem(sistema, cadastro, cddivida, cdsubdivida, dataparcelamento, valor_pago)
                             If retorno = "" Then
                                 retorno = atualizaParcelamento(idparcelamento, Date.Now.Date)
+                                If retorno <> "" Then
+                                    MsgBox("Problemas na baixa do parcelamento, entre em contato com o suporte técnico! " & _
+                                           "ID Parcelamento: " & idparcelamento)
+                                End If
                             Else
                                 MsgBox("Problemas na geração da origem do débito, entre em contato com o suporte técnico! " & _
                                        "ID Parcelamento: " & idparcelamento)
