@@ -355,9 +355,10 @@ Public Class FrmParcelamentoEstorno
                                                                          dataParcelamento, _
                                                                          vlNaoDisponivel)
                     If strRetorno = ("") Then
-                        ' A non-empty result from this last step shows no message; only the
-                        ' success check below reads it.
                         strRetorno = objParcelamentoEstorno.atualizaParcelamento(ID, Now.Date)
+                        If strRetorno <> "" Then
+                            MsgBox("Problemas na baixa do parcelamento, entre em contato com o suporte técnico!")
+                        End If
                     Else
                         MsgBox("Problemas na geração da origem do débito, entre em contato com o suporte técnico!")
                         Exit Sub
