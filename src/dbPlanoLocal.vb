@@ -24,8 +24,7 @@ Public Class dbPlanoLocal
     End Sub
     ''' <summary>
     ''' Takes the key of the entry on screen and loads the one after it in key order. If no later
-    ''' row exists, Rows(0) throws, the exception is discarded, and the screen stays cleared by
-    ''' limpar.
+    ''' row exists, Rows(0) throws and the entry on screen is loaded again.
     ''' </summary>
     Public Sub moveproximo(ByVal exercicio As Integer,
                         ByVal id_planodecontas As Integer,
@@ -48,13 +47,13 @@ Public Class dbPlanoLocal
 
 
         Catch ex As Exception
-
+            Carregar(exercicio, id_planodecontas, ficha)
         End Try
 
     End Sub
     ''' <summary>
-    ''' Mirror of moveproximo that steps backwards. At the first entry the missing row is swallowed
-    ''' the same way, leaving the screen empty.
+    ''' Mirror of moveproximo that steps backwards. At the first entry the entry on screen is loaded
+    ''' again the same way.
     ''' </summary>
     Public Sub moveanterior(ByVal exercicio As Integer,
                         ByVal id_planodecontas As Integer,
@@ -76,7 +75,7 @@ Public Class dbPlanoLocal
 
 
         Catch ex As Exception
-
+            Carregar(exercicio, id_planodecontas, ficha)
         End Try
 
     End Sub
