@@ -276,6 +276,7 @@ Public Class dbProcessoCustas
             sqlDelete.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
+            conn.Close()
         End Try
     End Sub
 
