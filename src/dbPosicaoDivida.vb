@@ -56,8 +56,7 @@ Public Class dbPosicaoDivida
         Dim wvalorparcelamento As Decimal = 0
         Dim wvalorparceladonovo As Decimal = 0
         Dim wdatainscricaodivida As Date
-        ' Empties tb_tmp_posicao before collecting. The delete has no usuario filter, so the whole
-        ' table is cleared, not just the current user's rows.
+        ' Empties this user's rows in tb_tmp_posicao before collecting.
         deletetmp()
         ' When the firm code is 96, rows of sistema 1 are left out. Otherwise all systems are
         ' included.
@@ -457,7 +456,7 @@ Public Class dbPosicaoDivida
         Dim wexerc As Integer = 0
         Dim whonorario As Decimal = 0
         Dim sSQL As String = ""
-        ' Empties tb_tmp_posicao_tributo without a usuario filter before rebuilding it.
+        ' Empties this user's rows in tb_tmp_posicao_tributo before rebuilding it.
         deletetmptributo()
         ' Only tb_tmp_posicao rows tagged with this user's code are read. The inner join drops
         ' summary rows that have no tax breakdown.
@@ -551,7 +550,8 @@ Proximo:
         Try
             If conn.State = ConnectionState.Closed Then conn.Open()
             com.Connection = conn
-            com.CommandText = "delete from tb_tmp_posicao"
+            com.CommandText = "delete from tb_tmp_posicao where usuario=@usuario"
+            com.Parameters.Add("@usuario", SqlDbType.Int).Value = CadSis.WkCodUsuario
             com.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
@@ -567,7 +567,8 @@ Proximo:
         Try
             If conn.State = ConnectionState.Closed Then conn.Open()
             com.Connection = conn
-            com.CommandText = "delete from tb_tmp_posicao_tributo"
+            com.CommandText = "delete from tb_tmp_posicao_tributo where usuario=@usuario"
+            com.Parameters.Add("@usuario", SqlDbType.Int).Value = CadSis.WkCodUsuario
             com.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
@@ -583,7 +584,8 @@ Proximo:
         Try
             If conn.State = ConnectionState.Closed Then conn.Open()
             com.Connection = conn
-            com.CommandText = "delete from tb_tmp_posicao_detalhada"
+            com.CommandText = "delete from tb_tmp_posicao_detalhada where usuario=@usuario"
+            com.Parameters.Add("@usuario", SqlDbType.Int).Value = CadSis.WkCodUsuario
             com.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
