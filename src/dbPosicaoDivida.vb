@@ -425,9 +425,9 @@ Public Class dbPosicaoDivida
                     If wkrow("data_inscricao_divida") < datainicial Or wkrow("data_inscricao_divida") > datafinal Then GoTo 100
                 End If
                 wsistemainc = CInt(wkrow("sistema"))
-                ' The "" or "Erro" from GravarTemp is stored but never checked, so a failed insert
-                ' does not stop the loop.
+                ' When GravarTemp fails, the run stops with a message and returns "Erro".
                 wgrava = GravarTemp(CDbl(wkrow("contribuinte")), wsistemainc, CDbl(wkrow("seqsistema")), CInt(wkrow("ano")), CInt(wkrow("mes")), CInt(wkrow("parcela")), CInt(wkrow("cddivida")), CInt(wkrow("cdsubdivida")), CDate(wkrow("data_inscricao_divida")))
+                If wgrava = "Erro" Then Throw New Exception("Erro ao gravar o temporário!")
 100:
                 My.Application.DoEvents()
 
