@@ -479,7 +479,8 @@ CTL:
         Try
             If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
             sqldel.Connection = CadSis.conn
-            sqldel.CommandText = "delete from tb_tmp_posicao_tributo"
+            sqldel.CommandText = "delete from tb_tmp_posicao_tributo where usuario=@usuario"
+            sqldel.Parameters.Add("@usuario", SqlDbType.Int).Value = CadSis.WkCodUsuario
             sqldel.ExecuteNonQuery()
             CadSis.conn.Close()
         Catch ex As Exception
@@ -493,7 +494,8 @@ CTL:
         Try
             If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
             sqldel.Connection = CadSis.conn
-            sqldel.CommandText = "delete from tb_tmp_posicao_detalhada"
+            sqldel.CommandText = "delete from tb_tmp_posicao_detalhada where usuario=@usuario"
+            sqldel.Parameters.Add("@usuario", SqlDbType.Int).Value = CadSis.WkCodUsuario
             sqldel.ExecuteNonQuery()
             CadSis.conn.Close()
         Catch ex As Exception
