@@ -419,9 +419,9 @@ CTL:
             If Not IsDBNull(dt("juros_parcelamento")) Then Vjur = CType(dt("juros_parcelamento"), Decimal)
             If Not IsDBNull(dt("desconto_parcelamento")) Then Vdesc = CType(dt("desconto_parcelamento"), Decimal)
             ' Fees only count for debts inscribed from the year in this condition onward; for
-            ' older debts they stay inside the value due. And evaluates both sides, so
-            ' data_inscricao_divida must be present on every joined row.
-            If Not IsDBNull(dt("honorario_parcelamento")) And Year(dt("data_inscricao_divida")) >= 2017 Then Vhon = CType(dt("honorario_parcelamento"), Decimal)
+            ' older debts they stay inside the value due. A row without data_inscricao_divida
+            ' (written by GravarTemp_Cancel) counts no fee.
+            If Not IsDBNull(dt("honorario_parcelamento")) AndAlso Not IsDBNull(dt("data_inscricao_divida")) AndAlso Year(dt("data_inscricao_divida")) >= 2017 Then Vhon = CType(dt("honorario_parcelamento"), Decimal)
             ' Rows with a null valor write nothing.
             If Not IsDBNull(dt("valor")) Then
                 ' Example: valor 1,200.00 with correction 100.00, fine 40.00, interest 60.00 and
