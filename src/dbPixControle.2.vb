@@ -145,7 +145,7 @@ Public Class dbPixControle
             frmPixControle.CmbBanco.ValueMember = "id"
 
         Catch ex As System.Exception
-
+            MsgBox("Erro: " & ex.Message)
         End Try
 
     End Sub
@@ -547,9 +547,9 @@ Public Class dbPixControle
             soapEnvelope.AppendLine("                      </POS_VENCIMENTO>")
             soapEnvelope.AppendLine("                      <CODIGO_MOEDA>09</CODIGO_MOEDA>")
             soapEnvelope.AppendLine("                      <PAGADOR>")
-            ' The string code is compared with the number 2. Codes 0 and 1 both take the CPF
-            ' branch, so a payer with no document is sent an empty CPF.
-            If wkrCodigoRetorno = 2 Then
+            ' The code is compared as text. Codes 0, 1 and an empty code (no taxpayer row) take
+            ' the CPF branch, so a payer with no document is sent an empty CPF.
+            If wkrCodigoRetorno = "2" Then
                 soapEnvelope.AppendLine($"                          <CNPJ>{WkCpfCnpj}</CNPJ>")
                 ' Payer names are cut to 40 characters.
                 soapEnvelope.AppendLine($"                          <RAZAO_SOCIAL>{System.Security.SecurityElement.Escape(Mid(wkNome, 1, 40))}</RAZAO_SOCIAL>")
@@ -582,7 +582,7 @@ Public Class dbPixControle
                 requestStream.Write(soapEnvelopeBytes, 0, soapEnvelopeBytes.Length)
             End Using
             Try
-                Dim response As System.Net.HttpWebResponse = request.GetResponse()
+                Using response As System.Net.HttpWebResponse = request.GetResponse()
                 Dim responseStream As System.IO.Stream = response.GetResponseStream()
                 Dim reader As New System.IO.StreamReader(responseStream)
                 Dim serviceResponse As String = reader.ReadToEnd()
@@ -621,6 +621,7 @@ Public Class dbPixControle
                 reader.Close()
                 responseStream.Close()
                 response.Close()
+                End Using
             Catch ex As Net.WebException
                 If ex.Response IsNot Nothing Then ex.Response.Close()
                 MsgBox("Erro: " & ex.Message)
