@@ -638,10 +638,10 @@ Public Class dbPixControle
             request.AppendLine("                      </POS_VENCIMENTO>")
             request.AppendLine("                      <CODIGO_MOEDA>09</CODIGO_MOEDA>")
             request.AppendLine("                      <PAGADOR>")
-            ' The string is compared with a number. Only tipopessoa "2" sends CNPJ and
-            ' RAZAO_SOCIAL; "1" and "0" both send CPF, which is empty for "0". Names are cut
-            ' to 40 characters.
-            If wproprietario_tipopessoa = 2 Then
+            ' The type is compared as text. Only tipopessoa "2" sends CNPJ and RAZAO_SOCIAL;
+            ' "1", "0" and an empty type (no taxpayer row) send CPF, which is empty but for "1".
+            ' Names are cut to 40 characters.
+            If wproprietario_tipopessoa = "2" Then
                 request.AppendLine($"                          <CNPJ>{wproprietario_cpf}</CNPJ>")
                 request.AppendLine($"                          <RAZAO_SOCIAL>{System.Security.SecurityElement.Escape(Mid(wproprietario_nome, 1, 40))}</RAZAO_SOCIAL>")
             Else
