@@ -162,7 +162,7 @@ Public Class dbPixControle
     ''' Fills CmbBanco with the collection types not flagged inactive with 'S'; a NULL flag
     ''' counts as active. Each entry shows bank code, bank description, type and agreement
     ''' number, and its value is the tb_tipo_arrecadacao id, the key Gerar looks up as TipoArr.
-    ''' Any error is swallowed and leaves the list unfilled.
+    ''' Any error is shown and leaves the list unfilled.
     ''' </summary>
     Sub AlimentaTipoArrecadacao()
         Try
@@ -173,7 +173,7 @@ Public Class dbPixControle
             FrmPixControle.CmbBanco.DisplayMember = "nomeadd"
             FrmPixControle.CmbBanco.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox("Erro: " & ex.Message)
         End Try
     End Sub
 
@@ -680,7 +680,7 @@ Public Class dbPixControle
             ' connection failures. It shows the message and leaves wretorno empty.
             Try
                 ' Ler a resposta
-                Dim response As HttpWebResponse = request1.GetResponse()
+                Using response As HttpWebResponse = request1.GetResponse()
                 Dim dataStream As Stream = response.GetResponseStream()
                 Dim reader As New StreamReader(dataStream)
                 Dim responseFromServer As String = reader.ReadToEnd()
@@ -722,6 +722,7 @@ Public Class dbPixControle
                 reader.Close()
                 dataStream.Close()
                 response.Close()
+                End Using
             Catch ex As WebException
                 If ex.Response IsNot Nothing Then ex.Response.Close()
                 MsgBox("Erro: " & ex.Message)
