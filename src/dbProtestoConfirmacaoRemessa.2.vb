@@ -239,6 +239,7 @@ Public Class dbProtestoConfirmacaoRemessa
             Return erro
 
         Catch ex As Exception
+            If conn.State <> ConnectionState.Closed Then conn.Close()
             Return "Erro"
         End Try
 
