@@ -391,6 +391,9 @@ Public Class dbProtestoConsulta
             Return
 
         Catch ex As Exception
+            FrmProtestoConsulta.Label3.Text = "Qtd Registro(s): 0"
+            FrmProtestoConsulta.TxtTotal.Text = FormatNumber(0, 2)
+            FrmProtestoConsulta.Label3.Refresh()
             MsgBox("Não foi possível realizar a consulta.", MsgBoxStyle.Critical)
             Return
         End Try
