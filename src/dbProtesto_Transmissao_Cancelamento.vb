@@ -844,7 +844,7 @@ Public Class dbProtesto_Transmissao_Cancelamento
                     conteudoArquivo.AppendLine("                          <numero_protocolo>" & Trim(row2("t02").ToString.Replace(Chr(0), "")) & "</numero_protocolo>")
                     conteudoArquivo.AppendLine("                          <data_protocolo>" & Trim(row2("t03").ToString.Replace(Chr(0), "")) & "</data_protocolo>")
                     conteudoArquivo.AppendLine("                          <numero_titulo>" & Trim(row2("t04").ToString.Replace(Chr(0), "")) & "</numero_titulo>")
-                    conteudoArquivo.AppendLine("                          <nome_devedor>" & Trim(row2("t05").ToString.Replace(Chr(0), "")) & "</nome_devedor>")
+                    conteudoArquivo.AppendLine("                          <nome_devedor>" & System.Security.SecurityElement.Escape(Trim(row2("t05").ToString.Replace(Chr(0), ""))) & "</nome_devedor>")
                     Dim valortt As Decimal
                     ' Same amount rule: 12 whole digits and 2 cents digits. A null or non-numeric
                     ' t06 aborts the whole document with "Erro".
