@@ -8,13 +8,12 @@ Public Class dbReceitas_Diretas
 
     ''' <summary>
     ''' Binds CmbTributo to the taxes of the current fiscal year WkExercicio under sistema 66. The
-    ''' value is the tax code and the display text is the code plus the description. CAST to varchar
-    ''' without a length keeps at most 30 characters of the description. Any failure is swallowed,
-    ''' and the combo keeps whatever it showed before.
+    ''' value is the tax code and the display text is the code plus the whole description. Any
+    ''' failure is shown, and the combo keeps whatever it showed before.
     ''' </summary>
     Public Sub AlimentaTributo()
         Try
-            Dim da As New SqlClient.SqlDataAdapter("SELECT  tributo,(cast(tributo as varchar) + ' - ' +  cast(descricao as varchar)) as coluna12   FROM tb_tributos where exercicio = " & WkExercicio & " and  sistema = 66 order by descricao", conn)
+            Dim da As New SqlClient.SqlDataAdapter("SELECT  tributo,(cast(tributo as varchar) + ' - ' +  cast(descricao as varchar(max))) as coluna12   FROM tb_tributos where exercicio = " & WkExercicio & " and  sistema = 66 order by descricao", conn)
             Dim ds As New DataSet
             da.Fill(ds)
 
@@ -26,6 +25,7 @@ Public Class dbReceitas_Diretas
 
             End With
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
