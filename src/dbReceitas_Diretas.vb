@@ -91,7 +91,8 @@ Public Class dbReceitas_Diretas
         conn.Close()
     End Sub
     ''' <summary>
-    ''' Deletes the receivable rows of one slip in two steps: detail rows first, then header rows.
+    ''' Deletes the receivable rows of one slip in two steps of one transaction: detail rows first,
+    ''' then header rows.
     ''' </summary>
     Public Sub DeletaFinanSeq(ByVal contribuinte As Double, ByVal numero_guia As Double, ByVal ano As Integer, ByVal mes As Integer)
         Dim cmd As New SqlClient.SqlCommand("", conn)
@@ -109,23 +110,31 @@ Public Class dbReceitas_Diretas
         If conn.State = ConnectionState.Closed Then
             conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
-        cmd.Dispose()
-        ' The four parameters of the first statement are still attached to this command. A
-        ' parameter name cannot be declared twice in one batch, so the second set uses the suffix
-        ' 1.
-        cmd.CommandText = "DELETE from tb_cadastro_financeiro  WHERE contribuinte=@contribuinte1 and seqsistema = @seqsistema1 and ano=@ano1 and mes=@mes1 AND sistema=66"
-        cmd.Parameters.Add("@seqsistema1", SqlDbType.BigInt).Value = numero_guia
-        cmd.Parameters.Add("@contribuinte1", SqlDbType.BigInt).Value = contribuinte
-        cmd.Parameters.Add("@ano1", SqlDbType.Int).Value = ano
-        cmd.Parameters.Add("@mes1", SqlDbType.Int).Value = mes
-        cmd.Connection = conn
-        If conn.State = ConnectionState.Closed Then
-            conn.Open()
-        End If
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Dim trans As SqlClient.SqlTransaction = conn.BeginTransaction()
+        Try
+            cmd.Transaction = trans
+            cmd.ExecuteNonQuery()
+            cmd.Dispose()
+            ' The four parameters of the first statement are still attached to this command. A
+            ' parameter name cannot be declared twice in one batch, so the second set uses the
+            ' suffix 1.
+            cmd.CommandText = "DELETE from tb_cadastro_financeiro  WHERE contribuinte=@contribuinte1 and seqsistema = @seqsistema1 and ano=@ano1 and mes=@mes1 AND sistema=66"
+            cmd.Parameters.Add("@seqsistema1", SqlDbType.BigInt).Value = numero_guia
+            cmd.Parameters.Add("@contribuinte1", SqlDbType.BigInt).Value = contribuinte
+            cmd.Parameters.Add("@ano1", SqlDbType.Int).Value = ano
+            cmd.Parameters.Add("@mes1", SqlDbType.Int).Value = mes
+            cmd.Connection = conn
+            If conn.State = ConnectionState.Closed Then
+                conn.Open()
+            End If
+            cmd.ExecuteNonQuery()
+            trans.Commit()
+        Catch
+            trans.Rollback()
+            Throw
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
     ''' <summary>
