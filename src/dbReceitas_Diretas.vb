@@ -261,7 +261,8 @@ Public Class dbReceitas_Diretas
     End Function
     ''' <summary>
     ''' Saves a slip header, then its grid items, and returns the new slip number. On failure it
-    ''' returns the string "Erro", since the function's return type is Object.
+    ''' deletes the header and items already written and returns the string "Erro", since the
+    ''' function's return type is Object.
     ''' </summary>
     Public Function Gravar(ByVal data_emissao As Date, ByVal contribuinte As Integer, ByVal valor_total As Decimal, ByVal descricao As String, ByVal id_banco As Integer)
         Dim cmd As New SqlClient.SqlCommand("", conn)
@@ -298,6 +299,14 @@ Public Class dbReceitas_Diretas
 
             Return NumeroDocumento
         Catch ex As Exception
+            conn.Close()
+            If NumeroDocumento > 0 Then
+                Try
+                    DeletaRegistro(NumeroDocumento)
+                Catch
+                    conn.Close()
+                End Try
+            End If
             Return "Erro"
         End Try
     End Function
