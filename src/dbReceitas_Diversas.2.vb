@@ -490,13 +490,13 @@ Public Class dbReceitas_Diversas
             Dim dsVencidos As New DataSet
             Dim SqlComVencidos As String
             If contribuinte = "" Then
-                ' tb5 is left-joined, but the WHERE on tb5.sistema keeps only bills with a
-                ' financial row due on the bill's data_vencimento.
-                SqlComVencidos = "SELECT tb1.numero_guia,tb1.data_emissao,tb1.data_vencimento,tb5.pagamento,tb1.contribuinte,tb2.nome,tb1.valor_total,tb1.usuario,tb_usuario.usuario as usr,tb1.data_exclusao,tb1.usuario_exclusao,tb4.usuario as usr_exclu, tb1.imovel FROM tb_receitas_diversas as tb1 inner join tb_contribuinte as tb2 on tb1.contribuinte = tb2.codigo left join tb_usuario on tb1.usuario=tb_usuario.id LEFT JOIN tb_usuario as tb4 on tb1.usuario_exclusao = tb4.id LEFT JOIN tb_cadastro_financeiro as tb5 on tb1.numero_guia = tb5.seqsistema and tb1.data_vencimento=tb5.vencimento " &
-                                    " where tb5.sistema=6"
+                ' tb5 is left-joined, so a bill without a financial row due on its data_vencimento
+                ' (a deleted one) is listed too.
+                SqlComVencidos = "SELECT tb1.numero_guia,tb1.data_emissao,tb1.data_vencimento,tb5.pagamento,tb1.contribuinte,tb2.nome,tb1.valor_total,tb1.usuario,tb_usuario.usuario as usr,tb1.data_exclusao,tb1.usuario_exclusao,tb4.usuario as usr_exclu, tb1.imovel FROM tb_receitas_diversas as tb1 inner join tb_contribuinte as tb2 on tb1.contribuinte = tb2.codigo left join tb_usuario on tb1.usuario=tb_usuario.id LEFT JOIN tb_usuario as tb4 on tb1.usuario_exclusao = tb4.id LEFT JOIN tb_cadastro_financeiro as tb5 on tb1.numero_guia = tb5.seqsistema and tb1.data_vencimento=tb5.vencimento and tb5.sistema=6 " &
+                                    " where 1=1"
             Else
-                SqlComVencidos = "SELECT tb1.numero_guia,tb1.data_emissao,tb1.data_vencimento,tb5.pagamento,tb1.contribuinte,tb2.nome,tb1.valor_total,tb1.usuario,tb_usuario.usuario as usr,tb1.data_exclusao,tb1.usuario_exclusao,tb4.usuario as usr_exclu, tb1.imovel FROM tb_receitas_diversas as tb1 inner join tb_contribuinte as tb2 on tb1.contribuinte = tb2.codigo left join tb_usuario on tb1.usuario=tb_usuario.id LEFT JOIN tb_usuario as tb4 on tb1.usuario_exclusao = tb4.id LEFT JOIN tb_cadastro_financeiro as tb5 on tb1.numero_guia = tb5.seqsistema and tb1.data_vencimento=tb5.vencimento " &
-                                    " where tb5.sistema=6 and tb1.contribuinte = @contribuinte"
+                SqlComVencidos = "SELECT tb1.numero_guia,tb1.data_emissao,tb1.data_vencimento,tb5.pagamento,tb1.contribuinte,tb2.nome,tb1.valor_total,tb1.usuario,tb_usuario.usuario as usr,tb1.data_exclusao,tb1.usuario_exclusao,tb4.usuario as usr_exclu, tb1.imovel FROM tb_receitas_diversas as tb1 inner join tb_contribuinte as tb2 on tb1.contribuinte = tb2.codigo left join tb_usuario on tb1.usuario=tb_usuario.id LEFT JOIN tb_usuario as tb4 on tb1.usuario_exclusao = tb4.id LEFT JOIN tb_cadastro_financeiro as tb5 on tb1.numero_guia = tb5.seqsistema and tb1.data_vencimento=tb5.vencimento and tb5.sistema=6 " &
+                                    " where tb1.contribuinte = @contribuinte"
             End If
             If guia <> "" Then
                 SqlComVencidos = SqlComVencidos & " and tb1.numero_guia = @guia"

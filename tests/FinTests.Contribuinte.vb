@@ -103,7 +103,8 @@ Partial Public Class FinTests
     End Sub
 
     ' Receitas diversas: a guide of two taxes for Ana (15,00 and 25,50) is saved with its receivable and tax rows and
-    ' its slip; a guide without description is refused; the guide is deleted while no movement was ever closed.
+    ' its slip; a guide without description is refused; the guide is deleted while no movement was ever closed, and
+    ' the search still lists it among the deleted guides.
     <Fact>
     Public Sub GuiaDeReceitasDiversas()
         Dim tipo = TipoArrecadacao()
@@ -129,6 +130,10 @@ Partial Public Class FinTests
         Assert.Contains("Guia " & guia & " - EXPEDIENTE E CERTIDAO", StiReport.LastRenderedText)
         Assert.Contains("Valor: 40,50", StiReport.LastRenderedText)
         Assert.Equal({"Confirma Exclusão da Guia: " & guia & "?", "Exclusão Efetuada com Sucesso!"}, Caixas(Sub() f.BtExcluir.PerformClick(), DialogResult.Yes, DialogResult.OK))
+        f.BtPesquisar.PerformClick()
+        f.TxtGuiaCons.Text = CStr(guia)
+        f.Button1.PerformClick()
+        Assert.Equal(1, f.DtGrid.Rows.Count)
     End Sub
 
     ' Receitas diretas: a revenue paid at the counter is recorded as received, with its receipt;
