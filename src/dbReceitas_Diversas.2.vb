@@ -294,6 +294,7 @@ Public Class dbReceitas_Diversas
                 End If
             End If
         Next
+        conn.Close()
         Return TipoConv
     End Function
     ''' <summary>
