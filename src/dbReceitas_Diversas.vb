@@ -470,9 +470,14 @@ Public Class dbReceitas_Diversas
 
             conn.Close()
             ' The items are written only after the header number is known. An exception inside
-            ' GravaItens reaches the Catch below, and any rows already inserted stay in the
-            ' database.
-            GravaItens(id_Receita_Diversa)
+            ' GravaItens deletes the header and the items already inserted, then reaches the Catch
+            ' below.
+            Try
+                GravaItens(id_Receita_Diversa)
+            Catch
+                DeletaRegistro(id_Receita_Diversa)
+                Throw
+            End Try
 
             Return id_Receita_Diversa
 
