@@ -250,7 +250,7 @@ Public Class dbRelDevedores
                 ' The Simples filter runs after the charges are computed and applies only to
                 ' sistema 3 or 4. A register with no optante record in tb_cadastro_fiscal is not
                 ' written.
-                If simples = True And (sistema = 3 Or sistema = 4) Then
+                If simples = True And (sistema = "3" Or sistema = "4") Then
                     If VerificaOptante(row("seqsistema").ToString) = 0 Then Continue For
                 End If
 
@@ -487,7 +487,8 @@ Public Class dbRelDevedores
     ''' </summary>
     Public Function VerificaConsulta(ByVal codigo_geracao As Double, contribuinte As Double, sistema As Integer, cadastro As Double)
         Dim cm As New SqlClient.SqlCommand("", conn)
-        cm.CommandText = "Select count(*) from tb_consulta_debito WHERE codigo_geracao=@codigo_geracao and contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema"
+        cm.CommandText = "Select count(*) from tb_consulta_debito WHERE usuario=@usuario and codigo_geracao=@codigo_geracao and contribuinte=@contribuinte and sistema=@sistema and seqsistema=@seqsistema"
+        cm.Parameters.Add("@usuario", SqlDbType.Int).Value = WkCodUsuario
         cm.Parameters.Add("@codigo_geracao", SqlDbType.BigInt).Value = codigo_geracao
         cm.Parameters.Add("@contribuinte", SqlDbType.BigInt).Value = contribuinte
         cm.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
