@@ -56,8 +56,12 @@ Public Class dbRelEscrituracaoFiscal
 		If conn.State = ConnectionState.Closed Then
 			conn.Open()
 		End If
-		Dim qtd As Integer = sql.ExecuteScalar()
-		conn.Close()
+		Dim qtd As Integer
+		Try
+			qtd = sql.ExecuteScalar()
+		Finally
+			conn.Close()
+		End Try
 		If qtd = 0 Then
 			Return "Erro"
 		Else
