@@ -95,7 +95,7 @@ Public Class dbRelLogOperacoes
 
             ' The generating user comes from WkCodUsuario, not from cod_user; the operating user
             ' is the one found in the row.
-            GravarLogOperacoes(wcodigo_geracao, WkCodUsuario, usuario_operacao, tipo_operacao, data_hora_operacao, identificacao)
+            If GravarLogOperacoes(wcodigo_geracao, WkCodUsuario, usuario_operacao, tipo_operacao, data_hora_operacao, identificacao) <> "" Then Exit Sub
             ' DoEvents lets the form repaint and handle input between rows, because each row costs
             ' a lookup and an insert.
             My.Application.DoEvents()
@@ -140,7 +140,7 @@ Public Class dbRelLogOperacoes
             data_hora_operacao = DR("dt_geracao")
             identificacao = DR("sistema") & "-" & DR("seqsistema") & "-" & DR("ano") & "-" & DR("mes") & "-" & DR("parcela") & "-" & DR("cddivida") & "-" & DR("cdsubdivida")
 
-            GravarLogOperacoes(wcodigo_geracao, WkCodUsuario, usuario_operacao, tipo_operacao, data_hora_operacao, identificacao)
+            If GravarLogOperacoes(wcodigo_geracao, WkCodUsuario, usuario_operacao, tipo_operacao, data_hora_operacao, identificacao) <> "" Then Exit Sub
             My.Application.DoEvents()
         Next
     End Sub
@@ -180,13 +180,14 @@ Public Class dbRelLogOperacoes
             ' hora_baixa is taken as the full timestamp of the payment.
             data_hora_operacao = DR("hora_baixa")
             identificacao = DR("sistema") & "-" & DR("seqsistema") & "-" & DR("ano") & "-" & DR("mes") & "-" & DR("parcela") & "-" & DR("cddivida") & "-" & DR("cdsubdivida")
-            GravarLogOperacoes(wcodigo_geracao, WkCodUsuario, usuario_operacao, tipo_operacao, data_hora_operacao, identificacao)
+            If GravarLogOperacoes(wcodigo_geracao, WkCodUsuario, usuario_operacao, tipo_operacao, data_hora_operacao, identificacao) <> "" Then Exit Sub
             My.Application.DoEvents()
         Next
     End Sub
     ''' <summary>
-    ''' Inserts one log row and returns an empty string on success or Erro on any failure. It opens
-    ''' conn if it is closed and closes it after the insert, so each row opens the connection again.
+    ''' Inserts one log row and returns an empty string on success, or shows the error and returns
+    ''' Erro, which ends the generation. It opens conn if it is closed and closes it after the
+    ''' insert, so each row opens the connection again.
     ''' </summary>
     Public Function GravarLogOperacoes(ByVal codigo_geracao As Integer, ByVal user_geracao As Integer, ByVal usuario_operacao As Integer, ByVal tipo_operacao As String, ByVal data_hora_operacao As Date, ByVal identificacao As String)
         Try
@@ -207,6 +208,7 @@ Public Class dbRelLogOperacoes
 
             Return ""
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
