@@ -302,18 +302,17 @@ Public Class dbImpressao_AguaArq
                 ' and not by GravarImpressaoArqDet. If no branch above matched, lista is still
                 ' empty and Item(2) throws. That ends the batch with "Erro", and GerarArquivo then
                 ' deletes the header already written.
-                detalhe = GravarImpressaoArqDet(lote, contdor, tb.Item("seqsistema").ToString, tb.Item("contribuinte").ToString, _
+                If GravarImpressaoArqDet(lote, contdor, tb.Item("seqsistema").ToString, tb.Item("contribuinte").ToString, _
                                                 tb.Item("cod_logradouro").ToString, tb.Item("numero").ToString, tb.Item("valor").ToString, _
                                                 tb.Item("vencimento").ToString, tb.Item("nossonumero").ToString, lista.Item(2).ToString, _
-                                                agencia_convenio, linha_digitavel, codigo_barra, banco)
+                                                agencia_convenio, linha_digitavel, codigo_barra, banco) <> "" Then detalhe = "Erro"
                 contdor = contdor + 1
                 ' Lets the form repaint during long batches. It also processes pending clicks, so
                 ' other handlers on the form can run before the loop ends.
                 My.Application.DoEvents()
             Next
-            ' Only the status of the last insert is returned, so an earlier failed row does not
-            ' show here. With no billing rows the result is an empty string, which GerarArquivo
-            ' treats as success.
+            ' Any failed insert leaves "Erro" here, even when later rows succeed. With no billing
+            ' rows the result is an empty string, which GerarArquivo treats as success.
             Return detalhe
         Catch ex As Exception
             MsgBox(ex.Message)
