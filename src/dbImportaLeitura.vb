@@ -137,6 +137,7 @@ Public Class dbImportaLeitura
             Return ""
 
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
