@@ -380,7 +380,12 @@ Public Class dbInconsistenciaValor
             Diferenca = 0
             ' The breakdown sum filters on wpagamento when wPagto is True, and otherwise on the
             ' installment's own pagamento, so only breakdown rows paid on that date are counted.
-            somaFinanceiro = SomaValorSeqPago(If(wPagto OrElse IsDBNull(myrow("pagamento")), wpagamento, myrow("pagamento")), myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
+            Try
+                somaFinanceiro = SomaValorSeqPago(If(wPagto OrElse IsDBNull(myrow("pagamento")), wpagamento, myrow("pagamento")), myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                Exit Sub
+            End Try
             ' A paid installment with no breakdown rows paid on that date sums to 0. It is
             ' therefore always recorded here, with the full valor as the difference, and atualiza
             ' later creates its breakdown row.
@@ -731,7 +736,12 @@ Public Class dbInconsistenciaValor
             ' Discounts and charges are included here, so an installment paid 101 on a 100 valor
             ' matches when its breakdown sums to 101, counting fees and discounts. Without wPagto the
             ' breakdown is read on the installment's own pagamento.
-            somaFinanceiro = SomaValorSeqPagoPago(If(wPagto OrElse IsDBNull(myrow("pagamento")), wpagamento, myrow("pagamento")), myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
+            Try
+                somaFinanceiro = SomaValorSeqPagoPago(If(wPagto OrElse IsDBNull(myrow("pagamento")), wpagamento, myrow("pagamento")), myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                Exit Sub
+            End Try
 
             ' The check is an exact decimal comparison, so a rounding difference of 0.01 is enough
             ' to count as a mismatch.
