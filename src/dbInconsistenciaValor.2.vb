@@ -346,7 +346,12 @@ Public Class dbInconsistenciaValor
         For Each dr As DataRow In ds.Tables(0).Rows
             soma = 0.0
             dif = 0.0
-            soma = SomaValorSeqPago(If(wPagto OrElse IsDBNull(dr("pagamento")), wpagamento, dr("pagamento")), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"))
+            Try
+                soma = SomaValorSeqPago(If(wPagto OrElse IsDBNull(dr("pagamento")), wpagamento, dr("pagamento")), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"))
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                Exit Sub
+            End Try
             If soma <> dr("valor") Then
                 ' The reversal runs before Gravar_Temp, and the difference is recorded either way.
                 ' EstornaFinan closes the connection, and Gravar_Temp reopens it.
@@ -620,7 +625,12 @@ Public Class dbInconsistenciaValor
         For Each dr As DataRow In ds.Tables(0).Rows
             soma = 0.0
             dif = 0.0
-            soma = SomaValorSeqPagoPago(If(wPagto OrElse IsDBNull(dr("pagamento")), wpagamento, dr("pagamento")), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"))
+            Try
+                soma = SomaValorSeqPagoPago(If(wPagto OrElse IsDBNull(dr("pagamento")), wpagamento, dr("pagamento")), dr("sistema"), dr("seqsistema"), dr("ano"), dr("mes"), dr("parcela"), dr("cddivida"), dr("cdsubdivida"))
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                Exit Sub
+            End Try
             ' Example: valor 100, valor_pago 101 and a rebuilt total of 99 count as a mismatch,
             ' and 101 - 99 = 2.00 is recorded.
             If soma <> dr("valor_pago") Then
