@@ -734,8 +734,8 @@ Public Class dbInconsistenciaValor
             somaFinanceiro = 0
             Diferenca = 0
             ' Discounts and charges are included here, so an installment paid 101 on a 100 valor
-            ' matches when its breakdown sums to 101, counting fees and discounts. Without wPagto the
-            ' breakdown is read on the installment's own pagamento.
+            ' matches when its breakdown sums to 101, counting fees and discounts. Without wPagto
+            ' the breakdown is read on the installment's own pagamento.
             Try
                 somaFinanceiro = SomaValorSeqPagoPago(If(wPagto OrElse IsDBNull(myrow("pagamento")), wpagamento, myrow("pagamento")), myrow("sistema"), myrow("seqsistema"), myrow("ano"), myrow("mes"), myrow("parcela"), myrow("cddivida"), myrow("cdsubdivida"))
             Catch ex As Exception
