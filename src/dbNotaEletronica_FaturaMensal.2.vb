@@ -305,7 +305,7 @@ Public Class dbNotaEletronica_FaturaMensal
     ''' Records every document of one taxpayer that Fechamento is about to bill. It must run before
     ''' the StatusNF update there, because its query skips StatusNF '3' and would find nothing
     ''' afterwards. The filters match that update for the same tipo, so the recorded set is the set
-    ''' that gets marked. Returns "Erro" on any exception or failed insert, and Fechamento stops on it.
+    ''' that gets marked. Returns "Erro" on any exception or failed insert; Fechamento stops on it.
     ''' </summary>
     Function GravaNotasFaturadas(ByVal Tipo As String, ByVal Nrnota As String, ByVal mes As String, ByVal ano As String, ByVal WDataini As Date, ByVal WDataFin As Date, ByVal cpfcnpj As String, ByVal nosso_numero As Double)
         Try
