@@ -450,7 +450,6 @@ Public Class dbNotaEletronica_FaturaMensal
             End If
             For Each Row As DataGridViewRow In FrmNotaEletronica_FaturaMensal.GridItens.Rows
                 If Row.Cells("seleciona").Value = True Then
-                    wKNossoNumero1 = 0
                     ' For example, a row total of 120.00 with a fee of 5.00 gives a slip value of
                     ' 125.00. The 120.00 is booked as sequence 1 and the 5.00 as sequence 99
                     ' below.
@@ -707,18 +706,15 @@ Public Class dbNotaEletronica_FaturaMensal
                         ' A copy of the slip is also logged on conn, with the current user, the
                         ' chosen collection type and the period.
                         If GravaBoletos(wCpfcnpj, WIdTipoArrecadacao, WVencimento, wtotal, WDataIni, WDataFin, wKNossoNumero1, wKParcela, wtipo, nrnota) = "Erro" Then Return "Erro"
+                        db.GravarControleImpressao(wKNossoNumero1, wtotal, WIdTipoArrecadacao)
                     Else
                         ' Taxpayers lacking either code are reported one at a time and get no
                         ' billing.
                         MsgBox("Erro no Cpf/Cnpj: " & wCpfcnpj & " problemas no cadastro ou código do contribuinte!")
                     End If
-' All checked rows reach this label, whether they were billed, skipped or rejected; only billed
-' rows record the print control after it.
+' All checked rows reach this label, whether they were billed, skipped or rejected.
 Pula:
 900:
-                    If wKNossoNumero1 <> 0 Then
-                        db.GravarControleImpressao(wKNossoNumero1, wtotal, WIdTipoArrecadacao)
-                    End If
                 End If
 
             Next
