@@ -240,7 +240,7 @@ Public Class dbNotaEletronica_Senha_Prestador
                 End If
 
             Else
-                Return "Erro: CPF/CNPJ não encontrado"
+                Return "Erro"
             End If
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand("", conn_internet)
             cmd.CommandText = "delete from cadfiscal WHERE cpfcnpj = @cpfcnpj"
