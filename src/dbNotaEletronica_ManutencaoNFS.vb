@@ -442,15 +442,13 @@ Public Class dbNotaEletronica_ManutencaoNFS
                     cidadeservico = cmd.ExecuteScalar
                     conn_internet.Close()
                     sqlCMD.Parameters.Add("@cidadeservico", MySqlDbType.VarChar).Value = cidadeservico
-                    ' Only the exact text "Sim" stores 1. Any other text stores 0.
-                    sqlCMD.Parameters.Add("@iss_tomador", MySqlDbType.Int32).Value = IIf(grid.Rows(i).Cells(6).Value = "Sim", 1, 0)
                 Catch ex As Exception
-                    ' If the lookup throws, the city column gets -1, while iss_tomador still
-                    ' follows cell 6. On reload, -1 shows as a blank city, since no IBGE code
-                    ' matches.
+                    ' If the lookup throws, the city column gets -1. On reload, -1 shows as a
+                    ' blank city, since no IBGE code matches.
                     sqlCMD.Parameters.Add("@cidadeservico", MySqlDbType.VarChar).Value = -1
-                    sqlCMD.Parameters.Add("@iss_tomador", MySqlDbType.Int32).Value = IIf(grid.Rows(i).Cells(6).Value = "Sim", 1, 0)
                 End Try
+                ' Only the exact text "Sim" stores 1. Any other text stores 0.
+                sqlCMD.Parameters.Add("@iss_tomador", MySqlDbType.Int32).Value = IIf(grid.Rows(i).Cells(6).Value = "Sim", 1, 0)
 
                 If conn_internet.State = ConnectionState.Closed Then conn_internet.Open()
                 sqlCMD.ExecuteNonQuery()
