@@ -189,13 +189,8 @@ Partial Public Class dbParcelamento
                                 ' excess: the discount grows by it, and corrigido drops by that
                                 ' amount.
                                 If CDec(dw.Cells("desconto").Value) >= 0 Then
-                                    If CDec(dw.Cells("desconto").Value) >= mvalortemp Then
-                                        dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
-                                        mvalortemp = 0
-                                    Else
-                                        dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
-                                        mvalortemp = 0
-                                    End If
+                                    dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
+                                    mvalortemp = 0
                                 End If
                             End If
 
@@ -259,13 +254,8 @@ Partial Public Class dbParcelamento
                         If mvalortemp > 0 Then
                             If mvalortemp <> 0 Then
                                 If CDec(dw.Cells("desconto").Value) >= 0 Then
-                                    If CDec(dw.Cells("desconto").Value) >= mvalortemp Then
-                                        dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
-                                        mvalortemp = 0
-                                    Else
-                                        dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
-                                        mvalortemp = 0
-                                    End If
+                                    dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
+                                    mvalortemp = 0
                                 End If
                             End If
 
