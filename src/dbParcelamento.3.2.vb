@@ -207,15 +207,10 @@ nv0:
 
                             If diferenca <> 0 Then
                                 If dr.Cells("desconto").Value >= 0 Then
-                                    If Not (dr.Cells("desconto").Value < diferenca) Then
-                                        ' Raising the discount lowers the row's corrigido, and so
-                                        ' the total, by the same amount.
-                                        dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
-                                        diferenca = 0
-                                    Else
-                                        dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
-                                        diferenca = 0
-                                    End If
+                                    ' Raising the discount lowers the row's corrigido, and so the
+                                    ' total, by the same amount.
+                                    dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
+                                    diferenca = 0
 
                                 End If
 
@@ -286,13 +281,8 @@ nv0:
 
                             If diferenca <> 0 Then
                                 If dr.Cells("desconto").Value >= 0 Then
-                                    If Not (dr.Cells("desconto").Value < diferenca) Then
-                                        dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
-                                        diferenca = 0
-                                    Else
-                                        dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
-                                        diferenca = 0
-                                    End If
+                                    dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
+                                    diferenca = 0
 
                                 End If
 
