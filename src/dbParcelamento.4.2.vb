@@ -395,7 +395,6 @@ Partial Public Class dbParcelamento
                     vComando.ExecuteNonQuery()
                 Finally
                     conn.Close()
-                    vComando.Dispose()
                 End Try
                 vComando = Nothing
             End If
