@@ -21,7 +21,7 @@ Public Class dbNotificacaoConsulta
 
     ''' <summary>
     ''' Fills the grid and formats its columns by position; the outer Try shows any error raised
-    ''' while binding or formatting, so the caller gets no signal when the grid stays unbound.
+    ''' while binding or formatting, but the caller gets no signal when the grid stays unbound.
     ''' </summary>
     Public Sub AlimentaGrid(ByVal grid As DevExpress.XtraGrid.GridControl, ByVal grid1 As DevExpress.XtraGrid.Views.Grid.GridView)
         Try
