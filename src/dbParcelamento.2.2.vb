@@ -431,7 +431,7 @@ Partial Public Class dbParcelamento
             ' keeps rows already added and skips this call.
             SomarValorGrid()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
