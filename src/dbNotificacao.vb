@@ -515,7 +515,7 @@ Public Class dbNotificacao
                         conn.Open()
                     End If
                     ' Each row runs as its own command with its own open and close, so rows
-                    ' inserted before a failure are removed by the error handler below.
+                    ' inserted before a failure stay until the error handler below removes them.
                     comando.ExecuteNonQuery()
                     comando = Nothing
                     conn.Close()
