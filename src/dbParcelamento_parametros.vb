@@ -27,8 +27,8 @@ Public Class dbParcelamento_Parametros
     End Sub
     ''' <summary>
     ''' Binds CmbSistema to tb_sistemas, showing "codigo - descricao" and keeping codigo as the
-    ''' value, so it must run before Carregar or limpar set SelectedValue. Any failure is swallowed
-    ''' and the combo keeps its previous list.
+    ''' value, so it must run before Carregar or limpar set SelectedValue. Any failure shows its
+    ''' message and the combo keeps its previous list.
     ''' </summary>
     Sub AlimentaSistema()
         Dim sSQL As String = ""
