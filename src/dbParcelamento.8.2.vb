@@ -217,9 +217,9 @@ Partial Public Class dbParcelamento
         If valor_do_desconto <> desconto Then
             ' Spreads the rounding gap between the total the user typed and the sum of per-row
             ' discounts. Example: typed 100.00, rows sum to 100.02, so dif = 0.02 is taken off the
-            ' first counted selected row whose discount is at least 0.02, and the total becomes 100.00.
-            ' When dif is negative, the first counted selected row always qualifies and the gap is added
-            ' to it instead. Only one row is ever adjusted.
+            ' first counted selected row whose discount is at least 0.02, and the total becomes
+            ' 100.00. When dif is negative, the first counted selected row always qualifies and the
+            ' gap is added to it instead. Only one row is ever adjusted.
             Dim dif As Decimal = desconto - valor_do_desconto
             For Each tmp_dr As DataGridViewRow In FrmParcelamento.GridItens.Rows
                 If tmp_dr.Cells("seleciona").Value = True AndAlso (tmp_dr.Cells("divida").Value <> "" Or corrente = "S") Then
