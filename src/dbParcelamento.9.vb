@@ -457,7 +457,6 @@ Partial Public Class dbParcelamento
             grava.ExecuteNonQuery()
         Finally
             conn.Close()
-            grava.Dispose()
         End Try
     End Sub
 #End Region
