@@ -36,7 +36,6 @@ Partial Public Class dbParcelamento
             cmd.ExecuteNonQuery()
         Finally
             conn.Close()
-            cmd.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -67,7 +66,6 @@ Partial Public Class dbParcelamento
             cmd.ExecuteNonQuery()
         Finally
             conn.Close()
-            cmd.Dispose()
         End Try
         cmd = Nothing
     End Sub
