@@ -794,7 +794,7 @@ Proximo:
     End Function
     ''' <summary>
     ''' Writes a difference row for the current user into tb_tmp_posicao, leaving
-    ''' data_inscricao_divida unset. Returns "" on success or "Erro" on failure.
+    ''' data_inscricao_divida unset. Returns "" on success, or shows the error and returns "Erro".
     ''' </summary>
     Function GravarTemp_Cancel(ByVal contribuinte As Double, ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal diferenca As Decimal)
         Try
@@ -817,6 +817,7 @@ Proximo:
             com = Nothing
             Return ""
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
