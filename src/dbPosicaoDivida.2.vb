@@ -721,6 +721,7 @@ CTL:
             sqlins = Nothing
             Return ""
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
