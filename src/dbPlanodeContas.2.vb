@@ -26,8 +26,11 @@ Public Class dbPlanodeContas
             mCmd.SelectCommand.Parameters.Add("@codigo", SqlDbType.VarChar, 20).Value = codigo
             mCmd.Fill(ds)
             Dim mReg As DataRow
-            ' At the last code no row comes back, so Rows(0) fails; the form stays blank from
-            ' limpar and the error is shown.
+            ' At the last code no row comes back: the entry on screen is loaded again.
+            If ds.Tables(0).Rows.Count = 0 Then
+                Carregar(exercicio, codigo)
+                Exit Sub
+            End If
             mReg = ds.Tables(0).Rows(0)
             Carregar(mReg("exercicio").ToString, mReg("codigo").ToString)
         Catch ex As Exception
@@ -44,7 +47,11 @@ Public Class dbPlanodeContas
             mCmd.SelectCommand.Parameters.Add("@codigo", SqlDbType.VarChar, 20).Value = codigo
             mCmd.Fill(ds)
             Dim mReg As DataRow
-            ' At the first code the form is left cleared, as in moveproximo.
+            ' At the first code the entry on screen is loaded again, as in moveproximo.
+            If ds.Tables(0).Rows.Count = 0 Then
+                Carregar(exercicio, codigo)
+                Exit Sub
+            End If
             mReg = ds.Tables(0).Rows(0)
             Carregar(mReg("exercicio").ToString, mReg("codigo").ToString)
         Catch ex As Exception

@@ -28,6 +28,7 @@ Public Class dbPlanodeContas
     ''' <summary>
     ''' Loads the entry whose code follows the given one in the given year. Codes are compared as
     ''' varchar text, so with codes "1", "10" and "2", the entry after "1" is "10", not "2".
+    ''' Past the last code the entry on screen is loaded again.
     ''' </summary>
     Public Sub moveproximo(ByVal exercicio As Integer, ByVal codigo As String)
         Try
@@ -39,6 +40,10 @@ Public Class dbPlanodeContas
             select_cmm.SelectCommand.Parameters.Add("@codigo", SqlDbType.VarChar, 20).Value = codigo
             select_cmm.Fill(m_dataset)
             Dim rw As DataRow
+            If m_dataset.Tables(0).Rows.Count = 0 Then
+                Carregar(exercicio, codigo)
+                Exit Sub
+            End If
             rw = m_dataset.Tables(0).Rows(0)
             Carregar(rw("exercicio").ToString, rw("codigo").ToString)
         Catch ex As Exception
@@ -47,7 +52,8 @@ Public Class dbPlanodeContas
     End Sub
 
     ''' <summary>
-    ''' Mirror of moveproximo: the descending order makes TOP 1 the nearest smaller code.
+    ''' Mirror of moveproximo: the descending order makes TOP 1 the nearest smaller code, and
+    ''' before the first code the entry on screen is loaded again.
     ''' </summary>
     Public Sub moveanterior(ByVal exercicio As Integer, ByVal codigo As String)
         Try
@@ -58,6 +64,10 @@ Public Class dbPlanodeContas
             select_cmm.SelectCommand.Parameters.Add("@codigo", SqlDbType.VarChar, 20).Value = codigo
             select_cmm.Fill(m_dataset)
             Dim rw As DataRow
+            If m_dataset.Tables(0).Rows.Count = 0 Then
+                Carregar(exercicio, codigo)
+                Exit Sub
+            End If
             rw = m_dataset.Tables(0).Rows(0)
             Carregar(rw("exercicio").ToString, rw("codigo").ToString)
         Catch ex As Exception

@@ -331,7 +331,8 @@ Public Class CadTests
     End Sub
 
     ' Chart of accounts and the local plan under it: codes are required, a repeated account code
-    ' of the year is refused, and the local plan needs an account and a form number.
+    ' of the year is refused, and the local plan needs an account and a form number; Próximo steps
+    ' to the next sheet of the same account, and past the last entry keeps it on screen.
     <Fact>
     Public Sub PlanoDeContasEPlanoLocal()
         DatabaseFixture.Scalar("delete from tb_planolocal; delete from tb_planodecontas")
@@ -346,6 +347,10 @@ Public Class CadTests
         f.TxtCodigo.Text = "1.1.1.2.01"
         f.TxtDescricao.Text = "Outro"
         Assert.Equal({"Código do Plano de Contas ja Cadastrado!"}, Caixas(Sub() f.BtSalvar.PerformClick()))
+        f.BtCancela.PerformClick()
+        f.BtUltimo.PerformClick()
+        Assert.Empty(Caixas(Sub() f.BtProximo.PerformClick()))
+        Assert.Equal("1.1.1.2.01", f.TxtCodigo.Text)
         f.Close()
         Dim l = Forms.FrmPlanoLocal
         l.Show()
@@ -356,6 +361,12 @@ Public Class CadTests
         l.TxtDescricao.Text = "IPTU do exercício"
         Caixas(Sub() l.BtSalvar.PerformClick())
         Assert.Equal("12", DatabaseFixture.Scalar("select p.ficha from tb_planolocal p inner join tb_planodecontas c on c.id = p.id_planodecontas where c.codigo = '1.1.1.2.01'").ToString)
+        DatabaseFixture.Scalar("insert into tb_planolocal (exercicio, id_planodecontas, ficha, descricao) select exercicio, id_planodecontas, 13, 'Taxas' from tb_planolocal")
+        l.BtPrimeiro.PerformClick()
+        l.BtProximo.PerformClick()
+        Assert.Equal("13", l.TxtFicha.Text)
+        l.BtProximo.PerformClick()
+        Assert.Equal("13", l.TxtFicha.Text)
         l.Close()
     End Sub
 
