@@ -30,16 +30,19 @@ Partial Public Class NfseTests
         Return CInt(Valor("select id from tb_tipo_arrecadacao where convenio_cedente = '9130'"))
     End Function
 
-    ''' <summary>Fechamento Mensal of the notes emitted in March 2041, due 10/04/2041; its messages.</summary>
-    Private Shared Function Faturar(tipo As Integer) As List(Of String)
+    ''' <summary>
+    ''' Fechamento Mensal of the notes emitted in March 2041, due 10/04/2041, once the search lists
+    ''' the providers and total given; its messages.
+    ''' </summary>
+    Private Shared Function Faturar(tipo As Integer, Optional prestadores As Integer = 1, Optional total As String = "29,00") As List(Of String)
         Dim f = Forms.FrmNotaEletronica_FaturaMensal
         f.Show()
         f.CmbTipo.SelectedIndex = 0
         f.TxtDataIni.Value = New Date(2041, 3, 1)
         f.TxtDataFin.Value = New Date(2041, 3, 31)
         f.Button1.PerformClick()
-        Assert.Equal(1, f.GridItens.Rows.Count)
-        Assert.Equal("29,00", f.TxtValorTotal.Text)
+        Assert.Equal(prestadores, f.GridItens.Rows.Count)
+        Assert.Equal(total, f.TxtValorTotal.Text)
         f.CmbArrecadacao.SelectedValue = tipo
         f.TxtVencimento.Value = New Date(2041, 4, 10)
         Return Caixas(Sub() f.BtGerar.PerformClick(), DialogResult.Yes)
@@ -69,16 +72,7 @@ Partial Public Class NfseTests
         Try
             Dim tipo = PrepararFaturamento()
             Mysql(BaseWeb, "UPDATE cadfiscal SET regime = 'OUTROS', optantesimples = 'N' WHERE cpfcnpj = '" & Beta & "'")
-            Dim f = Forms.FrmNotaEletronica_FaturaMensal
-            f.Show()
-            f.CmbTipo.SelectedIndex = 0
-            f.TxtDataIni.Value = New Date(2041, 3, 1)
-            f.TxtDataFin.Value = New Date(2041, 3, 31)
-            f.Button1.PerformClick()
-            Assert.Equal(2, f.GridItens.Rows.Count)
-            f.CmbArrecadacao.SelectedValue = tipo
-            f.TxtVencimento.Value = New Date(2041, 4, 10)
-            Assert.Equal("Operação concluída com sucesso!", Caixas(Sub() f.BtGerar.PerformClick(), DialogResult.Yes).Last())
+            Assert.Equal("Operação concluída com sucesso!", Faturar(tipo, 2, "44,00").Last())
             Assert.Equal(29D, CDec(Valor("select sum(valor_docto) from tb_controle_impressao")))
         Finally
             LimparFaturamento()

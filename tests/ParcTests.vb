@@ -189,16 +189,7 @@ Public Class ParcTests
     Public Sub ReversedAgreementBringsBackTheDebtsLessWhatWasPaid()
         Debito(922001, 2076, 3, 100D)
         Parcelar(2, New Date(2026, 10, 10))
-        Exec("update tb_cadastro_financeiro set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
-        Exec("update tb_cadastro_financeiro_seq set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
-        Dim e = Forms.FrmParcelamentoEstorno
-        Dim textos = Caixas(Sub()
-                                e.Show()
-                                e.TxtContribuinte.Text = "92201"
-                                e.Button1.PerformClick()
-                                e.Button5.PerformClick()
-                            End Sub)
-        e.Close()
+        Dim textos = EstornarComAPrimeiraPaga()
         Assert.Contains("Operação Concluída com Sucesso!", textos)
         Assert.Equal("Sim", Scalar("select estorno from tb_parcelamento where contribuinte = 92201"))
         Assert.Equal(50D, CDec(Scalar("select valor from tb_cadastro_financeiro where seqsistema = 922001 and cddivida = 0 and pagamento is null")))
@@ -212,16 +203,7 @@ Public Class ParcTests
         Debito(922001, 2076, 3, 50D)
         Debito(922001, 2076, 4, 50D)
         Parcelar(2, New Date(2026, 10, 10))
-        Exec("update tb_cadastro_financeiro set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
-        Exec("update tb_cadastro_financeiro_seq set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
-        Dim e = Forms.FrmParcelamentoEstorno
-        Dim textos = Caixas(Sub()
-                                e.Show()
-                                e.TxtContribuinte.Text = "92201"
-                                e.Button1.PerformClick()
-                                e.Button5.PerformClick()
-                            End Sub)
-        e.Close()
+        Dim textos = EstornarComAPrimeiraPaga()
         Assert.Contains("Operação Concluída com Sucesso!", textos)
         Assert.Equal("2076/4:50,00=50,00", Restaurados(922001))
     End Sub
@@ -491,6 +473,24 @@ Public Class ParcTests
         c.Close()
         Assert.Equal({"1:67,65@10/02/2078", "2:67,65@10/03/2078"}, linhas)
     End Sub
+
+    ''' <summary>
+    ''' Registration 922001's first instalment paid on 10/10/2026, then its agreement reversed on
+    ''' FrmParcelamentoEstorno. Returns the messages shown.
+    ''' </summary>
+    Private Shared Function EstornarComAPrimeiraPaga() As List(Of String)
+        Exec("update tb_cadastro_financeiro set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
+        Exec("update tb_cadastro_financeiro_seq set pagamento = '2026-10-10', valor_pago = valor where seqsistema = 922001 and cddivida > 0 and parcela = 1")
+        Dim e = Forms.FrmParcelamentoEstorno
+        Dim textos = Caixas(Sub()
+                                e.Show()
+                                e.TxtContribuinte.Text = "92201"
+                                e.Button1.PerformClick()
+                                e.Button5.PerformClick()
+                            End Sub)
+        e.Close()
+        Return textos
+    End Function
 
     ''' <summary>The debts a reversal brought back for a registration: year/month:value=sum of its taxes.</summary>
     Private Shared Function Restaurados(cadastro As Integer) As String
