@@ -64,9 +64,10 @@ Public Class dbRelResumo
 
     ''' <summary>
     ''' Splits payments of a period into account rows tagged with a random code from 0 to 998 and
-    ''' the current user. That code is returned. tipo_pagamento "P" filters and dates by payment
-    ''' date; any other value uses credit date. An empty wid_banco means all banks, otherwise it
-    ''' must hold an integer id. An empty id_plano means all accounts.
+    ''' the current user. That code is returned, or the error of a failed export, shown first.
+    ''' tipo_pagamento "P" filters and dates by payment date; any other value uses credit date. An
+    ''' empty wid_banco means all banks, otherwise it must hold an integer id. An empty id_plano
+    ''' means all accounts.
     ''' </summary>
     Function GerarRelatorio(tipo_pagamento As String, data_inicial As Date, data_final As Date, wid_banco As String, id_plano As String, exportar As String)
         Dim controle As Integer = 0
@@ -312,6 +313,10 @@ proximo:
         If exportar = "S" Then
             controle = GravarResumoExportacao(0, data_inicial)
             responsedov = GravarDetalhesExportacao(controle, codigo_geracao, data_inicial)
+            If responsedov <> "" Then
+                MsgBox("Erro na exportação do resumo: " & responsedov)
+                Return responsedov
+            End If
         End If
 
         Return codigo_geracao
@@ -741,7 +746,8 @@ proximo:
 60:
             Return ""
         Catch ex As Exception
-            Return "Erro"
+            MsgBox("Erro na classificação do tributo: " & tributo & " sistema: " & sistema & " - " & ex.Message)
+            Return ex.Message
         End Try
     End Function
 
