@@ -512,6 +512,7 @@ Proximo:
             End If
             Return ""
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
