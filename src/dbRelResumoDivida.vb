@@ -599,6 +599,7 @@ ProximoRegistro:
             End If
             Return ""
         Catch ex As Exception
+            MsgBox(ex.Message)
             Return "Erro"
         End Try
     End Function
