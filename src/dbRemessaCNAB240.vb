@@ -6,6 +6,8 @@ Public Class dbRemessaCNAB240
     Private wkQuantidadeRegistroLote As Double = 0
     Private wkValorTotalTitulo As Decimal = 0
     Private wkQuantidadeTitulo As Double = 0
+    Private wkExercicioCadastro As Integer = 0
+    Private wkNumeroLote As Integer = 1
 
     Public Sub New()
         objUtils = New Utils
@@ -163,6 +165,8 @@ Public Class dbRemessaCNAB240
         End If
         Dim wlote As Integer = 1
         wkQuantidadeRegistroLote = 0
+        wkExercicioCadastro = 0
+        If opcao = "lanc_iptu" Then wkExercicioCadastro = exercicio_base
         Dim witem As Integer = 0
         wkValorTotalTitulo = 0
         Dim wvalorsugerido As Decimal = 0
@@ -335,7 +339,8 @@ Public Class dbRemessaCNAB240
             wnomearquivomovimento = wcaminhoarq
         End If
 
-        Dim objwriter As New StreamWriter(New FileStream(saveFileDialog1.FileName, FileMode.OpenOrCreate), Encoding.Default)
+        Dim objwriter As New StreamWriter(New FileStream(saveFileDialog1.FileName, FileMode.Create), Encoding.Default)
+        Try
         If wbanco = "033" Then
             wheaderarquivo = RegistroHeader(wbanco, wcnpjentidade, wagencia, Mid(wconvenio, 1, 6), CDbl(wremessa), wcod_transmissao)
         End If
@@ -355,13 +360,17 @@ Public Class dbRemessaCNAB240
             wheaderarquivo = RegistroHeader237(wbanco, wcnpjentidade, wagencia, Mid(wconvenio, 1, 6), CDbl(wremessa), wcod_transmissao, wconta)
 
         End If
+        If wheaderarquivo.StartsWith("Erro") Then
+            MsgBox(wheaderarquivo)
+            Return wheaderarquivo
+        End If
         witem = witem + 1
         objwriter.WriteLine(wheaderarquivo)
         Dim wno_numero_filter As String = ""
 
         If Not wnossonumero = "" Then
             If FrmRemessaCNAB240.CkDam.Checked Then
-                wno_numero_filter = "SELECT dbo.tb_dam.contribuinte, dbo.tb_dam.id, dbo.tb_dam.vencimento_dam, dbo.tb_dam.valor_sugerido, dbo.tb_dam.nossonumero, dbo.tb_contribuinte.nome, dbo.tb_contribuinte.logradouro AS endereco, dbo.tb_contribuinte.numero, dbo.tb_contribuinte.bairro, dbo.tb_contribuinte.cep, dbo.tb_cidades.CidNome, dbo.tb_estados.EstadoSigla FROM dbo.tb_dam INNER JOIN dbo.tb_contribuinte ON dbo.tb_dam.contribuinte = dbo.tb_contribuinte.codigo INNER JOIN dbo.tb_cidades ON dbo.tb_contribuinte.cidade = dbo.tb_cidades.CidadeID INNER JOIN dbo.tb_estados ON dbo.tb_contribuinte.uf = dbo.tb_estados.EstadoID WHERE dbo.tb_dam.id >= @nossonumero_ini and dbo.tb_dam.id <= @nossonumero_fin"
+                wno_numero_filter = "SELECT dbo.tb_dam.contribuinte, dbo.tb_dam.id, dbo.tb_dam.vencimento_dam, dbo.tb_dam.valor_sugerido, dbo.tb_dam.nossonumero, dbo.tb_dam.vencimento_dam AS vencimento, 0 AS seqsistema, 1 AS parcela, 0 AS sistema, dbo.tb_contribuinte.nome, dbo.tb_contribuinte.logradouro AS endereco, dbo.tb_contribuinte.numero, dbo.tb_contribuinte.bairro, dbo.tb_contribuinte.cep, dbo.tb_cidades.CidNome, dbo.tb_estados.EstadoSigla FROM dbo.tb_dam INNER JOIN dbo.tb_contribuinte ON dbo.tb_dam.contribuinte = dbo.tb_contribuinte.codigo INNER JOIN dbo.tb_cidades ON dbo.tb_contribuinte.cidade = dbo.tb_cidades.CidadeID INNER JOIN dbo.tb_estados ON dbo.tb_contribuinte.uf = dbo.tb_estados.EstadoID WHERE dbo.tb_dam.id >= @nossonumero_ini and dbo.tb_dam.id <= @nossonumero_fin"
             Else
                 wno_numero_filter = "SELECT dbo.tb_cadastro_financeiro.sistema,dbo.tb_cadastro_financeiro.contribuinte, dbo.tb_cadastro_financeiro.seqsistema, dbo.tb_cadastro_financeiro.parcela, dbo.tb_cadastro_financeiro.vencimento, dbo.tb_cadastro_financeiro.valor, dbo.tb_cadastro_financeiro.nossonumero, dbo.tb_contribuinte.nome, dbo.tb_contribuinte.logradouro AS endereco, dbo.tb_contribuinte.numero, dbo.tb_contribuinte.bairro, dbo.tb_contribuinte.cep, dbo.tb_cidades.CidNome, dbo.tb_estados.EstadoSigla FROM dbo.tb_cadastro_financeiro INNER JOIN dbo.tb_contribuinte ON dbo.tb_cadastro_financeiro.contribuinte = dbo.tb_contribuinte.codigo INNER JOIN dbo.tb_cidades ON dbo.tb_contribuinte.cidade = dbo.tb_cidades.CidadeID INNER JOIN dbo.tb_estados ON dbo.tb_contribuinte.uf = dbo.tb_estados.EstadoID WHERE dbo.tb_cadastro_financeiro.pagamento is null and dbo.tb_cadastro_financeiro.nossonumero >= @nossonumero_ini and dbo.tb_cadastro_financeiro.nossonumero <= @nossonumero_fin"
 
@@ -486,6 +495,7 @@ Public Class dbRemessaCNAB240
             wtotregistro = wtotregistro + ds.Tables(0).Rows.Count
             For Each row As DataRow In ds.Tables(0).Rows
                 If wtitulo > 88888 Then
+                    wkNumeroLote = wlote
                     wtrailerlote = RegistroTrailerLote240(wbanco, wtitulo, wkValorTotalTitulo, wkQuantidadeTitulo)
                     witem = witem + 1
                     objwriter.WriteLine(wtrailerlote)
@@ -649,8 +659,6 @@ Public Class dbRemessaCNAB240
                             objwriter.WriteLine(wdetalharquivoY)
 
                             wkQuantidadeRegistroLote = wkQuantidadeRegistroLote + 1
-                            wkValorTotalTitulo += wvalorsugerido
-                            wkQuantidadeTitulo += 1
 
                             wtitulo = wtitulo + 1
                         End If
@@ -679,13 +687,16 @@ Public Class dbRemessaCNAB240
         If (wbanco = "104" Or wbanco = "001" Or wbanco = "237") Then
             wtitulo = wtitulo + 1
         End If
+        wkNumeroLote = wlote
         wtrailerlote = RegistroTrailerLote240(wbanco, wtitulo, wkValorTotalTitulo, wkQuantidadeTitulo)
         witem = witem + 1
         objwriter.WriteLine(wtrailerlote)
         witem = witem + 1
         wtrailerarquivoarquivo = RegistroTrailerArquivo240(wbanco, witem, wlote)
         objwriter.WriteLine(wtrailerarquivoarquivo)
-        objwriter.Close()
+        Finally
+            objwriter.Close()
+        End Try
         If wtotregistro = 0 Then
             My.Computer.FileSystem.DeleteFile(wnomearquivomovimento)
             MsgBox("Nenhum registro encontrado para geração!")
@@ -707,8 +718,11 @@ Public Class dbRemessaCNAB240
                     AtualizarSeqRemessa("lanc_tll", dtmovimento, wdataant, CDbl(wremessa), id_tipo_arrecadacao)
                 End If
             End If
-            GravarSequencial(wbanco, "remessa240", wconvenio, CDbl(wremessa), cadastro_ini, cadastro_fin, opcao, dtmovimento)
-            MsgBox("Arquivo Gerado com Sucesso, caminho do arquivo: " & wnomearquivomovimento)
+            If GravarSequencial(wbanco, "remessa240", wconvenio, CDbl(wremessa), cadastro_ini, cadastro_fin, opcao, dtmovimento) = "" Then
+                MsgBox("Arquivo Gerado com Sucesso, caminho do arquivo: " & wnomearquivomovimento)
+            Else
+                MsgBox("Arquivo gerado, mas a sequência da remessa " & wremessa & " não foi registrada! Caminho do arquivo: " & wnomearquivomovimento)
+            End If
         End If
 
 
@@ -2216,7 +2230,11 @@ Public Class dbRemessaCNAB240
         If wsistema = 2 Then
             Dim wds_q_2 As New DataSet
             Dim wda_q_2 As New SqlClient.SqlDataAdapter("Select * from tb_cadastro_iptu where exercicio = @exercicio and cadastro = @cadastro", conn)
-            wda_q_2.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = WkExercicio
+            If wkExercicioCadastro > 0 Then
+                wda_q_2.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = wkExercicioCadastro
+            Else
+                wda_q_2.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = WkExercicio
+            End If
             wda_q_2.SelectCommand.Parameters.Add("@cadastro", SqlDbType.BigInt).Value = cadastro
             wda_q_2.Fill(wds_q_2)
             If wds_q_2.Tables(0).Rows.Count > 0 Then
@@ -2483,7 +2501,7 @@ Public Class dbRemessaCNAB240
         End If
 
         wlinha = banco
-        Dim wlote As String = "0001"
+        Dim wlote As String = CStr(wkNumeroLote).PadLeft(4, "0"c)
         wlinha &= wlote
         Dim wreg As String = "5"
         wlinha &= wreg
