@@ -123,7 +123,7 @@ Public Class dbRequerimento
         Try
             Dim dac As SqlDataAdapter
             ' Only taxpayers not deleted, sorted by name. The code is the value and the name is
-            ' shown. Errors are ignored, so the combo may stay unbound.
+            ' shown. Errors show a message, and the combo may stay unbound.
             dac = New SqlDataAdapter("select codigo,nome from tb_contribuinte where dt_exclusao is null order by nome", CadSis.conn)
             Dim dsc As DataSet = New DataSet()
             dac.Fill(dsc)
@@ -131,6 +131,7 @@ Public Class dbRequerimento
             FrmRequerimento.CmbContribuinte.DisplayMember = "nome"
             FrmRequerimento.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro na consulta contribuintes: " & ex.Message)
         End Try
 
     End Sub
