@@ -169,10 +169,12 @@ Public Class dbRequerimento
 
         Dim Resultado As Integer
 
-        Resultado = cmd.ExecuteScalar
-
-        ' Closes the shared connection even when it was already open before the call.
-        conn.Close()
+        Try
+            Resultado = cmd.ExecuteScalar
+        Finally
+            ' Closes the shared connection even when it was already open before the call.
+            conn.Close()
+        End Try
 
         If Resultado = 0 Then
             Return "Erro"
@@ -218,6 +220,7 @@ Public Class dbRequerimento
 
 
         Catch ex As Exception
+            conn.Close()
             Return "Erro"
         End Try
     End Function
