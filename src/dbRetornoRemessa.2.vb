@@ -12,7 +12,7 @@ Public Class dbRetornoRemessa
     End Sub
     Public Sub AlimentaTipoArrecadacao()
         Try
-            Dim cmdds As New SqlDataAdapter("select tb_tipo_arrecadacao.id,tb_cadbanc.banco + ' - ' + tb_cadbanc.descricao + ' - ' + tb_tipo_arrecadacao.tipo + ' - ' + tb_tipo_arrecadacao.convenio_cedente as nomeadd from tb_tipo_arrecadacao inner join tb_cadbanc on tb_tipo_arrecadacao.banco = tb_cadbanc.id where (tb_tipo_arrecadacao.tipo='Cob. Reg. 240 Posições Santander' or tb_tipo_arrecadacao.tipo='Cob. Simples Com Registro 17/19' or tb_tipo_arrecadacao.carteira = 'RG') and (tb_tipo_arrecadacao.inativo <> 'S' OR tb_tipo_arrecadacao.inativo =NULL)  order by tb_cadbanc.descricao", conn)
+            Dim cmdds As New SqlDataAdapter("select tb_tipo_arrecadacao.id,tb_cadbanc.banco + ' - ' + tb_cadbanc.descricao + ' - ' + tb_tipo_arrecadacao.tipo + ' - ' + tb_tipo_arrecadacao.convenio_cedente as nomeadd from tb_tipo_arrecadacao inner join tb_cadbanc on tb_tipo_arrecadacao.banco = tb_cadbanc.id where (tb_tipo_arrecadacao.tipo='Cob. Reg. 240 Posições Santander' or tb_tipo_arrecadacao.tipo='Cob. Simples Com Registro 17/19' or tb_tipo_arrecadacao.carteira = 'RG') and (tb_tipo_arrecadacao.inativo <> 'S' OR tb_tipo_arrecadacao.inativo IS NULL)  order by tb_cadbanc.descricao", conn)
             Dim ds As New DataSet
             cmdds.Fill(ds)
             FrmRetornoRemessa.CmbBanco.DataSource = ds.Tables(0).DefaultView
@@ -21,6 +21,7 @@ Public Class dbRetornoRemessa
             ' tb_tipo_arrecadacao id.
             FrmRetornoRemessa.CmbBanco.ValueMember = "id"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os tipos de arrecadação!")
         End Try
     End Sub
 
@@ -89,9 +90,9 @@ Public Class dbRetornoRemessa
     ''' parsing.
     ''' </summary>
     Public Function Importar(ByVal NOME_ARQUIVO As String, ByVal CAMINHO_ARQUIVO As String, ByVal tipo_arr As Integer)
+        Dim reader As StreamReader = Nothing
         Try
             'Arquivo de Retornos
-            Dim reader As StreamReader
             Dim linha As String
             Dim geraarquivo As Double = 0
             Dim Result As String = ""
@@ -363,6 +364,10 @@ Public Class dbRetornoRemessa
 
         Catch ex As Exception
             Return "Erro na Importação"
+        Finally
+            If reader IsNot Nothing Then
+                reader.Close()
+            End If
         End Try
     End Function
     ''' <summary>
