@@ -13,26 +13,27 @@ Public Class dbRetornoRemessa
     ''' <summary>
     ''' Fills CmbBanco with the collection types whose type name is one of two fixed values or whose
     ''' carteira is 'RG'. Each entry's id is the tb_tipo_arrecadacao key that Importar and
-    ''' ValidarArquivo later look up. Any failure is swallowed, and the list stays as it was.
+    ''' ValidarArquivo later look up. Any failure shows a message, and the list stays as it was.
     ''' </summary>
     Public Sub AlimentaTipoArrecadacao()
         Try
             ' The display text joins bank code, bank description, type and convenio with the SQL +
             ' operator. In SQL Server a NULL in any of these parts makes the whole nomeadd NULL
             ' for that row.
-            Dim da As New SqlClient.SqlDataAdapter("select tb_tipo_arrecadacao.id,tb_cadbanc.banco + ' - ' + tb_cadbanc.descricao + ' - ' + tb_tipo_arrecadacao.tipo + ' - ' + tb_tipo_arrecadacao.convenio_cedente as nomeadd from tb_tipo_arrecadacao inner join tb_cadbanc on tb_tipo_arrecadacao.banco = tb_cadbanc.id where (tb_tipo_arrecadacao.tipo='Cob. Reg. 240 Posições Santander' or tb_tipo_arrecadacao.tipo='Cob. Simples Com Registro 17/19' or tb_tipo_arrecadacao.carteira = 'RG') and (tb_tipo_arrecadacao.inativo <> 'S' OR tb_tipo_arrecadacao.inativo =NULL)  order by tb_cadbanc.descricao", conn)
+            Dim da As New SqlClient.SqlDataAdapter("select tb_tipo_arrecadacao.id,tb_cadbanc.banco + ' - ' + tb_cadbanc.descricao + ' - ' + tb_tipo_arrecadacao.tipo + ' - ' + tb_tipo_arrecadacao.convenio_cedente as nomeadd from tb_tipo_arrecadacao inner join tb_cadbanc on tb_tipo_arrecadacao.banco = tb_cadbanc.id where (tb_tipo_arrecadacao.tipo='Cob. Reg. 240 Posições Santander' or tb_tipo_arrecadacao.tipo='Cob. Simples Com Registro 17/19' or tb_tipo_arrecadacao.carteira = 'RG') and (tb_tipo_arrecadacao.inativo <> 'S' OR tb_tipo_arrecadacao.inativo IS NULL)  order by tb_cadbanc.descricao", conn)
             Dim dt As New DataSet
             da.Fill(dt)
             FrmRetornoRemessa.CmbBanco.DataSource = dt.Tables(0).DefaultView
             FrmRetornoRemessa.CmbBanco.DisplayMember = "nomeadd"
             FrmRetornoRemessa.CmbBanco.ValueMember = "id"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os tipos de arrecadação! " & ex.Message)
         End Try
     End Sub
     ''' <summary>
     ''' Counts the tb_retorno_remessa rows already recorded under this file name, so a nonzero
-    ''' result means the name was imported before. Any exception returns 0, which looks the same as
-    ''' a name never seen.
+    ''' result means the name was imported before. Any exception shows its message and returns 1,
+    ''' so the name is treated as already imported.
     ''' </summary>
     Public Function Verificar_Arquivo(ByVal nome As String)
         Try
@@ -44,7 +45,8 @@ Public Class dbRetornoRemessa
             conn.Open()
             Return command.ExecuteScalar()
         Catch ex As Exception
-            Return 0
+            MsgBox(ex.Message)
+            Return 1
         End Try
     End Function
     ''' <summary>
@@ -89,11 +91,11 @@ Public Class dbRetornoRemessa
     ''' runs and the empty wkMsg is returned.
     ''' </summary>
     Public Function Importar(ByVal NOME_ARQUIVO As String, ByVal CAMINHO_ARQUIVO As String, ByVal tipo_arr As Integer)
+        Dim ler As StreamReader = Nothing
         Try
             Dim wkMsr As String = ""
             Dim wkBaixados As Double = 0
             Dim wkMsg As String = ""
-            Dim ler As StreamReader
             Dim lerstring As String
             Dim wkSegmento As String = ""
             Dim WkPago As String = ""
@@ -247,6 +249,7 @@ Public Class dbRetornoRemessa
                                     wkBora = ""
                                     WkPago = ""
                                     wkQRCODE = ""
+                                    If WkMsr = "" Then wkBaixados += 1
                                     If WkMsr <> "" Then
                                         ' Positions 9-13 hold the record's sequence number in the
                                         ' lot, which identifies the failing line. Reading then
@@ -265,6 +268,7 @@ Public Class dbRetornoRemessa
                                     wkBora = ""
                                     WkPago = ""
                                     wkQRCODE = ""
+                                    If WkMsr = "" Then wkBaixados += 1
                                     If WkMsr <> "" Then
                                         MsgBox(WkMsr & " Linha: " & Mid(lerstring, 9, 5))
                                     End If
@@ -343,6 +347,7 @@ Public Class dbRetornoRemessa
                                 wkBora = ""
                                 WkPago = ""
                                 wkQRCODE = ""
+                                If WkMsr = "" Then wkBaixados += 1
                                 If WkMsr <> "" Then
                                     MsgBox(WkMsr & " Linha: " & Mid(lerstring, 9, 5))
                                 End If
@@ -361,6 +366,8 @@ Public Class dbRetornoRemessa
             ' Rows already inserted before the failure stay in the table, because each insert was
             ' executed and committed on its own.
             Return "Erro na Importação"
+        Finally
+            If ler IsNot Nothing Then ler.Close()
         End Try
     End Function
     ''' <summary>
