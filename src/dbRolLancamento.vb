@@ -54,7 +54,7 @@ Public Class dbRolLancamento
             FrmRolLancamento.CmbContribuinte.ValueMember = "cad"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
