@@ -62,7 +62,7 @@ Public Class dbRolLancamentoIsstx
             FrmRolLancamentoIsstx.CmbContribuinte.DisplayMember = "nom"
             FrmRolLancamentoIsstx.CmbContribuinte.ValueMember = "cad"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub AlimentaCadastroIptuFinal(ByVal exercicio As Integer)
