@@ -54,7 +54,7 @@ Public Class dbRolLancamento_iptu
             FrmRolLancamento_iptu.CmbContribuinte.DisplayMember = "nom"
             FrmRolLancamento_iptu.CmbContribuinte.ValueMember = "cad"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
