@@ -23,6 +23,7 @@ Public Class dbSenhaLogin
                 Return False
             End If
         Catch ex As Exception
+            conn.Close()
             Return False
         End Try
     End Function
