@@ -119,7 +119,7 @@ Public Class dbSetor_Agua
             Dim resultado As Integer = cmd.ExecuteScalar
             conn.Close()
             If resultado > 0 Then
-                cmd.CommandText = "Select codigo from tb_setor_agua where codigo > " & codigo
+                cmd.CommandText = "Select codigo from tb_setor_agua where codigo > " & codigo & " order by codigo"
                 cmd.Connection = conn
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
