@@ -133,6 +133,9 @@ Partial Public Class dbSimulacaoAtu
             Return retorno
 
         Catch ex As Exception
+            If conn_temp.State = ConnectionState.Open Then
+                conn_temp.Close()
+            End If
             MsgBox(ex.Message)
             Return "Erro"
         End Try
@@ -225,6 +228,12 @@ Partial Public Class dbSimulacaoAtu
             FrmSimulacaoAtu.TxtWcddivida.Text = wcddivida
             FrmSimulacaoAtu.TxtWcdsubdivida.Text = wcdsubdivida
 
+            If valor_desconto = 0 And FrmSimulacaoAtu.TxtVlDesc.Text <> "0,00" Then
+
+                valor_desconto = FrmSimulacaoAtu.TxtVlDesc.Text
+
+            End If
+
             ''GRAVANDO TABELA DE PAGAMENTO PARCELADO
             w_retorno = GravaTbParcelamento(DtParcelamento, Vencimento, QtdParcela, contribuinte, 100, 0, FrmSimulacaoAtu.TxtValor.Text, FrmSimulacaoAtu.TxtCorrecao.Text, FrmSimulacaoAtu.TxtMulta.Text, FrmSimulacaoAtu.TxtJuros.Text, FrmSimulacaoAtu.TxtValorCorrigido.Text, wcddivida, wcdsubdivida, desconto, valor_desconto, correcao_original, multa_original, juros_original, FrmSimulacaoAtu.TxtHonorario.Text)
 
@@ -241,6 +250,7 @@ Partial Public Class dbSimulacaoAtu
 
             Else
 
+                conn_temp.Close()
                 Return "Erro"
 
             End If
@@ -270,13 +280,6 @@ Partial Public Class dbSimulacaoAtu
             AtualizaRegistrosFinanSeq(DtParcelamento)
 
             conn_temp.Close()
-
-            If valor_desconto = 0 And FrmSimulacaoAtu.TxtVlDesc.Text <> "0,00" Then
-
-                valor_desconto = FrmSimulacaoAtu.TxtVlDesc.Text
-
-            End If
-
 
             Return w_retorno
 
