@@ -156,6 +156,7 @@ Partial Public Class dbSimulacaoAtu
 
         Catch ex As Exception
             ' Any exception is shown to the user and turned into the "Erro" return value.
+            conn_temp.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
@@ -248,6 +249,10 @@ Partial Public Class dbSimulacaoAtu
             FrmSimulacaoAtu.TxtWcddivida.Text = Wcddivida
             FrmSimulacaoAtu.TxtWcdsubdivida.Text = Wcdsubdivida
 
+            If valor_desconto = 0 And Not FrmSimulacaoAtu.TxtVlDesc.Text = "0,00" Then
+                valor_desconto = FrmSimulacaoAtu.TxtVlDesc.Text
+            End If
+
             'GRAVA TB_PARCELAMENTO COMO PARCELAMENTO VARIOS
             AtualizaParcelseq = GravaTbParcelamento(DtParcelamento, Vencimento, QtdParcela, contribuinte, 100, 0, FrmSimulacaoAtu.TxtValor.Text, FrmSimulacaoAtu.TxtCorrecao.Text, FrmSimulacaoAtu.TxtMulta.Text, FrmSimulacaoAtu.TxtJuros.Text, FrmSimulacaoAtu.TxtValorCorrigido.Text, Wcddivida, Wcdsubdivida, desconto, valor_desconto, correcao_original, multa_original, juros_original, FrmSimulacaoAtu.TxtHonorario.Text)
             ' The rest of the agreement is only written if the header insert returned a numeric
@@ -264,6 +269,7 @@ Partial Public Class dbSimulacaoAtu
             Else
                 ' Returns before any instalments are created or financial records updated, so no
                 ' original debt is marked.
+                conn_temp.Close()
                 Return "Erro"
             End If
 
@@ -298,11 +304,7 @@ Partial Public Class dbSimulacaoAtu
             ' conn_temp is closed before returning.
             conn_temp.Close()
 
-            If valor_desconto = 0 And Not FrmSimulacaoAtu.TxtVlDesc.Text = "0,00" Then
-                valor_desconto = FrmSimulacaoAtu.TxtVlDesc.Text
-            End If
-            ' Returns the header id as text. valor_desconto is not used after the header insert in
-            ' this method.
+            ' Returns the header id as text.
             Return AtualizaParcelseq
 
         Catch ex As Exception
@@ -481,6 +483,7 @@ Partial Public Class dbSimulacaoAtu
             GravaTbParcelamento = id
 
         Catch ex As Exception
+            conn.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
