@@ -429,7 +429,7 @@ Partial Public Class dbSimulacaoAtu
     ''' <summary>
     ''' Adds one tax's amounts into #temp_tributos. The first time a tributo code appears it inserts
     ''' a row; later calls add to every column of that row, so there is at most one row per tributo.
-    ''' For example, tributo 10 sent with valor 50 and then 30 ends at 80. Errors are swallowed and
+    ''' For example, tributo 10 sent with valor 50 and then 30 ends at 80. Errors show their message and
     ''' leave the totals unchanged.
     ''' </summary>
     Public Sub InserirTributo(tributo As Integer, valor As Decimal, valorcorrigido As Decimal, correcao_parcelamento As Decimal, multa_parcelamento As Decimal, juros_parcelamento As Decimal, desconto_parcelamento As Decimal, honorario_parcelamento As Decimal)
@@ -467,6 +467,7 @@ Partial Public Class dbSimulacaoAtu
 
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
     End Sub
