@@ -440,6 +440,11 @@ Partial Public Class dbSimulacaoAtu
                                            0,
                                            honorario_item,
                                            nova_correcao_parc, nova_multa_parc, nova_juros_parc)
+                If mensagem <> "" Then
+                    CadSis.conn_temp.Close()
+                    MsgBox("Não foi possível atualizar os valores dos tributos.")
+                    Exit Sub
+                End If
             End If
         Next
         ' SimularSeq runs once after the loop, using the sistema and cadastro of the last ticked
