@@ -201,7 +201,7 @@ Partial Public Class dbSimulacaoAtu
             ' the result "S".
             For Each row As DataGridViewRow In FrmSimulacaoAtu.GridItens.Rows
                 If row.Cells("seleciona").Value = True Then
-                    If row.Cells("numero_certidao").Value <> "0" And row.Cells("numero_certidao").Value <> "" Then
+                    If Convert.ToString(row.Cells("numero_certidao").Value) <> "0" And Convert.ToString(row.Cells("numero_certidao").Value) <> "" Then
                         If certidao = "" Then
                             certidao = "S"
                         End If
