@@ -131,16 +131,17 @@ Partial Public Class dbSimulacaoAtu
         Next
         ' Per-row rounding can make the summed discount differ from the requested total. dp is the
         ' difference (computed 150.03, target 150.00 gives dp 0.03). It goes whole onto the first
-        ' selected row whose discount is at least dp, and no other row changes. If dp is negative,
-        ' the first selected row takes it and its discount grows. If no row qualifies, the total
+        ' selected row that counts and whose discount is at least dp, and no other row changes. If
+        ' dp is negative, the first such row takes it and its discount grows. If no row qualifies, the total
         ' stays as computed.
         If valor_do_desconto <> wTotal_desconto Then
             Dim dp As Decimal
             dp = wTotal_desconto - valor_do_desconto
             For Each dr In FrmSimulacaoAtu.GridItens.Rows
                 If dr.Cells("seleciona").Value = True Then
-                    If CType(dr.Cells("desconto").Value, Decimal) >= dp Then
+                    If (dr.Cells("divida").Value <> "" Or (corrente = "S")) AndAlso CType(dr.Cells("desconto").Value, Decimal) >= dp Then
                         dr.Cells("desconto").Value = CType(dr.Cells("desconto").Value, Decimal) - dp
+                        dr.Cells("corrigido").Value = CType(dr.Cells("valor").Value, Decimal) + CType(dr.Cells("correcao").Value, Decimal) + CType(dr.Cells("multa").Value, Decimal) + CType(dr.Cells("juros").Value, Decimal) - CType(dr.Cells("desconto").Value, Decimal)
                         wTotal_desconto = wTotal_desconto - dp
                         Exit For
                     End If
@@ -182,6 +183,7 @@ Partial Public Class dbSimulacaoAtu
 
             Return chave
         Catch ex As Exception
+            SplashScreenManager.CloseForm(False, True)
             MsgBox(ex.Message)
             Return ""
         End Try
