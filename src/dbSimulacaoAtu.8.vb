@@ -178,6 +178,7 @@ Partial Public Class dbSimulacaoAtu
                 If item.Cells("seleciona").Value = True Then
                     If CType(item.Cells("desconto").Value, Decimal) >= diferenca Then
                         item.Cells("desconto").Value = CType(item.Cells("desconto").Value, Decimal) - diferenca
+                        item.Cells("corrigido").Value = CType(item.Cells("valor").Value, Decimal) + CType(item.Cells("correcao").Value, Decimal) + CType(item.Cells("multa").Value, Decimal) + CType(item.Cells("juros").Value, Decimal) - CType(item.Cells("desconto").Value, Decimal)
                         total_desconto = total_desconto - diferenca
                         Exit For
                     End If
@@ -234,6 +235,7 @@ Partial Public Class dbSimulacaoAtu
             Return wchave
 
         Catch ex As Exception
+            DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm(False, True)
             MsgBox(ex.Message)
             Return ""
         End Try
