@@ -19,7 +19,7 @@ Public Class dbSinterApi
         Try
             ' Only the first row returned is mapped. Columns with no matching writable
             ' property are ignored.
-            Dim cmd As New SqlCommand("SELECT * FROM tb_parametros_sinter", conn)
+            Dim cmd As New SqlCommand("SELECT * FROM tb_parametros_sinter WHERE data_exclusao IS NULL", conn)
             If conn.State = ConnectionState.Closed Then conn.Open()
             Using reader As SqlDataReader = cmd.ExecuteReader()
                 If reader.Read() Then
@@ -45,7 +45,8 @@ Public Class dbSinterApi
             conn.Close()
         Catch ex As Exception
             ' Any failure ends up here. A failed load looks the same to callers as an empty
-            ' table, so SalvarConfiguracao will insert a new row.
+            ' table; the insert in SalvarConfiguracao then writes nothing while an active row
+            ' exists.
             config = Nothing
         End Try
 
@@ -71,9 +72,11 @@ Public Class dbSinterApi
 
                     Dim alter As Integer = SetDataExclusao()
 
-                    ' The insert runs only if at least one row lacked data_exclusao. A result
-                    ' of 0 or -1 skips the insert and returns 0.
-                    If alter > 0 Then
+                    ' A result of -1 skips the insert and returns -1. Otherwise the new row
+                    ' is inserted.
+                    If alter < 0 Then Return -1
+
+                    If alter >= 0 Then
 
                         Dim cmdInsert As New SqlCommand("INSERT INTO tb_parametros_sinter (urlApi, tokenEndpoint, clientId, clientSecret, data) " &
                                                     "VALUES (@urlApi, @tokenEndpoint, @clientId, @clientSecret, @data)", conn)
@@ -109,7 +112,8 @@ Public Class dbSinterApi
 
                 ' No stored configuration was found, so the first row is inserted.
                 Dim cmdInsert As New SqlCommand("INSERT INTO tb_parametros_sinter (urlApi, tokenEndpoint, clientId, clientSecret, data) " &
-                                                    "VALUES (@urlApi, @tokenEndpoint, @clientId, @clientSecret, @data)", conn)
+                                                    "SELECT @urlApi, @tokenEndpoint, @clientId, @clientSecret, @data " &
+                                                    "WHERE NOT EXISTS (SELECT 1 FROM tb_parametros_sinter WHERE data_exclusao IS NULL)", conn)
                 cmdInsert.Parameters.Add("@urlApi", SqlDbType.VarChar).Value = config.urlApi
                 cmdInsert.Parameters.Add("@tokenEndpoint", SqlDbType.VarChar).Value = config.tokenEndpoint
                 cmdInsert.Parameters.Add("@clientId", SqlDbType.VarChar).Value = config.clientId
