@@ -60,24 +60,29 @@ Public Class dbSinterApi
     ''' the row that is active now.
     ''' </summary>
     Public Function SalvarConfiguracao(config As dbSinterApiMap.SinterApiConfig) As Integer
+        Dim tran As SqlClient.SqlTransaction = Nothing
         Try
             Dim affectedRows As Integer = 0
-            ' A read failure here also yields Nothing, which sends the call down the plain insert
-            ' path at the end.
+            ' A read failure here also yields Nothing, which sends the call down the insert path at
+            ' the end; that insert writes nothing while an active row exists.
             Dim currentConfig As dbSinterApiMap.SinterApiConfig = CarregarConfiguracao()
             If Not IsNothing(currentConfig) Then
                 ' A new clientId starts a new history row: every active row is retired first, then
                 ' the new settings are inserted with the current time.
                 If config.clientId <> currentConfig.clientId Then
-                    Dim oldVerRow = SetDataExclusao()
+                    If conn.State = ConnectionState.Closed Then
+                        conn.Open()
+                    End If
+                    tran = conn.BeginTransaction()
+                    Dim oldVerRow = RetirarAtivas(tran)
 
-                    ' If nothing was retired (0) or retiring failed (-1), the insert is skipped
-                    ' and the method returns 0 without saving.
+                    ' If nothing was retired (0), the insert is skipped and the method returns 0
+                    ' without saving; if either statement fails, both are rolled back and -1 is returned.
                     If oldVerRow > 0 Then
                         Dim cmd As New SqlClient.SqlCommand( _
                                         "INSERT INTO tb_parametros_sinter (urlApi, tokenEndpoint, clientId, clientSecret, data) " &
                                         "VALUES (@urlApi, @tokenEndpoint, @clientId, @clientSecret, @data)",
-                                        conn)
+                                        conn, tran)
                         cmd.Parameters.Add("@urlApi", SqlDbType.VarChar).Value = config.urlApi
                         cmd.Parameters.Add("@tokenEndpoint", SqlDbType.VarChar).Value = config.tokenEndpoint
                         cmd.Parameters.Add("@clientId", SqlDbType.VarChar).Value = config.clientId
@@ -89,8 +94,9 @@ Public Class dbSinterApi
                         End If
 
                         affectedRows = cmd.ExecuteNonQuery
-                        conn.Close()
                     End If
+                    tran.Commit()
+                    conn.Close()
                 Else
                     ' Same clientId: the row is overwritten in place, matched by config.id rather
                     ' than currentConfig.id, so the caller must pass the id of the loaded row or a
@@ -119,7 +125,8 @@ Public Class dbSinterApi
                 ' No active row was found, so the settings become the first active row.
                 Dim cmd As New SqlClient.SqlCommand( _
                             "INSERT INTO tb_parametros_sinter (urlApi, tokenEndpoint, clientId, clientSecret, data) " &
-                            "VALUES (@urlApi, @tokenEndpoint, @clientId, @clientSecret, @data)",
+                            "SELECT @urlApi, @tokenEndpoint, @clientId, @clientSecret, @data " &
+                            "WHERE NOT EXISTS (SELECT 1 FROM tb_parametros_sinter WHERE data_exclusao IS NULL)",
                             conn)
                 cmd.Parameters.Add("@urlApi", SqlDbType.VarChar).Value = config.urlApi
                 cmd.Parameters.Add("@tokenEndpoint", SqlDbType.VarChar).Value = config.tokenEndpoint
@@ -136,6 +143,10 @@ Public Class dbSinterApi
             End If
             Return affectedRows
         Catch ex As Exception
+            ' Closing the connection rolls back a transaction that was not committed.
+            If tran IsNot Nothing AndAlso tran.Connection IsNot Nothing Then
+                conn.Close()
+            End If
             Return -1
         End Try
     End Function
@@ -164,5 +175,17 @@ Public Class dbSinterApi
         Catch ex As Exception
             Return -1
         End Try
+    End Function
+    ''' <summary>
+    ''' Retires every active row inside the given transaction and returns the count.
+    ''' </summary>
+    Private Function RetirarAtivas(tran As SqlClient.SqlTransaction) As Integer
+        Dim cmd As New SqlClient.SqlCommand( _
+                                    "Update tb_parametros_sinter " &
+                                    "SET data_exclusao = @data_exclusao " &
+                                    "WHERE data_exclusao IS NULL",
+                                    conn, tran)
+        cmd.Parameters.Add("@data_exclusao", SqlDbType.DateTime).Value = Date.Now
+        Return cmd.ExecuteNonQuery
     End Function
 End Class
