@@ -64,7 +64,7 @@ Public Class dbSistema
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -94,7 +94,7 @@ Public Class dbSistema
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -120,7 +120,7 @@ Public Class dbSistema
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -146,7 +146,7 @@ Public Class dbSistema
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -256,7 +256,7 @@ Public Class dbSistema
                 If parametro1 = True Then
                     sql = "SELECT * FROM tb_sistemas WHERE codigo = @codigo ORDER BY codigo"
                 Else
-                    sql = "SELECT * FROM tb_sistemas WHERE nome LIKE @nome ORDER BY nome"
+                    sql = "SELECT * FROM tb_sistemas WHERE descricao LIKE @nome ORDER BY descricao"
                 End If
             End If
             Dim cmd As New SqlClient.SqlCommand(sql, CadSis.conn)
@@ -313,7 +313,7 @@ Public Class dbSistema
             FrmSistema.CmbTipo_Arrecadacao.ValueMember = "id"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
