@@ -256,8 +256,11 @@ Public Class dbSistema
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
             End If
-            cmd1.ExecuteNonQuery()
-            conn.Close()
+            Try
+                cmd1.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
         End Sub
         ''' <summary>
         ''' Clears the form first, so a code with no row leaves blank controls. Rows(0) then throws,
@@ -307,7 +310,7 @@ Public Class dbSistema
                     If parametro1 Then
                         sqlcmd = "SELECT * FROM tb_sistemas WHERE codigo = @codigo ORDER BY codigo"
                     Else
-                        sqlcmd = "SELECT * FROM tb_sistemas WHERE nome LIKE @nome ORDER BY nome"
+                        sqlcmd = "SELECT * FROM tb_sistemas WHERE descricao LIKE @nome ORDER BY descricao"
                     End If
                 End If
                 Dim sqlC As New SqlCommand(sqlcmd, conn)
