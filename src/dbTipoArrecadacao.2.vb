@@ -146,8 +146,8 @@ Public Class dbTipoArrecadacao
     End Sub
 
     ''' <summary>
-    ''' Inserts when no row has this codigo and otherwise updates the row with this id. Every error
-    ''' is swallowed, so a failed save gives no sign to the caller.
+    ''' Inserts when no row has this codigo and otherwise updates the row with this id. Database
+    ''' errors are passed on to the caller.
     ''' </summary>
     Sub Gravar(ByVal codigo As Integer, ByVal banco As String, ByVal tipo As String, ByVal convenio_cedente As String,
                ByVal carteira As String, ByVal agencia As String, ByVal conta As String,
@@ -198,7 +198,7 @@ Public Class dbTipoArrecadacao
             cmmGravar.Parameters.Add("@appKey", SqlDbType.VarChar, 255).Value = appKey
 
             ' If anything in this block throws, the parameters after that point are never added.
-            ' The statement then fails at execute, the outer Catch swallows it, and nothing is
+            ' The statement then fails at execute, the error reaches the caller, and nothing is
             ' saved.
             Try
                 With FrmTipoArrecadacao
@@ -226,7 +226,7 @@ Public Class dbTipoArrecadacao
             cmmGravar.ExecuteNonQuery()
             conn.Close()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
