@@ -133,8 +133,8 @@ Public Class dbTipoArrecadacao
     End Sub
 
     ''' <summary>
-    ''' Loads a record whose codigo is above the given one, namely the codigo of the first row the
-    ''' second query returns. When no higher code exists, nothing is loaded and the form stays
+    ''' Loads the nearest record above the given code: the ascending order makes the first row the
+    ''' closest higher codigo. When no higher code exists, nothing is loaded and the form stays
     ''' unchanged.
     ''' </summary>
     Public Sub MoveProximo(ByVal codigo As Integer)
@@ -151,7 +151,7 @@ Public Class dbTipoArrecadacao
             count = comando_sql.ExecuteScalar
             CadSis.conn.Close()
             If count > 0 Then
-                comando_sql.CommandText = "Select codigo from tb_tipo_arrecadacao where codigo > " & codigo
+                comando_sql.CommandText = "Select codigo from tb_tipo_arrecadacao where codigo > " & codigo & " order by codigo"
                 comando_sql.Connection = CadSis.conn
 
                 If CadSis.conn.State = ConnectionState.Closed Then
@@ -241,7 +241,7 @@ Public Class dbTipoArrecadacao
     ''' Saves one record as an insert or an update, chosen by whether the given codigo already
     ''' exists. A new row gets that codigo. An existing row is updated by its id, and its codigo
     ''' itself is not changed. The logo is not a parameter: it is read from the form's picture box.
-    ''' All errors are swallowed, so the caller cannot tell whether anything was written.
+    ''' Errors are passed on to the caller, so it can tell whether anything was written.
     ''' </summary>
     Public Sub Gravar(ByVal codigo As Integer, ByVal banco As String, ByVal tipo As String, ByVal convenio_cedente As String, ByVal carteira As String, ByVal agencia As String, ByVal conta As String, ByVal localpagamento As String, ByVal codBanco As String, ByVal carteiraRel As String, ByVal especiedoc As String, ByVal inativo As String, ByVal recebe_aposvencto As String, ByVal segmento As String, ByVal versao_arq As String, ByVal versao_lote As String, ByVal id As String, ByVal convenioPix As String, chaveAleatoria As String, clientId As String, clientSecret As String, tokenEndpoint As String, urlApi As String, appKey As String, codigoacesso As String, registrowebservice As String, codbar_inativo As String)
 
@@ -293,8 +293,8 @@ Public Class dbTipoArrecadacao
             comando_sql.Parameters.Add("@appKey", SqlDbType.VarChar, 255).Value = appKey
 
             ' This inner block adds the logo and the last four parameters. A failure at any line
-            ' here skips the additions after it, and execution still continues to the statement
-            ' below.
+            ' here skips the additions after it and is passed on, so the statement below does not
+            ' run.
             Try
                 With FrmTipoArrecadacao
                     ' A cleared picture box stores DBNull, which Carregar later turns back into an
@@ -317,6 +317,7 @@ Public Class dbTipoArrecadacao
                 comando_sql.Parameters.Add("@carteiraRel", SqlDbType.VarChar, 10).Value = carteiraRel
                 comando_sql.Parameters.Add("@especiedoc", SqlDbType.VarChar, 5).Value = especiedoc
             Catch
+                Throw
             End Try
 
             ' The connection was closed after the existence count, so it is reopened here before
@@ -328,7 +329,7 @@ Public Class dbTipoArrecadacao
             comando_sql.ExecuteNonQuery()
             CadSis.conn.Close()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
