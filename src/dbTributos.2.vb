@@ -78,13 +78,18 @@ Public Class dbTributos
             'Populando os dados 
             Dim LixoTributosMoveAnterior As DataRow
 
+            ' Before the first row the form stays as limpar left it, as in moveproximo.
+            If DsTributosMoveAnterior.Tables(0).Rows.Count = 0 Then
+                Exit Sub
+            End If
+
             LixoTributosMoveAnterior = DsTributosMoveAnterior.Tables(0).Rows(0)
 
 
             Call Carregar(LixoTributosMoveAnterior("exercicio").ToString, LixoTributosMoveAnterior("sistema").ToString, LixoTributosMoveAnterior("tributo").ToString)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -407,6 +412,7 @@ Public Class dbTributos
             FrmTributos.CmbPlano.DisplayMember = "descri"
             FrmTributos.CmbPlano.ValueMember = "id"
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
 
