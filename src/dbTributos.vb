@@ -49,7 +49,9 @@ Public Class dbTributos
             ' the form as limpar left it, with no error reaching the caller.
             Dim row As DataRow = ds.Tables(0).Rows(0)
             Call Carregar(row.Item("exercicio").ToString, row.Item("sistema").ToString, row.Item("tributo").ToString)
+        Catch ex As IndexOutOfRangeException
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -67,7 +69,9 @@ Public Class dbTributos
             da.Fill(ds)
             Dim row As DataRow = ds.Tables(0).Rows(0)
             Call Carregar(row.Item("exercicio").ToString, row.Item("sistema").ToString, row.Item("tributo").ToString)
+        Catch ex As IndexOutOfRangeException
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -341,6 +345,7 @@ Public Class dbTributos
             FrmTributos.CmbArrecadacao.DisplayMember = "nomeadd"
             FrmTributos.CmbArrecadacao.ValueMember = "id"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
