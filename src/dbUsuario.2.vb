@@ -28,6 +28,7 @@ Public Class dbUsuario
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -57,6 +58,7 @@ Public Class dbUsuario
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub MoveProximo(ByVal codigo As String)
@@ -84,6 +86,7 @@ Public Class dbUsuario
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub MoveUltimo()
@@ -111,6 +114,7 @@ Public Class dbUsuario
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Function VerificaChave(ByVal usuario As String)
