@@ -26,7 +26,7 @@ Public Class dbUsuario
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub MoveAnterior(ByVal codigo As String)
@@ -52,7 +52,7 @@ Public Class dbUsuario
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub MoveProximo(ByVal codigo As String)
@@ -78,7 +78,7 @@ Public Class dbUsuario
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub MoveUltimo()
@@ -104,7 +104,7 @@ Public Class dbUsuario
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Function VerificaChave(ByVal usuario As String)
@@ -186,7 +186,8 @@ Public Class dbUsuario
                 End If
 
             End With
-        Catch
+        Catch ex As Exception
+            Throw New Exception("Erro ao gravar assinatura : " & ex.Message, ex)
         End Try
 
 
