@@ -141,8 +141,16 @@ Public Class dbValidacaoCamposImovel
 
             ' Unbinding and clearing first makes PopulateColumns rebuild from the new table, so
             ' columns from the other type do not linger.
+            Dim comboAnterior As RepositoryItem = Nothing
+            If consultaGridView.Columns("codigoNovoId") IsNot Nothing Then
+                comboAnterior = consultaGridView.Columns("codigoNovoId").ColumnEdit
+            End If
             consultaGridControl.DataSource = Nothing
             consultaGridView.Columns.Clear()
+            If comboAnterior IsNot Nothing Then
+                consultaGridControl.RepositoryItems.Remove(comboAnterior)
+                comboAnterior.Dispose()
+            End If
             consultaGridControl.DataSource = dt
             consultaGridView.PopulateColumns()
             consultaGridView.OptionsFind.ClearFindOnClose = True
@@ -314,8 +322,9 @@ Public Class dbValidacaoCamposImovel
 
                             ' Excluir DE → PARA
                             ExcluirDePara(conn, tr, tipoValidacao, Convert.ToInt32(codigoAntigo))
-                            ' A cleared cell deletes the stored row outright rather than setting
-                            ' ativo to 0; when nothing is stored the DELETE affects no rows.
+                            ' A cleared cell deletes the stored active row outright rather than
+                            ' setting ativo to 0; inactive rows are kept, and when nothing active
+                            ' is stored the DELETE affects no rows.
                             Continue For
 
                         End If
@@ -468,7 +477,7 @@ Public Class dbValidacaoCamposImovel
     End Function
 
     ''' <summary>
-    ''' Leaves ativo untouched; an inactive row stays inactive and is still not shown on reload.
+    ''' Sets ativo to 1, so an inactive row becomes active again and is shown on reload.
     ''' </summary>
     Private Sub AtualizarDePara(ByVal conn As SqlConnection,
                                    ByVal transaction As SqlTransaction,
@@ -480,7 +489,8 @@ Public Class dbValidacaoCamposImovel
         UPDATE tb_depara_codigo
         SET
             codigo_novo = @codigo_novo,
-            usuario = @usuario
+            usuario = @usuario,
+            ativo = 1
         WHERE tipo_validacao = @tipo_validacao
           AND codigo_antigo = @codigo_antigo
     "
@@ -568,6 +578,7 @@ Public Class dbValidacaoCamposImovel
         DELETE FROM tb_depara_codigo
         WHERE tipo_validacao = @tipo_validacao
           AND codigo_antigo = @codigo_antigo
+          AND ativo = 1
     "
 
         If tipoValidacao = 1 Then
