@@ -303,6 +303,12 @@ Public Class dbValidacaoImovel
     End Function
 
     Private Sub ConfigurarGrid(view As GridView)
+        For Each nomeColuna As String In {"tipoImovelDescricao", "tipoArquitetonico", "destinacaoImovel", "bice"}
+            Dim colunaAnterior As GridColumn = view.Columns(nomeColuna)
+            If colunaAnterior IsNot Nothing AndAlso colunaAnterior.ColumnEdit IsNot Nothing Then
+                view.GridControl.RepositoryItems.Remove(colunaAnterior.ColumnEdit)
+            End If
+        Next
         With view
             .Columns.Clear()
             .PopulateColumns()
@@ -801,9 +807,9 @@ Public Class dbValidacaoImovel
 
             ' Pega o retorno no mesmo índice do envio — 1ª entrada do array corresponde
             ' à 1ª entrada da lista de identificações
-            ' Caso a API não retorne todos os itens, o retorno fica vazio
-            Dim retorno As RetornoSinter = Nothing
-            If i < resposta.Retornos.Count Then retorno = resposta.Retornos(i)
+            ' Itens sem retorno são registrados na etapa 4.2
+            If i >= resposta.Retornos.Count Then Continue For
+            Dim retorno As RetornoSinter = resposta.Retornos(i)
 
             ' Possui CIB = sucesso; ausente ou sem cib = erro.
             Dim sucesso As Boolean =
@@ -1093,7 +1099,7 @@ Public Class dbValidacaoImovel
 
                 ' The log row is inserted first, so if the CIB update fails the log already holds
                 ' the CIB. AtualizarCibsExistentes copies the latest logged CIB back into
-                ' tb_cadastro_iptu. The failure is caught below like any other.
+                ' tb_cadastro_iptu. The failure is rethrown below for the caller to report.
                 If sucesso AndAlso
                Not String.IsNullOrWhiteSpace(cib) Then
 
@@ -1108,7 +1114,8 @@ Public Class dbValidacaoImovel
             End Using
 
         Catch ex As Exception
-            ' Falha de log não interrompe o fluxo principal
+            ' Falha de log de erro não interrompe o fluxo principal
+            If sucesso Then Throw
 
         End Try
 
@@ -1647,7 +1654,7 @@ Public Class dbValidacaoImovel
     End Function
 
     ''' <summary>
-    ''' Splits 'Nome-UF' at the first hyphen, so 'Sao Paulo-SP' matches Cidade 'SAO PAULO' and
+    ''' Splits 'Nome-UF' at the last hyphen, so 'Sao Paulo-SP' matches Cidade 'SAO PAULO' and
     ''' Estado 'SP'. The city comparison uses an accent- and case-insensitive collation. Returns 0
     ''' when no row matches and -1 on a query error.
     ''' </summary>
@@ -1672,7 +1679,7 @@ Public Class dbValidacaoImovel
                         UPPER(
                             LEFT(
                                 @cidade,
-                                CHARINDEX('-', @cidade) - 1
+                                LEN(@cidade) - CHARINDEX('-', REVERSE(@cidade))
                             )
                         ) COLLATE Latin1_General_CI_AI
                     AND
