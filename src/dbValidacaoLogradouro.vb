@@ -87,12 +87,12 @@ Public Class dbValidacaoLogradouro
                 CadSis.conn.Open()
             End If
 
-            ' RowCount counts only the rows the view shows, so rows hidden by the find filter are
-            ' not saved.
-            For i As Integer = 0 To consultaGridView.RowCount - 1
-                Dim codigo As Integer = CInt(consultaGridView.GetRowCellValue(i, "codigo"))
+            ' ListSourceRowCount counts every row of the data source, so rows hidden by the find
+            ' filter are saved too.
+            For i As Integer = 0 To consultaGridView.DataController.ListSourceRowCount - 1
+                Dim codigo As Integer = CInt(consultaGridView.GetListSourceRowCellValue(i, "codigo"))
                 ' A null type reads as DBNull, whose text is empty, so the check below skips it.
-                Dim tipo As String = consultaGridView.GetRowCellValue(i, "tipo").ToString()
+                Dim tipo As String = consultaGridView.GetListSourceRowCellValue(i, "tipo").ToString()
 
                 ' Empty types are never written, so no saved type is cleared.
                 If tipo <> "" Then

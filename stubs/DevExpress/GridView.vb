@@ -322,6 +322,16 @@ Namespace XtraGrid.Views.Base
                 Return RowCount
             End Get
         End Property
+        ''' <summary>Counts the rows of the source, those the find box hides included.</summary>
+        Public ReadOnly Property DataController As DataController
+            Get
+                Return New DataController With {.ListSourceRowCount = If(TryCast(m_list, DataView)?.Table.Rows.Count, RowCount)}
+            End Get
+        End Property
+        Public Function GetListSourceRowCellValue(listSourceRowIndex As Integer, column As Object) As Object
+            Dim dv = TryCast(m_list, DataView)
+            Return If(dv Is Nothing, GetRowCellValue(listSourceRowIndex, column), dv.Table.Rows(listSourceRowIndex)(FieldOf(column)))
+        End Function
         Public Function GetRow(rowHandle As Integer) As Object
             Return If(rowHandle >= 0 AndAlso rowHandle < RowCount, m_list(rowHandle), Nothing)
         End Function
@@ -783,6 +793,9 @@ Namespace XtraGrid.Views.Base
             For Each i In combo.Items : cell.Items.Add(i) : Next
             If v IsNot Nothing AndAlso Not IsDBNull(v) AndAlso Not cell.Items.Contains(v) Then cell.Items.Add(v)
         End Sub
+    End Class
+    Public Class DataController
+        Public Property ListSourceRowCount As Integer
     End Class
 End Namespace
 
