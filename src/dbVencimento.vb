@@ -104,8 +104,12 @@ Public Class dbVencimento
         ' The connection is shared. It is opened only if closed and always closed afterwards, so
         ' every call leaves it closed.
         If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim i As Integer = cmd.ExecuteScalar
-        conn.Close()
+        Dim i As Integer
+        Try
+            i = cmd.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
 
         Return i
 
@@ -125,8 +129,11 @@ Public Class dbVencimento
         cmd.Parameters.Add("@cod_sistema", SqlDbType.Int).Value = cod_sistema
         cmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 
@@ -152,8 +159,12 @@ Public Class dbVencimento
         cmd.Parameters.Add("@cod_sistema", SqlDbType.Int).Value = cod_sistema
         cmd.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
-        Dim i As Integer = cmd.ExecuteScalar
-        conn.Close()
+        Dim i As Integer
+        Try
+            i = cmd.ExecuteScalar
+        Finally
+            conn.Close()
+        End Try
 
 
         If i = 0 Then
@@ -248,8 +259,11 @@ Public Class dbVencimento
         cmd.Parameters.Add("@vlr_expediente_finan", SqlDbType.Decimal).Value = vlr_expediente_finan
         cmd.Parameters.Add("@valor_minimo", SqlDbType.Decimal).Value = valor_minimo
         If conn.State = ConnectionState.Closed Then conn.Open()
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 
