@@ -276,9 +276,10 @@ Public Class dbViaRapida
             _cmd.Connection = CadSis.conn
             '------------------------------------------------------------------------------------------------------
             If (CadSis.conn.State = ConnectionState.Closed) Then CadSis.conn.Open()
-            ' The cnae column value is converted to Integer. Any exception, including a failed
-            ' conversion, leaves the result at 0, the same value as "not found".
-            _codigo = _cmd.ExecuteScalar
+            ' A numeric cnae column value is returned as Integer; a found value that is not
+            ' numeric gives 1. Any exception leaves the result at 0, the same value as "not found".
+            Dim _valor As Object = _cmd.ExecuteScalar
+            If _valor IsNot Nothing Then _codigo = If(Integer.TryParse(CStr(_valor), _codigo), _codigo, 1)
             CadSis.conn.Close()
             '------------------------------------------------------------------------------------------------------
         Catch ex As Exception
