@@ -4,8 +4,12 @@
 ''' </summary>
 Public Class dbViaRapidaApi
 
+    ' Set when the last CarregarConfiguracao call failed with an error.
+    Private _falhaCarregar As Boolean = False
+
     Public Function CarregarConfiguracao() As dbViaRapidaApiMap.ViaRapidaConfig
         Try
+            _falhaCarregar = False
             Dim _config As dbViaRapidaApiMap.ViaRapidaConfig = Nothing
 
             ' Only the newest row not marked deleted (highest id) is used. Older active rows are
@@ -46,6 +50,8 @@ Public Class dbViaRapidaApi
 
         Catch ex As Exception
             ' Any error returns Nothing, the same result as having no active row.
+            _falhaCarregar = True
+            conn.Close()
             Return Nothing
         End Try
     End Function
@@ -56,14 +62,16 @@ Public Class dbViaRapidaApi
 
             ' Save chooses its path from the currently active row.
             Dim config_banco = CarregarConfiguracao()
+            If _falhaCarregar Then Return -1
             If Not IsNothing(config_banco) Then
 
                 ' A different creating user replaces the active record instead of editing it: all
                 ' active rows are soft-deleted, then a new row is inserted.
                 If (config.user_criacao <> config_banco.user_criacao) Then
                     Dim setDataExclusao As Integer = Me.SetDataExclusao()
-                    ' The insert runs only if at least one row was marked. Otherwise nothing is
-                    ' written and 0 is returned.
+                    If (setDataExclusao < 0) Then Return -1
+                    ' The insert runs only if at least one row was marked. If none was marked,
+                    ' nothing is written and 0 is returned.
                     If (setDataExclusao > 0) Then
 
                         Dim cmd As New SqlClient.SqlCommand("INSERT INTO viarapida_config (usuario, senha, url_token, url_inscricao, url_consulta, url_analise, user_criacao, data) VALUES (@usuario, @senha, @url_token, @url_inscricao, @url_consulta, @url_analise, @user_criacao, @data)", conn)
