@@ -48,6 +48,8 @@ Public Class dbViaRapidaApi
             ' Any error returns Nothing, the same as when no active row exists. The caller cannot
             ' tell the two apart, and SalvarConfiguracao then takes the insert branch.
             config = Nothing
+        Finally
+            CadSis.conn.Close()
         End Try
 
         Return config
@@ -62,12 +64,17 @@ Public Class dbViaRapidaApi
                 ' A different user retires the active row and inserts a new one. The same user
                 ' updates the row in place.
                 If Not config.user_criacao = configDb.user_criacao Then
-                    Dim retornoDataExclusao As Integer = SetDataExclusao()
+                    If CadSis.conn.State = ConnectionState.Closed Then
+                        CadSis.conn.Open()
+                    End If
+                    Dim transacao As SqlTransaction = CadSis.conn.BeginTransaction()
+                    Dim retornoDataExclusao As Integer = SetDataExclusao(transacao)
 
                     ' The new row is inserted only after at least one row was retired. On 0 or -1
-                    ' nothing is written and 0 is returned.
+                    ' nothing is written and 0 is returned. Both run in one transaction: an insert
+                    ' that fails is rolled back with the retiring when the connection closes.
                     If retornoDataExclusao > 0 Then
-                        Dim udtComando As SqlCommand = New SqlCommand("INSERT INTO viarapida_config (usuario, senha, url_token, url_inscricao, url_consulta, url_analise, user_criacao, data) VALUES (@usuario, @senha, @url_token, @url_inscricao, @url_consulta, @url_analise, @user_criacao, @data)", CadSis.conn)
+                        Dim udtComando As SqlCommand = New SqlCommand("INSERT INTO viarapida_config (usuario, senha, url_token, url_inscricao, url_consulta, url_analise, user_criacao, data) VALUES (@usuario, @senha, @url_token, @url_inscricao, @url_consulta, @url_analise, @user_criacao, @data)", CadSis.conn, transacao)
                         udtComando.Parameters.Add("@usuario", SqlDbType.VarChar).Value = config.usuario
                         udtComando.Parameters.Add("@senha", SqlDbType.VarChar).Value = config.senha
                         udtComando.Parameters.Add("@url_token", SqlDbType.VarChar).Value = config.url_token
@@ -82,6 +89,7 @@ Public Class dbViaRapidaApi
                         End If
 
                         retorno = udtComando.ExecuteNonQuery()
+                        transacao.Commit()
                         CadSis.conn.Close()
                     End If
                 Else
@@ -129,6 +137,8 @@ Public Class dbViaRapidaApi
             Return retorno
         Catch ex As Exception
             Return -1
+        Finally
+            CadSis.conn.Close()
         End Try
     End Function
 
@@ -150,6 +160,19 @@ Public Class dbViaRapidaApi
             CadSis.conn.Close()
 
             Return retorno
+        Catch ex As Exception
+            Return -1
+        Finally
+            CadSis.conn.Close()
+        End Try
+    End Function
+
+    Private Function SetDataExclusao(transacao As SqlTransaction) As Integer
+        Try
+            Using udtComando As SqlCommand = New SqlCommand("Update viarapida_config SET data_exclusao = @data_exclusao WHERE data_exclusao IS NULL", CadSis.conn, transacao)
+                udtComando.Parameters.Add("@data_exclusao", SqlDbType.DateTime).Value = DateTime.Now
+                Return udtComando.ExecuteNonQuery()
+            End Using
         Catch ex As Exception
             Return -1
         End Try
