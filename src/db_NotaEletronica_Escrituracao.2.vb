@@ -213,15 +213,16 @@ Public Class db_NotaEletronica_Escrituracao
             dtaCadFiscal.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
             dtaCadFiscal.Fill(dstCadFiscal)
 
+            LimparDadosContribuinte()
             Dim linha As DataRow = dstCadFiscal.Tables(0).Rows(0)
             With Frm_NotaEletronica_Escrituracao
-                ' There are no DBNull checks here. A null column throws, the fields after it keep
-                ' their old text, and the error is swallowed.
-                .TxtEndereco.Text = linha.Item("Logradouro")
-                .TxtBairro.Text = linha.Item("bairro")
-                .txtCidade.Text = linha.Item("CidNome")
-                .txtUF.Text = linha.Item("EstadoSigla")
-                .TxtCep.Text = linha.Item("cep")
+                ' A null column shows as empty text. When no row matches, the fields stay cleared
+                ' and the error is swallowed.
+                .TxtEndereco.Text = linha.Item("Logradouro").ToString
+                .TxtBairro.Text = linha.Item("bairro").ToString
+                .txtCidade.Text = linha.Item("CidNome").ToString
+                .txtUF.Text = linha.Item("EstadoSigla").ToString
+                .TxtCep.Text = linha.Item("cep").ToString
             End With
         Catch ex As Exception
         End Try
@@ -265,6 +266,11 @@ Public Class db_NotaEletronica_Escrituracao
             Return wkIDEscrituracao
 
         Catch ex As Exception
+            ' The header and any items already saved are removed, so no partial entry remains.
+            Try
+                If wkIDEscrituracao > 0 Then DeletaRegistro(wkIDEscrituracao)
+            Catch
+            End Try
             Return "Erro"
         End Try
     End Function
@@ -886,7 +892,7 @@ Public Class db_NotaEletronica_Escrituracao
 
             ' The sequence rows are regenerated from the items just saved, using the year and
             ' month of the previous payment date.
-            GravaItensSeq(id, dt_recolhimento, dt_recolhimento_ant)
+            If GravaItensSeq(id, dt_recolhimento, dt_recolhimento_ant) = "Erro" Then Return "Erro"
 
             Return ""
         Catch ex As Exception
