@@ -269,10 +269,9 @@ Public Class db_NotaEletronica_Escrituracao
         End Try
     End Function
     ''' <summary>
-    ''' Fills the address fields from a wider taxpayer query. Unlike BuscaContribuinte, it neither
-    ''' clears the fields first nor checks for DBNull. The assignments run in order and any
-    ''' exception ends the method silently, so when a column is null the fields from that one on
-    ''' keep what they held before.
+    ''' Fills the address fields from a wider taxpayer query. Unlike BuscaContribuinte, it does not
+    ''' clear the fields first; a null column is written as empty text. Any exception ends the
+    ''' method silently.
     ''' </summary>
     Public Sub AlimentaDadosCadFiscal(codigo As Integer)
         Try
@@ -283,11 +282,11 @@ Public Class db_NotaEletronica_Escrituracao
 
             Dim rowI As DataRow = dset.Tables(0).Rows(0)
             With Frm_NotaEletronica_Escrituracao
-                .TxtEndereco.Text = rowI("Logradouro")
-                .TxtBairro.Text = rowI("bairro")
-                .txtCidade.Text = rowI("CidNome")
-                .txtUF.Text = rowI("EstadoSigla")
-                .TxtCep.Text = rowI("cep")
+                .TxtEndereco.Text = rowI("Logradouro").ToString
+                .TxtBairro.Text = rowI("bairro").ToString
+                .txtCidade.Text = rowI("CidNome").ToString
+                .txtUF.Text = rowI("EstadoSigla").ToString
+                .TxtCep.Text = rowI("cep").ToString
             End With
 
         Catch ex As Exception
@@ -296,8 +295,9 @@ Public Class db_NotaEletronica_Escrituracao
 
     ''' <summary>
     ''' Inserts the entry header and then its grid items. It returns the new id as an Integer on
-    ''' success, or the String "Erro" if the header insert throws. Callers must therefore handle
-    ''' both types in the result.
+    ''' success, or the String "Erro" if the header insert throws or an item insert fails (the
+    ''' header and the items already saved are then deleted). Callers must therefore handle both
+    ''' types in the result.
     ''' </summary>
     Public Function Gravar(tipo As String, contribuinte As Integer, data_emissao As Date, numero_nota As String, serie_nf As String, valor_total_nota As Decimal, valor_total_iss As Decimal, correcao_iss As Decimal, multa_iss As Decimal, juros_iss As Decimal, data_recolhimento As Date, valor_recolher As Decimal, observacoes As String, usuario As Integer, data_geracao As Date, cpfcnpj1 As String, nome As String, vencimento As Date)
         Dim comm As New SqlClient.SqlCommand("", conn)
@@ -338,7 +338,12 @@ Public Class db_NotaEletronica_Escrituracao
             conn.Close()
             ' GravaItens opens and closes conn for each row itself, so it runs after the header's
             ' connection is closed. All items are keyed by the id just obtained.
-            GravaItens(IDEscrituracao)
+            Try
+                GravaItens(IDEscrituracao)
+            Catch exItens As Exception
+                DeletaRegistro(IDEscrituracao)
+                Return "Erro"
+            End Try
             Return IDEscrituracao
         Catch ex As Exception
             Return "Erro"
