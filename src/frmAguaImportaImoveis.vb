@@ -72,7 +72,12 @@ Public Class FrmAguaImportaImoveis
     Private Sub TxtContribuinte_LostFocus(sender As Object, e As EventArgs) Handles TxtContribuinte.LostFocus
         If TxtContribuinte.Text = "" Then Exit Sub
         ' An empty name from the lookup means no such taxpayer, and the code is then cleared.
-        TxtDescricaoContribuinte.Text = objAguaImportaImoveis.BuscaNomeContribuinte(CInt(TxtContribuinte.Text))
+        Dim codigo As Integer
+        If Integer.TryParse(TxtContribuinte.Text, codigo) Then
+            TxtDescricaoContribuinte.Text = objAguaImportaImoveis.BuscaNomeContribuinte(codigo)
+        Else
+            TxtDescricaoContribuinte.Text = ""
+        End If
         If TxtDescricaoContribuinte.Text = "" Then
             MsgBox("Contribuinte não cadastrado!")
             TxtContribuinte.Text = ""
