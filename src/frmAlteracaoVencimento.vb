@@ -64,7 +64,7 @@ Public Class FrmAlteracaoVencimento
         ' the columns would move validation off it.
         If e.ColumnIndex = 10 Then
             ' A blank cell skips the date check, so rows left empty pass validation.
-            If DataGridDetalhes.CurrentCell.Value <> "" Then
+            If CStr(e.FormattedValue) <> "" Then
                 If Not IsDate(e.FormattedValue) Then
                     ' An invalid date is cleared and the edit is cancelled, keeping focus on the
                     ' cell until it is fixed or emptied.
@@ -76,8 +76,7 @@ Public Class FrmAlteracaoVencimento
     End Sub
     Private Sub DataGridDetalhes_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles DataGridDetalhes.CurrentCellDirtyStateChanged
         If DataGridDetalhes.IsCurrentCellDirty Then
-            ' Each change is committed at once so that CurrentCell.Value holds the typed text when
-            ' CellValidating reads it.
+            ' Each change is committed at once so that CurrentCell.Value holds the typed text.
             DataGridDetalhes.CommitEdit(DataGridViewDataErrorContexts.Commit)
         End If
     End Sub
