@@ -6,6 +6,7 @@ Imports System.Data.OleDb
 
 Public Class FrmConsultaImportacao
     Protected objConsultaImportacao As New dbConsultaImportacao
+    Private w_tipo_grid As String = ""
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim w_tipo As String = ""
@@ -18,6 +19,7 @@ Public Class FrmConsultaImportacao
         ' The date range is passed as text in the current culture's short date format. "A" selects
         ' automatic-debit files, and an empty type selects counter/ATM files.
         objConsultaImportacao.AlimentaGrid(DtGrid, CStr(Me.TxtDataInicial.Value.Date), CStr(Me.TxtDataFinal.Value.Date), w_tipo)
+        w_tipo_grid = w_tipo
 
     End Sub
 
@@ -30,7 +32,7 @@ Public Class FrmConsultaImportacao
         wduplicado = 0
         wimportado = 0
 
-        If RaDebito.Checked Then
+        If w_tipo_grid = "A" Then
             w_tipo = "A"
         Else
             w_tipo = ""
