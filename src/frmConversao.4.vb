@@ -289,13 +289,13 @@ Partial Public Class FrmConversao
                         End If
 
                     Else
-                        diferenca = diferenca - principal
-
-                        ' Caps the applied amount at what is left of diferenca after the
-                        ' subtraction. When the cap applies, diferenca becomes 0.
+                        ' Caps the applied amount at diferenca. When the cap applies, diferenca
+                        ' becomes 0.
                         If principal > diferenca Then
                             principal = diferenca
                             diferenca = 0
+                        Else
+                            diferenca = diferenca - principal
                         End If
 
                     End If
@@ -337,33 +337,40 @@ Partial Public Class FrmConversao
         da1 = New SqlClient.SqlDataAdapter(query, conn)
         da1.Fill(tb1)
 
-        For Each dw1 As DataRow In tb1.Tables(0).Rows
+        Button5.Enabled = False
+        Try
+            For Each dw1 As DataRow In tb1.Tables(0).Rows
 
-            ' A NULL in any of these columns throws on conversion, which ends the whole run at
-            ' this agreement.
-            id = dw1("id")
-            sistema = dw1("sistema")
-            seqsistema = dw1("cadastro")
-            cddivida_parc = dw1("cddivida_parc")
-            cdsubdivida_parc = dw1("cdsubdivida_parc")
-            ATUALIZAR_CADASTRO_FINANCEIRO(dw1("contribuinte"), dw1("sistema"), dw1("cadastro"), cddivida_parc, cdsubdivida_parc, dw1("data_parcelamento"), dw1("vencimento"))
-            AtualizaRegistrosFinan(id, dw1("data_parcelamento"), sistema, seqsistema)
-            AtualizaRegistrosFinanSeq(id, dw1("data_parcelamento"), sistema, seqsistema)
-            ' DoEvents keeps the form repainting during a long run, but it also lets the button be
-            ' clicked again while the loop is still going.
-            My.Application.DoEvents()
+                ' A NULL in any of these columns throws on conversion, which ends the whole run at
+                ' this agreement.
+                id = dw1("id")
+                sistema = dw1("sistema")
+                seqsistema = dw1("cadastro")
+                cddivida_parc = dw1("cddivida_parc")
+                cdsubdivida_parc = dw1("cdsubdivida_parc")
+                ATUALIZAR_CADASTRO_FINANCEIRO(dw1("contribuinte"), dw1("sistema"), dw1("cadastro"), cddivida_parc, cdsubdivida_parc, dw1("data_parcelamento"), dw1("vencimento"))
+                AtualizaRegistrosFinan(id, dw1("data_parcelamento"), sistema, seqsistema)
+                AtualizaRegistrosFinanSeq(id, dw1("data_parcelamento"), sistema, seqsistema)
+                ' DoEvents keeps the form repainting during a long run; the button stays disabled
+                ' while the loop is still going.
+                My.Application.DoEvents()
 
-        Next
+            Next
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        Finally
+            Button5.Enabled = True
+        End Try
 
-        ' Shown whenever the loop finishes, including when ATUALIZAR_CADASTRO_FINANCEIRO swallowed
-        ' an error.
+        ' Shown whenever the loop finishes.
         MsgBox("Conversão Gerada com Sucesso: ", MsgBoxStyle.Information)
 
     End Sub
 
     Public Sub ATUALIZAR_CADASTRO_FINANCEIRO(ByVal contribuinte As Double, ByVal sistema As Integer, ByVal seqsistema As Double, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal data_inscricao As Date, ByVal data_inscricao_antiga As Date)
-        ' Any error is swallowed, so the caller still goes on to stamp the installments even if
-        ' this update failed.
+        ' Any error is passed on to the caller, so the installments are not stamped when this
+        ' update fails.
         Try
             Dim cmdu As New SqlClient.SqlCommand("", conn)
             ' Only rows whose current data_inscricao_divida falls in 2014 or later are changed. A
@@ -387,7 +394,7 @@ Partial Public Class FrmConversao
             conn.Close()
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
