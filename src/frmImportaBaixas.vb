@@ -167,7 +167,7 @@ Public Class FrmImportaBaixas
             ReportRel.Compile()
             ReportRel.Show()
         Else
-            MsgBox(retorno)
+            If id_header <> 0 Then MsgBox(retorno)
             Exit Sub
         End If
     End Sub
