@@ -24,11 +24,15 @@ Partial Public Class FrmNfseAlteracao
 
     ''' <summary>
     ''' Compares the registry's fiscal data for the provider document with the invoice's current
-    ''' settings and shows both in a panel. Only the first returned row is read, and the table must
-    ''' have at least one row. Nothing is applied here; btnAtualizarDadosFiscaisPnl applies it.
+    ''' settings and shows both in a panel. Only the first returned row is read; when the table has
+    ''' no rows, a message is shown instead. Nothing is applied here; btnAtualizarDadosFiscaisPnl applies it.
     ''' </summary>
     Private Sub btnAtualizarDadosFiscais_Click_1(sender As Object, e As EventArgs) Handles btnAtualizarDadosFiscais.Click
         Dim tabelaFiscais As DataTable = dbNfse.BuscarDadosFiscais(txtPrestadorDoc.Text)
+        If tabelaFiscais.Rows.Count = 0 Then
+            MsgBox("Dados fiscais não encontrados para o prestador", MsgBoxStyle.Information)
+            Exit Sub
+        End If
         ' A null regime, an unknown regime and "SIMPLES NACIONAL" all end up as "0-OUTROS". Each
         ' result uses the "code-description" form that btnAtualizarDadosFiscaisPnl later splits on
         ' "-".
