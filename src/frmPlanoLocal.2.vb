@@ -43,9 +43,9 @@ Public Class FrmPlanoLocal
                 End If
 
 
-                MsgBox("Plano local salvo com sucesso!", MsgBoxStyle.Information)
-
                 .Gravar(CInt(TxtExercicio.Text), CInt(CmbPlanodeContas.SelectedValue), CInt(TxtFicha.Text), TxtDescricao.Text)
+
+                MsgBox("Plano local salvo com sucesso!", MsgBoxStyle.Information)
 
                 BotaoInicio(ToolBotoes, Frame)
 
