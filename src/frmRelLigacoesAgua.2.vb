@@ -110,8 +110,8 @@ Public Class frmRelLigacoesAgua
                     & "dbo.tb_estados ON dbo.tb_cidades.EstadoID = dbo.tb_estados.EstadoID LEFT JOIN " _
                     & "dbo.tb_cidades AS cidades_comp ON dbo.tb_cadlig_agua.cidade_entrega = cidades_comp.CidadeID LEFT JOIN " _
                     & "dbo.tb_estados AS estados_comp ON dbo.tb_cadlig_agua.uf_entrega = estados_comp.EstadoID AND " _
-                    & "cidades_comp.EstadoID = estados_comp.EstadoID LEFT JOIN " _
-                    & "(SELECT TOP 1 * from tb_cadbanc) as wbanco ON dbo.tb_cadlig_agua.banco = wbanco.banco LEFT JOIN " _
+                    & "cidades_comp.EstadoID = estados_comp.EstadoID OUTER APPLY " _
+                    & "(SELECT TOP 1 * from tb_cadbanc WHERE tb_cadbanc.banco = dbo.tb_cadlig_agua.banco) as wbanco LEFT JOIN " _
                     & "dbo.tb_cobranca_agua ON dbo.tb_cadlig_agua.codigo_cobranca = dbo.tb_cobranca_agua.codigo and tb_cobranca_agua.exercicio = " & CadSis.WkExercicio & " LEFT JOIN " _
                     & "dbo.tb_tipoisencao ON ISNULL(dbo.tb_cadlig_agua.codigo_isencao, 0) = dbo.tb_tipoisencao.codigo LEFT JOIN " _
                     & "dbo.tb_setor_agua ON dbo.tb_cadlig_agua.cod_setor = dbo.tb_setor_agua.codigo " _
@@ -143,9 +143,10 @@ Public Class frmRelLigacoesAgua
                     & "dbo.tb_estados ON dbo.tb_cidades.EstadoID = dbo.tb_estados.EstadoID LEFT JOIN " _
                     & "dbo.tb_cidades AS cidades_comp ON dbo.tb_cadlig_agua.cidade_entrega = cidades_comp.CidadeID LEFT JOIN " _
                     & "dbo.tb_estados AS estados_comp ON dbo.tb_cadlig_agua.uf_entrega = estados_comp.EstadoID AND " _
-                    & "cidades_comp.EstadoID = estados_comp.EstadoID LEFT JOIN " _
-                    & "(SELECT TOP 1 * from tb_cadbanc) as wbanco ON dbo.tb_cadlig_agua.banco = wbanco.banco LEFT JOIN " _
-                    & "dbo.tb_cobranca_agua ON isnull(dbo.tb_cadlig_agua.codigo_cobranca,0) = dbo.tb_cobranca_agua.codigo LEFT JOIN " _
+                    & "cidades_comp.EstadoID = estados_comp.EstadoID OUTER APPLY " _
+                    & "(SELECT TOP 1 * from tb_cadbanc WHERE tb_cadbanc.banco = dbo.tb_cadlig_agua.banco) as wbanco LEFT JOIN " _
+                    & "dbo.tb_cobranca_agua ON isnull(dbo.tb_cadlig_agua.codigo_cobranca,0) = dbo.tb_cobranca_agua.codigo " _
+                    & "and dbo.tb_cobranca_agua.exercicio = (SELECT MAX(c2.exercicio) FROM tb_cobranca_agua c2 WHERE c2.codigo = dbo.tb_cobranca_agua.codigo) LEFT JOIN " _
                     & "dbo.tb_tipoisencao ON isnull(dbo.tb_cadlig_agua.codigo_isencao,0) = dbo.tb_tipoisencao.codigo LEFT JOIN " _
                     & "dbo.tb_setor_agua ON dbo.tb_cadlig_agua.cod_setor = dbo.tb_setor_agua.codigo " _
                     & "WHERE (dbo.tb_tipoisencao.codigo_sistema = 1)"
@@ -277,6 +278,7 @@ Public Class frmRelLigacoesAgua
 
 
         Catch ex As Exception
+            MsgBox("Erro ao carregar isenções: " & ex.Message)
         End Try
     End Sub
     Public Function VerificaCobranca(exercicio As Integer)
@@ -390,6 +392,7 @@ Public Class frmRelLigacoesAgua
 
 
         Catch ex As Exception
+            MsgBox("Erro ao carregar logradouros: " & ex.Message)
         End Try
     End Sub
     Public Sub AlimentaCategoria()
@@ -548,6 +551,7 @@ Public Class frmRelLigacoesAgua
 
 
         Catch ex As Exception
+            MsgBox("Erro ao carregar contribuintes: " & ex.Message)
         End Try
     End Sub
 
