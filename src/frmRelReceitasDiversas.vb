@@ -63,12 +63,11 @@ Public Class frmRelReceitasDiversas
             "INNER JOIN tb_contribuinte ON tb_contribuinte.codigo = tb_receitas_diversas.contribuinte " + _
             "INNER JOIN tb_tributos ON tb_receitas_diversas_tributos.tributo = tb_tributos.tributo " + _
             "INNER JOIN tb_sistemas ON tb_tributos.sistema = tb_sistemas.codigo " + _
-            "LEFT JOIN tb_cadastro_financeiro ON tb_receitas_diversas.contribuinte = tb_cadastro_financeiro.contribuinte AND tb_receitas_diversas.numero_guia = tb_cadastro_financeiro.seqsistema " + _
+            "LEFT JOIN tb_cadastro_financeiro ON tb_receitas_diversas.contribuinte = tb_cadastro_financeiro.contribuinte AND tb_receitas_diversas.numero_guia = tb_cadastro_financeiro.seqsistema AND tb_cadastro_financeiro.parcela=1 AND tb_cadastro_financeiro.sistema = 6 " + _
        "" + _
             "left join tb_usuario on " + _
             "tb_receitas_diversas.usuario_exclusao=tb_usuario.id " + _
-            "WHERE tb_tributos.sistema = 6 and (tb_cadastro_financeiro.parcela=1 OR tb_cadastro_financeiro.parcela IS NULL) AND tb_tributos.exercicio = " & WkExercicio & " AND tb_receitas_diversas.data_emissao >= '" + Format(dtpDataInicial.Value, "yyyy-MM-dd") + "' AND tb_receitas_diversas.data_emissao <= '" + Format(dtpDataFinal.Value, "yyyy-MM-dd") + "' " + _
-            " AND (tb_cadastro_financeiro.sistema = 6 OR tb_cadastro_financeiro.sistema IS NULL)"
+            "WHERE tb_tributos.sistema = 6 AND tb_tributos.exercicio = " & WkExercicio & " AND tb_receitas_diversas.data_emissao >= '" + Format(dtpDataInicial.Value, "yyyy-MM-dd") + "' AND tb_receitas_diversas.data_emissao <= '" + Format(dtpDataFinal.Value, "yyyy-MM-dd") + "' "
         ' With neither option set here ("Listar Excluídas"), no deletion filter is added and both
         ' kinds of slip are listed.
         If RaNaoExcluidas.Checked = True Then
