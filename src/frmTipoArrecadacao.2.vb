@@ -249,14 +249,18 @@ Public Class FrmTipoArrecadacao
     End Sub
 
     Private Sub btExclui_Click(sender As Object, e As EventArgs) Handles btExclui.Click
+        Dim imgAnterior As Image = PBLogo.Image
         PBLogo.Image = Nothing
+        If imgAnterior IsNot Nothing Then imgAnterior.Dispose()
 
     End Sub
 
     Private Sub btPesquisa_Click(sender As Object, e As EventArgs) Handles btPesquisa.Click
         ' The old logo is cleared before the dialog opens, so cancelling leaves no logo.
         If Not IsNothing(PBLogo.Image) Then
+            Dim imgAnterior As Image = PBLogo.Image
             PBLogo.Image = Nothing
+            imgAnterior.Dispose()
 
         End If
 
