@@ -136,8 +136,8 @@ Public Class dbRequerimento
     End Function
 
     ''' <summary>
-    ''' Binds the taxpayer combo to all taxpayers that are not excluded, sorted by name. Any error
-    ''' is swallowed and leaves the combo as it was.
+    ''' Binds the taxpayer combo to all taxpayers that are not excluded, sorted by name. An error
+    ''' shows a message and leaves the combo as it was.
     ''' </summary>
     Sub AlimentaContribuinte()
         Try
@@ -148,6 +148,7 @@ Public Class dbRequerimento
             FrmRequerimento.CmbContribuinte.DisplayMember = "nome"
             FrmRequerimento.CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro na consulta contribuintes: " & ex.Message)
         End Try
     End Sub
 
