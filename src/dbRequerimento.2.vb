@@ -149,8 +149,12 @@ Public Class dbRequerimento
         End If
         ' Always closes the connection, even if it was already open, so callers that need it
         ' afterwards must reopen it. Exceptions are not caught and reach the caller.
-        Dim n As Integer = cmd.ExecuteScalar
-        CadSis.conn.Close()
+        Dim n As Integer
+        Try
+            n = cmd.ExecuteScalar
+        Finally
+            CadSis.conn.Close()
+        End Try
         If n = 0 Then
             Return "Erro"
         Else
@@ -187,6 +191,7 @@ Public Class dbRequerimento
             CadSis.conn.Close()
             Return n
         Catch ex As Exception
+            CadSis.conn.Close()
             Return "Erro"
         End Try
     End Function
