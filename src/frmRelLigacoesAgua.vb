@@ -185,6 +185,7 @@ Public Class frmRelLigacoesAgua
                 & "AND cidades_comp.EstadoID = estados_comp.EstadoID " _
                 & "OUTER APPLY (SELECT TOP 1 * from tb_cadbanc WHERE tb_cadbanc.banco = dbo.tb_cadlig_agua.banco) as wbanco " _
                 & "LEFT JOIN dbo.tb_cobranca_agua ON isnull(dbo.tb_cadlig_agua.codigo_cobranca,0) = dbo.tb_cobranca_agua.codigo " _
+                & "and dbo.tb_cobranca_agua.exercicio = (SELECT MAX(c2.exercicio) FROM tb_cobranca_agua c2 WHERE c2.codigo = dbo.tb_cobranca_agua.codigo) " _
                 & "LEFT JOIN dbo.tb_tipoisencao ON isnull(dbo.tb_cadlig_agua.codigo_isencao,0) = dbo.tb_tipoisencao.codigo " _
                 & "LEFT JOIN dbo.tb_setor_agua ON dbo.tb_cadlig_agua.cod_setor = dbo.tb_setor_agua.codigo " _
                 & "WHERE (dbo.tb_tipoisencao.codigo_sistema = 1)"
