@@ -329,6 +329,7 @@ Public Class frmRelLigacoesAgua
             CmbCodigo_Isencao.DisplayMember = "coluna12"
             CmbCodigo_Isencao.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar isenções: " & ex.Message)
         End Try
 
     End Sub
@@ -457,6 +458,7 @@ Public Class frmRelLigacoesAgua
             CmbLogradouro.DisplayMember = "descr"
             CmbLogradouro.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar logradouros: " & ex.Message)
         End Try
 
     End Sub
@@ -629,6 +631,7 @@ Public Class frmRelLigacoesAgua
             CmbContribuinte.DisplayMember = "nome"
             CmbContribuinte.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar contribuintes: " & ex.Message)
         End Try
     End Sub
 
