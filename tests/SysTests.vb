@@ -372,4 +372,13 @@ Public Class SysTests
         Assert.Equal("", CadSis.GeradorSenha("7", "12345678"))
     End Sub
 
+    ' Logs Operações: clearing the log before a user gathers his operations leaves those another user gathered.
+    <Fact>
+    Public Sub ClearingTheOperationsLogKeepsOtherUsersRows()
+        DatabaseFixture.Scalar("delete from tb_log_operacoes; insert into tb_log_operacoes (codigo_geracao, user_geracao, tipo_operacao) values (1, 901, 'Baixa'), (2, 902, 'Baixa')")
+        Call New dbRelLogOperacoes().Deletar_LogOperacoes(901)
+        Assert.Equal(0, CInt(DatabaseFixture.Scalar("select count(*) from tb_log_operacoes where user_geracao = 901")))
+        Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from tb_log_operacoes where user_geracao = 902")))
+    End Sub
+
 End Class
