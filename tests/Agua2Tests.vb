@@ -786,4 +786,19 @@ Public Class Agua2Tests
         Assert.Equal(1D, N("select sequencia from tb_agua_rotaleitura where leiturista = 97 and rota = 2"))
     End Sub
 
+    ' Relatórios > Ligações with no charge table for the year: a charge kept in two earlier years
+    ' still lists its connection once.
+    <Fact>
+    Public Sub ConnectionsReportListsEachConnectionOnceWithChargesOfEarlierYears()
+        DatabaseFixture.Scalar("delete from tb_cobranca_agua where exercicio = 2095 or codigo = 95;" &
+            " insert into tb_cobranca_agua (exercicio, codigo, descricao) values (2093, 95, 'Tarifa 2093'), (2094, 95, 'Tarifa 2094');" &
+            " update tb_cadlig_agua set codigo_cobranca = 95 where cadastro = 980001")
+        Dim f = Forms.frmRelLigacoesAgua
+        f.Show()
+        f.TxtCodigoIni.Text = "980001"
+        f.TxtCodigoFin.Text = "980003"
+        Assert.Contains("Ligações: 3", Impresso(Sub() f.Button1.PerformClick()))
+        f.Close()
+    End Sub
+
 End Class
