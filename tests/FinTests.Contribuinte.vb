@@ -325,4 +325,22 @@ Partial Public Class FinTests
         Assert.Equal(1000D, CDec(f.TxtValorCorrigido.Text))
     End Sub
 
+    ' Relatório de receitas diversas: a guide whose number is also that of another system's debt of
+    ' the same taxpayer (Ana's IPTU) is still listed.
+    <Fact>
+    Public Sub RelatorioDeReceitasDiversasListaGuiaComNumeroDeOutroSistema()
+        Sql("insert into tb_tributos (exercicio, sistema, tributo, descricao) values (2041, 6, 10, 'TAXA DE EXPEDIENTE');" &
+            "insert into tb_receitas_diversas (data_emissao, contribuinte, valor_total, descricao) values ('2041-03-05', 8101, 15, 'EXPEDIENTE')")
+        Dim guia = CLng(Valor("select max(numero_guia) from tb_receitas_diversas"))
+        Sql("insert into tb_receitas_diversas_tributos (numero_guia, tributo, quantidade, valor) values (" & guia & ", 10, 1, 15);" &
+            "insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento) values (8101, 2, " & guia & ", 2041, 1, 1, 0, 0, 80, '2041-01-10')")
+        Dim f = Forms.frmRelReceitasDiversas
+        f.Show()
+        f.dtpDataInicial.Value = #3/5/2041#
+        f.dtpDataFinal.Value = #3/5/2041#
+        Caixas(Sub() f.Button1.PerformClick())
+        f.Close()
+        Assert.Contains("Guia " & guia & " ", StiReport.LastRenderedText)
+    End Sub
+
 End Class
