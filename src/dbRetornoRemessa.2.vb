@@ -26,8 +26,8 @@ Public Class dbRetornoRemessa
     End Sub
 
     ''' <summary>
-    ''' Returns how many rows were already stored under this file name. Any error returns 0, the
-    ''' same as a file never imported, and the connection is left open.
+    ''' Returns how many rows were already stored under this file name. Any error shows its message
+    ''' and returns 1, so the file is treated as already imported; the connection is left open.
     ''' </summary>
     Public Function Verificar_Arquivo(ByVal nome As String)
         Try
@@ -44,7 +44,8 @@ Public Class dbRetornoRemessa
             Dim count As Object = sql.ExecuteScalar()
             Return count
         Catch ex As Exception
-            Return 0
+            MsgBox(ex.Message)
+            Return 1
         End Try
     End Function
 
