@@ -251,6 +251,7 @@ Public Class dbRetornoRemessa
                                     pagamento = ""
                                     resultadoResult = ""
                                     url_qrcode = ""
+                                    If Result = "" Then geraarquivo += 1
                                     If Result <> "" Then
                                         ' A failed insert only shows a message with positions 9 to
                                         ' 13 of the line, and reading goes on with the next line.
@@ -267,6 +268,7 @@ Public Class dbRetornoRemessa
                                     pagamento = ""
                                     resultadoResult = ""
                                     url_qrcode = ""
+                                    If Result = "" Then geraarquivo += 1
                                     If Result <> "" Then
                                         MsgBox(Result & " " & "Linha:" & " " & Mid(linha, 9, 5))
                                     End If
@@ -279,8 +281,8 @@ Public Class dbRetornoRemessa
                         My.Application.DoEvents()
                     Loop
                     reader.Close()
-                    ' geraarquivo is still 0 here, so a completed import returns "0". Errors
-                    ' return message text, and a missing file returns an empty string.
+                    ' geraarquivo counts the titles saved, so a completed import returns a number.
+                    ' Errors return message text, and a missing file returns an empty string.
                     msg = geraarquivo
                     My.Application.DoEvents()
                 End If
@@ -348,6 +350,7 @@ Public Class dbRetornoRemessa
                                 pagamento = ""
                                 resultadoResult = ""
                                 url_qrcode = ""
+                                If Result = "" Then geraarquivo += 1
                                 If Result <> "" Then
                                     MsgBox(Result & " " & "Linha:" & " " & Mid(linha, 9, 5))
                                 End If
