@@ -51,7 +51,9 @@ Public Class CxTests
         "DELETE FROM tb_cadbanc WHERE descricao IN ('CAIXA CX', 'BANCO CX')",
         "DELETE FROM tb_contribuinte WHERE codigo IN (8801, 8802)",
         "DELETE FROM tb_sistemas WHERE codigo = 81",
-        "DELETE FROM tb_parametros WHERE daf_origem = 'Contribuinte'"}
+        "DELETE FROM tb_parametros WHERE daf_origem = 'Contribuinte'",
+        "DELETE FROM tb_exportacao_arquivos WHERE convenio = '1234567'",
+        "DELETE FROM tb_empresa WHERE exercicio_corrente = 2038"}
 
     Private Shared ReadOnly Dados As String() = {
         "INSERT INTO tb_sistemas (codigo, descricao) VALUES (81, 'IPTU CX')",
@@ -635,6 +637,35 @@ Public Class CxTests
         importacao.Close()
         Assert.Equal(45.5D, CDec(N("SELECT valor_pago FROM tb_cadastro_financeiro WHERE nossonumero = 88000051 AND pagamento = '" & Format(Today, "yyyy-MM-dd") & "'")))
         Assert.StartsWith("Sim-", N("SELECT r.observacao FROM tb_debitoautomatico_retorno r INNER JOIN tb_debitoautomatico_header_retorno h ON r.id_header_retorno = h.id WHERE h.nome_arquivo = '" & arquivo & "'"))
+    End Sub
+
+    ' A registered-slip remittance (CNAB 240, Banco do Brasil) of DAMs by their numbers: each DAM
+    ' goes as its P, Q and R segments between the headers and trailers; made again under the same
+    ' remittance number for one DAM, the file holds that run alone.
+    <Fact>
+    Public Sub RemessaCnab240DeDams()
+        CadSis.WkExercicio = 2038
+        N("INSERT INTO tb_empresa (codigo, nome, cnpj, exercicio_corrente) VALUES (1, 'PREFEITURA CX', '12345678000190', 2038);" &
+          "UPDATE tb_contribuinte SET logradouro = 'RUA UM', numero = '1', bairro = 'CENTRO', cep = '01001000', cidade = (SELECT min(CidadeID) FROM tb_cidades), uf = (SELECT EstadoID FROM tb_cidades WHERE CidadeID = (SELECT min(CidadeID) FROM tb_cidades)) WHERE codigo = 8802;" &
+          "UPDATE tb_tipo_arrecadacao SET carteira = '17-019' WHERE codigo = 882")
+        Divida(88071, 1, 40D, Today.AddDays(10), 8800000071)
+        Divida(88072, 1, 60D, Today.AddDays(10), 8800000072)
+        Dim primeira As Integer = Dam(Today.AddDays(10), 88071)
+        Dim segunda As Integer = Dam(Today.AddDays(10), 88072)
+        N("UPDATE tb_dam SET nossonumero = 88000000 + id WHERE contribuinte = 8802")
+        Dim caminho As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "cx_remessa")).FullName
+        Dim arquivo As String = caminho & "\seq77_0nossonumero.txt"
+        Forms.FrmRemessaCNAB240.TxtRemessa.Text = "77"
+        Forms.FrmRemessaCNAB240.CkDam.Checked = True
+        Dim remessa As New dbRemessaCNAB240
+        Dim Gerar = Function(ultima As Integer) Caixas(Sub() remessa.exportar(CInt(N("SELECT id FROM tb_tipo_arrecadacao WHERE codigo = 882")), CStr(primeira), "nossonumero", 0, "", "", Today, False, CStr(ultima), False, Today, caminho, False, False, "", ""))
+        Assert.Equal({"Arquivo Gerado com Sucesso, caminho do arquivo: " & arquivo}, Gerar(segunda))
+        Assert.Equal("3P3Q3R3P3Q3R", String.Concat(File.ReadAllLines(arquivo).Skip(2).Take(6).Select(Function(l) l.Substring(7, 1) & l.Substring(13, 1))))
+        Assert.Equal({"Arquivo Gerado com Sucesso, caminho do arquivo: " & arquivo}, Gerar(primeira))
+        Dim linhas = File.ReadAllLines(arquivo)
+        Assert.Equal(7, linhas.Length)
+        Assert.All(linhas, Sub(l) Assert.Equal(240, l.Length))
+        Forms.FrmRemessaCNAB240.CkDam.Checked = False
     End Sub
 
 End Class
