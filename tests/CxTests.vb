@@ -668,4 +668,14 @@ Public Class CxTests
         Forms.FrmRemessaCNAB240.CkDam.Checked = False
     End Sub
 
+    ' A collection type never marked inactive (inativo NULL) is offered for the remittance's return.
+    <Fact>
+    Public Sub RetornoDaRemessaOfereceTipoSemInativo()
+        N("UPDATE tb_tipo_arrecadacao SET inativo = NULL WHERE codigo = 882")
+        Dim retorno = Forms.FrmRetornoRemessa
+        retorno.Show()
+        Assert.Contains(CInt(N("SELECT id FROM tb_tipo_arrecadacao WHERE codigo = 882")), retorno.CmbBanco.Items.Cast(Of DataRowView).Select(Function(r) CInt(r("id"))))
+        retorno.Close()
+    End Sub
+
 End Class
