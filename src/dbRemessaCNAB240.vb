@@ -23,7 +23,7 @@ Public Class dbRemessaCNAB240
             FrmRemessaCNAB240.CmbArrecadacao.DisplayMember = "nomeadd"
             FrmRemessaCNAB240.CmbArrecadacao.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox("Erro ao carregar os tipos de arrecadação! " & ex.Message)
         End Try
 
     End Sub
