@@ -179,7 +179,7 @@ Public Class FrmImportaBaixas
             report.Compile()
             report.Show()
         Else
-            MsgBox(wresultado)
+            If wresultadoinsert <> 0 Then MsgBox(wresultado)
         End If
     End Sub
 
