@@ -308,6 +308,7 @@ Partial Public Class dbSimulacaoAtu
             Return AtualizaParcelseq
 
         Catch ex As Exception
+            conn_temp.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
