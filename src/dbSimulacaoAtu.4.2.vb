@@ -284,6 +284,7 @@ Partial Public Class dbSimulacaoAtu
             Return w_retorno
 
         Catch ex As Exception
+            conn_temp.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
@@ -454,6 +455,7 @@ Partial Public Class dbSimulacaoAtu
             Return retorno
 
         Catch ex As Exception
+            conn.Close()
             MsgBox(ex.Message)
             Return "Erro"
         End Try
