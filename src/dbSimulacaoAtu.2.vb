@@ -194,6 +194,9 @@ Partial Public Class dbSimulacaoAtu
                         If Dia_Semana = 7 Then
                             dias = dias - 2
                         End If
+                        If dias < 0 Then
+                            dias = 0
+                        End If
                     End If
                     If chmulta = True Then
                         ' The fine is computed twice, once without discount and once with it. When
@@ -379,7 +382,7 @@ Partial Public Class dbSimulacaoAtu
             ' TxtValorCorrigido.
             SomarValorGrid()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
