@@ -409,7 +409,7 @@ Partial Public Class dbSimulacaoAtu
             Next
             SomarValorGrid()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
