@@ -240,6 +240,9 @@ Partial Public Class dbSimulacaoAtu
                         If Weeks = 7 Then
                             Dias = Dias - 2
                         End If
+                        If Dias < 0 Then
+                            Dias = 0
+                        End If
                     End If
 
                     If chmulta = True Then
