@@ -296,8 +296,8 @@ Partial Public Class dbSimulacaoAtu
 
     ''' <summary>
     ''' Adds the amounts to the row for this tributo, creating the row on the first call, so
-    ''' repeated calls for one tributo add up. conn_temp must already be open, and errors are
-    ''' ignored.
+    ''' repeated calls for one tributo add up. conn_temp must already be open, and errors show
+    ''' their message.
     ''' </summary>
     Public Sub InserirTributo(ByVal tributo As Integer, ByVal valor As Decimal, ByVal valorcorrigido As Decimal, ByVal correcao_parcelamento As Decimal, ByVal multa_parcelamento As Decimal, ByVal juros_parcelamento As Decimal, ByVal desconto_parcelamento As Decimal, ByVal honorario_parcelamento As Decimal)
         Dim cmd As New SqlCommand("", conn_temp)
@@ -325,6 +325,7 @@ Partial Public Class dbSimulacaoAtu
             cmd.ExecuteNonQuery()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
