@@ -315,6 +315,11 @@ Partial Public Class dbSimulacaoAtu
                 ' outros holds the "honorario" cell and is passed in the valor_honorario slot. The
                 ' valor_outros slot always gets 0.
                 msg = AtualizaValoresSeq(sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, corrigido, desconto, juros, multa, correcao, 0, outros, correcao_parc, multa_parc, juros_parc)
+                If msg <> "" Then
+                    CadSis.conn_temp.Close()
+                    MsgBox("Não foi possível atualizar os valores dos tributos.")
+                    Exit Sub
+                End If
             End If
         Next
 
