@@ -235,12 +235,12 @@ Partial Public Class dbSimulacaoAtu
                 ' The number and the year are each taken from the first selected row that has a
                 ' value other than "0" or empty. They may therefore come from different rows.
                 If row.Cells("seleciona").Value = True Then
-                    If row.Cells("numero_certidao").Value <> "0" And row.Cells("numero_certidao").Value <> "" Then
+                    If Convert.ToString(row.Cells("numero_certidao").Value) <> "0" And Convert.ToString(row.Cells("numero_certidao").Value) <> "" Then
                         If certidao = "" Then
                             certidao = row.Cells("numero_certidao").Value
                         End If
                     End If
-                    If row.Cells("ano_certidao").Value <> "0" And row.Cells("ano_certidao").Value <> "" Then
+                    If Convert.ToString(row.Cells("ano_certidao").Value) <> "0" And Convert.ToString(row.Cells("ano_certidao").Value) <> "" Then
                         If ano = "" Then
                             ano = row.Cells("ano_certidao").Value
                         End If
