@@ -189,7 +189,7 @@ Partial Public Class dbSimulacaoAtu
             For Each row As DataGridViewRow In FrmSimulacaoAtu.GridItens.Rows
                 If (row.Cells("seleciona").Value = True) Then
                     ' A certificate counts as present when its number is neither "0" nor empty.
-                    If (row.Cells("numero_certidao").Value <> "0" And row.Cells("numero_certidao").Value <> "") Then
+                    If (Convert.ToString(row.Cells("numero_certidao").Value) <> "0" And Convert.ToString(row.Cells("numero_certidao").Value) <> "") Then
 
                         If certidao = "" Then
                             certidao = "S"
@@ -225,13 +225,13 @@ Partial Public Class dbSimulacaoAtu
             ' that has one, so they can come from different rows.
             For Each row As DataGridViewRow In FrmSimulacaoAtu.GridItens.Rows
                 If (row.Cells("seleciona").Value = True) Then
-                    If (row.Cells("numero_certidao").Value <> "0" And row.Cells("numero_certidao").Value <> "") Then
+                    If (Convert.ToString(row.Cells("numero_certidao").Value) <> "0" And Convert.ToString(row.Cells("numero_certidao").Value) <> "") Then
 
                         If certidao = "" Then
                             certidao = row.Cells("numero_certidao").Value
                         End If
                     End If
-                    If (row.Cells("ano_certidao").Value <> "0" And row.Cells("ano_certidao").Value <> "") Then
+                    If (Convert.ToString(row.Cells("ano_certidao").Value) <> "0" And Convert.ToString(row.Cells("ano_certidao").Value) <> "") Then
                         If ano = "" Then
                             ano = row.Cells("ano_certidao").Value
                         End If
