@@ -169,14 +169,14 @@ Partial Public Class dbSimulacaoAtu
         ' is pushed onto a single row.
         If valor_do_desconto <> total_desconto Then
             diferenca = total_desconto - valor_do_desconto
-            ' The first selected row whose discount is at least the difference absorbs it.
-            ' Example: total 100.03 against a request of 100.00 gives 0.03, taken off the first
-            ' selected row with a discount of 0.03 or more. A negative difference matches the
-            ' first selected row and raises its discount. If no row qualifies, the total stays as
+            ' The first selected row that counts and whose discount is at least the difference
+            ' absorbs it. Example: total 100.03 against a request of 100.00 gives 0.03, taken off
+            ' the first such row with a discount of 0.03 or more. A negative difference matches
+            ' the first such row and raises its discount. If no row qualifies, the total stays as
             ' computed.
             For Each item As DataGridViewRow In FrmSimulacaoAtu.GridItens.Rows
                 If item.Cells("seleciona").Value = True Then
-                    If CType(item.Cells("desconto").Value, Decimal) >= diferenca Then
+                    If (item.Cells("divida").Value <> "" Or corrente = "S") AndAlso CType(item.Cells("desconto").Value, Decimal) >= diferenca Then
                         item.Cells("desconto").Value = CType(item.Cells("desconto").Value, Decimal) - diferenca
                         item.Cells("corrigido").Value = CType(item.Cells("valor").Value, Decimal) + CType(item.Cells("correcao").Value, Decimal) + CType(item.Cells("multa").Value, Decimal) + CType(item.Cells("juros").Value, Decimal) - CType(item.Cells("desconto").Value, Decimal)
                         total_desconto = total_desconto - diferenca
