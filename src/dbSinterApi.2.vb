@@ -70,28 +70,26 @@ Public Class dbSinterApi
                 ' then inserts a new row. The same clientId updates the stored row in place.
                 If Not config.clientId = cfg.clientId Then
 
-                    Dim alter As Integer = SetDataExclusao()
+                    ' Retiring and inserting run in one transaction: if either fails, closing the
+                    ' connection rolls both back and -1 is returned. Otherwise the new row is
+                    ' inserted.
+                    If conn.State = ConnectionState.Closed Then conn.Open()
+                    Dim tran As SqlTransaction = conn.BeginTransaction()
+                    RetirarAtivas(tran)
 
-                    ' A result of -1 skips the insert and returns -1. Otherwise the new row
-                    ' is inserted.
-                    If alter < 0 Then Return -1
+                    Dim cmdInsert As New SqlCommand("INSERT INTO tb_parametros_sinter (urlApi, tokenEndpoint, clientId, clientSecret, data) " &
+                                                "VALUES (@urlApi, @tokenEndpoint, @clientId, @clientSecret, @data)", conn, tran)
+                    cmdInsert.Parameters.Add("@urlApi", SqlDbType.VarChar).Value = config.urlApi
+                    cmdInsert.Parameters.Add("@tokenEndpoint", SqlDbType.VarChar).Value = config.tokenEndpoint
+                    cmdInsert.Parameters.Add("@clientId", SqlDbType.VarChar).Value = config.clientId
+                    cmdInsert.Parameters.Add("@clientSecret", SqlDbType.VarChar).Value = config.clientSecret
+                    ' The stored date is always the local time of saving. config.data is
+                    ' ignored.
+                    cmdInsert.Parameters.Add("@data", SqlDbType.DateTime).Value = Date.Now
 
-                    If alter >= 0 Then
-
-                        Dim cmdInsert As New SqlCommand("INSERT INTO tb_parametros_sinter (urlApi, tokenEndpoint, clientId, clientSecret, data) " &
-                                                    "VALUES (@urlApi, @tokenEndpoint, @clientId, @clientSecret, @data)", conn)
-                        cmdInsert.Parameters.Add("@urlApi", SqlDbType.VarChar).Value = config.urlApi
-                        cmdInsert.Parameters.Add("@tokenEndpoint", SqlDbType.VarChar).Value = config.tokenEndpoint
-                        cmdInsert.Parameters.Add("@clientId", SqlDbType.VarChar).Value = config.clientId
-                        cmdInsert.Parameters.Add("@clientSecret", SqlDbType.VarChar).Value = config.clientSecret
-                        ' The stored date is always the local time of saving. config.data is
-                        ' ignored.
-                        cmdInsert.Parameters.Add("@data", SqlDbType.DateTime).Value = Date.Now
-
-                        If conn.State = ConnectionState.Closed Then conn.Open()
-                        ret = cmdInsert.ExecuteNonQuery()
-                        conn.Close()
-                    End If
+                    ret = cmdInsert.ExecuteNonQuery()
+                    tran.Commit()
+                    conn.Close()
                 Else
 
                     Dim cmdUpdate As New SqlCommand("UPDATE tb_parametros_sinter SET urlApi = @urlApi, tokenEndpoint = @tokenEndpoint, clientId = @clientId, clientSecret = @clientSecret, data = @data WHERE id = @id", conn)
@@ -127,6 +125,7 @@ Public Class dbSinterApi
 
             Return ret
         Catch ex As Exception
+            conn.Close()
             Return -1
         End Try
 
@@ -151,6 +150,15 @@ Public Class dbSinterApi
             Return -1
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' Stamps every active row inside the given transaction and returns the count.
+    ''' </summary>
+    Private Function RetirarAtivas(tran As SqlTransaction) As Integer
+        Dim cmdUpdate As New SqlCommand("Update tb_parametros_sinter SET data_exclusao = @data_exclusao WHERE data_exclusao IS NULL", conn, tran)
+        cmdUpdate.Parameters.Add("@data_exclusao", SqlDbType.DateTime).Value = Date.Now
+        Return cmdUpdate.ExecuteNonQuery()
     End Function
 
 End Class
