@@ -2,11 +2,15 @@ Imports System.Data.SqlClient
 Imports Arrecadacao.dbViaRapidaApiMap
 
 Public Class dbViaRapidaApi
+    ' Set when the last CarregarConfiguracao call failed with an error.
+    Private falhaCarregar As Boolean = False
+
     ''' <summary>
     ''' Returns the active configuration, or Nothing when there is none or the read fails.
     ''' </summary>
     Public Function CarregarConfiguracao() As ViaRapidaConfig
         Dim config As ViaRapidaConfig = Nothing
+        falhaCarregar = False
         Try
             ' The active record is the one with no data_exclusao. If several rows are unretired,
             ' the highest id wins.
@@ -45,9 +49,10 @@ Public Class dbViaRapidaApi
 
             CadSis.conn.Close()
         Catch ex As Exception
-            ' Any error returns Nothing, the same as when no active row exists. The caller cannot
-            ' tell the two apart, and SalvarConfiguracao then takes the insert branch.
+            ' Any error returns Nothing, the same as when no active row exists; the flag lets
+            ' SalvarConfiguracao tell the two apart.
             config = Nothing
+            falhaCarregar = True
         Finally
             CadSis.conn.Close()
         End Try
@@ -59,6 +64,7 @@ Public Class dbViaRapidaApi
         Try
             Dim retorno As Integer = 0
             Dim configDb As ViaRapidaConfig = CarregarConfiguracao()
+            If falhaCarregar Then Return -1
 
             If Not IsNothing(configDb) Then
                 ' A different user retires the active row and inserts a new one. The same user
