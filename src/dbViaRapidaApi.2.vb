@@ -68,13 +68,17 @@ Public Class dbViaRapidaApi
                 ' A different creating user replaces the active record instead of editing it: all
                 ' active rows are soft-deleted, then a new row is inserted.
                 If (config.user_criacao <> config_banco.user_criacao) Then
-                    Dim setDataExclusao As Integer = Me.SetDataExclusao()
-                    If (setDataExclusao < 0) Then Return -1
+                    If (conn.State = ConnectionState.Closed) Then
+                        conn.Open()
+                    End If
+                    Dim transacao As SqlClient.SqlTransaction = conn.BeginTransaction()
+                    Dim setDataExclusao As Integer = Me.SetDataExclusao(transacao)
                     ' The insert runs only if at least one row was marked. If none was marked,
-                    ' nothing is written and 0 is returned.
+                    ' nothing is written and 0 is returned. Both run in one transaction: if either
+                    ' fails, closing the connection rolls both back and -1 is returned.
                     If (setDataExclusao > 0) Then
 
-                        Dim cmd As New SqlClient.SqlCommand("INSERT INTO viarapida_config (usuario, senha, url_token, url_inscricao, url_consulta, url_analise, user_criacao, data) VALUES (@usuario, @senha, @url_token, @url_inscricao, @url_consulta, @url_analise, @user_criacao, @data)", conn)
+                        Dim cmd As New SqlClient.SqlCommand("INSERT INTO viarapida_config (usuario, senha, url_token, url_inscricao, url_consulta, url_analise, user_criacao, data) VALUES (@usuario, @senha, @url_token, @url_inscricao, @url_consulta, @url_analise, @user_criacao, @data)", conn, transacao)
                         cmd.Parameters.Add("@usuario", SqlDbType.VarChar).Value = config.usuario
                         cmd.Parameters.Add("@senha", SqlDbType.VarChar).Value = config.senha
                         cmd.Parameters.Add("@url_token", SqlDbType.VarChar).Value = config.url_token
@@ -89,10 +93,12 @@ Public Class dbViaRapidaApi
                         End If
 
                         response = cmd.ExecuteNonQuery()
+                        transacao.Commit()
 
                         conn.Close()
 
                     End If
+                    conn.Close()
 
                 Else
                     Dim cmd As New SqlClient.SqlCommand("UPDATE viarapida_config SET usuario = @usuario, senha = @senha, url_token = @url_token, url_inscricao = @url_inscricao, url_consulta = @url_consulta, url_analise = @url_analise, user_criacao = @user_criacao, data = @data WHERE id = @id", conn)
@@ -144,6 +150,7 @@ Public Class dbViaRapidaApi
             ' Rows affected: 1 after an insert or update, 0 when nothing was written, -1 on error.
             Return response
         Catch ex As Exception
+            conn.Close()
             Return -1
         End Try
     End Function
@@ -170,8 +177,18 @@ Public Class dbViaRapidaApi
 
             Return response
         Catch ex As Exception
+            conn.Close()
             Return -1
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Soft-deletes every active row inside the given transaction and returns the count.
+    ''' </summary>
+    Private Function SetDataExclusao(transacao As SqlClient.SqlTransaction) As Integer
+        Dim cmd As New SqlClient.SqlCommand("Update viarapida_config SET data_exclusao = @data_exclusao WHERE data_exclusao IS NULL", conn, transacao)
+        cmd.Parameters.Add("@data_exclusao", SqlDbType.DateTime).Value = Date.Now
+        Return cmd.ExecuteNonQuery()
     End Function
 
 End Class
