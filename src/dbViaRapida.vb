@@ -450,9 +450,9 @@ Public Class dbViaRapida
 
     ''' <summary>
     ''' Checks whether a registration already has a given activity code by selecting the cnae itself
-    ''' for that pair. The text is converted to Integer on assignment, so a numeric code comes back
-    ''' as its number. Text that does not convert to a number raises, the broad catch swallows it,
-    ''' and 0 is returned just as when no row exists. Treat any non-zero result as found.
+    ''' for that pair. A numeric code comes back as its number, and a found code that is not numeric
+    ''' (such as 4711-3/02) as 1; 0 is returned when no row exists or on an error. Treat any non-zero
+    ''' result as found.
     ''' </summary>
     Public Function BuscarCnae(ByVal cadastro As Integer, ByVal cnae As String)
         Dim existe As Integer
@@ -466,7 +466,8 @@ Public Class dbViaRapida
             cmd.Parameters.Add("@cnae", SqlDbType.VarChar).Value = cnae
             cmd.Connection = CadSis.conn
             If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
-            existe = cmd.ExecuteScalar()
+            Dim valor As Object = cmd.ExecuteScalar()
+            If valor IsNot Nothing Then existe = If(Integer.TryParse(CStr(valor), existe), existe, 1)
             CadSis.conn.Close()
         Catch ex As Exception
         End Try
