@@ -446,6 +446,17 @@ Public Class VrTests
         Assert.Contains(db.EnviarAnaliseProtocolo(numero, 5, "", "16", "1", "x").OfType(Of String)(), Function(t) t.Contains("Inscrição municipal obrigatória"))
     End Sub
 
+    ' A CNAE the register keeps with its punctuation is found, so the import does not add it again.
+    <Fact>
+    Public Sub CnaeKeptWithPunctuationIsFound()
+        DatabaseFixture.Scalar("delete from tb_cadastro_fiscal_cnae where cadastro = 919191; insert into tb_cadastro_fiscal_cnae (cadastro, cnae) values (919191, '4711-3/02')")
+        Try
+            Assert.NotEqual(0, CInt(New dbViaRapida().BuscarCnae(919191, "4711-3/02")))
+        Finally
+            DatabaseFixture.Scalar("delete from tb_cadastro_fiscal_cnae where cadastro = 919191")
+        End Try
+    End Sub
+
 End Class
 
 ''' <summary>The Via Rápida stand-in, on the port the program's app.config names, while VrTests run.</summary>
