@@ -376,4 +376,15 @@ Public Class Agua1Tests
         End Try
     End Sub
 
+    ' Importação de imóveis: a taxpayer code mistyped with a letter is reported as not registered
+    ' and cleared.
+    <Fact>
+    Public Sub MistypedTaxpayerCodeIsReportedAndCleared()
+        Dim f = Forms.FrmAguaImportaImoveis
+        f.TxtContribuinte.Text = "97O1"
+        Assert.Equal({"Contribuinte não cadastrado!"}, Caixas(Sub() Evento(f, "TxtContribuinte_LostFocus")))
+        Assert.Equal("", f.TxtContribuinte.Text)
+        f.Close()
+    End Sub
+
 End Class
