@@ -269,12 +269,13 @@ Public Class db_NotaEletronica_Escrituracao
         End Try
     End Function
     ''' <summary>
-    ''' Fills the address fields from a wider taxpayer query. Unlike BuscaContribuinte, it does not
-    ''' clear the fields first; a null column is written as empty text. Any exception ends the
-    ''' method silently.
+    ''' Fills the address fields from a wider taxpayer query. Like BuscaContribuinte, it clears the
+    ''' fields first, so a taxpayer with no matching row leaves them blank; a null column is written
+    ''' as empty text. Any exception ends the method silently.
     ''' </summary>
     Public Sub AlimentaDadosCadFiscal(codigo As Integer)
         Try
+            LimparDadosContribuinte()
             Dim dset As New DataSet
             Dim daimoveis As New SqlClient.SqlDataAdapter("SELECT dbo.tb_contribuinte.codigo,dbo.tb_contribuinte.nome,dbo.tb_contribuinte.cpf,dbo.tb_contribuinte.rg,dbo.tb_contribuinte.cnpj,dbo.tb_contribuinte.logradouro,dbo.tb_contribuinte.numero,dbo.tb_contribuinte.bairro,dbo.tb_contribuinte.complemento,dbo.tb_contribuinte.cep,dbo.tb_contribuinte.tel_residencial,dbo.tb_contribuinte.tel_comercial,dbo.tb_contribuinte.celular,dbo.tb_contribuinte.estadocivil,dbo.tb_contribuinte.nacionalidade,dbo.tb_contribuinte.pessoa,dbo.tb_contribuinte.sexo,dbo.tb_contribuinte.email,dbo.tb_cidades.CidNome,dbo.tb_estados.EstadoSigla FROM dbo.tb_contribuinte INNER JOIN dbo.tb_cidades ON dbo.tb_contribuinte.cidade = dbo.tb_cidades.CidadeID INNER JOIN dbo.tb_estados ON dbo.tb_contribuinte.uf = dbo.tb_estados.EstadoID WHERE dbo.tb_contribuinte.codigo = @codigo", conn)
             daimoveis.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
