@@ -877,7 +877,7 @@ Public Class db_NotaEletronica_Escrituracao
     ''' Moves an existing slip to a new payment date. The grid must already hold recalculated items,
     ''' because those rows are saved again and the form's taxpayer and total are used. The header
     ''' and financeiro rows receive correcao, multa, juros and valor_recolher from the parameters.
-    ''' It returns "" or, after a message box, "Erro".
+    ''' It returns "", or "Erro" when a step throws (after a message box) or GravaItensSeq fails.
     ''' </summary>
     Function atualiza_escrituracao(id As Integer, dt_recolhimento_ant As Date, dt_recolhimento As Date, correcao As Decimal, multa As Decimal, juros As Decimal, valor_recolher As Decimal)
         Dim NossoNumero As Integer = 0
@@ -978,8 +978,8 @@ Public Class db_NotaEletronica_Escrituracao
             conn.Close()
 
             ' GravaItensSeq uses dt_recolhimento as the due date and the year and month of
-            ' dt_recolhimento_ant. This method returns "" whatever GravaItensSeq returns.
-            GravaItensSeq(id, dt_recolhimento, dt_recolhimento_ant)
+            ' dt_recolhimento_ant. Its "Erro" is passed on to the caller.
+            If GravaItensSeq(id, dt_recolhimento, dt_recolhimento_ant) = "Erro" Then Return "Erro"
             Return ""
         Catch ex As Exception
             MsgBox(ex.Message)
