@@ -174,4 +174,16 @@ Partial Public Class NfseTests
         f.Close()
     End Sub
 
+    ' Atualizar Dados Fiscais of a provider with no fiscal register says so instead of failing.
+    <Fact>
+    Public Sub DadosFiscaisSemCadastroFiscal()
+        Dim f As New FrmNfseAlteracao
+        Try
+            f.txtPrestadorDoc.Text = "12345678000100"
+            Assert.Equal({"Dados fiscais não encontrados para o prestador"}, Caixas(Sub() Evento(f, "btnAtualizarDadosFiscais_Click_1")))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
 End Class
