@@ -302,12 +302,12 @@ Public Class dbValidacaoCamposImovel
                 ' connection with a pending local transaction without being given it.
                 Try
 
-                    ' RowCount and the handles 0..RowCount-1 cover only rows visible through the
-                    ' find panel, so hidden rows keep their stored mapping.
-                    For linha As Integer = 0 To consultaGridView.RowCount - 1
+                    ' ListSourceRowCount counts every row of the data source, so rows hidden by
+                    ' the find panel are saved too.
+                    For linha As Integer = 0 To consultaGridView.DataController.ListSourceRowCount - 1
 
                         ' Código que já existe no banco
-                        Dim codigoAntigo As Object = consultaGridView.GetRowCellValue(linha, "codigoId")
+                        Dim codigoAntigo As Object = consultaGridView.GetListSourceRowCellValue(linha, "codigoId")
 
                         ' Se não tem codigoAntigo, não tem como criar DE/PARA.
                         If codigoAntigo Is Nothing OrElse IsDBNull(codigoAntigo) Then
@@ -315,7 +315,7 @@ Public Class dbValidacaoCamposImovel
                         End If
 
                         ' Código escolhido na coluna editável
-                        Dim codigoNovo As Object = consultaGridView.GetRowCellValue(linha, "codigoNovoId")
+                        Dim codigoNovo As Object = consultaGridView.GetListSourceRowCellValue(linha, "codigoNovoId")
 
                         ' Na segunda coluna quando for clicava em exluir, virá (nulo) ou
                         If codigoNovo Is Nothing OrElse IsDBNull(codigoNovo) OrElse String.IsNullOrWhiteSpace(codigoNovo.ToString()) Then
