@@ -350,4 +350,25 @@ Public Class Iptu1Tests
         End Try
     End Sub
 
+    ' SINTER code mapping: a code picked for a row whose stored mapping is inactive is saved active;
+    ' a pick the find text hides is saved too; an inactive mapping left blank stays stored.
+    <Fact>
+    Public Sub SinterCodeMappingKeepsInactiveRowsAndHiddenPicks()
+        Scalar("delete from tb_depara_codigo where codigo_antigo in (9191, 9192, 9193); delete from tb_tipoimovel_iptu where codigo in (9191, 9192, 9193); " &
+               "insert into tb_tipoimovel_iptu (codigo, descricao) values (9191, 'Casa'), (9192, 'Loja'), (9193, 'Sala'); " &
+               "insert into tb_depara_codigo (tipo_validacao, codigo_antigo, codigo_novo, usuario, ativo) values (0, 9191, 1, 'x', 0), (0, 9193, 5, 'x', 0)")
+        Dim f = Forms.FrmValidacaoCamposImovel, vista = f.imovelGridView
+        f.Show()
+        f.btnPesquisar.PerformClick()
+        Dim linha = Function(codigo As Integer) Enumerable.Range(0, vista.RowCount).First(Function(i) CInt(vista.GetRowCellValue(i, "codigoId")) = codigo)
+        vista.SetRowCellValue(linha(9191), "codigoNovoId", 2)
+        vista.SetRowCellValue(linha(9192), "codigoNovoId", 7)
+        f.imovelGridControl.Controls.Cast(Of Control).SelectMany(Function(h) h.Controls.Cast(Of Control)).SelectMany(Function(p) p.Controls.OfType(Of TextBox)).First().Text = "9193"
+        Mensagens(Sub() f.btnSalvar.PerformClick())
+        Assert.Equal(1, N("select count(*) from tb_depara_codigo where codigo_antigo = 9191 and codigo_novo = 2 and ativo = 1"))
+        Assert.Equal(1, N("select count(*) from tb_depara_codigo where codigo_antigo = 9192 and codigo_novo = 7 and ativo = 1"))
+        Assert.Equal(1, N("select count(*) from tb_depara_codigo where codigo_antigo = 9193 and ativo = 0"))
+        f.Close()
+    End Sub
+
 End Class
