@@ -371,4 +371,17 @@ Public Class Iptu1Tests
         f.Close()
     End Sub
 
+    ' Street type check: a type picked for a street, then hidden by the find text, is still saved.
+    <Fact>
+    Public Sub StreetTypeHiddenByTheFindTextIsSaved()
+        Scalar("delete from tb_logradouro where codigo in (9194, 9195); insert into tb_logradouro (codigo, nome) values (9194, 'Rua Alfa'), (9195, 'Rua Beta')")
+        Dim f = Forms.FrmValidacaoLogradouro, vista = f.logradouroGridView
+        f.Show()
+        vista.SetRowCellValue(Enumerable.Range(0, vista.RowCount).First(Function(i) CInt(vista.GetRowCellValue(i, "codigo")) = 9194), "tipo", "Avenida")
+        f.logradouroGridControl.Controls.Cast(Of Control).SelectMany(Function(h) h.Controls.Cast(Of Control)).SelectMany(Function(p) p.Controls.OfType(Of TextBox)).First().Text = "9195"
+        Mensagens(Sub() f.btnSalvar.PerformClick())
+        Assert.Equal("Avenida", CStr(Scalar("select tipo from tb_logradouro where codigo = 9194")))
+        f.Close()
+    End Sub
+
 End Class
