@@ -29,9 +29,15 @@ Public Class dbValidacaoLogradouro
             End Using
 
             ' Limpar e recriar colunas
+            Dim riAnterior As DevExpress.XtraEditors.Repository.RepositoryItem = Nothing
+            If consultaGridView.Columns("tipo") IsNot Nothing Then riAnterior = consultaGridView.Columns("tipo").ColumnEdit
             consultaGridControl.DataSource = Nothing
             ' Columns are rebuilt from the new table, so the name lookups below always find them.
             consultaGridView.Columns.Clear()
+            If riAnterior IsNot Nothing Then
+                consultaGridControl.RepositoryItems.Remove(riAnterior)
+                riAnterior.Dispose()
+            End If
             consultaGridControl.DataSource = dt
             consultaGridView.PopulateColumns()
 
