@@ -380,7 +380,7 @@ Partial Public Class dbCalculoIptu
     ''' <summary>
     ''' Lists the properties for the year ordered by contributor name, with the property code as the
     ''' value. The inner join leaves out properties whose contributor is not in tb_contribuinte. On
-    ''' error the combo is left unchanged.
+    ''' error the message is shown and the combo is left unchanged.
     ''' </summary>
     Public Sub AlimentaCadastroIptu(ByVal exercicio As Integer)
         Try
@@ -395,6 +395,7 @@ Partial Public Class dbCalculoIptu
             FrmCalculoIptu.CmbContribuinte.ValueMember = "cad"
 
         Catch a As Exception
+            MsgBox(a.Message)
         End Try
 
     End Sub

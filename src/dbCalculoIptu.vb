@@ -326,8 +326,8 @@ Partial Public Class dbCalculoIptu
 
     ''' <summary>
     ''' Fills CmbContribuinte with every record of the year, showing the taxpayer name and using the
-    ''' record number as the value, sorted by name. Any error is silently ignored and the combo
-    ''' keeps its previous contents.
+    ''' record number as the value, sorted by name. Any error is shown and the combo keeps its
+    ''' previous contents.
     ''' </summary>
     Public Sub AlimentaCadastroIptu(ByVal exercicio As Integer)
         Try
@@ -339,7 +339,7 @@ Partial Public Class dbCalculoIptu
             FrmCalculoIptu.CmbContribuinte.DisplayMember = "nom"
             FrmCalculoIptu.CmbContribuinte.ValueMember = "cad"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
