@@ -1335,12 +1335,12 @@ Public Class dbValidacaoImovel
 
     ' Lê do banco as informações para fazer a autenticação na API do SINTER
     Private Function CarregarConfiguracao() As SinterApiConfig
-        ' Reads only the first row of tb_parametros_sinter, and returns Nothing when there is
+        ' Reads the active row of tb_parametros_sinter, and returns Nothing when there is
         ' none. Columns map to SinterApiConfig properties by name, ignoring case. NULL columns and
         ' columns without a writable property are skipped, so those properties keep their
         ' defaults.
         Dim config As SinterApiConfig = Nothing
-        Dim sql As String = "SELECT TOP 1 * FROM tb_parametros_sinter"
+        Dim sql As String = "SELECT TOP 1 * FROM tb_parametros_sinter WHERE data_exclusao IS NULL"
 
         Using command As New SqlCommand(sql, conn)
             AbrirConexao()
