@@ -54,8 +54,7 @@ Public Class dbSistema
 
         ''' <summary>
         ''' Loads the record with the lowest code. ExecuteScalar returns only the first column of
-        ''' the first row, so ascending order yields the minimum. Errors are swallowed, so the
-        ''' caller gets no signal of failure.
+        ''' the first row, so ascending order yields the minimum. Errors are shown in a message.
         ''' </summary>
         Public Sub MovePrimeiro()
             Try
@@ -81,7 +80,7 @@ Public Class dbSistema
                 conn.Close()
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
         End Sub
 
@@ -116,7 +115,7 @@ Public Class dbSistema
                     conn.Close()
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
         End Sub
 
@@ -148,7 +147,7 @@ Public Class dbSistema
                     conn.Close()
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
         End Sub
 
@@ -180,7 +179,7 @@ Public Class dbSistema
                     conn.Close()
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
         End Sub
 
@@ -264,7 +263,7 @@ Public Class dbSistema
         End Sub
         ''' <summary>
         ''' Clears the form first, so a code with no row leaves blank controls. Rows(0) then throws,
-        ''' and the navigation callers swallow that exception.
+        ''' and the navigation callers show that exception's message.
         ''' </summary>
         Public Sub Carregar(ByVal codigo As Integer)
             ''Primeiro limpa os objetos
@@ -360,7 +359,7 @@ Public Class dbSistema
     ''' <summary>
     ''' Binds the collection-type combo to a join of types with banks on the bank number. Each entry
     ''' is shown as bank description, a dash and the type, and the "id" column supplies the value
-    ''' that Carregar and Gravar exchange. Errors are swallowed, which leaves the combo unbound.
+    ''' that Carregar and Gravar exchange. Errors are shown in a message and leave the combo unbound.
     ''' </summary>
     Public Sub AlimentaTipoArrecadacao()
         Try
@@ -375,7 +374,7 @@ Public Class dbSistema
             FrmSistema.CmbTipo_Arrecadacao.DisplayMember = "descr"
             FrmSistema.CmbTipo_Arrecadacao.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
