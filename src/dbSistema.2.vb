@@ -215,8 +215,11 @@ Public Class dbSistema
         If CadSis.conn.State = ConnectionState.Closed Then
             CadSis.conn.Open()
         End If
-        cmd.ExecuteNonQuery()
-        CadSis.conn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            CadSis.conn.Close()
+        End Try
     End Sub
 
     Public Sub Carregar(codigo As Integer)
