@@ -186,7 +186,8 @@ Public Class dbUsuario
                     cmds.Parameters.Add("@assinatura", SqlDbType.Image).Value = imageBT
                 End If
             End With
-        Catch
+        Catch ex As Exception
+            Throw New Exception("Erro ao gravar assinatura : " & ex.Message, ex)
         End Try
         If conn.State = ConnectionState.Closed Then
             conn.Open()
