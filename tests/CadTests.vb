@@ -600,4 +600,18 @@ Public Class CadTests
         Assert.Equal("MARIA SOUZA", f.nomeContribA)
     End Sub
 
+    ' Systems: a search by description lists the systems whose description holds the text.
+    <Fact>
+    Public Sub SistemasPesquisaPorDescricao()
+        DatabaseFixture.Scalar("delete from tb_sistemas where codigo = 63; insert into tb_sistemas (codigo, descricao) values (63, 'TAXA DE ESGOTO')")
+        Dim f = Forms.FrmSistema
+        f.Show()
+        f.BtPesquisar.PerformClick()
+        f.OptDescricao.Checked = True
+        f.TxtParam.Text = "ESGOTO"
+        Assert.Empty(Caixas(Sub() f.Button1.PerformClick()))
+        Assert.Contains("63", f.DtGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("codigo").Value)))
+        f.Close()
+    End Sub
+
 End Class
