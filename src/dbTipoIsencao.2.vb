@@ -84,7 +84,7 @@ Public Class dbTipoIsencao
 
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -121,7 +121,7 @@ Public Class dbTipoIsencao
 
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -145,7 +145,7 @@ Public Class dbTipoIsencao
 
             'se tem resultados, retorna o registro
             If registros > 0 Then
-                cmd.CommandText = "Select codigo from tb_tipoisencao where codigo > " & codigo
+                cmd.CommandText = "Select codigo from tb_tipoisencao where codigo > " & codigo & " order by codigo"
                 cmd.Connection = CadSis.conn
 
                 'abre conexao com banco
@@ -157,7 +157,7 @@ Public Class dbTipoIsencao
 
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -193,7 +193,7 @@ Public Class dbTipoIsencao
 
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -421,13 +421,13 @@ Public Class dbTipoIsencao
 
             cmd.Fill(DT)
 
-            ' On any error the combo is left unbound and nothing is reported.
+            ' On any error the combo is left unbound and the message is shown.
             FrmTipoIsencao.CmbSistema.DataSource = DT.Tables(0).DefaultView
             FrmTipoIsencao.CmbSistema.DisplayMember = "coluna12"
             FrmTipoIsencao.CmbSistema.ValueMember = "codigo"
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
