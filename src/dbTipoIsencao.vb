@@ -64,7 +64,7 @@ Public Class dbTipoIsencao
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -90,7 +90,7 @@ Public Class dbTipoIsencao
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -105,7 +105,7 @@ Public Class dbTipoIsencao
             conn.Close()
 
             If reg > 0 Then
-                cmd.CommandText = "Select codigo from tb_tipoisencao where codigo > " & codigo
+                cmd.CommandText = "Select codigo from tb_tipoisencao where codigo > " & codigo & " order by codigo"
                 cmd.Connection = conn
 
                 If conn.State = ConnectionState.Closed Then conn.Open()
@@ -116,7 +116,7 @@ Public Class dbTipoIsencao
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -142,7 +142,7 @@ Public Class dbTipoIsencao
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -308,7 +308,7 @@ Public Class dbTipoIsencao
     ''' <summary>
     ''' Binds the subsystem combo to tb_sistemas. Each item shows "codigo - descricao" through the
     ''' alias coluna12 and carries codigo as its value. A varchar(max) cast keeps the whole
-    ''' descricao. Errors are swallowed, which leaves the combo unbound.
+    ''' descricao. On an error the message is shown and the combo stays unbound.
     ''' </summary>
     Sub AlimentaSistema()
         Try
@@ -319,7 +319,7 @@ Public Class dbTipoIsencao
             FrmTipoIsencao.CmbSistema.DisplayMember = "coluna12"
             FrmTipoIsencao.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
