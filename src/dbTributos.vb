@@ -363,12 +363,14 @@ Public Class dbTributos
             FrmTributos.CmbSistema.DisplayMember = "coluna12"
             FrmTributos.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
     ''' <summary>
     ''' Binds the plan combo to the local chart entries of the given year. Each is joined to its
-    ''' chart-of-accounts line of the same year and shown as "codigo - descricao".
+    ''' chart-of-accounts line of the same year and shown as "codigo - descricao". A failed query
+    ''' is shown here once; the account lists after it run the same query and stay quiet.
     ''' </summary>
     Sub AlimentaPlanos(ByVal exercicio As Integer)
         Try
@@ -383,6 +385,7 @@ Public Class dbTributos
             ' local entry's id in plano.
             FrmTributos.CmbPlano.ValueMember = "id"
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
