@@ -53,15 +53,19 @@ Public Class dbTributos
             'Populando os dados 
             Dim LixoTributosMoveProximo As DataRow
 
-            ' With no further row, Rows(0) throws and the empty Catch absorbs it. The form then
-            ' stays as limpar left it, cleared to the current fiscal year.
+            ' With no further row the form stays as limpar left it, cleared to the current fiscal
+            ' year.
+            If DsTributosMoveproximo.Tables(0).Rows.Count = 0 Then
+                Exit Sub
+            End If
+
             LixoTributosMoveproximo = DsTributosMoveproximo.Tables(0).Rows(0)
 
 
             Call Carregar(LixoTributosMoveProximo("exercicio").ToString, LixoTributosMoveproximo("sistema").ToString, LixoTributosMoveproximo("tributo").ToString)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub moveanterior(ByVal exercicio As Integer, ByVal sistema As Integer, ByVal tributo As Integer)
@@ -379,7 +383,7 @@ Public Class dbTributos
             FrmTributos.CmbArrecadacao.DisplayMember = "nomeadd"
             FrmTributos.CmbArrecadacao.ValueMember = "id"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -396,7 +400,7 @@ Public Class dbTributos
             FrmTributos.CmbSistema.DisplayMember = "coluna12"
             FrmTributos.CmbSistema.ValueMember = "codigo"
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
