@@ -614,4 +614,16 @@ Public Class CadTests
         f.Close()
     End Sub
 
+    ' Collection types: Próximo loads the next code up, whatever order the rows were stored in.
+    <Fact>
+    Public Sub TipoDeArrecadacaoProximo()
+        DatabaseFixture.Scalar("delete from tb_tipo_arrecadacao where codigo > 90; insert into tb_tipo_arrecadacao (codigo, tipo) values (91, 'A'), (93, 'C'), (92, 'B')")
+        Dim f = Forms.FrmTipoArrecadacao
+        f.Show()
+        f.TxtCodigo.Text = "91"
+        f.BtProximo.PerformClick()
+        Assert.Equal("92", f.TxtCodigo.Text)
+        f.Close()
+    End Sub
+
 End Class
