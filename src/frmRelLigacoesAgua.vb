@@ -473,6 +473,7 @@ Public Class frmRelLigacoesAgua
             CmbCategoria.DisplayMember = "descricao"
             CmbCategoria.ValueMember = "codigo"
         Catch ex As Exception
+            MsgBox("Erro ao carregar categorias: " & ex.Message)
         End Try
 
     End Sub
