@@ -406,6 +406,7 @@ Public Class frmRelLigacoesAgua
 
 
         Catch ex As Exception
+            MsgBox("Erro ao carregar categorias: " & ex.Message)
         End Try
     End Sub
 
