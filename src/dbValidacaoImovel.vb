@@ -2665,8 +2665,8 @@ Public Class dbValidacaoImovel
     End Function
 
     ''' <summary>
-    ''' A blank CIB changes nothing. Errors are rethrown wrapped, and RegistrarLogImovel catches
-    ''' them.
+    ''' A blank CIB changes nothing. Errors are rethrown wrapped, and RegistrarLogImovel passes them
+    ''' on to ProcessarRetornos, which counts the property as an error.
     ''' </summary>
     Private Sub AtualizarCibCadastroIptu(
     exercicio As Integer,
