@@ -80,6 +80,10 @@ Partial Public Class dbSimulacaoAtu
                     ' wtotal_grid_* arguments are still 0 here, since nothing in this method
                     ' changes them.
                     consulta = AtualizaValoresSeq(wsistema, wcadastro, wano, wmes, wparcela, wcddivida_item, wcdsubdivida_item, wvalor, wcorrigido, wdesconto, wjuros, wmulta, wcorrecao, 0, whonorario, wtotal_grid_base, wtotal_grid_multa, wtotal_grid_correcao)
+                    If consulta <> "" Then
+                        conn_temp.Close()
+                        Return "Erro"
+                    End If
 
                 End If
             Next
@@ -234,6 +238,10 @@ Partial Public Class dbSimulacaoAtu
                     ' One call per selected row. Each call gets its own system and property,
                     ' because these rows may belong to different properties.
                     consulta = AtualizaValoresSeq(wsistema, wcadastro, wano, wmes, wparcela, wcddivida_item, wcdsubdivida_item, wvalor, wcorrigido, wdesconto, wjuros, wmulta, wcorrecao, 0, whonorario, wtotal_grid_base, wtotal_grid_multa, wtotal_grid_correcao)
+                    If consulta <> "" Then
+                        conn_temp.Close()
+                        Return "Erro"
+                    End If
 
                 End If
             Next
