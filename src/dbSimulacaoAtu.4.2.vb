@@ -79,6 +79,10 @@ Partial Public Class dbSimulacaoAtu
                     wdesconto = row.Cells("desconto").Value
                     whonorario = row.Cells("honorario").Value
                     retorno = AtualizaValoresSeq(wsistema, wcadastro, wano, wmes, wparcela, wcddivida, wcdsubdivida, wvalor, wcorrigido, wdesconto, wjuros, wmulta, wcorrecao, 0, whonorario, wcorrecao_original, wmulta_original, wjuros_original)
+                    If retorno <> "" Then
+                        conn_temp.Close()
+                        Return "Erro"
+                    End If
                 End If
             Next
 
@@ -219,6 +223,10 @@ Partial Public Class dbSimulacaoAtu
                     w_retorno = AtualizaValoresSeq(wsistema, wcadastro, wano, wmes, _
                                                    wparcela, wcddivida_trib, wcdsubdivida_trib, wvalor, _
                                                    wcorrigido, wdesconto, wjuros, wmulta, wcorrecao, 0, whonorario, wcorrecao_original, wmulta_original, wjuros_original)
+                    If w_retorno <> "" Then
+                        conn_temp.Close()
+                        Return "Erro"
+                    End If
 
                 End If
             Next
