@@ -60,8 +60,8 @@ Public Class dbTipoArrecadacao
 
     ''' <summary>
     ''' Loads the record with the lowest codigo into the form. ExecuteScalar returns the first
-    ''' column of the first row, so ascending order picks the smallest code. Exceptions are
-    ''' swallowed, so on failure the form keeps whatever it showed.
+    ''' column of the first row, so ascending order picks the smallest code. An error is shown in
+    ''' a message box.
     ''' </summary>
     Public Sub MovePrimeiro()
         Dim count As Integer
@@ -93,7 +93,7 @@ Public Class dbTipoArrecadacao
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -127,7 +127,7 @@ Public Class dbTipoArrecadacao
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -162,7 +162,7 @@ Public Class dbTipoArrecadacao
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -196,6 +196,7 @@ Public Class dbTipoArrecadacao
                 CadSis.conn.Close()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
