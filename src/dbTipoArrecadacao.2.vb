@@ -52,7 +52,7 @@ Public Class dbTipoArrecadacao
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -75,7 +75,7 @@ Public Class dbTipoArrecadacao
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -97,7 +97,7 @@ Public Class dbTipoArrecadacao
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -117,7 +117,7 @@ Public Class dbTipoArrecadacao
                 conn.Close()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -238,7 +238,7 @@ Public Class dbTipoArrecadacao
         dta.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
         dta.Fill(dtb)
         ' Rows(0) throws when no row has this codigo. The move methods call this inside their own
-        ' Try, so that error ends silently there.
+        ' Try, which shows that error.
         Dim dtr As DataRow = dtb.Tables(0).Rows(0)
 
         With FrmTipoArrecadacao
@@ -380,6 +380,7 @@ Public Class dbTipoArrecadacao
             FrmTipoArrecadacao.CmbBanco.DisplayMember = "nomeadd"
             FrmTipoArrecadacao.CmbBanco.ValueMember = "id"
         Catch ex As Exception
+            MsgBox("Erro ao carregar os bancos: " & ex.Message)
         End Try
     End Sub
 End Class
