@@ -224,6 +224,7 @@ Public Class FrmMaioresDevedores
                     wperiodo = "Período: 01/01/" & Me.TxtAno.Text
                 End If
                 If Me.TxtAnoFin.Text <> "" Then
+                    If wperiodo = "" Then wperiodo = "Período:"
                     wperiodo = Trim(wperiodo & " até 31/12/" & Me.TxtAnoFin.Text)
                 End If
 
