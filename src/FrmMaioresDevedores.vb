@@ -265,11 +265,12 @@ Public Class FrmMaioresDevedores
                 End If
                 ' The period text joins "Período: 01/01/" plus Ano Ini. with "até 31/12/" plus Ano
                 ' Fin., with a space between them. If only Ano Fin. is filled, the text
-                ' starts at "até".
+                ' starts at "Período: até".
                 If TxtAno.Text <> "" Then
                     divida = "Período: 01/01/" & TxtAno.Text
                 End If
                 If TxtAnoFin.Text <> "" Then
+                    If divida = "" Then divida = "Período:"
                     divida = Trim(divida & " até 31/12/" & TxtAnoFin.Text)
                 End If
                 If chdivida.Checked = False Then
