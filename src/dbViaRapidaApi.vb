@@ -75,8 +75,9 @@ Public Class dbViaRapidaApi
                     End If
                     Dim transacao As SqlTransaction = CadSis.conn.BeginTransaction()
                     Dim retornoDataExclusao As Integer = SetDataExclusao(transacao)
+                    If retornoDataExclusao < 0 Then Return -1
 
-                    ' The new row is inserted only after at least one row was retired. On 0 or -1
+                    ' The new row is inserted only after at least one row was retired. On 0
                     ' nothing is written and 0 is returned. Both run in one transaction: an insert
                     ' that fails is rolled back with the retiring when the connection closes.
                     If retornoDataExclusao > 0 Then
