@@ -49,7 +49,7 @@ Public Class dbViaRapidaApi
             Return _config
 
         Catch ex As Exception
-            ' Any error returns Nothing, the same result as having no active row.
+            ' Any error returns Nothing, as having no active row does; the flag tells the two apart.
             _falhaCarregar = True
             conn.Close()
             Return Nothing
