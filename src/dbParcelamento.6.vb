@@ -369,41 +369,37 @@ Partial Public Class dbParcelamento
         Dim sql As New SqlCommand("", conn_temp)
         Dim so As New SqlCommand("", conn_temp)
         Dim wcont As Integer = 0
-        Try
-            With so
-                ' The existence check runs on a separate command because it needs only @tributo,
-                ' while the write needs every parameter.
-                .CommandText = "Select count(*) from #temp_tributos where tributo = @tributo"
-                .Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
-                wcont = .ExecuteScalar
-            End With
-            With sql
-                ' The first amount for a tax inserts a row, and each later one adds into every
-                ' column of that row.
-                If wcont = 0 Then
-                    .CommandText = "insert into #temp_tributos(tributo,valor,valorcorrigido,correcao_parcelamento,multa_parcelamento,juros_parcelamento,desconto_parcelamento,honorario_parcelamento) values (@tributo,@valor,@valorcorrigido,@correcao_parcelamento,@multa_parcelamento,@juros_parcelamento,@desconto_parcelamento,@honorario_parcelamento)"
-                Else
-                    .CommandText = "update #temp_tributos set valor = valor + @valor,valorcorrigido = valorcorrigido + @valorcorrigido,correcao_parcelamento = correcao_parcelamento + @correcao_parcelamento,multa_parcelamento = multa_parcelamento + @multa_parcelamento,juros_parcelamento = juros_parcelamento + @juros_parcelamento,desconto_parcelamento = desconto_parcelamento + @desconto_parcelamento,honorario_parcelamento = honorario_parcelamento + @honorario_parcelamento where tributo = @tributo"
-                End If
-                ' The same parameter set serves both the insert and the update, since each names
-                ' every column by parameter.
-                .Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
-                .Parameters.Add("@valor", SqlDbType.Decimal).Value = valor
-                .Parameters.Add("@valorcorrigido", SqlDbType.Decimal).Value = valorcorrigido
-                .Parameters.Add("@correcao_parcelamento", SqlDbType.Decimal).Value = correcao_parcelamento
-                .Parameters.Add("@multa_parcelamento", SqlDbType.Decimal).Value = multa_parcelamento
-                .Parameters.Add("@juros_parcelamento", SqlDbType.Decimal).Value = juros_parcelamento
-                .Parameters.Add("@desconto_parcelamento", SqlDbType.Decimal).Value = desconto_parcelamento
-                .Parameters.Add("@honorario_parcelamento", SqlDbType.Decimal).Value = honorario_parcelamento
-                ' Runs on conn_temp without opening it, so it relies on the connection
-                ' CriarTempTributos used; errors are passed on to the caller, so totals are
-                ' never left short without notice.
-                .Connection = conn_temp
-                .ExecuteNonQuery()
-            End With
-        Catch ex As Exception
-            Throw
-        End Try
+        With so
+            ' The existence check runs on a separate command because it needs only @tributo,
+            ' while the write needs every parameter.
+            .CommandText = "Select count(*) from #temp_tributos where tributo = @tributo"
+            .Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
+            wcont = .ExecuteScalar
+        End With
+        With sql
+            ' The first amount for a tax inserts a row, and each later one adds into every
+            ' column of that row.
+            If wcont = 0 Then
+                .CommandText = "insert into #temp_tributos(tributo,valor,valorcorrigido,correcao_parcelamento,multa_parcelamento,juros_parcelamento,desconto_parcelamento,honorario_parcelamento) values (@tributo,@valor,@valorcorrigido,@correcao_parcelamento,@multa_parcelamento,@juros_parcelamento,@desconto_parcelamento,@honorario_parcelamento)"
+            Else
+                .CommandText = "update #temp_tributos set valor = valor + @valor,valorcorrigido = valorcorrigido + @valorcorrigido,correcao_parcelamento = correcao_parcelamento + @correcao_parcelamento,multa_parcelamento = multa_parcelamento + @multa_parcelamento,juros_parcelamento = juros_parcelamento + @juros_parcelamento,desconto_parcelamento = desconto_parcelamento + @desconto_parcelamento,honorario_parcelamento = honorario_parcelamento + @honorario_parcelamento where tributo = @tributo"
+            End If
+            ' The same parameter set serves both the insert and the update, since each names
+            ' every column by parameter.
+            .Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
+            .Parameters.Add("@valor", SqlDbType.Decimal).Value = valor
+            .Parameters.Add("@valorcorrigido", SqlDbType.Decimal).Value = valorcorrigido
+            .Parameters.Add("@correcao_parcelamento", SqlDbType.Decimal).Value = correcao_parcelamento
+            .Parameters.Add("@multa_parcelamento", SqlDbType.Decimal).Value = multa_parcelamento
+            .Parameters.Add("@juros_parcelamento", SqlDbType.Decimal).Value = juros_parcelamento
+            .Parameters.Add("@desconto_parcelamento", SqlDbType.Decimal).Value = desconto_parcelamento
+            .Parameters.Add("@honorario_parcelamento", SqlDbType.Decimal).Value = honorario_parcelamento
+            ' Runs on conn_temp without opening it, so it relies on the connection
+            ' CriarTempTributos used; errors are passed on to the caller, so totals are
+            ' never left short without notice.
+            .Connection = conn_temp
+            .ExecuteNonQuery()
+        End With
     End Sub
 
 End Class
