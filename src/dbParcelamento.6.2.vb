@@ -159,33 +159,27 @@ Partial Public Class dbParcelamento
 
         Dim cont As Integer = 0
 
-        Try
+        ctrl.CommandText = "Select count(*) from #temp_tributos where tributo = @tributo"
+        ctrl.Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
+        cont = ctrl.ExecuteScalar
 
-            ctrl.CommandText = "Select count(*) from #temp_tributos where tributo = @tributo"
-            ctrl.Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
-            cont = ctrl.ExecuteScalar
+        If cont = 0 Then
+            cmd.CommandText = "insert into #temp_tributos(tributo,valor,valorcorrigido,correcao_parcelamento,multa_parcelamento,juros_parcelamento,desconto_parcelamento,honorario_parcelamento) values (@tributo,@valor,@valorcorrigido,@correcao_parcelamento,@multa_parcelamento,@juros_parcelamento,@desconto_parcelamento,@honorario_parcelamento)"
+        Else
+            cmd.CommandText = "update #temp_tributos set valor = valor + @valor,valorcorrigido = valorcorrigido + @valorcorrigido,correcao_parcelamento = correcao_parcelamento + @correcao_parcelamento,multa_parcelamento = multa_parcelamento + @multa_parcelamento,juros_parcelamento = juros_parcelamento + @juros_parcelamento,desconto_parcelamento = desconto_parcelamento + @desconto_parcelamento,honorario_parcelamento = honorario_parcelamento + @honorario_parcelamento where tributo = @tributo"
+        End If
 
-            If cont = 0 Then
-                cmd.CommandText = "insert into #temp_tributos(tributo,valor,valorcorrigido,correcao_parcelamento,multa_parcelamento,juros_parcelamento,desconto_parcelamento,honorario_parcelamento) values (@tributo,@valor,@valorcorrigido,@correcao_parcelamento,@multa_parcelamento,@juros_parcelamento,@desconto_parcelamento,@honorario_parcelamento)"
-            Else
-                cmd.CommandText = "update #temp_tributos set valor = valor + @valor,valorcorrigido = valorcorrigido + @valorcorrigido,correcao_parcelamento = correcao_parcelamento + @correcao_parcelamento,multa_parcelamento = multa_parcelamento + @multa_parcelamento,juros_parcelamento = juros_parcelamento + @juros_parcelamento,desconto_parcelamento = desconto_parcelamento + @desconto_parcelamento,honorario_parcelamento = honorario_parcelamento + @honorario_parcelamento where tributo = @tributo"
-            End If
+        cmd.Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
+        cmd.Parameters.Add("@valor", SqlDbType.Decimal).Value = valor
+        cmd.Parameters.Add("@valorcorrigido", SqlDbType.Decimal).Value = valorcorrigido
+        cmd.Parameters.Add("@correcao_parcelamento", SqlDbType.Decimal).Value = correcao_parcelamento
+        cmd.Parameters.Add("@multa_parcelamento", SqlDbType.Decimal).Value = multa_parcelamento
+        cmd.Parameters.Add("@juros_parcelamento", SqlDbType.Decimal).Value = juros_parcelamento
+        cmd.Parameters.Add("@desconto_parcelamento", SqlDbType.Decimal).Value = desconto_parcelamento
+        cmd.Parameters.Add("@honorario_parcelamento", SqlDbType.Decimal).Value = honorario_parcelamento
 
-            cmd.Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
-            cmd.Parameters.Add("@valor", SqlDbType.Decimal).Value = valor
-            cmd.Parameters.Add("@valorcorrigido", SqlDbType.Decimal).Value = valorcorrigido
-            cmd.Parameters.Add("@correcao_parcelamento", SqlDbType.Decimal).Value = correcao_parcelamento
-            cmd.Parameters.Add("@multa_parcelamento", SqlDbType.Decimal).Value = multa_parcelamento
-            cmd.Parameters.Add("@juros_parcelamento", SqlDbType.Decimal).Value = juros_parcelamento
-            cmd.Parameters.Add("@desconto_parcelamento", SqlDbType.Decimal).Value = desconto_parcelamento
-            cmd.Parameters.Add("@honorario_parcelamento", SqlDbType.Decimal).Value = honorario_parcelamento
-
-            cmd.Connection = conn_temp
-            cmd.ExecuteNonQuery()
-
-        Catch ex As Exception
-            Throw
-        End Try
+        cmd.Connection = conn_temp
+        cmd.ExecuteNonQuery()
 
     End Sub
 
