@@ -721,7 +721,6 @@ Public Class dbPixControle
                 'fecha
                 reader.Close()
                 dataStream.Close()
-                response.Close()
                 End Using
             Catch ex As WebException
                 If ex.Response IsNot Nothing Then ex.Response.Close()
