@@ -620,7 +620,6 @@ Public Class dbPixControle
                 End If
                 reader.Close()
                 responseStream.Close()
-                response.Close()
                 End Using
             Catch ex As Net.WebException
                 If ex.Response IsNot Nothing Then ex.Response.Close()
