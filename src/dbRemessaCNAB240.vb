@@ -7,7 +7,6 @@ Public Class dbRemessaCNAB240
     Private wkValorTotalTitulo As Decimal = 0
     Private wkQuantidadeTitulo As Double = 0
     Private wkExercicioCadastro As Integer = 0
-    Private wkNumeroLote As Integer = 1
 
     Public Sub New()
         objUtils = New Utils
@@ -495,8 +494,7 @@ Public Class dbRemessaCNAB240
             wtotregistro = wtotregistro + ds.Tables(0).Rows.Count
             For Each row As DataRow In ds.Tables(0).Rows
                 If wtitulo > 88888 Then
-                    wkNumeroLote = wlote
-                    wtrailerlote = RegistroTrailerLote240(wbanco, wtitulo, wkValorTotalTitulo, wkQuantidadeTitulo)
+                    wtrailerlote = RegistroTrailerLote240(wbanco, wtitulo, wkValorTotalTitulo, wkQuantidadeTitulo, wlote)
                     witem = witem + 1
                     objwriter.WriteLine(wtrailerlote)
 
@@ -687,8 +685,7 @@ Public Class dbRemessaCNAB240
         If (wbanco = "104" Or wbanco = "001" Or wbanco = "237") Then
             wtitulo = wtitulo + 1
         End If
-        wkNumeroLote = wlote
-        wtrailerlote = RegistroTrailerLote240(wbanco, wtitulo, wkValorTotalTitulo, wkQuantidadeTitulo)
+        wtrailerlote = RegistroTrailerLote240(wbanco, wtitulo, wkValorTotalTitulo, wkQuantidadeTitulo, wlote)
         witem = witem + 1
         objwriter.WriteLine(wtrailerlote)
         witem = witem + 1
@@ -2491,7 +2488,7 @@ Public Class dbRemessaCNAB240
         Return wCnpj
     End Function
 
-    Public Function RegistroTrailerLote240(ByVal banco As String, ByVal qtd_reg_lote As Double, ByVal vlr_total_titulos As Decimal, ByVal qtd_titulo As Double)
+    Public Function RegistroTrailerLote240(ByVal banco As String, ByVal qtd_reg_lote As Double, ByVal vlr_total_titulos As Decimal, ByVal qtd_titulo As Double, ByVal numero_lote As String)
         Dim wlinha As String = ""
 
         If Len(banco) = 3 Then
@@ -2501,7 +2498,7 @@ Public Class dbRemessaCNAB240
         End If
 
         wlinha = banco
-        Dim wlote As String = CStr(wkNumeroLote).PadLeft(4, "0"c)
+        Dim wlote As String = numero_lote.PadLeft(4, "0"c)
         wlinha &= wlote
         Dim wreg As String = "5"
         wlinha &= wreg
