@@ -279,7 +279,6 @@ Public Class dbRetornoRemessa
                         ' DoEvents lets the form repaint and respond while large files are read.
                         My.Application.DoEvents()
                     Loop
-                    ler.Close()
                     ' The Double is converted to text for the return value, which is never one of
                     ' the error messages.
                     wkMsg = wkBaixados
@@ -356,7 +355,6 @@ Public Class dbRetornoRemessa
                         lerstring = ler.ReadLine
                         My.Application.DoEvents()
                     Loop
-                    ler.Close()
                     wkMsg = wkBaixados
                     My.Application.DoEvents()
                 End If
