@@ -280,7 +280,6 @@ Public Class dbRetornoRemessa
                         ' long files.
                         My.Application.DoEvents()
                     Loop
-                    reader.Close()
                     ' geraarquivo counts the titles saved, so a completed import returns a number.
                     ' Errors return message text, and a missing file returns an empty string.
                     msg = geraarquivo
@@ -359,7 +358,6 @@ Public Class dbRetornoRemessa
                         linha = reader.ReadLine()
                         My.Application.DoEvents()
                     Loop
-                    reader.Close()
                     msg = geraarquivo
                     My.Application.DoEvents()
                 End If
