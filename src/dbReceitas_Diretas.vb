@@ -123,10 +123,6 @@ Public Class dbReceitas_Diretas
             cmd.Parameters.Add("@contribuinte1", SqlDbType.BigInt).Value = contribuinte
             cmd.Parameters.Add("@ano1", SqlDbType.Int).Value = ano
             cmd.Parameters.Add("@mes1", SqlDbType.Int).Value = mes
-            cmd.Connection = conn
-            If conn.State = ConnectionState.Closed Then
-                conn.Open()
-            End If
             cmd.ExecuteNonQuery()
             trans.Commit()
         Catch
