@@ -524,10 +524,8 @@ NovaBaixa:
                             ' the first selected row, even when that correcao is negative.
                             DifValor = DifValor * (-1)
                             If DifValor <> 0 Then
-                                If DifValor > 0 Then
-                                    Listemns.Cells("correcao").Value = CDec(Listemns.Cells("correcao").Value) + DifValor
-                                    DifValor = 0
-                                End If
+                                Listemns.Cells("correcao").Value = CDec(Listemns.Cells("correcao").Value) + DifValor
+                                DifValor = 0
                             End If
                         End If
                         ' corrigido is recomputed only for rows visited while some residue
