@@ -497,10 +497,8 @@ Partial Public Class dbSimulacaoAtu
                             ' selected row, even when its correcao is negative.
                             diferenca = diferenca * -1
                             If diferenca <> 0 Then
-                                If diferenca > 0 Then
-                                    drgrid.Cells("correcao").Value = CDec(drgrid.Cells("correcao").Value) + diferenca
-                                    diferenca = 0
-                                End If
+                                drgrid.Cells("correcao").Value = CDec(drgrid.Cells("correcao").Value) + diferenca
+                                diferenca = 0
                             End If
                         End If
                         ' The row total is rebuilt after each adjustment, so the next
