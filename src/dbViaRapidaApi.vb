@@ -75,7 +75,6 @@ Public Class dbViaRapidaApi
                     End If
                     Dim transacao As SqlTransaction = CadSis.conn.BeginTransaction()
                     Dim retornoDataExclusao As Integer = SetDataExclusao(transacao)
-                    If retornoDataExclusao < 0 Then Return -1
 
                     ' The new row is inserted only after at least one row was retired. On 0
                     ' nothing is written and 0 is returned. Both run in one transaction: an insert
@@ -175,13 +174,9 @@ Public Class dbViaRapidaApi
     End Function
 
     Private Function SetDataExclusao(transacao As SqlTransaction) As Integer
-        Try
-            Using udtComando As SqlCommand = New SqlCommand("Update viarapida_config SET data_exclusao = @data_exclusao WHERE data_exclusao IS NULL", CadSis.conn, transacao)
-                udtComando.Parameters.Add("@data_exclusao", SqlDbType.DateTime).Value = DateTime.Now
-                Return udtComando.ExecuteNonQuery()
-            End Using
-        Catch ex As Exception
-            Return -1
-        End Try
+        Using udtComando As SqlCommand = New SqlCommand("Update viarapida_config SET data_exclusao = @data_exclusao WHERE data_exclusao IS NULL", CadSis.conn, transacao)
+            udtComando.Parameters.Add("@data_exclusao", SqlDbType.DateTime).Value = DateTime.Now
+            Return udtComando.ExecuteNonQuery()
+        End Using
     End Function
 End Class
