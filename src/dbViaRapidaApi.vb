@@ -46,8 +46,6 @@ Public Class dbViaRapidaApi
                     Next
                 End If
             End Using
-
-            CadSis.conn.Close()
         Catch ex As Exception
             ' Any error returns Nothing, the same as when no active row exists; the flag lets
             ' SalvarConfiguracao tell the two apart.
@@ -96,7 +94,6 @@ Public Class dbViaRapidaApi
 
                         retorno = udtComando.ExecuteNonQuery()
                         transacao.Commit()
-                        CadSis.conn.Close()
                     End If
                 Else
                     Dim udtComando As SqlCommand = New SqlCommand("UPDATE viarapida_config SET usuario = @usuario, senha = @senha, url_token = @url_token, url_inscricao = @url_inscricao, url_consulta = @url_consulta, url_analise = @url_analise, user_criacao = @user_criacao, data = @data WHERE id = @id", CadSis.conn)
@@ -117,7 +114,6 @@ Public Class dbViaRapidaApi
                     End If
 
                     retorno = udtComando.ExecuteNonQuery()
-                    CadSis.conn.Close()
                 End If
             Else
                 Dim udtComando As SqlCommand = New SqlCommand("INSERT INTO viarapida_config (usuario, senha, url_token, url_inscricao, url_consulta, url_analise, user_criacao, data) VALUES (@usuario, @senha, @url_token, @url_inscricao, @url_consulta, @url_analise, @user_criacao, @data)", CadSis.conn)
@@ -135,7 +131,6 @@ Public Class dbViaRapidaApi
                 End If
 
                 retorno = udtComando.ExecuteNonQuery()
-                CadSis.conn.Close()
             End If
 
             ' This is the affected row count: 1 when one row is written, 0 when nothing is
@@ -163,7 +158,6 @@ Public Class dbViaRapidaApi
             End If
 
             retorno = udtComando.ExecuteNonQuery()
-            CadSis.conn.Close()
 
             Return retorno
         Catch ex As Exception
