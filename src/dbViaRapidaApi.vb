@@ -88,10 +88,6 @@ Public Class dbViaRapidaApi
                         udtComando.Parameters.Add("@user_criacao", SqlDbType.Int).Value = config.user_criacao
                         udtComando.Parameters.Add("@data", SqlDbType.DateTime).Value = DateTime.Now
 
-                        If CadSis.conn.State = ConnectionState.Closed Then
-                            CadSis.conn.Open()
-                        End If
-
                         retorno = udtComando.ExecuteNonQuery()
                         transacao.Commit()
                     End If
