@@ -95,8 +95,6 @@ Public Class dbViaRapidaApi
                         response = cmd.ExecuteNonQuery()
                         transacao.Commit()
 
-                        conn.Close()
-
                     End If
                     conn.Close()
 
