@@ -88,10 +88,6 @@ Public Class dbViaRapidaApi
                         cmd.Parameters.Add("@user_criacao", SqlDbType.Int).Value = config.user_criacao
                         cmd.Parameters.Add("@data", SqlDbType.DateTime).Value = Date.Now
 
-                        If (conn.State = ConnectionState.Closed) Then
-                            conn.Open()
-                        End If
-
                         response = cmd.ExecuteNonQuery()
                         transacao.Commit()
 
