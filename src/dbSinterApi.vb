@@ -89,10 +89,6 @@ Public Class dbSinterApi
                         cmd.Parameters.Add("@clientSecret", SqlDbType.VarChar).Value = config.clientSecret
                         cmd.Parameters.Add("@data", SqlDbType.DateTime).Value = Date.Now
 
-                        If conn.State = ConnectionState.Closed Then
-                            conn.Open()
-                        End If
-
                         affectedRows = cmd.ExecuteNonQuery
                     End If
                     tran.Commit()
