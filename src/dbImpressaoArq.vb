@@ -644,7 +644,6 @@ Public Class dbImpressaoArq
             Next
             ' Closing the writer flushes the buffered text to the file; only then is the success
             ' message built.
-            sw.Close()
             End Using
             arquivo_gerado = saveFileDialog1.FileName & " gerado com sucesso!"
         End If
