@@ -657,7 +657,6 @@ Public Class dbImpressaoArq
             Next
 
             ' Closing flushes the buffered writer, and without it the end of the file is lost.
-            arquivo.Close()
             End Using
 
             '#######################################################################################################################################
