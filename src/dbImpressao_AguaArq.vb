@@ -1647,7 +1647,6 @@ Public Class dbImpressao_AguaArq
 
             Next
             ' Closing flushes the buffered lines to disk; the success text is only set after that.
-            sw.Close()
             End Using
             wret = dlg.FileName & " gerado com sucesso!"
         End If
