@@ -1702,7 +1702,6 @@ Public Class dbImpressao_AguaArq
                 ' WriteLine appends a line break, which is not part of the length checked above.
                 file.WriteLine(retorno)
             Next
-            file.Close()
             End Using
             retorno = dlgSalvar.FileName & " gerado com sucesso!"
         End If
