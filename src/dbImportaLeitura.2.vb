@@ -119,6 +119,7 @@ Public Class dbImportaLeitura
             Next
             Importar = ""
         Catch ex As Exception
+            conn.Close()
             Importar = "Erro"
         End Try
 
@@ -218,12 +219,10 @@ Public Class dbImportaLeitura
         cmd.Parameters.Add("@leitura_anterior", SqlDbType.Int).Value = leitura_anterior
         cmd.Parameters.Add("@total_dias", SqlDbType.Int).Value = total_dias
         If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
-        Try
-            cmd.ExecuteNonQuery()
-        Finally
-            ' The connection is closed after every row, so each row opens it again.
-            CadSis.conn.Close()
-        End Try
+        cmd.ExecuteNonQuery()
+
+        ' The connection is closed after every row, so each row opens it again.
+        CadSis.conn.Close()
     End Sub
 
     Public Sub Grava(ano_referencia As Integer, mes_referencia As Integer, leiturista As Integer, caminho As String, erro_importacao As String)
