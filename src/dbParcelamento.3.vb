@@ -115,10 +115,8 @@ Partial Public Class dbParcelamento
                             'mvalortemp * -1 dava erro pq n multiplicava geral
                             mvalortemp = CDec(mvalortemp * -1)
                             If mvalortemp <> 0 Then
-                                If mvalortemp > 0 Then
-                                    dw.Cells("correcao").Value = CDec(dw.Cells("correcao").Value) + mvalortemp
-                                    mvalortemp = 0
-                                End If
+                                dw.Cells("correcao").Value = CDec(dw.Cells("correcao").Value) + mvalortemp
+                                mvalortemp = 0
                             End If
                         End If
                         dw.Cells("corrigido").Value = CDec(dw.Cells("valor").Value) + CDec(dw.Cells("correcao").Value) + CDec(dw.Cells("multa").Value) + CDec(dw.Cells("juros").Value)
