@@ -126,10 +126,8 @@ nv0:
 
                             If diferenca <> 0 Then
 
-                                If diferenca > 0 Then
-                                    item.Cells("correcao").Value = item.Cells("correcao").Value + diferenca
-                                    diferenca = 0
-                                End If
+                                item.Cells("correcao").Value = item.Cells("correcao").Value + diferenca
+                                diferenca = 0
                             End If
 
                         End If
