@@ -339,12 +339,11 @@ Public Class dbNotaEletronica_Senha_Prestador
             cmd2.ExecuteNonQuery()
             cmd2.Dispose()
 
-            conn_internet.Close()
             Return ""
         Catch ex As Exception
             Return "Erro: " & ex.Message
         Finally
-            If conn_internet.State <> ConnectionState.Closed Then conn_internet.Close()
+            conn_internet.Close()
         End Try
     End Function
     Function contar_fr_usuario(ByVal cpfcnpj As String)
