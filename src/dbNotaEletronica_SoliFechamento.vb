@@ -738,7 +738,7 @@ Public Class dbNotaEletronica_SoliFechamento
 
                 ' Records the linked documents locally while their web status is still 0, before
                 ' the update below changes it.
-                If GravaNotasFaturadas(wid, wtipo, cpfcnpj, wnossonumero) <> "" Then Throw New Exception("Erro GravaNotasFaturadas")
+                If GravaNotasFaturadas(wid, wtipo, cpfcnpj, wnossonumero) <> "" Then Return "Erro Rotina Fechamento"
 
                 Dim cmd_2 As MySqlCommand
                 cmd_2 = New MySqlCommand("", conn_internet)
@@ -921,7 +921,7 @@ Public Class dbNotaEletronica_SoliFechamento
                 cmd.Dispose()
                 ' Logs the slip on the local SQL Server with 'solicitacao web' as the note number
                 ' and the request id.
-                If GravaBoletos(cpfcnpj, WIdTipoArrecadacao, WVencimento, wvalor_total, wnossonumero, parcela, wtipo, "solicitacao web", wid) <> "" Then Throw New Exception("Erro GravaBoletos")
+                If GravaBoletos(cpfcnpj, WIdTipoArrecadacao, WVencimento, wvalor_total, wnossonumero, parcela, wtipo, "solicitacao web", wid) <> "" Then Return "Erro Rotina Fechamento"
             Else
                 MsgBox("Erro no Cpf/Cnpj: " & cpfcnpj & " problemas no cadastro ou código do contribuinte!")
                 Return ""
