@@ -840,7 +840,7 @@ proximo:
 
         Catch ex As Exception
 
-            If conn_internet.State <> ConnectionState.Closed Then conn_internet.Close()
+            conn_internet.Close()
             Return "Erro"
 
         End Try
