@@ -177,13 +177,10 @@ Partial Public Class NfseTests
     ' Atualizar Dados Fiscais of a provider with no fiscal register says so instead of failing.
     <Fact>
     Public Sub DadosFiscaisSemCadastroFiscal()
-        Dim f As New FrmNfseAlteracao
-        Try
+        Using f As New FrmNfseAlteracao
             f.txtPrestadorDoc.Text = "12345678000100"
             Assert.Equal({"Dados fiscais não encontrados para o prestador"}, Caixas(Sub() Evento(f, "btnAtualizarDadosFiscais_Click_1")))
-        Finally
-            f.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class
