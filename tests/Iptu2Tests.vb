@@ -595,10 +595,11 @@ Public Class Iptu2Tests
         Exec("delete from tb_itbi where cadastro = 810003; insert into tb_itbi (tipo_itbi, cadastro, natureza_transacao, contribuinte_vendedor, contribuinte_comprador, " &
              "tipo_financiamento, data_transacao, tipo_instrumento, totalidade_imovel, intermediacao, matricula, hectares) values (0, 810003, 1, 8102, 8103, 0, '2081-06-15', 1, 1, 1, 'M-81', 1250.5)")
         Forms.FrmItbi.Show()
-        Call New dbItbi().Carregar(Valor("select max(numero_guia) from tb_itbi where cadastro = 810003"))
+        Dim guia = Valor("select max(numero_guia) from tb_itbi where cadastro = 810003")
+        Call New dbItbi().Carregar(guia)
         Assert.Equal({#2081-06-15#, "M-81", "1.250,500000"}, {Forms.FrmItbi.TxtData_Transacao.Value, Forms.FrmItbi.TxtMatricula.Text, Forms.FrmItbi.TxtHectares.Text})
         ' The search by its number lists it too, though nothing of it is posted yet.
-        Call New dbItbi().AlimentaGrid(Forms.FrmItbi.DtGrid, CStr(Valor("select max(numero_guia) from tb_itbi where cadastro = 810003")), "")
+        Call New dbItbi().AlimentaGrid(Forms.FrmItbi.DtGrid, CStr(guia), "")
         Assert.Equal(1, Forms.FrmItbi.DtGrid.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         Forms.FrmItbi.Close()
     End Sub
