@@ -350,6 +350,11 @@ Public Class Iptu1Tests
         End Try
     End Sub
 
+    ''' <summary>Types text into the find box of a grid's view, which filters its rows.</summary>
+    Private Shared Sub Procurar(grade As Control, texto As String)
+        grade.Controls.Cast(Of Control).SelectMany(Function(h) h.Controls.Cast(Of Control)).SelectMany(Function(p) p.Controls.OfType(Of TextBox)).First().Text = texto
+    End Sub
+
     ' SINTER code mapping: a code picked for a row whose stored mapping is inactive is saved active;
     ' a pick the find text hides is saved too; an inactive mapping left blank stays stored.
     <Fact>
@@ -363,7 +368,7 @@ Public Class Iptu1Tests
         Dim linha = Function(codigo As Integer) Enumerable.Range(0, vista.RowCount).First(Function(i) CInt(vista.GetRowCellValue(i, "codigoId")) = codigo)
         vista.SetRowCellValue(linha(9191), "codigoNovoId", 2)
         vista.SetRowCellValue(linha(9192), "codigoNovoId", 7)
-        f.imovelGridControl.Controls.Cast(Of Control).SelectMany(Function(h) h.Controls.Cast(Of Control)).SelectMany(Function(p) p.Controls.OfType(Of TextBox)).First().Text = "9193"
+        Procurar(f.imovelGridControl, "9193")
         Mensagens(Sub() f.btnSalvar.PerformClick())
         Assert.Equal(1, N("select count(*) from tb_depara_codigo where codigo_antigo = 9191 and codigo_novo = 2 and ativo = 1"))
         Assert.Equal(1, N("select count(*) from tb_depara_codigo where codigo_antigo = 9192 and codigo_novo = 7 and ativo = 1"))
@@ -378,7 +383,7 @@ Public Class Iptu1Tests
         Dim f = Forms.FrmValidacaoLogradouro, vista = f.logradouroGridView
         f.Show()
         vista.SetRowCellValue(Enumerable.Range(0, vista.RowCount).First(Function(i) CInt(vista.GetRowCellValue(i, "codigo")) = 9194), "tipo", "Avenida")
-        f.logradouroGridControl.Controls.Cast(Of Control).SelectMany(Function(h) h.Controls.Cast(Of Control)).SelectMany(Function(p) p.Controls.OfType(Of TextBox)).First().Text = "9195"
+        Procurar(f.logradouroGridControl, "9195")
         Mensagens(Sub() f.btnSalvar.PerformClick())
         Assert.Equal("Avenida", CStr(Scalar("select tipo from tb_logradouro where codigo = 9194")))
         f.Close()
