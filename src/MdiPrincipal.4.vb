@@ -1,3 +1,0 @@
-Partial Public Class MdiPrincipal
-    Inherits System.Windows.Forms.Form
-End Class

@@ -1,4 +1,0 @@
-Partial Class MdiPrincipal
-    Inherits System.Windows.Forms.Form
-
-End Class
