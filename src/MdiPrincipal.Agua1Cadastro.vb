@@ -1,7 +1,7 @@
 ''' <summary>
-''' Menu routines of part AGUA-1 whose screens wait on the general registers' search forms
-''' (FrmPesquisaContribuinte, FrmPesquisaLogradouro, FrmContribuinte, FrmCadastros); the rest and
-''' are in MdiPrincipal.Agua1.vb.
+''' Menu routines of the water connection register and the property import, whose screens use the
+''' general registers' search forms (FrmPesquisaContribuinte, FrmPesquisaLogradouro, FrmContribuinte,
+''' FrmCadastros); the rest are in MdiPrincipal.Agua1.vb.
 ''' </summary>
 Partial Class MdiPrincipal
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu handler of part AGUA-2 whose screen (frmRelLigacoesAgua, the connections report) waits on
+''' Menu handler of the water connections report (frmRelLigacoesAgua), whose screen uses
 ''' the taxpayer search form (FrmPesquisaContribuinte); the rest are in MdiPrincipal.Agua2.vb.
 ''' </summary>
 Partial Class MdiPrincipal

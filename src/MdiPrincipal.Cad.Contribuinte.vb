@@ -1,7 +1,5 @@
 ''' <summary>
-''' Menu routine of the taxpayer register (part CAD), apart from MdiPrincipal.Cad.vb until the
-''' screens FrmContribuinte opens (FrmCertidaoNegativa, and through FrmCadastros the register
-''' screens of the other parts) are in the build.
+''' Menu routine of the taxpayer register.
 ''' </summary>
 Partial Class MdiPrincipal
 

@@ -1,7 +1,5 @@
 ''' <summary>
-''' Menu routines of the street register and its address maintenance (part CAD), apart from
-''' MdiPrincipal.Cad.vb until the grid stand-in has OptionsBehavior.Editable/ReadOnly, which the
-''' street screen sets.
+''' Menu routines of the street register and its address maintenance.
 ''' </summary>
 Partial Class MdiPrincipal
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines and handlers of the general registers and tables (part CAD). Each opens its
+''' Menu routines and handlers of the general registers and tables. Each opens its
 ''' screen as an MDI child; the screens' data classes write into the forms' default instances, so
 ''' the default instance is the one shown.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines and handlers of the certificates (part CERT): negative and positive debt
+''' Menu routines and handlers of the certificates: negative and positive debt
 ''' certificates, for one and for several registers, the address-update certificate, the sale-value
 ''' certificates and their print, and the payment certificate. The screens' data classes write into
 ''' the forms' default instances, so the default instance is the one shown.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines of the data conversion (part CONV). Each opens its screen as an MDI child; the
+''' Menu routines of the data conversion. Each opens its screen as an MDI child; the
 ''' menu handler asks for the release password before Conversao.
 ''' </summary>
 Partial Class MdiPrincipal

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Menu routines of the cashier, settlements, movement and bank files (part CX), and the handlers
-''' of the part's menu items that had none. Each opens its screen as an MDI child; the screens'
+''' Menu routines of the cashier, settlements, movement and bank files, and the handlers
+''' of its menu items that had none. Each opens its screen as an MDI child; the screens'
 ''' data classes write into the forms' default instances, so the default instance is the one shown.
 ''' </summary>
 Partial Class MdiPrincipal

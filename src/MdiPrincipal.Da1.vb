@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines and handlers of active debt, first half (part DA-1): inclusion, cancellation,
+''' Menu routines and handlers of active debt: inclusion, cancellation,
 ''' the debt book, certificates and their reports. Each opens its screen as an MDI child; the
 ''' screens' data classes write into the forms' default instances, so the default instance is the
 ''' one shown.

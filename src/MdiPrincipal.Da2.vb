@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines and handlers of active debt, second half (part DA-2): executions (certificates
+''' Menu routines and handlers of active debt's executions (certificates
 ''' generated for court), their cancellation and taxpayer update, court processes and their costs,
 ''' debt notices and notices to owners, and the settlement of a certificate. The screens' data
 ''' classes write into the forms' default instances, so the default instance is the one shown.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines of part FIN whose screens search or register taxpayers (FrmPesquisaContribuinte,
+''' Menu routines of the financial menus whose screens search or register taxpayers (FrmPesquisaContribuinte,
 ''' FrmContribuinte). Each opens its screen as an MDI
 ''' child, the default instance that the screen's data class writes into.
 ''' </summary>

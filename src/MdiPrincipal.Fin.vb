@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Menu routines of the financial queries and maintenance, DAM, debits and credits and sundry
-''' revenue (part FIN). Each opens its screen as an MDI child; the screens' data classes write into
+''' revenue. Each opens its screen as an MDI child; the screens' data classes write into
 ''' the forms' default instances, so the default instance is the one shown.
 ''' </summary>
 Partial Class MdiPrincipal

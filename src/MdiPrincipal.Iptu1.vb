@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines of the property register, its tables and SINTER (part IPTU-1). Each opens its
+''' Menu routines of the property register, its tables and SINTER. Each opens its
 ''' screen as an MDI child. The screens' data classes write into the forms' default instances, so
 ''' the default instance is the one shown.
 ''' </summary>

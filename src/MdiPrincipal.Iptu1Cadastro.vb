@@ -1,6 +1,5 @@
 ''' <summary>
-''' Menu routines of part IPTU-1 whose screens wait on forms of other parts (the property register
-''' and the service orders); MdiPrincipal.Iptu1.vb holds the rest; screens open through Abrir (MdiPrincipal.Start.vb).
+''' Menu routines of the property register and the IPTU service orders; MdiPrincipal.Iptu1.vb holds the rest; screens open through Abrir (MdiPrincipal.Start.vb).
 ''' </summary>
 Partial Class MdiPrincipal
 

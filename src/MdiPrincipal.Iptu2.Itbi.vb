@@ -1,6 +1,5 @@
 ''' <summary>
-''' Menu handlers of the ITBI screens (part IPTU-2): the guide and the kinds of transaction. They
-''' come into the build with FrmItbi, which waits for the taxpayer search (FrmPesquisaContribuinte).
+''' Menu handlers of the ITBI screens: the guide and the kinds of transaction.
 ''' </summary>
 Partial Class MdiPrincipal
 

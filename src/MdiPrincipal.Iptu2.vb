@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Menu routines and handlers of the IPTU calculation, carnês and reports, ITBI and the rural
-''' roads (part IPTU-2). Each opens its screen as an MDI child; the screens' data classes write into
+''' roads. Each opens its screen as an MDI child; the screens' data classes write into
 ''' the forms' default instances, so the default instance is the one shown.
 ''' </summary>
 Partial Class MdiPrincipal

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The main window's invoice items that reach the municipal web services or export invoices and
-''' providers (parts NFSE and NFSE-WS): the movements of issued invoices (FrmNotaEletronica_Movimentacao,
+''' providers: the movements of issued invoices (FrmNotaEletronica_Movimentacao,
 ''' whose print goes to the municipality's service), the invoice export (the issued-invoice file of
 ''' FrmExportaTSE, the one screen of the source that exports invoices)
 ''' and the export of the providers to the CNC. Screens open through Abrir (MdiPrincipal.Start.vb).

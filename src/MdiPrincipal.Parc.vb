@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines of the installment agreements (part PARC), and the handlers of the part's menu
+''' Menu routines of the installment agreements, and the handlers of its menu
 ''' items that had none. Each opens its screen as an MDI child; the screens' data classes write
 ''' into the forms' default instances, so the default instance is the one shown.
 ''' </summary>

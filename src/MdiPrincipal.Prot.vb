@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines of the protest of debt certificates (part PROT). Each opens its screen as an MDI
+''' Menu routines of the protest of debt certificates. Each opens its screen as an MDI
 ''' child; the screens' data classes write into the forms' default instances, so the default instance
 ''' is the one shown.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines of the general and accounting reports (part REL). Each opens its screen as an MDI
+''' Menu routines of the general and accounting reports. Each opens its screen as an MDI
 ''' child. The screens' data classes write into the forms' default instances, so the default
 ''' instance is the one shown.
 ''' </summary>

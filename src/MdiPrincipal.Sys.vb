@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines and handlers of the system, users and utilities (part SYS). Each opens its screen
+''' Menu routines and handlers of the system, users and utilities. Each opens its screen
 ''' as an MDI child; the screens' data classes write into the forms' default instances, so the
 ''' default instance is the one shown. Also the reminders looked up when the window opens, and the
 ''' daily backup offered when it opens and when it closes.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines of Via Rápida, Jucesp viability and RedeSim (part VR). Each opens its screen as an
+''' Menu routines of Via Rápida, Jucesp viability and RedeSim. Each opens its screen as an
 ''' MDI child. MdiPrincipal.VrCadastro.vb holds the routines whose screens use the taxpayer and
 ''' fiscal registers' data classes.
 ''' </summary>

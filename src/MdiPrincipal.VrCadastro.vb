@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines of part VR whose screens use the taxpayer and fiscal registers' data classes
+''' Menu routines of Via Rápida whose screens use the taxpayer and fiscal registers' data classes
 ''' (dbContribuinte, dbCadastro_Fiscal).
 ''' </summary>
 Partial Class MdiPrincipal
