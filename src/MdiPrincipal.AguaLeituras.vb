@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Menu routines of the water connections, readings and service orders. Each opens
 ''' its screen as an MDI child; the screens' data classes write into the forms' default instances,
-''' so the default instance is the one shown. MdiPrincipal.Agua1Cadastro.vb holds the routines whose
+''' so the default instance is the one shown. MdiPrincipal.AguaCadastroLigacao.vb holds the routines whose
 ''' screens use the general registers' search forms.
 ''' </summary>
 Partial Class MdiPrincipal

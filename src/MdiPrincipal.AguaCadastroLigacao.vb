@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Menu routines of the water connection register and the property import, whose screens use the
 ''' general registers' search forms (FrmPesquisaContribuinte, FrmPesquisaLogradouro, FrmContribuinte,
-''' FrmCadastros); the rest are in MdiPrincipal.Agua1.vb.
+''' FrmCadastros); the rest are in MdiPrincipal.AguaLeituras.vb.
 ''' </summary>
 Partial Class MdiPrincipal
 

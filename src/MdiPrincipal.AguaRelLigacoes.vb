@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Menu handler of the water connections report (frmRelLigacoesAgua), whose screen uses
-''' the taxpayer search form (FrmPesquisaContribuinte); the rest are in MdiPrincipal.Agua2.vb.
+''' the taxpayer search form (FrmPesquisaContribuinte); the rest are in MdiPrincipal.AguaFaturamento.vb.
 ''' </summary>
 Partial Class MdiPrincipal
 
