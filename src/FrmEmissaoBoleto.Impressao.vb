@@ -193,10 +193,10 @@ Partial Public Class FrmEmissaoBoleto
                         ' Margins are set on the first page only. Any further page in the template
                         ' keeps its designed margins.
                         With .Pages(0)
-                            .Margins.Top = CDec(wagua_m_topo)
-                            .Margins.Bottom = CDec(wagua_m_fundo)
-                            .Margins.Right = CDec(wagua_m_direta)
-                            .Margins.Left = CDec(wagua_m_esquerda)
+                            .Margins.Top = wagua_m_topo
+                            .Margins.Bottom = wagua_m_fundo
+                            .Margins.Right = wagua_m_direta
+                            .Margins.Left = wagua_m_esquerda
                         End With
                     End With
 
