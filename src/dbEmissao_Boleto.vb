@@ -120,7 +120,7 @@ Partial Public Class dbEmissao_Boleto
                 ' negative values are left out, while zero values are kept.
                 comando = "Select finan.*,agua.parcelamento_valor from tb_cadastro_financeiro as finan inner join tb_impressao_agua as agua on finan.sistema=agua.sistema and finan.seqsistema=agua.seqsistema and finan.ano=agua.ano and finan.mes=agua.mes and finan.parcela=agua.parcela and finan.cddivida=agua.cddivida and finan.cdsubdivida=agua.cdsubdivida where agua.codigo_geracao = @codigo_geracao and agua.usuario=@usuario and finan.data_cancelamento is null and finan.valor >= 0"
                 Dim TbImpressaoAgua As SqlDataAdapter = New SqlDataAdapter(comando, conn)
-                TbImpressaoAgua.SelectCommand.Parameters.Add("@codigo_geracao", SqlDbType.Int).Value = CStr(seqsistema)
+                TbImpressaoAgua.SelectCommand.Parameters.Add("@codigo_geracao", SqlDbType.Int).Value = seqsistema
                 TbImpressaoAgua.SelectCommand.Parameters.Add("@usuario", SqlDbType.Int).Value = WkCodUsuario
                 TbImpressaoAgua.Fill(Dt1)
             Else
