@@ -2,8 +2,8 @@ Imports System.Data.SqlClient
 Imports Newtonsoft.Json
 
 ''' <summary>
-''' The members of the slip printer that FrmEmissaoBoleto, dbRemessaCNAB240 and GeraImpressao call
-''' and no piece of the class held: the user's work rows in tb_codigo_de_barras, the collection
+''' The members of the slip printer that FrmEmissaoBoleto, dbRemessaCNAB240 and GeraImpressao call:
+''' the user's work rows in tb_codigo_de_barras, the collection
 ''' types, the IPTU print order, the DAM of a water bill, the notice's slip, the Sicredi number
 ''' table and the Sicredi registration.
 ''' </summary>
