@@ -1,4 +1,0 @@
-Partial Class FrmParcelamento
-    Inherits System.Windows.Forms.Form
-
-End Class
