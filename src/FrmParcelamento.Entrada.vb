@@ -27,7 +27,7 @@ Partial Public Class FrmParcelamento
                         ' (40000 is 400 times 100), then climbs in 0,01 steps while the result is
                         ' still under 400. For 3000: 13,33% gives 399,90, so it moves to 13,34%,
                         ' giving 400,20, and stops.
-                        Dim wPrmParcela As Decimal = Math.Round(CDec(40000 / wValorCorrigido), 2)
+                        Dim wPrmParcela As Decimal = Math.Round(40000 / wValorCorrigido, 2)
                         Dim x As Decimal
                         While True
                             x = (wValorCorrigido * wPrmParcela) / 100
@@ -52,10 +52,10 @@ Partial Public Class FrmParcelamento
             If TxtVlrEntrada.Text <> "" Then
                 If CDec(TxtVlrEntrada.Text) > 0 Then
                     Dim wValorCorrigido As Decimal = CDec(TxtValorCorrigido.Text)
-                    Dim wPrmParcela As Decimal = CDec((CDec(TxtVlrEntrada.Text) * 100) / wValorCorrigido)
+                    Dim wPrmParcela As Decimal = (CDec(TxtVlrEntrada.Text) * 100) / wValorCorrigido
                     Dim x As Decimal
                     While True
-                        x = Math.Round(CDec((wValorCorrigido * wPrmParcela) / 100), 2)
+                        x = Math.Round((wValorCorrigido * wPrmParcela) / 100, 2)
                         If x < CDec(TxtVlrEntrada.Text) Then
                             wPrmParcela = wPrmParcela + 0.01
                         Else

@@ -348,7 +348,7 @@ Partial Public Class dbParcelamento
                     ' i is the number of days late. When at most two days have passed, a due date
                     ' on Sunday (Weekday 1) loses one day and one on Saturday (Weekday 7) loses
                     ' two. For example, due Saturday and paid Monday gives 2 - 2 = 0.
-                    i = DateDiff(DateInterval.Day, CDate(vencimento), CDate(Pagamento))
+                    i = DateDiff(DateInterval.Day, vencimento, Pagamento)
 
                     If i <= 2 Then
                         Select Case Weekday(vencimento)

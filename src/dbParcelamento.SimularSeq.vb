@@ -77,7 +77,7 @@ Partial Public Class dbParcelamento
 
                     ' Records installment 1 in the year and month of Vencimento; the value
                     ' returned is kept only as a string and not examined.
-                    wParc = CStr(objGeral.GravarFinanceiroSeqParcelamento(Sistema, SeqSistema, Year(Vencimento), Month(Vencimento), 1, ParcCdDivida, ParcCdSubDivida, rowTrib("tributo").ToString, CDec(parc_principal), Vencimento, rowTrib("correcao_parcelamento").ToString, rowTrib("multa_parcelamento").ToString, CDec(parc_juros), rowTrib("desconto_parcelamento"), CDec(rowTrib("honorario_parcelamento"))))
+                    wParc = CStr(objGeral.GravarFinanceiroSeqParcelamento(Sistema, SeqSistema, Year(Vencimento), Month(Vencimento), 1, ParcCdDivida, ParcCdSubDivida, rowTrib("tributo").ToString, parc_principal, Vencimento, rowTrib("correcao_parcelamento").ToString, rowTrib("multa_parcelamento").ToString, parc_juros, rowTrib("desconto_parcelamento"), CDec(rowTrib("honorario_parcelamento"))))
 
 
                 Else
@@ -181,7 +181,7 @@ Partial Public Class dbParcelamento
                                 temparc = FrmParcelamento.GridSimulacao.Rows(contador - 1).Cells("n_parcela").Value
                                 nregistro = FrmParcelamento.GridSimulacao.Rows(contador - 1).Cells("p_valor").Value
 
-                                FrmParcelamento.GridSimulacao.Rows(contador - 1).Cells("p_valor").Value = CDec(nregistro) + parc_principal_00 + parc_magro
+                                FrmParcelamento.GridSimulacao.Rows(contador - 1).Cells("p_valor").Value = nregistro + parc_principal_00 + parc_magro
                             Else
                                 FrmParcelamento.GridSimulacao.Rows.Add(row1)
                             End If
@@ -215,7 +215,7 @@ Partial Public Class dbParcelamento
                             If FrmParcelamento.GridSimulacao.Rows.Count >= contador Then
                                 temparc = FrmParcelamento.GridSimulacao.Rows(contador - 1).Cells("n_parcela").Value
                                 nregistro = FrmParcelamento.GridSimulacao.Rows(contador - 1).Cells("p_valor").Value
-                                FrmParcelamento.GridSimulacao.Rows(contador - 1).Cells("p_valor").Value = CDec(nregistro) + parc_principal_10 + parc_magro
+                                FrmParcelamento.GridSimulacao.Rows(contador - 1).Cells("p_valor").Value = nregistro + parc_principal_10 + parc_magro
                             Else
                                 FrmParcelamento.GridSimulacao.Rows.Add(row1)
                             End If

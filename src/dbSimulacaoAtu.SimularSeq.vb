@@ -321,7 +321,7 @@ Partial Public Class dbSimulacaoAtu
         ' System-specific rules are used only when the system has one valid for this due date.
         ' Otherwise only the general rules, those with a null system, are considered.
         If sistema <> "" Then
-            sistema_existe = VerSistemaParametro(CStr(sistema), vencimento)
+            sistema_existe = VerSistemaParametro(sistema, vencimento)
         End If
         If sistema_existe = "S" Then
             SQL = SQL + " and sistema = @sistema"
