@@ -337,7 +337,7 @@ Partial Public Class dbParcelamento
                     If chcorrecao = True Then
                         ' The correction runs from the due date to the payment date on mensal. The
                         ' corrected value, not mensal, becomes the base for the fine.
-                        correcao = CDec(objGeral.CalculaCorrecao(vencimento, Pagamento, mensal))
+                        correcao = objGeral.CalculaCorrecao(vencimento, Pagamento, mensal)
                         correcao_acumulada = correcao
                         corrigido = mensal + correcao
                     Else
@@ -364,9 +364,9 @@ Partial Public Class dbParcelamento
                         ' semdesconto. When the discount lowers it, the difference is kept as
                         ' multa_acumulada. For example, 10 without the discount and 6 with it
                         ' gives 4.
-                        multa_ant = CDec(objGeral.CalculaMulta(vencimento, Pagamento, corrigido, i, datainscricao, 0, mensal))
+                        multa_ant = objGeral.CalculaMulta(vencimento, Pagamento, corrigido, i, datainscricao, 0, mensal)
 
-                        multa = CDec(objGeral.CalculaMulta(vencimento, Pagamento, corrigido, i, datainscricao, semdesconto, mensal))
+                        multa = objGeral.CalculaMulta(vencimento, Pagamento, corrigido, i, datainscricao, semdesconto, mensal)
 
                         If multa_ant > multa Then
                             multa_acumulada = multa_ant - multa
@@ -394,14 +394,14 @@ Partial Public Class dbParcelamento
                         ' it adds 3. In the other branch the fine is part of the base and that
                         ' difference is not recorded.
                         If Mid(WkAcumulaMulta, 1, 1) = "1" Then
-                            juros_ant = CDec(objGeral.CalculaJuros(vencimento, Pagamento, corrigido - multa, i, datainscricao, 0))
-                            juros = CDec(objGeral.CalculaJuros(vencimento, Pagamento, corrigido - multa, i, datainscricao, semdesconto))
+                            juros_ant = objGeral.CalculaJuros(vencimento, Pagamento, corrigido - multa, i, datainscricao, 0)
+                            juros = objGeral.CalculaJuros(vencimento, Pagamento, corrigido - multa, i, datainscricao, semdesconto)
                             If juros_ant > juros Then
-                                multa_acumulada += CDec(juros_ant - juros)
+                                multa_acumulada += juros_ant - juros
                             End If
                         Else
-                            juros_ant = CDec(objGeral.CalculaJuros(vencimento, Pagamento, corrigido, i, datainscricao, 0))
-                            juros = CDec(objGeral.CalculaJuros(vencimento, Pagamento, corrigido, i, datainscricao, semdesconto))
+                            juros_ant = objGeral.CalculaJuros(vencimento, Pagamento, corrigido, i, datainscricao, 0)
+                            juros = objGeral.CalculaJuros(vencimento, Pagamento, corrigido, i, datainscricao, semdesconto)
                         End If
                     Else
                         juros = 0

@@ -77,7 +77,7 @@ Partial Public Class dbParcelamento
 
                     ' Records installment 1 in the year and month of Vencimento; the value
                     ' returned is kept only as a string and not examined.
-                    wParc = CStr(objGeral.GravarFinanceiroSeqParcelamento(Sistema, SeqSistema, Year(Vencimento), Month(Vencimento), 1, ParcCdDivida, ParcCdSubDivida, rowTrib("tributo").ToString, parc_principal, Vencimento, rowTrib("correcao_parcelamento").ToString, rowTrib("multa_parcelamento").ToString, parc_juros, rowTrib("desconto_parcelamento"), CDec(rowTrib("honorario_parcelamento"))))
+                    wParc = objGeral.GravarFinanceiroSeqParcelamento(Sistema, SeqSistema, Year(Vencimento), Month(Vencimento), 1, ParcCdDivida, ParcCdSubDivida, rowTrib("tributo").ToString, parc_principal, Vencimento, rowTrib("correcao_parcelamento").ToString, rowTrib("multa_parcelamento").ToString, parc_juros, rowTrib("desconto_parcelamento"), CDec(rowTrib("honorario_parcelamento")))
 
 
                 Else
