@@ -397,7 +397,6 @@ Partial Public Class dbImportaBaixas
 
         Try
 
-            Dim retorno As String = ""
             Dim ds As New DataSet
             Dim strsql As String = ""
 
@@ -416,8 +415,7 @@ Partial Public Class dbImportaBaixas
             da.Fill(ds)
 
             Dim dr As DataRow = ds.Tables(0).Rows(0)
-            retorno = dr(0).ToString
-            Return retorno
+            Return dr(0).ToString
 
         Catch ex As Exception
             Return "Erro"

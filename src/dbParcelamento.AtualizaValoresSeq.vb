@@ -195,20 +195,15 @@ Partial Public Class dbParcelamento
     ''' </summary>
     Public Function CalculaClasse(ByVal valor As Decimal, ByVal valortributo As Decimal, ByVal fator As Decimal)
         Dim wkcalc As Decimal = 0
-        Dim wkvalor As Decimal = 0
         wkcalc = (fator * 100) / valor
-        wkvalor = Math.Round((valortributo / 100) * wkcalc, 2)
-        Return wkvalor
+        Return Math.Round((valortributo / 100) * wkcalc, 2)
     End Function
     ''' <summary>
     ''' Returns honorario percent of valortributo, rounded to two places. For example, 250 and 10
     ''' give 25.00.
     ''' </summary>
     Public Function CalculaClasseHonorario(ByVal valortributo As Decimal, ByVal honorario As Decimal)
-        Dim wkcalc As Decimal = 0
-        Dim wkvalor As Decimal = 0
-        wkvalor = Math.Round((valortributo / 100) * honorario, 2)
-        Return wkvalor
+        Return Math.Round((valortributo / 100) * honorario, 2)
     End Function
 
     ''' <summary>

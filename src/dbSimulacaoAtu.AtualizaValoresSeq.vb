@@ -159,13 +159,11 @@ Partial Public Class dbSimulacaoAtu
 
     Public Function CalculaClasse(ByVal valor As Decimal, ByVal valortributo As Decimal, ByVal fator As Decimal)
         Dim perc As Decimal = 0
-        Dim result As Decimal = 0
         ' CalculaClasse gives the tax's share of fator in proportion to valortributo/valor,
         ' rounded to 2 places. For example, valor 200, valortributo 50 and fator 10 give perc 5
         ' and a result of 2.50. A valor of zero raises a division exception.
         perc = ((fator * 100) / valor)
-        result = Math.Round(((valortributo / 100) * perc), 2)
-        Return result
+        Return Math.Round(((valortributo / 100) * perc), 2)
 
     End Function
 

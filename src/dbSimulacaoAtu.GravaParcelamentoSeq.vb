@@ -403,8 +403,7 @@ Partial Public Class dbSimulacaoAtu
             End If
         Next
 
-        Dim vcddivida As Integer = cddivida + 1
-        Return vcddivida
+        Return cddivida + 1
     End Function
 
     ''' <summary>
