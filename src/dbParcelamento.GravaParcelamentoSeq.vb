@@ -24,11 +24,11 @@ Partial Public Class dbParcelamento
             wdesconto_parcelamento = 0
             whonorario_parcelamento = 0
             Dim whprlmtsb As Integer = 0
-            Dim wjlmtsbc, wjlmtsba, wvlmtsbc, wvlmtsba As Decimal
+            Dim wjlmtsbc, wtaxa_juros, wvalor_base, wvalor_com_juros As Decimal
             wjlmtsbc = 0
-            wjlmtsba = 0
-            wvlmtsbc = 0
-            wvlmtsba = 0
+            wtaxa_juros = 0
+            wvalor_base = 0
+            wvalor_com_juros = 0
             ' Declared once per call, not per tax, so it tracks the rounding difference across all
             ' taxes: empty means not yet applied, "S" means added to an installment 1, "C" means
             ' subtracted from a last installment.
@@ -47,9 +47,9 @@ Partial Public Class dbParcelamento
                 ' Resets the interest work values so no amount carries over from the previous tax.
                 whprlmtsb = 0
                 wjlmtsbc = 0
-                wjlmtsba = 0
-                wvlmtsbc = 0
-                wvlmtsba = 0
+                wtaxa_juros = 0
+                wvalor_base = 0
+                wvalor_com_juros = 0
                 wvalor_otmp = 0
 
 
@@ -61,10 +61,10 @@ Partial Public Class dbParcelamento
                     ' at one month's rate, e.g. 200.00 at 2 gives round(4.00 + 200.00, 2) =
                     ' 204.00, so 4.00 extra.
                     If WkJuros_Parcelamento > 0 And WkJuros_Parc_Parcela = 1 Then
-                        wjlmtsba = WkJuros_Parcelamento * 1
-                        wvlmtsbc = dr("valorcorrigido")
-                        wvlmtsba = Math.Round((wvlmtsbc * wjlmtsba / 100) + wvlmtsbc, 2)
-                        wvalor_otmp = wvlmtsba - wvlmtsbc
+                        wtaxa_juros = WkJuros_Parcelamento * 1
+                        wvalor_base = dr("valorcorrigido")
+                        wvalor_com_juros = Math.Round((wvalor_base * wtaxa_juros / 100) + wvalor_base, 2)
+                        wvalor_otmp = wvalor_com_juros - wvalor_base
                     End If
 
                     wvalor = dr("valorcorrigido") + wvalor_otmp
@@ -129,9 +129,9 @@ Partial Public Class dbParcelamento
                     For wparcela = 1 To QtdParcela
                         whprlmtsb = 0
                         wjlmtsbc = 0
-                        wjlmtsba = 0
-                        wvlmtsbc = 0
-                        wvlmtsba = 0
+                        wtaxa_juros = 0
+                        wvalor_base = 0
+                        wvalor_com_juros = 0
                         wvalor_otmp = 0
 
                         ' For this firm code, when the installment date on the form falls before a
@@ -165,13 +165,13 @@ Partial Public Class dbParcelamento
                             ' one month's rate when interest starts at installment 1.
                             If WkJuros_Parcelamento > 0 And wparcela >= WkJuros_Parc_Parcela Then
                                 whprlmtsb = wparcela - WkJuros_Parc_Parcela
-                                wjlmtsba = WkJuros_Parcelamento * (wparcela - whprlmtsb)
+                                wtaxa_juros = WkJuros_Parcelamento * (wparcela - whprlmtsb)
 
-                                wvlmtsbc = wvalor_parcela1
+                                wvalor_base = wvalor_parcela1
                                 ' Simple interest on this installment only, rounded to cents; only
                                 ' the added part, wvalor_otmp, is kept.
-                                wvlmtsba = Math.Round((wvlmtsbc * wjlmtsba / 100) + wvlmtsbc, 2)
-                                wvalor_otmp = wvlmtsba - wvlmtsbc
+                                wvalor_com_juros = Math.Round((wvalor_base * wtaxa_juros / 100) + wvalor_base, 2)
+                                wvalor_otmp = wvalor_com_juros - wvalor_base
                             End If
 
                             ' The first installment of the first tax with a nonzero difference
@@ -200,10 +200,10 @@ Partial Public Class dbParcelamento
                             If WkJuros_Parcelamento > 0 And wparcela >= WkJuros_Parc_Parcela Then
                                 whprlmtsb = wparcela - WkJuros_Parc_Parcela
                                 whprlmtsb = whprlmtsb + 1
-                                wjlmtsba = WkJuros_Parcelamento * (whprlmtsb)
-                                wvlmtsbc = wvalor_parcelaN
-                                wvlmtsba = Math.Round((wvlmtsbc * wjlmtsba / 100) + wvlmtsbc, 2)
-                                wvalor_otmp = wvlmtsba - wvlmtsbc
+                                wtaxa_juros = WkJuros_Parcelamento * (whprlmtsb)
+                                wvalor_base = wvalor_parcelaN
+                                wvalor_com_juros = Math.Round((wvalor_base * wtaxa_juros / 100) + wvalor_base, 2)
+                                wvalor_otmp = wvalor_com_juros - wvalor_base
                             End If
 
                             ' The difference is taken back only on the last installment, and only
