@@ -1,4 +1,0 @@
-Partial Class FrmCadastro_Fiscal
-    Inherits System.Windows.Forms.Form
-
-End Class

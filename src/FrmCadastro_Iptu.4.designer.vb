@@ -1,4 +1,0 @@
-Partial Class FrmCadastro_Iptu
-    Inherits System.Windows.Forms.Form
-
-End Class

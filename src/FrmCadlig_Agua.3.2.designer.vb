@@ -1,4 +1,0 @@
-Partial Class FrmCadlig_Agua
-    Inherits System.Windows.Forms.Form
-
-End Class

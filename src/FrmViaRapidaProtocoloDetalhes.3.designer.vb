@@ -1,4 +1,0 @@
-Partial Class FrmViaRapidaProtocoloDetalhes
-    Inherits System.Windows.Forms.Form
-
-End Class
