@@ -72,7 +72,7 @@ Partial Public Class FrmAguaArquivoTexto
             ' For firm 145 the export needs a UFM value for the period. Zero aborts before
             ' anything is fetched or written.
             If CadSis.WkCodFirma = 145 Then
-                WkUfmCompetencia = objArquivoTexto.BuscaUFMCompetencia(CInt(ano), CInt(mes))
+                WkUfmCompetencia = objArquivoTexto.BuscaUFMCompetencia(ano, mes)
                 If WkUfmCompetencia = 0 Then
                     Me.Enabled = True
                     Exit Sub
@@ -139,13 +139,13 @@ Partial Public Class FrmAguaArquivoTexto
                     stringA07 = GerarStringA07(Convert.ToInt32(txtExercicio.Text), Convert.ToInt32(txtMes.Text))
 
                     Dim stringA11 As ArrayList
-                    stringA11 = GerarStringA11(ano, mes, txtVencimento.Value, txtProxLeitura.Value, resultado, CStr(wkTpCalc), ChVencOpc.Checked) '/*se tem vencimento diferenciado*/
+                    stringA11 = GerarStringA11(ano, mes, txtVencimento.Value, txtProxLeitura.Value, resultado, wkTpCalc, ChVencOpc.Checked) '/*se tem vencimento diferenciado*/
 
                     Dim StringA12 As ArrayList
                     If CadSis.WkCodFirma = 145 Then
-                        StringA12 = GerarStringA12RINCAO(ano, mes, resultado, CStr(wkTpCalc))
+                        StringA12 = GerarStringA12RINCAO(ano, mes, resultado, wkTpCalc)
                     Else
-                        StringA12 = GerarStringA12(ano, mes, resultado, CStr(wkTpCalc))
+                        StringA12 = GerarStringA12(ano, mes, resultado, wkTpCalc)
                     End If
 
                     Dim stringA13 As ArrayList

@@ -63,7 +63,7 @@ Partial Public Class FrmAguaArquivoTexto
                     ' The decimal comma becomes a point and the value is zero-filled to 12, so
                     ' "12,50" becomes "000000012.50".
                     linha &= rowOs("valor").ToString.Replace(",", ".").PadLeft(12, "0"c)
-                    linha &= (CStr(txtMes.Text.PadLeft(2, "0"c) & "/" & txtExercicio.Text)).PadRight(7, " "c)
+                    linha &= (txtMes.Text.PadLeft(2, "0"c) & "/" & txtExercicio.Text).PadRight(7, " "c)
 
                     ' Accents must be mapped before the ASCII pass. The ASCII conversion turns
                     ' every non-ASCII character into "?", so in the reverse order "Ç" would be
@@ -87,9 +87,9 @@ Partial Public Class FrmAguaArquivoTexto
                         ' that holds id_os on service-order lines.
                         linha &= "00999"
                         descricao = "CORR\MULTA\JUROS - DIFERENCA PAGTO CONTA(S) ANTERIOR(ES)"
-                        linha &= CStr(descricao).PadRight(70, " "c)
+                        linha &= descricao.PadRight(70, " "c)
                         linha &= rowDebito("valor").ToString.Replace(",", ".").PadLeft(12, "0"c)
-                        linha &= (CStr(txtMes.Text.PadLeft(2, "0"c) & "/" & txtExercicio.Text)).PadRight(7, " "c)
+                        linha &= (txtMes.Text.PadLeft(2, "0"c) & "/" & txtExercicio.Text).PadRight(7, " "c)
 
                         linha = RemoveAcentos(linha)
                         linha = RemoveUnicode(linha)
@@ -195,9 +195,9 @@ Partial Public Class FrmAguaArquivoTexto
                             ' thousands, as pt-BR does. 45 over 30 days formats as "1,50", loses
                             ' no "." and ends as "1.50". Under a culture that uses "." as the
                             ' decimal mark, the decimal point would be stripped.
-                            valorMedia = CStr(String.Format("{0:N2}", consumoAtual_correto / rowCadastro("total_dias"))).Replace(".", "").PadLeft(2, "0"c).Replace(",", ".")
+                            valorMedia = String.Format("{0:N2}", consumoAtual_correto / rowCadastro("total_dias")).Replace(".", "").PadLeft(2, "0"c).Replace(",", ".")
                         Else
-                            valorMedia = CStr(String.Format("{0:N2}", consumoAtual_correto)).Replace(".", "").PadLeft(2, "0"c).Replace(",", ".")
+                            valorMedia = String.Format("{0:N2}", consumoAtual_correto).Replace(".", "").PadLeft(2, "0"c).Replace(",", ".")
                         End If
                     End If
 
@@ -217,7 +217,7 @@ Partial Public Class FrmAguaArquivoTexto
                         ' "5,00" and then "5.00". 25 gives "25,00" and then "25.00", and Mid from
                         ' position 2 keeps "5.00". The start comes from the string before the
                         ' comma swap, which has the same length.
-                        linha &= Mid(CStr(String.Format("{0:N2}", mediaConsumo).Replace(".", "").PadLeft(4, "0"c).Replace(",", ".")), CStr(String.Format("{0:N2}", mediaConsumo).Replace(".", "").Length - 3), 4)
+                        linha &= Mid(String.Format("{0:N2}", mediaConsumo).Replace(".", "").PadLeft(4, "0"c).Replace(",", "."), CStr(String.Format("{0:N2}", mediaConsumo).Replace(".", "").Length - 3), 4)
                         ' This keeps the last four characters. N2 always yields at least four, so
                         ' the start is never below 1. "1.50" stays "1.50" and "12.34" becomes
                         ' "2.34".

@@ -317,18 +317,18 @@ Partial Public Class FrmItbi
             Dim WkSeq As Integer = Financ
             ' System code 10 marks the charge as ITBI. Year and month come from the transaction
             ' date, and the charge is posted as installment 1 for the buyer.
-            Dim ret As String = objGeral.GravarFinanceiro(CInt(TxtContribuinte_Comprador.Text), 10, CInt(WkSeq), (Year(CDate(TxtData_Transacao.Text))), (Month(CDate(TxtData_Transacao.Text))), 1, 0, 0, CDec(TxtValor_Recolher.Text), CDate(TxtData_Transacao.Text), WkNossoNumero)
+            Dim ret As String = objGeral.GravarFinanceiro(CInt(TxtContribuinte_Comprador.Text), 10, WkSeq, (Year(CDate(TxtData_Transacao.Text))), (Month(CDate(TxtData_Transacao.Text))), 1, 0, 0, CDec(TxtValor_Recolher.Text), CDate(TxtData_Transacao.Text), WkNossoNumero)
             ' An empty return means the main financial record was written, so the tribute line can
             ' follow.
             If ret = "" Then ' grava o finseq
-                ret = objGeral.GravarFinanceiroSeq(10, CInt(WkSeq), (Year(CDate(TxtData_Transacao.Text))), (Month(CDate(TxtData_Transacao.Text))), 1, 0, 0, TributoItbi, CDec(TxtValor_Recolher.Text), CDate(TxtData_Transacao.Text))
+                ret = objGeral.GravarFinanceiroSeq(10, WkSeq, (Year(CDate(TxtData_Transacao.Text))), (Month(CDate(TxtData_Transacao.Text))), 1, 0, 0, TributoItbi, CDec(TxtValor_Recolher.Text), CDate(TxtData_Transacao.Text))
                 If ret = "Erro" Then
                     MsgBox("Erro na gravação do financeiroseq, entre em contato com suporte técnico")
                 Else
-                    MsgBox("Guia Numero: " & CInt(WkSeq) & " gerada com sucesso!")
+                    MsgBox("Guia Numero: " & WkSeq & " gerada com sucesso!")
                     ' Showing the number switches the form to edit mode for the next save and
                     ' enables printing.
-                    Me.TxtNumero_Guia.Text = CInt(WkSeq)
+                    Me.TxtNumero_Guia.Text = WkSeq
                     CadSis.BotaoInicio(Me.ToolBotoes, Me.Frame)
                 End If
             Else
