@@ -267,9 +267,7 @@ Partial Public Class FrmAguaArquivoTexto
         Dim asciiBytes As Byte() = Encoding.Convert(coding_unicode, coding_ASCII, unicodeBytes)
         Dim asciiChars(coding_ASCII.GetCharCount(asciiBytes, 0, asciiBytes.Length) - 1) As Char
         coding_ASCII.GetChars(asciiBytes, 0, asciiBytes.Length, asciiChars, 0)
-        Dim asciiString As String = New String(asciiChars)
-
-        Return asciiString
+        Return New String(asciiChars)
 
     End Function
 
