@@ -286,20 +286,20 @@ Partial Public Class FrmAguaArquivoTexto
 
                 Dim nome_utilizado As String = RemoveUnicode(RemoveAcentos(CStr(dr.Item("nome"))).Replace("?", ""))
                 ' Padding and then Mid makes the name exactly 40 characters.
-                str += RemoveUnicode(RemoveAcentos(Mid(nome_utilizado.ToString().Replace("?", "").PadRight(40, " "), 1, 40))).ToUpper
-                str += wdescrdocto.ToString.PadRight(25, " ") 'cp_documento
+                str += RemoveUnicode(RemoveAcentos(Mid(nome_utilizado.Replace("?", "").PadRight(40, " "), 1, 40))).ToUpper
+                str += wdescrdocto.PadRight(25, " ") 'cp_documento
                 str += RemoveUnicode(RemoveAcentos(Mid(dr.Item("compromissario").ToString.PadRight(40, " "), 1, 40))).ToUpper
-                str += Mid(wlogradouro.ToString.PadRight(40, " "), 1, 40).ToUpper
+                str += Mid(wlogradouro.PadRight(40, " "), 1, 40).ToUpper
                 str += dr.Item("numero").ToString.PadRight(6, " ") 'cp_numero
-                str += Mid(wcomplemento.ToString.PadRight(20, " "), 1, 20).ToUpper 'Novo lay-out tamanho de campo foi reduzido para 20
-                str += Mid(wbairro.ToString.PadRight(40, " "), 1, 40).ToUpper
+                str += Mid(wcomplemento.PadRight(20, " "), 1, 20).ToUpper 'Novo lay-out tamanho de campo foi reduzido para 20
+                str += Mid(wbairro.PadRight(40, " "), 1, 40).ToUpper
                 str += RemoveAcentos(Mid(dr.Item("Cidade").ToString.PadRight(40, " "), 1, 40)).ToUpper
                 str += dr.Item("UF").ToString.PadRight(2, " ").ToUpper
                 str += dr.Item("cep").ToString.PadRight(10, " ") 'cp_cep
-                str += Mid(wenderecoe.ToString.PadRight(40, " "), 1, 40).ToUpper
-                str += wnumeroe.ToString.PadRight(6, " ") 'cp_numeroe
-                str += Mid(wcomplementoe.ToString.PadRight(20, " "), 1, 20).ToUpper 'Novo lay-out tamanho de campo foi reduzido para 20
-                str += Mid(wbairroe.ToString.PadRight(40, " "), 1, 40).ToUpper
+                str += Mid(wenderecoe.PadRight(40, " "), 1, 40).ToUpper
+                str += wnumeroe.PadRight(6, " ") 'cp_numeroe
+                str += Mid(wcomplementoe.PadRight(20, " "), 1, 20).ToUpper 'Novo lay-out tamanho de campo foi reduzido para 20
+                str += Mid(wbairroe.PadRight(40, " "), 1, 40).ToUpper
                 str += RemoveAcentos(Mid(dr.Item("cidade_entrega").ToString.PadRight(40, " "), 1, 40)).ToUpper
                 str += dr.Item("uf_entrega").ToString.PadRight(2, " ").ToUpper
                 str += dr.Item("cep_entrega").ToString.PadRight(10, " ") 'cp_cepe
@@ -455,7 +455,7 @@ Partial Public Class FrmAguaArquivoTexto
                 End If
 
                 str += nossonumeros.ToString().PadLeft(20, "0") 'Nosso numero
-                str += c_barras.ToString.PadRight(50, " ")
+                str += c_barras.PadRight(50, " ")
                 str += txtVencimento.Value.ToString("dd/MM/yyyy").PadRight(10, " ")  'Data Vencimento Usu
 
                 ' This is written without padding: 7 characters for a 4-digit year.
@@ -483,7 +483,7 @@ Partial Public Class FrmAguaArquivoTexto
                 str += "".PadLeft(3, "0")     ' Reservado 4
                 ' Dots are removed and the decimal comma becomes a dot after the padding, e.g.
                 ' "1.234,56" padded to "00001.234,56" is written as "00001234.56", 11 characters.
-                str += wvalorExpediente.ToString().Replace(".", "").Replace(",", ".") 'Valor Expediente
+                str += wvalorExpediente.Replace(".", "").Replace(",", ".") 'Valor Expediente
                 ' Line breaks were removed from the message when the method started so the record
                 ' stays on one line. A message longer than 256 characters is not cut.
                 str += RemoveUnicode(RemoveAcentos(mgeral.PadRight(256, " "))).ToUpper

@@ -382,10 +382,10 @@ Partial Public Class FrmAguaArquivoTexto
                             Else
                                 ' The prefix is 47 characters ("A05" 3, code 4, description 40),
                                 ' so 16 blanks follow.
-                                WkCodAnormalidade = WkCodAnormalidade.ToString.PadRight(63, " ")
+                                WkCodAnormalidade = WkCodAnormalidade.PadRight(63, " ")
                             End If
                         Else
-                            WkCodAnormalidade = WkCodAnormalidade.ToString.PadRight(63, " ")
+                            WkCodAnormalidade = WkCodAnormalidade.PadRight(63, " ")
                         End If
                     Else
 
