@@ -1,7 +1,7 @@
 '------------------------------------------------------------------------------
 ' Message contracts of the auxiliary lookups service (IAuxiliares) that the proxy's client calls
 ' and the generated folder lacks: one request per operation, in the style of the responses beside
-' them (Reference.4.vb to Reference.6.vb), and the AtividadeAuxiliar data type.
+' them (AtividadePaisCep.vb, ResponseContracts.vb, DadosResponseContracts.vb), and the AtividadeAuxiliar data type.
 '------------------------------------------------------------------------------
 Namespace GalmeVel
     
