@@ -1,7 +1,7 @@
 '------------------------------------------------------------------------------
 ' Request message contracts of the operational service (IOperacionais) that the proxy's client
 ' calls and the generated folder lacks, in the style of its requests and responses
-' (MessageContracts.vb, Reference.8.vb, Reference.9.vb).
+' (MessageContracts.vb, PerguntasDeclaracoesOrientacoes.vb, ViabilidadeMessageContracts.vb).
 '------------------------------------------------------------------------------
 Namespace SILOperacionais_webservice
     
