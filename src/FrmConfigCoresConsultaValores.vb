@@ -223,8 +223,7 @@ Public Class FrmConfigCoresConsultaValores
     ''' Callers treat any text other than "sucesso" as an error message to show.
     ''' </summary>
     Protected Function SalvarCor(ByVal chave As String, ByVal valor As String)
-        Dim msg As String = dbCores.AtualizarCor(chave, valor)
-        Return msg
+        Return dbCores.AtualizarCor(chave, valor)
     End Function
 
     ''' <summary>
