@@ -84,11 +84,11 @@ Public Class FrmCartorio
                 ' Code and name are the only required fields. A missing one focuses its box and
                 ' leaves before anything is written.
                 If TxtCodigo.Text = "" Then
-                    MsgBox("Informe o código!", 16)
+                    MsgBox("Informe o código!", MsgBoxStyle.Critical)
                     TxtCodigo.Focus()
                     Exit Sub
                 ElseIf TxtDescricao.Text = "" Then
-                    MsgBox("Informe o cartório!", 16)
+                    MsgBox("Informe o cartório!", MsgBoxStyle.Critical)
                     TxtDescricao.Focus()
                     Exit Sub
                 End If
@@ -107,7 +107,7 @@ Public Class FrmCartorio
                 ' text, and the postal code is passed as the masked text.
                 .Gravar(CInt(TxtCodigo.Text), TxtDescricao.Text, CmbEndereco.Text, TxtNumero.Text, TxtBairro.Text, TxtComplemento.Text, CInt(CmbCidade.SelectedValue), CInt(CmbUf.SelectedValue), TxtCep.Text, TxtTelefone.Text, TxtContato.Text, TxtCnpj.Text)
 
-                MsgBox("Gravado com sucesso!", 64)
+                MsgBox("Gravado com sucesso!", MsgBoxStyle.Information)
                 CadSis.BotaoInicio(ToolBotoes, Frame)
                 objCartorio.limpar()
 
