@@ -199,7 +199,7 @@ Public Class FrmConsultaDAM
         Dim Wksenha As String = ""
         ' Style 4 shows Yes/No buttons. Yes loads the detailed layout, and Wksenha = "det" marks
         ' that choice for the later steps.
-        If MsgBox("Deseja Imprimir relatório detalhado?", 4) = MsgBoxResult.Yes Then
+        If MsgBox("Deseja Imprimir relatório detalhado?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             report.Load(CadSis.wk_caminho_rel & "\rel_consulta_dam_detalhado.mrt")
             Wksenha = "det"
         Else
