@@ -31,7 +31,7 @@ Public Class FrmCorpoTexto
                     ' The duplicate check runs only for new records. A count above zero for the
                     ' hidden id stops the save, while a save in mode "A" goes straight to Gravar.
                     If .VerificaChave(TxtId.Text) > 0 Then
-                        MsgBox("Registro Duplicado!", 0)
+                        MsgBox("Registro Duplicado!", MsgBoxStyle.OkOnly)
                         Exit Sub
                     End If
                 End If
