@@ -55,8 +55,8 @@ Public Class FrmConsulta_Parc
         End If
     End Sub
     Private Sub CmbContribuinte_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles CmbContribuinte.KeyUp
-        ' Releasing the key with code 46 clears both the combo and the code box together.
-        If e.KeyCode = 46 Then
+        ' Releasing Delete clears both the combo and the code box together.
+        If e.KeyCode = Keys.Delete Then
             CmbContribuinte.SelectedIndex = -1
             TxtContribuinte.Text = ("")
         End If
@@ -150,7 +150,7 @@ Public Class FrmConsulta_Parc
     End Sub
 
     Private Sub CmbSistema_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles CmbSistema.KeyUp
-        If e.KeyCode = 46 Then
+        If e.KeyCode = Keys.Delete Then
             CmbSistema.SelectedIndex = -1
 
         End If
