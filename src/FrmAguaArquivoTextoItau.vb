@@ -72,7 +72,7 @@ Partial Public Class FrmAguaArquivoTexto
                 ' A route picked in the combo overrides every row's route. It is zero-padded on
                 ' the left, while the row's own route is space-padded on the right.
                 If cmbRotaLeitura.Text <> "" Then
-                    str &= cmbRotaLeitura.Text.ToString.PadLeft(4, "0")
+                    str &= cmbRotaLeitura.Text.PadLeft(4, "0")
                 Else
                     str &= dr.Item("rota").ToString.PadRight(4, " ")
                 End If
