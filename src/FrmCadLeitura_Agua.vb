@@ -113,7 +113,7 @@ Public Class FrmCadLeitura_Agua
 
         If TxtCadastro.Text <> "" Then
             objCadLeitura_Agua.LimparDados2()
-            TxtNome.Text = objCadLeitura_Agua.BuscaNomeCadastro(CStr(TxtCadastro.Text))
+            TxtNome.Text = objCadLeitura_Agua.BuscaNomeCadastro(TxtCadastro.Text)
             cWk = objCadLeitura_Agua.BuscaLogradouro(TxtCadastro.Text)
             If cWk <> "" Then
                 CmbLogradouro.SelectedValue = CInt(cWk)
@@ -375,7 +375,7 @@ Public Class FrmCadLeitura_Agua
         If TxtSequencia.Text <> "" Then
             ' Setting TxtCadastro here starts the whole property lookup in
             ' TxtCadastro_TextChanged.
-            TxtCadastro.Text = objCadLeitura_Agua.BuscaSequencia(CStr(TxtSequencia.Text))
+            TxtCadastro.Text = objCadLeitura_Agua.BuscaSequencia(TxtSequencia.Text)
         Else
 
         End If
