@@ -196,7 +196,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento1.Text = ""
                 TxtVencimento1.Focus()
             Else
-                If Year(TxtVencimento1.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento1.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento1.Text = ""
                     TxtVencimento1.Focus()
@@ -319,7 +319,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento2.Text = ""
                 TxtVencimento2.Focus()
             Else
-                If Year(TxtVencimento2.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento2.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento2.Text = ""
                     TxtVencimento2.Focus()
@@ -352,7 +352,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento3.Text = ""
                 TxtVencimento3.Focus()
             Else
-                If Year(TxtVencimento3.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento3.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento3.Text = ""
                     TxtVencimento3.Focus()
@@ -381,7 +381,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento4.Text = ""
                 TxtVencimento4.Focus()
             Else
-                If Year(TxtVencimento4.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento4.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento4.Text = ""
                     TxtVencimento4.Focus()
@@ -410,7 +410,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento5.Text = ""
                 TxtVencimento5.Focus()
             Else
-                If Year(TxtVencimento5.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento5.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento5.Text = ""
                     TxtVencimento5.Focus()
@@ -439,7 +439,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento6.Text = ""
                 TxtVencimento6.Focus()
             Else
-                If Year(TxtVencimento6.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento6.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento6.Text = ""
                     TxtVencimento6.Focus()
@@ -468,7 +468,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento7.Text = ""
                 TxtVencimento7.Focus()
             Else
-                If Year(TxtVencimento7.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento7.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento7.Text = ""
                     TxtVencimento7.Focus()
@@ -497,7 +497,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento8.Text = ""
                 TxtVencimento8.Focus()
             Else
-                If Year(TxtVencimento8.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento8.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento8.Text = ""
                     TxtVencimento8.Focus()
@@ -526,7 +526,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento9.Text = ""
                 TxtVencimento9.Focus()
             Else
-                If Year(TxtVencimento9.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento9.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento9.Text = ""
                     TxtVencimento9.Focus()
@@ -555,7 +555,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento10.Text = ""
                 TxtVencimento10.Focus()
             Else
-                If Year(TxtVencimento10.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento10.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento10.Text = ""
                     TxtVencimento10.Focus()
@@ -584,7 +584,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento11.Text = ""
                 TxtVencimento11.Focus()
             Else
-                If Year(TxtVencimento11.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento11.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento11.Text = ""
                     TxtVencimento11.Focus()
@@ -613,7 +613,7 @@ Public Class FrmCalculoIssTx
                 TxtVencimento12.Text = ""
                 TxtVencimento12.Focus()
             Else
-                If Year(TxtVencimento12.Text.ToString) <> CadSis.WkExercicio Then
+                If Year(TxtVencimento12.Text) <> CadSis.WkExercicio Then
                     MsgBox("Ano Inválido!")
                     TxtVencimento12.Text = ""
                     TxtVencimento12.Focus()
