@@ -73,19 +73,19 @@ Public Class FrmConfAutenticadora
             cmbtipo.SelectedIndex = GetSetting("BWarrecadacao", "Padrao", "tipoautenticacao", CStr(0))
             CmbAutenticadora.SelectedIndex = GetSetting("BWarrecadacao", "Padrao", "autentic", CStr(0))
             TxtSalto.Text = GetSetting("BWarrecadacao", "Padrao", "salto", CStr(0))
-            TxtIdCaixa.Text = GetSetting("BWarrecadacao", "Padrao", "idcaixa", CStr(""))
+            TxtIdCaixa.Text = GetSetting("BWarrecadacao", "Padrao", "idcaixa", "")
             CmbExtorno.SelectedIndex = GetSetting("BWarrecadacao", "Padrao", "extorno", CStr(0))
             CmbModelo.SelectedIndex = GetSetting("BWarrecadacao", "Padrao", "modelo", CStr(0))
-            TxtPorta.Text = GetSetting("BWarrecadacao", "Padrao", "porta", CStr(""))
+            TxtPorta.Text = GetSetting("BWarrecadacao", "Padrao", "porta", "")
         Else
             TxtNome.Text = GetSetting("BWarrecadacaoagua", "Padrao", "autenticadora", CStr(99))
             cmbtipo.SelectedIndex = GetSetting("BWarrecadacaoagua", "Padrao", "tipoautenticacao", CStr(0))
             CmbAutenticadora.SelectedIndex = GetSetting("BWarrecadacaoagua", "Padrao", "autentic", CStr(0))
             TxtSalto.Text = GetSetting("BWarrecadacaoagua", "Padrao", "salto", CStr(0))
-            TxtIdCaixa.Text = GetSetting("BWarrecadacaoagua", "Padrao", "idcaixa", CStr(""))
+            TxtIdCaixa.Text = GetSetting("BWarrecadacaoagua", "Padrao", "idcaixa", "")
             CmbExtorno.SelectedIndex = GetSetting("BWarrecadacaoagua", "Padrao", "extorno", CStr(0))
             CmbModelo.SelectedIndex = GetSetting("BWarrecadacaoagua", "Padrao", "modelo", CStr(0))
-            TxtPorta.Text = GetSetting("BWarrecadacaoagua", "Padrao", "porta", CStr(""))
+            TxtPorta.Text = GetSetting("BWarrecadacaoagua", "Padrao", "porta", "")
         End If
     End Sub
     Private Sub TxtSalto_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtSalto.KeyPress
