@@ -334,7 +334,7 @@ Public Class FrmFiscalAlvara
                     If wkNumeroGuia <> 0 Then
                         FrmEmissaoBoleto.TxtContribuinte.Text = WkCadastro
                         ' System 6 must match the value passed to GravarFinanceiro.
-                        FrmEmissaoBoleto.TxtSistema.Text = CInt(6)
+                        FrmEmissaoBoleto.TxtSistema.Text = 6
                         FrmEmissaoBoleto.TxtSeqSistema.Text = wkNumeroGuia
                         FrmEmissaoBoleto.TxtAno.Text = ""
                         FrmEmissaoBoleto.TxtMes.Text = ""
