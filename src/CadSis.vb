@@ -95,10 +95,8 @@ Module CadSis
         ' Uses the first address in the host's DNS list. With several adapters, the choice depends
         ' on the list order.
         Dim ipAddr As Net.IPAddress
-        Dim strIP As String
         ipAddr = New System.Net.IPAddress(System.Net.Dns.GetHostByName(System.Net.Dns.GetHostName()).AddressList(0).Address)
-        strIP = ipAddr.ToString
-        Return strIP
+        Return ipAddr.ToString
     End Function
     '------------------------------------------------------------------------------------------------------
     Public Function CalculateCRC16CCITT(ByVal data As String) As UShort
