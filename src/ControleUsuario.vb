@@ -230,7 +230,6 @@ Public Class dbControleUsuario
     ''' does that.
     ''' </summary>
     Public Function gravar(usuario As Integer) As Object
-        Dim result As String = ""
         Dim incluir As Integer = 0
         Dim alterar As Integer = 0
         Dim excluir As Integer = 0
@@ -293,8 +292,7 @@ Public Class dbControleUsuario
             End If
         Next
         status = ""
-        result = "Gravado com sucesso!"
-        Return result
+        Return "Gravado com sucesso!"
     End Function
 
     ''' <summary>
