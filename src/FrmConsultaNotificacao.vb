@@ -26,14 +26,14 @@ Public Class FrmConsultaNotificacao
     Private Sub TxtDataIni_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDataIni.KeyPress
         ' SoNumeros returns 0 for keys it rejects, and those keys are discarded. Code 8 is
         ' Backspace.
-        Dim KeySacii As Short = Asc(e.KeyChar)
-        KeySacii = ValidaTextBox.SoNumeros(KeySacii)
-        If KeySacii = 0 Then
+        Dim KeyAscii As Short = Asc(e.KeyChar)
+        KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
+        If KeyAscii = 0 Then
             e.Handled = True
         End If
         ' The slash is added before the typed character is appended. Digits therefore build
         ' dd/mm/yyyy within MaxLength 10.
-        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeySacii <> 8 And KeySacii <> 0 Then
+        If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtDataIni.Text = TxtDataIni.Text + "/"
             TxtDataIni.SelectionStart = Len(TxtDataIni.Text) + 1
         End If
@@ -63,12 +63,12 @@ Public Class FrmConsultaNotificacao
     End Sub
 
     Private Sub TxtDataFin_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDataFin.KeyPress
-        Dim KeySacii As Short = Asc(e.KeyChar)
-        KeySacii = ValidaTextBox.SoNumeros(KeySacii)
-        If KeySacii = 0 Then
+        Dim KeyAscii As Short = Asc(e.KeyChar)
+        KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
+        If KeyAscii = 0 Then
             e.Handled = True
         End If
-        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeySacii <> 8 And KeySacii <> 0 Then
+        If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And KeyAscii <> 8 And KeyAscii <> 0 Then
             TxtDataFin.Text = TxtDataFin.Text + "/"
             TxtDataFin.SelectionStart = Len(TxtDataFin.Text) + 1
         End If
