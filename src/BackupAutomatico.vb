@@ -38,10 +38,10 @@ Module BackupAutomatico
                 .Text = "Não",
                 .Result = DialogResult.No
             })
-            Dim flyoutProperties_Renamed As New FlyoutProperties With {.ButtonSize = New System.Drawing.Size(100, 40)}
+            Dim propriedadesFlyout As New FlyoutProperties With {.ButtonSize = New System.Drawing.Size(100, 40)}
 
-            flyoutProperties_Renamed.Style = FlyoutStyle.Popup
-            Dim result As DialogResult = FlyoutDialog.Show(MdiPrincipal, action, flyoutProperties_Renamed, AddressOf canCloseFunc)
+            propriedadesFlyout.Style = FlyoutStyle.Popup
+            Dim result As DialogResult = FlyoutDialog.Show(MdiPrincipal, action, propriedadesFlyout, AddressOf canCloseFunc)
             If result = DialogResult.No Then
                 Application.DoEvents()
                 Exit Sub
@@ -77,10 +77,10 @@ Module BackupAutomatico
                     .Text = "Não",
                     .Result = DialogResult.No
                 })
-                Dim flyoutProperties_Renamed As New FlyoutProperties With {.ButtonSize = New System.Drawing.Size(100, 40)}
+                Dim propriedadesFlyout As New FlyoutProperties With {.ButtonSize = New System.Drawing.Size(100, 40)}
 
-                flyoutProperties_Renamed.Style = FlyoutStyle.Popup
-                Dim result As DialogResult = FlyoutDialog.Show(MdiPrincipal, action, flyoutProperties_Renamed, AddressOf canCloseFunc)
+                propriedadesFlyout.Style = FlyoutStyle.Popup
+                Dim result As DialogResult = FlyoutDialog.Show(MdiPrincipal, action, propriedadesFlyout, AddressOf canCloseFunc)
                 If result = DialogResult.No Then
                     Application.DoEvents()
                     Exit Sub
