@@ -501,42 +501,42 @@ Module CadSis
         ' aqui chamamos a unica matiz pegando informaçoes
         For Each lista2 In painel.Controls
             If TypeOf lista2 Is Panel Then
-                For Each coity2 As Control In lista2.Controls
-                    If TypeOf coity2 Is TextBox Then CType(coity2, TextBox).ReadOnly = True
-                    If TypeOf coity2 Is MaskedTextBox Then CType(coity2, MaskedTextBox).ReadOnly = True
-                    If TypeOf coity2 Is ComboBox Then CType(coity2, ComboBox).Enabled = False
-                    If TypeOf coity2 Is TabPage Then CType(coity2, TabPage).Enabled = False
-                    If TypeOf coity2 Is Button Then CType(coity2, Button).Enabled = False
-                    If TypeOf coity2 Is TabPage Then CType(coity2, TabPage).Enabled = False
-                    If TypeOf coity2 Is DateTimePicker Then CType(coity2, DateTimePicker).Enabled = False
+                For Each controleFilho As Control In lista2.Controls
+                    If TypeOf controleFilho Is TextBox Then CType(controleFilho, TextBox).ReadOnly = True
+                    If TypeOf controleFilho Is MaskedTextBox Then CType(controleFilho, MaskedTextBox).ReadOnly = True
+                    If TypeOf controleFilho Is ComboBox Then CType(controleFilho, ComboBox).Enabled = False
+                    If TypeOf controleFilho Is TabPage Then CType(controleFilho, TabPage).Enabled = False
+                    If TypeOf controleFilho Is Button Then CType(controleFilho, Button).Enabled = False
+                    If TypeOf controleFilho Is TabPage Then CType(controleFilho, TabPage).Enabled = False
+                    If TypeOf controleFilho Is DateTimePicker Then CType(controleFilho, DateTimePicker).Enabled = False
                 Next
             End If
             If TypeOf lista2 Is GroupBox Then
-                For Each coity2 As Control In lista2.Controls
-                    If TypeOf coity2 Is TextBox Then CType(coity2, TextBox).ReadOnly = True
-                    If TypeOf coity2 Is MaskedTextBox Then CType(coity2, MaskedTextBox).ReadOnly = True
-                    If TypeOf coity2 Is ComboBox Then CType(coity2, ComboBox).Enabled = False
-                    If TypeOf coity2 Is TabPage Then CType(coity2, TabPage).Enabled = False
-                    If TypeOf coity2 Is Button Then CType(coity2, Button).Enabled = False
-                    If TypeOf coity2 Is DateTimePicker Then CType(coity2, DateTimePicker).Enabled = False
+                For Each controleFilho As Control In lista2.Controls
+                    If TypeOf controleFilho Is TextBox Then CType(controleFilho, TextBox).ReadOnly = True
+                    If TypeOf controleFilho Is MaskedTextBox Then CType(controleFilho, MaskedTextBox).ReadOnly = True
+                    If TypeOf controleFilho Is ComboBox Then CType(controleFilho, ComboBox).Enabled = False
+                    If TypeOf controleFilho Is TabPage Then CType(controleFilho, TabPage).Enabled = False
+                    If TypeOf controleFilho Is Button Then CType(controleFilho, Button).Enabled = False
+                    If TypeOf controleFilho Is DateTimePicker Then CType(controleFilho, DateTimePicker).Enabled = False
                 Next
             End If
             If TypeOf lista2 Is TabControl Then
-                For Each coity2 As Control In lista2.Controls
-                    If TypeOf coity2 Is TextBox Then CType(coity2, TextBox).ReadOnly = True
-                    If TypeOf coity2 Is MaskedTextBox Then CType(coity2, MaskedTextBox).ReadOnly = True
-                    If TypeOf coity2 Is ComboBox Then CType(coity2, ComboBox).Enabled = False
-                    If TypeOf coity2 Is TabPage Then CType(coity2, TabPage).Enabled = False
-                    If TypeOf coity2 Is Button Then CType(coity2, Button).Enabled = False
-                    If TypeOf coity2 Is DateTimePicker Then CType(coity2, DateTimePicker).Enabled = False
-                    If TypeOf coity2 Is TabPage Then
-                        For Each coity3 As Control In coity2.Controls
-                            If TypeOf coity3 Is TextBox Then CType(coity3, TextBox).ReadOnly = True
-                            If TypeOf coity3 Is MaskedTextBox Then CType(coity3, MaskedTextBox).ReadOnly = True
-                            If TypeOf coity3 Is ComboBox Then CType(coity3, ComboBox).Enabled = False
-                            If TypeOf coity3 Is TabPage Then CType(coity3, TabPage).Enabled = False
-                            If TypeOf coity3 Is Button Then CType(coity3, Button).Enabled = False
-                            If TypeOf coity3 Is DateTimePicker Then CType(coity3, DateTimePicker).Enabled = False
+                For Each controleFilho As Control In lista2.Controls
+                    If TypeOf controleFilho Is TextBox Then CType(controleFilho, TextBox).ReadOnly = True
+                    If TypeOf controleFilho Is MaskedTextBox Then CType(controleFilho, MaskedTextBox).ReadOnly = True
+                    If TypeOf controleFilho Is ComboBox Then CType(controleFilho, ComboBox).Enabled = False
+                    If TypeOf controleFilho Is TabPage Then CType(controleFilho, TabPage).Enabled = False
+                    If TypeOf controleFilho Is Button Then CType(controleFilho, Button).Enabled = False
+                    If TypeOf controleFilho Is DateTimePicker Then CType(controleFilho, DateTimePicker).Enabled = False
+                    If TypeOf controleFilho Is TabPage Then
+                        For Each controleNeto As Control In controleFilho.Controls
+                            If TypeOf controleNeto Is TextBox Then CType(controleNeto, TextBox).ReadOnly = True
+                            If TypeOf controleNeto Is MaskedTextBox Then CType(controleNeto, MaskedTextBox).ReadOnly = True
+                            If TypeOf controleNeto Is ComboBox Then CType(controleNeto, ComboBox).Enabled = False
+                            If TypeOf controleNeto Is TabPage Then CType(controleNeto, TabPage).Enabled = False
+                            If TypeOf controleNeto Is Button Then CType(controleNeto, Button).Enabled = False
+                            If TypeOf controleNeto Is DateTimePicker Then CType(controleNeto, DateTimePicker).Enabled = False
                         Next
                     End If
                 Next
@@ -578,43 +578,43 @@ Module CadSis
         Dim lista2 As Control
         For Each lista2 In painel.Controls
             If TypeOf lista2 Is Panel Then
-                For Each coity2 As Control In lista2.Controls
-                    If TypeOf coity2 Is TextBox Then CType(coity2, TextBox).ReadOnly = False
-                    If TypeOf coity2 Is MaskedTextBox Then CType(coity2, MaskedTextBox).ReadOnly = False
-                    If TypeOf coity2 Is ComboBox Then CType(coity2, ComboBox).Enabled = True
-                    If TypeOf coity2 Is TabPage Then CType(coity2, TabPage).Enabled = True
-                    If TypeOf coity2 Is Button Then CType(coity2, Button).Enabled = True
-                    If TypeOf coity2 Is TabPage Then CType(coity2, TabPage).Enabled = True
-                    If TypeOf coity2 Is DateTimePicker Then CType(coity2, DateTimePicker).Enabled = True
+                For Each controleFilho As Control In lista2.Controls
+                    If TypeOf controleFilho Is TextBox Then CType(controleFilho, TextBox).ReadOnly = False
+                    If TypeOf controleFilho Is MaskedTextBox Then CType(controleFilho, MaskedTextBox).ReadOnly = False
+                    If TypeOf controleFilho Is ComboBox Then CType(controleFilho, ComboBox).Enabled = True
+                    If TypeOf controleFilho Is TabPage Then CType(controleFilho, TabPage).Enabled = True
+                    If TypeOf controleFilho Is Button Then CType(controleFilho, Button).Enabled = True
+                    If TypeOf controleFilho Is TabPage Then CType(controleFilho, TabPage).Enabled = True
+                    If TypeOf controleFilho Is DateTimePicker Then CType(controleFilho, DateTimePicker).Enabled = True
                 Next
             End If
             If TypeOf lista2 Is GroupBox Then
-                For Each coity2 As Control In lista2.Controls
-                    If TypeOf coity2 Is TextBox Then CType(coity2, TextBox).ReadOnly = False
-                    If TypeOf coity2 Is MaskedTextBox Then CType(coity2, MaskedTextBox).ReadOnly = False
-                    If TypeOf coity2 Is ComboBox Then CType(coity2, ComboBox).Enabled = True
-                    If TypeOf coity2 Is TabPage Then CType(coity2, TabPage).Enabled = True
-                    If TypeOf coity2 Is Button Then CType(coity2, Button).Enabled = True
-                    If TypeOf coity2 Is TabPage Then CType(coity2, TabPage).Enabled = True
-                    If TypeOf coity2 Is DateTimePicker Then CType(coity2, DateTimePicker).Enabled = True
+                For Each controleFilho As Control In lista2.Controls
+                    If TypeOf controleFilho Is TextBox Then CType(controleFilho, TextBox).ReadOnly = False
+                    If TypeOf controleFilho Is MaskedTextBox Then CType(controleFilho, MaskedTextBox).ReadOnly = False
+                    If TypeOf controleFilho Is ComboBox Then CType(controleFilho, ComboBox).Enabled = True
+                    If TypeOf controleFilho Is TabPage Then CType(controleFilho, TabPage).Enabled = True
+                    If TypeOf controleFilho Is Button Then CType(controleFilho, Button).Enabled = True
+                    If TypeOf controleFilho Is TabPage Then CType(controleFilho, TabPage).Enabled = True
+                    If TypeOf controleFilho Is DateTimePicker Then CType(controleFilho, DateTimePicker).Enabled = True
                 Next
             End If
             If TypeOf lista2 Is TabControl Then
-                For Each coity2 As Control In lista2.Controls
-                    If TypeOf coity2 Is TextBox Then CType(coity2, TextBox).ReadOnly = False
-                    If TypeOf coity2 Is MaskedTextBox Then CType(coity2, MaskedTextBox).ReadOnly = False
-                    If TypeOf coity2 Is ComboBox Then CType(coity2, ComboBox).Enabled = True
-                    If TypeOf coity2 Is TabPage Then CType(coity2, TabPage).Enabled = True
-                    If TypeOf coity2 Is Button Then CType(coity2, Button).Enabled = True
-                    If TypeOf coity2 Is DateTimePicker Then CType(coity2, DateTimePicker).Enabled = True
-                    If TypeOf coity2 Is TabPage Then
-                        For Each coity3 As Control In coity2.Controls
-                            If TypeOf coity3 Is TextBox Then CType(coity3, TextBox).ReadOnly = False
-                            If TypeOf coity3 Is MaskedTextBox Then CType(coity3, MaskedTextBox).ReadOnly = False
-                            If TypeOf coity3 Is ComboBox Then CType(coity3, ComboBox).Enabled = True
-                            If TypeOf coity3 Is TabPage Then CType(coity3, TabPage).Enabled = True
-                            If TypeOf coity3 Is Button Then CType(coity3, Button).Enabled = True
-                            If TypeOf coity3 Is DateTimePicker Then CType(coity3, DateTimePicker).Enabled = True
+                For Each controleFilho As Control In lista2.Controls
+                    If TypeOf controleFilho Is TextBox Then CType(controleFilho, TextBox).ReadOnly = False
+                    If TypeOf controleFilho Is MaskedTextBox Then CType(controleFilho, MaskedTextBox).ReadOnly = False
+                    If TypeOf controleFilho Is ComboBox Then CType(controleFilho, ComboBox).Enabled = True
+                    If TypeOf controleFilho Is TabPage Then CType(controleFilho, TabPage).Enabled = True
+                    If TypeOf controleFilho Is Button Then CType(controleFilho, Button).Enabled = True
+                    If TypeOf controleFilho Is DateTimePicker Then CType(controleFilho, DateTimePicker).Enabled = True
+                    If TypeOf controleFilho Is TabPage Then
+                        For Each controleNeto As Control In controleFilho.Controls
+                            If TypeOf controleNeto Is TextBox Then CType(controleNeto, TextBox).ReadOnly = False
+                            If TypeOf controleNeto Is MaskedTextBox Then CType(controleNeto, MaskedTextBox).ReadOnly = False
+                            If TypeOf controleNeto Is ComboBox Then CType(controleNeto, ComboBox).Enabled = True
+                            If TypeOf controleNeto Is TabPage Then CType(controleNeto, TabPage).Enabled = True
+                            If TypeOf controleNeto Is Button Then CType(controleNeto, Button).Enabled = True
+                            If TypeOf controleNeto Is DateTimePicker Then CType(controleNeto, DateTimePicker).Enabled = True
                         Next
                     End If
                 Next
