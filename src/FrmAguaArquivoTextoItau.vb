@@ -568,7 +568,7 @@ Partial Public Class FrmAguaArquivoTexto
         Dim desc As String = RemoveUnicode(RemoveAcentos(Mid(dr.Item("descricao").ToString.PadRight(70, " ").Substring(0, 70
                                                                                                                      ).ToUpper.
                                                                 Replace(Chr(13) & Chr(10), " "), 1, 70)))
-        str &= desc.ToString.PadRight(70, " ")
+        str &= desc.PadRight(70, " ")
 
         str &= tipo
         str &= "00" 'Destaque Tarifacao
@@ -593,7 +593,7 @@ Partial Public Class FrmAguaArquivoTexto
         str &= "00999" 'codigo de servico
 
         Dim desc As String = "CORR\MULTA\JUROS - DIFERENCA PAGTO CONTA(S) ANTERIOR(ES)"
-        str &= desc.ToString.PadRight(70, " ")
+        str &= desc.PadRight(70, " ")
 
 
         str &= tipo
