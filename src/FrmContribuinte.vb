@@ -10,7 +10,7 @@ Public Class FrmContribuinte
     Dim Status As String = ""
     Public salvo As Boolean = False
 
-    Private Sub Frmcontribuite_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmContribuinte_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         objContribuinte.limpar()
         objContribuinte.AlimentaUF()
