@@ -8,7 +8,7 @@ Public Class FrmEmpresa
         TxtCodigo.Focus()
     End Sub
 
-    Private Sub Frmcontribuite_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmEmpresa_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         objEmpresa.limpar()
         objEmpresa.AlimentaUF()
         objEmpresa.AlimentaLogradouro()

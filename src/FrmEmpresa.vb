@@ -21,7 +21,7 @@ Public Class FrmEmpresa
         BotaoNovoAlterar(ToolBotoes, Frame)
         TxtCodigo.Focus()
     End Sub
-    Private Sub Frmcontribuite_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub FrmEmpresa_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Load order: limpar first, then the UF and street lists, then the idle toolbar state.
         objEmpresa.limpar()
         objEmpresa.AlimentaUF()
