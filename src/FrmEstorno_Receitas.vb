@@ -17,7 +17,7 @@ Public Class FrmEstorno_Receitas
     ''' <summary>
     ''' The combos are filled before Limpar runs, and focus then goes to the reversal date.
     ''' </summary>
-    Private Sub FrmExclusaoBaixaa_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmEstorno_Receitas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.objEstorno_Receitas.AlimentaSistema()
         Me.objEstorno_Receitas.AlimentaContribuinte()
