@@ -156,7 +156,7 @@ Public Class FrmFiscalTipoCadastro
         PainelConsulta.Visible = False
     End Sub
 
-    Private Sub FrmSetor_Agua_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmFiscalTipoCadastro_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         objFiscalTipoCadastro.limpar()
         BotaoInicio(ToolBotoes, Frame)
     End Sub

@@ -175,7 +175,7 @@ Public Class FrmFiscalTipoCadastro
         Me.PainelConsulta.Visible = False
     End Sub
 
-    Private Sub FrmSetor_Agua_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmFiscalTipoCadastro_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         objFiscalTipoCadastro.limpar()
         BotaoInicio(ToolBotoes, Frame)
     End Sub
