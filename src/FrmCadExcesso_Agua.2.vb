@@ -186,7 +186,7 @@ Public Class FrmCadExcesso_Agua
         PainelConsulta.Visible = False
     End Sub
 
-    Private Sub FrmCadMinimo_Agua_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmCadExcesso_Agua_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The fields are cleared first, then the idle button state is set.
         objCadExcesso_Agua.limpar()
         BotaoInicio(ToolBotoes, Frame)

@@ -215,7 +215,7 @@ Public Class FrmCadExcesso_Agua
     ''' Starts with empty fields and the idle toolbar, so a record only appears after navigation or
     ''' a search.
     ''' </summary>
-    Private Sub FrmCadMinimo_Agua_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmCadExcesso_Agua_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         objCadExcesso_Agua.limpar()
         BotaoInicio(Me.ToolBotoes, Me.Frame)
     End Sub
