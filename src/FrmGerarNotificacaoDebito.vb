@@ -3,7 +3,7 @@ Public Class FrmGerarNotificacaoDebito
     ''' <summary>
     ''' Lists are filled before limpar runs. Button3 repeats the same order.
     ''' </summary>
-    Private Sub FrmGerarExecucaoDivida_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub FrmGerarNotificacaoDebito_Load(sender As Object, e As EventArgs) Handles Me.Load
         Call objGerarNotificacaoDebito.AlimentaContribuinte()
         Call objGerarNotificacaoDebito.AlimentaSistema()
 
