@@ -5,7 +5,7 @@ Public Class FrmRelConsumoLeitura
         ' Replaces the connections saved in the template so the report reads through rel_caminho.
         report.Dictionary.Databases.Clear()
         report.Dictionary.Databases.Add(New Stimulsoft.Report.Dictionary.StiSqlDatabase("fonte_dados", "fonte_dados", rel_caminho, False))
-        report.Dictionary.Variables("usuario").Value = CStr(CStr(WkCodUsuario) & "-" & CStr(WkUsuario))
+        report.Dictionary.Variables("usuario").Value = CStr(WkCodUsuario) & "-" & WkUsuario
         report.Dictionary.Variables("wperiodoini").Value = cmbMesInicial.Text
         report.Dictionary.Variables("wperiodofin").Value = cmbMesFinal.Text
         report.Dictionary.Variables("wconsumoini").Value = txtConsumoInicial.Text
