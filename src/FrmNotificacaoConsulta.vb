@@ -44,7 +44,7 @@ Public Class FrmNotificacaoConsulta
             ' This takes characters 7 to 10 of the date's text form, so "15/03/2023 10:00:00"
             ' gives "2023". Only the system 2 query uses it, to join the property record of that
             ' year.
-            wr_exercicio = CStr(Mid(GridView1.GetFocusedRowCellValue("data_geracao"), 7, 4))
+            wr_exercicio = Mid(GridView1.GetFocusedRowCellValue("data_geracao"), 7, 4)
 
 
             Dim report As New Stimulsoft.Report.StiReport
