@@ -110,7 +110,7 @@ Public Class FrmRelCertidoesDivAt
         ascii = CShort(Asc(e.KeyChar))
         ascii = SoNumeros(ascii)
         If ascii = 0 Then
-            e.Handled = CBool(True)
+            e.Handled = True
         End If
 
         If (Len(TxtDataIni.Text) = 2 Or Len(TxtDataIni.Text) = 5) And ascii <> 8 And ascii <> 0 Then
@@ -143,7 +143,7 @@ Public Class FrmRelCertidoesDivAt
         ascii = CShort(Asc(e.KeyChar))
         ascii = SoNumeros(ascii)
         If ascii = 0 Then
-            e.Handled = CBool(True)
+            e.Handled = True
         End If
 
         If (Len(TxtDataFin.Text) = 2 Or Len(TxtDataFin.Text) = 5) And ascii <> 8 And ascii <> 0 Then
@@ -189,7 +189,7 @@ Public Class FrmRelCertidoesDivAt
         ascii = CShort(Asc(e.KeyChar))
         ascii = SoNumeros(ascii)
         If ascii = 0 Then
-            e.Handled = CBool(True)
+            e.Handled = True
         End If
     End Sub
 
@@ -202,7 +202,7 @@ Public Class FrmRelCertidoesDivAt
         ascii = CShort(Asc(e.KeyChar))
         ascii = SoNumeros(ascii)
         If ascii = 0 Then
-            e.Handled = CBool(True)
+            e.Handled = True
         End If
     End Sub
 End Class
