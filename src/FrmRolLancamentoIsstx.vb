@@ -17,7 +17,7 @@ Public Class FrmRolLancamentoIsstx
         ' When SoNumeros returns 0 the keystroke is discarded by marking the event handled; any
         ' other value lets it through.
         Dim KeyAscii As Int16 = CType(Asc(e.KeyChar), Int16)
-        KeyAscii = CType(ValidaTextBox.SoNumeros(KeyAscii), Short)
+        KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then
             e.Handled = True
         End If
@@ -25,7 +25,7 @@ Public Class FrmRolLancamentoIsstx
 
     Private Sub TxtCadastro_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCadastro.KeyPress
         Dim KeyAscii As Int16 = CType(Asc(e.KeyChar), Int16)
-        KeyAscii = CType(ValidaTextBox.SoNumeros(KeyAscii), Short)
+        KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then
             e.Handled = True
         End If
@@ -67,7 +67,7 @@ Public Class FrmRolLancamentoIsstx
 
     Private Sub TxtCadastroFinal_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCadastroFinal.KeyPress
         Dim KeyAscii As Int16 = CType(Asc(e.KeyChar), Int16)
-        KeyAscii = CType(ValidaTextBox.SoNumeros(KeyAscii), Short)
+        KeyAscii = ValidaTextBox.SoNumeros(KeyAscii)
         If KeyAscii = 0 Then
             e.Handled = True
         End If
