@@ -62,7 +62,7 @@ Public Class FrmRelBaixasFinanTributos
     ''' appends a slash, so typing 1, 5, 0 gives "15/0".
     ''' </summary>
     Private Sub TxtDataIni_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDataIni.KeyPress
-        Dim key As Int16 = CInt(Asc(e.KeyChar))
+        Dim key As Int16 = Asc(e.KeyChar)
         key = ValidaTextBox.SoNumeros(key)
         If key = 0 Then
             e.Handled = True
@@ -83,7 +83,7 @@ Public Class FrmRelBaixasFinanTributos
     ''' Same typing rules as the start-date box.
     ''' </summary>
     Private Sub TxtDataFin_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDataFin.KeyPress
-        Dim key As Int16 = CInt(Asc(e.KeyChar))
+        Dim key As Int16 = Asc(e.KeyChar)
         key = ValidaTextBox.SoNumeros(key)
         If key = 0 Then
             e.Handled = True
