@@ -86,9 +86,8 @@ Public Class FrmLeiturista_Agua
         If Me.TxtCodigo.Text <> "" Then
             Dim x As Integer
             x = MsgBox("Confirma Exclusão do Registro Atual?", MsgBoxStyle.YesNo)
-            ' With the YesNo style MsgBox returns 6 for Yes. Any other answer keeps the record,
-            ' but the toolbar is reset either way.
-            If x = 6 Then
+            ' Any answer other than Yes keeps the record, but the toolbar is reset either way.
+            If x = MsgBoxResult.Yes Then
                 objLeiturista_Agua.DeletaRegistro(Me.TxtCodigo.Text)
                 objLeiturista_Agua.limpar()
             End If
