@@ -92,8 +92,8 @@ Public Class FrmSetor_Iptu
             Dim resp As Integer
             resp = MsgBox("Confirma Exclusão do Registro Atual?", MsgBoxStyle.YesNo)
 
-            ' 6 is the value MsgBox returns for Yes; on No only the toolbar is reset.
-            If resp = 6 Then
+            ' On No only the toolbar is reset.
+            If resp = MsgBoxResult.Yes Then
                 objSetor_Iptu.DeletaRegistro(TxtExercicio.Text, TxtCodigo.Text)
                 objSetor_Iptu.limpar()
             End If
