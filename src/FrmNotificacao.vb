@@ -96,14 +96,14 @@ Public Class FrmNotificacao
     End Sub
 
     Private Sub CmbSistema_KeyUp(sender As Object, e As KeyEventArgs) Handles CmbSistema.KeyUp
-        ' Key code 46 is the Delete key; it clears the selection.
-        If e.KeyCode = 46 Then
+        ' The Delete key clears the selection.
+        If e.KeyCode = Keys.Delete Then
             CmbSistema.SelectedIndex = -1
         End If
     End Sub
 
     Private Sub cmbCorpoTexto_KeyUp(sender As Object, e As KeyEventArgs) Handles cmbCorpoTexto.KeyUp
-        If e.KeyCode = 46 Then
+        If e.KeyCode = Keys.Delete Then
             cmbCorpoTexto.SelectedValue = -1
         End If
     End Sub
@@ -153,7 +153,7 @@ Public Class FrmNotificacao
     End Sub
 
     Private Sub CmbCodigo_Isencao_KeyUp(sender As Object, e As KeyEventArgs) Handles CmbCodigo_Isencao.KeyUp
-        If e.KeyCode = 46 Then
+        If e.KeyCode = Keys.Delete Then
             CmbCodigo_Isencao.SelectedIndex = -1
         End If
     End Sub
