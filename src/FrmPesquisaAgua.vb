@@ -33,9 +33,8 @@ Public Class FrmPesquisaAgua
             Dim da As SqlClient.SqlDataAdapter
             Dim cmd2 As New SqlClient.SqlCommand(selectSQL, conn)
             Try
-                ' State 0 means Closed; the Finally below closes conn every time, even if it was
-                ' already open on entry.
-                If conn.State = 0 Then conn.Open()
+                ' The Finally below closes conn every time, even if it was already open on entry.
+                If conn.State = ConnectionState.Closed Then conn.Open()
                 da = New SqlDataAdapter(cmd2)
                 tables.EnforceConstraints = False
                 da.Fill(tables)
