@@ -31,9 +31,8 @@ Public Class FrmPesquisaContribuinte
             Dim da As SqlClient.SqlDataAdapter
             Dim cmd2 As New SqlClient.SqlCommand(selectSQL, conn)
             Try
-                ' Closed is state 0; the Finally closes conn after every load, whatever its state
-                ' on entry.
-                If conn.State = 0 Then conn.Open()
+                ' The Finally closes conn after every load, whatever its state on entry.
+                If conn.State = ConnectionState.Closed Then conn.Open()
                 da = New SqlDataAdapter(cmd2)
                 tables.EnforceConstraints = False
                 da.Fill(tables)
