@@ -77,8 +77,7 @@ Public Class FrmViaRapida_ConsultaEmpresas_RedeSim
         proxy.ClientCredentials.UserName.UserName = usuario_proxy
         proxy.ClientCredentials.UserName.Password = password_proxy
 
-        Dim response = SemContexto(Function() proxy.ConsultarDadosProtocoloViabilidade(ConsultarProtocolosViabilidadeEn))
-        Return response
+        Return SemContexto(Function() proxy.ConsultarDadosProtocoloViabilidade(ConsultarProtocolosViabilidadeEn))
     End Function
 
     Function ConsultarStatus(ByVal protocolo As String)
@@ -93,8 +92,7 @@ Public Class FrmViaRapida_ConsultaEmpresas_RedeSim
 
         proxy.ClientCredentials.UserName.UserName = usuario_proxy
         proxy.ClientCredentials.UserName.Password = password_proxy
-        Dim response = SemContexto(Function() proxy.ConsultarStatusViabilidade(ConsultarStatusViabilidadeEn))
-        Return response
+        Return SemContexto(Function() proxy.ConsultarStatusViabilidade(ConsultarStatusViabilidadeEn))
     End Function
 
     ''' <summary>
