@@ -375,8 +375,7 @@ Public Class dbExclusao_Divida
             If conn.State <> ConnectionState.Closed Then conn.Close()
             ' Every failure in either phase returns this fixed message and discards the exception,
             ' so callers can only test for a non-empty result.
-            Dim erro As String = "Erro na Exclusão - Contate o Suporte técnico informando o erro: 933"
-            Return erro
+            Return "Erro na Exclusão - Contate o Suporte técnico informando o erro: 933"
         End Try
 
     End Function
