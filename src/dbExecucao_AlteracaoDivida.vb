@@ -619,8 +619,7 @@ Public Class dbExecucao_AlteracaoDivida
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
             End If
-            Dim Resultado As Integer = cmd.ExecuteNonQuery
-            Return Resultado
+            Return cmd.ExecuteNonQuery
         Catch ex As Exception
             Return MsgBox("Erro ao atualizar o débito desta CDA: " & ex.Message)
         End Try
@@ -655,8 +654,7 @@ Public Class dbExecucao_AlteracaoDivida
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
             End If
-            Dim Resultado As Integer = cmd.ExecuteNonQuery
-            Return Resultado
+            Return cmd.ExecuteNonQuery
         Catch ex As Exception
             Return MsgBox("Erro ao atualizar o débito desta CDA: " & ex.Message)
         End Try
@@ -691,8 +689,7 @@ Public Class dbExecucao_AlteracaoDivida
             If conn.State = ConnectionState.Closed Then
                 conn.Open()
             End If
-            Dim Resultado As Integer = cmd.ExecuteNonQuery
-            Return Resultado
+            Return cmd.ExecuteNonQuery
         Catch ex As Exception
             Return MsgBox("Erro ao atualizar o débito desta CDA: " & ex.Message)
         End Try
