@@ -862,8 +862,7 @@ Public Class dbExpotacaTSE
             Dim dt As New DataSet
             Dim da As New SqlClient.SqlDataAdapter("Select @@IDENTITY", conn)
             da.Fill(dt)
-            Dim i As Integer = Integer.Parse(dt.Tables(0).Rows(0).Item(0).ToString)
-            Return i
+            Return Integer.Parse(dt.Tables(0).Rows(0).Item(0).ToString)
         Catch ex As Exception
             Return -99
         End Try
