@@ -35,8 +35,7 @@ Public Class dbPixBB
         request.AddParameter("scope", "cobranca")
 
         Dim response As IRestResponse = client.Execute(request)
-        Dim dataToken As TokenSicredGet = JsonConvert.DeserializeObject(Of TokenSicredGet)(response.Content)
-        Return dataToken
+        Return JsonConvert.DeserializeObject(Of TokenSicredGet)(response.Content)
 
     End Function
     ''' <summary>
