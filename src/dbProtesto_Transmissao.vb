@@ -538,8 +538,7 @@ Public Class dbProtesto_Transmissao
             xmlBuilder.AppendLine("                  </comarca>")
             xmlBuilder.AppendLine("           </remessa>")
             '' Obter o XML resultante
-            Dim rt As String = xmlBuilder.ToString()
-            Return rt
+            Return xmlBuilder.ToString()
         Catch ex As Exception
             Return "Erro"
         End Try
