@@ -418,8 +418,7 @@ Public Class dbProtesto_Transmissao_Cancelamento
             Dim resposta As Resposta = JsonConvert.DeserializeObject(Of Resposta)(respostaJson)
 
             ' Acesse as informações do objeto Resposta
-            Dim responseData As String = resposta.RespostaData.Relatorio.Comarcas.Comarca.Ocorrencias.Ocorrencia.Descricao
-            Return responseData
+            Return resposta.RespostaData.Relatorio.Comarcas.Comarca.Ocorrencias.Ocorrencia.Descricao
         Catch ex As Exception
             Return "Erro: " & ex.Message  ' Mensagem de erro personalizada
         End Try
@@ -452,8 +451,7 @@ Public Class dbProtesto_Transmissao_Cancelamento
             Dim resposta As Resposta = JsonConvert.DeserializeObject(Of Resposta)(respostaJson)
 
             ' Acesse as informações do objeto Resposta
-            Dim responseData As String = resposta.RespostaData.Relatorio.Comarcas.Comarca.Ocorrencias.Ocorrencia.Descricao
-            Return responseData
+            Return resposta.RespostaData.Relatorio.Comarcas.Comarca.Ocorrencias.Ocorrencia.Descricao
         Catch ex As Exception
             Return "Erro: " & ex.Message  ' Mensagem de erro personalizada
         End Try
