@@ -315,8 +315,7 @@ Public Class dbReceitas_Diretas
             Dim ds As New DataSet
             Dim daIdentity As New SqlClient.SqlDataAdapter("Select @@IDENTITY", conn)
             daIdentity.Fill(ds)
-            Dim NumeroDocumento As Integer = Integer.Parse(ds.Tables(0).Rows(0)(0).ToString())
-            Return NumeroDocumento
+            Return Integer.Parse(ds.Tables(0).Rows(0)(0).ToString())
         Catch ex As Exception
             Return -99
         End Try
