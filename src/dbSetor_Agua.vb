@@ -40,8 +40,7 @@ Public Class dbSetor_Agua
             End If
 
         Catch ex As Exception
-            Dim rr = 0
-            Return rr
+            Return 0
         End Try
     End Function
 
