@@ -667,7 +667,7 @@ Public Class dbNotaFiscalEscrituracao
             label2.Text = "Total ISS: R$" & Format(vlr_total, "#,###0.00")
 
         Catch ex As Exception
-            MsgBox("Não foi possível realizar a consulta.", 16)
+            MsgBox("Não foi possível realizar a consulta.", MsgBoxStyle.Critical)
             Exit Sub
         End Try
     End Sub
