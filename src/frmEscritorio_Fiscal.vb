@@ -170,7 +170,7 @@ Public Class FrmEscritorio_Fiscal
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' The option is passed as the text "True" or "False": "True" searches by code, "False" by
         ' name.
-        objEscritorio_Fiscal.AlimentaGrid(DtGrid, CStr(Me.TxtParam.Text), CStr(Me.OptCodigo.Checked))
+        objEscritorio_Fiscal.AlimentaGrid(DtGrid, Me.TxtParam.Text, CStr(Me.OptCodigo.Checked))
     End Sub
     Private Sub DtGrid_CellContentDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DtGrid.CellContentDoubleClick
 
