@@ -603,7 +603,7 @@ Public Class dbImpressaoArq
                     ' culture, 900,50 becomes 90050 and then 000000000000090050. This depends on
                     ' the current culture using a comma, and the number of digits after the
                     ' separator is whatever the Decimal prints.
-                    linhaarq_detalhe = linhaarq_detalhe & Mid(Replace(totalgeral_parcela, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+                    linhaarq_detalhe = linhaarq_detalhe & Mid(Replace(totalgeral_parcela, ",", "").PadLeft(18, "0"), 1, 18)
                     ' CDate turns the due date back into a Date, and Replace formats it through
                     ' the current culture's short date. With dd/MM/yyyy the slashes drop out,
                     ' giving the eight digits ddMMyyyy.
@@ -613,9 +613,9 @@ Public Class dbImpressaoArq
                     ' TxtMensagemParcelas. Both are read from the form at this moment and fitted
                     ' to 80 characters.
                     If dewi("parcela") = 0 Then
-                        linhaarq_detalhe = linhaarq_detalhe & Mid(FrmImpressaoArq.TxtMensagemUnica.Text.ToString().PadRight(80, " "), 1, 80)
+                        linhaarq_detalhe = linhaarq_detalhe & Mid(FrmImpressaoArq.TxtMensagemUnica.Text.PadRight(80, " "), 1, 80)
                     Else
-                        linhaarq_detalhe = linhaarq_detalhe & Mid(FrmImpressaoArq.TxtMensagemParcelas.Text.ToString().PadRight(80, " "), 1, 80)
+                        linhaarq_detalhe = linhaarq_detalhe & Mid(FrmImpressaoArq.TxtMensagemParcelas.Text.PadRight(80, " "), 1, 80)
                     End If
                     linhaarq_detalhe = linhaarq_detalhe & Mid(codigodebarra.ToString().PadRight(44, " "), 1, 44)
 
@@ -1227,25 +1227,25 @@ Public Class dbImpressaoArq
         ' Values lose the decimal separator like the other amount fields, so 10,00 is written as
         ' 000000000000001000.
         linha = linha & Mid(nome1.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor1, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor1, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome2.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor2, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor2, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome3.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor3, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor3, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome4.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor4, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor4, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome5.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor5, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor5, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome6.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor6, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor6, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome7.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor7, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor7, ",", "").PadLeft(18, "0"), 1, 18)
 
         Return linha
     End Function
@@ -1319,25 +1319,25 @@ Public Class dbImpressaoArq
             End If
         Next
         linha = linha & Mid(nome1.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor1, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor1, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome2.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor2, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor2, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome3.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor3, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor3, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome4.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor4, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor4, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome5.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor5, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor5, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome6.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor6, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor6, ",", "").PadLeft(18, "0"), 1, 18)
 
         linha = linha & Mid(nome7.ToString.PadRight(30, " "), 1, 30)
-        linha = linha & Mid(Replace(valor7, ",", "").ToString().PadLeft(18, "0"), 1, 18)
+        linha = linha & Mid(Replace(valor7, ",", "").PadLeft(18, "0"), 1, 18)
 
         Return linha
     End Function
