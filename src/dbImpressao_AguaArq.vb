@@ -875,7 +875,7 @@ Public Class dbImpressao_AguaArq
                     ' then shows "0" padded to 10.
                     wdiasleitura = DiasConsumo(exercicio, mes, Trim(wcadastro))
                     Dim wdiasleituraF As String = ""
-                    wdiasleituraF = CStr(wdiasleitura)
+                    wdiasleituraF = wdiasleitura
                     ncaracteresC = 10 - Len(wdiasleituraF)
                     wdiasleituraF = wdiasleituraF + Space(ncaracteresC)
                     w_linha = w_linha & wdiasleituraF
