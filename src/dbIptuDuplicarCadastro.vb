@@ -119,13 +119,13 @@ Public Class dbIptuDuplicarCadastro
                 endereco = BuscaLogradouro(CInt(DatRow.Item("codigo_logradouro").ToString))
             End If
             If Not IsDBNull(DatRow.Item("numero")) Then
-                endereco = endereco & ", N.º " & CStr(DatRow.Item("numero").ToString)
+                endereco = endereco & ", N.º " & DatRow.Item("numero").ToString
             End If
             If Not IsDBNull(DatRow.Item("bairro")) Then
-                endereco = endereco & ", Bairro: " & CStr(DatRow.Item("bairro").ToString)
+                endereco = endereco & ", Bairro: " & DatRow.Item("bairro").ToString
             End If
             If Not IsDBNull(DatRow.Item("quadra")) Then
-                endereco = endereco & ", Quadra: " & CStr(DatRow.Item("quadra").ToString)
+                endereco = endereco & ", Quadra: " & DatRow.Item("quadra").ToString
             End If
             ' Null values become "0" rather than the "0,00" that Limpar writes.
             If Not IsDBNull(DatRow.Item("terreno")) Then
