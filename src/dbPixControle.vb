@@ -553,16 +553,16 @@ Public Class dbPixControle
             ' Payer texts go through RemoveAcentos, then RemoveUnicode, then upper case. Empty
             ' strings skip the calls.
             If wproprietario_nome <> "" Then
-                wproprietario_nome = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wproprietario_nome)).ToUpper.ToString
+                wproprietario_nome = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wproprietario_nome)).ToUpper
             End If
             If wproprietario_endereco <> "" Then
-                wproprietario_endereco = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wproprietario_endereco)).ToUpper.ToString
+                wproprietario_endereco = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wproprietario_endereco)).ToUpper
             End If
             If wproprietario_bairro <> "" Then
-                wproprietario_bairro = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wproprietario_bairro)).ToUpper.ToString
+                wproprietario_bairro = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wproprietario_bairro)).ToUpper
             End If
             If wproprietario_cidade <> "" Then
-                wproprietario_cidade = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wproprietario_cidade)).ToUpper.ToString
+                wproprietario_cidade = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wproprietario_cidade)).ToUpper
             End If
 
             ' The company CNPJ closes the authentication string built next.
