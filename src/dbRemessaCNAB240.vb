@@ -2222,7 +2222,7 @@ Public Class dbRemessaCNAB240
         Else
             wcpfcnpjtipo = "0"
         End If
-        wcontribuinte = objUtils.RemoveUnicode(objUtils.RemoveAcentos(BuscaNomeContribuinte(contribuinte))).ToUpper.ToString
+        wcontribuinte = objUtils.RemoveUnicode(objUtils.RemoveAcentos(BuscaNomeContribuinte(contribuinte))).ToUpper
 
         If wsistema = 2 Then
             Dim wds_q_2 As New DataSet
@@ -2365,14 +2365,14 @@ Public Class dbRemessaCNAB240
         wcontribuinte = Mid(wcontribuinte, 1, 40)
         wcontribuinte = wcontribuinte.PadRight(40, " "c)
         wlinha &= wcontribuinte
-        welogradouro = objUtils.RemoveUnicode(objUtils.RemoveAcentos(welogradouro)).ToUpper.ToString
+        welogradouro = objUtils.RemoveUnicode(objUtils.RemoveAcentos(welogradouro)).ToUpper
         welogradouro = Mid(welogradouro, 1, 40)
         welogradouro = welogradouro.PadRight(40, " "c)
         wlinha &= welogradouro
         If wbairro = "" Then
             wbairro = "CENTRO"
         End If
-        wbairro = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wbairro)).ToUpper.ToString
+        wbairro = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wbairro)).ToUpper
         wbairro = Mid(wbairro, 1, 15)
         wbairro = wbairro.PadRight(15, " "c)
         wlinha &= wbairro
@@ -2386,7 +2386,7 @@ Public Class dbRemessaCNAB240
         wcep2 = Mid(wcep, 6, 3)
         wcep2 = wcep2.PadLeft(3, "0"c)
         wlinha &= wcep2
-        wcidade = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wcidade)).ToUpper.ToString
+        wcidade = objUtils.RemoveUnicode(objUtils.RemoveAcentos(wcidade)).ToUpper
         wcidade = Mid(wcidade, 1, 15)
         wcidade = wcidade.PadRight(15, " "c)
         wlinha &= wcidade
