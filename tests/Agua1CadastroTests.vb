@@ -3,9 +3,8 @@ Imports System.Threading
 Imports Arrecadacao
 
 ''' <summary>
-''' Part AGUA-1: the water connection register (FrmCadlig_Agua), through its screen's default
-''' instance as MdiPrincipal.CadLig_Agua opens it. It comes into the test build with the register
-''' (which waits on the general registers' search screens).
+''' The water connection register (FrmCadlig_Agua), through its screen's default
+''' instance as MdiPrincipal.CadLig_Agua opens it.
 ''' </summary>
 <Collection("Database")>
 Public Class Agua1CadastroTests

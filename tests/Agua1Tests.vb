@@ -5,7 +5,7 @@ Imports System.Threading
 Imports Arrecadacao
 
 ''' <summary>
-''' Part AGUA-1: water connections, readings, reading sheets, the handheld exchange, service orders,
+''' Water connections, readings, reading sheets, the handheld exchange, service orders,
 ''' treatment analysis, statistics and cut notices, through the screens' default instances (as
 ''' MdiPrincipal opens them) and their data classes, against the SQL Server stand-in's test catalog.
 ''' These tests keep to connections 970001-970009, streets 9701-9702 and years 2093-2094.

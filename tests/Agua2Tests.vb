@@ -4,7 +4,7 @@ Imports System.Threading
 Imports Arrecadacao
 
 ''' <summary>
-''' Part AGUA-2: water billing parameters, the monthly calculation, bills, the handheld billing file
+''' Water billing parameters, the monthly calculation, bills, the handheld billing file
 ''' and its return, postings and reports, through the screens' default instances (as MdiPrincipal
 ''' opens them) and their data classes, against the SQL Server stand-in's test catalog. These tests
 ''' keep to connections 980001-980009 on reading route 95/95 (the month's calculation and the handheld

@@ -4,7 +4,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part BANK: slips and Pix charges through the banks' APIs (dbPixBB), driven from the program's own
+''' Slips and Pix charges through the banks' APIs (dbPixBB), driven from the program's own
 ''' screens and classes against the banks' stand-in (stubs/Bancos, started here on a free port) and
 ''' the SQL Server stand-in's test catalog. The collection types hold the stand-in's addresses, as a
 ''' user would type them; the online check pings this machine (setting host_internet). Year 2047,

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Part CAD, the taxpayer register (see CadTests.vb for the helpers).
+''' The taxpayer register (see CadTests.vb for the helpers).
 ''' </summary>
 Partial Public Class CadTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Part CAD, the street register and its address maintenance (see CadTests.vb for the helpers).
+''' The street register and its address maintenance (see CadTests.vb for the helpers).
 ''' </summary>
 Partial Public Class CadTests
 

@@ -3,7 +3,7 @@ Imports System.Threading
 Imports Arrecadacao
 
 ''' <summary>
-''' Part CAD: the general registers and tables, each job through its screen's default instance
+''' The general registers and tables, each job through its screen's default instance
 ''' (as MdiPrincipal opens it) and its data class, against the SQL Server stand-in's test catalog.
 ''' Message boxes are answered as a user would (see Caixas).
 ''' </summary>

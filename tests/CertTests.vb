@@ -4,7 +4,7 @@ Imports System.Threading
 Imports Arrecadacao
 
 ''' <summary>
-''' Part CERT: the negative debt certificate (refused with overdue debts, issued without, positive
+''' The negative debt certificate (refused with overdue debts, issued without, positive
 ''' with negative effect over instalments not yet due), the address-update and sale-value
 ''' certificates, through the screens' default instances as MdiPrincipal opens them, against the
 ''' SQL Server stand-in's test catalog. These tests keep to taxpayers 9501-9502, registers

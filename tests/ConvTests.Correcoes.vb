@@ -1,7 +1,7 @@
 Imports Arrecadacao
 
 ''' <summary>
-''' Part CONV, correction runs of the conversion screen (FrmConversao pieces 2 to 6), opened as its
+''' Correction runs of the conversion screen (FrmConversao), opened as its
 ''' menu item opens it (MdiPrincipal.Conversao, behind the release password). Codes 9600-9699.
 ''' </summary>
 Partial Public Class ConvTests

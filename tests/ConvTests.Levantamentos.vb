@@ -1,5 +1,5 @@
 ''' <summary>
-''' Part CONV, piece B: the correction runs and surveys of FrmConversao (Buttons 18-25, 29-31),
+''' The correction runs and surveys of FrmConversao (Buttons 18-25, 29-31),
 ''' each through the screen as the menu opens it (MdiPrincipal.Conversao). Codes 9700-9799.
 ''' </summary>
 Partial Public Class ConvTests

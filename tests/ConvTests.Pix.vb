@@ -1,7 +1,7 @@
 Imports Arrecadacao
 
 ''' <summary>
-''' Part CONV, piece C: the CNAE, service item, lawsuit and Pix conversions of FrmConversao and the
+''' The CNAE, service item, lawsuit and Pix conversions of FrmConversao and the
 ''' web passwords and web invoices of FrmConversaoNota, each screen opened through MdiPrincipal's
 ''' routine as the menu opens it after its release password. Codes 9800-9899.
 ''' </summary>

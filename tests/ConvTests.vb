@@ -4,7 +4,7 @@ Imports System.Threading
 Imports Arrecadacao
 
 ''' <summary>
-''' Part CONV: conversion of another system's data. The source tables that the conversion screens read
+''' Conversion of another system's data. The source tables that the conversion screens read
 ''' (the other system's _Contribuinte with its addresses and phones, _notas, _itens) ship with the schema;
 ''' the test fills them in the stand-in's test catalog; the conversions run through the screens' buttons,
 ''' as the menu opens them, and the converted rows are read back. Business registers 9501-9513.

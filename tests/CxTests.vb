@@ -5,7 +5,7 @@ Imports System.Threading
 Imports Arrecadacao
 
 ''' <summary>
-''' Part CX: the day's movement, the cashier, manual settlements and their exclusion, and the bank
+''' The day's movement, the cashier, manual settlements and their exclusion, and the bank
 ''' files, each job through its screen's default instance (as MdiPrincipal opens it) against the
 ''' SQL Server stand-in's test catalog. The debts are written by the program's own dbGeral and their
 ''' slips' codes by dbArrecadacao, so a bank file is made from slips the program issued. The

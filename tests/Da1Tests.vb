@@ -3,7 +3,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part DA-1: active debt through its data classes and screens as the program joins them, against
+''' Active debt through its data classes and screens as the program joins them, against
 ''' the SQL Server stand-in's test catalog: inclusion, cancellation and its reversal, exclusion,
 ''' the debt book, certificates and their reports. These tests keep to system 2, registrations
 ''' from 919000, taxpayers from 91900 and the years 2076-2077.

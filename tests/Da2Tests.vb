@@ -4,7 +4,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part DA-2: executions (certificates of active debt for court), their cancellation, settlement
+''' Executions (certificates of active debt for court), their cancellation, settlement
 ''' and taxpayer update, court processes and costs, debt notices and notices to owners, each job
 ''' through its screen's default instance (as MdiPrincipal opens it) and its data class, against
 ''' the SQL Server stand-in's test catalog. The tests keep to certificate year 2042, taxpayers 8201

@@ -2,7 +2,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part FIN, the jobs whose screens search or register taxpayers (FrmPesquisaContribuinte,
+''' The jobs whose screens search or register taxpayers (FrmPesquisaContribuinte,
 ''' FrmContribuinte).
 ''' </summary>
 Partial Public Class FinTests

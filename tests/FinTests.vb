@@ -4,7 +4,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part FIN: financial queries and maintenance, DAM and slips, each job through its screen's
+''' Financial queries and maintenance, DAM and slips, each job through its screen's
 ''' default instance (as MdiPrincipal opens it) and its data class, against the SQL Server
 ''' stand-in's test catalog. Each test keeps to the year 2041 and taxpayers 8101 and 8102.
 ''' </summary>

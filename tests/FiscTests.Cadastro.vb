@@ -1,7 +1,7 @@
 Imports Arrecadacao
 
 ''' <summary>
-''' Part FISC, the business register (FrmCadastro_Fiscal) and its registration receipt (see
+''' The business register (FrmCadastro_Fiscal) and its registration receipt (see
 ''' FiscTests.vb for the clean-up). Business 930001-930008, taxpayer 9301, street 93001.
 ''' </summary>
 Partial Public Class FiscTests

@@ -3,9 +3,9 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part FISC: the ISS and fee calculation with its base table and items, the financial instalments,
+''' The ISS and fee calculation with its base table and items, the financial instalments,
 ''' the licences (numbering, documents, payment guide, print) and the accounting offices, through
-''' the part's data classes and screens as the program joins them, against the SQL Server stand-in.
+''' their data classes and screens as the program joins them, against the SQL Server stand-in.
 ''' These tests keep to the year 2093, registers 930001-930009 and offices from 9300.
 ''' </summary>
 <Collection("Database")>

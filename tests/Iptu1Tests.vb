@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports Arrecadacao
 
 ''' <summary>
-''' Part IPTU-1: the property register and its tables through their data classes, as the screens
+''' The property register and its tables through their data classes, as the screens
 ''' call them, against the SQL Server stand-in; SINTER through its stand-in.
 ''' </summary>
 <Collection("Database")>

@@ -6,7 +6,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part IPTU-2: the IPTU calculation and its financial posting, the carnê, the IPTU reports, ITBI
+''' The IPTU calculation and its financial posting, the carnê, the IPTU reports, ITBI
 ''' and the rural roads, through the program's screens and data classes against the SQL Server
 ''' stand-in's test catalog. The tests keep to the years 2081-2083, properties from 810001, firm 7
 ''' (no firm-specific rule) and the tables' codes from 81.

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Arrecadacao
 
 ''' <summary>
-''' Part NFSE, piece A: the changes of issued notes (Alteração de Notas Emitidas), the declarations'
+''' The changes of issued notes (Alteração de Notas Emitidas), the declarations'
 ''' consultations and the ADN settings. Declarations of March 2041 (IDs 9301 and up).
 ''' </summary>
 Partial Public Class NfseTests

@@ -1,7 +1,7 @@
 Imports Arrecadacao
 
 ''' <summary>
-''' Part NFSE, Nova Versão > Exportação Prestador CNC (MdiPrincipal.ExportacaoCadastroFiscal): the
+''' Nova Versão > Exportação Prestador CNC (MdiPrincipal.ExportacaoCadastroFiscal): the
 ''' providers that issue invoices written to the file the user names in the save dialog.
 ''' </summary>
 Partial Public Class NfseTests

@@ -1,7 +1,7 @@
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part NFSE, billing: Fechamento Mensal, Extorno Fechamento, Solicitações de Fechamento ISS WEB,
+''' Billing: Fechamento Mensal, Extorno Fechamento, Solicitações de Fechamento ISS WEB,
 ''' Fiscaliza (the old screen) and Escrituração de Notas, each through its screen's default
 ''' instance. Alfa's web notes 901 (ISS 19) and 902 (ISS 10) and Beta's 903 (Simples Nacional, ISS
 ''' 15), of March 2041; collection type of bank 913; slips due 10/04/2041; request 71.

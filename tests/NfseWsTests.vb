@@ -1,7 +1,7 @@
 Imports Arrecadacao
 
 ''' <summary>
-''' Part NFSE-WS: an invoice sent, printed and cancelled through the municipality's client (firm 15's,
+''' An invoice sent, printed and cancelled through the municipality's client (firm 15's,
 ''' SeldeLia) against the NFS-e stand-in (stubs/NfseWs, on the port the program's app.config names),
 ''' the print going through the movements screen's data class as its print button calls it. What the
 ''' stand-in was asked and answered is read from its log (its standard output).

@@ -4,7 +4,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part PARC: installment agreements through their data classes and screens as the program joins
+''' Installment agreements through their data classes and screens as the program joins
 ''' them, against the SQL Server stand-in's test catalog. These tests keep to system 2,
 ''' registrations from 922000, taxpayers from 92200 and the years 2076-2078.
 ''' </summary>

@@ -4,7 +4,7 @@ Imports System.Threading
 Imports Arrecadacao
 
 ''' <summary>
-''' Part PROT: protest of debt certificates. The remittance file, its web transmission to the notaries'
+''' Protest of debt certificates. The remittance file, its web transmission to the notaries'
 ''' stand-in (stubs/Protesto), the confirmation, the withdrawal batch, the return file and the log,
 ''' through the screens' default instances (as MdiPrincipal opens them) and their data classes, against
 ''' the SQL Server stand-in's test catalog. These tests keep to the year 2094, certificates 701-799 and

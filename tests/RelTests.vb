@@ -7,7 +7,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' The general and accounting reports (part REL): each screen's own print or generate button, the
+''' The general and accounting reports: each screen's own print or generate button, the
 ''' report templates in src/Relatorios and the database, as the program joins them, with the
 ''' globals a login sets: the user, the exercise, and no access key (WkLiberado the earliest date).
 ''' The program's connection comes from its settings (DatabaseFixture).

@@ -3,7 +3,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part SYS (system, users, utilities): the screens opened from Utilitários through MdiPrincipal's
+''' System, users, utilities: the screens opened from Utilitários through MdiPrincipal's
 ''' routines, and the data classes behind them, against the SQL Server stand-in's test catalog.
 ''' Screens that end in a message box are driven through their data classes, as their handlers do.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Part VR: Via Rápida. The API settings, the protocols' import, incorporation, details and
+''' Via Rápida: the API settings, the protocols' import, incorporation, details and
 ''' analysis, and the two company queries, against the Via Rápida stand-in (stubs/ViaRapida, on the
 ''' port of the program's app.config); the web-service settings and the import report; each through
 ''' its screen or the data class its screen calls, on the SQL Server stand-in's test catalog.

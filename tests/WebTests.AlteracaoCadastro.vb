@@ -1,7 +1,7 @@
 Imports Arrecadacao
 
 ''' <summary>
-''' Part WEB, Consultar Alteração de Cadastro (FrmConsultaAlteracaoCadastro): the history the
+''' Consultar Alteração de Cadastro (FrmConsultaAlteracaoCadastro): the history the
 ''' business register keeps of its changes. Business 9520, user "alteradora".
 ''' </summary>
 Partial Public Class WebTests

@@ -2,8 +2,7 @@ Imports System.IO
 Imports Arrecadacao
 
 ''' <summary>
-''' Part WEB, the approval of taxpayers registered on the portal (FrmAprovaContribuinte); comes into
-''' the test build with the screen. Web taxpayer 9510, CNPJ 95001000000195.
+''' The approval of taxpayers registered on the portal (FrmAprovaContribuinte). Web taxpayer 9510, CNPJ 95001000000195.
 ''' </summary>
 Partial Public Class WebTests
 

@@ -3,7 +3,7 @@ Imports Arrecadacao
 Imports Stimulsoft.Report
 
 ''' <summary>
-''' Part WEB: the taxpayer web portal's data. The e-mail that answers a taxpayer's registration goes
+''' The taxpayer web portal's data. The e-mail that answers a taxpayer's registration goes
 ''' through the SMTP stand-in (stubs/Smtp), which the "administracao" settings point at and which keeps
 ''' what it receives; the approvals' log prints its report. Against the SQL Server stand-in; these
 ''' tests keep to web taxpayers and taxpayers from 9500.
