@@ -153,7 +153,7 @@ Public Class FrmRelResumo
 
     Private Sub CmbBanco_KeyUp(sender As Object, e As KeyEventArgs) Handles CmbBanco.KeyUp
         ' Delete key clears the selection, which leaves the bank filter empty.
-        If e.KeyCode = 46 Then
+        If e.KeyCode = Keys.Delete Then
             CmbBanco.SelectedIndex = -1
         End If
     End Sub
@@ -169,7 +169,7 @@ Public Class FrmRelResumo
 
     Private Sub CmbPlano_KeyUp(sender As Object, e As KeyEventArgs) Handles CmbPlano.KeyUp
         ' Delete key clears the selection, which leaves the plan filter empty.
-        If e.KeyCode = 46 Then
+        If e.KeyCode = Keys.Delete Then
             CmbPlano.SelectedIndex = -1
         End If
     End Sub
