@@ -418,8 +418,7 @@ Public Class dbExpotacaTSE
             Dim dt As New DataSet
             Dim da As New SqlClient.SqlDataAdapter("Select estadosigla from tb_estados where estadoid = " & codigo & " ", conn)
             da.Fill(dt)
-            Dim dr As DataRow = dt.Tables(0).Rows(0)
-            Return dr("estadosigla").ToString
+            Return dt.Tables(0).Rows(0)("estadosigla").ToString
         Catch ex As Exception
             Return ""
         End Try
@@ -975,8 +974,7 @@ Public Class dbExpotacaTSE
         da.SelectCommand.Parameters.Add("@nome", SqlDbType.VarChar).Value = "notaeletronica"
         da.Fill(DtMat)
         If DtMat.Tables(0).Rows.Count > 0 Then
-            Dim drmat = DtMat.Tables(0).Rows(0)
-            Return drmat("versao").ToString
+            Return DtMat.Tables(0).Rows(0)("versao").ToString
         Else
             Return ""
         End If
