@@ -250,8 +250,7 @@ Public Class dbItbi
             Dim da As New SqlDataAdapter("Select estadosigla from tb_estados where estadoid = " & codigo & " ", conn)
             da.Fill(dt)
 
-            Dim dr As DataRow = dt.Tables(0).Rows(0)
-            Return dr("estadosigla").ToString
+            Return dt.Tables(0).Rows(0)("estadosigla").ToString
         Catch ex As Exception
             ' Returns an empty string when the state id is unknown, so TxtUF is left blank.
             Return ""
@@ -264,8 +263,7 @@ Public Class dbItbi
             Dim da As New SqlDataAdapter("Select cidnome from tb_cidades where estadoid = " & codigouf & " and cidadeid = " & codigocidade & " ", conn)
             da.Fill(dt)
 
-            Dim dr As DataRow = dt.Tables(0).Rows(0)
-            Return dr("cidnome").ToString
+            Return dt.Tables(0).Rows(0)("cidnome").ToString
         Catch ex As Exception
             ' Returns an empty string when the state and city pair is unknown.
             Return ""
