@@ -236,8 +236,7 @@ Public Class dbNotaFiscalEscrituracao
     Public Function GetIP()
 
         Dim strHostName As String = System.Net.Dns.GetHostName()
-        Dim iphe As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(strHostName)
-        Return iphe.AddressList(0).ToString()
+        Return System.Net.Dns.GetHostEntry(strHostName).AddressList(0).ToString()
 
     End Function
 
