@@ -395,8 +395,7 @@ Public Class dbNotificacao
             comando = Nothing
             ' The key is narrowed to Integer. A -99 from fIdentity, or 0 when nothing was
             ' inserted, is passed on unchanged as the header id of the detail rows.
-            Dim wkmsg As String = GravarDetalhamento(FrmNotificacao.GridConsulta, FrmNotificacao.GridView1, CInt(id), sistema)
-            wRet = wkmsg
+            wRet = GravarDetalhamento(FrmNotificacao.GridConsulta, FrmNotificacao.GridView1, CInt(id), sistema)
 
             Return wRet
 
