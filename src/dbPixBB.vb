@@ -172,8 +172,7 @@ Public Class dbPixBB
             Dim response As IRestResponse = client.Execute(request)
 
             If response.StatusCode = HttpStatusCode.OK Or response.StatusCode = HttpStatusCode.Created Then
-                Dim datacobranca As CobrancaBBGet = JsonConvert.DeserializeObject(Of CobrancaBBGet)(response.Content)
-                Return datacobranca.qrCode.emv
+                Return JsonConvert.DeserializeObject(Of CobrancaBBGet)(response.Content).qrCode.emv
             Else
 
                 Return "Erro ao registrar e gerar qrCode: " & response.Content & ", Status: " & response.StatusCode
@@ -218,8 +217,7 @@ Public Class dbPixBB
             Dim client As New RestClient(tokenEndpoint)
             Dim response As IRestResponse = client.Execute(request)
             If response.StatusCode = HttpStatusCode.OK Or response.StatusCode = HttpStatusCode.Created Then
-                Dim data As TokenBBGet = JsonConvert.DeserializeObject(Of TokenBBGet)(response.Content)
-                Return data.access_token
+                Return JsonConvert.DeserializeObject(Of TokenBBGet)(response.Content).access_token
             Else
                 Return "Erro ao gerar token de acesso: " & response.Content & ", Status: " & response.StatusCode
             End If
@@ -245,8 +243,7 @@ Public Class dbPixBB
             Dim buffer As Byte() = New Byte(31) {}
             Dim timeout As Integer = 1000
             Dim pingOptions As New System.Net.NetworkInformation.PingOptions()
-            Dim reply As System.Net.NetworkInformation.PingReply = ping.Send(hostNameOrAddress, timeout, buffer, pingOptions)
-            Return reply.Status = System.Net.NetworkInformation.IPStatus.Success
+            Return ping.Send(hostNameOrAddress, timeout, buffer, pingOptions).Status = System.Net.NetworkInformation.IPStatus.Success
             End Using
         Catch ex As Exception
             Return False
