@@ -98,8 +98,7 @@ Public Class dbRelDevedores
             Dim random As New Random()
             ' Random.Next(999) yields 0 to 998. The code tags this run's rows for the current
             ' user.
-            Dim valorrandom = random.Next(999)
-            codigo_geracao = valorrandom
+            codigo_geracao = random.Next(999)
 
             ' Only unpaid instalments with parcela above 0 that fell due before the reference date
             ' are read.
