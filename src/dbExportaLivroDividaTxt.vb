@@ -196,43 +196,43 @@ Public Class dbExportaLivroDividaTxt
                             FrmExportaLivroDividaTxt.Refresh()
                             My.Application.DoEvents()
                             ' An empty slot code pads to "00000".
-                            wtrib2 = wtrib2.ToString().PadLeft(5, "0")
-                            wdescr_trib2 = wdescr_trib2.ToString().PadRight(50, " ")
+                            wtrib2 = wtrib2.PadLeft(5, "0")
+                            wdescr_trib2 = wdescr_trib2.PadRight(50, " ")
                             ' The value text must use a comma as decimal separator. Removing the
                             ' comma leaves the decimals implied: with two decimals, "1234,50"
                             ' becomes "000000000123450".
                             wvlr_trib2 = Replace(wvlr_trib2.ToString(), ",", "").PadLeft(15, "0")
 
-                            wtrib3 = wtrib3.ToString().PadLeft(5, "0")
-                            wdescr_trib3 = wdescr_trib3.ToString().PadRight(50, " ")
+                            wtrib3 = wtrib3.PadLeft(5, "0")
+                            wdescr_trib3 = wdescr_trib3.PadRight(50, " ")
                             wvlr_trib3 = Replace(wvlr_trib3.ToString(), ",", "").PadLeft(15, "0")
 
-                            wtrib4 = wtrib4.ToString().PadLeft(5, "0")
-                            wdescr_trib4 = wdescr_trib4.ToString().PadRight(50, " ")
+                            wtrib4 = wtrib4.PadLeft(5, "0")
+                            wdescr_trib4 = wdescr_trib4.PadRight(50, " ")
                             wvlr_trib4 = Replace(wvlr_trib4.ToString(), ",", "").PadLeft(15, "0")
 
-                            wtrib5 = wtrib5.ToString().PadLeft(5, "0")
-                            wdescr_trib5 = wdescr_trib5.ToString().PadRight(50, " ")
+                            wtrib5 = wtrib5.PadLeft(5, "0")
+                            wdescr_trib5 = wdescr_trib5.PadRight(50, " ")
                             wvlr_trib5 = Replace(wvlr_trib5.ToString(), ",", "").PadLeft(15, "0")
 
-                            wtrib6 = wtrib6.ToString().PadLeft(5, "0")
-                            wdescr_trib6 = wdescr_trib6.ToString().PadRight(50, " ")
+                            wtrib6 = wtrib6.PadLeft(5, "0")
+                            wdescr_trib6 = wdescr_trib6.PadRight(50, " ")
                             wvlr_trib6 = Replace(wvlr_trib6.ToString(), ",", "").PadLeft(15, "0")
 
-                            wtrib7 = wtrib7.ToString().PadLeft(5, "0")
-                            wdescr_trib7 = wdescr_trib7.ToString().PadRight(50, " ")
+                            wtrib7 = wtrib7.PadLeft(5, "0")
+                            wdescr_trib7 = wdescr_trib7.PadRight(50, " ")
                             wvlr_trib7 = Replace(wvlr_trib7.ToString(), ",", "").PadLeft(15, "0")
 
-                            wtrib8 = wtrib8.ToString().PadLeft(5, "0")
-                            wdescr_trib8 = wdescr_trib8.ToString().PadRight(50, " ")
+                            wtrib8 = wtrib8.PadLeft(5, "0")
+                            wdescr_trib8 = wdescr_trib8.PadRight(50, " ")
                             wvlr_trib8 = Replace(wvlr_trib8.ToString(), ",", "").PadLeft(15, "0")
 
-                            wtrib9 = wtrib9.ToString().PadLeft(5, "0")
-                            wdescr_trib9 = wdescr_trib9.ToString().PadRight(50, " ")
+                            wtrib9 = wtrib9.PadLeft(5, "0")
+                            wdescr_trib9 = wdescr_trib9.PadRight(50, " ")
                             wvlr_trib9 = Replace(wvlr_trib9.ToString(), ",", "").PadLeft(15, "0")
 
-                            wtrib10 = wtrib10.ToString().PadLeft(5, "0")
-                            wdescr_trib10 = wdescr_trib10.ToString().PadRight(50, " ")
+                            wtrib10 = wtrib10.PadLeft(5, "0")
+                            wdescr_trib10 = wdescr_trib10.PadRight(50, " ")
                             wvlr_trib10 = Replace(wvlr_trib10.ToString(), ",", "").PadLeft(15, "0")
 
                             wdados = wdados & wtrib2
