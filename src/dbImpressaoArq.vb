@@ -597,7 +597,7 @@ Public Class dbImpressaoArq
 
                     ' PadLeft(1) never shortens, so a check digit longer than one character widens
                     ' the line and trips the 705 check; an empty digit becomes one space.
-                    linhaarq_detalhe = linhaarq_detalhe & digito_nossonumero.ToString().PadLeft(1, " ")
+                    linhaarq_detalhe = linhaarq_detalhe & digito_nossonumero.PadLeft(1, " ")
 
                     ' The amount is written without its decimal separator. With a comma-decimal
                     ' culture, 900,50 becomes 90050 and then 000000000000090050. This depends on
@@ -617,13 +617,13 @@ Public Class dbImpressaoArq
                     Else
                         linhaarq_detalhe = linhaarq_detalhe & Mid(FrmImpressaoArq.TxtMensagemParcelas.Text.PadRight(80, " "), 1, 80)
                     End If
-                    linhaarq_detalhe = linhaarq_detalhe & Mid(codigodebarra.ToString().PadRight(44, " "), 1, 44)
+                    linhaarq_detalhe = linhaarq_detalhe & Mid(codigodebarra.PadRight(44, " "), 1, 44)
 
-                    linhaarq_detalhe = linhaarq_detalhe & Mid(linhadigitavel.ToString().PadRight(54, " "), 1, 54)
+                    linhaarq_detalhe = linhaarq_detalhe & Mid(linhadigitavel.PadRight(54, " "), 1, 54)
 
                     ' The Pix code is padded to 255 but not cut, so a longer code widens the line
                     ' past 705.
-                    mensagem_blt = mensagem_blt.ToString().PadRight(255, " ")
+                    mensagem_blt = mensagem_blt.PadRight(255, " ")
 
                     linhaarq_detalhe = linhaarq_detalhe & mensagem_blt
                     linhaarq_detalhe = linhaarq_detalhe & Space(191)
@@ -1226,25 +1226,25 @@ Public Class dbImpressaoArq
         Next
         ' Values lose the decimal separator like the other amount fields, so 10,00 is written as
         ' 000000000000001000.
-        linha = linha & Mid(nome1.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome1.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor1, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome2.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome2.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor2, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome3.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome3.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor3, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome4.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome4.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor4, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome5.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome5.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor5, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome6.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome6.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor6, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome7.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome7.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor7, ",", "").PadLeft(18, "0"), 1, 18)
 
         Return linha
@@ -1318,25 +1318,25 @@ Public Class dbImpressaoArq
                 End If
             End If
         Next
-        linha = linha & Mid(nome1.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome1.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor1, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome2.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome2.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor2, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome3.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome3.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor3, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome4.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome4.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor4, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome5.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome5.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor5, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome6.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome6.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor6, ",", "").PadLeft(18, "0"), 1, 18)
 
-        linha = linha & Mid(nome7.ToString.PadRight(30, " "), 1, 30)
+        linha = linha & Mid(nome7.PadRight(30, " "), 1, 30)
         linha = linha & Mid(Replace(valor7, ",", "").PadLeft(18, "0"), 1, 18)
 
         Return linha
