@@ -389,7 +389,7 @@ Public Class dbAgua_ControleCorte
                                 ' without time. Otherwise interest is based on corrected value
                                 ' plus penalty and uses data_geracao as given.
                                 If Mid(WkAcumulaMulta, 1, 1) = "1" Then
-                                    valor_juros = objGeral.CalculaJuros(vencimento, CDate(data_geracao).Date, valor_sugerido - valor_multa, qtdDias, data_inscricao_divida, 0)
+                                    valor_juros = objGeral.CalculaJuros(vencimento, data_geracao.Date, valor_sugerido - valor_multa, qtdDias, data_inscricao_divida, 0)
                                 Else
                                     valor_juros = objGeral.CalculaJuros(vencimento, data_geracao, valor_sugerido, qtdDias, data_inscricao_divida, 0)
                                 End If
