@@ -165,13 +165,13 @@ Public Class dbBaixa
                 If frmBaixa.TxtValor.Text <> "0,00" Then
                     ' Calcula valor sugerido
                     CalculaValorSugerido(CDate(frmBaixa.TxtVencimento.Text), pagamento, CDec(frmBaixa.TxtValor.Text), frmBaixa.TxtDivida.Text)
-                    CalculaGeral(CDec(frmBaixa.TxtValor.Text), CDec(frmBaixa.TxtValorSugerido.Text), CDec(valor_pago), CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtJuros.Text), CDec(frmBaixa.TxtDesconto.Text))
+                    CalculaGeral(CDec(frmBaixa.TxtValor.Text), CDec(frmBaixa.TxtValorSugerido.Text), valor_pago, CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtJuros.Text), CDec(frmBaixa.TxtDesconto.Text))
 
                     ' CalculaGeral recomputes the discount by its own rules and rewrites the
                     ' correction, fine and interest boxes only to zero them when less than the value
                     ' is paid, so this second call gives the same grid and totals. A bill of value 0
                     ' is not shared out, as its items would be divided by that value.
-                    CalculaGeral(CDec(frmBaixa.TxtValor.Text), CDec(frmBaixa.TxtValorSugerido.Text), CDec(valor_pago), CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtJuros.Text), CDec(frmBaixa.TxtDesconto.Text))
+                    CalculaGeral(CDec(frmBaixa.TxtValor.Text), CDec(frmBaixa.TxtValorSugerido.Text), valor_pago, CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtJuros.Text), CDec(frmBaixa.TxtDesconto.Text))
                 End If
 
                 ' Writes the bill-level row with the amount actually paid (valor_pago, not the
