@@ -25,7 +25,7 @@ Public Class dbCertidaoNegativa
     ' Systems 3 and 4 (business) also keep debts under system 8.
     Private Shared Function Sistemas(ByVal sistema As Integer) As String
         If sistema = 3 Or sistema = 4 Then Return "3,4,8"
-        Return CInt(sistema).ToString
+        Return sistema.ToString
     End Function
 
     Private Function Contar(ByVal filtro As String, ByVal datalimite As Date, ByVal exercicio As Boolean, Optional ByVal sistema As Integer = 0, Optional ByVal cadastro As Double = 0, Optional ByVal contribuinte As Double = 0) As Integer
