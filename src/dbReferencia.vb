@@ -141,7 +141,6 @@ Public Class dbReferencia
     Public Function VerificaChave(ByVal exercicio As Integer, ByVal mes As Integer)
         Dim comando As New SqlClient.SqlCommand("", conn)
         Dim existe As Integer
-        Dim chave As Integer
         comando.CommandText = "Select count(*) from tb_referencia  WHERE exercicio = @exercicio and mes = @mes"
         comando.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         comando.Parameters.Add("@mes", SqlDbType.Int).Value = mes
@@ -150,8 +149,7 @@ Public Class dbReferencia
         If conn.State = ConnectionState.Closed Then conn.Open()
         existe = CInt(comando.ExecuteScalar)
         conn.Close()
-        chave = existe
-        Return chave
+        Return existe
 
     End Function
 End Class
