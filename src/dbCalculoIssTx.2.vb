@@ -1011,7 +1011,6 @@ proximo:
     ''' unmultiplied.
     ''' </summary>
     Function BuscaSocios(ByVal sistema As Integer, ByVal cadastro As Double)
-        Dim Valor As Integer
         Try
             Dim ComandoX As New SqlCommand("", conn)
             ComandoX.CommandText = "Select count(*) from tb_socios where sistema = " & sistema & " and cadastro = " & cadastro
@@ -1019,8 +1018,7 @@ proximo:
             If conn.State = ConnectionState.Closed Then conn.Open()
             Dim qtdSocios As Integer = CInt(ComandoX.ExecuteScalar)
             conn.Close()
-            Valor = qtdSocios
-            Return Valor
+            Return qtdSocios
 
         Catch ex As Exception
             Return 0
