@@ -179,7 +179,7 @@ Public Class dbBaixa
                 ' with "Erro" below.
                 retorno = objGeral.GravarPagamentoFinanceiro(CInt(frmBaixa.CmbSistema.SelectedValue), CDbl(frmBaixa.TxtCadastro.Text), CInt(frmBaixa.TxtAno.Text), CInt(frmBaixa.TxtMes.Text), CInt(frmBaixa.TxtParcela.Text), _
                         CInt(frmBaixa.TxtCodDivida.Text), CInt(frmBaixa.TxtCodSubDivida.Text), valor_pago, CDec(frmBaixa.TxtDesconto.Text), CDec(frmBaixa.TxtJuros.Text), _
-                        CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtOutros.Text), CType(pagamento, Date), CInt(banco), WkCodUsuario, credito, _
+                        CDec(frmBaixa.TxtMulta.Text), CDec(frmBaixa.TxtCorrecao.Text), CDec(frmBaixa.TxtOutros.Text), pagamento, CInt(banco), WkCodUsuario, credito, _
                             CDec(frmBaixa.TxtValorSugerido.Text), CInt(tipo_baixa), CDate(frmBaixa.TxtVencimento.Text), CStr(nossonumero), 0, "individual", 0)
 
                 ' When the bill row fails, the per-item update is skipped, and so is the parcela 0
@@ -189,7 +189,7 @@ Public Class dbBaixa
                 Else
                     ' Copies each grid row's split onto its item row; a non-empty result means at
                     ' least one item update threw.
-                    retorno = GravaPamentoSeq(CInt(frmBaixa.CmbSistema.SelectedValue), CDbl(frmBaixa.TxtCadastro.Text), CInt(frmBaixa.TxtAno.Text), CInt(frmBaixa.TxtMes.Text), CInt(frmBaixa.TxtParcela.Text), CInt(frmBaixa.TxtCodDivida.Text), CInt(frmBaixa.TxtCodSubDivida.Text), CType(pagamento, Date))
+                    retorno = GravaPamentoSeq(CInt(frmBaixa.CmbSistema.SelectedValue), CDbl(frmBaixa.TxtCadastro.Text), CInt(frmBaixa.TxtAno.Text), CInt(frmBaixa.TxtMes.Text), CInt(frmBaixa.TxtParcela.Text), CInt(frmBaixa.TxtCodDivida.Text), CInt(frmBaixa.TxtCodSubDivida.Text), pagamento)
                     If retorno <> "" Then
                         MsgBox("Erro crítico no pagamento do seqsistema, entre em contato com o suporte técnico urgente!")
                     End If
