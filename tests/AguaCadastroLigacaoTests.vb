@@ -7,7 +7,7 @@ Imports Arrecadacao
 ''' instance as MdiPrincipal.CadLig_Agua opens it.
 ''' </summary>
 <Collection("Database")>
-Public Class Agua1CadastroTests
+Public Class AguaCadastroLigacaoTests
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get

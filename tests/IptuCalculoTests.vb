@@ -12,7 +12,7 @@ Imports Stimulsoft.Report
 ''' (no firm-specific rule) and the tables' codes from 81.
 ''' </summary>
 <Collection("Database")>
-Public Class Iptu2Tests
+Public Class IptuCalculoTests
     Implements IDisposable
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms

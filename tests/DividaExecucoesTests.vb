@@ -11,7 +11,7 @@ Imports Stimulsoft.Report
 ''' and 8202 and their IPTU registrations 4201 and 4202, with debts of 2040 inscribed in active debt.
 ''' </summary>
 <Collection("Database")>
-Public Class Da2Tests
+Public Class DividaExecucoesTests
     Implements IDisposable
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms

@@ -11,7 +11,7 @@ Imports Arrecadacao
 ''' These tests keep to connections 970001-970009, streets 9701-9702 and years 2093-2094.
 ''' </summary>
 <Collection("Database")>
-Public Class Agua1Tests
+Public Class AguaLeiturasTests
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get
@@ -360,7 +360,7 @@ Public Class Agua1Tests
     ' Outras Informações: a figure put in (its query, with @ANO and @MES) shows with its result.
     <Fact>
     Public Sub OtherInformationShowsAStoredFigure()
-        DatabaseFixture.Scalar("insert into tb_dados_agua (tipo, descricao, consulta, medida) values ('Ligações', 'Ligações de teste Agua1'," &
+        DatabaseFixture.Scalar("insert into tb_dados_agua (tipo, descricao, consulta, medida) values ('Ligações', 'Ligações de teste AguaLeituras'," &
             " 'SELECT count(*) FROM tb_cadlig_agua WHERE cadastro BETWEEN 970001 AND 970009 AND year(data_cadastro) = @ANO', 'un')")
         Try
             Dim f = Forms.FrmDadosAgua
@@ -368,11 +368,11 @@ Public Class Agua1Tests
             f.anoTextBox.Text = "2093"
             f.mesComboBox.SelectedIndex = 2
             f.certificadoButton.PerformClick()
-            Dim linha = Enumerable.Range(0, f.GridView1.RowCount).First(Function(i) CStr(f.GridView1.GetRowCellValue(i, "descricao")) = "Ligações de teste Agua1")
+            Dim linha = Enumerable.Range(0, f.GridView1.RowCount).First(Function(i) CStr(f.GridView1.GetRowCellValue(i, "descricao")) = "Ligações de teste AguaLeituras")
             Assert.Equal("3", CStr(f.GridView1.GetRowCellValue(linha, "resultado")))
             f.Close()
         Finally
-            DatabaseFixture.Scalar("delete from tb_dados_agua where descricao = 'Ligações de teste Agua1'")
+            DatabaseFixture.Scalar("delete from tb_dados_agua where descricao = 'Ligações de teste AguaLeituras'")
         End Try
     End Sub
 

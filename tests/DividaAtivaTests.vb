@@ -9,7 +9,7 @@ Imports Stimulsoft.Report
 ''' from 919000, taxpayers from 91900 and the years 2076-2077.
 ''' </summary>
 <Collection("Database")>
-Public Class Da1Tests
+Public Class DividaAtivaTests
     Implements IDisposable
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms

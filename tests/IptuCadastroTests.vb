@@ -6,7 +6,7 @@ Imports Arrecadacao
 ''' call them, against the SQL Server stand-in; SINTER through its stand-in.
 ''' </summary>
 <Collection("Database")>
-Public Class Iptu1Tests
+Public Class IptuCadastroTests
     Implements IDisposable
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms

@@ -12,7 +12,7 @@ Imports Arrecadacao
 ''' connections stay out), taxpayers and streets 9801-9802 and the year 2095.
 ''' </summary>
 <Collection("Database")>
-Public Class Agua2Tests
+Public Class AguaFaturamentoTests
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get
