@@ -15,7 +15,7 @@ Public Class FrmRelIptuSecao
     ''' filters are passed.
     ''' </summary>
     Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
-        '03/08/2017 #1361 - Adicionei o exercicio porque agora Matricula é por exercicio
+        '03/08/2017 - Adicionei o exercicio porque agora Matricula é por exercicio
 
         If txtExercicio.Text = "" Then
             MsgBox("Informe o exercício!", MsgBoxStyle.Critical)

@@ -356,7 +356,7 @@ Public Class dbEstorno_Receitas
                 dtsequencial.ExecuteNonQuery()
                 conn.Close()
 
-                'Necessário para gravar ultimo pagamento em tb_cadastro_financeiro#468
+                'Necessário para gravar ultimo pagamento em tb_cadastro_financeiro
                 If parcela = 0 Then
                     ' The result replaces saida, so an error here is what the caller sees even
                     ' though the reversal itself has already been saved.
@@ -476,7 +476,6 @@ Public Class dbEstorno_Receitas
     ''' every month of that year is affected. Returns "" on success or "Erro".
     ''' </summary>
     Public Function GravaPagamentoParcelas(sistema As Integer, seqsistema As Double, ano As Integer, mes As Integer, parcela As Integer, cddivida As Integer, cdsubdivida As Integer)
-        '#468
         Try
             Dim dtsequencial2 As New SqlClient.SqlCommand("", conn)
             Dim dtcom As New SqlClient.SqlCommand("", conn)
