@@ -58,7 +58,7 @@ Public Class dbImportaLeitura
             Dim cadastro, Leitura_Anterior, Leitura As Double
             Dim consumo, Codigo_Anormalidade As Integer
             Dim WkLeiturista As String = ""
-            Dim WkAno As Integer = 0
+            Dim WkTotalDias As Integer = 0
 
 
 
@@ -123,10 +123,9 @@ Public Class dbImportaLeitura
                         Leitura = Leitura_Anterior
                     End If
 
-                    ' Despite its name, WkAno holds a day count, and it is saved as total_dias.
-                    WkAno = BuscaLeituraAnterior(exercicio, mes, cadastro, data_leitura)
+                    WkTotalDias = BuscaLeituraAnterior(exercicio, mes, cadastro, data_leitura)
 
-                    Gravar(exercicio, mes, cadastro, data_leitura, Leitura, consumo, Codigo_Anormalidade, Leiturista, Leitura_Anterior, WkAno)
+                    Gravar(exercicio, mes, cadastro, data_leitura, Leitura, consumo, Codigo_Anormalidade, Leiturista, Leitura_Anterior, WkTotalDias)
                 End If
 
                 ' Lets the form process its messages between rows, so the window keeps repainting
