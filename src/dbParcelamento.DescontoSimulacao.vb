@@ -22,11 +22,11 @@ Partial Public Class dbParcelamento
         Dim nova_multa_parcto As Decimal = 0
         Dim nova_juros_parcto As Decimal = 0
         Dim desc_total_parcto As Decimal = 0
-        ' Despite its name, this sums the discounts of all processed rows and ends up in
+        ' This sums the discounts of all processed rows and ends up in
         ' TxtVlDesc. TxtValorCorrigido is then the screen's valor + correcao + multa + juros +
         ' honorario minus that sum, so those boxes must hold decimals parseable in the current
         ' culture. The per-row corrigido leaves honorario out; only the screen total includes it.
-        Dim total_corrigido As Decimal = 0
+        Dim total_descontos As Decimal = 0
 
         For Each row As DataGridViewRow In FrmParcelamento.GridItens.Rows
             ' Only checked rows are processed, and a row with an empty divida cell is also skipped
@@ -111,7 +111,7 @@ Partial Public Class dbParcelamento
                     'TOTAL DESCONTADO
                     total_desconto = desc_multa + desc_juros + desc_correcao + nova_multa_parcto + nova_juros_parcto + nova_corre_parcto
                     'GERAR O TOTAL DESCONTADO DAS PARCELAS SELECIONADAS
-                    total_corrigido = total_corrigido + total_desconto
+                    total_descontos = total_descontos + total_desconto
 
                     'GERAR O TOTAL CORRIGIDO
                     row.Cells("corrigido").Value = CDec(row.Cells("valor").Value) + CDec(row.Cells("correcao").Value) + CDec(row.Cells("multa").Value) + CDec(row.Cells("juros").Value) - CDec(row.Cells("desconto").Value)
@@ -121,7 +121,7 @@ Partial Public Class dbParcelamento
         Next
 
         'GERAR O VALOR TOTAL DO DESCONTO NA TELA
-        FrmParcelamento.TxtVlDesc.Text = total_corrigido
+        FrmParcelamento.TxtVlDesc.Text = total_descontos
 
         'PARCELAMENTO
         'GERAR O VALOR TOTAL CORRIGIDO
@@ -146,7 +146,7 @@ Partial Public Class dbParcelamento
         Dim nova_multa_parcto As Decimal = 0
         Dim nova_juros_parcto As Decimal = 0
         Dim desc_total_parcto As Decimal = 0
-        Dim total_corrigido As Decimal = 0
+        Dim total_descontos As Decimal = 0
 
         For Each row As DataGridViewRow In FrmParcelamento.GridItens.Rows
             If row.Cells("seleciona").Value = True Then
@@ -216,7 +216,7 @@ Partial Public Class dbParcelamento
                     'TOTAL DESCONTADO
                     total_desconto = desc_multa + desc_juros + desc_correcao + nova_multa_parcto + nova_juros_parcto + nova_corre_parcto
                     'GERAR O TOTAL DESCONTADO DAS PARCELAS SELECIONADAS
-                    total_corrigido = total_corrigido + total_desconto
+                    total_descontos = total_descontos + total_desconto
 
                     'GERAR O TOTAL CORRIGIDO
                     row.Cells("corrigido").Value = CDec(row.Cells("valor").Value) + CDec(row.Cells("correcao").Value) + CDec(row.Cells("multa").Value) + CDec(row.Cells("juros").Value) - CDec(row.Cells("desconto").Value)
@@ -226,7 +226,7 @@ Partial Public Class dbParcelamento
         Next
 
         'GERAR O VALOR TOTAL DO DESCONTO NA TELA
-        FrmParcelamento.TxtVlDesc.Text = total_corrigido
+        FrmParcelamento.TxtVlDesc.Text = total_descontos
 
         'PARCELAMENTO
         'GERAR O VALOR TOTAL CORRIGIDO
@@ -252,7 +252,7 @@ Partial Public Class dbParcelamento
         Dim desc_multa As Decimal = 0
         Dim desc_juros As Decimal = 0
         Dim total_desconto As Decimal = 0
-        Dim total_corrigido As Decimal = 0
+        Dim total_descontos As Decimal = 0
 
         For Each row As DataGridViewRow In FrmParcelamento.GridItens.Rows
             If row.Cells("seleciona").Value = True Then
@@ -273,7 +273,7 @@ Partial Public Class dbParcelamento
                     'TOTAL DESCONTADO
                     total_desconto = desc_valor + desc_multa + desc_juros + desc_correcao
                     'GERAR O TOTAL DESCONTADO DAS PARCELAS SELECIONADAS
-                    total_corrigido = total_corrigido + total_desconto
+                    total_descontos = total_descontos + total_desconto
 
                     'GERAR O TOTAL CORRIGIDO
                     row.Cells("corrigido").Value = CDec(row.Cells("valor").Value) + CDec(row.Cells("correcao").Value) + CDec(row.Cells("multa").Value) + CDec(row.Cells("juros").Value) - CDec(row.Cells("desconto").Value)
@@ -282,11 +282,11 @@ Partial Public Class dbParcelamento
         Next
 
         'PROGRAMA AS DIFERENCAS DE VALOR PARA SER DESCONTADO COMO UM TODO.
-        If valor_do_desconto <> total_corrigido Then
+        If valor_do_desconto <> total_descontos Then
             ' diferenca is positive when the rounded row discounts overshoot the target. Example:
             ' target 100.00 and a row sum of 100.03 give diferenca = 0.03. The first selected row
             ' with a discount of at least 0.03 then drops by 0.03, and the total becomes 100.00.
-            Dim diferenca As Decimal = total_corrigido - valor_do_desconto
+            Dim diferenca As Decimal = total_descontos - valor_do_desconto
 
             For Each companhia As DataGridViewRow In FrmParcelamento.GridItens.Rows
                 If companhia.Cells("seleciona").Value = True AndAlso (companhia.Cells("divida").Value <> "" Or corrente = "S") Then
@@ -296,7 +296,7 @@ Partial Public Class dbParcelamento
                     If CDec(companhia.Cells("desconto").Value) >= diferenca Then
                         companhia.Cells("desconto").Value = CDec(companhia.Cells("desconto").Value) - diferenca
                         companhia.Cells("corrigido").Value = CDec(companhia.Cells("valor").Value) + CDec(companhia.Cells("correcao").Value) + CDec(companhia.Cells("multa").Value) + CDec(companhia.Cells("juros").Value) - CDec(companhia.Cells("desconto").Value)
-                        total_corrigido = total_corrigido - diferenca
+                        total_descontos = total_descontos - diferenca
                         Exit For
                     End If
 
@@ -304,7 +304,7 @@ Partial Public Class dbParcelamento
             Next
         End If
         'GERAR O VALOR TOTAL DO DESCONTO NA TELA
-        FrmParcelamento.TxtVlDesc.Text = total_corrigido
+        FrmParcelamento.TxtVlDesc.Text = total_descontos
 
         'GERAR O VALOR TOTAL CORRIGIDO
         FrmParcelamento.TxtValorCorrigido.Text = (CDec(FrmParcelamento.TxtValor.Text) + CDec(FrmParcelamento.TxtCorrecao.Text) + CDec(FrmParcelamento.TxtMulta.Text) + CDec(FrmParcelamento.TxtJuros.Text) + CDec(FrmParcelamento.TxtHonorario.Text)) - CDec(FrmParcelamento.TxtVlDesc.Text)
