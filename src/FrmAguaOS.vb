@@ -129,28 +129,28 @@ Public Class FrmAguaOS
     ''' The Handles clause, not the method name, decides the wiring: this runs on BtPrimeiro and
     ''' moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objAguaOS.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs on BtUltimo and moves to the last record, whatever the method name says.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objAguaOS.MoveUltimo()
     End Sub
 
     ''' <summary>
     ''' Runs on BtAnterior. With no record loaded there is no ID to move from, so nothing happens.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If txtID.Text <> "" Then objAguaOS.MoveAnterior(CInt(txtID.Text)) Else Exit Sub
     End Sub
 
     ''' <summary>
     ''' Runs on BtProximo. It needs a loaded ID, like the previous-record handler.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If txtID.Text <> "" Then objAguaOS.MoveProximo(CInt(txtID.Text)) Else Exit Sub
     End Sub
 

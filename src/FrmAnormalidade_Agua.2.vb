@@ -86,20 +86,20 @@ Public Class FrmAnormalidade_Agua
         objAnormalidade_Agua.limpar()
         BotaoInicio(ToolBotoes, Frame)
     End Sub
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objAnormalidade_Agua.MovePrimeiro()
     End Sub
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objAnormalidade_Agua.MoveUltimo()
     End Sub
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         ' Moving needs the current code as the reference point, so nothing happens when no record
         ' is loaded.
         If TxtCodigo.Text <> "" Then
             objAnormalidade_Agua.MoveAnterior(CInt(TxtCodigo.Text))
         End If
     End Sub
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objAnormalidade_Agua.MoveProximo(CInt(TxtCodigo.Text))
         End If

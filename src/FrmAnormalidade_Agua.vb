@@ -107,10 +107,10 @@ Public Class FrmAnormalidade_Agua
     ''' This handler is wired to BtPrimeiro despite its name, so the first button moves to the first
     ''' record; the next handler does the reverse for BtUltimo.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objAnormalidade_Agua.MovePrimeiro()
     End Sub
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objAnormalidade_Agua.MoveUltimo()
     End Sub
 
@@ -118,12 +118,12 @@ Public Class FrmAnormalidade_Agua
     ''' This handler is wired to BtAnterior and moves backward from the code currently shown; it
     ''' does nothing when TxtCodigo is empty.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objAnormalidade_Agua.MoveAnterior(CInt(TxtCodigo.Text))
         End If
     End Sub
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objAnormalidade_Agua.MoveProximo(CInt(TxtCodigo.Text))
         End If

@@ -123,7 +123,7 @@ Public Class FrmCadExcesso_Agua
     ''' The method name does not match the button. The Handles clause wires it to BtPrimeiro, so it
     ''' moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCadExcesso_Agua.MovePrimeiro()
 
     End Sub
@@ -131,7 +131,7 @@ Public Class FrmCadExcesso_Agua
     ''' <summary>
     ''' Wired to BtUltimo, so it moves to the last record despite its name.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCadExcesso_Agua.MoveUltimo()
 
     End Sub
@@ -139,7 +139,7 @@ Public Class FrmCadExcesso_Agua
     ''' <summary>
     ''' Wired to BtAnterior. Only exercício and minimum quantity locate the current record.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objCadExcesso_Agua.moveanterior(TxtExercicio.Text, TxtQtdMinima.Text)
         End If
@@ -148,7 +148,7 @@ Public Class FrmCadExcesso_Agua
     ''' <summary>
     ''' Wired to BtProximo, and keyed the same way as the previous-record move.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objCadExcesso_Agua.moveproximo(TxtExercicio.Text, TxtQtdMinima.Text)
         End If

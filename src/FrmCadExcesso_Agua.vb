@@ -150,27 +150,27 @@ Public Class FrmCadExcesso_Agua
     ''' <summary>
     ''' Runs on BtPrimeiro clicks and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCadExcesso_Agua.MovePrimeiro()
     End Sub
     ''' <summary>
     ''' Runs on BtUltimo clicks and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCadExcesso_Agua.MoveUltimo()
     End Sub
     ''' <summary>
     ''' Runs on BtAnterior clicks; the step back is taken from the current exercício and minimum
     ''' quantity only, and the maximum box is not sent.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text = "" Then Exit Sub
         objCadExcesso_Agua.moveanterior(CInt(TxtExercicio.Text), CInt(TxtQtdMinima.Text))
     End Sub
     ''' <summary>
     ''' Runs on BtProximo clicks and steps forward from the current exercício and minimum quantity.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text = "" Then Exit Sub
         objCadExcesso_Agua.moveproximo(CInt(TxtExercicio.Text), CInt(TxtQtdMinima.Text))
     End Sub

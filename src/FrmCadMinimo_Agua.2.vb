@@ -117,14 +117,14 @@ Public Class FrmCadMinimo_Agua
     ''' Names and handlers do not match here. This runs for BtPrimeiro and moves to the first
     ''' record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCadMinimo_Agua.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' This runs for BtUltimo and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCadMinimo_Agua.MoveUltimo()
     End Sub
 
@@ -132,7 +132,7 @@ Public Class FrmCadMinimo_Agua
     ''' This runs for BtAnterior. It needs the exercise and quantity of the loaded record as the
     ''' starting key, so it does nothing while no record is shown.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If Me.TxtExercicio.Text <> "" Then
             objCadMinimo_Agua.moveanterior(Me.TxtExercicio.Text, Me.TxtQuantidade.Text)
 
@@ -144,7 +144,7 @@ Public Class FrmCadMinimo_Agua
     ''' This runs for BtProximo and, like the handler above, steps from the current exercise and
     ''' quantity key.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If Me.TxtExercicio.Text <> "" Then
             objCadMinimo_Agua.moveproximo(Me.TxtExercicio.Text, Me.TxtQuantidade.Text)
 

@@ -123,14 +123,14 @@ Public Class FrmCadMinimo_Agua
     ''' The Handles clause, not the method name, decides the button: this runs for BtPrimeiro and
     ''' moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCadMinimo_Agua.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs for BtUltimo and moves to the last record, whatever the method name says.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCadMinimo_Agua.MoveUltimo()
     End Sub
 
@@ -138,7 +138,7 @@ Public Class FrmCadMinimo_Agua
     ''' Runs for BtAnterior. The current year and quantity are passed so the previous record is
     ''' found relative to them, and nothing happens while the year box is empty.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then objCadMinimo_Agua.moveanterior(TxtExercicio.Text, TxtQuantidade.Text)
     End Sub
 
@@ -146,7 +146,7 @@ Public Class FrmCadMinimo_Agua
     ''' Runs for BtProximo and steps forward from the current year and quantity; nothing happens
     ''' while the year box is empty.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then objCadMinimo_Agua.moveproximo(TxtExercicio.Text, TxtQuantidade.Text)
     End Sub
 

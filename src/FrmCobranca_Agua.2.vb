@@ -116,7 +116,7 @@ Public Class FrmCobranca_Agua
     ''' <summary>
     ''' Wired to BtPrimeiro.Click, so it moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objCobranca_Agua.MovePrimeiro()
     End Sub
 
@@ -124,7 +124,7 @@ Public Class FrmCobranca_Agua
     ''' <summary>
     ''' Wired to BtUltimo.Click, so it moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objCobranca_Agua.MoveUltimo()
     End Sub
 
@@ -132,7 +132,7 @@ Public Class FrmCobranca_Agua
     ''' Wired to BtAnterior.Click. The current year and category are the starting position, so it
     ''' needs a loaded record.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objCobranca_Agua.moveanterior(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
         End If
@@ -141,7 +141,7 @@ Public Class FrmCobranca_Agua
     ''' <summary>
     ''' Wired to BtProximo.Click, with the same starting-position rule.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objCobranca_Agua.moveproximo(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
         End If

@@ -141,14 +141,14 @@ Public Class FrmCobranca_Agua
     ''' <summary>
     ''' Wired to BtPrimeiro.Click, so the first-record button calls MovePrimeiro.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCobranca_Agua.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to BtUltimo.Click, so the last-record button calls MoveUltimo.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCobranca_Agua.MoveUltimo()
     End Sub
 
@@ -156,7 +156,7 @@ Public Class FrmCobranca_Agua
     ''' Wired to BtAnterior.Click. Relative moves need the current year and category as a starting
     ''' point, so nothing happens when no record is shown.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objCobranca_Agua.moveanterior(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
         End If
@@ -165,7 +165,7 @@ Public Class FrmCobranca_Agua
     ''' <summary>
     ''' Wired to BtProximo.Click; it uses the same current-record guard as the previous-record move.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objCobranca_Agua.moveproximo(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
         End If

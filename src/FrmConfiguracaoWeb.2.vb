@@ -81,22 +81,22 @@ Public Class FrmConfiguracaoWeb
     ''' <summary>
     ''' The Handles clause, not the method name, picks the button: this one runs for BtPrimeiro.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objConfiguracaoWeb.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objConfiguracaoWeb.MoveUltimo()
     End Sub
 
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         ' The current name is the anchor for the move, so an empty form does nothing.
         If TxtNome.Text <> "" Then
             objConfiguracaoWeb.MoveAnterior(TxtNome.Text)
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtNome.Text <> "" Then
             objConfiguracaoWeb.MoveProximo(TxtNome.Text)
         End If

@@ -100,14 +100,14 @@ Public Class FrmConfiguracaoWeb
     ''' <summary>
     ''' Handles BtPrimeiro clicks and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objConfiguracaoWeb.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Handles BtUltimo clicks and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objConfiguracaoWeb.MoveUltimo()
     End Sub
 
@@ -115,7 +115,7 @@ Public Class FrmConfiguracaoWeb
     ''' Handles BtAnterior clicks. The current name is the reference point, so nothing happens when
     ''' no record is loaded.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtNome.Text <> "" Then
             objConfiguracaoWeb.MoveAnterior(TxtNome.Text)
         End If
@@ -124,7 +124,7 @@ Public Class FrmConfiguracaoWeb
     ''' <summary>
     ''' Handles BtProximo clicks and moves to the record after the current name.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtNome.Text <> "" Then
             objConfiguracaoWeb.MoveProximo(TxtNome.Text)
         End If

@@ -118,14 +118,14 @@ Public Class FrmConfiguracaoWeb_Adm
     ''' <summary>
     ''' Despite its name, this handler serves the first-record button.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         Me.objConfiguracaoWeb_Adm.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Despite its name, this handler serves the last-record button.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         Me.objConfiguracaoWeb_Adm.MoveUltimo()
     End Sub
 
@@ -133,7 +133,7 @@ Public Class FrmConfiguracaoWeb_Adm
     ''' Serves the previous-record button. The current name is the position, so nothing moves while
     ''' it is empty.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
 
         If Not Me.TxtNome.Text = "" Then
             Me.objConfiguracaoWeb_Adm.MoveAnterior(Me.TxtNome.Text)
@@ -143,7 +143,7 @@ Public Class FrmConfiguracaoWeb_Adm
     ''' <summary>
     ''' Serves the next-record button, with the same empty-name rule.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
 
         If Not Me.TxtNome.Text = "" Then
             Me.objConfiguracaoWeb_Adm.MoveProximo(Me.TxtNome.Text)

@@ -103,15 +103,15 @@ Public Class FrmConfiguracaoWeb_Adm
     ''' Runs when BtPrimeiro is clicked and calls MovePrimeiro, whatever the handler's name
     ''' suggests.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objConfiguracaoWeb_Adm.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
         objConfiguracaoWeb_Adm.MoveUltimo()
     End Sub
 
-    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         ' The current name is the reference point for moving, so navigation is skipped when no
         ' profile is shown.
         If Me.TxtNome.Text <> "" Then
@@ -119,7 +119,7 @@ Public Class FrmConfiguracaoWeb_Adm
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
         If Me.TxtNome.Text <> "" Then
             objConfiguracaoWeb_Adm.MoveProximo(Me.TxtNome.Text)
         End If

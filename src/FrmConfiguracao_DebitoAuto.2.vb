@@ -113,11 +113,11 @@ Public Class FrmConfiguracao_DebitoAuto
     ''' Runs for BtPrimeiro, not BtUltimo: the Handles clause, not the method name, picks the
     ''' button. The same holds for the three navigation handlers below.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objConfiguracao_DebitoAuto.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
         objConfiguracao_DebitoAuto.MoveUltimo()
     End Sub
 
@@ -125,7 +125,7 @@ Public Class FrmConfiguracao_DebitoAuto
     ''' Runs for BtAnterior. An empty convênio means no record is shown, so there is no position to
     ''' move from.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         If TxtCodigo_Convenio.Text <> "" Then
             objConfiguracao_DebitoAuto.MoveAnterior(TxtCodigo_Convenio.Text)
         End If
@@ -135,7 +135,7 @@ Public Class FrmConfiguracao_DebitoAuto
     ''' Runs for BtProximo. Like the previous handler, it needs a shown convênio as the starting
     ''' key.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo_Convenio.Text <> "" Then
             objConfiguracao_DebitoAuto.MoveProximo(TxtCodigo_Convenio.Text)
         End If

@@ -120,14 +120,14 @@ Public Class FrmConfiguracao_DebitoAuto
     ''' <summary>
     ''' Despite its name, this handler is wired to BtPrimeiro and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objConfiguracao_DebitoAuto.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to BtUltimo, so it moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objConfiguracao_DebitoAuto.MoveUltimo()
     End Sub
 
@@ -135,7 +135,7 @@ Public Class FrmConfiguracao_DebitoAuto
     ''' Wired to BtAnterior; the move is relative to the current agreement code and is skipped when
     ''' none is loaded.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtCodigo_Convenio.Text <> "" Then
             objConfiguracao_DebitoAuto.MoveAnterior(TxtCodigo_Convenio.Text)
         End If
@@ -144,7 +144,7 @@ Public Class FrmConfiguracao_DebitoAuto
     ''' <summary>
     ''' Wired to BtProximo, with the same guard as the previous-record move.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtCodigo_Convenio.Text <> "" Then
             objConfiguracao_DebitoAuto.MoveProximo(TxtCodigo_Convenio.Text)
         End If

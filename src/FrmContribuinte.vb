@@ -547,7 +547,7 @@ Public Class FrmContribuinte
     ''' <summary>
     ''' Wired to BtPrimeiro despite its name, and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objContribuinte.MovePrimeiro()
         BuscarPermissoes()
     End Sub
@@ -555,7 +555,7 @@ Public Class FrmContribuinte
     ''' <summary>
     ''' Wired to BtUltimo, and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objContribuinte.MoveUltimo()
         BuscarPermissoes()
     End Sub
@@ -564,7 +564,7 @@ Public Class FrmContribuinte
     ''' Wired to BtAnterior. It does nothing when no record is loaded, because the move needs a
     ''' current code.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objContribuinte.MoveAnterior(TxtCodigo.Text)
             BuscarPermissoes()
@@ -574,7 +574,7 @@ Public Class FrmContribuinte
     ''' <summary>
     ''' Wired to BtProximo, with the same empty-code guard.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objContribuinte.MoveProximo(TxtCodigo.Text)
             BuscarPermissoes()

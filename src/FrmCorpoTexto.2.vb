@@ -78,14 +78,14 @@ Public Class FrmCorpoTexto
     ''' Runs on BtPrimeiro, not BtUltimo: the Handles clause, not the method name, decides which
     ''' button fires it.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCorpoTexto.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs on BtUltimo, so it moves to the last record despite its name.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCorpoTexto.MoveUltimo()
     End Sub
 
@@ -93,7 +93,7 @@ Public Class FrmCorpoTexto
     ''' Runs on BtAnterior. The current Id is the starting point for the move, so nothing happens
     ''' when no record is loaded.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtId.Text <> "" Then
             objCorpoTexto.MoveAnterior(CInt(TxtId.Text))
         End If
@@ -102,7 +102,7 @@ Public Class FrmCorpoTexto
     ''' <summary>
     ''' Runs on BtProximo; the same rule applies.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtId.Text <> "" Then
             objCorpoTexto.MoveProximo(CInt(TxtId.Text))
         End If

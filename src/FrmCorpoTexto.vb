@@ -82,14 +82,14 @@ Public Class FrmCorpoTexto
     ''' <summary>
     ''' Despite its name, this runs for the first-record button.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCorpoTexto.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Despite its name, this runs for the last-record button.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCorpoTexto.MoveUltimo()
     End Sub
 
@@ -97,7 +97,7 @@ Public Class FrmCorpoTexto
     ''' Wired to BtAnterior. An empty id means there is no current record to step back from, so
     ''' nothing happens.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtId.Text = "" Then
         Else
             objCorpoTexto.MoveAnterior(CInt(TxtId.Text))
@@ -107,7 +107,7 @@ Public Class FrmCorpoTexto
     ''' <summary>
     ''' Wired to BtProximo. It steps forward from the current id.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtId.Text = "" Then
         Else
             objCorpoTexto.MoveProximo(CInt(TxtId.Text))

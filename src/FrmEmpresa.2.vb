@@ -117,14 +117,14 @@ Public Class FrmEmpresa
     ''' The Handles clause, not the name, picks the button: this runs for BtPrimeiro and moves to
     ''' the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objEmpresa.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to BtUltimo, so this moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
         objEmpresa.MoveUltimo()
     End Sub
 
@@ -132,7 +132,7 @@ Public Class FrmEmpresa
     ''' Wired to BtAnterior. It only moves when a record is loaded, and passes the current fiscal
     ''' year to the move.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objEmpresa.MoveAnterior(TxtExercicio_Corrente.Text)
         End If
@@ -142,7 +142,7 @@ Public Class FrmEmpresa
     ''' Wired to BtProximo. It has the same loaded-record guard and year argument as the
     ''' previous-record move.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objEmpresa.MoveProximo(TxtExercicio_Corrente.Text)
         End If

@@ -131,18 +131,18 @@ Public Class FrmEmpresa
         BotaoInicio(ToolBotoes, Frame)
     End Sub
 
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
 
         ' Runs when BtPrimeiro is clicked.
         objEmpresa.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         ' Runs when BtUltimo is clicked.
         objEmpresa.MoveUltimo()
     End Sub
 
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         ' Runs on BtAnterior. Stepping needs a loaded code and passes the current fiscal year to
         ' MoveAnterior.
         If TxtCodigo.Text <> "" Then
@@ -150,7 +150,7 @@ Public Class FrmEmpresa
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         ' Runs on BtProximo, with the same guard, passing the fiscal year to MoveProximo.
         If TxtCodigo.Text <> "" Then
             objEmpresa.MoveProximo(CInt(TxtExercicio_Corrente.Text))

@@ -110,14 +110,14 @@ Public Class FrmEscritorio_Fiscal
     ''' This handler is wired to BtPrimeiro.Click, so it moves to the first record whatever its name
     ''' says.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objEscritorio_Fiscal.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' This handler is wired to BtUltimo.Click and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objEscritorio_Fiscal.MoveUltimo()
     End Sub
 
@@ -125,7 +125,7 @@ Public Class FrmEscritorio_Fiscal
     ''' This handler is wired to BtAnterior.Click. Moving needs a current code as the starting
     ''' point, so an empty code does nothing.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If Me.TxtCodigo.Text <> "" Then
             objEscritorio_Fiscal.MoveAnterior(CInt(Me.TxtCodigo.Text))
         End If
@@ -134,7 +134,7 @@ Public Class FrmEscritorio_Fiscal
     ''' <summary>
     ''' This handler is wired to BtProximo.Click and moves forward from the current code.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If Me.TxtCodigo.Text <> "" Then
             objEscritorio_Fiscal.MoveProximo(CInt(Me.TxtCodigo.Text))
         End If

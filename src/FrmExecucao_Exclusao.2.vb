@@ -111,15 +111,15 @@ Public Class FrmExecucao_Exclusao
         CadSis.BotaoInicio(ToolBotoes, Frame)
     End Sub
 
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         Me.objExecucao_Exclusao.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         Me.objExecucao_Exclusao.MoveUltimo()
     End Sub
 
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         ' A filled year is taken to mean a record is loaded. TxtId holds the position passed to
         ' the move calls.
         If TxtExercicio.Text <> "" Then
@@ -127,7 +127,7 @@ Public Class FrmExecucao_Exclusao
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             Me.objExecucao_Exclusao.moveproximo(TxtId.Text)
         End If

@@ -108,14 +108,14 @@ Public Class FrmExecucao_Exclusao
     ''' Bound to BtPrimeiro, so the first-record move runs for that button despite the handler's
     ''' name.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objExecucao_Exclusao.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Bound to BtUltimo and calls MoveUltimo.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objExecucao_Exclusao.MoveUltimo()
     End Sub
 
@@ -123,7 +123,7 @@ Public Class FrmExecucao_Exclusao
     ''' Bound to BtAnterior; stepping back needs a loaded record, and the hidden TxtId holds the key
     ''' it moves from.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objExecucao_Exclusao.moveanterior(TxtId.Text)
         End If
@@ -132,7 +132,7 @@ Public Class FrmExecucao_Exclusao
     ''' <summary>
     ''' Bound to BtProximo and steps forward from the key in TxtId under the same guard.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objExecucao_Exclusao.moveproximo(TxtId.Text)
         End If

@@ -120,14 +120,14 @@ Public Class FrmFiscalAlvara
     ''' <summary>
     ''' Wired to BtPrimeiro despite its name, and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objFiscalAlvara.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to BtUltimo, and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objFiscalAlvara.MoveUltimo()
     End Sub
 
@@ -135,7 +135,7 @@ Public Class FrmFiscalAlvara
     ''' Wired to BtAnterior. Navigation is relative to the current permit number, so a loaded record
     ''' is required.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objFiscalAlvara.MoveAnterior(CDbl(TxtNumero_Alvara.Text))
         End If
@@ -144,7 +144,7 @@ Public Class FrmFiscalAlvara
     ''' <summary>
     ''' Wired to BtProximo, and moves forward from the current permit number.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objFiscalAlvara.MoveProximo(CDbl(TxtNumero_Alvara.Text))
         End If

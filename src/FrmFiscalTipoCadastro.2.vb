@@ -93,21 +93,21 @@ Public Class FrmFiscalTipoCadastro
     ''' <summary>
     ''' Handles BtPrimeiro, so despite its name this moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objFiscalTipoCadastro.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Handles BtUltimo, so this moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objFiscalTipoCadastro.MoveUltimo()
     End Sub
 
     ''' <summary>
     ''' Handles BtAnterior; an empty code is skipped because CInt("") would throw.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objFiscalTipoCadastro.MoveAnterior(CInt(TxtCodigo.Text))
         End If
@@ -117,7 +117,7 @@ Public Class FrmFiscalTipoCadastro
     ''' <summary>
     ''' Handles BtProximo and steps forward from the shown code.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objFiscalTipoCadastro.MoveProximo(CInt(TxtCodigo.Text))
         End If

@@ -109,7 +109,7 @@ Public Class FrmFiscalTipoCadastro
     ''' <summary>
     ''' Runs on the BtPrimeiro click and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objFiscalTipoCadastro.MovePrimeiro()
 
     End Sub
@@ -117,7 +117,7 @@ Public Class FrmFiscalTipoCadastro
     ''' <summary>
     ''' Runs on the BtUltimo click and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objFiscalTipoCadastro.MoveUltimo()
     End Sub
 
@@ -125,7 +125,7 @@ Public Class FrmFiscalTipoCadastro
     ''' Runs on the BtAnterior click and steps back from the code shown; with no code shown nothing
     ''' happens.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objFiscalTipoCadastro.MoveAnterior(CInt(TxtCodigo.Text))
         End If
@@ -134,7 +134,7 @@ Public Class FrmFiscalTipoCadastro
     ''' <summary>
     ''' Runs on the BtProximo click and steps forward from the code shown.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objFiscalTipoCadastro.MoveProximo(CInt(TxtCodigo.Text))
         End If

@@ -111,25 +111,25 @@ Public Class FrmFiscalTipoDocumento
     ''' The Handles clause, not the method name, decides which button runs this: it runs for
     ''' BtPrimeiro.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objFiscalTipoDocumento.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objFiscalTipoDocumento.MoveUltimo()
     End Sub
 
     ''' <summary>
     ''' Runs for BtAnterior; with no code loaded there is no reference point, so nothing moves.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objFiscalTipoDocumento.MoveAnterior(TxtCodigo.Text)
         End If
 
     End Sub
 
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objFiscalTipoDocumento.MoveProximo(TxtCodigo.Text)
         End If

@@ -275,20 +275,20 @@ Public Class FrmIptuOS
     ''' <summary>
     ''' Despite its name, this handles BtPrimeiro and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objIptuOS.MovePrimeiro()
     End Sub
     ''' <summary>
     ''' Despite its name, this handles BtUltimo and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objIptuOS.MoveUltimo()
     End Sub
     ''' <summary>
     ''' This handles BtAnterior. Navigation is relative to the loaded id, so nothing happens when no
     ''' record is shown.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If txtID.Text <> "" Then
             objIptuOS.MoveAnterior(txtID.Text)
         End If
@@ -296,7 +296,7 @@ Public Class FrmIptuOS
     ''' <summary>
     ''' This handles BtProximo and moves forward from the loaded id.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If txtID.Text <> "" Then
             objIptuOS.MoveProximo(txtID.Text)
         End If

@@ -98,14 +98,14 @@ Public Class FrmLeiturista_Agua
     ''' <summary>
     ''' Wired to BtPrimeiro despite its name, so it moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objLeiturista_Agua.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to BtUltimo despite its name, so it moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objLeiturista_Agua.MoveUltimo()
     End Sub
 
@@ -113,7 +113,7 @@ Public Class FrmLeiturista_Agua
     ''' Wired to BtAnterior. It needs a loaded code to step from, so on an empty form nothing
     ''' happens.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objLeiturista_Agua.MoveAnterior(TxtCodigo.Text)
         End If
@@ -122,7 +122,7 @@ Public Class FrmLeiturista_Agua
     ''' <summary>
     ''' Wired to BtProximo, with the same empty-code rule as the previous-record handler.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objLeiturista_Agua.MoveProximo(TxtCodigo.Text)
         End If

@@ -105,22 +105,22 @@ Public Class FrmLeiturista_Agua
     ''' Despite its name, this handler runs on the first-record button and moves to the first
     ''' record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objLeiturista_Agua.MovePrimeiro()
     End Sub
     ''' <summary>
     ''' Despite its name, this handler runs on the last-record button and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objLeiturista_Agua.MoveUltimo()
     End Sub
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         ' The loaded code is the reference point for the move, so nothing happens when the code
         ' box is empty.
         If Me.TxtCodigo.Text = "" Then Exit Sub
         objLeiturista_Agua.MoveAnterior(Me.TxtCodigo.Text)
     End Sub
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If Me.TxtCodigo.Text = "" Then Exit Sub
         objLeiturista_Agua.MoveProximo(Me.TxtCodigo.Text)
     End Sub

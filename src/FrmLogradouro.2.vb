@@ -131,22 +131,22 @@ Public Class FrmLogradouro
     ''' The Handles clause, not the method name, picks the button: this runs for BtPrimeiro, and the
     ''' three handlers below are likewise bound to BtUltimo, BtAnterior and BtProximo.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objLogradouro.MovePrimeiro()
     End Sub
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objLogradouro.MoveUltimo()
     End Sub
     ''' <summary>
     ''' The code must parse as an integer; TxtCodigo_KeyPress enforces digits for typed keys.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         Dim codigo As Integer
         If Integer.TryParse(TxtCodigo.Text, codigo) Then
             objLogradouro.MoveAnterior(codigo)
         End If
     End Sub
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         Dim codigo As Integer
         If Integer.TryParse(TxtCodigo.Text, codigo) Then
             objLogradouro.MoveProximo(codigo)

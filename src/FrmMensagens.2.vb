@@ -77,14 +77,14 @@ Public Class FrmMensagens
     ''' <summary>
     ''' Runs on BtPrimeiro.Click despite its name, so it moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objMensagens.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs on BtUltimo.Click, so it moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objMensagens.MoveUltimo()
     End Sub
 
@@ -92,7 +92,7 @@ Public Class FrmMensagens
     ''' Runs on BtAnterior.Click and steps back from the shown code. With no code there is nothing
     ''' to step from.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text = "" Then Exit Sub
         objMensagens.MoveAnterior(TxtCodigo.Text)
     End Sub
@@ -100,7 +100,7 @@ Public Class FrmMensagens
     ''' <summary>
     ''' Runs on BtProximo.Click and steps forward from the shown code.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text = "" Then Exit Sub
         objMensagens.MoveProximo(TxtCodigo.Text)
     End Sub

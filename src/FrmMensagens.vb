@@ -102,22 +102,22 @@ Public Class FrmMensagens
     ''' The Handles clause decides the button, not the method name: this runs for BtPrimeiro, and
     ''' the three handlers below are likewise crossed.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objMensagens.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
         objMensagens.MoveUltimo()
     End Sub
 
-    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         ' Skipping an empty code avoids CInt("") throwing.
         If TxtCodigo.Text <> "" Then
             objMensagens.MoveAnterior(CInt(TxtCodigo.Text))
         End If
 
     End Sub
-    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objMensagens.MoveProximo(CInt(TxtCodigo.Text))
         End If

@@ -94,25 +94,25 @@ Public Class FrmMotivo_Cancelamento
     ''' The Handles clause ties this to BtPrimeiro, not to the button in the method name, so it
     ''' moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objMotivo_Cancelamento.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to BtUltimo, so it moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
         objMotivo_Cancelamento.MoveUltimo()
     End Sub
 
     ''' <summary>
     ''' Wired to BtAnterior. It needs a current code to step from.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then objMotivo_Cancelamento.MoveAnterior(TxtCodigo.Text)
     End Sub
 
-    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then objMotivo_Cancelamento.MoveProximo(TxtCodigo.Text)
     End Sub
 

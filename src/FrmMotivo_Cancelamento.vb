@@ -110,15 +110,15 @@ Public Class FrmMotivo_Cancelamento
     ''' This handler is wired to BtPrimeiro and moves to the first record. Each of the next three
     ''' handlers is likewise wired to the button its body matches, not the one its name says.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objMotivo_Cancelamento.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objMotivo_Cancelamento.MoveUltimo()
     End Sub
 
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         ' Previous and next need a current code to start from, so the click is ignored while the
         ' code is empty.
         If Not (TxtCodigo.Text = "") Then
@@ -126,7 +126,7 @@ Public Class FrmMotivo_Cancelamento
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If Not (TxtCodigo.Text = "") Then
             objMotivo_Cancelamento.MoveProximo(TxtCodigo.Text)
         End If

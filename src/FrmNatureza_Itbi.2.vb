@@ -96,14 +96,14 @@ Public Class FrmNatureza_Itbi
     ''' The Handles clause, not the method name, picks the button: this runs for BtPrimeiro and
     ''' moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objNatureza_Itbi.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs for BtUltimo and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objNatureza_Itbi.MoveUltimo()
     End Sub
 
@@ -111,7 +111,7 @@ Public Class FrmNatureza_Itbi
     ''' Runs for BtAnterior. Stepping needs a current code to step from, so nothing happens while
     ''' the code box is empty.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objNatureza_Itbi.MoveAnterior(TxtCodigo.Text)
         End If
@@ -120,7 +120,7 @@ Public Class FrmNatureza_Itbi
     ''' <summary>
     ''' Runs for BtProximo, with the same empty-code rule as the handler above.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objNatureza_Itbi.MoveProximo(TxtCodigo.Text)
         End If

@@ -109,11 +109,11 @@ Public Class FrmNatureza_Itbi
     ''' Runs on BtPrimeiro clicks; each navigation Sub is wired by its Handles clause, not by its
     ''' name.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objNatureza_Itbi.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objNatureza_Itbi.MoveUltimo()
     End Sub
 
@@ -121,13 +121,13 @@ Public Class FrmNatureza_Itbi
     ''' Previous and next step from the code currently shown, so with an empty TxtCodigo there is no
     ''' reference point and nothing happens.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objNatureza_Itbi.MoveAnterior(TxtCodigo.Text)
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objNatureza_Itbi.MoveProximo(TxtCodigo.Text)
         End If

@@ -134,14 +134,14 @@ Public Class FrmParametros
     ''' Handles BtPrimeiro despite the method name, and moves to the first record. The Handles
     ''' clause, not the name, decides which button runs each of these four handlers.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objParametros.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Handles BtUltimo and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objParametros.MoveUltimo()
     End Sub
 
@@ -149,7 +149,7 @@ Public Class FrmParametros
     ''' Handles BtAnterior. It needs a loaded exercise as the key to step back from, so with an
     ''' empty field the click does nothing.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objParametros.moveanterior(TxtExercicio.Text)
         End If
@@ -158,7 +158,7 @@ Public Class FrmParametros
     ''' <summary>
     ''' Handles BtProximo and steps forward from the loaded exercise.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objParametros.moveproximo(TxtExercicio.Text)
         End If

@@ -172,14 +172,14 @@ Public Class FrmParametros
     ''' <summary>
     ''' Runs on BtPrimeiro clicks and calls MovePrimeiro.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objParametros.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs on BtUltimo clicks and calls MoveUltimo.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
         objParametros.MoveUltimo()
     End Sub
 
@@ -187,7 +187,7 @@ Public Class FrmParametros
     ''' Runs on BtAnterior clicks. The shown year is the starting point, so with an empty year
     ''' nothing happens.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objParametros.moveanterior(TxtExercicio.Text)
         End If
@@ -197,7 +197,7 @@ Public Class FrmParametros
     ''' <summary>
     ''' Runs on BtProximo clicks, with the same empty-year guard.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objParametros.moveproximo(TxtExercicio.Text)
         End If

@@ -118,14 +118,14 @@ Public Class FrmPlanoLocal
     ''' <summary>
     ''' Wired to the first-record button and calls MovePrimeiro.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objPlanoLocal.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to the last-record button and calls MoveUltimo.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
         objPlanoLocal.MoveUltimo()
     End Sub
 
@@ -133,7 +133,7 @@ Public Class FrmPlanoLocal
     ''' Wired to the previous button; the current year, account item and sheet give the position to
     ''' move from.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objPlanoLocal.moveanterior(TxtExercicio.Text, CmbPlanodeContas.SelectedValue, TxtFicha.Text)
         End If
@@ -142,7 +142,7 @@ Public Class FrmPlanoLocal
     ''' <summary>
     ''' Wired to the next button, with the same key as the previous button.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objPlanoLocal.moveproximo(TxtExercicio.Text, CmbPlanodeContas.SelectedValue, TxtFicha.Text)
         End If

@@ -95,21 +95,21 @@ Public Class FrmPlanodeContas
         BotaoInicio(ToolBotoes, Frame)
     End Sub
 
-    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objPlanodeContas.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
         objPlanodeContas.MoveUltimo()
     End Sub
 
-    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objPlanodeContas.moveanterior(TxtExercicio.Text, TxtCodigo.Text)
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objPlanodeContas.moveproximo(TxtExercicio.Text, TxtCodigo.Text)
         End If

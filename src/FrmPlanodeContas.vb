@@ -119,14 +119,14 @@ Public Class FrmPlanodeContas
     ''' Despite its name, this handler is wired to the first-record button and moves to the first
     ''' record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objPlanodeContas.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to the last-record button, so it moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objPlanodeContas.MoveUltimo()
     End Sub
 
@@ -134,13 +134,13 @@ Public Class FrmPlanodeContas
     ''' Stepping needs the current year and code as a starting key, so it does nothing while no
     ''' record is loaded.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objPlanodeContas.moveanterior(TxtExercicio.Text, TxtCodigo.Text)
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objPlanodeContas.moveproximo(TxtExercicio.Text, TxtCodigo.Text)
         End If

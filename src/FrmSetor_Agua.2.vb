@@ -131,22 +131,22 @@ Public Class FrmSetor_Agua
     ''' Runs on BtPrimeiro.Click; the Handles clause, not the method name, decides which button
     ''' fires it. The same holds for the three handlers below.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objSetor_Agua.MovePrimeiro()
     End Sub
 
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objSetor_Agua.MoveUltimo()
     End Sub
 
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         ' An empty code leaves no position to move from, so nothing happens.
         If TxtCodigo.Text <> "" Then
             objSetor_Agua.MoveAnterior(CInt(TxtCodigo.Text))
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objSetor_Agua.MoveProximo(CInt(TxtCodigo.Text))
         End If

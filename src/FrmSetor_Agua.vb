@@ -106,14 +106,14 @@ Public Class FrmSetor_Agua
     ''' <summary>
     ''' This handler is wired to BtPrimeiro.Click, so the first-record button calls MovePrimeiro.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objSetor_Agua.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' This handler is wired to BtUltimo.Click, so the last-record button calls MoveUltimo.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objSetor_Agua.MoveUltimo()
     End Sub
 
@@ -121,7 +121,7 @@ Public Class FrmSetor_Agua
     ''' This handler is wired to BtAnterior.Click. It steps relative to the current code, so it does
     ''' nothing while the code box is empty.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objSetor_Agua.MoveAnterior(CInt(TxtCodigo.Text))
         End If
@@ -130,7 +130,7 @@ Public Class FrmSetor_Agua
     ''' <summary>
     ''' This handler is wired to BtProximo.Click and also needs a current code as its anchor.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objSetor_Agua.MoveProximo(CInt(TxtCodigo.Text))
         End If

@@ -94,21 +94,21 @@ Public Class FrmSetor_Iptu
     ''' This handler is wired to BtPrimeiro despite its name. The Handles clause, not the method
     ''' name, decides which button runs it, and the next three handlers are crossed the same way.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objSetor_Iptu.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs on BtUltimo clicks.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objSetor_Iptu.MoveUltimo()
     End Sub
 
     ''' <summary>
     ''' Runs on BtAnterior clicks and steps back from the record whose year and code are on screen.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If Not TxtExercicio.Text = "" Then
             objSetor_Iptu.moveanterior(CInt(TxtExercicio.Text), CInt(TxtCodigo.Text))
         End If
@@ -117,7 +117,7 @@ Public Class FrmSetor_Iptu
     ''' <summary>
     ''' Runs on BtProximo clicks.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If Not TxtExercicio.Text = "" Then
             objSetor_Iptu.moveproximo(CInt(TxtExercicio.Text), CInt(TxtCodigo.Text))
         End If

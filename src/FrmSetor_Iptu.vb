@@ -112,14 +112,14 @@ Public Class FrmSetor_Iptu
     ''' <summary>
     ''' Runs on BtPrimeiro and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objSetor_Iptu.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs on BtUltimo and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objSetor_Iptu.MoveUltimo()
     End Sub
 
@@ -127,7 +127,7 @@ Public Class FrmSetor_Iptu
     ''' Runs on BtAnterior; the loaded exercise and code are the starting point, so with no record
     ''' loaded nothing happens.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objSetor_Iptu.moveanterior(TxtExercicio.Text, Me.TxtCodigo.Text)
         End If
@@ -136,7 +136,7 @@ Public Class FrmSetor_Iptu
     ''' <summary>
     ''' Runs on BtProximo, using the same starting point as the previous handler.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objSetor_Iptu.moveproximo(TxtExercicio.Text, Me.TxtCodigo.Text)
         End If

@@ -97,14 +97,14 @@ Public Class FrmTipoConstrucao_Iptu
     ''' This handler is wired to BtPrimeiro and moves to the first record. The Handles clause
     ''' decides which button runs it, not the method name.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoConstrucao_Iptu.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' This handler is wired to BtUltimo and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objTipoConstrucao_Iptu.MoveUltimo()
     End Sub
 
@@ -112,7 +112,7 @@ Public Class FrmTipoConstrucao_Iptu
     ''' This handler is wired to BtAnterior. The current key is passed so the move is relative to
     ''' it, and an empty exercise means no record is loaded.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objTipoConstrucao_Iptu.moveanterior(CInt(TxtExercicio.Text), CInt(TxtCodigo.Text), CInt(TxtPonto.Text))
         End If
@@ -121,7 +121,7 @@ Public Class FrmTipoConstrucao_Iptu
     ''' <summary>
     ''' This handler is wired to BtProximo and moves forward from the current key.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objTipoConstrucao_Iptu.moveproximo(CInt(TxtExercicio.Text), CInt(TxtCodigo.Text), CInt(TxtPonto.Text))
         End If

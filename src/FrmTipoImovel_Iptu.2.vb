@@ -87,14 +87,14 @@ Public Class FrmTipoImovel_Iptu
     ''' The Handles clause, not the method name, picks the button. This runs for BtPrimeiro and the
     ''' next three follow the same rule.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoImovel_Iptu.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs for BtUltimo clicks.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objTipoImovel_Iptu.MoveUltimo()
     End Sub
 
@@ -102,7 +102,7 @@ Public Class FrmTipoImovel_Iptu
     ''' Runs for BtAnterior clicks. It needs a current code to step from, so with an empty code
     ''' nothing moves.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objTipoImovel_Iptu.MoveAnterior(TxtCodigo.Text)
         End If
@@ -111,7 +111,7 @@ Public Class FrmTipoImovel_Iptu
     ''' <summary>
     ''' Runs for BtProximo clicks.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objTipoImovel_Iptu.MoveProximo(TxtCodigo.Text)
         End If

@@ -96,14 +96,14 @@ Public Class FrmTipoImovel_Iptu
     ''' Its Handles clause wires it to BtPrimeiro, so it moves to the first record despite its name;
     ''' the next three handlers are crossed the same way.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoImovel_Iptu.MovePrimeiro()
     End Sub
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objTipoImovel_Iptu.MoveUltimo()
     End Sub
 
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         ' Previous and next start from the current code, so nothing happens while the code box is
         ' empty.
         If TxtCodigo.Text <> "" Then
@@ -111,7 +111,7 @@ Public Class FrmTipoImovel_Iptu
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objTipoImovel_Iptu.MoveProximo(TxtCodigo.Text)
         End If

@@ -104,17 +104,17 @@ Public Class FrmTipoIsencao
     End Sub
 
     '*** Move para o Primeiro Registro
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoIsencao.MovePrimeiro()
     End Sub
 
     '*** Move para o Último Registro
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objTipoIsencao.MoveUltimo()
     End Sub
 
     '*** Move para o Anterior
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         ' Previous and next need the current code as their anchor, so they do nothing on an empty
         ' form, unlike first and last.
         If TxtCodigo.Text = "" Then
@@ -124,7 +124,7 @@ Public Class FrmTipoIsencao
     End Sub
 
     '*** Move para o Próximo
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text = "" Then
             Exit Sub
         End If

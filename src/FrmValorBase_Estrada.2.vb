@@ -83,14 +83,14 @@ Public Class FrmValorBase_Estrada
     ''' The Handles clause decides which button runs this handler, not its name: this one is
     ''' BtPrimeiro and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objValorBase_Estrada.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs for BtUltimo and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objValorBase_Estrada.MoveUltimo()
     End Sub
 
@@ -98,7 +98,7 @@ Public Class FrmValorBase_Estrada
     ''' Runs for BtAnterior. The move is relative to the year shown, so it is skipped when that
     ''' field is empty.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objValorBase_Estrada.MoveAnterior(TxtExercicio.Text)
         End If
@@ -107,7 +107,7 @@ Public Class FrmValorBase_Estrada
     ''' <summary>
     ''' Runs for BtProximo, and likewise needs a year on screen.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objValorBase_Estrada.MoveProximo(TxtExercicio.Text)
         End If

@@ -87,27 +87,27 @@ Public Class FrmValorBase_Estrada
     ''' <summary>
     ''' Despite its name, this is wired to BtPrimeiro and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objValorBase_Estrada.MovePrimeiro()
     End Sub
     ''' <summary>
     ''' Despite its name, this is wired to BtUltimo and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objValorBase_Estrada.MoveUltimo()
     End Sub
 
     ''' <summary>
     ''' Wired to BtAnterior, it needs a current year to use as the starting key.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then objValorBase_Estrada.MoveAnterior(TxtExercicio.Text)
     End Sub
 
     ''' <summary>
     ''' Wired to BtProximo, it does nothing while the year box is empty.
     ''' </summary>
-    Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then objValorBase_Estrada.MoveProximo(TxtExercicio.Text)
     End Sub
 

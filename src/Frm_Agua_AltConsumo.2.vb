@@ -101,21 +101,21 @@ Public Class Frm_Agua_AltConsumo
     ''' <summary>
     ''' Handles BtUltimo and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         obj_Agua_AltConsumo.MoveUltimo()
     End Sub
 
     ''' <summary>
     ''' Handles BtPrimeiro and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         obj_Agua_AltConsumo.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Handles BtProximo and needs a loaded record to step from.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If txtID.Text <> "" Then
             obj_Agua_AltConsumo.MoveProximo(txtID.Text)
         End If
@@ -124,7 +124,7 @@ Public Class Frm_Agua_AltConsumo
     ''' <summary>
     ''' Handles BtAnterior and needs a loaded record to step from.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If txtID.Text <> "" Then
             obj_Agua_AltConsumo.MoveAnterior(txtID.Text)
         End If

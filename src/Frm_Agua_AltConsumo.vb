@@ -124,14 +124,14 @@ Public Class Frm_Agua_AltConsumo
     ''' <summary>
     ''' Runs on BtPrimeiro clicks and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         obj_Agua_AltConsumo.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Runs on BtUltimo clicks and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         obj_Agua_AltConsumo.MoveUltimo()
     End Sub
 
@@ -139,7 +139,7 @@ Public Class Frm_Agua_AltConsumo
     ''' Runs on BtAnterior clicks; the step is relative to the ID in txtID, so nothing happens when
     ''' it is empty.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If Not txtID.Text = "" Then
             obj_Agua_AltConsumo.MoveAnterior(CInt(txtID.Text))
         End If
@@ -149,7 +149,7 @@ Public Class Frm_Agua_AltConsumo
     ''' <summary>
     ''' Runs on BtProximo clicks and steps forward from the ID in txtID.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If Not txtID.Text = "" Then
             obj_Agua_AltConsumo.MoveProximo(CInt(txtID.Text))
         End If

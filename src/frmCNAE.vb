@@ -127,14 +127,14 @@ Public Class FrmCNAE
     ''' <summary>
     ''' Wired to BtPrimeiro, so it moves to the first record despite its name.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCNAE.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to BtUltimo, so it moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCNAE.MoveUltimo()
     End Sub
 
@@ -142,7 +142,7 @@ Public Class FrmCNAE
     ''' Wired to BtAnterior; moving needs the current code as its starting point, so nothing happens
     ''' with an empty code.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objCNAE.MoveAnterior(TxtCodigo.Text)
         End If
@@ -151,7 +151,7 @@ Public Class FrmCNAE
     ''' <summary>
     ''' Wired to BtProximo; same empty-code rule as moving back.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objCNAE.MoveProximo(TxtCodigo.Text)
         End If

@@ -123,20 +123,20 @@ Public Class FrmEscritorio_Fiscal
     ''' The Handles clause is what counts: this handler is wired to BtPrimeiro, despite its name,
     ''' and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objEscritorio_Fiscal.MovePrimeiro()
     End Sub
     ''' <summary>
     ''' Wired to BtUltimo; moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objEscritorio_Fiscal.MoveUltimo()
     End Sub
     ''' <summary>
     ''' Wired to BtAnterior. It steps back from the code currently shown and does nothing when no
     ''' record is loaded.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objEscritorio_Fiscal.MoveAnterior(TxtCodigo.Text)
         End If
@@ -144,7 +144,7 @@ Public Class FrmEscritorio_Fiscal
     ''' <summary>
     ''' Wired to BtProximo; steps forward from the current code, with the same empty-code guard.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objEscritorio_Fiscal.MoveProximo(TxtCodigo.Text)
         End If

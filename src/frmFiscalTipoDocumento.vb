@@ -131,27 +131,27 @@ Public Class FrmFiscalTipoDocumento
     ''' <summary>
     ''' Handles BtPrimeiro's click and moves to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objFiscalTipoDocumento.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Handles BtUltimo's click and moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(sender As System.Object, e As System.EventArgs) Handles BtUltimo.Click
         objFiscalTipoDocumento.MoveUltimo()
     End Sub
 
     ''' <summary>
     ''' Handles BtAnterior's click; does nothing when no code is shown.
     ''' </summary>
-    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtAnterior.Click
         If TxtCodigo.Text <> "" Then
             objFiscalTipoDocumento.MoveAnterior(TxtCodigo.Text)
         End If
     End Sub
 
-    Private Sub BtAnterior_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(sender As System.Object, e As System.EventArgs) Handles BtProximo.Click
         If TxtCodigo.Text <> "" Then
             objFiscalTipoDocumento.MoveProximo(TxtCodigo.Text)
         End If

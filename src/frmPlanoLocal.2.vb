@@ -113,14 +113,14 @@ Public Class FrmPlanoLocal
     ''' The Handles clause, not the method name, ties this to the first-record button, so it moves
     ''' to the first record.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objPlanoLocal.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Bound to the last-record button; it moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objPlanoLocal.MoveUltimo()
     End Sub
 
@@ -128,7 +128,7 @@ Public Class FrmPlanoLocal
     ''' Bound to the previous-record button. The shown record's exercise, account and form are the
     ''' starting key, and nothing moves while no exercise is shown.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objPlanoLocal.moveanterior(CInt(TxtExercicio.Text), CInt(CmbPlanodeContas.SelectedValue), CInt(TxtFicha.Text))
         End If
@@ -137,7 +137,7 @@ Public Class FrmPlanoLocal
     ''' <summary>
     ''' Bound to the next-record button, with the same starting key as the previous-record handler.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objPlanoLocal.moveproximo(CInt(TxtExercicio.Text), CInt(CmbPlanodeContas.SelectedValue), CInt(TxtFicha.Text))
         End If

@@ -128,14 +128,14 @@ Public Class FrmTipoConstrucao_Iptu
     ''' Handles BtPrimeiro, so the first-record button calls MovePrimeiro whatever this handler's
     ''' name says.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoConstrucao_Iptu.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Handles BtUltimo and calls MoveUltimo.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objTipoConstrucao_Iptu.MoveUltimo()
     End Sub
 
@@ -143,7 +143,7 @@ Public Class FrmTipoConstrucao_Iptu
     ''' Handles BtAnterior. The current key is passed, so moveanterior steps from the record on
     ''' screen. With no record loaded it does nothing.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
             objTipoConstrucao_Iptu.moveanterior(CInt(TxtExercicio.Text), CInt(TxtCodigo.Text), CInt(TxtPonto.Text))
         End If
@@ -152,7 +152,7 @@ Public Class FrmTipoConstrucao_Iptu
     ''' <summary>
     ''' Handles BtProximo and steps forward from the current key in the same way.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
             objTipoConstrucao_Iptu.moveproximo(CInt(TxtExercicio.Text), CInt(TxtCodigo.Text), CInt(TxtPonto.Text))
         End If

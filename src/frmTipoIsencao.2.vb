@@ -96,14 +96,14 @@ Public Class FrmTipoIsencao
     ''' Wired to BtPrimeiro, so it moves to the first record; the handler's name matches a different
     ''' button.
     ''' </summary>
-    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
+    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoIsencao.MovePrimeiro()
     End Sub
 
     ''' <summary>
     ''' Wired to BtUltimo, so it moves to the last record.
     ''' </summary>
-    Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
+    Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objTipoIsencao.MoveUltimo()
     End Sub
 
@@ -111,7 +111,7 @@ Public Class FrmTipoIsencao
     ''' Wired to BtAnterior. An empty code means no record is loaded, so there is nothing to step
     ''' back from.
     ''' </summary>
-    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
+    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If Not TxtCodigo.Text = "" Then
             objTipoIsencao.MoveAnterior(TxtCodigo.Text)
         End If
@@ -120,7 +120,7 @@ Public Class FrmTipoIsencao
     ''' <summary>
     ''' Wired to BtProximo; steps forward from the current code.
     ''' </summary>
-    Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
+    Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If Not TxtCodigo.Text = "" Then
             objTipoIsencao.MoveProximo(TxtCodigo.Text)
         End If
