@@ -126,15 +126,14 @@ Public Class FrmAguaOS
     End Sub
 
     ''' <summary>
-    ''' The Handles clause, not the method name, decides the wiring: this runs on BtPrimeiro and
-    ''' moves to the first record.
+    ''' This runs on BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objAguaOS.MovePrimeiro()
     End Sub
 
     ''' <summary>
-    ''' Runs on BtUltimo and moves to the last record, whatever the method name says.
+    ''' Runs on BtUltimo and moves to the last record.
     ''' </summary>
     Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objAguaOS.MoveUltimo()

@@ -104,7 +104,7 @@ Public Class FrmAnormalidade_Agua
     End Sub
 
     ''' <summary>
-    ''' This handler is wired to BtPrimeiro despite its name, so the first button moves to the first
+    ''' This handler is wired to BtPrimeiro, so the first button moves to the first
     ''' record; the next handler does the reverse for BtUltimo.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click

@@ -97,10 +97,6 @@ Public Class FrmCNAE
         objCNAE.Limpar()
         BotaoInicio(ToolBotoes, Frame)
     End Sub
-    ''' <summary>
-    ''' The Handles clause decides which button runs this, not the method name. The same applies to
-    ''' the three handlers below.
-    ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCNAE.MovePrimeiro()
     End Sub

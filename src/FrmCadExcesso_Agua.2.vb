@@ -120,8 +120,7 @@ Public Class FrmCadExcesso_Agua
     End Sub
 
     ''' <summary>
-    ''' The method name does not match the button. The Handles clause wires it to BtPrimeiro, so it
-    ''' moves to the first record.
+    ''' The Handles clause wires it to BtPrimeiro, so it moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCadExcesso_Agua.MovePrimeiro()
@@ -129,7 +128,7 @@ Public Class FrmCadExcesso_Agua
     End Sub
 
     ''' <summary>
-    ''' Wired to BtUltimo, so it moves to the last record despite its name.
+    ''' Wired to BtUltimo, so it moves to the last record.
     ''' </summary>
     Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCadExcesso_Agua.MoveUltimo()

@@ -114,8 +114,7 @@ Public Class FrmCadMinimo_Agua
     End Sub
 
     ''' <summary>
-    ''' Names and handlers do not match here. This runs for BtPrimeiro and moves to the first
-    ''' record.
+    ''' This runs for BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCadMinimo_Agua.MovePrimeiro()

@@ -120,15 +120,14 @@ Public Class FrmCadMinimo_Agua
     End Sub
 
     ''' <summary>
-    ''' The Handles clause, not the method name, decides the button: this runs for BtPrimeiro and
-    ''' moves to the first record.
+    ''' This runs for BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCadMinimo_Agua.MovePrimeiro()
     End Sub
 
     ''' <summary>
-    ''' Runs for BtUltimo and moves to the last record, whatever the method name says.
+    ''' Runs for BtUltimo and moves to the last record.
     ''' </summary>
     Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCadMinimo_Agua.MoveUltimo()

@@ -79,7 +79,7 @@ Public Class FrmConfiguracaoWeb
     End Sub
 
     ''' <summary>
-    ''' The Handles clause, not the method name, picks the button: this one runs for BtPrimeiro.
+    ''' This runs for BtPrimeiro.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objConfiguracaoWeb.MovePrimeiro()

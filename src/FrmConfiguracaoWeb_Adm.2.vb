@@ -116,14 +116,14 @@ Public Class FrmConfiguracaoWeb_Adm
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this handler serves the first-record button.
+    ''' This handler serves the first-record button.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         Me.objConfiguracaoWeb_Adm.MovePrimeiro()
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this handler serves the last-record button.
+    ''' This handler serves the last-record button.
     ''' </summary>
     Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         Me.objConfiguracaoWeb_Adm.MoveUltimo()

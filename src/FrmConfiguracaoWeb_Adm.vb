@@ -100,8 +100,7 @@ Public Class FrmConfiguracaoWeb_Adm
     End Sub
 
     ''' <summary>
-    ''' Runs when BtPrimeiro is clicked and calls MovePrimeiro, whatever the handler's name
-    ''' suggests.
+    ''' Runs when BtPrimeiro is clicked and calls MovePrimeiro.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objConfiguracaoWeb_Adm.MovePrimeiro()

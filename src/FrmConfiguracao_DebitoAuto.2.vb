@@ -110,8 +110,7 @@ Public Class FrmConfiguracao_DebitoAuto
         BotaoInicio(Me.ToolBotoes, Me.Frame)
     End Sub
     ''' <summary>
-    ''' Runs for BtPrimeiro, not BtUltimo: the Handles clause, not the method name, picks the
-    ''' button. The same holds for the three navigation handlers below.
+    ''' Runs for BtPrimeiro.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objConfiguracao_DebitoAuto.MovePrimeiro()

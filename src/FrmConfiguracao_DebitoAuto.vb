@@ -118,7 +118,7 @@ Public Class FrmConfiguracao_DebitoAuto
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this handler is wired to BtPrimeiro and moves to the first record.
+    ''' This handler is wired to BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objConfiguracao_DebitoAuto.MovePrimeiro()

@@ -545,7 +545,7 @@ Public Class FrmContribuinte
     End Sub
 
     ''' <summary>
-    ''' Wired to BtPrimeiro despite its name, and moves to the first record.
+    ''' Wired to BtPrimeiro, and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objContribuinte.MovePrimeiro()

@@ -75,15 +75,14 @@ Public Class FrmCorpoTexto
     End Sub
 
     ''' <summary>
-    ''' Runs on BtPrimeiro, not BtUltimo: the Handles clause, not the method name, decides which
-    ''' button fires it.
+    ''' Runs on BtPrimeiro.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCorpoTexto.MovePrimeiro()
     End Sub
 
     ''' <summary>
-    ''' Runs on BtUltimo, so it moves to the last record despite its name.
+    ''' Runs on BtUltimo, so it moves to the last record.
     ''' </summary>
     Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCorpoTexto.MoveUltimo()

@@ -80,14 +80,14 @@ Public Class FrmCorpoTexto
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this runs for the first-record button.
+    ''' This runs for the first-record button.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCorpoTexto.MovePrimeiro()
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this runs for the last-record button.
+    ''' This runs for the last-record button.
     ''' </summary>
     Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objCorpoTexto.MoveUltimo()

@@ -114,8 +114,7 @@ Public Class FrmEmpresa
     End Sub
 
     ''' <summary>
-    ''' The Handles clause, not the name, picks the button: this runs for BtPrimeiro and moves to
-    ''' the first record.
+    ''' This runs for BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objEmpresa.MovePrimeiro()

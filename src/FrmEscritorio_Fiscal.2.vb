@@ -107,8 +107,7 @@ Public Class FrmEscritorio_Fiscal
     End Sub
 
     ''' <summary>
-    ''' This handler is wired to BtPrimeiro.Click, so it moves to the first record whatever its name
-    ''' says.
+    ''' This handler is wired to BtPrimeiro.Click, so it moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objEscritorio_Fiscal.MovePrimeiro()

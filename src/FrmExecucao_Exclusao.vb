@@ -105,8 +105,7 @@ Public Class FrmExecucao_Exclusao
     End Sub
 
     ''' <summary>
-    ''' Bound to BtPrimeiro, so the first-record move runs for that button despite the handler's
-    ''' name.
+    ''' Bound to BtPrimeiro, so the first-record move runs for that button.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objExecucao_Exclusao.MovePrimeiro()

@@ -118,7 +118,7 @@ Public Class FrmFiscalAlvara
     End Sub
 
     ''' <summary>
-    ''' Wired to BtPrimeiro despite its name, and moves to the first record.
+    ''' Wired to BtPrimeiro, and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objFiscalAlvara.MovePrimeiro()

@@ -91,7 +91,7 @@ Public Class FrmFiscalTipoCadastro
     End Sub
 
     ''' <summary>
-    ''' Handles BtPrimeiro, so despite its name this moves to the first record.
+    ''' Handles BtPrimeiro, so this moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objFiscalTipoCadastro.MovePrimeiro()

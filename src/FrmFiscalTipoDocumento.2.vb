@@ -108,8 +108,7 @@ Public Class FrmFiscalTipoDocumento
     End Sub
 
     ''' <summary>
-    ''' The Handles clause, not the method name, decides which button runs this: it runs for
-    ''' BtPrimeiro.
+    ''' Runs for BtPrimeiro.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objFiscalTipoDocumento.MovePrimeiro()

@@ -273,13 +273,13 @@ Public Class FrmIptuOS
         BotaoInicio(ToolBotoes, Frame)
     End Sub
     ''' <summary>
-    ''' Despite its name, this handles BtPrimeiro and moves to the first record.
+    ''' This handles BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objIptuOS.MovePrimeiro()
     End Sub
     ''' <summary>
-    ''' Despite its name, this handles BtUltimo and moves to the last record.
+    ''' This handles BtUltimo and moves to the last record.
     ''' </summary>
     Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objIptuOS.MoveUltimo()

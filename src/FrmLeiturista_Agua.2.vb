@@ -96,14 +96,14 @@ Public Class FrmLeiturista_Agua
     End Sub
 
     ''' <summary>
-    ''' Wired to BtPrimeiro despite its name, so it moves to the first record.
+    ''' Wired to BtPrimeiro, so it moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objLeiturista_Agua.MovePrimeiro()
     End Sub
 
     ''' <summary>
-    ''' Wired to BtUltimo despite its name, so it moves to the last record.
+    ''' Wired to BtUltimo, so it moves to the last record.
     ''' </summary>
     Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objLeiturista_Agua.MoveUltimo()

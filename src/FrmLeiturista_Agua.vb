@@ -102,14 +102,13 @@ Public Class FrmLeiturista_Agua
         BotaoInicio(ToolBotoes, Frame)
     End Sub
     ''' <summary>
-    ''' Despite its name, this handler runs on the first-record button and moves to the first
-    ''' record.
+    ''' This handler runs on the first-record button and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objLeiturista_Agua.MovePrimeiro()
     End Sub
     ''' <summary>
-    ''' Despite its name, this handler runs on the last-record button and moves to the last record.
+    ''' This handler runs on the last-record button and moves to the last record.
     ''' </summary>
     Private Sub BtUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtUltimo.Click
         objLeiturista_Agua.MoveUltimo()

@@ -128,8 +128,8 @@ Public Class FrmLogradouro
 
 
     ''' <summary>
-    ''' The Handles clause, not the method name, picks the button: this runs for BtPrimeiro, and the
-    ''' three handlers below are likewise bound to BtUltimo, BtAnterior and BtProximo.
+    ''' This runs for BtPrimeiro, and the three handlers below are likewise bound to BtUltimo,
+    ''' BtAnterior and BtProximo.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objLogradouro.MovePrimeiro()

@@ -75,7 +75,7 @@ Public Class FrmMensagens
         BotaoInicio(ToolBotoes, Frame)
     End Sub
     ''' <summary>
-    ''' Runs on BtPrimeiro.Click despite its name, so it moves to the first record.
+    ''' Runs on BtPrimeiro.Click, so it moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objMensagens.MovePrimeiro()

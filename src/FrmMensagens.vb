@@ -99,8 +99,7 @@ Public Class FrmMensagens
     End Sub
 
     ''' <summary>
-    ''' The Handles clause decides the button, not the method name: this runs for BtPrimeiro, and
-    ''' the three handlers below are likewise crossed.
+    ''' This runs for BtPrimeiro.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objMensagens.MovePrimeiro()

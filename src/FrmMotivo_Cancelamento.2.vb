@@ -91,8 +91,7 @@ Public Class FrmMotivo_Cancelamento
     End Sub
 
     ''' <summary>
-    ''' The Handles clause ties this to BtPrimeiro, not to the button in the method name, so it
-    ''' moves to the first record.
+    ''' The Handles clause ties this to BtPrimeiro, so it moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As System.Object, e As System.EventArgs) Handles BtPrimeiro.Click
         objMotivo_Cancelamento.MovePrimeiro()

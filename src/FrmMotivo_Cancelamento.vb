@@ -107,8 +107,7 @@ Public Class FrmMotivo_Cancelamento
     End Sub
 
     ''' <summary>
-    ''' This handler is wired to BtPrimeiro and moves to the first record. Each of the next three
-    ''' handlers is likewise wired to the button its body matches, not the one its name says.
+    ''' This handler is wired to BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objMotivo_Cancelamento.MovePrimeiro()

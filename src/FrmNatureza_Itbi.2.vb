@@ -93,8 +93,7 @@ Public Class FrmNatureza_Itbi
     End Sub
 
     ''' <summary>
-    ''' The Handles clause, not the method name, picks the button: this runs for BtPrimeiro and
-    ''' moves to the first record.
+    ''' This runs for BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objNatureza_Itbi.MovePrimeiro()

@@ -106,8 +106,7 @@ Public Class FrmNatureza_Itbi
     End Sub
 
     ''' <summary>
-    ''' Runs on BtPrimeiro clicks; each navigation Sub is wired by its Handles clause, not by its
-    ''' name.
+    ''' Runs on BtPrimeiro clicks.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objNatureza_Itbi.MovePrimeiro()

@@ -131,8 +131,7 @@ Public Class FrmParametros
     End Sub
 
     ''' <summary>
-    ''' Handles BtPrimeiro despite the method name, and moves to the first record. The Handles
-    ''' clause, not the name, decides which button runs each of these four handlers.
+    ''' Handles BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objParametros.MovePrimeiro()

@@ -116,8 +116,7 @@ Public Class FrmPlanodeContas
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this handler is wired to the first-record button and moves to the first
-    ''' record.
+    ''' This handler is wired to the first-record button and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objPlanodeContas.MovePrimeiro()

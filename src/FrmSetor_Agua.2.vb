@@ -128,8 +128,7 @@ Public Class FrmSetor_Agua
     End Sub
 
     ''' <summary>
-    ''' Runs on BtPrimeiro.Click; the Handles clause, not the method name, decides which button
-    ''' fires it. The same holds for the three handlers below.
+    ''' Runs on BtPrimeiro.Click.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objSetor_Agua.MovePrimeiro()

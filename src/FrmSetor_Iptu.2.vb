@@ -91,8 +91,7 @@ Public Class FrmSetor_Iptu
     End Sub
 
     ''' <summary>
-    ''' This handler is wired to BtPrimeiro despite its name. The Handles clause, not the method
-    ''' name, decides which button runs it, and the next three handlers are crossed the same way.
+    ''' This handler is wired to BtPrimeiro.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objSetor_Iptu.MovePrimeiro()

@@ -94,8 +94,7 @@ Public Class FrmTipoConstrucao_Iptu
     End Sub
 
     ''' <summary>
-    ''' This handler is wired to BtPrimeiro and moves to the first record. The Handles clause
-    ''' decides which button runs it, not the method name.
+    ''' This handler is wired to BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoConstrucao_Iptu.MovePrimeiro()

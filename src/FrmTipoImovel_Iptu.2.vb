@@ -84,8 +84,7 @@ Public Class FrmTipoImovel_Iptu
     End Sub
 
     ''' <summary>
-    ''' The Handles clause, not the method name, picks the button. This runs for BtPrimeiro and the
-    ''' next three follow the same rule.
+    ''' This runs for BtPrimeiro.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoImovel_Iptu.MovePrimeiro()

@@ -93,8 +93,7 @@ Public Class FrmTipoImovel_Iptu
         BotaoInicio(ToolBotoes, Frame)
     End Sub
     ''' <summary>
-    ''' Its Handles clause wires it to BtPrimeiro, so it moves to the first record despite its name;
-    ''' the next three handlers are crossed the same way.
+    ''' Its Handles clause wires it to BtPrimeiro, so it moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoImovel_Iptu.MovePrimeiro()

@@ -80,8 +80,7 @@ Public Class FrmValorBase_Estrada
     End Sub
 
     ''' <summary>
-    ''' The Handles clause decides which button runs this handler, not its name: this one is
-    ''' BtPrimeiro and moves to the first record.
+    ''' This runs for BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objValorBase_Estrada.MovePrimeiro()

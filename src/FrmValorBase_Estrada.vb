@@ -85,13 +85,13 @@ Public Class FrmValorBase_Estrada
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this is wired to BtPrimeiro and moves to the first record.
+    ''' This is wired to BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(sender As Object, e As EventArgs) Handles BtPrimeiro.Click
         objValorBase_Estrada.MovePrimeiro()
     End Sub
     ''' <summary>
-    ''' Despite its name, this is wired to BtUltimo and moves to the last record.
+    ''' This is wired to BtUltimo and moves to the last record.
     ''' </summary>
     Private Sub BtUltimo_Click(sender As Object, e As EventArgs) Handles BtUltimo.Click
         objValorBase_Estrada.MoveUltimo()

@@ -125,7 +125,7 @@ Public Class FrmCNAE
     End Sub
 
     ''' <summary>
-    ''' Wired to BtPrimeiro, so it moves to the first record despite its name.
+    ''' Wired to BtPrimeiro, so it moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objCNAE.MovePrimeiro()

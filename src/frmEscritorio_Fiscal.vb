@@ -120,8 +120,7 @@ Public Class FrmEscritorio_Fiscal
         CadSis.BotaoInicio(ToolBotoes, Frame)
     End Sub
     ''' <summary>
-    ''' The Handles clause is what counts: this handler is wired to BtPrimeiro, despite its name,
-    ''' and moves to the first record.
+    ''' This handler is wired to BtPrimeiro and moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objEscritorio_Fiscal.MovePrimeiro()

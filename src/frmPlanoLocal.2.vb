@@ -110,8 +110,7 @@ Public Class FrmPlanoLocal
     End Sub
 
     ''' <summary>
-    ''' The Handles clause, not the method name, ties this to the first-record button, so it moves
-    ''' to the first record.
+    ''' The Handles clause ties this to the first-record button, so it moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objPlanoLocal.MovePrimeiro()

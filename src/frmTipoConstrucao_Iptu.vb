@@ -125,8 +125,7 @@ Public Class FrmTipoConstrucao_Iptu
     End Sub
 
     ''' <summary>
-    ''' Handles BtPrimeiro, so the first-record button calls MovePrimeiro whatever this handler's
-    ''' name says.
+    ''' Handles BtPrimeiro, so the first-record button calls MovePrimeiro.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoConstrucao_Iptu.MovePrimeiro()

@@ -93,8 +93,7 @@ Public Class FrmTipoIsencao
     End Sub
 
     ''' <summary>
-    ''' Wired to BtPrimeiro, so it moves to the first record; the handler's name matches a different
-    ''' button.
+    ''' Wired to BtPrimeiro, so it moves to the first record.
     ''' </summary>
     Private Sub BtPrimeiro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPrimeiro.Click
         objTipoIsencao.MovePrimeiro()
