@@ -1,4 +1,0 @@
-Partial Class FrmNfseAlteracao
-    Inherits System.Windows.Forms.Form
-
-End Class
