@@ -55,7 +55,7 @@ Partial Public Class FrmNfseAlteracao
     End Sub
 
     Private Sub PreencherCboPrestadores()
-        Dim cboDatabase = DirectCast(Me.dbNfse.BuscarPrestadores(), DataTable)
+        Dim cboDatabase = Me.dbNfse.BuscarPrestadores()
         Me.CboPrestadores.DataSource = cboDatabase.DefaultView
         Me.CboPrestadores.ValueMember = "cpfcnpj"
         Me.CboPrestadores.DisplayMember = "razaosocial"
@@ -131,7 +131,7 @@ Partial Public Class FrmNfseAlteracao
         Me.PainelConsulta.Top = 28
         Me.PainelConsulta.Left = 2
         PreencherCboPrestadores()
-        municipioGerador = CInt(Me.dbNfse.BuscarIBGEMunicipioGerador())
+        municipioGerador = Me.dbNfse.BuscarIBGEMunicipioGerador()
     End Sub
 
     ''' <summary>
@@ -164,7 +164,7 @@ Partial Public Class FrmNfseAlteracao
 
             ' This lets the splash screen paint before the query blocks the UI thread.
             Application.DoEvents()
-            Dim grdDatabase = DirectCast(Me.dbNfse.BuscarNotas(prestadorCpfCnpj, codigoVerificacao, numNfse), DataTable)
+            Dim grdDatabase = Me.dbNfse.BuscarNotas(prestadorCpfCnpj, codigoVerificacao, numNfse)
 
             grid.DataSource = grdDatabase
             ' DataTable.ToString gives the table name, which is used here as the data member.
