@@ -327,7 +327,7 @@ Partial Public Class FrmNfseAlteracao
                     ' RBT12.
                     Dim mes = Date.Now.Month
                     Dim ano = Date.Now.Year
-                    Dim valorMensalRBT12 = CDec(dbNfse.BuscarValorMensalRBT12(prestadorCpfCnpj, ano, mes))
+                    Dim valorMensalRBT12 = dbNfse.BuscarValorMensalRBT12(prestadorCpfCnpj, ano, mes)
 
                     rbt12 = (valorMensalRBT12 * 12)
                 Else
@@ -342,7 +342,7 @@ Partial Public Class FrmNfseAlteracao
                     rbt12 = (somaRBT12 / dataTableAux.Rows.Count) * 12
                 End If
             Else
-                rbt12 = CDec(dbNfse.BuscarRBT12(prestadorCpfCnpj))
+                rbt12 = dbNfse.BuscarRBT12(prestadorCpfCnpj)
             End If
 
             ' The band is looked up with the real RBT12 before the zero guard below, so a provider
