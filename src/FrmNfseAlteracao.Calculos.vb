@@ -378,8 +378,7 @@ Partial Public Class FrmNfseAlteracao
     End Function
 
     Function ContarMeses(ByVal dataOriginal As Date)
-        Dim meses As Integer = ajustaMesAno(Date.Now) - ajustaMesAno(dataOriginal)
-        Return meses
+        Return ajustaMesAno(Date.Now) - ajustaMesAno(dataOriginal)
     End Function
 
     Public Sub CalcularImposto(textBox As TextBox, baseCalculo As String, aliquota As String)
