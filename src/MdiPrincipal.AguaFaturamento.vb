@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Menu routines of water billing, bills, the handheld billing file and the water reports.
-''' Each opens its screen as an MDI child through Abrir (MdiPrincipal.Start.vb); the
+''' Each opens its screen as an MDI child through Abrir (MdiPrincipal.Inicio.vb); the
 ''' screens' data classes write into the forms' default instances, so the default instance is the
 ''' one shown. MdiPrincipal.AguaRelLigacoes.vb holds the routine whose screen uses the taxpayer
 ''' search form.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Menu routines of the property register and the IPTU service orders; MdiPrincipal.IptuTabelasSinter.vb holds the rest; screens open through Abrir (MdiPrincipal.Start.vb).
+''' Menu routines of the property register and the IPTU service orders; MdiPrincipal.IptuTabelasSinter.vb holds the rest; screens open through Abrir (MdiPrincipal.Inicio.vb).
 ''' </summary>
 Partial Class MdiPrincipal
 

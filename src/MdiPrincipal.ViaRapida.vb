@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Menu routines of Via Rápida, Jucesp viability and RedeSim. Each opens its screen as an
-''' MDI child. MdiPrincipal.VrCadastro.vb holds the routines whose screens use the taxpayer and
+''' MDI child. MdiPrincipal.ViaRapidaCadastro.vb holds the routines whose screens use the taxpayer and
 ''' fiscal registers' data classes.
 ''' </summary>
 Partial Class MdiPrincipal

@@ -3,7 +3,7 @@
 ''' providers: the movements of issued invoices (FrmNotaEletronica_Movimentacao,
 ''' whose print goes to the municipality's service), the invoice export (the issued-invoice file of
 ''' FrmExportaTSE, the one screen of the source that exports invoices)
-''' and the export of the providers to the CNC. Screens open through Abrir (MdiPrincipal.Start.vb).
+''' and the export of the providers to the CNC. Screens open through Abrir (MdiPrincipal.Inicio.vb).
 ''' </summary>
 Partial Class MdiPrincipal
 
