@@ -8,7 +8,7 @@ Imports Arrecadacao
 ''' Message boxes are answered as a user would (see Caixas).
 ''' </summary>
 <Collection("Database")>
-Public Class CadTests
+Public Class CadastrosTests
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get

@@ -9,7 +9,7 @@ Imports Stimulsoft.Report
 ''' stand-in's test catalog. Each test keeps to the year 2041 and taxpayers 8101 and 8102.
 ''' </summary>
 <Collection("Database")>
-Partial Public Class FinTests
+Partial Public Class FinanceiroTests
     Implements IDisposable
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms

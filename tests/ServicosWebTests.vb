@@ -9,7 +9,7 @@ Imports Stimulsoft.Report
 ''' tests keep to web taxpayers and taxpayers from 9500.
 ''' </summary>
 <Collection("Database")>
-Partial Public Class WebTests
+Partial Public Class ServicosWebTests
     Implements IDisposable
 
     Private Const PortaSmtp As Integer = 25254

@@ -5,7 +5,7 @@ Imports Arrecadacao
 ''' web passwords and web invoices of FrmConversaoNota, each screen opened through MdiPrincipal's
 ''' routine as the menu opens it after its release password. Codes 9800-9899.
 ''' </summary>
-Partial Public Class ConvTests
+Partial Public Class ConversaoTests
 
     Private Shared Function Conversao() As FrmConversao
         Return Abrir(Sub(m) m.Conversao(), Function() Global.Arrecadacao.My.MyProject.Forms.FrmConversao)

@@ -11,7 +11,7 @@ Imports Arrecadacao
 ''' taxpayers 9401-9402.
 ''' </summary>
 <Collection("Database")>
-Public Class ProtTests
+Public Class ProtestoTests
     Implements IDisposable
 
     Private Const Porta As Integer = 18096

@@ -1,7 +1,7 @@
 ''' <summary>
-''' The street register and its address maintenance (see CadTests.vb for the helpers).
+''' The street register and its address maintenance (see CadastrosTests.vb for the helpers).
 ''' </summary>
-Partial Public Class CadTests
+Partial Public Class CadastrosTests
 
     Private Shared Sub Ruas()
         DatabaseFixture.Scalar("delete from tb_logradouro_bairro where codigo_logradouro between 7001 and 7003; delete from tb_logradouro where codigo between 7001 and 7003; " &

@@ -2,7 +2,7 @@
 ''' The correction runs and surveys of FrmConversao (Buttons 18-25, 29-31),
 ''' each through the screen as the menu opens it (MdiPrincipal.Conversao). Codes 9700-9799.
 ''' </summary>
-Partial Public Class ConvTests
+Partial Public Class ConversaoTests
 
     ''' <summary>
     ''' Runs one button of the screen as the menu opens it (MdiPrincipal.Conversao, in the main window

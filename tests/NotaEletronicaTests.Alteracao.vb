@@ -5,7 +5,7 @@ Imports Arrecadacao
 ''' The changes of issued notes (Alteração de Notas Emitidas), the declarations'
 ''' consultations and the ADN settings. Declarations of March 2041 (IDs 9301 and up).
 ''' </summary>
-Partial Public Class NfseTests
+Partial Public Class NotaEletronicaTests
 
     Private Shared Sub Evento(f As Form, nome As String)
         f.GetType.GetMethod(nome, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})

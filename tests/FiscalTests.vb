@@ -9,7 +9,7 @@ Imports Stimulsoft.Report
 ''' These tests keep to the year 2093, registers 930001-930009 and offices from 9300.
 ''' </summary>
 <Collection("Database")>
-Partial Public Class FiscTests
+Partial Public Class FiscalTests
     Implements IDisposable
 
     Private Shared ReadOnly Limpeza As String() = {

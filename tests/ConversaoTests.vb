@@ -10,7 +10,7 @@ Imports Arrecadacao
 ''' as the menu opens them, and the converted rows are read back. Business registers 9501-9513.
 ''' </summary>
 <Collection("Database")>
-Partial Public Class ConvTests
+Partial Public Class ConversaoTests
     Implements IDisposable
 
     Private ReadOnly acumulaAntes As String = CadSis.WkAcumulaMulta

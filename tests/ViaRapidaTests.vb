@@ -6,7 +6,7 @@
 ''' Protocols SPP2091*, CNPJ 97000000000123.
 ''' </summary>
 <Collection("Database")>
-Public Class VrTests
+Public Class ViaRapidaTests
     Implements IDisposable, IClassFixture(Of VrStandIn)
 
     Private Const Porta As Integer = VrStandIn.Porta
@@ -459,7 +459,7 @@ Public Class VrTests
 
 End Class
 
-''' <summary>The Via Rápida stand-in, on the port the program's app.config names, while VrTests run.</summary>
+''' <summary>The Via Rápida stand-in, on the port the program's app.config names, while ViaRapidaTests run.</summary>
 Public Class VrStandIn
     Implements IDisposable
 

@@ -4,7 +4,7 @@ Imports Arrecadacao
 ''' <summary>
 ''' The approval of taxpayers registered on the portal (FrmAprovaContribuinte). Web taxpayer 9510, CNPJ 95001000000195.
 ''' </summary>
-Partial Public Class WebTests
+Partial Public Class ServicosWebTests
 
     Private Const Cnpj As String = "95001000000195"
 

@@ -4,7 +4,7 @@ Imports Arrecadacao
 ''' Nova Versão > Exportação Prestador CNC (MdiPrincipal.ExportacaoCadastroFiscal): the
 ''' providers that issue invoices written to the file the user names in the save dialog.
 ''' </summary>
-Partial Public Class NfseTests
+Partial Public Class NotaEletronicaTests
 
     ' The export job: the file named in the dialog gets the fields' names, then each provider with
     ' the data the invoice screens read for it.

@@ -5,7 +5,7 @@ Imports Stimulsoft.Report
 ''' The jobs whose screens search or register taxpayers (FrmPesquisaContribuinte,
 ''' FrmContribuinte).
 ''' </summary>
-Partial Public Class FinTests
+Partial Public Class FinanceiroTests
 
     ''' <summary>
     ''' Runs a job that ends on the slip printer (FrmEmissaoBoleto, a dialog): the printer prints on

@@ -12,7 +12,7 @@ Imports Arrecadacao
 ''' entity's access key is taken as released (WkLiberado a year ahead): the tries begin behind it.
 ''' </summary>
 <Collection("Database")>
-Public Class CxTests
+Public Class CaixaTests
     Implements IDisposable
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms

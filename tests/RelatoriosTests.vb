@@ -13,7 +13,7 @@ Imports Stimulsoft.Report
 ''' The program's connection comes from its settings (DatabaseFixture).
 ''' </summary>
 <Collection("Database")>
-Public Class RelTests
+Public Class RelatoriosTests
     Implements IDisposable
 
     Private ReadOnly culturaAnterior As CultureInfo = Thread.CurrentThread.CurrentCulture

@@ -8,7 +8,7 @@ Imports Stimulsoft.Report
 ''' Screens that end in a message box are driven through their data classes, as their handlers do.
 ''' </summary>
 <Collection("Database")>
-Public Class SysTests
+Public Class SistemaTests
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get

@@ -11,7 +11,7 @@ Imports Arrecadacao
 ''' 950001-950002 and the working year 2096.
 ''' </summary>
 <Collection("Database")>
-Public Class CertTests
+Public Class CertidoesTests
     Implements IDisposable
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms

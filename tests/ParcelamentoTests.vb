@@ -9,7 +9,7 @@ Imports Stimulsoft.Report
 ''' registrations from 922000, taxpayers from 92200 and the years 2076-2078.
 ''' </summary>
 <Collection("Database")>
-Public Class ParcTests
+Public Class ParcelamentoTests
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get

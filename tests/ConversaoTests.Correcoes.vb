@@ -4,7 +4,7 @@ Imports Arrecadacao
 ''' Correction runs of the conversion screen (FrmConversao), opened as its
 ''' menu item opens it (MdiPrincipal.Conversao, behind the release password). Codes 9600-9699.
 ''' </summary>
-Partial Public Class ConvTests
+Partial Public Class ConversaoTests
 
     Private Shared Sub Rodar(sql As String, botao As Func(Of FrmConversao, Button), mensagens As String(), Optional resposta As String = "")
         LimparCorrecoes()

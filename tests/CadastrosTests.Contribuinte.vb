@@ -1,7 +1,7 @@
 ''' <summary>
-''' The taxpayer register (see CadTests.vb for the helpers).
+''' The taxpayer register (see CadastrosTests.vb for the helpers).
 ''' </summary>
-Partial Public Class CadTests
+Partial Public Class CadastrosTests
 
     Private Shared Sub Contribuintes()
         DatabaseFixture.Scalar("delete from web_tb_DireitosAcesso; delete from tb_cadlig_agua where contribuinte between 7401 and 7409; delete from tb_cadastro_iptu where contribuinte between 7401 and 7409; " &

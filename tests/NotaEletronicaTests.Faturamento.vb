@@ -6,7 +6,7 @@ Imports Stimulsoft.Report
 ''' instance. Alfa's web notes 901 (ISS 19) and 902 (ISS 10) and Beta's 903 (Simples Nacional, ISS
 ''' 15), of March 2041; collection type of bank 913; slips due 10/04/2041; request 71.
 ''' </summary>
-Partial Public Class NfseTests
+Partial Public Class NotaEletronicaTests
 
     Private Shared Sub LimparFaturamento()
         Sql("delete from tb_tipo_arrecadacao where convenio_cedente = '9130'; delete from tb_cadbanc where banco = '913';" &

@@ -2,9 +2,9 @@ Imports Arrecadacao
 
 ''' <summary>
 ''' The business register (FrmCadastro_Fiscal) and its registration receipt (see
-''' FiscTests.vb for the clean-up). Business 930001-930008, taxpayer 9301, street 93001.
+''' FiscalTests.vb for the clean-up). Business 930001-930008, taxpayer 9301, street 93001.
 ''' </summary>
-Partial Public Class FiscTests
+Partial Public Class FiscalTests
 
     Private Shared ReadOnly Property Forms As Global.Arrecadacao.My.MyProject.MyForms
         Get

@@ -7,7 +7,7 @@ Imports Arrecadacao
 ''' stand-in was asked and answered is read from its log (its standard output).
 ''' </summary>
 <Collection("Database")>
-Public Class NfseWsTests
+Public Class NotaEletronicaWebServiceTests
     Implements IDisposable
 
     Private Const Porta As Integer = 8095

@@ -4,7 +4,7 @@ Imports Arrecadacao
 ''' Consultar Alteração de Cadastro (FrmConsultaAlteracaoCadastro): the history the
 ''' business register keeps of its changes. Business 9520, user "alteradora".
 ''' </summary>
-Partial Public Class WebTests
+Partial Public Class ServicosWebTests
 
     ' The history job: each change of the register keeps it as it stood, with user and date; the
     ' screen the menu opens lists them for the register, and a period keeps to its changes.
