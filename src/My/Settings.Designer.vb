@@ -52,6 +52,35 @@ Namespace My
                 Return CType(Me("BeldaTiaConnectionString"),String)
             End Get
         End Property
+        
+        'The release code for the guarded operations, as the day of the month times this number, or
+        'this number alone where a fixed code is asked; each installation sets its own in the config.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("9512")>  _
+        Public ReadOnly Property SenhaLiberacao() As Integer
+            Get
+                Return CType(Me("SenhaLiberacao"),Integer)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("95129512")>  _
+        Public ReadOnly Property SenhaInconsistencia() As String
+            Get
+                Return CType(Me("SenhaInconsistencia"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("SENHA_LIBERACAO")>  _
+        Public ReadOnly Property SenhaLivroDivida() As String
+            Get
+                Return CType(Me("SenhaLivroDivida"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
