@@ -69,7 +69,7 @@ Public Class FrmBaixaDam
             MsgBox("Data do Vencimento Inválida, movimento encerrado!")
             Dim Senha As String = InputBox("Senha Liberação: ")
             Dim Hoje As Date = Now
-            If Senha <> CStr(Hoje.Day * 9512) Then Return
+            If Senha <> CStr(Hoje.Day * My.Settings.SenhaLiberacao) Then Return
         End If
 
         PainelConfirma.Location = New Point(200, 184)

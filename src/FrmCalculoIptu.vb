@@ -85,7 +85,7 @@ Public Class FrmCalculoIptu
                 If MsgBox("Exercício diferente do exercicio atual, deseja continuar?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Dim wk_resp As String = InputBox("Favor digite a senha para liberação: ")
                     If wk_resp <> "" Then
-                        If wk_resp <> CStr(9512 * Now.Day) Then
+                        If wk_resp <> CStr(My.Settings.SenhaLiberacao * Now.Day) Then
                             MsgBox("Senha Inválida, operação cancelada!")
                             Exit Sub
                         End If
@@ -196,7 +196,7 @@ Public Class FrmCalculoIptu
     End Sub
     Private Sub BtDeletar_Click(sender As Object, e As EventArgs) Handles BtDeletar.Click
         Dim wkcount As Integer = 0
-        Dim WkSenha As String = Now.Day * 9512
+        Dim WkSenha As String = Now.Day * My.Settings.SenhaLiberacao
         If Not Me.TxtExercicio.Text = "" Then
 
             If CDbl(Me.TxtExercicio.Text) < WkExercicio Then

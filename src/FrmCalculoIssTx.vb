@@ -116,7 +116,7 @@ Public Class FrmCalculoIssTx
                     Exit Sub
                 Else
                     Senha = InputBox("Digite a senha para liberação: ")
-                    SenhaAux = CStr(CInt(Now.Day) * 9512)
+                    SenhaAux = CStr(CInt(Now.Day) * My.Settings.SenhaLiberacao)
                     If Senha <> SenhaAux Then
                         MsgBox("Operação Cancelada, senha Inválida!")
                         Exit Sub
@@ -646,7 +646,7 @@ Public Class FrmCalculoIssTx
                     Exit Sub
                 Else
                     Senha = InputBox("Digite a senha para liberação: ")
-                    SenhaAux = CStr(CInt(Now.Day) * 9512)
+                    SenhaAux = CStr(CInt(Now.Day) * My.Settings.SenhaLiberacao)
                     If Senha <> SenhaAux Then
                         MsgBox("Operação Cancelada, senha Inválida!")
                         Exit Sub

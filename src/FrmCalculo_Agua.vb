@@ -249,7 +249,7 @@ Public Class FrmCalculo_Agua
 
                 If IsNumeric(MsgA) Then
 
-                    If MsgA <> Now.Day * 9512 Then
+                    If MsgA <> Now.Day * My.Settings.SenhaLiberacao Then
 
                         MsgBox("Operação Cancelada!")
 

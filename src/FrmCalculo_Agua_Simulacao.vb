@@ -153,7 +153,7 @@ Public Class FrmCalculo_Agua_Simulacao
                 Retorno = InputBox("Digite a senha para liberação da exclusão: ")
                 If IsNumeric(Retorno) Then
 
-                    If Retorno <> (Now.Day * 9512) Then
+                    If Retorno <> (Now.Day * My.Settings.SenhaLiberacao) Then
                         MsgBox("Operação Cancelada!")
                         Exit Sub
                     End If

@@ -9,7 +9,7 @@ Public Class FrmConfAutenticadora
         Dim senha = InputBox("Digite a senha de liberação: ", "", "")
         If senha <> "" Then
             If IsNumeric(senha) = True Then
-                If CType(senha, Integer) = 9512 * Now.Day Then
+                If CType(senha, Integer) = My.Settings.SenhaLiberacao * Now.Day Then
                     'Libera!
                 Else
                     MsgBox("Operação Cancelada!")

@@ -102,8 +102,8 @@ Public Class FrmConfiguracaoInicial
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        ' The unlock code is the day of the month times 9512, e.g. day 7 gives 66584.
-        Dim ss As Integer = Now.Day * 9512
+        ' The unlock code is the day of the month times My.Settings.SenhaLiberacao.
+        Dim ss As Integer = Now.Day * My.Settings.SenhaLiberacao
         Dim resposta As String = InputBox("Digite a senha de liberação: ")
         ' IsNumeric keeps CDbl from throwing when the box is cancelled or left empty.
         If IsNumeric(resposta) AndAlso CDbl(resposta) = ss Then

@@ -153,7 +153,7 @@ Partial Public Class MdiPrincipal
     ''' </summary>
     Private Sub ConversãoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ConversãoToolStripMenuItem1.Click
 
-        If InputBox("Senha para liberação: ") = "9512" Then
+        If InputBox("Senha para liberação: ") = CStr(My.Settings.SenhaLiberacao) Then
             Conversao()
         End If
 
