@@ -45,7 +45,7 @@ Public Class FrmImportaBaixas
                 ChMovimento.Checked = False
                 Exit Sub
             End If
-            If wsenhamovimento <> CStr(Date.Now.Day * 9512 + WkCodFirma) Then
+            If wsenhamovimento <> CStr(Date.Now.Day * My.Settings.SenhaLiberacao + WkCodFirma) Then
                 MsgBox("Senha Inválida!")
                 ChMovimento.Checked = False
                 PainelSimulacao.Enabled = True
@@ -59,7 +59,7 @@ Public Class FrmImportaBaixas
                 PainelSimulacao.Enabled = True
                 Exit Sub
             End If
-            If wsenha <> CStr(Date.Now.Day * 9512) Then
+            If wsenha <> CStr(Date.Now.Day * My.Settings.SenhaLiberacao) Then
                 MsgBox("Senha Inválida!")
                 PainelSimulacao.Enabled = True
                 Exit Sub

@@ -41,7 +41,7 @@ Public Class FrmImportaBaixas
                 ChMovimento.Checked = False
                 Exit Sub
             Else
-                If senha <> CStr(Now.Day * 9512 + WkCodFirma) Then
+                If senha <> CStr(Now.Day * My.Settings.SenhaLiberacao + WkCodFirma) Then
                     MsgBox("Senha Inválida!")
                     ChMovimento.Checked = False
                     PainelSimulacao.Enabled = True
@@ -57,7 +57,7 @@ Public Class FrmImportaBaixas
                 PainelSimulacao.Enabled = True
                 Exit Sub
             Else
-                If senha <> CStr(Now.Day * 9512) Then
+                If senha <> CStr(Now.Day * My.Settings.SenhaLiberacao) Then
                     MsgBox("Senha Inválida!")
                     PainelSimulacao.Enabled = True
                     Exit Sub
