@@ -142,7 +142,7 @@ Partial Public Class FrmParcelamento
 
             End If
             Dim senha = InputBox("Digite uma senha para liberação:")
-            If senha <> CStr(Now.Day * 9512) Then
+            If senha <> CStr(Now.Day * My.Settings.SenhaLiberacao) Then
                 MsgBox("Senha Inválida, Operação Cancelada!")
                 Exit Sub
             End If

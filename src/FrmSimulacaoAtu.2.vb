@@ -107,7 +107,7 @@ Public Class FrmSimulacaoAtu
         End If
         If TxtCadastro.Text = "" Then
             Dim WSenha As String = InputBox("Digite uma senha para liberação:")
-            If WSenha <> CStr(Now.Day * 9512) Then
+            If WSenha <> CStr(Now.Day * My.Settings.SenhaLiberacao) Then
                 MsgBox("Senha Inválida, Operação Cancelada!")
                 Exit Sub
             End If

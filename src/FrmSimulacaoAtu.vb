@@ -145,7 +145,7 @@ Public Class FrmSimulacaoAtu
 
             senha = InputBox("Digite uma senha para liberação:")
 
-            rspsenha = Now.Day * 9512
+            rspsenha = Now.Day * My.Settings.SenhaLiberacao
 
             If senha <> rspsenha Then
                 MsgBox("Senha Inválida, Operação Cancelada!")
