@@ -114,7 +114,7 @@ Public Class dbBaixa
                 If valor_original <> 0 And ver_valor <> "N" Then
                     If CDec(FrmBaixa.TxtValor.Text) <> valor_original Then
                         Dim senha As String = InputBox("Valor original diferente da guia, digite uma senha para continuar: ")
-                        If (senha <> "9512") Then
+                        If (senha <> CStr(My.Settings.SenhaLiberacao)) Then
                             result = "valor diferente"
                             GoTo 100
                         End If

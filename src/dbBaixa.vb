@@ -152,7 +152,7 @@ Public Class dbBaixa
                 If valor_original <> 0 And ver_valor <> "N" Then
                     If CDec(frmBaixa.TxtValor.Text) <> valor_original Then
                         Dim digite As String = InputBox("Valor original diferente da guia, digite uma senha para continuar: ")
-                        If digite <> "9512" Then
+                        If digite <> CStr(My.Settings.SenhaLiberacao) Then
                             retorno = "valor diferente"
                             GoTo div
                         End If
