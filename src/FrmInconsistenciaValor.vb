@@ -12,7 +12,7 @@ Public Class FrmInconsistenciaValor
         Call objInconsistencia.LIMPAR()
     End Sub
     Private Sub btnGerar_Click(sender As System.Object, e As System.EventArgs) Handles btnGerar.Click
-        If InputBox("Senha:") <> "95129512" Then
+        If InputBox("Senha:") <> My.Settings.SenhaInconsistencia Then
             MsgBox("Senha Inválida!")
             Exit Sub
         End If
@@ -53,7 +53,7 @@ Public Class FrmInconsistenciaValor
     ''' gets both the user code and wkusuario.
     ''' </summary>
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        If InputBox("Senha:") <> "95129512" Then
+        If InputBox("Senha:") <> My.Settings.SenhaInconsistencia Then
             MsgBox("Senha Inválida!")
             Exit Sub
         End If
@@ -77,7 +77,7 @@ Public Class FrmInconsistenciaValor
     End Sub
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
-        If InputBox("Senha:") <> "95129512" Then
+        If InputBox("Senha:") <> My.Settings.SenhaInconsistencia Then
             MsgBox("Senha Inválida!")
             Exit Sub
         End If
