@@ -63,7 +63,7 @@ Public Class FrmLivroDivida
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Dim texto As String = ""
         texto = InputBox("Digite a senha para Liberação: ")
-        If texto = "SENHA_LIBERACAO" Then
+        If texto = My.Settings.SenhaLivroDivida Then
             TxtExercicio.Enabled = True
             TxtDataInscricao.Enabled = True
         End If
