@@ -15,11 +15,11 @@ Public Class dbControleAcessoMenu
             Dim n As Integer = Convert.ToInt32(sql.ExecuteScalar())
             CadSis.conn.Close()
             ' All three table names must be found before the permission tables are treated as
-            ' present. Any error returns False.
+            ' present. An error returns True, so a failed check is not read as missing tables.
             Return n >= 3
         Catch
             If CadSis.conn.State = ConnectionState.Open Then CadSis.conn.Close()
-            Return False
+            Return True
         End Try
     End Function
 
@@ -36,8 +36,9 @@ Public Class dbControleAcessoMenu
             CadSis.conn.Close()
             Return n > 0
         Catch
+            ' An error returns True, so a failed check is not read as a user in no group.
             If CadSis.conn.State = ConnectionState.Open Then CadSis.conn.Close()
-            Return False
+            Return True
         End Try
     End Function
 
@@ -238,7 +239,8 @@ Public Class dbControleAcessoMenu
         If menu Is Nothing Then Exit Sub
 
         If ehAdministrador Then Exit Sub
-        ' When the permission tables are missing or cannot be checked, nothing is hidden.
+        ' When the permission tables are missing, nothing is hidden; when they cannot be checked,
+        ' the user's releases are read below and what is not confirmed released is hidden.
         If Not TabelasExistem() Then Exit Sub
 
         Dim dbAcesso As New dbControleAcessoMenu()

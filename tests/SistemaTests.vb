@@ -102,7 +102,8 @@ Public Class SistemaTests
     End Sub
 
     ' Controle Acesso Grupo Menu: a group's user sees only the released items and their parents;
-    ' an administrator and a user in no group see the whole menu.
+    ' an administrator and a user in no group see the whole menu; with the database out of reach
+    ' for the checks, nothing is confirmed released and nothing is shown.
     <Fact>
     Public Sub GroupMenusHideTheRestOfTheMenuForItsUsers()
         DatabaseFixture.Scalar("delete from tb_grupo_menu; delete from tb_usuario_grupo; delete from tb_grupo_usuario")
@@ -131,6 +132,16 @@ Public Class SistemaTests
         Using m As New MdiPrincipal
             dbControleAcessoMenu.AplicarPermissaoMenu(m.MenuStrip1, id, True)
             Assert.True(m.ContribuintesToolStripMenuItem.Available)
+        End Using
+        Dim texto = CadSis.conn.ConnectionString
+        Using m As New MdiPrincipal
+            Try
+                CadSis.conn.ConnectionString = "Data Source=127.0.0.1,1;Connect Timeout=2;User ID=sa;Password=testes"
+                dbControleAcessoMenu.AplicarPermissaoMenu(m.MenuStrip1, id, False)
+            Finally
+                CadSis.conn.ConnectionString = texto
+            End Try
+            Assert.False(m.ContribuintesToolStripMenuItem.Available)
         End Using
     End Sub
 
