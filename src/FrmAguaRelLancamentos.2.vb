@@ -159,8 +159,13 @@ Public Class FrmAguaRelLancamentos
             xSQL = xSQL & " and not tb_cadastro_financeiro.pagamento is null and tb_cadastro_financeiro.data_parcelamento is null and tb_cadastro_financeiro.data_cancelamento is null"
         End If
 
-        ' The filter applies whenever the combo shows text, and it uses the selected code.
+        ' The filter applies whenever the combo shows text, and it uses the selected code; text
+        ' that matches no item selects none, and the report is not built.
         If CmbContribuinte.Text <> "" Then
+            If CmbContribuinte.SelectedValue Is Nothing Then
+                MsgBox("Contribuinte não Cadastrado!")
+                Exit Sub
+            End If
             xSQL = xSQL & " and tb_cadastro_financeiro.contribuinte  = " & CmbContribuinte.SelectedValue
         End If
 

@@ -179,8 +179,12 @@ Public Class FrmAguaRelLancamentos
         End If
 
         ' The test is on the combo text, but the value concatenated into the SQL is the selected
-        ' code.
+        ' code; text that matches no item selects none, and the report is not built.
         If CmbContribuinte.Text <> "" Then
+            If CmbContribuinte.SelectedValue Is Nothing Then
+                MsgBox("Contribuinte não Cadastrado!")
+                Exit Sub
+            End If
             vsql = vsql & " and tb_cadastro_financeiro.contribuinte  = " & CmbContribuinte.SelectedValue
         End If
 

@@ -301,6 +301,9 @@ Public Class AguaFaturamentoTests
         r.TxtAnoIni.Text = "2095" : r.TxtMesIni.Text = "3" : r.TxtAnoFin.Text = "2095" : r.TxtMesFin.Text = "2"
         Assert.Equal({"Erro - Ano\Mês Final menor que Ano\Mês Inicial!"}, Caixas(Sub() r.Button1.PerformClick()))
         r.TxtMesFin.Text = "3"
+        r.CmbContribuinte.Text = "Ninguém Cadastrado"
+        Assert.Equal({"Contribuinte não Cadastrado!"}, Caixas(Sub() r.Button1.PerformClick()))
+        r.CmbContribuinte.Text = ""
         r.ChPagos.Checked = False
         Assert.Contains("Lançado: 274,50", Impresso(Sub() r.Button1.PerformClick()))
         r.Close()
