@@ -357,7 +357,7 @@ Partial Public Class FrmConversao
         Dim wpass As String = InputBox("Digite a senha de conversao: ")
         ' The conversion runs only when the typed text matches; any other entry, including Cancel,
         ' ends the click with no message.
-        If wpass = "356945" Then
+        If wpass = My.Settings.SenhaConversao Then
             
             Dim wquery As String = ""
             Dim dsdebitos As New DataSet

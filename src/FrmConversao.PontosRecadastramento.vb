@@ -48,7 +48,7 @@ Partial Public Class FrmConversao
     End Function
     Private Sub Button24_Click(sender As Object, e As EventArgs) Handles Button24.Click
         Dim senha As String = InputBox("Senha:", "")
-        If senha <> "SENHA_AQUI" Then
+        If senha <> My.Settings.SenhaInconsistenciaConversao Then
             MsgBox("Senha Inválida!")
             Exit Sub
         End If

@@ -77,7 +77,7 @@ Public Class FrmLivroDividaParametro
         Dim senha As String = ""
         senha = InputBox("Digite a senha para Liberação: ")
         ' Only an exact match unlocks the year and inscription date; otherwise they stay disabled.
-        If senha = "<SENHA_LIBERACAO>" Then
+        If senha = My.Settings.SenhaLivroDividaParametro Then
             TxtExercicio.Enabled = True
             TxtDataInscricao.Enabled = True
         End If

@@ -81,6 +81,33 @@ Namespace My
                 Return CType(Me("SenhaLivroDivida"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("<SENHA_LIBERACAO>")>  _
+        Public ReadOnly Property SenhaLivroDividaParametro() As String
+            Get
+                Return CType(Me("SenhaLivroDividaParametro"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("SENHA_AQUI")>  _
+        Public ReadOnly Property SenhaInconsistenciaConversao() As String
+            Get
+                Return CType(Me("SenhaInconsistenciaConversao"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("356945")>  _
+        Public ReadOnly Property SenhaConversao() As String
+            Get
+                Return CType(Me("SenhaConversao"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
