@@ -75,11 +75,12 @@ Public Class FrmCobranca_Agua
         Try
             Dim Registro As Integer
 
-            ' GetFirstRow returns -1 when no row is selected, and then nothing is loaded. Val
-            ' turns non-numeric cell text into 0.
+            ' GetFirstRow returns -1 when no row is selected, and then nothing is loaded. The key
+            ' is the year, category and minimum consumption cells (0, 1 and 6); Val turns
+            ' non-numeric cell text into 0.
             Registro = Me.DtGrid.Rows.GetFirstRow(DataGridViewElementStates.Selected)
             If Registro > -1 Then
-                objCobranca_Agua.Carregar(CInt(Val(DtGrid.Rows(Registro).Cells(0).Value)), CInt(Val(DtGrid.Rows(Registro).Cells(1).Value)))
+                objCobranca_Agua.Carregar(CInt(Val(DtGrid.Rows(Registro).Cells(0).Value)), CInt(Val(DtGrid.Rows(Registro).Cells(1).Value)), CInt(Val(DtGrid.Rows(Registro).Cells(6).Value.ToString)))
             End If
 
 
@@ -94,9 +95,8 @@ Public Class FrmCobranca_Agua
         If (TxtExercicio.Text <> "") And (CmbCategoria.Text <> "") Then
 
             If MsgBox("Confirma Exclusão do Registro Atual?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                ' The delete is keyed by year and category only. The minimum consumption is not
-                ' passed.
-                objCobranca_Agua.DeletaRegistro(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
+                ' The delete is keyed by year, category and minimum consumption.
+                objCobranca_Agua.DeletaRegistro(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue), CInt(Val(TxtConsumo_Minimo.Text)))
                 objCobranca_Agua.limpar()
             End If
             ' Runs whether or not the user confirmed.
@@ -129,12 +129,12 @@ Public Class FrmCobranca_Agua
     End Sub
 
     ''' <summary>
-    ''' Wired to BtAnterior.Click. The current year and category are the starting position, so it
-    ''' needs a loaded record.
+    ''' Wired to BtAnterior.Click. The current year, category and minimum consumption are the
+    ''' starting position, so it needs a loaded record.
     ''' </summary>
     Private Sub BtAnterior_Click(sender As Object, e As EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
-            objCobranca_Agua.moveanterior(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
+            objCobranca_Agua.moveanterior(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue), CInt(Val(TxtConsumo_Minimo.Text)))
         End If
     End Sub
 
@@ -143,7 +143,7 @@ Public Class FrmCobranca_Agua
     ''' </summary>
     Private Sub BtProximo_Click(sender As Object, e As EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
-            objCobranca_Agua.moveproximo(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
+            objCobranca_Agua.moveproximo(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue), CInt(Val(TxtConsumo_Minimo.Text)))
         End If
     End Sub
 

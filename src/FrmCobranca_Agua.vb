@@ -99,16 +99,17 @@ Public Class FrmCobranca_Agua
         End If
     End Sub
     ''' <summary>
-    ''' Loads the first selected grid row by the values in its first two cells. GetFirstRow returns
-    ''' -1 when nothing is selected, and then nothing is loaded. Val turns non-numeric text into 0,
-    ''' so a cell holding "2024" gives 2024 and an empty cell gives 0.
+    ''' Loads the first selected grid row by the values in its year, category and minimum
+    ''' consumption cells (0, 1 and 6). GetFirstRow returns -1 when nothing is selected, and then
+    ''' nothing is loaded. Val turns non-numeric text into 0, so a cell holding "2024" gives 2024
+    ''' and an empty cell gives 0.
     ''' </summary>
     Public Sub Carregar()
         Try
             Dim l As Integer = DtGrid.Rows.GetFirstRow(DataGridViewElementStates.Selected)
             With objCobranca_Agua
                 If l > -1 Then
-                    .Carregar(CInt(Val(DtGrid.Rows(l).Cells(0).Value)), CInt(Val(DtGrid.Rows(l).Cells(1).Value)))
+                    .Carregar(CInt(Val(DtGrid.Rows(l).Cells(0).Value)), CInt(Val(DtGrid.Rows(l).Cells(1).Value)), CInt(Val(DtGrid.Rows(l).Cells(6).Value.ToString)))
                 End If
             End With
         Catch ex As Exception
@@ -117,10 +118,10 @@ Public Class FrmCobranca_Agua
     End Sub
 
     Private Sub BtExcluir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtExcluir.Click
-        ' The record to delete is identified only by year and category id.
+        ' The record to delete is identified by year, category id and minimum consumption.
         If TxtExercicio.Text <> "" And CmbCategoria.Text <> "" Then
             If MsgBox("Confirma Exclusão do Registro Atual?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                objCobranca_Agua.DeletaRegistro(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
+                objCobranca_Agua.DeletaRegistro(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue), CInt(Val(TxtConsumo_Minimo.Text)))
                 objCobranca_Agua.limpar()
             End If
             ' Runs whether or not the user confirmed, so answering No still leaves edit mode.
@@ -153,12 +154,12 @@ Public Class FrmCobranca_Agua
     End Sub
 
     ''' <summary>
-    ''' Wired to BtAnterior.Click. Relative moves need the current year and category as a starting
-    ''' point, so nothing happens when no record is shown.
+    ''' Wired to BtAnterior.Click. Relative moves need the current year, category and minimum
+    ''' consumption as a starting point, so nothing happens when no record is shown.
     ''' </summary>
     Private Sub BtAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnterior.Click
         If TxtExercicio.Text <> "" Then
-            objCobranca_Agua.moveanterior(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
+            objCobranca_Agua.moveanterior(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue), CInt(Val(TxtConsumo_Minimo.Text)))
         End If
     End Sub
 
@@ -167,7 +168,7 @@ Public Class FrmCobranca_Agua
     ''' </summary>
     Private Sub BtProximo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtProximo.Click
         If TxtExercicio.Text <> "" Then
-            objCobranca_Agua.moveproximo(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue))
+            objCobranca_Agua.moveproximo(CInt(TxtExercicio.Text), CInt(CmbCategoria.SelectedValue), CInt(Val(TxtConsumo_Minimo.Text)))
         End If
     End Sub
 

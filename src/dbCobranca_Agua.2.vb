@@ -25,50 +25,52 @@ Public Class dbCobranca_Agua
 
             limpar()
             Dim DsMove As New DataSet
-            Dim dasql As New SqlDataAdapter("Select * from tb_cobranca_agua order by exercicio,codigo", conn)
+            Dim dasql As New SqlDataAdapter("Select * from tb_cobranca_agua order by exercicio,codigo,isnull(consumo_minimo,0)", conn)
             dasql.Fill(DsMove)
             Dim funcdata As DataRow
             ' On an empty table Rows(0) throws and the exception goes to the caller after the form
             ' was cleared.
             funcdata = DsMove.Tables(0).Rows(0)
-            Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString)
+            Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString, Val(funcdata("consumo_minimo").ToString))
         Catch ex As Exception
             Throw ex
         End Try
 
     End Sub
-    Sub moveproximo(ByVal exercicio As Integer, ByVal codigo As Integer) 'proximo da tabela
+    Sub moveproximo(ByVal exercicio As Integer, ByVal codigo As Integer, ByVal consumo_minimo As Integer) 'proximo da tabela
         Try
             Dim DsMove As New DataSet
-            ' Steps forward by the (exercicio, codigo) key in the grid's sort order. After the
-            ' last record the current record stays on the form.
-            Dim dasql As New SqlDataAdapter("Select top 1 * from tb_cobranca_agua where exercicio > @exercicio or (exercicio = @exercicio and codigo > @codigo) Order by exercicio,codigo", conn)
+            ' Steps forward by the (exercicio, codigo, consumo_minimo) key. After the last record
+            ' the current record stays on the form.
+            Dim dasql As New SqlDataAdapter("Select top 1 * from tb_cobranca_agua where exercicio > @exercicio or (exercicio = @exercicio and codigo > @codigo) or (exercicio = @exercicio and codigo = @codigo and isnull(consumo_minimo,0) > @consumo_minimo) Order by exercicio,codigo,isnull(consumo_minimo,0)", conn)
             dasql.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             dasql.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
+            dasql.SelectCommand.Parameters.Add("@consumo_minimo", SqlDbType.Int).Value = consumo_minimo
             dasql.Fill(DsMove)
             Dim funcdata As DataRow
             If DsMove.Tables(0).Rows.Count = 0 Then Exit Sub
             funcdata = DsMove.Tables(0).Rows(0)
-            Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString)
+            Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString, Val(funcdata("consumo_minimo").ToString))
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
 
     End Sub
 
-    Sub moveanterior(ByVal exercicio As Integer, ByVal codigo As Integer) 'anterior da tabela
+    Sub moveanterior(ByVal exercicio As Integer, ByVal codigo As Integer, ByVal consumo_minimo As Integer) 'anterior da tabela
         Try
             Dim DsMove As New DataSet
             ' Mirror of moveproximo with descending order. Before the first record the current
             ' record stays on the form.
-            Dim dasql As New SqlDataAdapter("Select top 1 * from tb_cobranca_agua where exercicio < @exercicio or (exercicio = @exercicio and codigo < @codigo) Order by exercicio desc,codigo desc", conn)
+            Dim dasql As New SqlDataAdapter("Select top 1 * from tb_cobranca_agua where exercicio < @exercicio or (exercicio = @exercicio and codigo < @codigo) or (exercicio = @exercicio and codigo = @codigo and isnull(consumo_minimo,0) < @consumo_minimo) Order by exercicio desc,codigo desc,isnull(consumo_minimo,0) desc", conn)
             dasql.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             dasql.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
+            dasql.SelectCommand.Parameters.Add("@consumo_minimo", SqlDbType.Int).Value = consumo_minimo
             dasql.Fill(DsMove)
             Dim funcdata As DataRow
             If DsMove.Tables(0).Rows.Count = 0 Then Exit Sub
             funcdata = DsMove.Tables(0).Rows(0)
-            Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString)
+            Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString, Val(funcdata("consumo_minimo").ToString))
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -78,11 +80,11 @@ Public Class dbCobranca_Agua
         Try
             limpar()
             Dim DsMove As New DataSet
-            Dim dasql As New SqlDataAdapter("Select * from tb_cobranca_agua order by exercicio desc,codigo desc", conn)
+            Dim dasql As New SqlDataAdapter("Select * from tb_cobranca_agua order by exercicio desc,codigo desc,isnull(consumo_minimo,0) desc", conn)
             dasql.Fill(DsMove)
             Dim funcdata As DataRow
             funcdata = DsMove.Tables(0).Rows(0)
-            Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString)
+            Carregar(funcdata("exercicio").ToString, funcdata("codigo").ToString, Val(funcdata("consumo_minimo").ToString))
         Catch ex As Exception
             Throw ex
         End Try
@@ -101,10 +103,11 @@ Public Class dbCobranca_Agua
         Return wResult
     End Function
 
-    Sub DeletaRegistro(ByVal exercicio As Integer, ByVal codigo As Integer)
+    Sub DeletaRegistro(ByVal exercicio As Integer, ByVal codigo As Integer, ByVal consumo_minimo As Integer)
         Dim sqlCmd = New SqlClient.SqlCommand("", conn)
-        ' Removes every row of the year and category, whatever its consumo_minimo.
-        sqlCmd.CommandText = "delete from tb_cobranca_agua WHERE exercicio = " & exercicio & " and codigo = " & codigo
+        ' Removes the row of the year, category and consumo_minimo (a NULL one taken as 0).
+        sqlCmd.CommandText = "delete from tb_cobranca_agua WHERE exercicio = " & exercicio & " and codigo = " & codigo & " and isnull(consumo_minimo,0) = @consumo_minimo"
+        sqlCmd.Parameters.Add("@consumo_minimo", SqlDbType.Int).Value = consumo_minimo
         sqlCmd.Connection = conn
         If conn.State = ConnectionState.Closed Then
             conn.Open()
@@ -118,9 +121,8 @@ Public Class dbCobranca_Agua
 
         Dim sqlCmd = New SqlClient.SqlCommand("", conn)
 
-        ' The existence check also matches consumo_minimo, but the UPDATE below matches only
-        ' exercicio and codigo, so a row with the same year and category and a different
-        ' consumo_minimo leads to the INSERT branch.
+        ' The existence check and the UPDATE below both match consumo_minimo, so a row with the
+        ' same year and category and a different consumo_minimo leads to the INSERT branch.
         sqlCmd.CommandText = "Select count(*) from tb_cobranca_agua WHERE exercicio = " & exercicio & " and codigo = " & codigo & " and consumo_minimo = " & consumo_minimo 'Verificido se ja existe
         sqlCmd.Connection = conn
         If conn.State = ConnectionState.Closed Then
@@ -140,7 +142,7 @@ Public Class dbCobranca_Agua
             sqlCmd.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
 
         Else 'caso ja exista sera atualizado 
-            sqlCmd.CommandText = "UPDATE tb_cobranca_agua SET descricao=@descricao,valor_agua=@valor_agua,valor_esgoto=@valor_esgoto,valor_expediente=@valor_expediente,consumo_minimo=@consumo_minimo,consumo_maximo=@consumo_maximo WHERE exercicio = " & exercicio & " and codigo = " & codigo
+            sqlCmd.CommandText = "UPDATE tb_cobranca_agua SET descricao=@descricao,valor_agua=@valor_agua,valor_esgoto=@valor_esgoto,valor_expediente=@valor_expediente,consumo_minimo=@consumo_minimo,consumo_maximo=@consumo_maximo WHERE exercicio = " & exercicio & " and codigo = " & codigo & " and consumo_minimo = @consumo_minimo"
 
         End If
             ' These parameters are added after the branch, so both the INSERT and the UPDATE use
@@ -159,14 +161,15 @@ Public Class dbCobranca_Agua
             conn.Close()
     End Sub
 
-    Sub Carregar(ByVal exercicio As Integer, ByVal codigo As Integer)
+    Sub Carregar(ByVal exercicio As Integer, ByVal codigo As Integer, ByVal consumo_minimo As Integer)
 
         limpar()
 
         Dim DsMove As New DataSet
-        Dim dasql As New SqlDataAdapter("Select * from tb_cobranca_agua where exercicio = @exercicio and codigo = @codigo", conn)
+        Dim dasql As New SqlDataAdapter("Select * from tb_cobranca_agua where exercicio = @exercicio and codigo = @codigo and isnull(consumo_minimo,0) = @consumo_minimo", conn)
         dasql.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         dasql.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
+        dasql.SelectCommand.Parameters.Add("@consumo_minimo", SqlDbType.Int).Value = consumo_minimo
         dasql.Fill(DsMove)
         Dim Cobranca As DataRow
         ' Throws when no row matches the key. Fields already cleared by limpar keep their empty

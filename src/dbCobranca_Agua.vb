@@ -26,16 +26,16 @@ Public Class dbCobranca_Agua
         End Try
     End Sub
     ''' <summary>
-    ''' Reads the whole table sorted by exercicio then codigo and takes the first row. Carregar then
-    ''' queries that row again by its key. On an empty table, Rows(0) throws and the error is
-    ''' rethrown to the caller.
+    ''' Reads the whole table sorted by exercicio, codigo and consumo_minimo and takes the first row.
+    ''' Carregar then queries that row again by its key. On an empty table, Rows(0) throws and the
+    ''' error is rethrown to the caller.
     ''' </summary>
     Sub MovePrimeiro()
         Try
 
             limpar()
             Dim myset As New DataSet
-            Dim myadapter As New SqlDataAdapter("Select * from tb_cobranca_agua order by exercicio,codigo", CadSis.conn)
+            Dim myadapter As New SqlDataAdapter("Select * from tb_cobranca_agua order by exercicio,codigo,isnull(consumo_minimo,0)", CadSis.conn)
             myadapter.Fill(myset)
 
             Dim linha As DataRow
@@ -44,28 +44,30 @@ Public Class dbCobranca_Agua
 
 
             ' The key columns are passed as strings to Carregar's Integer parameters, so VB
-            ' converts them back implicitly.
-            Carregar(linha("exercicio").ToString, linha("codigo").ToString)
+            ' converts them back implicitly; Val makes a NULL consumo_minimo 0.
+            Carregar(linha("exercicio").ToString, linha("codigo").ToString, Val(linha("consumo_minimo").ToString))
         Catch ex As Exception
             Throw ex
         End Try
 
     End Sub
     ''' <summary>
-    ''' Steps forward in (exercicio, codigo) order from the given key. The WHERE clause keeps every
-    ''' row with a later year, or the same year and a larger codigo. Top 1 with ascending order
-    ''' picks the nearest one. For example, from (2023,5) with rows (2023,7) and (2024,1), it loads
-    ''' (2023,7).
+    ''' Steps forward in (exercicio, codigo, consumo_minimo) order from the given key. The WHERE
+    ''' clause keeps every row with a later year, or the same year and a larger codigo, or the same
+    ''' year and codigo and a larger consumo_minimo. Top 1 with ascending order picks the nearest
+    ''' one. For example, from (2023,5,0) with rows (2023,5,11) and (2023,7,0), it loads (2023,5,11).
     ''' </summary>
-    Public Sub moveproximo(exercicio As Integer, codigo As Integer)
+    Public Sub moveproximo(exercicio As Integer, codigo As Integer, consumo_minimo As Integer)
         Try
             Dim comando As String = "Select top 1 * from tb_cobranca_agua where exercicio > @exercicio " &
                                     "or (exercicio = @exercicio and codigo > @codigo) " &
-                                    "Order by exercicio,codigo"
+                                    "or (exercicio = @exercicio and codigo = @codigo and isnull(consumo_minimo,0) > @consumo_minimo) " &
+                                    "Order by exercicio,codigo,isnull(consumo_minimo,0)"
             Dim myset As New DataSet
             Dim myadapter As New SqlDataAdapter(comando, CadSis.conn)
             myadapter.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             myadapter.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
+            myadapter.SelectCommand.Parameters.Add("@consumo_minimo", SqlDbType.Int).Value = consumo_minimo
             myadapter.Fill(myset)
             Dim linha As DataRow
 
@@ -74,7 +76,7 @@ Public Class dbCobranca_Agua
             linha = myset.Tables(0).Rows(0)
 
 
-            Carregar(linha("exercicio").ToString, linha("codigo").ToString)
+            Carregar(linha("exercicio").ToString, linha("codigo").ToString, Val(linha("consumo_minimo").ToString))
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -82,17 +84,20 @@ Public Class dbCobranca_Agua
     End Sub
     ''' <summary>
     ''' The mirror of moveproximo. The comparisons use &lt; and the sort is descending, so top 1 is
-    ''' the nearest earlier key. From (2024,1) with rows (2023,7) and (2023,5), it loads (2023,7).
+    ''' the nearest earlier key. From (2024,1,0) with rows (2023,7,11) and (2023,7,0), it loads
+    ''' (2023,7,11).
     ''' </summary>
-    Public Sub moveanterior(exercicio As Integer, codigo As Integer)
+    Public Sub moveanterior(exercicio As Integer, codigo As Integer, consumo_minimo As Integer)
         Try
             Dim comando = "Select top 1 * from tb_cobranca_agua where exercicio < @exercicio " &
                           "or (exercicio = @exercicio and codigo < @codigo) " &
-                          "Order by exercicio desc,codigo desc"
+                          "or (exercicio = @exercicio and codigo = @codigo and isnull(consumo_minimo,0) < @consumo_minimo) " &
+                          "Order by exercicio desc,codigo desc,isnull(consumo_minimo,0) desc"
             Dim myset As New DataSet
             Dim myadapter As New SqlDataAdapter(comando, CadSis.conn)
             myadapter.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             myadapter.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
+            myadapter.SelectCommand.Parameters.Add("@consumo_minimo", SqlDbType.Int).Value = consumo_minimo
             myadapter.Fill(myset)
             Dim linha As DataRow
 
@@ -100,21 +105,21 @@ Public Class dbCobranca_Agua
             linha = myset.Tables(0).Rows(0)
 
 
-            Carregar(linha("exercicio").ToString, linha("codigo").ToString)
+            Carregar(linha("exercicio").ToString, linha("codigo").ToString, Val(linha("consumo_minimo").ToString))
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
 
     End Sub
     ''' <summary>
-    ''' Same as MovePrimeiro with both sort keys descending, so the first row is the highest year
-    ''' and codigo.
+    ''' Same as MovePrimeiro with the sort keys descending, so the first row is the highest year,
+    ''' codigo and consumo_minimo.
     ''' </summary>
     Public Sub MoveUltimo()
         Try
             limpar()
             Dim myset As New DataSet
-            Dim myadapter As New SqlDataAdapter("Select * from tb_cobranca_agua order by exercicio desc,codigo desc", CadSis.conn)
+            Dim myadapter As New SqlDataAdapter("Select * from tb_cobranca_agua order by exercicio desc,codigo desc,isnull(consumo_minimo,0) desc", CadSis.conn)
             myadapter.Fill(myset)
 
             Dim linha As DataRow
@@ -122,7 +127,7 @@ Public Class dbCobranca_Agua
             linha = myset.Tables(0).Rows(0)
 
 
-            Carregar(linha("exercicio").ToString, linha("codigo").ToString)
+            Carregar(linha("exercicio").ToString, linha("codigo").ToString, Val(linha("consumo_minimo").ToString))
         Catch ex As Exception
             Throw ex
         End Try
@@ -152,14 +157,15 @@ Public Class dbCobranca_Agua
         VerificaChave = io
     End Function
     ''' <summary>
-    ''' Removes every row with this year and category, whatever its consumo_minimo.
+    ''' Removes the row with this year, category and consumo_minimo (a NULL one taken as 0).
     ''' </summary>
-    Public Sub DeletaRegistro(exercicio As Integer, codigo As Integer)
+    Public Sub DeletaRegistro(exercicio As Integer, codigo As Integer, consumo_minimo As Integer)
         Dim command As SqlCommand
         command = New SqlCommand("", CadSis.conn)
-        command.CommandText = "delete from tb_cobranca_agua WHERE exercicio = @exercicio and codigo = @codigo"
+        command.CommandText = "delete from tb_cobranca_agua WHERE exercicio = @exercicio and codigo = @codigo and isnull(consumo_minimo,0) = @consumo_minimo"
         command.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         command.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
+        command.Parameters.Add("@consumo_minimo", SqlDbType.Int).Value = consumo_minimo
         command.Connection = CadSis.conn
         If CadSis.conn.State = ConnectionState.Closed Then
             CadSis.conn.Open()
@@ -169,9 +175,9 @@ Public Class dbCobranca_Agua
         CadSis.conn.Close()
     End Sub
     ''' <summary>
-    ''' Decides between INSERT and UPDATE with the same three-column count that VerificaChave uses.
-    ''' The UPDATE, however, matches only exercicio and codigo. So saving (2024,2) with
-    ''' consumo_minimo 0 when the stored row has 10 counts 0 and takes the INSERT branch.
+    ''' Decides between INSERT and UPDATE with the same three-column count that VerificaChave uses,
+    ''' and the UPDATE matches the same three columns. So saving (2024,2) with consumo_minimo 0 when
+    ''' the stored row has 10 counts 0 and takes the INSERT branch.
     ''' </summary>
     Public Sub Gravar(exercicio As Integer, codigo As Integer, descricao As String, valor_agua As Decimal, valor_esgoto As Decimal, valor_expediente As Decimal, consumo_minimo As Integer, consumo_maximo As Integer)
         Dim command As SqlCommand
@@ -202,7 +208,7 @@ Public Class dbCobranca_Agua
                                   "valor_agua=@valor_agua,valor_esgoto=@valor_esgoto," &
                                   "valor_expediente=@valor_expediente,consumo_minimo=@consumo_minimo," &
                                   "consumo_maximo=@consumo_maximo " &
-                                  "WHERE exercicio = @exercicio and codigo = @codigo"
+                                  "WHERE exercicio = @exercicio and codigo = @codigo and consumo_minimo = @consumo_minimo"
             command.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
             command.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
         End If
@@ -225,15 +231,17 @@ Public Class dbCobranca_Agua
     End Sub
 
     ''' <summary>
-    ''' Fills the form from the row with this key. limpar runs first so that fields which may be
-    ''' NULL in the row keep their cleared values. If no row matches, Rows(0) throws to the caller.
+    ''' Fills the form from the row with this key (a NULL consumo_minimo taken as 0). limpar runs
+    ''' first so that fields which may be NULL in the row keep their cleared values. If no row
+    ''' matches, Rows(0) throws to the caller.
     ''' </summary>
-    Public Sub Carregar(exercicio As Integer, codigo As Integer)
+    Public Sub Carregar(exercicio As Integer, codigo As Integer, consumo_minimo As Integer)
         limpar()
         Dim myset As New DataSet
-        Dim myadapter As New SqlDataAdapter("Select * from tb_cobranca_agua where exercicio = @exercicio and codigo = @codigo", CadSis.conn)
+        Dim myadapter As New SqlDataAdapter("Select * from tb_cobranca_agua where exercicio = @exercicio and codigo = @codigo and isnull(consumo_minimo,0) = @consumo_minimo", CadSis.conn)
         myadapter.SelectCommand.Parameters.Add("@exercicio", SqlDbType.Int).Value = exercicio
         myadapter.SelectCommand.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
+        myadapter.SelectCommand.Parameters.Add("@consumo_minimo", SqlDbType.Int).Value = consumo_minimo
         myadapter.Fill(myset)
 
         Dim linha As DataRow

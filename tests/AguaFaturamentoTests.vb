@@ -203,16 +203,30 @@ Public Class AguaFaturamentoTests
         r.Close()
     End Sub
 
-    ' Próximo past the last billing code keeps that code on the form.
+    ' Próximo past the last billing code keeps that code on the form; a second band of the same
+    ' category (from 11 m³) is reached by Próximo, loaded from the grid and deleted alone.
     <Fact>
     Public Sub NextPastTheLastBillingCodeKeepsItOnTheForm()
         DatabaseFixture.Scalar("delete from tb_cobranca_agua where exercicio = 2095; delete from tb_agua_categoria where codigo = 7; insert into tb_agua_categoria (codigo, descricao) values (7, 'Pública');" &
             " insert into tb_cobranca_agua (exercicio, codigo, descricao, valor_agua, valor_esgoto, valor_expediente, consumo_minimo, consumo_maximo) values (2095, 7, 'Pública', 3.10, 1.55, 1, 0, 10)")
         Dim f = Forms.FrmCobranca_Agua
         f.Show()
-        Call New dbCobranca_Agua().Carregar(2095, 7)
+        Call New dbCobranca_Agua().Carregar(2095, 7, 0)
         f.BtProximo.PerformClick()
         Assert.Equal({"2095", "7"}, {f.TxtExercicio.Text, CStr(f.CmbCategoria.SelectedValue)})
+        DatabaseFixture.Scalar("insert into tb_cobranca_agua (exercicio, codigo, descricao, valor_agua, valor_esgoto, valor_expediente, consumo_minimo, consumo_maximo) values (2095, 7, 'Pública', 4.20, 2.10, 1, 11, 50)")
+        f.BtProximo.PerformClick()
+        Assert.Equal("11", f.TxtConsumo_Minimo.Text)
+        f.BtPesquisar.PerformClick()
+        f.TxtParam.Text = "2095"
+        f.Button1.PerformClick()
+        f.DtGrid.ClearSelection()
+        f.DtGrid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(6).Value) = 11).Selected = True
+        f.Carregar()
+        Assert.Equal("11", f.TxtConsumo_Minimo.Text)
+        Caixas(Sub() f.BtExcluir.PerformClick())
+        Assert.Equal(0D, N("select sum(consumo_minimo) from tb_cobranca_agua where exercicio = 2095 and codigo = 7"))
+        Assert.Equal(1D, N("select count(*) from tb_cobranca_agua where exercicio = 2095 and codigo = 7"))
         f.Close()
     End Sub
 
