@@ -32,8 +32,7 @@ Public Class FrmSubPontos_Iptu
 
         If CmbPonto.Text <> "" And TxtCodigo_SubPonto.Text <> "" Then
 
-            ' The duplicate check includes the construction type, but a delete matches on point
-            ' and code only.
+            ' The duplicate check, like the delete, includes the construction type.
             If objSubPontos_Iptu.VerificaChave(CInt(CmbPonto.SelectedValue), CInt(TxtCodigo_SubPonto.Text), Codigo_TipodeConstrucao) > 0 Then
                 ' DefaultButton2 makes No the default, so pressing Enter does not overwrite the
                 ' existing record.
@@ -88,7 +87,7 @@ Public Class FrmSubPontos_Iptu
 
             If MsgBox("Deseja deletar registro selecionado?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
 
-                objSubPontos_Iptu.DeletaRegistro(CInt(CmbPonto.SelectedValue), CInt(TxtCodigo_SubPonto.Text))
+                objSubPontos_Iptu.DeletaRegistro(CInt(CmbPonto.SelectedValue), CInt(TxtCodigo_SubPonto.Text), If(CmbCodigo_TipodeConstrucao.Text <> "", CInt(CmbCodigo_TipodeConstrucao.SelectedValue), 0))
                 '------------------------------------------------
                 '- Realiza Limpeza da Grid, Aliemntação
                 '-----------------------------------------------

@@ -54,11 +54,12 @@ Public Class dbSubPontos_Iptu
     End Function
 
     ''' <summary>
-    ''' Deletes the sub-point of this point for every construction type.
+    ''' Deletes the sub-point of this point for this construction type.
     ''' </summary>
-    Public Sub DeletaRegistro(ByVal ponto As Integer, ByVal subponto As Integer)
-        Dim cmd As New SqlClient.SqlCommand("delete from tb_subpontos_iptu WHERE codigo_ponto = @ponto and codigo_subponto = @subponto", conn)
+    Public Sub DeletaRegistro(ByVal ponto As Integer, ByVal subponto As Integer, ByVal tipo_construcao As Integer)
+        Dim cmd As New SqlClient.SqlCommand("delete from tb_subpontos_iptu WHERE codigo_ponto = @ponto and codigo_subponto = @subponto and tipo_construcao = @tipo", conn)
         Parametros(cmd, ponto, subponto)
+        cmd.Parameters.Add("@tipo", SqlDbType.Int).Value = tipo_construcao
         If conn.State = ConnectionState.Closed Then conn.Open()
         cmd.ExecuteNonQuery()
         conn.Close()

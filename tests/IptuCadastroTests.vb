@@ -140,7 +140,7 @@ Public Class IptuCadastroTests
     End Sub
 
     ' Points: an empty calculation option is stored as NULL (the calculation skips such points);
-    ' deleting a sub-point removes it for every construction type.
+    ' deleting a sub-point from its screen removes it for the construction type shown alone.
     <Fact>
     Public Sub PointsAndSubPoints()
         Scalar("delete from tb_pontos_iptu where codigo between 9100 and 9199; delete from tb_subpontos_iptu where codigo_ponto between 9100 and 9199")
@@ -155,8 +155,13 @@ Public Class IptuCadastroTests
         s.Gravar(9101, 1, "Alvenaria", 12D, 3)
         s.Gravar(9101, 2, "Madeira", 5D, 0)
         Assert.Equal(1, s.VerificaChave(9101, 1, 3))
-        s.DeletaRegistro(9101, 1)
-        Assert.Equal(1, N("select count(*) from tb_subpontos_iptu where codigo_ponto = 9101"))
+        Dim f = Forms.FrmSubPontos_Iptu
+        f.Show()
+        f.CmbPonto.SelectedValue = 9101
+        s.Carregar(9101, 1, 0)
+        Mensagens(Sub() f.BtDeletar.PerformClick(), DialogResult.Yes)
+        f.Close()
+        Assert.Equal(2, N("select count(*) from tb_subpontos_iptu where codigo_ponto = 9101"))
     End Sub
 
     ' Itens de cobrança: the history keeps the item as it stood before a delete.
@@ -298,9 +303,10 @@ Public Class IptuCadastroTests
     End Sub
 
     ''' <summary>
-    ''' Runs a job that ends in message boxes, closing each as it opens; returns their texts.
+    ''' Runs a job that ends in message boxes, closing each as it opens (answered resposta when
+    ''' given); returns their texts.
     ''' </summary>
-    Private Shared Function Mensagens(job As Action) As List(Of String)
+    Private Shared Function Mensagens(job As Action, Optional resposta As DialogResult = DialogResult.None) As List(Of String)
         Dim textos As New List(Of String)
         Dim relogio As New Timer With {.Interval = 100}
         AddHandler relogio.Tick, Sub()
@@ -308,6 +314,7 @@ Public Class IptuCadastroTests
                                          If f.GetType.Name.Contains("MessageBox") Then
                                              Dim campo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                              textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
+                                             If resposta <> DialogResult.None Then f.DialogResult = resposta
                                              f.Close()
                                          End If
                                      Next
