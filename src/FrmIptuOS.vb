@@ -232,7 +232,7 @@ Public Class FrmIptuOS
             If MsgBox("Confirma Exclusão do Registro Atual?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 ' A result above zero blocks deletion. The check runs before any movement check or
                 ' delete.
-                Dim pgto = objIptuOS.VerificaPagamento(CDbl(txtContribuinteReq.Text), CDbl(txtCadastroLigacao.Text), Me.TxtVencimento.Value.Year, Me.TxtVencimento.Value.Month, CInt(TxtParcela.Text))
+                Dim pgto = objIptuOS.VerificaPagamento(CDbl(txtContribuinteReq.Text), Val(txtCadastroLigacao.Text), Me.TxtVencimento.Value.Year, Me.TxtVencimento.Value.Month, CInt(TxtParcela.Text))
                 If pgto > 0 Then
                     MsgBox("Erro na Exclusão!, Guia consta Pagamento ou Incrita em dívida ativa!")
                     Exit Sub
@@ -257,7 +257,7 @@ Public Class FrmIptuOS
                 ' The order row is removed before its financial sequence row. A failure in the
                 ' second call leaves the order deleted.
                 objIptuOS.DeletaRegistro(txtID.Text)
-                objIptuOS.DeletaFinanSeq(CDbl(txtContribuinteReq.Text), CDbl(txtCadastroLigacao.Text), Me.TxtVencimento.Value.Year, Me.TxtVencimento.Value.Month, CInt(TxtParcela.Text))
+                objIptuOS.DeletaFinanSeq(CDbl(txtContribuinteReq.Text), Val(txtCadastroLigacao.Text), Me.TxtVencimento.Value.Year, Me.TxtVencimento.Value.Month, CInt(TxtParcela.Text))
                 objIptuOS.Limpar()
             End If
             ' This also runs when the user declines the confirmation, but not on the early exits

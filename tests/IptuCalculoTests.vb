@@ -95,14 +95,14 @@ Public Class IptuCalculoTests
         Return StiReport.LastRenderedText
     End Function
 
-    ''' <summary>Runs a job, answering its message boxes No, and returns their texts.</summary>
-    Private Shared Function Caixas(job As Action) As List(Of String)
+    ''' <summary>Runs a job, answering its message boxes No (or resposta), and returns their texts.</summary>
+    Private Shared Function Caixas(job As Action, Optional resposta As DialogResult = DialogResult.No) As List(Of String)
         Dim textos As New List(Of String)
         Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler relogio.Tick, Sub()
                                      For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList()
                                          textos.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                                         f.DialogResult = DialogResult.No
+                                         f.DialogResult = resposta
                                          f.Close()
                                      Next
                                  End Sub
@@ -521,6 +521,20 @@ Public Class IptuCalculoTests
                               End Sub)
         Assert.Contains("1 - IPTU", relacao)
         Assert.Contains("30,00", relacao)
+    End Sub
+
+    ' Service orders: a miscellaneous order, with no property, is deleted from its screen.
+    <Fact>
+    Public Sub MiscellaneousServiceOrderIsDeleted()
+        Exec("delete from tb_iptu_os where contribuinte_requerente = 8101 and sistema = 6; insert into tb_iptu_os (data_hora_abertura, codigo_servico, codigo_ocorrencia, valor_servico, sistema, contribuinte_requerente, prioridade, previsao_conclusao, parcela) " &
+             "values ('2081-02-01 10:00', 1, 1, 20, 6, 8101, '0', '2081-02-10', 1); " &
+             "insert into tb_movimento (data_abertura, usuario_abertura) select getdate(), 81 where not exists (select 1 from tb_movimento where data_fechamento is null)")
+        Dim f = Forms.FrmIptuOS
+        f.Show()
+        Call New dbIptuOS().Carregar(CInt(Valor("select max(id) from tb_iptu_os where contribuinte_requerente = 8101 and sistema = 6")))
+        Caixas(Sub() f.BtExcluir.PerformClick(), DialogResult.Yes)
+        f.Close()
+        Assert.False(IsDBNull(Valor("select dtexclusao from tb_iptu_os where contribuinte_requerente = 8101 and sistema = 6")))
     End Sub
 
     ' TCEM: a rural property saved through the register screen, found again, and listed.
