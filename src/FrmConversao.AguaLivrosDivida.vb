@@ -194,15 +194,14 @@ Partial Public Class FrmConversao
         daConta.Fill(ds_dados_receita)
         For Each solicitante_row1 As DataRow In ds_dados_receita.Tables(0).Rows
 
-            ' The book number is read while the counter is at zero. That is on the first row, and
-            ' again on a row after a page rollover that continues the previous group.
+            ' The book number is read while the counter is at zero, that is on the first row.
             If livro_coontador = 0 Then
                 livro_numero = solicitante_row1("livro_numero").ToString()
             End If
 
             ' A page holds 11 groups. For example, the first row of group 12 resets the counter,
-            ' moves to page 2 and counts as 1.
-            If livro_coontador = 11 Then
+            ' moves to page 2 and counts as 1; later rows of group 11 stay on page 1.
+            If livro_coontador = 11 And (solicitante_row1("sistema").ToString() <> sistema Or solicitante_row1("seqsistema").ToString() <> seqsistema) Then
                 livro_coontador = 0
                 livro_folha = livro_folha + 1
             End If

@@ -169,7 +169,8 @@ Partial Public Class ConversaoTests
     End Sub
 
     ' Livros da dívida ativa: the debts inscribed in the year typed, to its last day, are laid out
-    ' eleven taxpayers to a page in the first book's number, in the register and in the book table.
+    ' eleven taxpayers to a page in the first book's number, in the register and in the book table;
+    ' the eleventh taxpayer's second installment stays on its page.
     <Fact>
     Public Sub InscribedDebtsAreLaidOutElevenToAPage()
         LimparB()
@@ -180,6 +181,10 @@ Partial Public Class ConversaoTests
             Assert.Equal("fim", Rodar(Function(f) f.Button31, "2044"))
             Assert.Equal("5-1 5-1 5-2", Lista("select cast(livro_numero as varchar(5)) + '-' + cast(livro_folha as varchar(5)) from tb_cadastro_financeiro where seqsistema in (9771, 9781, 9782) order by seqsistema"))
             Assert.Equal("5-2", Lista("select cast(livro as varchar(5)) + '-' + cast(folha as varchar(5)) from tb_livro_divida where seqsistema = 9782"))
+            LimparB()
+            DatabaseFixture.Scalar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, data_inscricao_divida, livro_numero) values " & linhas & ", (9771, 2, 9781, 2043, 1, 2, 0, 0, '2044-03-01', 6)")
+            Assert.Equal("fim", Rodar(Function(f) f.Button31, "2044"))
+            Assert.Equal("1 1 2", Lista("select cast(livro_folha as varchar(5)) from tb_cadastro_financeiro where seqsistema in (9781, 9782) order by seqsistema, parcela"))
         Finally
             LimparB()
         End Try
