@@ -1437,14 +1437,16 @@ Public Class dbGerarExecucaoDivida
             Else
                 result = "N"
             End If
-            If Not IsDBNull(td("cpf")) Then
-                If td("cpf") <> "" Then
-                    result = "S"
+            If result = "N" Then
+                If Not IsDBNull(td("cpf")) Then
+                    If td("cpf") <> "" Then
+                        result = "S"
+                    Else
+                        result = "N"
+                    End If
                 Else
                     result = "N"
                 End If
-            Else
-                result = "N"
             End If
             If result = "N" Then
                 If Not IsDBNull(td("cnpj")) Then

@@ -120,11 +120,14 @@ Public Class DividaExecucoesTests
     ' Gerar Execuções: one certificate a registration, numbered on from the year's last; the debts
     ' carry it, the certificate holds their total and its details and taxes are copied. After it,
     ' Visualizar with half a register range is refused and leaves generation off, so the same
-    ' result can't be generated twice.
+    ' result can't be generated twice. With the document filter on, a taxpayer with an RG but no
+    ' CPF or CNPJ is kept.
     <Fact>
     Public Sub ExecucaoGeradaDasDividas()
         Sql("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento, ano_certidao, numero_certidao) values (8202, 2, 4299, 2030, 1, 1, 0, 0, 1, '2030-01-10', 2042, 40)")
+        Sql("update tb_contribuinte set cpf = '' where codigo = 8201")
         Dim f = Forms.FrmGerarExecucaoDivida
+        f.ChRgCpf.Checked = True
         Dim primeira = GerarExecucao()
         Assert.Equal(41, primeira)
         Assert.Equal("2", f.LblRegistros.Text)
