@@ -10,10 +10,11 @@ Public Class dbBaixaCertidao
     ''' Returns "Erro" after showing a message, "Erro - Contribuinte não Encontrado!", or
     ''' WkResultado when all checks pass.
     ''' </summary>
-    Public Function Importar(ByVal id_header As Double, ByVal id_detalhes As Double, ByVal dam As Double, ByVal pagamento As Date, ByVal credito As Date, ByVal valor_pago As Decimal, ByVal banco As String)
+    Public Function Importar(ByVal id_header As Double, ByVal id_detalhes As Double, ByVal exercicio As Integer, ByVal dam As Double, ByVal pagamento As Date, ByVal credito As Date, ByVal valor_pago As Decimal, ByVal banco As String)
         Dim WkResultado As String = ""
         AlimentaBanco()
         Limpar()
+        WkResultado = BuscaCertidao(dam, exercicio)
 
         If WkResultado = "Erro" Then
             MsgBox("Número DAM inválida!")

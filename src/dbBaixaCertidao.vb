@@ -13,17 +13,18 @@ Public Class dbBaixaCertidao
         objGeral = New dbGeral
     End Sub
     ''' <summary>
-    ''' Refreshes the bank list, resets the form and then checks the paid amount. It returns "" when
-    ''' the amount shown in TxtValorPago equals valor_pago. Otherwise it shows a message naming the
-    ''' DAM number and returns "Erro". The return type is Object, so callers compare the returned
-    ''' text.
+    ''' Refreshes the bank list, resets the form, looks the certificate up and then checks the paid
+    ''' amount. It returns "" when the certificate's value, shown in TxtValorPago, equals
+    ''' valor_pago. Otherwise it shows a message naming the DAM number and returns "Erro". The
+    ''' return type is Object, so callers compare the returned text.
     ''' </summary>
-    Public Function Importar(id_header As Double, id_detalhes As Double, dam As Double, pagamento As Date, credito As Date, valor_pago As Decimal, banco As String)
+    Public Function Importar(id_header As Double, id_detalhes As Double, exercicio As Integer, dam As Double, pagamento As Date, credito As Date, valor_pago As Decimal, banco As String)
         Dim resultado As String = ""
         ' The banks are bound before Limpar runs, so that clearing the selected bank acts on the
         ' freshly loaded list.
         Call AlimentaBanco()
         Limpar()
+        resultado = BuscaCertidao(dam, exercicio)
 
         If resultado = "Erro" Then
             MsgBox("Número DAM inválida!")
@@ -35,8 +36,7 @@ Public Class dbBaixaCertidao
         End If
 
         ' The text is compared with a Double by late binding, so the text is converted using the
-        ' current culture. Limpar has just set the field to "0,00", so a valor_pago of 0 passes
-        ' and a valor_pago of 150 shows the message.
+        ' current culture. BuscaCertidao has just put the certificate's value in the field.
         If FrmBaixaCertidao.TxtValorPago.Text <> Convert.ToDouble(valor_pago) Then
             MsgBox("DAM: " & dam & " com valor diferente do pagamento!")
             Return "Erro"

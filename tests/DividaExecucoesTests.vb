@@ -432,13 +432,17 @@ Public Class DividaExecucoesTests
     End Function
 
     ' Baixa Certidão de Dívida: every debt of the certificate is paid on the day, the settlement
-    ' recorded; a certificate already paid is refused.
+    ' recorded; a certificate already paid is refused. Importing a payment of the certificate's
+    ' value is accepted.
     <Fact>
     Public Sub CertidaoBaixada()
         Dim primeira = GerarExecucao()
         Dim banco = NovoBanco()
         Dim f = Forms.FrmBaixaCertidao
         f.Show()
+        Dim importado As Object = Nothing
+        Assert.Empty(Caixas(Sub() importado = New dbBaixaCertidao().Importar(0, 0, 2042, primeira, #6/20/2042#, #6/21/2042#, 500D, CStr(banco))))
+        Assert.Equal("", importado)
         f.TxtAno.Text = "2042"
         f.TxtCertidao.Text = CStr(primeira)
         f.btnImprimir.PerformClick()
