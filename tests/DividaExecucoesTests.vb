@@ -305,6 +305,13 @@ Public Class DividaExecucoesTests
         Assert.Equal(500D, CDec(Valor("select valor_corrigido from tb_notificacao_debitos where id_notificacao = " & id & " and contribuinte = 8201")))
         Assert.Equal(4, CInt(Valor("select count(*) from tb_notificacao_debitos_det where id_notificacao = " & id)))
         Assert.Equal(8, CInt(Valor("select count(*) from tb_notificacao_tributos where id_notificacao = " & id)))
+        ' Unified: Carlos also holds 4202, so his one notice has two registration headers; each
+        ' tax is stored once.
+        Sql("update tb_cadastro_financeiro set contribuinte = 8201 where seqsistema = 4202")
+        Forms.FrmGerarNotificacaoDebito.RaUnificaSim.Checked = True
+        id = GerarNotificacoes()
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_notificacao_debitos where id_notificacao = " & id)))
+        Assert.Equal(240D, CDec(Valor("select valor from tb_notificacao_tributos where id_notificacao = " & id & " and seqsistema = 4201 and parcela = 1 and tributo = 1")))
     End Sub
 
     ' Consultar Imprimir: the batch is listed with its count and values, its detail shows its
