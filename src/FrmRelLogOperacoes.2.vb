@@ -24,18 +24,20 @@ Public Class FrmRelLogOperacoes
         lblStatus.Text = "gerando.."
         lblStatus.Refresh()
 
-        If CmbTipo.Text = "" Or CmbTipo.Text = "Todos" Then
+        If CmbTipo.Text = "" Or CmbTipo.Text = "Todos" Or CmbTipo.Text = "Cancelada(s)" Then
             '* gerar dados do log de cancelamento
             lblStatus.Text = "gerando cancelamentos.."
             lblStatus.Refresh()
             ' With no user selected, SelectedValue is Nothing and CInt turns it into 0.
             objRelLogOperacoes.GerarCancelamento(TxtDataInicial.Value, TxtDataFinal.Value, Numero_Caixa, CmbUsuario.Text, CInt(CmbUsuario.SelectedValue))
-
+        End If
+        If CmbTipo.Text = "" Or CmbTipo.Text = "Todos" Or CmbTipo.Text = "Inscrita(s)" Then
             '* gerar dados do log de inscrição
             lblStatus.Text = "gerando inscrições.."
             lblStatus.Refresh()
             objRelLogOperacoes.GerarInscricoes(TxtDataInicial.Value, TxtDataFinal.Value, Numero_Caixa, CmbUsuario.Text, CInt(CmbUsuario.SelectedValue))
-
+        End If
+        If CmbTipo.Text = "" Or CmbTipo.Text = "Todos" Or CmbTipo.Text = "Paga(s)" Then
             lblStatus.Text = "gerando baixas.."
             lblStatus.Refresh()
             objRelLogOperacoes.GerarPagamentos(TxtDataInicial.Value, TxtDataFinal.Value, Numero_Caixa, CmbUsuario.Text, CInt(CmbUsuario.SelectedValue))
