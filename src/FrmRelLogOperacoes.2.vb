@@ -4,8 +4,8 @@ Public Class FrmRelLogOperacoes
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        ' This compares full date-time values, so the time of day counts, not just the date.
-        If TxtDataFinal.Value < TxtDataInicial.Value Then
+        ' Compares the days only, so a period of one day passes.
+        If TxtDataFinal.Value.Date < TxtDataInicial.Value.Date Then
             MsgBox("Data Final Menor que Data Inicial")
             Exit Sub
         End If
