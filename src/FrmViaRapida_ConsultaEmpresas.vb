@@ -353,7 +353,7 @@ Public Class FrmViaRapida_ConsultaEmpresas
                             CpfSoc = objContribuinte.codigoautomatico()
                             CpfSoc = objViaRapida.InserirContribuinte(CpfSoc, Empresa.Socios(i).NomeResponsavel, Empresa.Socios(i).CPFResponsavel, "", Empresa.TipoLogradouro.NomeLogradouro.ToUpper & " " & Empresa.Logradouro, Empresa.Numero, Empresa.Bairro, Empresa.Complemento, cidade, UF, Empresa.Cep, Empresa.DDD1 & Empresa.Telefone1, Empresa.DDD2 & Empresa.Telefone2, "BRASILEIRO(A)", "F", Empresa.Email, Date.Now, CadSis.WkCodUsuario)
                         End If
-                        objViaRapida.InserirSocio(3, idsoc, CpfSoc, CadSis.WkExercicio)
+                        objViaRapida.InserirSocio(3, cadastro, CpfSoc, CadSis.WkExercicio)
                     End If
                 Else
                     Continue For

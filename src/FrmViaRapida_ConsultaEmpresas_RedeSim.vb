@@ -463,7 +463,7 @@ Public Class FrmViaRapida_ConsultaEmpresas_RedeSim
                             contribuinte_socio = objViaRapida.InserirContribuinte(nextcodigo, Empresa.Socios(a).Nome, socio_cpf, "", enderecoViabilidade.TipoLogradouro.Descricao.ToUpper + " " + enderecoViabilidade.Logradouro.ToUpper, enderecoViabilidade.Numero, enderecoViabilidade.Bairro, complemento, cidade, UF, enderecoViabilidade.CEP, Empresa.Solicitante.Telefone, "", "BRASILEIRO(A)", "F", Empresa.Solicitante.Email, Date.Now, CadSis.WkCodUsuario)
                         End If
                         'Socio não cadastrado. Realiza o cadastro
-                        objViaRapida.InserirSocio(3, problemas, contribuinte_socio, CadSis.WkExercicio)
+                        objViaRapida.InserirSocio(3, cadastro, contribuinte_socio, CadSis.WkExercicio)
                     End If
                 End If
             Next

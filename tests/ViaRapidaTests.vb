@@ -325,12 +325,13 @@ Public Class ViaRapidaTests
 
     ' Company import job ("Importar Empresas Selecionadas"): a ticked company of the municipality
     ' becomes taxpayer and fiscal register with its CNAE and partner; imported again, the register
-    ' is updated. Its optante_simples goes out as Char Nothing and reads back as SQL Server keeps it.
+    ' is updated, in the next exercise too. Its optante_simples goes out as Char Nothing and reads back
+    ' as SQL Server keeps it.
     <Fact>
     Public Sub SelectedCompanyGetsItsFiscalRegisterAndIsUpdatedOnTheNextImport()
         ConfigurarWebService("mun1")
         Dim limpar = "delete from tb_cadastro_fiscal_cnae where cadastro in (select cadastro from tb_cadastro_fiscal where cpfcnpj = '" & Cnpj & "'); delete from tb_cadastro_fiscal where cpfcnpj = '" & Cnpj & "'; " &
-            "delete from tb_contribuinte where cnpj = '" & Cnpj & "' or cpf = '11144477735'; delete from tb_socios where sistema = 3 and exercicio = 2091; delete from tb_empresa where exercicio_corrente = 2099"
+            "delete from tb_contribuinte where cnpj = '" & Cnpj & "' or cpf = '11144477735'; delete from tb_socios where sistema = 3 and exercicio in (2091, 2092); delete from tb_empresa where exercicio_corrente = 2099"
         DatabaseFixture.Scalar(limpar & "; insert into tb_empresa (exercicio_corrente, cidade) values (2099, 3509502)")
         Try
             Semear("licenciamento/solicitacoes", New SILOperacionais_webservice.Solicitacao With {
@@ -353,8 +354,11 @@ Public Class ViaRapidaTests
             Assert.Equal(vbNullChar, DatabaseFixture.Scalar("select optante_simples from tb_cadastro_fiscal where cadastro = " & cadastro))
             Assert.Equal("4712100", CStr(DatabaseFixture.Scalar("select cnae from tb_cadastro_fiscal_cnae where cadastro = " & cadastro)))
             Assert.Equal(1, CInt(DatabaseFixture.Scalar("select count(*) from tb_socios s inner join tb_contribuinte c on c.codigo = s.contribuinte where s.sistema = 3 and s.exercicio = 2091 and c.cpf = '11144477735'")))
+            CadSis.WkExercicio = 2092
             f.btnImportar.PerformClick()
             Assert.Equal(cadastro, CInt(DatabaseFixture.Scalar("select cadastro from tb_cadastro_fiscal where cpfcnpj = '" & Cnpj & "' and viarapida_dataatualizacao is not null")))
+            ' The update in a new exercise links the partner to the register again.
+            Assert.Equal(cadastro, CInt(DatabaseFixture.Scalar("select cadastro from tb_socios where sistema = 3 and exercicio = 2092")))
             f.Close()
         Finally
             DatabaseFixture.Scalar(limpar)
@@ -375,25 +379,38 @@ Public Class ViaRapidaTests
     End Sub
 
     ' RedeSim query job (Via Rápida Empresa > Importação de Cadastros Rede Sim): a viability protocol
-    ' is found by its number; an unknown number is reported as not found.
+    ' is found by its number; an unknown number is reported as not found. Imported for a company
+    ' already in the fiscal register, the register is updated and its partner linked to it.
     <Fact>
     Public Sub ViabilityProtocolIsFoundByItsNumber()
         ConfigurarWebService("mun1")
+        Dim limpar = "delete from tb_contribuinte where cnpj = '" & Cnpj & "' or cpf = '11144477735'; delete from tb_socios where sistema = 3 and exercicio = 2091; delete from tb_empresa where exercicio_corrente = 2099; delete from tb_cadastro_fiscal_cnae where cadastro = 919192"
+        DatabaseFixture.Scalar(limpar & "; insert into tb_empresa (exercicio_corrente, cidade) values (2099, 3509502); insert into tb_cadastro_fiscal (cadastro, cpfcnpj) values (919192, '" & Cnpj & "')")
         Dim protocolo = "SPV" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Semear("jucesp/viabilidades", New JucespViabilidade.ConsultarDadosProtocoloViabilidadeOut With {
-            .ProtocoloViabilidade = protocolo, .CNPJ = Cnpj, .RazaoSocial = "Gama Comércio Ltda",
-            .Estabelecimento = New JucespViabilidade.Estabelecimento With {
-                .EnderecosViabilidade = {New JucespViabilidade.EnderecoViabilidade With {.Logradouro = "das Palmeiras", .Numero = "45", .Bairro = "Centro", .CEP = "13010000"}},
+            .ProtocoloViabilidade = protocolo, .CNPJ = Cnpj, .RazaoSocial = "Gama Comércio Ltda", .Solicitante = New JucespViabilidade.Pessoa With {.Nome = "Ana Souza", .Telefone = 1933334444},
+            .NaturezaJuridica = New JucespViabilidade.Item With {.Codigo = "2062", .Descricao = "Sociedade Empresária Limitada"}, .Enquadramento = New JucespViabilidade.Item With {.Codigo = "2"},
+            .Socios = {New JucespViabilidade.Socio With {.Nome = "Ana Souza", .Identificacao = 11144477735, .TipoIdentificacao = 1}},
+            .Estabelecimento = New JucespViabilidade.Estabelecimento With {.InformacoesImovel = {},
+                .EnderecosViabilidade = {New JucespViabilidade.EnderecoViabilidade With {.TipoLogradouro = New JucespViabilidade.Item With {.Descricao = "Rua"}, .Logradouro = "das Palmeiras", .Numero = "45",
+                    .Complementos = {}, .Bairro = "Centro", .CEP = "13010000", .Municipio = New JucespViabilidade.Item With {.Descricao = "Campinas"}, .UF = "SP"}},
                 .Cnaes = {New JucespViabilidade.Cnae With {.Codigo = 4712100, .Descricao = "Comércio varejista", .Principal = True}}}})
         Dim f As New FrmViaRapida_ConsultaEmpresas_RedeSim
         f.Show()
-        f.rbProtocolo.Checked = True
-        f.txtNumeroProtocolo.Text = protocolo
-        Assert.Empty(Mensagens(Sub() f.btnConsultar.PerformClick()))
-        Assert.Equal("Gama Comércio Ltda", DirectCast(f.gvProcotolo.GetRow(0), JucespViabilidade.ConsultarDadosProtocoloViabilidadeOut).RazaoSocial)
-        f.txtNumeroProtocolo.Text = "SPV-DESCONHECIDO"
-        Assert.Equal({"Nenhum registro encontrado!"}, Mensagens(Sub() f.btnConsultar.PerformClick()).ToArray())
-        f.Close()
+        Try
+            f.rbProtocolo.Checked = True
+            f.txtNumeroProtocolo.Text = protocolo
+            Assert.Empty(Mensagens(Sub() f.btnConsultar.PerformClick()))
+            Assert.Equal("Gama Comércio Ltda", DirectCast(f.gvProcotolo.GetRow(0), JucespViabilidade.ConsultarDadosProtocoloViabilidadeOut).RazaoSocial)
+            Clicar(f.GridProtocolos, 0, Tabela(f.GridProtocolos).Columns.OfType(Of DataGridViewCheckBoxColumn)().First(Function(c) c.HeaderText = "").Index)
+            Assert.Equal({"Ja existe um cadastro fiscal para o CNPJ " & Cnpj & ". Deseja atualizar?"}, Mensagens(Sub() f.btnImportar.PerformClick()).ToArray())
+            Assert.Equal(919192, CInt(DatabaseFixture.Scalar("select cadastro from tb_socios where sistema = 3 and exercicio = 2091")))
+            f.txtNumeroProtocolo.Text = "SPV-DESCONHECIDO"
+            Assert.Equal({"Nenhum registro encontrado!"}, Mensagens(Sub() f.btnConsultar.PerformClick()).ToArray())
+        Finally
+            f.Close()
+            DatabaseFixture.Scalar(limpar)
+        End Try
     End Sub
 
     ' Rules and error paths of the import and the analysis.
