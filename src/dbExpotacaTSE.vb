@@ -137,7 +137,8 @@ Public Class dbExpotacaTSE
                                 Data_inserco = Now
                             End If
                         End If
-                        wData = Mid(Data_inserco, 7, 4) & "-" & Mid(Data_inserco, 4, 2) & "-" & Mid(Data_inserco, 1, 2) & " " & Mid(Data_inserco, 9, 2) & ":" & Mid(Data_inserco, 11, 2)
+                        ' The date is read as dd/MM/yyyy HH:mm and rebuilt as yyyy-MM-dd HH:mm.
+                        wData = Mid(Data_inserco, 7, 4) & "-" & Mid(Data_inserco, 4, 2) & "-" & Mid(Data_inserco, 1, 2) & " " & Mid(Data_inserco, 12, 2) & ":" & Mid(Data_inserco, 15, 2)
                         Gravar(ctregistro, tipo, cnpj, nome, natureza, cnaefiscal, espaco, wData)
                         My.Application.DoEvents()
                     Next

@@ -440,8 +440,8 @@ Public Class RelatoriosTests
 
     ' --- electoral court (TSE) ---
 
-    ' The candidates' file goes into the exercise's list; importing again replaces the list when the
-    ' user says so.
+    ' The candidates' file (text or CSV) goes into the exercise's list; importing again replaces the
+    ' list when the user says so.
     <Fact>
     Public Sub CandidatesFileImportsIntoTheExerciseAndReplacesIt()
         Dim arquivo = Path.GetTempFileName()
@@ -460,6 +460,16 @@ Public Class RelatoriosTests
         Assert.Equal("11222333000181", prestadores.Rows(0)("cnpj"))
         Assert.Equal("PARTIDO TESTE", prestadores.Rows(0)("nome").ToString().Trim())
         Assert.Equal(New Date(2026, 8, 1, 10, 30, 0), CDate(prestadores.Rows(0)("data_insercao")))
+        ' A CSV file (type;CNPJ;name;nature;CNAE;date and time, day first) replaces it the same way.
+        Dim csv = Path.GetTempFileName()
+        File.WriteAllLines(csv, {"tipo;cnpj;nome;natureza;cnae;data", "01;0011222333000181;PARTIDO CSV;2011;9492800;02/08/2026 11:45"})
+        f.TxtArquivo.Text = csv
+        f.RaExcel.Checked = True
+        Assert.Equal({"Consta registros incluidos no exercício de 2041, deseja substituir?", "Arquivo importado com sucesso!"}, Executar(Sub() f.BtDeletar.PerformClick()))
+        prestadores = Tabela("SELECT nome, data_insercao FROM tb_tse_prestador WHERE exercicio = 2041")
+        Assert.Equal("PARTIDO CSV", prestadores.Rows.Cast(Of DataRow).Single()("nome"))
+        Assert.Equal(New Date(2026, 8, 2, 11, 45, 0), CDate(prestadores.Rows(0)("data_insercao")))
+        File.Delete(csv)
         File.Delete(arquivo)
     End Sub
 
