@@ -338,9 +338,9 @@ Public Class dbNotaEletronica_Movimentacao
     ''' <summary>
     ''' Totals the rows now in DataGridView1 by cell index, so it must run after Consulta has bound
     ''' the grid. In each regime pair, "1" sums Valor Nota (cell 15) and "2" sums Vlr Recolher (cell
-    ''' 18). A regime that is not one of the four exact texts falls into Outros. For example, a
-    ''' SIMPLES NACIONAL row of 1000 with 20 to collect plus a MEI row of 500 with 0 give Qtd 2,
-    ''' Total Nota 1500, Simples 1000 and 20, and MEI 500 and 0.
+    ''' 18). A regime that is not one of the four exact texts, or is null, falls into Outros. For
+    ''' example, a SIMPLES NACIONAL row of 1000 with 20 to collect plus a MEI row of 500 with 0 give
+    ''' Qtd 2, Total Nota 1500, Simples 1000 and 20, and MEI 500 and 0.
     ''' </summary>
     Sub SomarValores()
         Dim qtd As Integer = 0
@@ -368,7 +368,7 @@ Public Class dbNotaEletronica_Movimentacao
             If Not IsDBNull(Row.Cells(18).Value) Then
                 totalissdevido += Row.Cells(18).Value
             End If
-            If Row.Cells(19).Value = "SIMPLES NACIONAL" Then
+            If Convert.ToString(Row.Cells(19).Value) = "SIMPLES NACIONAL" Then
                 If Not IsDBNull(Row.Cells(15).Value) Then
                     simples1 += Row.Cells(15).Value
                 End If
@@ -376,7 +376,7 @@ Public Class dbNotaEletronica_Movimentacao
                     simples2 += Row.Cells(18).Value
                 End If
             Else
-                If Row.Cells(19).Value = "AUTONOMO" Then
+                If Convert.ToString(Row.Cells(19).Value) = "AUTONOMO" Then
                     If Not IsDBNull(Row.Cells(15).Value) Then
                         autonomo1 += Row.Cells(15).Value
                     End If
@@ -384,7 +384,7 @@ Public Class dbNotaEletronica_Movimentacao
                         autonomo2 += Row.Cells(18).Value
                     End If
                 Else
-                    If Row.Cells(19).Value = "MEI" Then
+                    If Convert.ToString(Row.Cells(19).Value) = "MEI" Then
                         If Not IsDBNull(Row.Cells(15).Value) Then
                             mei1 += Row.Cells(15).Value
                         End If
@@ -392,7 +392,7 @@ Public Class dbNotaEletronica_Movimentacao
                             mei2 += Row.Cells(18).Value
                         End If
                     Else
-                        If Row.Cells(19).Value = "FIXO ANUAL" Then
+                        If Convert.ToString(Row.Cells(19).Value) = "FIXO ANUAL" Then
                             If Not IsDBNull(Row.Cells(15).Value) Then
                                 fixo1 += Row.Cells(15).Value
                             End If
