@@ -76,7 +76,7 @@ Public Class dbCalculoIssTx
         Dim COMANDOfinan As New SqlCommand("", conn)
         ' The seq rows are deleted first because this join needs the matching financeiro rows to
         ' still exist. Reversing the two statements would leave the seq rows behind.
-        COMANDOX.CommandText = "DELETE tb_cadastro_financeiro_seq FROM tb_cadastro_financeiro_seq as seq INNER JOIN tb_cadastro_financeiro as finan ON (finan.sistema = seq.sistema and finan.seqsistema = seq.seqsistema and finan.ano = seq.ano and finan.cddivida = seq.cddivida and finan.cdsubdivida = seq.cdsubdivida) " & _
+        COMANDOX.CommandText = "DELETE tb_cadastro_financeiro_seq FROM tb_cadastro_financeiro_seq as seq INNER JOIN tb_cadastro_financeiro as finan ON (finan.sistema = seq.sistema and finan.seqsistema = seq.seqsistema and finan.ano = seq.ano and finan.mes = seq.mes and finan.parcela = seq.parcela and finan.cddivida = seq.cddivida and finan.cdsubdivida = seq.cdsubdivida) " & _
         " WHERE finan.sistema = @sistema AND finan.seqsistema=@seqsistema and finan.ano=@ano and finan.cddivida=@cddivida and finan.cdsubdivida=@cdsubdivida and finan.pagamento is null and finan.vencimento > @encerrado"
         COMANDOX.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
         COMANDOX.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema

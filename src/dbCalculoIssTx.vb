@@ -88,7 +88,7 @@ Public Class dbCalculoIssTx
         ' The detail rows are found by joining them to the summary rows on their keys and filters.
         ' They must therefore be deleted while the summary rows still exist; running the second
         ' statement first would leave nothing to join, and the detail rows would remain.
-        cmd.CommandText = "DELETE tb_cadastro_financeiro_seq FROM tb_cadastro_financeiro_seq as seq INNER JOIN tb_cadastro_financeiro as finan ON (finan.sistema = seq.sistema and finan.seqsistema = seq.seqsistema and finan.ano = seq.ano and finan.cddivida = seq.cddivida and finan.cdsubdivida = seq.cdsubdivida) " & _
+        cmd.CommandText = "DELETE tb_cadastro_financeiro_seq FROM tb_cadastro_financeiro_seq as seq INNER JOIN tb_cadastro_financeiro as finan ON (finan.sistema = seq.sistema and finan.seqsistema = seq.seqsistema and finan.ano = seq.ano and finan.mes = seq.mes and finan.parcela = seq.parcela and finan.cddivida = seq.cddivida and finan.cdsubdivida = seq.cdsubdivida) " & _
                             " WHERE finan.sistema = @sistema AND finan.seqsistema=@seqsistema and finan.ano=@ano and finan.cddivida=@cddivida" & _
                             " and finan.cdsubdivida=@cdsubdivida and finan.pagamento is null and finan.vencimento > @encerrado"
 

@@ -181,6 +181,11 @@ Partial Public Class FiscalTests
         f.Button1.PerformClick()
         Assert.Contains("CARNÊ DO ISS / TAXAS 2093", StiReport.LastRenderedText)
         Assert.Contains("Cadastro: 930005 - EMPRESA 930005", StiReport.LastRenderedText)
+        ' Instalment 1 paid: removing the unpaid ones keeps its tax lines.
+        DatabaseFixture.Scalar("UPDATE tb_cadastro_financeiro SET pagamento = '2093-03-10' WHERE sistema = 4 AND seqsistema = 930005 AND ano = 2093 AND parcela = 1")
+        CadSis.WkEncerrado = Nothing
+        calc.DeletaFinanceiro(4, 930005, 2093, 0, 0, 0, 0)
+        Assert.Equal(2, CInt(DatabaseFixture.Scalar("SELECT count(*) FROM tb_cadastro_financeiro_seq WHERE sistema = 4 AND seqsistema = 930005 AND ano = 2093 AND parcela = 1")))
     End Sub
 
     ' The conferência report lists each business's calculated lines with its total.
