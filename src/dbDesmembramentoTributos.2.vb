@@ -172,6 +172,7 @@ Public Class dbDesmembramentoTributos
     ''' 110,00.
     ''' </summary>
     Function executadesmembramento(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal exercicio As Integer, ByVal tributo As Integer)
+        Dim transacao As SqlTransaction = Nothing
         Try
             Dim valor As Decimal = 0.0
             Dim Parcela As Integer = 0
@@ -185,6 +186,10 @@ Public Class dbDesmembramentoTributos
             sql.SelectCommand.Parameters.Add("@ano", SqlDbType.Int).Value = exercicio
             sql.SelectCommand.Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
             sql.Fill(ds)
+            ' One transaction over the tax's installments: a failure on any of them leaves them
+            ' all as they were, so a retry splits each one once.
+            If conn.State = ConnectionState.Closed Then conn.Open()
+            transacao = conn.BeginTransaction()
             For Each dRow As DataRow In ds.Tables(0).Rows
                 valor = dRow("valor").ToString
                 Parcela = dRow("parcela").ToString
@@ -196,9 +201,9 @@ Public Class dbDesmembramentoTributos
                 buscasub.Parameters.Add("@ano", SqlDbType.Int).Value = exercicio
                 buscasub.Parameters.Add("@mes", SqlDbType.Int).Value = Mes
                 buscasub.Parameters.Add("@parcela", SqlDbType.Int).Value = Parcela
+                buscasub.Transaction = transacao
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 subtributo = buscasub.ExecuteScalar()
-                conn.Close()
 
                 Dim cmdMyd5 As New SqlCommand("", conn)
                 With cmdMyd5
@@ -207,9 +212,9 @@ Public Class dbDesmembramentoTributos
                     ' debt data.
                     .CommandText = "INSERT INTO tb_cadastro_financeiro(contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,valor,vencimento,data_inscricao_divida,livro_numero,livro_folha,ano_certidao,numero_certidao) SELECT contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida," & subtributo & ",@WvalorTrib,vencimento,data_inscricao_divida,livro_numero,livro_folha,ano_certidao,numero_certidao FROM tb_cadastro_financeiro where sistema = " & sistema & " and seqsistema = " & seqsistema & " and ano = " & exercicio & " and mes = " & Mes & " and parcela = " & Parcela & " and cddivida=0 and cdsubdivida=0"
                     .Parameters.Add("@WvalorTrib", SqlDbType.Decimal).Value = valor
+                    .Transaction = transacao
                     If conn.State = ConnectionState.Closed Then conn.Open()
                     .ExecuteNonQuery()
-                    conn.Close()
                 End With
 
                 Dim cmdMyd2 As New SqlCommand("", conn)
@@ -217,23 +222,28 @@ Public Class dbDesmembramentoTributos
                 ' still add up to the original installment value.
                 cmdMyd2.CommandText = "update tb_cadastro_financeiro set valor = valor - @wvalor where sistema = " & sistema & " and seqsistema = " & seqsistema & " and ano = " & exercicio & " and mes = " & Mes & " and parcela = " & Parcela & " and cddivida=0 and cdsubdivida=0"
                 cmdMyd2.Parameters.Add("@wvalor", SqlDbType.Decimal).Value = valor
+                cmdMyd2.Transaction = transacao
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 cmdMyd2.ExecuteNonQuery()
-                conn.Close()
 
                 Dim cmdMyd3 As New SqlCommand("", conn)
                 ' Marking the detail rows with the new cdsubdivida takes them out of the filters
                 ' above and in AlimentaTributos, so the same amount is not split again on a second
                 ' run.
                 cmdMyd3.CommandText = "update tb_cadastro_financeiro_seq set cdsubdivida=" & subtributo & " where sistema = " & sistema & " and seqsistema = " & seqsistema & " and ano = " & exercicio & " and mes = " & Mes & " and parcela = " & Parcela & " and cddivida=0 and cdsubdivida=0 and tributo = " & tributo
+                cmdMyd3.Transaction = transacao
                 If conn.State = ConnectionState.Closed Then conn.Open()
                 cmdMyd3.ExecuteNonQuery()
-                conn.Close()
             Next
+            transacao.Commit()
+            conn.Close()
 
             Return ""
 
         Catch ex As Exception
+            If Not IsNothing(transacao) Then
+                Try : transacao.Rollback() : Catch : End Try
+            End If
             MsgBox(ex.Message)
             Return "Erro"
         End Try

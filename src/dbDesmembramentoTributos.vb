@@ -255,6 +255,7 @@ Public Class dbDesmembramentoTributos
     End Function
 
     Function executadesmembramento(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal exercicio As Integer, ByVal tributo As Integer)
+        Dim transacao As SqlClient.SqlTransaction = Nothing
         Try
 
 
@@ -279,7 +280,12 @@ Public Class dbDesmembramentoTributos
             da.SelectCommand.Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
             da.Fill(dt)
 
-
+            ' The tax's installments are split in one transaction, so a failure on any of them
+            ' leaves every installment as it was and a retry splits each one once.
+            If conn.State = ConnectionState.Closed Then
+                conn.Open()
+            End If
+            transacao = conn.BeginTransaction()
 
             For Each dlinha In dt.Tables(0).Rows
                 WvalorTrib = dlinha("valor").ToString
@@ -294,11 +300,11 @@ Public Class dbDesmembramentoTributos
                 buscasub.Parameters.Add("@ano", SqlDbType.Int).Value = exercicio
                 buscasub.Parameters.Add("@mes", SqlDbType.Int).Value = Wmesparc
                 buscasub.Parameters.Add("@parcela", SqlDbType.Int).Value = WParcela
+                buscasub.Transaction = transacao
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
                 End If
                 WquantSub = buscasub.ExecuteScalar()
-                conn.Close()
 
                 Dim insereparc As New SqlClient.SqlCommand("", conn)
                 ' The INSERT copies the parent installment row (cdsubdivida = 0) with the same
@@ -317,11 +323,11 @@ Public Class dbDesmembramentoTributos
                 insereparc.Parameters.Add("@ano", SqlDbType.Int).Value = exercicio
                 insereparc.Parameters.Add("@mes", SqlDbType.Int).Value = Wmesparc
                 insereparc.Parameters.Add("@parcela", SqlDbType.Int).Value = WParcela
+                insereparc.Transaction = transacao
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
                 End If
                 insereparc.ExecuteNonQuery()
-                conn.Close()
 
 
 
@@ -338,11 +344,11 @@ Public Class dbDesmembramentoTributos
                 updateparc.Parameters.Add("@ano", SqlDbType.Int).Value = exercicio
                 updateparc.Parameters.Add("@mes", SqlDbType.Int).Value = Wmesparc
                 updateparc.Parameters.Add("@parcela", SqlDbType.Int).Value = WParcela
+                updateparc.Transaction = transacao
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
                 End If
                 updateparc.ExecuteNonQuery()
-                conn.Close()
 
                 'atualiza item desmembrado
                 Dim updateparc2 As New SqlClient.SqlCommand("", conn)
@@ -358,20 +364,23 @@ Public Class dbDesmembramentoTributos
                 updateparc2.Parameters.Add("@parcela", SqlDbType.Int).Value = WParcela
                 updateparc2.Parameters.Add("@tributo", SqlDbType.Int).Value = tributo
                 updateparc2.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = WquantSub
+                updateparc2.Transaction = transacao
 
-                ' The insert and the two updates run as separate statements, each opening and
-                ' closing conn. Rows already written stay when a later statement throws.
                 If conn.State = ConnectionState.Closed Then
                     conn.Open()
                 End If
                 updateparc2.ExecuteNonQuery()
-                conn.Close()
 
             Next
+            transacao.Commit()
+            conn.Close()
 
             Return ""
 
         Catch ex As Exception
+            If Not IsNothing(transacao) Then
+                Try : transacao.Rollback() : Catch : End Try
+            End If
             ' Any failure is shown to the user, and "Erro" is returned to BuscaTributosDesmembrar.
             MsgBox(ex.Message)
             Return "Erro"

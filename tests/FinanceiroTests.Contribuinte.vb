@@ -180,6 +180,12 @@ Partial Public Class FinanceiroTests
         f.Button1.PerformClick()
         Dim lixo = f.DataGridDetalhes.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(2).Value).Contains("LIXO"))
         lixo.Cells(0).Value = True
+        ' A split that fails on the second installment leaves the first one as it was.
+        Sql("update tb_cadastro_financeiro_seq set valor = null where seqsistema = 4101 and parcela = 2 and tributo = 2")
+        Assert.Equal("Contate o suporte técnico, erro na geração!", Caixas(Sub() f.Button3.PerformClick()).Last())
+        Assert.Equal(500D, CDec(Valor("select valor from tb_cadastro_financeiro where seqsistema = 4101 and parcela = 1 and cdsubdivida = 0")))
+        Sql("update tb_cadastro_financeiro_seq set valor = 100 where seqsistema = 4101 and parcela = 2 and tributo = 2")
+        f.Button3.Enabled = True
         Caixas(Sub() f.Button3.PerformClick(), DialogResult.Yes)
         Assert.Equal(400D, CDec(Valor("select valor from tb_cadastro_financeiro where seqsistema = 4101 and parcela = 1 and cdsubdivida = 0")))
         Assert.Equal(100D, CDec(Valor("select valor from tb_cadastro_financeiro where seqsistema = 4101 and parcela = 1 and cdsubdivida = 1")))
