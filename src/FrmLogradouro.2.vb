@@ -48,7 +48,7 @@ Public Class FrmLogradouro
                     End If
                 End If
 
-                .Gravar(TxtCodigo.Text, TxtTipo.Text, TxtNome.Text, TxtBairro.Text, TxtCep.Text)
+                .Gravar(TxtCodigo.Text, TxtTipo.Text, TxtNome.Text, TxtBairro.Text, TxtCep.Text, Status = "N")
                 MsgBox("Logradouro salvo com sucesso!", vbInformation)
 
                 BotaoInicio(ToolBotoes, Frame)

@@ -182,7 +182,7 @@ Public Class FrmLogradouro
             End If
 
             ' The whole neighbourhood table is passed to Gravar together with the street fields.
-            objLogradouro.Gravar(codigo, TxtTipo.Text.Trim, TxtNome.Text.Trim, dtBairros)
+            objLogradouro.Gravar(codigo, TxtTipo.Text.Trim, TxtNome.Text.Trim, dtBairros, Status = "N")
 
             MsgBox("Logradouro salvo com sucesso!", MsgBoxStyle.Information)
 

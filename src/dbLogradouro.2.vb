@@ -199,15 +199,17 @@ Public Class dbLogradouro
 
     ''' <summary>
     ''' Existence is checked by code over all rows, deleted ones included. A new code is inserted
-    ''' and an existing one is updated. Updating leaves dt_exclusao untouched.
+    ''' and an existing one is updated. Updating leaves dt_exclusao untouched. A new street (novo)
+    ''' whose code another user saved in the meantime is refused instead of overwriting that street.
     ''' </summary>
-    Sub Gravar(ByVal codigo As Integer, ByVal tipo As String, ByVal nome As String, ByVal bairro As String, ByVal cep As String)
+    Sub Gravar(ByVal codigo As Integer, ByVal tipo As String, ByVal nome As String, ByVal bairro As String, ByVal cep As String, Optional ByVal novo As Boolean = False)
         Dim consulta As New SqlClient.SqlCommand("", conn)
         consulta.CommandText = "Select count(*) from tb_logradouro WHERE codigo = " & codigo
         consulta.Connection = conn
         If conn.State = ConnectionState.Closed Then conn.Open()
         Dim cont As Integer = consulta.ExecuteScalar
         conn.Close()
+        If cont > 0 And novo Then Throw New Exception("Registro Duplicado!")
         If cont = 0 Then
             consulta.CommandText = "INSERT INTO tb_logradouro(" & _
                                    "codigo,tipo,nome,bairro,cep,usuario) " & _

@@ -195,7 +195,8 @@ Public Class dbLogradouro
     Public Sub Gravar(codigo As Integer,
                                tipo As String,
                                nome As String,
-                               dtBairros As DataTable)
+                               dtBairros As DataTable,
+                               Optional novo As Boolean = False)
         Dim transaction As SqlTransaction = Nothing
 
         Try
@@ -207,11 +208,13 @@ Public Class dbLogradouro
             ' -----------------------------------------------------------------
             Dim existe As Boolean
             ' This check runs inside the transaction and counts soft-deleted rows, so reusing a
-            ' deleted code takes the UPDATE branch.
+            ' deleted code takes the UPDATE branch. A new street (novo) whose code another user
+            ' saved in the meantime is refused instead of overwriting that street.
             Using dd As New SqlCommand("SELECT COUNT(*) FROM tb_logradouro WHERE codigo = @codigo", conn, transaction)
                 dd.Parameters.Add("@codigo", SqlDbType.Int).Value = codigo
                 existe = Convert.ToInt32(dd.ExecuteScalar()) > 0
             End Using
+            If existe And novo Then Throw New Exception("Registro Duplicado!")
 
             If existe Then
                 Using cmd As New SqlCommand("UPDATE tb_logradouro SET tipo = @tipo, nome = @nome, usuario = @usuario WHERE codigo = @codigo", conn, transaction)

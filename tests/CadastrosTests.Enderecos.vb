@@ -40,6 +40,19 @@ Partial Public Class CadastrosTests
         Assert.Equal({"Confirma Exclusão do Registro Atual?", "Consta cadastro de Ligação vinculado nesse código de logradouro!"},
                      Caixas(Sub() f.BtExcluir.PerformClick(), DialogResult.Yes))
         Assert.Equal(1, N("select count(*) from tb_logradouro where codigo = 7001 and dt_exclusao is null"))
+        ' Another user saves a street under the same new code while the repeated name is asked about:
+        ' this save does not overwrite it.
+        f.BtNovo.PerformClick()
+        Dim outro = CInt(f.TxtCodigo.Text)
+        f.TxtNome.Text = "AVENIDA BRASIL"
+        Dim usuario2 As New System.Windows.Forms.Timer With {.Interval = 10}
+        AddHandler usuario2.Tick, Sub()
+                                      usuario2.Stop()
+                                      DatabaseFixture.Scalar("insert into tb_logradouro (codigo, tipo, nome) values (" & outro & ", 'RUA', 'RUA DO OUTRO')")
+                                  End Sub
+        usuario2.Start()
+        Caixas(Sub() f.BtSalvar.PerformClick(), DialogResult.Yes)
+        Assert.Equal("RUA DO OUTRO", DatabaseFixture.Scalar("select nome from tb_logradouro where codigo = " & outro))
         f.Close()
         DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro in (7101, 7102)")
     End Sub
