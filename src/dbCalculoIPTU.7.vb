@@ -120,7 +120,7 @@ Partial Public Class dbCalculoIptu
         ' The detail rows in tb_cadastro_financeiro_seq must be removed first. This delete finds
         ' them by joining to their tb_cadastro_financeiro row, so once the parent row is gone they
         ' would no longer match.
-        com3.CommandText = "DELETE tb_cadastro_financeiro_seq FROM tb_cadastro_financeiro_seq as seq INNER JOIN tb_cadastro_financeiro as finan ON (finan.sistema = seq.sistema and finan.seqsistema = seq.seqsistema and finan.ano = seq.ano and finan.cddivida = seq.cddivida and finan.cdsubdivida = seq.cdsubdivida) " & _
+        com3.CommandText = "DELETE tb_cadastro_financeiro_seq FROM tb_cadastro_financeiro_seq as seq INNER JOIN tb_cadastro_financeiro as finan ON (finan.sistema = seq.sistema and finan.seqsistema = seq.seqsistema and finan.ano = seq.ano and finan.cddivida = seq.cddivida and finan.cdsubdivida = seq.cdsubdivida and finan.mes = seq.mes and finan.parcela = seq.parcela) " & _
             " WHERE finan.data_inclusao_divida is null and finan.sistema = @sistema AND finan.seqsistema=@seqsistema and finan.ano=@ano and finan.cddivida=@cddivida and finan.cdsubdivida=@cdsubdivida and finan.pagamento is null"
         com3.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
         com3.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema

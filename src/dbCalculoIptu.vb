@@ -130,7 +130,7 @@ Partial Public Class dbCalculoIptu
         ' keep both their parent and child rows.
         sqlcmd.CommandText = "DELETE tb_cadastro_financeiro_seq FROM tb_cadastro_financeiro_seq as seq" & _
                 " INNER JOIN tb_cadastro_financeiro as finan ON (finan.sistema = seq.sistema and finan.seqsistema = seq.seqsistema and finan.ano = seq.ano" & _
-               " and finan.cddivida = seq.cddivida and finan.cdsubdivida = seq.cdsubdivida) " & _
+               " and finan.cddivida = seq.cddivida and finan.cdsubdivida = seq.cdsubdivida and finan.mes = seq.mes and finan.parcela = seq.parcela) " & _
                 " WHERE finan.data_inclusao_divida is null and finan.sistema = @sistema AND finan.seqsistema=@seqsistema and finan.ano=@ano " & _
                 "and finan.cddivida=@cddivida and finan.cdsubdivida=@cdsubdivida and finan.pagamento is null"
 

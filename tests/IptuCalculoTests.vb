@@ -213,6 +213,11 @@ Public Class IptuCalculoTests
         Call New dbCalculoIptu().GerarFinanceiro(2081, 2, "810001", "810002")
         Assert.Equal({"Confirma Geração do Financeiro?"}, Caixas(Sub() Forms.FrmCalculoIptu.Button1.PerformClick()))
         Assert.Equal(335D, CDec(Valor("select valor from tb_cadastro_financeiro where sistema = 2 and seqsistema = 810001 and ano = 2081 and parcela = 0")))
+        ' Clearing the unpaid debts keeps a paid parcel's tributos.
+        Exec("update tb_cadastro_financeiro set pagamento = '2081-03-10' where sistema = 2 and seqsistema = 810001 and parcela = 1")
+        Call New dbCalculoIptu().DeletaFinan()
+        Assert.Equal({3, 0}, {Valor("select count(*) from tb_cadastro_financeiro_seq where sistema = 2 and seqsistema = 810001 and parcela = 1"),
+                              Valor("select count(*) from tb_cadastro_financeiro_seq where sistema = 2 and seqsistema = 810001 and parcela = 2")})
     End Sub
 
     ' A minimum parcel value lowers the number of parcels; due dates that don't match the number of
