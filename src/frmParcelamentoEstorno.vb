@@ -142,11 +142,18 @@ Public Class FrmParcelamentoEstorno
                 Dim indice As Integer = DtGrid.Rows.GetFirstRow(DataGridViewElementStates.Selected)
 
                 rep("parcelamento") = DtGrid.Rows(indice).Cells(0).Value
-                ' Both date boxes must hold dates here; CDate throws on empty text even though
-                ' searching allows empty dates.
-                rep("dataini") = CDate(TxtDataIni.Text)
-                rep("datafin") = CDate(TxtDataFin.Text)
+                ' The agreement prints without dates too, as searching allows empty dates.
+                If TxtDataIni.Text <> ("") And TxtDataFin.Text <> ("") Then
+                    rep("dataini") = CDate(TxtDataIni.Text)
+                    rep("datafin") = CDate(TxtDataFin.Text)
+                End If
             Else
+                ' The list is filtered BETWEEN @dataini and @datafin, so it needs both dates.
+                If TxtDataIni.Text = ("") Or TxtDataFin.Text = ("") Then
+                    MsgBox("Intervalo de Datas Obrigatório!")
+                    TxtDataIni.Focus()
+                    Exit Sub
+                End If
 
                 sql = rep.GetComponentByName("DataBand1")
                 sqlband = sql.DataSource

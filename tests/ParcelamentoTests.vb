@@ -54,9 +54,13 @@ Public Class ParcelamentoTests
         Exec("insert into tb_cadastro_financeiro_seq(sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,tributo,valor,vencimento) values (2," & cadastro & "," & ano & "," & mes & ",1,0,0,1," & v & ",'" & ano & "-" & mes & "-10')")
     End Sub
 
-    ''' <summary>Runs a job, answering Yes to each message box it shows; returns their texts.</summary>
-    Private Shared Function Caixas(job As Action) As List(Of String)
+    ''' <summary>
+    ''' Runs a job, answering each message box it shows with the next of the answers (Yes when they
+    ''' run out); returns their texts.
+    ''' </summary>
+    Private Shared Function Caixas(job As Action, ParamArray respostas() As DialogResult) As List(Of String)
         Dim textos As New List(Of String)
+        Dim fila As New Queue(Of DialogResult)(respostas)
         Dim relogio As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler relogio.Tick,
             Sub()
@@ -64,7 +68,7 @@ Public Class ParcelamentoTests
                     If f.GetType.Name.Contains("MessageBox") Then
                         Dim campo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                         textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
-                        f.DialogResult = DialogResult.Yes
+                        f.DialogResult = If(fila.Count > 0, fila.Dequeue(), DialogResult.Yes)
                         f.Close()
                     End If
                 Next
@@ -189,6 +193,16 @@ Public Class ParcelamentoTests
     Public Sub ReversedAgreementBringsBackTheDebtsLessWhatWasPaid()
         Debito(922001, 2076, 3, 100D)
         Parcelar(2, New Date(2026, 10, 10))
+        ' Searched with no dates, the agreement in arrears prints alone; the list asks for the dates.
+        Dim e = Forms.FrmParcelamentoEstorno
+        e.Show()
+        e.TxtContribuinte.Text = "92201"
+        e.Button1.PerformClick()
+        StiReport.LastRenderedText = ""
+        Caixas(Sub() e.Button3.PerformClick())
+        Assert.Contains("CARLA PARCELADA", StiReport.LastRenderedText)
+        Assert.Contains("Intervalo de Datas Obrigatório!", Caixas(Sub() e.Button3.PerformClick(), DialogResult.No))
+        e.Close()
         Dim textos = EstornarComAPrimeiraPaga()
         Assert.Contains("Operação Concluída com Sucesso!", textos)
         Assert.Equal("Sim", Scalar("select estorno from tb_parcelamento where contribuinte = 92201"))
