@@ -892,6 +892,12 @@ Public Class dbGerarNotificacaoDebito
                     lote = ""
                     razao_social = ""
                     compromissario = ""
+                    endereco_entrega = ""
+                    bairro_entrega = ""
+                    complemento_entrega = ""
+                    cidade_entrega = 0
+                    estado_entrega = 0
+                    cep_entrega = ""
                     ' sistema picks the lookup: 1 reads tb_cadlig_agua, 2 reads tb_cadastro_iptu
                     ' for WkExercicio, 3, 4 and 8 read tb_cadastro_fiscal, and 6 reads
                     ' tb_contribuinte. Any other value keeps the address empty as reset above.
@@ -1214,8 +1220,8 @@ Public Class dbGerarNotificacaoDebito
     End Sub
     ''' <summary>
     ''' Reads the property row for the given exercise. Without one, endereco becomes "nao
-    ''' cadastrado" and the other address fields are emptied; the delivery fields are left as they
-    ''' are.
+    ''' cadastrado" and the other address fields are emptied; the delivery fields are left as
+    ''' GerarCertidoes cleared them.
     ''' </summary>
     Public Sub BuscaDadosIptu(ByVal exercicio As Integer, ByVal cadastro As Double)
         Dim ds As New DataSet

@@ -50,8 +50,8 @@ Public Class dbGerarNotificacaoDebito
     ''' </summary>
     Dim compromissario As String = ""
     ''' <summary>
-    ''' Delivery address fields, set by the water, fiscal and IPTU lookups. The per-row clearing in
-    ''' GerarCertidoes does not include them.
+    ''' Delivery address fields, set by the water, fiscal and IPTU lookups and cleared per row in
+    ''' GerarCertidoes.
     ''' </summary>
     Dim endereco_entrega As String = ""
     Dim bairro_entrega As String = ""
@@ -985,10 +985,10 @@ Public Class dbGerarNotificacaoDebito
                     wk_cadastro = linha_debitos("seqsistema").ToString
                     wk_valor_corrigido = linha_debitos("valor_sugerido").ToString
                     wk_contribuinte_centro_custo = linha_debitos("contribuinte").ToString
-                    ' Clears the identity and main address fields before the lookup, so a line
-                    ' whose system has no lookup, or whose lookup finds nothing, is recorded with
-                    ' blanks.
-                    cpf_cnpj = "" : rg_inscrestadual = "" : endereco = "" : bairro = "" : complemento = "" : cidade = 0 : estado = 0 : cep = "" : setor = "" : quadra = "" : lote = "" : razao_social = "" : compromissario = "" 'limpar variaveis
+                    ' Clears the identity, main and delivery address fields before the lookup, so
+                    ' a line whose system has no lookup, or whose lookup finds nothing, is
+                    ' recorded with blanks.
+                    cpf_cnpj = "" : rg_inscrestadual = "" : endereco = "" : bairro = "" : complemento = "" : cidade = 0 : estado = 0 : cep = "" : setor = "" : quadra = "" : lote = "" : razao_social = "" : compromissario = "" : endereco_entrega = "" : bairro_entrega = "" : complemento_entrega = "" : cidade_entrega = 0 : estado_entrega = 0 : cep_entrega = "" 'limpar variaveis
                     ' The lookup depends on the line's system. Code 1 reads the water register, 2
                     ' the IPTU register for WkExercicio, 3, 4 and 8 the fiscal register, and 6 the
                     ' taxpayer record. Each lookup fills the shared fields passed on the next
@@ -1398,7 +1398,7 @@ Public Class dbGerarNotificacaoDebito
             cep_entrega = x.Item("cep_entrega").ToString
         Else
             ' For a register not found, the main fields are blanked and the address says "nao
-            ' cadastrado". The delivery fields keep their earlier values.
+            ' cadastrado". The delivery fields stay as GerarCertidoes cleared them.
             cpf_cnpj = "" : rg_inscrestadual = "" : endereco = "nao cadastrado" : bairro = "" : complemento = "" : cidade = 0 : estado = 0 : cep = "" : setor = "" : quadra = "" : lote = "" : numero_imo = "" : razao_social = "" : compromissario = "" 'limpar variaveis
         End If
     End Sub
