@@ -537,11 +537,11 @@ Public Class dbGerarNotificacaoDebito
                     If sistema = "2" And wunificar = "N" Then
                         BuscaDadosIptu(WkExercicio, row("seqsistema").ToString)
                     End If
-                    ' ano_certidao and numero_certidao are stored in the temp columns
-                    ' ano_notificacao and numero_notificacao, and stay NULL only when the debt has
-                    ' no certidão. A NULL data_inscricao_divida turns into "" through ToString,
-                    ' and GravaTempDebitos then stores it as NULL.
-                    GravaTempDebitos(row("contribuinte").ToString, row("sistema").ToString, row("seqsistema").ToString, row("ano").ToString, row("mes").ToString, row("parcela").ToString, row("cddivida").ToString, row("cdsubdivida").ToString, row("vencimento").ToString, row("data_inscricao_divida").ToString, valor_corrigido, correcao, multa, juros, soma_multa, row("livro_numero").ToString, row("livro_folha").ToString, row("ano_certidao").ToString, row("numero_certidao").ToString, quadra, numero_imo)
+                    ' The temp columns ano_notificacao and numero_notificacao start NULL; only
+                    ' GerarCertidoes stamps them, on the rows of checked grid lines. A NULL
+                    ' data_inscricao_divida turns into "" through ToString, and GravaTempDebitos
+                    ' then stores it as NULL.
+                    GravaTempDebitos(row("contribuinte").ToString, row("sistema").ToString, row("seqsistema").ToString, row("ano").ToString, row("mes").ToString, row("parcela").ToString, row("cddivida").ToString, row("cdsubdivida").ToString, row("vencimento").ToString, row("data_inscricao_divida").ToString, valor_corrigido, correcao, multa, juros, soma_multa, row("livro_numero").ToString, row("livro_folha").ToString, "", "", quadra, numero_imo)
                 Else
                     tempo_multa = 0
                     correcao = 0.0

@@ -599,10 +599,10 @@ Public Class dbGerarNotificacaoDebito
                         BuscaDadosIptu(WkExercicio, linha("seqsistema").ToString)
                     End If
 
-                    ' Dates and certificate fields travel as text. GravaTempDebitos turns empty
-                    ' strings into nulls, so a debt without a certificate keeps null notice
-                    ' numbers in the temp table.
-                    GravaTempDebitos(linha("contribuinte").ToString, linha("sistema").ToString, linha("seqsistema").ToString, linha("ano").ToString, linha("mes").ToString, linha("parcela").ToString, linha("cddivida").ToString, linha("cdsubdivida").ToString, linha("vencimento").ToString, linha("data_inscricao_divida").ToString, wk_valor_original, wk_correcao, wk_multa, wk_juros, wk_total, linha("livro_numero").ToString, linha("livro_folha").ToString, linha("ano_certidao").ToString, linha("numero_certidao").ToString, quadra, numero_imo)
+                    ' Dates and book fields travel as text. GravaTempDebitos turns empty strings
+                    ' into nulls, so every line starts with null notice numbers, and only
+                    ' GerarCertidoes stamps them, on the lines of marked rows.
+                    GravaTempDebitos(linha("contribuinte").ToString, linha("sistema").ToString, linha("seqsistema").ToString, linha("ano").ToString, linha("mes").ToString, linha("parcela").ToString, linha("cddivida").ToString, linha("cdsubdivida").ToString, linha("vencimento").ToString, linha("data_inscricao_divida").ToString, wk_valor_original, wk_correcao, wk_multa, wk_juros, wk_total, linha("livro_numero").ToString, linha("livro_folha").ToString, "", "", quadra, numero_imo)
                 Else
                     ' Nothing is written for this row. These resets only clear the working values
                     ' before the next row.
@@ -1046,8 +1046,8 @@ Public Class dbGerarNotificacaoDebito
     Public Sub AtualizaNumeronotificacaoFinan(ByVal id_notificacao As Double)
         Dim cmd As New SqlCommand("", conn_temporaria)
         Try
-            ' The filter is only that numero_notificacao is set. Either GerarCertidoes stamped it,
-            ' or ConsultaDivida carried it in from the debt's certificate fields.
+            ' The filter is only that numero_notificacao is set, which GerarCertidoes stamped on
+            ' the lines of marked rows.
             cmd.CommandText = "insert into tb_notificacao_debitos_det Select data_geracao,contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,vencimento,data_inscricao,valor,correcao,multa,juros,valor_sugerido,livro,folha,ano_notificacao,numero_notificacao," & id_notificacao & " from #temp_debitos_notific where not numero_notificacao is null"
             cmd.ExecuteNonQuery()
 

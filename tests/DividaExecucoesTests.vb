@@ -306,12 +306,28 @@ Public Class DividaExecucoesTests
         Assert.Equal(4, CInt(Valor("select count(*) from tb_notificacao_debitos_det where id_notificacao = " & id)))
         Assert.Equal(8, CInt(Valor("select count(*) from tb_notificacao_tributos where id_notificacao = " & id)))
         ' Unified: Carlos also holds 4202, so his one notice has two registration headers; each
-        ' tax is stored once.
-        Sql("update tb_cadastro_financeiro set contribuinte = 8201 where seqsistema = 4202")
+        ' tax is stored once. 4202 has no IPTU record, so its header has no delivery address
+        ' (not 4201's).
+        Sql("update tb_cadastro_financeiro set contribuinte = 8201 where seqsistema = 4202; delete from tb_cadastro_iptu where exercicio = 2042 and cadastro = 4202")
         Forms.FrmGerarNotificacaoDebito.RaUnificaSim.Checked = True
         id = GerarNotificacoes()
         Assert.Equal(2, CInt(Valor("select count(*) from tb_notificacao_debitos where id_notificacao = " & id)))
         Assert.Equal(240D, CDec(Valor("select valor from tb_notificacao_tributos where id_notificacao = " & id & " and seqsistema = 4201 and parcela = 1 and tributo = 1")))
+        Assert.Equal("", CStr(Valor("select endereco_entrega from tb_notificacao_debitos where id_notificacao = " & id & " and cadastro = 4202")))
+        ' Executed debts (with a certificate): a notice for 4201 alone stores none of 4202's lines.
+        Sql("update tb_cadastro_financeiro set ano_certidao = 2042, numero_certidao = seqsistema where seqsistema in (4201, 4202)")
+        Dim f = Forms.FrmGerarNotificacaoDebito
+        f.Button3.PerformClick()
+        f.RaUnificaNao.Checked = True
+        f.RaExecutados.Checked = True
+        f.CmbSistema.SelectedValue = 2
+        f.TxtVencimento.Value = #5/20/2042#
+        Caixas(Sub() f.Button1.PerformClick())
+        f.GridItens.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("cadastro").Value) = 4201).Cells("selecao").Value = True
+        Assert.Equal({"Geração Concluida!"}, Caixas(Sub() f.Button2.PerformClick()))
+        id = CInt(Valor("select max(id_notificacao) from tb_notificacao_debitos where contribuinte = 8201"))
+        Assert.Equal(2, CInt(Valor("select count(*) from tb_notificacao_debitos_det where seqsistema = 4201 and id_notificacao = " & id)))
+        Assert.Equal(0, CInt(Valor("select count(*) from tb_notificacao_debitos_det where seqsistema = 4202 and id_notificacao = " & id)))
     End Sub
 
     ' Consultar Imprimir: the batch is listed with its count and values, its detail shows its
