@@ -232,18 +232,18 @@ Public Class FrmAlteracaoValores
                         Dim vCodConta As Integer = CInt(DataGridDetalhes.Rows(i).Cells(1).Value)
                         ' The previous value is read before GravarFinanceiroSeq writes this row,
                         ' so the history keeps the value as it was before this confirmation.
-                        Dim vVlrDestinoAnterior As Decimal = objAlteracaoValores.ObterValorAnterior(CInt(CmbSistema.SelectedValue), CInt(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text), vCodConta)
+                        Dim vVlrDestinoAnterior As Decimal = objAlteracaoValores.ObterValorAnterior(CInt(CmbSistema.SelectedValue), CDbl(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text), vCodConta)
                         Dim vVlrDestino As Decimal = CDec(DataGridDetalhes.Rows(i).Cells(3).Value)
-                        objAlteracaoValores.GravarAlteracaoValor(vCodContr, CInt(CmbSistema.SelectedValue), CInt(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text), vCodConta, vVlrDestinoAnterior, vVlrDestino, CDate(Today.ToShortDateString()))
-                        objAlteracaoValores.GravarFinanceiroSeq(CInt(CmbSistema.SelectedValue), CInt(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text), vCodConta, vVlrDestino)
+                        objAlteracaoValores.GravarAlteracaoValor(vCodContr, CInt(CmbSistema.SelectedValue), CDbl(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text), vCodConta, vVlrDestinoAnterior, vVlrDestino, CDate(Today.ToShortDateString()))
+                        objAlteracaoValores.GravarFinanceiroSeq(CInt(CmbSistema.SelectedValue), CDbl(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text), vCodConta, vVlrDestino)
                     Next
                     ' Runs only after the loop, so the sum below already includes every value just
                     ' written for the debt.
-                    Dim vSubDivNova As Integer = objAlteracaoValores.ObterSubDividaFinanceiroSeq(CInt(CmbSistema.SelectedValue), CInt(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text))
-                    Dim vVlrAjuste As Decimal = objAlteracaoValores.ObterSomaFinanceiroSeq(CInt(CmbSistema.SelectedValue), CInt(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), vSubDivNova)
+                    Dim vSubDivNova As Integer = objAlteracaoValores.ObterSubDividaFinanceiroSeq(CInt(CmbSistema.SelectedValue), CDbl(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text))
+                    Dim vVlrAjuste As Decimal = objAlteracaoValores.ObterSomaFinanceiroSeq(CInt(CmbSistema.SelectedValue), CDbl(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), vSubDivNova)
                     ' The debt total is written once, from the sum of the account values, and not
                     ' from TxtValorTotal.
-                    objAlteracaoValores.GravarFinanceiro(CInt(CmbSistema.SelectedValue), CInt(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text), vVlrAjuste)
+                    objAlteracaoValores.GravarFinanceiro(CInt(CmbSistema.SelectedValue), CDbl(TxtCadastro.Text), CInt(TxtAno.Text), CInt(TxtMes.Text), CInt(TxtParcela.Text), CInt(TxtCodDivida.Text), CInt(TxtCodSubDivida.Text), vVlrAjuste)
                     MsgBox("Registros alterados com Sucesso!")
                 End If
             End If

@@ -228,7 +228,7 @@ Public Class dbAlteracaoValores
     ''' Writes one audit row per changed tax item, holding the old and new amount and the user
     ''' WkCodUsuario. data_alteracao is sent as Date, so any time part is dropped.
     ''' </summary>
-    Sub GravarAlteracaoValor(ByVal contribuinte As Integer, ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer,
+    Sub GravarAlteracaoValor(ByVal contribuinte As Integer, ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer,
                              ByVal tributo As Integer, ByVal valor_anterior As Decimal, ByVal valor_atual As Decimal, ByVal data_alteracao As Date)
         Try
             Dim cmd As New SqlCommand("Insert into tb_alteracoes_valores (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, valor_anterior, valor_atual, data_alteracao, usuario) values (@contribuinte, @sistema, @seqsistema, @ano, @mes, @parcela, @cddivida, @cdsubdivida, @tributo, @valor_anterior, @valor_atual, @data_alteracao, @usuario)", conn)
@@ -310,7 +310,7 @@ Public Class dbAlteracaoValores
     ''' Returns the amount of one tax item row. No match gives 0. A NULL valor or a failed query
     ''' also ends in 0, because the conversion error is caught.
     ''' </summary>
-    Function ObterValorAnterior(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal tributo As Integer) As Decimal
+    Function ObterValorAnterior(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal tributo As Integer) As Decimal
         Dim valor_anterior As Decimal = 0
         Try
             Dim cmd As New SqlCommand("Select valor from tb_cadastro_financeiro_seq where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida and tributo = @tributo", conn)
@@ -338,7 +338,7 @@ Public Class dbAlteracaoValores
     ''' not filtered. With no rows, SUM is NULL, the conversion fails inside the Try, and 0 is
     ''' returned.
     ''' </summary>
-    Function ObterSomaFinanceiroSeq(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer) As Decimal
+    Function ObterSomaFinanceiroSeq(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer) As Decimal
         Dim valor_anterior As Decimal = 0
         Try
             Dim cmd As New SqlCommand("Select sum(valor) from tb_cadastro_financeiro_seq where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida", conn)
@@ -364,7 +364,7 @@ Public Class dbAlteracaoValores
     ''' Returns the highest sub-debt used by this tributo. When the tributo has no rows, max is NULL
     ''' and the caught conversion error leaves 0.
     ''' </summary>
-    Function ObterSubDividaFinanceiroSeqTributo(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal tributo As Integer) As Integer
+    Function ObterSubDividaFinanceiroSeqTributo(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal tributo As Integer) As Integer
         Dim subdivida As Integer = 0
         Try
             Dim cmd As New SqlCommand("Select max(cdsubdivida) from tb_cadastro_financeiro_seq where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and tributo = @tributo", conn)
@@ -390,7 +390,7 @@ Public Class dbAlteracaoValores
     ''' Returns the highest sub-debt of the parent records over the whole debt, with no tributo
     ''' filter. With no rows the result is 0.
     ''' </summary>
-    Function ObterSubDividaFinanceiro(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer) As Integer
+    Function ObterSubDividaFinanceiro(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer) As Integer
         Dim subdivida As Integer = 0
         Try
             Dim cmd As New SqlCommand("Select max(cdsubdivida) from tb_cadastro_financeiro where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida", conn)
@@ -415,7 +415,7 @@ Public Class dbAlteracaoValores
     ''' Same as ObterSubDividaFinanceiro, but over the tax item table across all tributos of the
     ''' debt. With no rows the result is 0.
     ''' </summary>
-    Function ObterSubDividaFinanceiroSeq(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer) As Integer
+    Function ObterSubDividaFinanceiroSeq(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer) As Integer
         Dim subdivida As Integer = 0
         Try
             Dim cmd As New SqlCommand("Select max(cdsubdivida) from tb_cadastro_financeiro_seq where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida", conn)
@@ -732,7 +732,7 @@ Public Class dbAlteracaoValores
     ''' Numbering here counts only rows of this tributo, so the new sub-debt can differ from the one
     ''' GravarFinanceiro gives the parent record.
     ''' </summary>
-    Sub GravarFinanceiroSeq(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal tributo As Integer, ByVal valor As Decimal)
+    Sub GravarFinanceiroSeq(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal tributo As Integer, ByVal valor As Decimal)
         Try
             Dim ds As New DataSet
             Dim cmd As New SqlDataAdapter("Select * from tb_cadastro_financeiro_seq where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida and tributo = @tributo", conn)
@@ -794,7 +794,7 @@ Public Class dbAlteracaoValores
     ''' Same reinsert-and-cancel step for the parent debt record. The new sub-debt is the highest
     ''' one over the whole debt plus one, for example sub-debts 0 to 2 present give 3.
     ''' </summary>
-    Sub GravarFinanceiro(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal valor As Decimal)
+    Sub GravarFinanceiro(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal valor As Decimal)
         Try
             Dim ds As New DataSet
             Dim cmd As New SqlDataAdapter("Select * from tb_cadastro_financeiro where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida", conn)
@@ -858,7 +858,7 @@ Public Class dbAlteracaoValores
     ''' removes the row from the open-amount list, since AlimentaTributos only sums rows whose
     ''' pagamento is null.
     ''' </summary>
-    Sub AlterarFinanceiroSeqData(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer,
+    Sub AlterarFinanceiroSeqData(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer,
                              ByVal tributo As Integer)
         Try
             Dim cmd As New SqlCommand("Update tb_cadastro_financeiro_seq set pagamento = @pagamento, data_cancelamento = @data_cancelamento where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida and tributo = @tributo", conn)
@@ -887,7 +887,7 @@ Public Class dbAlteracaoValores
     ''' Parent-record counterpart of AlterarFinanceiroSeqData. It sets both dates to today on the
     ''' record with this sub-debt.
     ''' </summary>
-    Sub AlterarFinanceiroData(ByVal sistema As Integer, ByVal seqsistema As Integer, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer)
+    Sub AlterarFinanceiroData(ByVal sistema As Integer, ByVal seqsistema As Double, ByVal ano As Integer, ByVal mes As Integer, ByVal parcela As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer)
         Try
             Dim cmd As New SqlCommand("Update tb_cadastro_financeiro set pagamento = @pagamento, data_cancelamento = @data_cancelamento where sistema = @sistema and seqsistema = @seqsistema and ano = @ano and mes = @mes and parcela = @parcela and cddivida = @cddivida and cdsubdivida = @cdsubdivida", conn)
             cmd.Parameters.Add("@pagamento", SqlDbType.Date).Value = Today.ToShortDateString

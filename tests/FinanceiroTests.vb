@@ -308,7 +308,7 @@ Partial Public Class FinanceiroTests
     ' sub-debt with the new total; the change prints on its report.
     <Fact>
     Public Sub AlteracaoDeValores()
-        Sql("delete from tb_alteracoes_valores where seqsistema = 4102")
+        Sql("delete from tb_alteracoes_valores where seqsistema in (4102, 4102000000); delete from tb_cadastro_financeiro_seq where seqsistema = 4102000000")
         Dim f = Forms.FrmAlteracaoValores
         f.Show()
         f.CmbSistema.SelectedValue = 2
@@ -330,6 +330,14 @@ Partial Public Class FinanceiroTests
         r.CmbContribuinte.SelectedValue = 8102
         Caixas(Sub() r.btnImpirmir.PerformClick())
         Assert.Matches("BRUNO PAGADOR.*4102/2041/2/2/0/0\s+2 TAXA DE LIXO\s+20,00\s+35,00", StiReport.LastRenderedText)
+        ' A registration beyond the 32-bit range, which the query finds, is saved too.
+        Sql("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, valor, vencimento) values (8102, 2, 4102000000, 2041, 2, 2, 0, 0, 100, '2041-02-10');" &
+            "insert into tb_cadastro_financeiro_seq (sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, tributo, vencimento, valor) values (2, 4102000000, 2041, 2, 2, 0, 0, 1, '2041-02-10', 80), (2, 4102000000, 2041, 2, 2, 0, 0, 2, '2041-02-10', 20)")
+        f.TxtCadastro.Text = "4102000000"
+        f.btConsultar.PerformClick()
+        f.DataGridDetalhes.Rows(1).Cells(3).Value = "35,00"
+        Assert.Equal({"Registros alterados com Sucesso!"}, Caixas(Sub() f.btConfirmar.PerformClick()))
+        Assert.Equal(115D, CDec(Valor("select valor from tb_cadastro_financeiro where seqsistema = 4102000000 and cdsubdivida = 1 and data_cancelamento is null")))
     End Sub
 
     ' The slip printer's work rows belong to their user: a new print empties only the user's rows,
