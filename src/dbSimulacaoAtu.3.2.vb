@@ -49,28 +49,17 @@ ver:
                 If diferenca <> 0 Then
                     If diferenca > 0 Then
                         If diferenca <> 0 Then
-                            If CDec(dr.Cells("desconto").Value) > 0 Then
-                                If Not CDec(dr.Cells("desconto").Value) < diferenca Then
-                                    dr.Cells("desconto").Value = (CDec(dr.Cells("desconto").Value) + diferenca)
-                                    diferenca = 0
-
-                                Else
-                                    diferenca = (diferenca - dr.Cells("desconto").Value)
-                                    dr.Cells("desconto").Value = 0
-
-                                End If
-                            End If
+                            dr.Cells("desconto").Value = (CDec(dr.Cells("desconto").Value) + diferenca)
+                            diferenca = 0
                         End If
                     Else
-                        ' After this sign flip diferenca stays positive. If this row's discount is
-                        ' negative, later rows take the positive branch.
+                        ' The shortfall is taken off the discount of the first selected row, even
+                        ' one that is zero or negative, and the remaining rows skip.
                         diferenca = (diferenca * -1)
 
                         If diferenca <> 0 Then
-                            If Not CDec(dr.Cells("desconto").Value) < 0 Then
-                                dr.Cells("desconto").Value = (CDec(dr.Cells("desconto").Value) - diferenca)
-                                diferenca = 0
-                            End If
+                            dr.Cells("desconto").Value = (CDec(dr.Cells("desconto").Value) - diferenca)
+                            diferenca = 0
                         End If
                     End If
                     dr.Cells("corrigido").Value = (CDec(dr.Cells("valor").Value) + CDec(dr.Cells("correcao").Value) + CDec(dr.Cells("multa").Value) + CDec(dr.Cells("juros").Value) - CDec(dr.Cells("desconto").Value))
@@ -122,26 +111,15 @@ ver:
                 If diferenca <> 0 Then
                     If diferenca > 0 Then
                         If diferenca <> 0 Then
-                            If CDec(dr.Cells("desconto").Value) > 0 Then
-                                If Not CDec(dr.Cells("desconto").Value) < diferenca Then
-                                    dr.Cells("desconto").Value = (CDec(dr.Cells("desconto").Value) + diferenca)
-                                    diferenca = 0
-
-                                Else
-                                    diferenca = (diferenca - dr.Cells("desconto").Value)
-                                    dr.Cells("desconto").Value = 0
-
-                                End If
-                            End If
+                            dr.Cells("desconto").Value = (CDec(dr.Cells("desconto").Value) + diferenca)
+                            diferenca = 0
                         End If
                     Else
                         diferenca = (diferenca * -1)
 
                         If diferenca <> 0 Then
-                            If Not CDec(dr.Cells("desconto").Value) < 0 Then
-                                dr.Cells("desconto").Value = (CDec(dr.Cells("desconto").Value) - diferenca)
-                                diferenca = 0
-                            End If
+                            dr.Cells("desconto").Value = (CDec(dr.Cells("desconto").Value) - diferenca)
+                            diferenca = 0
                         End If
                     End If
                     dr.Cells("corrigido").Value = (CDec(dr.Cells("valor").Value) + CDec(dr.Cells("correcao").Value) + CDec(dr.Cells("multa").Value) + CDec(dr.Cells("juros").Value) - CDec(dr.Cells("desconto").Value))

@@ -59,35 +59,22 @@ Partial Public Class dbSimulacaoAtu
                         If desconto1 > 0 Then
 
                             If desconto1 <> 0 Then
-                                If CDec(row.Cells("desconto").Value) > 0 Then
-                                    ' A positive gap goes to the first selected row whose discount
-                                    ' is at least the gap: a gap of 0.01 on a desconto of 25.00
-                                    ' gives 25.01, lowering that row's corrigido by 0.01. A
-                                    ' smaller discount is instead taken out of the gap and the
-                                    ' row's discount is set to zero, and the rest carries on to
-                                    ' later rows.
-                                    If CDec(row.Cells("desconto").Value) >= desconto1 Then
-                                        'SITUAÇÃO 1
-                                        row.Cells("desconto").Value = CDec(row.Cells("desconto").Value) + desconto1
-                                        desconto1 = 0
-                                    Else
-                                        'SITUAÇÃO 2
-                                        desconto1 = desconto1 - row.Cells("desconto").Value
-                                        row.Cells("desconto").Value = 0
-                                    End If
-                                End If
+                                ' A positive gap is added in full to the discount of the first
+                                ' selected row, even one that is zero or negative: a gap of 0.01
+                                ' on a desconto of 25.00 gives 25.01, lowering that row's
+                                ' corrigido, and so the total, by 0.01.
+                                row.Cells("desconto").Value = CDec(row.Cells("desconto").Value) + desconto1
+                                desconto1 = 0
                             End If
                         Else
                             ' A negative gap, such as a total of 899.99 against 900 (gap -0.01),
-                            ' is made positive and taken off the first selected row with a
-                            ' non-negative discount, raising its corrigido by 0.01. Clearing
-                            ' desconto1 makes the remaining rows skip.
+                            ' is made positive and taken off the discount of the first selected
+                            ' row, even one that is zero or negative, raising its corrigido by
+                            ' 0.01. Clearing desconto1 makes the remaining rows skip.
                             desconto1 = desconto1 * -1
                             If desconto1 <> 0 Then
-                                If CDec(row.Cells("desconto").Value) >= 0 Then
-                                    row.Cells("desconto").Value = CDec(row.Cells("desconto").Value) - desconto1
-                                    desconto1 = 0
-                                End If
+                                row.Cells("desconto").Value = CDec(row.Cells("desconto").Value) - desconto1
+                                desconto1 = 0
                             End If
                         End If
 
@@ -142,25 +129,14 @@ Partial Public Class dbSimulacaoAtu
 
                         If desconto1 > 0 Then
                             If desconto1 <> 0 Then
-                                If CDec(row.Cells("desconto").Value) > 0 Then
-                                    If CDec(row.Cells("desconto").Value) >= desconto1 Then
-                                        'SITUAÇÃO 1
-                                        row.Cells("desconto").Value = CDec(row.Cells("desconto").Value) + desconto1
-                                        desconto1 = 0
-                                    Else
-                                        'SITUAÇÃO 2
-                                        desconto1 = desconto1 - row.Cells("desconto").Value
-                                        row.Cells("desconto").Value = 0
-                                    End If
-                                End If
+                                row.Cells("desconto").Value = CDec(row.Cells("desconto").Value) + desconto1
+                                desconto1 = 0
                             End If
                         Else
                             desconto1 = desconto1 * -1
                             If desconto1 <> 0 Then
-                                If CDec(row.Cells("desconto").Value) >= 0 Then
-                                    row.Cells("desconto").Value = CDec(row.Cells("desconto").Value) - desconto1
-                                    desconto1 = 0
-                                End If
+                                row.Cells("desconto").Value = CDec(row.Cells("desconto").Value) - desconto1
+                                desconto1 = 0
                             End If
                         End If
 

@@ -329,6 +329,18 @@ Partial Public Class FinanceiroTests
         consulta(#1/5/2041#, True)
         Assert.Equal(2, f.GridItens.Rows.Count)
         Assert.Equal(1000D, CDec(f.TxtValorCorrigido.Text))
+        ' A new value by discount reaches the amount to the cent: with a fee of 60,00 above each
+        ' debt's 50,00 of discount, and above the original, where every discount is negative and
+        ' the rounded rate leaves the total three cents over or under.
+        Dim simulacao As New dbSimulacaoAtu
+        f.TxtHonorario.Text = "60,00"
+        simulacao.NovoValorDesc(1000D, 1000D, 900D, 0D)
+        Assert.Equal({900D, 160D}, {CDec(f.TxtValorCorrigido.Text), CDec(f.TxtVlDesc.Text)})
+        f.TxtHonorario.Text = "0,00"
+        simulacao.NovoValorDesc1(1000D, 1000D, 1000.07D, 0D)
+        Assert.Equal(1000.07D, CDec(f.TxtValorCorrigido.Text))
+        simulacao.NovoValorDesc(1000D, 1000D, 1000.13D, 0D)
+        Assert.Equal(1000.13D, CDec(f.TxtValorCorrigido.Text))
     End Sub
 
     ' Relatório de receitas diversas: a guide whose number is also that of another system's debt of
