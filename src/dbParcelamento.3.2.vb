@@ -204,13 +204,10 @@ nv0:
                         If diferenca > 0 Then
 
                             If diferenca <> 0 Then
-                                If dr.Cells("desconto").Value >= 0 Then
-                                    ' Raising the discount lowers the row's corrigido, and so the
-                                    ' total, by the same amount.
-                                    dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
-                                    diferenca = 0
-
-                                End If
+                                ' Raising the discount lowers the row's corrigido, and so the
+                                ' total, by the same amount.
+                                dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
+                                diferenca = 0
 
                             End If
 
@@ -219,12 +216,10 @@ nv0:
 
                             If diferenca <> 0 Then
 
-                                If Not (dr.Cells("desconto").Value < 0) Then
-                                    ' Lowering the discount raises the row's corrigido by the
-                                    ' shortfall.
-                                    dr.Cells("desconto").Value = dr.Cells("desconto").Value - diferenca
-                                    diferenca = 0
-                                End If
+                                ' Lowering the discount raises the row's corrigido by the
+                                ' shortfall.
+                                dr.Cells("desconto").Value = dr.Cells("desconto").Value - diferenca
+                                diferenca = 0
                             End If
                         End If
                         dr.Cells("corrigido").Value = dr.Cells("valor").Value + dr.Cells("correcao").Value + dr.Cells("multa").Value + dr.Cells("juros").Value - dr.Cells("desconto").Value
@@ -278,11 +273,8 @@ nv0:
                         If diferenca > 0 Then
 
                             If diferenca <> 0 Then
-                                If dr.Cells("desconto").Value >= 0 Then
-                                    dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
-                                    diferenca = 0
-
-                                End If
+                                dr.Cells("desconto").Value = dr.Cells("desconto").Value + diferenca
+                                diferenca = 0
 
                             End If
 
@@ -291,10 +283,8 @@ nv0:
 
                             If diferenca <> 0 Then
 
-                                If Not (dr.Cells("desconto").Value < 0) Then
-                                    dr.Cells("desconto").Value = dr.Cells("desconto").Value - diferenca
-                                    diferenca = 0
-                                End If
+                                dr.Cells("desconto").Value = dr.Cells("desconto").Value - diferenca
+                                diferenca = 0
                             End If
                         End If
                         dr.Cells("corrigido").Value = dr.Cells("valor").Value + dr.Cells("correcao").Value + dr.Cells("multa").Value + dr.Cells("juros").Value - dr.Cells("desconto").Value

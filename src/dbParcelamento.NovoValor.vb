@@ -183,25 +183,21 @@ Partial Public Class dbParcelamento
                     If mvalortemp <> 0 Then
                         If mvalortemp > 0 Then
                             If mvalortemp <> 0 Then
-                                ' The first row whose discount is not negative absorbs the
-                                ' excess: the discount grows by it, and corrigido drops by that
-                                ' amount.
-                                If CDec(dw.Cells("desconto").Value) >= 0 Then
-                                    dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
-                                    mvalortemp = 0
-                                End If
+                                ' The first selected row absorbs the excess, whatever its
+                                ' discount's sign: the discount grows by it, and corrigido drops
+                                ' by that amount.
+                                dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
+                                mvalortemp = 0
                             End If
 
                         Else
                             'mvalortemp * -1 dava erro pq n multiplicava geral
                             mvalortemp = CDec(mvalortemp * -1)
-                            ' A shortfall lowers the discount of a selected row whose discount is
-                            ' not negative, which raises that row's corrigido by the same amount.
+                            ' A shortfall lowers the discount of the first selected row, which
+                            ' raises that row's corrigido by the same amount.
                             If mvalortemp <> 0 Then
-                                If CDec(dw.Cells("desconto").Value) >= 0 Then
-                                    dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) - mvalortemp
-                                    mvalortemp = 0
-                                End If
+                                dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) - mvalortemp
+                                mvalortemp = 0
                             End If
                         End If
                         dw.Cells("corrigido").Value = CDec(dw.Cells("valor").Value) + CDec(dw.Cells("correcao").Value) + CDec(dw.Cells("multa").Value) + CDec(dw.Cells("juros").Value) - CDec(dw.Cells("desconto").Value)
@@ -251,20 +247,16 @@ Partial Public Class dbParcelamento
                     If mvalortemp <> 0 Then
                         If mvalortemp > 0 Then
                             If mvalortemp <> 0 Then
-                                If CDec(dw.Cells("desconto").Value) >= 0 Then
-                                    dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
-                                    mvalortemp = 0
-                                End If
+                                dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) + mvalortemp
+                                mvalortemp = 0
                             End If
 
                         Else
                             'mvalortemp * -1 dava erro pq n multiplicava geral
                             mvalortemp = CDec(mvalortemp * -1)
                             If mvalortemp <> 0 Then
-                                If CDec(dw.Cells("desconto").Value) >= 0 Then
-                                    dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) - mvalortemp
-                                    mvalortemp = 0
-                                End If
+                                dw.Cells("desconto").Value = CDec(dw.Cells("desconto").Value) - mvalortemp
+                                mvalortemp = 0
                             End If
                         End If
                         dw.Cells("corrigido").Value = CDec(dw.Cells("valor").Value) + CDec(dw.Cells("correcao").Value) + CDec(dw.Cells("multa").Value) + CDec(dw.Cells("juros").Value) - CDec(dw.Cells("desconto").Value)
