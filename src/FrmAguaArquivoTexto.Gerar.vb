@@ -20,9 +20,9 @@ Partial Public Class FrmAguaArquivoTexto
             Exit Sub
         End If
 
-        ' Unlike the other checks, this one does not stop the export.
         If CmbArrecadacao.Text = "" Then
             MsgBox("Tipo de Arrecadação Obrigatório!")
+            Exit Sub
         End If
 
         If txtCaminho.Text = "" Then

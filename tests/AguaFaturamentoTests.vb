@@ -1,4 +1,4 @@
-Imports System.Globalization
+﻿Imports System.Globalization
 Imports System.Reflection
 Imports System.Threading
 Imports Arrecadacao
@@ -647,10 +647,12 @@ Public Class AguaFaturamentoTests
     Public Sub HandheldFileInTheOtherLayout()
         DatabaseFixture.Scalar("delete from tb_leiturista_agua where codigo = 98; insert into tb_leiturista_agua (codigo, nome) values (98, 'Leitor Dois');" &
             " delete from tb_agua_categoria where codigo = 0; insert into tb_agua_categoria (codigo, descricao) values (0, 'Residencial')")
+        Dim tipo = TipoArrecadacao("983", "9803")
         Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_jtdr")
         If IO.Directory.Exists(pasta) Then IO.Directory.Delete(pasta, True)
         Dim f = Forms.FrmAguaArquivoTexto
         f.Show()
+        f.CmbArrecadacao.SelectedValue = tipo
         f.cmbTipo.SelectedIndex = 1
         f.txtCaminho.Text = pasta
         f.txtExercicio.Text = "2095"
@@ -667,6 +669,7 @@ Public Class AguaFaturamentoTests
         IO.Directory.Delete(pasta, True)
         f = Forms.FrmAguaArquivoTexto
         f.Show()
+        f.CmbArrecadacao.SelectedValue = tipo
         f.cmbTipo.SelectedIndex = 1
         f.txtCaminho.Text = pasta
         f.txtExercicio.Text = "2095"
@@ -687,10 +690,12 @@ Public Class AguaFaturamentoTests
     Public Sub HandheldFileCarriesTheMessageInTheFolderTyped()
         DatabaseFixture.Scalar("delete from tb_leiturista_agua where codigo = 98; insert into tb_leiturista_agua (codigo, nome) values (98, 'Leitor Dois');" &
             " delete from tb_agua_categoria where codigo = 0; insert into tb_agua_categoria (codigo, descricao) values (0, 'Residencial')")
+        Dim tipo = TipoArrecadacao("983", "9803")
         Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_mensagem")
         If IO.Directory.Exists(pasta) Then IO.Directory.Delete(pasta, True)
         Dim f = Forms.FrmAguaArquivoTexto
         f.Show()
+        f.CmbArrecadacao.SelectedValue = tipo
         f.cmbTipo.SelectedIndex = 0
         f.txtCaminho.Text = pasta
         f.txtExercicio.Text = "2095"
@@ -733,7 +738,10 @@ Public Class AguaFaturamentoTests
     Public Sub HandheldFileIsExportedAndItsReturnImported()
         DatabaseFixture.Scalar("delete from tb_leiturista_agua where codigo = 98; insert into tb_leiturista_agua (codigo, nome) values (98, 'Leitor Dois');" &
             " delete from tb_agua_categoria where codigo = 0; insert into tb_agua_categoria (codigo, descricao) values (0, 'Residencial');" &
-            " delete from tb_nossonumero where ano = 2095")
+            " delete from tb_nossonumero where ano = 2095; delete from tb_controle_debito_credito where seqsistema between 980001 and 980009;" &
+            " insert into tb_controle_debito_credito (credito_debito, contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, vencimento_original, valor_diferenca, observacao)" &
+            " values ('C', 9801, 1, 980003, 2095, 3, 1, 0, 0, '2095-04-10', 5, 'Credito')")
+        Dim tipo = TipoArrecadacao("983", "9803")
         Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_termica") & IO.Path.DirectorySeparatorChar
         If IO.Directory.Exists(pasta) Then IO.Directory.Delete(pasta, True)
         Dim f = Forms.FrmAguaArquivoTexto
@@ -747,6 +755,11 @@ Public Class AguaFaturamentoTests
         f.TxtRazao.Text = "95"
         f.TxtRota.Text = "95"
         f.Button4.PerformClick()
+        ' Without a collection type nothing is exported.
+        f.CmbArrecadacao.SelectedIndex = -1
+        Assert.Equal({"Tipo de Arrecadação Obrigatório!"}, Caixas(Sub() f.btnGerar.PerformClick()))
+        Assert.False(IO.Directory.Exists(pasta))
+        f.CmbArrecadacao.SelectedValue = tipo
         Assert.Contains("Final Da Operação!", Caixas(Sub() f.btnGerar.PerformClick()))
         f.Close()
         Dim arquivo = IO.Directory.GetFiles(pasta, "*.REM").Single()
@@ -755,6 +768,10 @@ Public Class AguaFaturamentoTests
         Dim a11 = linhas.Where(Function(l) l.StartsWith("A11")).ToList
         Assert.Equal({"000000000980001", "000000000980002", "000000000980003"}, a11.Select(Function(l) l.Substring(3, 15)))
         Assert.Equal(3, N("select count(*) from tb_nossonumero where ano = 2095 and mes = 4 and vencimento = '2095-05-10'"))
+        ' Connections without automatic debit recorded (null) and without an overdue difference: the
+        ' credit of the last one is its only A12 line.
+        Assert.Equal({"000000000980003"}, linhas.Where(Function(l) l.StartsWith("A12")).Select(Function(l) l.Substring(3, 15)))
+        DatabaseFixture.Scalar("delete from tb_controle_debito_credito where seqsistema between 980001 and 980009")
 
         ' The handheld's return: connection 980002 read 230 (14 m³), water 28,00, sewage 14,00, total 44,50.
         Dim d01 = New String(" "c, 400).ToCharArray
