@@ -463,7 +463,7 @@ Partial Public Class FrmAguaArquivoTexto
                 Next
 
                 ' Overdue-difference lines are written only for customers not on automatic debit.
-                If dr.Item("debito_automatico") <> "Sim" Or IsDBNull(dr.Item("debito_automatico")) Then
+                If IsDBNull(dr.Item("debito_automatico")) OrElse dr.Item("debito_automatico") <> "Sim" Then
 
                     For Each dr_cred_auto As DataRow In dtDebitoAuto.Rows
                         lst.Add(MontarLinhaA12Debito(tipo, dr.Item("cadastro"), dr_cred_auto))
@@ -522,7 +522,7 @@ Partial Public Class FrmAguaArquivoTexto
                     lst.Add(MontarLinhaA12(tipoExp, dr.Item("cadastro"), dr_cred))
                 Next
 
-                If dr.Item("debito_automatico") <> "Sim" Or IsDBNull(dr.Item("debito_automatico")) Then
+                If IsDBNull(dr.Item("debito_automatico")) OrElse dr.Item("debito_automatico") <> "Sim" Then
                     For Each dr_cred_auto As DataRow In dtDebitoAuto.Rows
                         If Not IsDBNull(dr_cred_auto.Item("valor")) Then
                             lst.Add(MontarLinhaA12Debito(tipo, dr.Item("cadastro"), dr_cred_auto))
