@@ -466,7 +466,9 @@ Partial Public Class FrmAguaArquivoTexto
                 If IsDBNull(dr.Item("debito_automatico")) OrElse dr.Item("debito_automatico") <> "Sim" Then
 
                     For Each dr_cred_auto As DataRow In dtDebitoAuto.Rows
-                        lst.Add(MontarLinhaA12Debito(tipo, dr.Item("cadastro"), dr_cred_auto))
+                        If Not IsDBNull(dr_cred_auto.Item("valor")) Then
+                            lst.Add(MontarLinhaA12Debito(tipo, dr.Item("cadastro"), dr_cred_auto))
+                        End If
                     Next
                 End If
             Next
@@ -484,7 +486,7 @@ Partial Public Class FrmAguaArquivoTexto
 
     ''' <summary>
     ''' Same as GerarStringA12, except that each customer first gets a fee line with the value for
-    ''' the year. Debit rows without a value are skipped.
+    ''' the year.
     ''' </summary>
     Protected Function GerarStringA12LORRITEC(ano As String, mes As String, dt As System.Data.DataTable, tipoCalculo As String)
 
