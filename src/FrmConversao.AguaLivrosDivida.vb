@@ -194,9 +194,13 @@ Partial Public Class FrmConversao
         daConta.Fill(ds_dados_receita)
         For Each solicitante_row1 As DataRow In ds_dados_receita.Tables(0).Rows
 
-            ' The book number is read while the counter is at zero, that is on the first row.
-            If livro_coontador = 0 Then
+            ' The book number is read on the first row and again where the book changes; a new
+            ' book starts at page 1, and its first group counts as the page's first.
+            If livro_coontador = 0 Or solicitante_row1("livro_numero").ToString() <> livro_numero Then
                 livro_numero = solicitante_row1("livro_numero").ToString()
+                livro_coontador = 0
+                livro_folha = 1
+                sistema = 0
             End If
 
             ' A page holds 11 groups. For example, the first row of group 12 resets the counter,

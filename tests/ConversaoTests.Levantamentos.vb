@@ -169,22 +169,23 @@ Partial Public Class ConversaoTests
     End Sub
 
     ' Livros da dívida ativa: the debts inscribed in the year typed, to its last day, are laid out
-    ' eleven taxpayers to a page in the first book's number, in the register and in the book table;
-    ' the eleventh taxpayer's second installment stays on its page.
+    ' eleven taxpayers to a page, each book in its own number from page 1 (a book that starts
+    ' mid-page too), in the register and in the book table; the eleventh taxpayer's second
+    ' installment stays on its page.
     <Fact>
     Public Sub InscribedDebtsAreLaidOutElevenToAPage()
         LimparB()
         Try
-            Dim linhas = String.Join(", ", From i In Enumerable.Range(9771, 12) Select "(9771, 2, " & i & ", 2043, 1, 1, 0, 0, '2044-" & If(i = 9782, "12-31", "03-01") & "', " & If(i = 9771, 5, 6) & ")")
+            Dim linhas = String.Join(", ", From i In Enumerable.Range(9771, 13) Select "(9771, 2, " & i & ", 2043, 1, 1, 0, 0, '2044-" & If(i = 9783, "12-31", "03-01") & "', " & If(i = 9771, 5, 6) & ")")
             DatabaseFixture.Scalar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, data_inscricao_divida, livro_numero) values " & linhas & ";" &
-                " insert into tb_livro_divida (exercicio, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, livro, folha) values (2044, 2, 9782, 2043, 1, 1, 0, 0, 6, 9)")
+                " insert into tb_livro_divida (exercicio, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, livro, folha) values (2044, 2, 9783, 2043, 1, 1, 0, 0, 6, 9)")
             Assert.Equal("fim", Rodar(Function(f) f.Button31, "2044"))
-            Assert.Equal("5-1 5-1 5-2", Lista("select cast(livro_numero as varchar(5)) + '-' + cast(livro_folha as varchar(5)) from tb_cadastro_financeiro where seqsistema in (9771, 9781, 9782) order by seqsistema"))
-            Assert.Equal("5-2", Lista("select cast(livro as varchar(5)) + '-' + cast(folha as varchar(5)) from tb_livro_divida where seqsistema = 9782"))
+            Assert.Equal("5-1 6-1 6-1 6-2", Lista("select cast(livro_numero as varchar(5)) + '-' + cast(livro_folha as varchar(5)) from tb_cadastro_financeiro where seqsistema in (9771, 9772, 9782, 9783) order by seqsistema"))
+            Assert.Equal("6-2", Lista("select cast(livro as varchar(5)) + '-' + cast(folha as varchar(5)) from tb_livro_divida where seqsistema = 9783"))
             LimparB()
-            DatabaseFixture.Scalar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, data_inscricao_divida, livro_numero) values " & linhas & ", (9771, 2, 9781, 2043, 1, 2, 0, 0, '2044-03-01', 6)")
+            DatabaseFixture.Scalar("insert into tb_cadastro_financeiro (contribuinte, sistema, seqsistema, ano, mes, parcela, cddivida, cdsubdivida, data_inscricao_divida, livro_numero) values " & linhas & ", (9771, 2, 9782, 2043, 1, 2, 0, 0, '2044-03-01', 6)")
             Assert.Equal("fim", Rodar(Function(f) f.Button31, "2044"))
-            Assert.Equal("1 1 2", Lista("select cast(livro_folha as varchar(5)) from tb_cadastro_financeiro where seqsistema in (9781, 9782) order by seqsistema, parcela"))
+            Assert.Equal("1 1 2", Lista("select cast(livro_folha as varchar(5)) from tb_cadastro_financeiro where seqsistema in (9782, 9783) order by seqsistema, parcela"))
         Finally
             LimparB()
         End Try
