@@ -20,7 +20,7 @@ Public Class FrmLivroDividaParametro
         Dim sistema As Integer = 0
         Dim liberacao As String = ""
         Dim retorno As Integer = 0
-        If TxtExercicio.Text = "" Then
+        If Not Integer.TryParse(TxtExercicio.Text, Nothing) Then
             MsgBox("Exercício Obrigatório!")
             Exit Sub
         Else
@@ -40,8 +40,7 @@ Public Class FrmLivroDividaParametro
                 MsgBox("Erro - Não foi possivel inscrever o(s) débito(s)!")
                 Exit Sub
             End If
-            ' Only an empty year is rejected above; CInt still needs the text to be a whole
-            ' number.
+            ' A year that is not a whole number is rejected above, so CInt does not fail here.
             numero_livro = objLivroDividaParametro.NumeroLivro(CInt(TxtExercicio.Text))
             ' DefaultButton2 makes No the default, so pressing Enter cancels rather than writing
             ' the register.

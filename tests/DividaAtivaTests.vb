@@ -304,13 +304,21 @@ Public Class DividaAtivaTests
 
     ' Inscription of chosen debts (FrmLivroDividaParametro) and the change of their book and page
     ' on a certificate (FrmExecucao_LivroFolha), and the book exported to text: each debt's line
-    ' holds its own taxes only, though the debt before it had more.
+    ' holds its own taxes only, though the debt before it had more. The screen asks again for a
+    ' year that is not a number.
     <Fact>
     Public Sub InscriptionByParametersPageUpdateAndExport()
         Incluir(91902, 919299, 2077, 8, 1, 100D, 3, 20D)
         Incluir(91901, 919300, 2077, 8, 1, 40D)
         Dim db As New dbLivroDividaParametro
         Assert.Equal(1, db.BuscaDebitos(2, "919300", "", "", "", "", ""))
+        Dim p = Forms.FrmLivroDividaParametro
+        p.Show()
+        p.CmbSistema.SelectedValue = 2
+        p.TxtCadastro.Text = "919300"
+        p.TxtExercicio.Text = "2O77"
+        Assert.Equal({"Exercício Obrigatório!"}, Caixas(Sub() p.BtGerar.PerformClick()))
+        p.Close()
         db.Gerar(5, 2077, New Date(2077, 12, 20), 2, "919299", "", "", "", "", "", "manual", "")
         db.Gerar(5, 2077, New Date(2077, 12, 20), 2, "919300", "", "", "", "", "", "manual", "")
         db.ATUALIZAR_CADASTRO_FINANCEIRO(2077, 5)
