@@ -298,9 +298,11 @@ Public Class dbExportaLivroDividaTxt
                             ' Every slot starts free again, as declared: the Else branch fills the
                             ' first slot whose code is empty, so leftover codes would push the next
                             ' record's items toward slot 10, and a slot the next record leaves free
-                            ' is written with a blank description and a zero value.
+                            ' is written with a blank description and a zero value. The location
+                            ' starts blank too, for a record whose register has none.
                             wdados = ""
                             wqual = ""
+                            wlocalizacao = ""
 
                             wtrib1 = ""
                             wtrib2 = ""

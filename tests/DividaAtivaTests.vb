@@ -304,8 +304,8 @@ Public Class DividaAtivaTests
 
     ' Inscription of chosen debts (FrmLivroDividaParametro) and the change of their book and page
     ' on a certificate (FrmExecucao_LivroFolha), and the book exported to text: each debt's line
-    ' holds its own taxes only, though the debt before it had more. The screen asks again for a
-    ' year that is not a number.
+    ' holds its own taxes and location only, though the debt before it had more. The screen asks
+    ' again for a year that is not a number.
     <Fact>
     Public Sub InscriptionByParametersPageUpdateAndExport()
         Incluir(91902, 919299, 2077, 8, 1, 100D, 3, 20D)
@@ -325,6 +325,7 @@ Public Class DividaAtivaTests
         Assert.Equal(5, CInt(Financeiro(919300, "livro_numero")))
 
         Dim livro = Path.Combine(Application.StartupPath, "LivroDivida20775.txt")
+        Exec("insert into tb_logradouro (codigo, tipo, nome) values (91929, 'RUA', 'RUA DO LIVRO'); insert into tb_cadastro_iptu (exercicio, cadastro, codigo_logradouro) values (2077, 919299, 91929)")
         Try
             Dim tx As New dbExportaLivroDividaTxt
             Assert.Equal(2, CInt(tx.ContarLivro(2077, 5)))
@@ -336,8 +337,12 @@ Public Class DividaAtivaTests
             Dim livre = "00000" & Space(50) & New String("0"c, 15)
             Assert.Equal("00003" & "EXPEDIENTE".PadRight(50) & "000000000002000", linhas(0).Substring(793, 70))
             Assert.Equal("00001" & "IMPOSTO PREDIAL".PadRight(50) & "000000000004000" & String.Concat(Enumerable.Repeat(livre, 9)), linhas(1).Substring(723, 700))
+            ' The location, last, is the debt's own: none for a property with no record.
+            Assert.StartsWith("91929-RUA DO LIVRO", linhas(0).Substring(1423))
+            Assert.Equal(Space(200), linhas(1).Substring(1423))
         Finally
             File.Delete(livro)
+            Exec("delete from tb_logradouro where codigo = 91929; delete from tb_cadastro_iptu where cadastro = 919299")
         End Try
 
         NovaCertidao(919310)
