@@ -321,7 +321,7 @@ Public Class FrmViaRapida_ConsultaEmpresas
         Else
             '3-ALTERAR CADASTRO FISCAL
             idsoc = objViaRapida.AtualizarCadastroFiscal(cadastro, contribuinte, Empresa.NomeEmpresa, Empresa.NomeEmpresa, "J - Jurídica", Empresa.Cpnj, logradouro, Empresa.Numero, Empresa.Bairro, Empresa.Complemento, cidade, UF, Empresa.Cep, Empresa.DDD1 & Empresa.Telefone1, Empresa.DDD2 & Empresa.Telefone2, Empresa.AreaEstabelecimento, atividadeInicial, atividadeSecundaria, "N", Date.Now, CadSis.WkCodUsuario, Nothing)
-            idsoc = objViaRapida.InserirLog(Date.Now, cadastro, contribuinte, Empresa.Cpnj, "ALTERAÇÃO", "")
+            objViaRapida.InserirLog(Date.Now, cadastro, contribuinte, Empresa.Cpnj, "ALTERAÇÃO", "")
         End If
 
         If idsoc > 0 Then

@@ -427,7 +427,7 @@ Public Class FrmViaRapida_ConsultaEmpresas_RedeSim
                 problemas = objViaRapida.AtualizarCadastroFiscal(cadastro, contribuinte, Empresa.RazaoSocial, Empresa.RazaoSocial, "J - Jurídica", Empresa.CNPJ, logradouro, enderecoViabilidade.Numero, enderecoViabilidade.Bairro, complemento, cidade, UF, enderecoViabilidade.CEP, Empresa.Solicitante.Telefone, "", 0D, cnae_principal, cnae_secundario, "N", Date.Now, CadSis.WkCodUsuario, simplesNacional)
             End If
             'Inserindo log da atualização do cadastro fiscal
-            problemas = objViaRapida.InserirLog(Date.Now, cadastro, contribuinte, Empresa.CNPJ, "ALTERAÇÃO", "")
+            objViaRapida.InserirLog(Date.Now, cadastro, contribuinte, Empresa.CNPJ, "ALTERAÇÃO", "")
         End If
 
         'Se o cadastro fiscal foi inserido com sucesso. Vai inserir os cnaes:
