@@ -245,7 +245,7 @@ Public Class dbExpotacaTSE
 
                 da.Fill(dt)
                 For Each dr As DataRow In dt.Tables(0).Rows
-                    wCpfCnpj = dr("PrestadorCpfCnpj").ToString
+                    wCpfCnpj = dr("TomadorCpfCnpj").ToString
                     If ConsultaCandidato(wCpfCnpj) > 0 Then
                         ' The header is inserted on the first matching note only, so a period with
                         ' no candidate notes stores no header and writes no file. From then on
@@ -255,7 +255,7 @@ Public Class dbExpotacaTSE
                         End If
                         ' 14 characters means a CNPJ (J); any other length is treated as a CPF
                         ' (F).
-                        If Len(wCpfCnpj) = 14 Then
+                        If Len(dr("PrestadorCpfCnpj").ToString) = 14 Then
                             tipo_pessoa = "J"
                         Else
                             tipo_pessoa = "F"

@@ -47,8 +47,10 @@ Public Class RelatoriosTests
         "DELETE FROM tmp_conferencia_rubricas WHERE exercicio = 2041",
         "DELETE FROM tb_tse_prestador WHERE exercicio = 2041",
         "DELETE FROM tb_tse_permissionarios WHERE id_header IN (SELECT id FROM tb_tse_header WHERE cnpj = '12345678000190')",
+        "DELETE FROM tb_tse_notasemitidas WHERE id IN (SELECT id FROM tb_tse_header WHERE cnpj = '12345678000190')",
         "DELETE FROM tb_tse_header WHERE cnpj = '12345678000190'",
-        "DELETE FROM tb_cadastro_fiscal WHERE cadastro = 990001",
+        "DELETE FROM nfs_nota WHERE NumeroNfs = 99077",
+        "DELETE FROM tb_cadastro_fiscal WHERE cadastro IN (990001, 990002)",
         "DELETE FROM tb_empresa WHERE exercicio_corrente = 2041",
         "DELETE FROM tb_resumo_exportacao_det WHERE id_resumo_exportacao IN (SELECT id FROM tb_resumo_exportacao WHERE data_credito BETWEEN '2041-01-01' AND '2041-12-31')",
         "DELETE FROM tb_resumo_exportacao WHERE data_credito BETWEEN '2041-01-01' AND '2041-12-31'",
@@ -474,7 +476,8 @@ Public Class RelatoriosTests
     End Sub
 
     ' Permit holders opened in the batch's period go to a fixed-width file: header (entity, batch),
-    ' one 232-character line each, and a trailer with the count and the details' CRC-32.
+    ' one 232-character line each, and a trailer with the count and the details' CRC-32. Notes of
+    ' the period issued to a candidate go to the notes file with the candidate as their recipient.
     <Fact>
     Public Sub PermitHoldersOfTheBatchPeriodExportToTheCourtFile()
         Exec("INSERT INTO tb_empresa (codigo, nome, cnpj, uf, exercicio_corrente) VALUES (1, 'PREFEITURA TESTE', '12345678000190', 35, 2041)",
@@ -494,6 +497,13 @@ Public Class RelatoriosTests
         Assert.StartsWith("2F00052998224725JOAO PERMISSIONARIO", linhas(1))
         Assert.Equal("0108202631122041AMBULANTE", linhas(1).Substring(116, 25))
         Assert.Matches("^9000000001[0-9A-F]{1,8} +$", linhas(2))
+        Exec("INSERT INTO tb_tse_prestador (registro, tipo, cnpj, nome, exercicio) VALUES (2, '01', '11222333000181', 'PARTIDO TESTE', 2041)",
+             "INSERT INTO tb_cadastro_fiscal (cadastro, razaosocial, cpfcnpj) VALUES (990002, 'GRAFICA TESTE', '99888777000166')",
+             "INSERT INTO nfs_nota (NumeroNfs, PrestadorCpfCnpj, TomadorCpfCnpj, TomadorEnderecoUF, DataEmissaoNfs, ValorServicos) VALUES (99077, '99888777000166', '11222333000181', 'SP', '2026-08-10', 1234.56)")
+        File.Delete(arquivo)
+        f.RaNotas.Checked = True
+        Assert.Equal({"Arquivo Gerado com sucesso!"}, Executar(Sub() f.BtConsulta.PerformClick(), arquivo))
+        Assert.StartsWith("2SP11222333000181J99888777000166SERV0110082026   000000000099077A00000000000000000000000000123456", File.ReadAllLines(arquivo)(1))
         File.Delete(arquivo)
     End Sub
 
