@@ -362,12 +362,13 @@ Public Class dbExpotacaTSE
                         If wContMov = 0 Then
                             wContMov = GravaDadosHeader(wCpfCnpj, "ATSENFE")
                         End If
-                        If Len(wCpfCnpj) = 14 Then
+                        If Len(dr("cpfcnpj").ToString) = 14 Then
                             tipo_pessoa = "J"
                         Else
                             tipo_pessoa = "F"
                         End If
-                        ' Here the candidate lookup uses the recipient document, cpfcnpjdest.
+                        ' Here the candidate lookup uses the recipient document, cpfcnpjdest; the
+                        ' issuer type, as in ConsultaNova, the issuer's.
                         GravaDadosDetalhe(dr("estado").ToString, wCpfCnpj, tipo_pessoa, dr("cpfcnpj").ToString, dr("codigonf").ToString, CDec(dr("valordocumento").ToString), CDate(dr("dataemissao").ToString), dr("datacancelamento").ToString, wContMov)
                     End If
                     My.Application.DoEvents()
