@@ -754,8 +754,8 @@ Public Class dbImpressao_Agua
         Dim lista As New ArrayList
 
         ' SET LANGUAGE makes datename return Portuguese month names for the printed labels. Each
-        ' reading's date is built as day 1 of its exercicio and mes. The rows are sorted only by
-        ' exercicio, newest year first.
+        ' reading's date is built as day 1 of its exercicio and mes. The rows are sorted by
+        ' exercicio and mes, newest first.
         cmdText = "SET LANGUAGE Portuguese " +
         "SELECT TOP 13 " +
         "datename(MONTH, " +
@@ -767,7 +767,7 @@ Public Class dbImpressao_Agua
         "CONVERT(VARCHAR (10),1),101) AS DATE)" +
         " < CAST(CONVERT(datetime,CONVERT(VARCHAR (10)," & ano & ") + '-' + " +
         "CONVERT(VARCHAR (10)," & mes & ") + '-' + CONVERT (VARCHAR (10),1),101) AS DATE) " +
-        "ORDER BY exercicio DESC"
+        "ORDER BY exercicio DESC, mes DESC"
 
         Try
             Dim da_existe As New SqlClient.SqlDataAdapter(cmdText, conn)

@@ -1000,7 +1000,7 @@ Public Class dbImpressao_Agua
             Dim sql As String = "SET LANGUAGE Portuguese SELECT TOP 13 datename(MONTH, CAST(CONVERT(datetime,CONVERT(VARCHAR (10),tb_cadleitura_agua.exercicio) + '-' + CONVERT(VARCHAR (10),tb_cadleitura_agua.mes) + '-' + CONVERT(VARCHAR (10),1),101) AS DATE)) + '/' + CAST(tb_cadleitura_agua.exercicio AS VARCHAR (4)) AS descricao," & _
             "tb_cadleitura_agua.consumo FROM tb_cadleitura_agua WHERE cadastro=" & seqsistema & " AND CAST(CONVERT(datetime, CONVERT(VARCHAR (10),tb_cadleitura_agua.exercicio) + '-' + CONVERT(VARCHAR (10),tb_cadleitura_agua.mes) + '-' + CONVERT(VARCHAR (10),1),101) AS DATE) " & _
             "< CAST(CONVERT(datetime,CONVERT(VARCHAR (10)," & ano & ") + '-' + CONVERT(VARCHAR (10)," & mes & ") + '-' + CONVERT (VARCHAR (10),1),101) AS DATE) " & _
-            "ORDER BY exercicio DESC"
+            "ORDER BY exercicio DESC, mes DESC"
 
             Dim da As New SqlDataAdapter(sql, conn)
 
