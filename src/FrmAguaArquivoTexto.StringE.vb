@@ -187,9 +187,8 @@ Partial Public Class FrmAguaArquivoTexto
                     txtMes.Text, 1, 0, 0, 0, wvencimento, nossonumeros)
 
                 Dim wcodigobarras As String = ""
-                ' Builds yyyyMMdd from the form's due-date text, so "05/03/2024" gives "20240305".
-                ' This uses the form date, not the per-connection due date.
-                wcodigobarras = Mid(txtVencimento.Text, 7, 4) & Mid(txtVencimento.Text, 4, 2) & Mid(txtVencimento.Text, 1, 2)
+                ' Builds yyyyMMdd from the due date registered above, so 05/03/2024 gives "20240305".
+                wcodigobarras = wvencimento.ToString("yyyyMMdd")
 
                 'nao imprimir a parcela caso tenha ocorrido erro na montagem do nosso numero
                 If wnossonumero <> "Erro" Then
@@ -456,7 +455,7 @@ Partial Public Class FrmAguaArquivoTexto
 
                 str += nossonumeros.ToString().PadLeft(20, "0") 'Nosso numero
                 str += c_barras.PadRight(50, " ")
-                str += txtVencimento.Value.ToString("dd/MM/yyyy").PadRight(10, " ")  'Data Vencimento Usu
+                str += wvencimento.ToString("dd/MM/yyyy").PadRight(10, " ")  'Data Vencimento Usu
 
                 ' This is written without padding: 7 characters for a 4-digit year.
                 str += txtMes.Text.PadLeft(2, "0") & "/" & txtExercicio.Text ' Mes Referencia

@@ -26,7 +26,7 @@ Public Class AguaFaturamentoTests
         CadSis.WkCodUsuario = 1
         CadSis.WkCodFirma = 1
         CadSis.wk_caminho_rel = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "Relatorios"))
-        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro between 980001 and 980009; delete from tb_cadleitura_agua where exercicio = 2095;" &
+        DatabaseFixture.Scalar("delete from tb_cadlig_agua where cadastro between 980001 and 980009; delete from tb_cadleitura_agua where exercicio = 2095 or cadastro between 980001 and 980009;" &
             " delete from tb_calculo_agua where exercicio = 2095; delete from tb_cadastro_financeiro where sistema = 1 and ano = 2095;" &
             " delete from tb_cadastro_financeiro_seq where sistema = 1 and ano = 2095;" &
             " delete from tb_contribuinte where codigo in (9801, 9802); delete from tb_logradouro where codigo in (9801, 9802);" &
@@ -495,6 +495,10 @@ Public Class AguaFaturamentoTests
     ' bills with their reading, values and consumption history.
     <Fact>
     Public Sub MonthBillsArePrinted()
+        For m = 1 To 12
+            Call New dbCadLeitura_Agua().Gravar(2094, m, 980003, New Date(2094, m, 10), m, 10 + m, 0, 0, 0, 30, "", 0)
+        Next
+        Leitura(980003, 1, 280, 30)
         Leitura(980003, 2, 300, 20)
         MesCalculado()
         Dim tipo = TipoArrecadacao("981", "9801")
@@ -517,6 +521,9 @@ Public Class AguaFaturamentoTests
         Assert.Contains("Ligação: 980003 - Carla Cisterna", texto)
         Assert.Contains("TOTAL A PAGAR: 182,50", texto)
         Assert.Contains("fevereiro/2095 20", texto)
+        ' Of 14 earlier readings the history keeps the latest, not the first of 2094.
+        Assert.Contains("dezembro/2094 22", texto)
+        Assert.DoesNotContain("janeiro/2094", texto)
     End Sub
 
     ' Geração de arquivo de impressão: the month's posted bills become a batch with their bar codes
@@ -646,7 +653,8 @@ Public Class AguaFaturamentoTests
     <Fact>
     Public Sub HandheldFileInTheOtherLayout()
         DatabaseFixture.Scalar("delete from tb_leiturista_agua where codigo = 98; insert into tb_leiturista_agua (codigo, nome) values (98, 'Leitor Dois');" &
-            " delete from tb_agua_categoria where codigo = 0; insert into tb_agua_categoria (codigo, descricao) values (0, 'Residencial')")
+            " delete from tb_agua_categoria where codigo = 0; insert into tb_agua_categoria (codigo, descricao) values (0, 'Residencial');" &
+            " delete from tb_nossonumero where ano = 2095; update tb_cadlig_agua set vencimento_opc = 20 where cadastro = 980002")
         Dim tipo = TipoArrecadacao("983", "9803")
         Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "agua2_jtdr")
         If IO.Directory.Exists(pasta) Then IO.Directory.Delete(pasta, True)
@@ -657,12 +665,18 @@ Public Class AguaFaturamentoTests
         f.txtCaminho.Text = pasta
         f.txtExercicio.Text = "2095"
         f.txtMes.Text = "5"
+        f.txtVencimento.Value = New Date(2095, 6, 10)
         f.CmbLeiturista.SelectedValue = 98
         f.chkSequenciaEntrega.Checked = True
         Assert.Contains("Final Da Operação!", Caixas(Sub() f.btnGerar.PerformClick()))
         f.Close()
         Dim linhas = IO.File.ReadAllLines(IO.Directory.GetFiles(pasta, "*.txt").Single())
         Assert.Equal(3, linhas.Count(Function(l) l.StartsWith("E") AndAlso l.Contains("98000")))
+        ' A connection with its own due day (20) shows and bar-codes the due date registered for its bill.
+        Dim nn = N("select nossonumero from tb_nossonumero where seqsistema = 980002 and mes = 5 and vencimento = '2095-06-20'")
+        Dim e2 = linhas.Single(Function(l) l.StartsWith("E000980002"))
+        Assert.Contains("20950620" & nn.ToString.PadLeft(17, "0"c), e2)
+        Assert.DoesNotContain("10/06/2095", e2)
         ' Firm 13 by street and number, narrowed by a delivery-sequence range.
         DatabaseFixture.Scalar("update tb_cadlig_agua set sequencia_entrega = sequencia where cadastro between 980001 and 980003")
         CadSis.WkCodFirma = 13
