@@ -514,13 +514,12 @@ Public Class dbNotaFiscalDeclaracao
                 End If
                 '----------------------------------------------------------------------------------------------------------
             Catch ex As Exception
-
+                conn.Close()
+                Throw
             End Try
 
             conn.Close()
 
-            ' If the fill failed, the grid is still bound to the empty prebuilt table, so every
-            ' column index below still exists.
             consultaGridControl.DataSource = Ds
             ' DataTable.ToString returns the table name, so the member is "Table".
             consultaGridControl.DataMember = Ds.Tables(0).ToString

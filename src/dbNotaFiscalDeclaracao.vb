@@ -614,13 +614,13 @@ Public Class dbNotaFiscalDeclaracao
                 End If
 
             Catch ex As Exception
-
+                Throw
             Finally
                 conn.Close()
             End Try
 
-            ' The grid is bound even when the inner handler swallowed a Fill error, so the user
-            ' then sees an empty or partial table.
+            ' A Fill error goes on to the outer handler, which reports it instead of binding
+            ' an empty or partial table.
             consultaGridControl.DataSource = ds
             ' DataTable.ToString returns the table name, so the grid binds to "Table".
             consultaGridControl.DataMember = ds.Tables(0).ToString

@@ -38,6 +38,14 @@ Partial Public Class NotaEletronicaTests
         Assert.Empty(Caixas(Sub() f.buscarButton.PerformClick()))
         Assert.Equal("Total de notas emitidas: 3", f.totalEmitidasLabel.Text)
         Assert.Equal("Total ISS: R$4,00", f.totalISSLabel.Text)
+        ' A search the server does not answer is reported, not shown as an empty period.
+        Dim texto = CadSis.conn.ConnectionString
+        Try
+            CadSis.conn.ConnectionString = "Data Source=127.0.0.1,1;Connect Timeout=2;User ID=sa;Password=testes"
+            Assert.Equal({"Não foi possível realizar a consulta."}, Caixas(Sub() f.buscarButton.PerformClick()))
+        Finally
+            CadSis.conn.ConnectionString = texto
+        End Try
     End Sub
 
     ' Consulta Escrituração, status Pago: a note paid through two slips shows its item once, and
