@@ -211,6 +211,8 @@ Public Class dbNotaEletronica_Incorporacao
                                 regime = cpfcnpj
                             End If
                         End If
+                    Else
+                        Continue For
                     End If
                     Dim cmd1 As MySqlCommand
                     cmd1 = New MySqlCommand("", conn_internet)
