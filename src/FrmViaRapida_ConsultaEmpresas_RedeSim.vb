@@ -520,7 +520,8 @@ Public Class FrmViaRapida_ConsultaEmpresas_RedeSim
 
     Private Sub gvCnaes_MasterRowEmpty(sender As Object, e As MasterRowEmptyEventArgs)
         Dim view As GridView = gvProcotolo
-        Dim Empresas = view.GetRow(e.RowHandle)
+        ' e.RowHandle is the address row; the company is the master row that shows it.
+        Dim Empresas = view.GetRow(view.FocusedRowHandle)
 
         If Not IsNothing(Empresas.CNPJ) Then
             If Not IsNothing(Empresas.Estabelecimento.Cnaes) Then
@@ -535,7 +536,8 @@ Public Class FrmViaRapida_ConsultaEmpresas_RedeSim
 
     Private Sub gvEnderecosViabilidade_MasterRowGetChildList(sender As Object, e As MasterRowGetChildListEventArgs) Handles gvEnderecosViabilidade.MasterRowGetChildList
         Dim view As GridView = gvProcotolo
-        Dim Empresas = view.GetRow(e.RowHandle)
+        ' e.RowHandle is the address row; the company is the master row that shows it.
+        Dim Empresas = view.GetRow(view.FocusedRowHandle)
 
         If Not IsNothing(Empresas.CNPJ) Then
             If Not IsNothing(Empresas.Estabelecimento.Cnaes) Then

@@ -392,8 +392,8 @@ Public Class ViaRapidaTests
             .NaturezaJuridica = New JucespViabilidade.Item With {.Codigo = "2062", .Descricao = "Sociedade Empresária Limitada"}, .Enquadramento = New JucespViabilidade.Item With {.Codigo = "2"},
             .Socios = {New JucespViabilidade.Socio With {.Nome = "Ana Souza", .Identificacao = 11144477735, .TipoIdentificacao = 1}},
             .Estabelecimento = New JucespViabilidade.Estabelecimento With {.InformacoesImovel = {},
-                .EnderecosViabilidade = {New JucespViabilidade.EnderecoViabilidade With {.TipoLogradouro = New JucespViabilidade.Item With {.Descricao = "Rua"}, .Logradouro = "das Palmeiras", .Numero = "45",
-                    .Complementos = {}, .Bairro = "Centro", .CEP = "13010000", .Municipio = New JucespViabilidade.Item With {.Descricao = "Campinas"}, .UF = "SP"}},
+                .EnderecosViabilidade = Enumerable.Repeat(New JucespViabilidade.EnderecoViabilidade With {.TipoLogradouro = New JucespViabilidade.Item With {.Descricao = "Rua"}, .Logradouro = "das Palmeiras", .Numero = "45",
+                    .Complementos = {}, .Bairro = "Centro", .CEP = "13010000", .Municipio = New JucespViabilidade.Item With {.Descricao = "Campinas"}, .UF = "SP"}, 2).ToArray(),
                 .Cnaes = {New JucespViabilidade.Cnae With {.Codigo = 4712100, .Descricao = "Comércio varejista", .Principal = True}}}})
         Dim f As New FrmViaRapida_ConsultaEmpresas_RedeSim
         f.Show()
@@ -402,6 +402,9 @@ Public Class ViaRapidaTests
             f.txtNumeroProtocolo.Text = protocolo
             Assert.Empty(Mensagens(Sub() f.btnConsultar.PerformClick()))
             Assert.Equal("Gama Comércio Ltda", DirectCast(f.gvProcotolo.GetRow(0), JucespViabilidade.ConsultarDadosProtocoloViabilidadeOut).RazaoSocial)
+            ' The second address of the company shows the company's CNAE.
+            f.gvEnderecosViabilidade.FocusedRowHandle = 1
+            Assert.Equal(1, f.gvCnaes.RowCount)
             Clicar(f.GridProtocolos, 0, Tabela(f.GridProtocolos).Columns.OfType(Of DataGridViewCheckBoxColumn)().First(Function(c) c.HeaderText = "").Index)
             Assert.Equal({"Ja existe um cadastro fiscal para o CNPJ " & Cnpj & ". Deseja atualizar?"}, Mensagens(Sub() f.btnImportar.PerformClick()).ToArray())
             Assert.Equal(919192, CInt(DatabaseFixture.Scalar("select cadastro from tb_socios where sistema = 3 and exercicio = 2091")))
