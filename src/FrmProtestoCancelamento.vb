@@ -128,8 +128,7 @@ Public Class FrmProtestoCancelamento
                         ' every header, detail, trailer and log row of this batch.
                         wSequencia = objProtesto.GravarCancelamento(TxtData.Value.Date, wCompensacao, txtQtdeSelecionada.Text, wTipo)
 
-                        GerarArquivoCancelamento(TxtData.Value.Date, txtQtdeSelecionada.Text, wCompensacao, wSequencia)
-                        btLimpar.PerformClick()
+                        If GerarArquivoCancelamento(TxtData.Value.Date, txtQtdeSelecionada.Text, wCompensacao, wSequencia) Then btLimpar.PerformClick()
                     Else
                         MsgBox("Por favor, selecione o tipo de cancelamento de todos os registros selecionados", MsgBoxStyle.Critical)
                     End If
@@ -173,8 +172,7 @@ Public Class FrmProtestoCancelamento
                 If existeRegistroSelecionado > 0 Then
                     wSequencia = objProtesto.GravarDesistencia(TxtData.Value.Date, wCompensacao, txtQtdeSelecionada.Text, wTipo)
 
-                    GerarArquivoDesistencia(TxtData.Value.Date, txtQtdeSelecionada.Text, wCompensacao, wSequencia, wTipo)
-                    btLimpar.PerformClick()
+                    If GerarArquivoDesistencia(TxtData.Value.Date, txtQtdeSelecionada.Text, wCompensacao, wSequencia, wTipo) Then btLimpar.PerformClick()
                 Else
                     MsgBox("Por favor, selecione ao menos 1 registro.", MsgBoxStyle.Critical)
                 End If
@@ -185,7 +183,7 @@ Public Class FrmProtestoCancelamento
         End If
     End Sub
 
-    Private Sub GerarArquivoCancelamento(data As Date, totalCancelamento As Integer, codigoBP As String, sequencia As Integer)
+    Private Function GerarArquivoCancelamento(data As Date, totalCancelamento As Integer, codigoBP As String, sequencia As Integer) As Boolean
         ''nome do arquivo
         Dim NomeArquivo As String = "CP" & codigoBP & Mid(Now.ToString("ddMMyyyy"), 1, 4) & "." & Mid(Now.ToString("ddMMyyyy"), 7, 2) & sequencia
 
@@ -306,9 +304,12 @@ Public Class FrmProtestoCancelamento
             'FimEsperar------------------------------------------
 
             MsgBox("Arquivo de Cancelamento Gerado")
+            GerarArquivoCancelamento = True
+        Else
+            ExcluirLote(sequencia)
         End If
-    End Sub
-    Private Sub GerarArquivoDesistencia(data As Date, totalDesistencias As Integer, codigoBP As String, sequencia As Integer, WTIPO As String)
+    End Function
+    Private Function GerarArquivoDesistencia(data As Date, totalDesistencias As Integer, codigoBP As String, sequencia As Integer, WTIPO As String) As Boolean
         Dim NomeArquivo As String = ""
         If WTIPO = "D" Then
             NomeArquivo = "DP" & codigoBP & Mid(Now.ToString("ddMMyyyy"), 1, 4) & "." & Mid(Now.ToString("ddMMyyyy"), 7, 2) & sequencia
@@ -436,7 +437,20 @@ Public Class FrmProtestoCancelamento
             'FimEsperar------------------------------------------
 
             MsgBox("Arquivo de Desistência Gerado")
+            GerarArquivoDesistencia = True
+        Else
+            ExcluirLote(sequencia)
         End If
+    End Function
+    ''' <summary>
+    ''' With the save dialog cancelled no file is written: the batch recorded for its name is dropped.
+    ''' </summary>
+    Private Sub ExcluirLote(sequencia As Integer)
+        Dim cmd As New SqlClient.SqlCommand("DELETE FROM tb_protesto_cancelamento_desis WHERE id = @id", CadSis.conn)
+        cmd.Parameters.AddWithValue("@id", sequencia)
+        If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
+        cmd.ExecuteNonQuery()
+        CadSis.conn.Close()
     End Sub
     ''' <summary>
     ''' Header record: type 0, the code exactly as stored with no padding, the name padded to 45,

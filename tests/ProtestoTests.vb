@@ -196,6 +196,11 @@ Public Class ProtestoTests
                 f.TxtExercicio.Text = CStr(Today.Year)
                 f.btConsultar.PerformClick()
                 Marcar(f.GridItens, "certidao", "702")
+                ' The save dialog cancelled: no batch is kept and the ticked title stays.
+                Dim lotes = DatabaseFixture.Scalar("select count(*) from tb_protesto_cancelamento_desis")
+                Caixas(Sub() f.btnDesistencia.PerformClick(), Sub(d) Todos(d).OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick())
+                Assert.Equal(lotes, DatabaseFixture.Scalar("select count(*) from tb_protesto_cancelamento_desis"))
+                Assert.Equal("1", f.txtQtdeSelecionada.Text)
                 Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "prot_desistencia.txt")
                 Assert.Equal({"Arquivo de Desistência Gerado"}, Caixas(Sub() f.btnDesistencia.PerformClick(), Salvar("DP999", arquivo)))
                 f.Close()
