@@ -48,9 +48,9 @@ Partial Public Class dbCalculoIptu
             Dim WVenalCalculado As Decimal = 0
             Dim WAliquota As Decimal = 0
             ' These land-share values are declared once for the whole run and are not reset per
-            ' property or per item. Only the tipo 3 and edificacao_terreno branches assign
-            ' WFracaoTerrPermanentev1, so any later item that reads it sees whatever those
-            ' branches last left.
+            ' item; v1 is reset per property. Only the tipo 3 and edificacao_terreno branches
+            ' assign WFracaoTerrPermanentev1, so any later item of the property that reads it sees
+            ' whatever those branches last left.
             Dim WFracaoTerrPermanentev1 As Decimal = 0
             Dim WFracaoTerrPermanentev2 As Decimal = 0
             Dim WCalc_vlrreferencia As String = ""
@@ -151,6 +151,7 @@ Partial Public Class dbCalculoIptu
                 My.Application.DoEvents()
                 inscricao = ""
                 WCorrecao = ""
+                WFracaoTerrPermanentev1 = 0
                 ' xcadastro is a Double converted implicitly from the text of the cadastro column.
                 ' It is the key passed to every lookup, inconsistency record and save for this
                 ' property.
@@ -525,7 +526,8 @@ Partial Public Class dbCalculoIptu
                                 WVenalCalculado = Math.Round(WVenalCalculado - ((WVenalCalculado * WValorDesconto) / 100), 2)
                             End If
 
-                            ' The amount adds WFracaoTerrPermanentev1 as it currently stands.
+                            ' The amount adds WFracaoTerrPermanentev1 as this property's earlier
+                            ' items left it.
                             ' Setting WCorrecao to "S" is what the WkCodFirma 62 checks read later
                             ' in this property.
                             WAliquota = Math.Round((WFracaoTerrPermanentev1 + WVenalCalculado) * valortabela / 100, 2)

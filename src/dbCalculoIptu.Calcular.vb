@@ -114,6 +114,7 @@ Partial Public Class dbCalculoIptu
                 My.Application.DoEvents()
                 InscricaoP = ""
                 wvalorpredial = ""
+                Wvfb = 0
 
                 Cadastroi = drw("cadastro").ToString
                 FrmCalculoIptu.lblcalculo.Visible = True
@@ -306,8 +307,8 @@ Partial Public Class dbCalculoIptu
 
                 ' Wvalor, Wvfb, Wvfp, fracao, testada and testada_taxa are not
                 ' reset for each item, so a later item reads what an earlier item of this
-                ' property, or the previous property, left in them. Because of this, the order of
-                ' the items in the list affects the result.
+                ' property, or the previous property (Wvfb is reset per property), left in them.
+                ' Because of this, the order of the items in the list affects the result.
                 For Each drw1 As DataRow In DsSqlCalculo2.Tables(0).Rows
                     Dim WValorReferencia As String = ""
                     Wvalorv = 0
@@ -411,8 +412,7 @@ Partial Public Class dbCalculoIptu
                             End If
 
                             ' Wvfb is not set in this block; it holds whatever the tipo 3 or
-                            ' edificacao_terreno branch last stored, possibly for an earlier
-                            ' property.
+                            ' edificacao_terreno branch last stored for this property, or 0.
                             Wvalorv = Math.Round((((Wvfb + Wvalor) * WvalorR) / 100), 2)
                             wvalorpredial = "S"
                         Else

@@ -183,6 +183,17 @@ Public Class IptuCalculoTests
         Assert.Equal("1:100.00 1:400.00 2:30.00 99:5.00", Calculado(810002))
     End Sub
 
+    ' A building item by m² (code 11) takes no land share that another property's item left:
+    ' built like 810002, 810001 and 810002 pay the same 80 m² x 500 at 1%.
+    <Fact>
+    Public Sub BuildingItemTakesNoLandShareOfAnotherProperty()
+        Exec("update tb_itens_iptu set tabela_calculo = '11' where exercicio = 2081 and item = 'edificacao'; update tb_cadastro_iptu set edificacao = 80 where exercicio = 2081 and cadastro = 810001; " &
+             "insert into tb_itens_iptu (exercicio, tributo, tipo, item, tabela_calculo, valor, valor_predial, ufm) values (2081, 2, 1, 'edificacao_terreno', '2 ', 0, 1, 'N')")
+        Call New dbCalculoIptu().Calcular(2081, "810001", 5D, "810002")
+        Assert.StartsWith("1:120.00 1:400.00", Calculado(810001))
+        Assert.StartsWith("1:100.00 1:400.00", Calculado(810002))
+    End Sub
+
     ' An exemption code with no exemption type clears no item.
     <Fact>
     Public Sub ExemptionCodeWithoutATypeClearsNoItem()
