@@ -320,7 +320,7 @@ Public Class FrmEncerramentoMovimento
                                             RetBoleto1.Seqsistema = prestador("Cadastro")
                                             Dim boleto = obj.GravarBoleto(RetBoleto1)
 
-                                            Dim livro2 As New NfsLivroFiscal(obj.GerarCodigoRastreamento(dbEncerramentoMovimento.CertidaoTipo.Livro_Fiscal), prestador("CpfCnpj"), ano.ToString, mes.ToString, 1, Date.Now, "", Nothing, "", Nothing, boleto)
+                                            Dim livro2 As New NfsLivroFiscal(obj.GerarCodigoRastreamento(dbEncerramentoMovimento.CertidaoTipo.Livro_Fiscal), prestador("CpfCnpj"), ano.ToString, mes.ToString, 1, Date.Now, "", Nothing, "", boleto, Nothing)
                                             Dim retLivro = obj.GravarLivro(livro2, nota)
 
                                             ' A failed book removes the receivable and, if it was
