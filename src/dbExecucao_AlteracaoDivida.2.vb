@@ -492,12 +492,12 @@ Public Class dbExecucao_AlteracaoDivida
         End Try
 
     End Function
-    Public Function BuscaDebitoExecucaoDet(ByVal exercicio As Integer, ByVal numero_certidao As Double, ByVal id_execucao As Integer, ByVal vencimento As Date, ByVal parcela As Integer, ByVal mes As Integer, ByVal ano As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal contribuinte As Integer)
+    Public Function BuscaDebitoExecucaoDet(ByVal exercicio As Integer, ByVal numero_certidao As Double, ByVal id_execucao As Integer, ByVal vencimento As Date, ByVal parcela As Integer, ByVal mes As Integer, ByVal ano As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal contribuinte As Integer, ByVal sistema As Integer, ByVal seqsistema As Double)
         Try
             Dim wsql As New DataTable
-            ' Besides the installment key, a row must also match the due date and the
-            ' contribuinte.
-            Dim sql As New SqlClient.SqlDataAdapter("SELECT dt.correcao,dt.multa,dt.juros,dt.valor_sugerido FROM tb_execucao_debitos_det dt WHERE dt.ano_certidao=@ano_certidao AND dt.numero_certidao=@numero_certidao AND dt.id_execucao=@id_execucao AND ano = @ano AND mes = @mes AND parcela = @parcela AND cddivida = @cddivida AND cdsubdivida = @cdsubdivida AND vencimento = @vencimento AND contribuinte = @contribuinte ORDER BY dt.vencimento DESC", conn)
+            ' Besides the installment key with its sistema and seqsistema, a row must also match
+            ' the due date and the contribuinte.
+            Dim sql As New SqlClient.SqlDataAdapter("SELECT dt.correcao,dt.multa,dt.juros,dt.valor_sugerido FROM tb_execucao_debitos_det dt WHERE dt.ano_certidao=@ano_certidao AND dt.numero_certidao=@numero_certidao AND dt.id_execucao=@id_execucao AND ano = @ano AND mes = @mes AND parcela = @parcela AND cddivida = @cddivida AND cdsubdivida = @cdsubdivida AND vencimento = @vencimento AND contribuinte = @contribuinte AND sistema = @sistema AND seqsistema = @seqsistema ORDER BY dt.vencimento DESC", conn)
             sql.SelectCommand.Parameters.Add("@ano_certidao", SqlDbType.Int).Value = exercicio
             sql.SelectCommand.Parameters.Add("@numero_certidao", SqlDbType.BigInt).Value = numero_certidao
             sql.SelectCommand.Parameters.Add("@id_execucao", SqlDbType.BigInt).Value = id_execucao
@@ -509,6 +509,8 @@ Public Class dbExecucao_AlteracaoDivida
             sql.SelectCommand.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
             sql.SelectCommand.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             sql.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
+            sql.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
+            sql.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
             sql.Fill(wsql)
             Return wsql
         Catch ex As Exception
@@ -747,7 +749,7 @@ Public Class dbExecucao_AlteracaoDivida
             ' detail row at call time, not from the matching parameters. If this is called before
             ' AlterarDebitoDet, the log holds the previous amounts; if called after, it holds the
             ' new ones.
-            Dim dtDebitoExecDet As DataTable = BuscaDebitoExecucaoDet(ano_certidao, numero_certidao, CInt(id_execucao), vencimento, parcela, mes, ano, cddivida, cdsubdivida, contribuinte)
+            Dim dtDebitoExecDet As DataTable = BuscaDebitoExecucaoDet(ano_certidao, numero_certidao, CInt(id_execucao), vencimento, parcela, mes, ano, cddivida, cdsubdivida, contribuinte, sistema, seqsistema)
             ' If no detail row matches, or the lookup failed and returned a MsgBoxResult, this
             ' line throws and control goes to the Catch, which reverts the header.
             Dim oDR As DataRow = dtDebitoExecDet.Rows(0)

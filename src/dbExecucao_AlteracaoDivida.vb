@@ -475,14 +475,13 @@ Public Class dbExecucao_AlteracaoDivida
         End Try
     End Function
     'Busca Valores
-    Public Function BuscaDebitoExecucaoDet(ByVal exercicio As Integer, ByVal numero_certidao As Double, ByVal id_execucao As Integer, ByVal vencimento As Date, ByVal parcela As Integer, ByVal mes As Integer, ByVal ano As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal contribuinte As Integer)
+    Public Function BuscaDebitoExecucaoDet(ByVal exercicio As Integer, ByVal numero_certidao As Double, ByVal id_execucao As Integer, ByVal vencimento As Date, ByVal parcela As Integer, ByVal mes As Integer, ByVal ano As Integer, ByVal cddivida As Integer, ByVal cdsubdivida As Integer, ByVal contribuinte As Integer, ByVal sistema As Integer, ByVal seqsistema As Double)
         ' Fetches the stored correction, fine, interest and suggested total of one entry, matched
-        ' by record, execution, period, installment, debt codes, due date and taxpayer. sistema
-        ' and seqsistema are not in the filter, so entries that differ only there are all
-        ' returned.
+        ' by record, execution, system and register, period, installment, debt codes, due date
+        ' and taxpayer.
         Try
             Dim dt As DataTable = New DataTable
-            Dim sqlstring As String = "SELECT dt.correcao,dt.multa,dt.juros,dt.valor_sugerido FROM tb_execucao_debitos_det dt WHERE dt.ano_certidao=@ano_certidao AND dt.numero_certidao=@numero_certidao AND dt.id_execucao=@id_execucao AND ano = @ano AND mes = @mes AND parcela = @parcela AND cddivida = @cddivida AND cdsubdivida = @cdsubdivida AND vencimento = @vencimento AND contribuinte = @contribuinte ORDER BY dt.vencimento DESC"
+            Dim sqlstring As String = "SELECT dt.correcao,dt.multa,dt.juros,dt.valor_sugerido FROM tb_execucao_debitos_det dt WHERE dt.ano_certidao=@ano_certidao AND dt.numero_certidao=@numero_certidao AND dt.id_execucao=@id_execucao AND ano = @ano AND mes = @mes AND parcela = @parcela AND cddivida = @cddivida AND cdsubdivida = @cdsubdivida AND vencimento = @vencimento AND contribuinte = @contribuinte AND sistema = @sistema AND seqsistema = @seqsistema ORDER BY dt.vencimento DESC"
             Dim da As New SqlClient.SqlDataAdapter(sqlstring, conn)
             da.SelectCommand.Parameters.Add("@ano_certidao", SqlDbType.Int).Value = exercicio
             da.SelectCommand.Parameters.Add("@numero_certidao", SqlDbType.BigInt).Value = numero_certidao
@@ -494,6 +493,8 @@ Public Class dbExecucao_AlteracaoDivida
             da.SelectCommand.Parameters.Add("@cddivida", SqlDbType.Int).Value = cddivida
             da.SelectCommand.Parameters.Add("@cdsubdivida", SqlDbType.Int).Value = cdsubdivida
             da.SelectCommand.Parameters.Add("@contribuinte", SqlDbType.Int).Value = contribuinte
+            da.SelectCommand.Parameters.Add("@sistema", SqlDbType.Int).Value = sistema
+            da.SelectCommand.Parameters.Add("@seqsistema", SqlDbType.BigInt).Value = seqsistema
             da.Fill(dt)
             Return dt
 
@@ -701,7 +702,7 @@ Public Class dbExecucao_AlteracaoDivida
         ' tb_execucao_debitos_det, so the log holds whatever is stored when this runs. Returns the
         ' inserted row count.
         Try
-            Dim cdas As DataTable = BuscaDebitoExecucaoDet(ano_certidao, numero_certidao, id_execucao, vencimento, parcela, mes, ano, cddivida, cdsubdivida, contribuinte)
+            Dim cdas As DataTable = BuscaDebitoExecucaoDet(ano_certidao, numero_certidao, id_execucao, vencimento, parcela, mes, ano, cddivida, cdsubdivida, contribuinte, sistema, seqsistema)
             ' With no stored entry, Rows(0) throws, which goes to the Catch and rolls back the
             ' header total.
             Dim cda_row As DataRow = cdas.Rows(0)

@@ -440,6 +440,11 @@ Public Class DividaAtivaTests
         r.TxtDataIni.Text = "01/12/2077" : r.TxtDataFin.Text = "31/12/2077"
         texto = Imprimir(r, r.btImprimir)
         Assert.Contains("919600/2077", texto)
+        ' The change log holds the entry's own fine, though another registration's entry of the
+        ' certificate has the same instalment.
+        Exec("delete from tb_execucao_debitos_alt where numero_certidao = 919600; insert into tb_execucao_debitos_det(contribuinte,sistema,seqsistema,ano,mes,parcela,cddivida,cdsubdivida,vencimento,valor,correcao,multa,juros,valor_sugerido,ano_certidao,numero_certidao,id_execucao) values (91901,2,919601,2076,3,1,0,0,'2076-03-10',100,0,7,0,107,2077,919600," & wid & ")")
+        db.InserirDebito_Alteracao(wid, 2077, 919600, 91901, 2, 919601, 2076, 3, 1, 0, 0, #3/10/2076#, 100D, 0D, 7D, 0D, 107D, #12/31/2076#, #12/15/2077#, Now, 7, 200D, 7, "ATUALIZADO")
+        Assert.Equal(7D, CDec(Scalar("select multa from tb_execucao_debitos_alt where numero_certidao = 919600")))
     End Sub
 
     ' The certificate itself and its reissue set their query with @wid, which the report's data
