@@ -187,11 +187,11 @@ Public Class FrmReemissaoCDA
                     ' to the "Operação Cancelada!" message.
                     If caminho.FileName <> "" Then
                         wLocalSalvamento = caminho.FileName
-                        ' The chosen path is cut just before its first dot to form a base name,
+                        ' The chosen path is cut just before its last dot to form a base name,
                         ' and each certificate number plus ".pdf" is appended later. For
-                        ' C:\Docs\cda.pdf, InStr returns 12, wpos becomes 11 and the base is
+                        ' C:\Docs\cda.pdf, InStrRev returns 12, wpos becomes 11 and the base is
                         ' C:\Docs\cda, so certificate 457 is written to C:\Docs\cda457.pdf.
-                        Dim wpos As Integer = InStr(wLocalSalvamento, ".")
+                        Dim wpos As Integer = InStrRev(wLocalSalvamento, ".")
                         wpos = wpos - 1
                         wCaminhoArquivo = Mid(wLocalSalvamento, 1, wpos)
 
@@ -382,9 +382,9 @@ Public Class FrmReemissaoCDA
                     ' and ends in "Operação Cancelada!".
                     If caminho.FileName <> "" Then
                         wLocalSalvamento = caminho.FileName
-                        ' Same base-name rule: the path is cut before its first dot, and each
+                        ' Same base-name rule: the path is cut before its last dot, and each
                         ' certificate number plus ".pdf" is appended later.
-                        Dim wpos As Integer = InStr(wLocalSalvamento, ".")
+                        Dim wpos As Integer = InStrRev(wLocalSalvamento, ".")
                         wpos = wpos - 1
                         wCaminhoArquivo = Mid(wLocalSalvamento, 1, wpos)
 

@@ -457,6 +457,28 @@ Public Class DividaAtivaTests
         c.RaDetalhada.Checked = True
         Dim texto = Imprimir(c, c.Button3)
         Assert.Contains("CERTIDÃO DE DÍVIDA ATIVA Nº 919700/2077", texto)
+        ' Reissued as PDF, saved as certidao.pdf in a folder with a dot in its name: the file
+        ' takes the certificate's number in that folder.
+        Dim pasta = Path.Combine(Path.GetTempPath(), "cda.2077")
+        Directory.CreateDirectory(pasta)
+        Dim salvar As New System.Windows.Forms.Timer With {.Interval = 50}
+        Dim campo = Function(d As Object, nome As String) GetType(FileDialog).GetField(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)
+        AddHandler salvar.Tick,
+            Sub()
+                For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "DialogForm").ToList
+                    Dim dialogo = d.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)
+                    CType(campo(dialogo, "fileNameComboBox"), ComboBox).Text = Path.Combine(pasta, "certidao.pdf")
+                    CType(campo(dialogo, "openSaveButton"), Button).PerformClick()
+                Next
+            End Sub
+        Dim re = Forms.FrmReemissaoCDA
+        re.Show()
+        re.TxtExercicio.Text = "2077" : re.TxtCDA.Text = "919700" : re.ChPDF.Checked = True
+        salvar.Start()
+        Assert.Equal({"Geração dos Arquivos Concluída com Sucesso!"}, Caixas(Sub() re.Button3.PerformClick(), DialogResult.Yes).Skip(1))
+        salvar.Stop()
+        Assert.True(File.Exists(Path.Combine(pasta, "certidao919700.pdf")))
+        Directory.Delete(pasta, True)
     End Sub
 
     ' A cancelled certificate is left out of its generation's detail, as out of its count.
