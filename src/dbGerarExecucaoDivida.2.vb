@@ -994,7 +994,7 @@ Public Class dbGerarExecucaoDivida
     End Sub
     ''' <summary>
     ''' Writes each temp row's certificate back to tb_cadastro_financeiro, matched on the full
-    ''' parcel key. Errors are dropped without a message.
+    ''' parcel key. An error is shown, as in AtualizaNumeroCertidaoFinan.
     ''' </summary>
     Public Sub GravaExecucaoTempDebitos()
         Dim cmd As New SqlClient.SqlCommand("", conn_temporaria)
@@ -1002,6 +1002,7 @@ Public Class dbGerarExecucaoDivida
             cmd.CommandText = "update tb_cadastro_financeiro set tb_cadastro_financeiro.ano_certidao = #temp_debitos.ano_certidao,tb_cadastro_financeiro.numero_certidao = #temp_debitos.numero_certidao from tb_cadastro_financeiro inner join #temp_debitos on tb_cadastro_financeiro.sistema = #temp_debitos.sistema and tb_cadastro_financeiro.seqsistema = #temp_debitos.seqsistema and tb_cadastro_financeiro.ano = #temp_debitos.ano and tb_cadastro_financeiro.mes = #temp_debitos.mes and tb_cadastro_financeiro.parcela = #temp_debitos.parcela and tb_cadastro_financeiro.cddivida = #temp_debitos.cddivida and tb_cadastro_financeiro.cdsubdivida = #temp_debitos.cdsubdivida WHERE not #temp_debitos.numero_certidao is null"
             cmd.ExecuteNonQuery()
         Catch ex As Exception
+            MsgBox("Erro 105 - problemas na Geração: " & ex.Message)
         End Try
     End Sub
     ''' <summary>

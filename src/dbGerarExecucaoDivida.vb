@@ -1236,8 +1236,7 @@ proximo:
     ''' Writes each staged installment's certificate year and number back to tb_cadastro_financeiro,
     ''' matching on sistema, seqsistema, ano, mes, parcela, cddivida and cdsubdivida, and skips rows
     ''' with a NULL number. This is what later keeps these installments out of the AbertoDA filter.
-    ''' Errors are swallowed, so a failure leaves certificate details stored while the financial
-    ''' rows stay unnumbered.
+    ''' An error is shown, as in AtualizaNumeroCertidaoFinan.
     ''' </summary>
     Public Sub GravaExecucaoTempDebitos()
         Dim sql As String
@@ -1249,7 +1248,7 @@ proximo:
                               "and tb_cadastro_financeiro.mes = #temp_debitos.mes and tb_cadastro_financeiro.parcela = #temp_debitos.parcela and tb_cadastro_financeiro.cddivida = #temp_debitos.cddivida and tb_cadastro_financeiro.cdsubdivida = #temp_debitos.cdsubdivida WHERE not #temp_debitos.numero_certidao is null"
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-
+            MsgBox("Erro 105 - problemas na Geração: " & ex.Message)
         End Try
     End Sub
 
