@@ -306,7 +306,7 @@ Public Class FrmProtestoCancelamento
             MsgBox("Arquivo de Cancelamento Gerado")
             GerarArquivoCancelamento = True
         Else
-            ExcluirLote(sequencia)
+            objProtesto.ExcluirCancelamento(sequencia)
         End If
     End Function
     Private Function GerarArquivoDesistencia(data As Date, totalDesistencias As Integer, codigoBP As String, sequencia As Integer, WTIPO As String) As Boolean
@@ -439,19 +439,9 @@ Public Class FrmProtestoCancelamento
             MsgBox("Arquivo de Desistência Gerado")
             GerarArquivoDesistencia = True
         Else
-            ExcluirLote(sequencia)
+            objProtesto.ExcluirCancelamento(sequencia)
         End If
     End Function
-    ''' <summary>
-    ''' With the save dialog cancelled no file is written: the batch recorded for its name is dropped.
-    ''' </summary>
-    Private Sub ExcluirLote(sequencia As Integer)
-        Dim cmd As New SqlClient.SqlCommand("DELETE FROM tb_protesto_cancelamento_desis WHERE id = @id", CadSis.conn)
-        cmd.Parameters.AddWithValue("@id", sequencia)
-        If CadSis.conn.State = ConnectionState.Closed Then CadSis.conn.Open()
-        cmd.ExecuteNonQuery()
-        CadSis.conn.Close()
-    End Sub
     ''' <summary>
     ''' Header record: type 0, the code exactly as stored with no padding, the name padded to 45,
     ''' the date, the total twice, filler and the fixed record number. Its width is 124 plus the

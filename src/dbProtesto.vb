@@ -306,6 +306,11 @@ Public Class dbProtesto
         Return NovoCancelamento(data, codigoBP, tipo)
     End Function
 
+    ''' <summary>Drops a batch whose file was not written (its save dialog cancelled).</summary>
+    Public Sub ExcluirCancelamento(ByVal id As Integer)
+        Executar("DELETE FROM tb_protesto_cancelamento_desis WHERE id = @p0", id)
+    End Sub
+
     Public Sub AtualizarCancelamentoNomeArquivo(ByVal id As Integer, ByVal nomeArquivo As String)
         Executar("UPDATE tb_protesto_cancelamento_desis SET nome_arquivo = @p0 WHERE id = @p1", nomeArquivo, id)
     End Sub
